@@ -1,0 +1,191 @@
+Option Strict Off
+Imports Dispatch.frmMain
+Imports Dispatch.frmTemplateForm
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public Class frmCall
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' Managed components are released only on an explicit Dispose, not from the finalizer. The
+        ' field stays Nothing when the designer added no components, so the check avoids a null
+        ' reference.
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        ' The base form must always dispose, even with no components, so its window handle and
+        ' child controls are released.
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    ''' <summary>
+    ''' WithEvents lets Handles clauses attach to these fields. Assigning a new object to a field
+    ''' moves its handlers to that object.
+    ''' </summary>
+    Friend WithEvents Timer As System.Windows.Forms.Timer
+    Friend WithEvents tbCallSourceA As System.Windows.Forms.TextBox
+    Friend WithEvents cbCallSource As System.Windows.Forms.ComboBox
+    Friend WithEvents cbInitialCallType As System.Windows.Forms.ComboBox
+    Friend WithEvents tbInitialCallTypeA As System.Windows.Forms.TextBox
+    Friend WithEvents cbFinalCallType As System.Windows.Forms.ComboBox
+    Friend WithEvents tbFinalCallTypeA As System.Windows.Forms.TextBox
+    Friend WithEvents cbPriority As System.Windows.Forms.ComboBox
+    Friend WithEvents cbGroups As System.Windows.Forms.ComboBox
+    Friend WithEvents gbComplainantInfromation As System.Windows.Forms.GroupBox
+    Friend WithEvents RapidSpellAsYouType_Notes As Keyoti.RapidSpell.RapidSpellAsYouType
+    Friend WithEvents RapidSpellAsYouType_ConfidentialNotes As Keyoti.RapidSpell.RapidSpellAsYouType
+    Friend WithEvents DataGridViewTextBoxColumn1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ro_cbCallSource As System.Windows.Forms.Label
+    Friend WithEvents ro_tbCallSourceA As System.Windows.Forms.Label
+    Friend WithEvents ro_cbFinalCallSource As System.Windows.Forms.Label
+    Friend WithEvents ro_tbFinalCallSourceA As System.Windows.Forms.Label
+    Friend WithEvents ro_tbInitialCallSourceA As System.Windows.Forms.Label
+    Friend WithEvents ro_cbInitialCallSource As System.Windows.Forms.Label
+    Friend WithEvents ro_cbPriority As System.Windows.Forms.Label
+    Friend WithEvents ro_cbGroup As System.Windows.Forms.Label
+    Friend WithEvents dtpDateTime As ucDateTimePicker
+    Friend WithEvents DataGridViewTextBoxColumn4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents btnPolicy As System.Windows.Forms.Button
+    Friend WithEvents pnlNotes As System.Windows.Forms.Panel
+    Friend WithEvents pnlCall As System.Windows.Forms.Panel
+    Friend WithEvents btnNotes_SpellCheck As System.Windows.Forms.Button
+    Friend WithEvents btnNotes_Timestamp As System.Windows.Forms.Button
+    Friend WithEvents btnConfNotes_SpellCheck As System.Windows.Forms.Button
+    Friend WithEvents btnConfNotes_Timestamp As System.Windows.Forms.Button
+    Friend WithEvents RapidSpellAYTDialogCoupler As Keyoti.RapidSpell.RapidSpellAYTDialogCoupler
+    Friend WithEvents Timer_LoadCall As System.Windows.Forms.Timer
+    Friend WithEvents tmrSaving As System.Windows.Forms.Timer
+    Friend WithEvents tbLocation2 As System.Windows.Forms.TextBox
+    Friend WithEvents tbMiddleName As System.Windows.Forms.TextBox
+    Friend WithEvents tbFirstName As System.Windows.Forms.TextBox
+    Friend WithEvents tbLastName As System.Windows.Forms.TextBox
+    Friend WithEvents tbPhone As System.Windows.Forms.TextBox
+    Friend WithEvents tbSpecificLocation As System.Windows.Forms.TextBox
+    Friend WithEvents lblDispatchNumber As System.Windows.Forms.Label
+    Friend WithEvents lblReadOnly As System.Windows.Forms.Label
+    Friend WithEvents lblReportReference As System.Windows.Forms.Label
+
+#Region " Windows Form Designer generated code "
+
+    Friend WithEvents tmrMobileNotes As System.Windows.Forms.Timer
+    Friend WithEvents btnSilentDisatch As System.Windows.Forms.Button
+    Friend WithEvents tmrSilentDispatch As System.Windows.Forms.Timer
+    Friend WithEvents tmrMobileTimes As System.Windows.Forms.Timer
+#End Region
+
+    Friend WithEvents cbReviewed As System.Windows.Forms.CheckBox
+    Friend WithEvents cbNoOfficers As System.Windows.Forms.CheckBox
+    Friend WithEvents scCall As System.Windows.Forms.SplitContainer
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Tab_Control_Call As Global.Dispatch.CustomTabControl
+    Friend WithEvents Tab_Page_Dispatched_Officers As System.Windows.Forms.TabPage
+    Friend WithEvents Tab_Page_Call_Info As System.Windows.Forms.TabPage
+    Friend WithEvents Tab_Page_External_Agency_Contacts As System.Windows.Forms.TabPage
+    Friend WithEvents Tab_Page_Incident_Contacts As System.Windows.Forms.TabPage
+    Friend WithEvents Tab_Page_Vehicles As System.Windows.Forms.TabPage
+    Friend WithEvents ctlTreeLocation As Global.Dispatch.uctlZENMERELTree
+    Friend WithEvents labelNotes As System.Windows.Forms.TextBox
+    Friend WithEvents labelConfidentialNotes As System.Windows.Forms.TextBox
+    Friend WithEvents labelInitialCallType As System.Windows.Forms.TextBox
+    Friend WithEvents labelFinalCallType As System.Windows.Forms.TextBox
+    Friend WithEvents labelCallSource As System.Windows.Forms.TextBox
+    Friend WithEvents labelGroup As System.Windows.Forms.TextBox
+    Friend WithEvents labelPriority As System.Windows.Forms.TextBox
+    Friend WithEvents labelDispatchNumber As System.Windows.Forms.TextBox
+    Friend WithEvents labelReportReference As System.Windows.Forms.TextBox
+    Friend WithEvents labelReportingLocation As System.Windows.Forms.TextBox
+    Friend WithEvents labelReportingPhone As System.Windows.Forms.TextBox
+    Friend WithEvents labelReportingLastName As System.Windows.Forms.TextBox
+    Friend WithEvents labelReportingMiddleName As System.Windows.Forms.TextBox
+    Friend WithEvents labelReportingFirstName As System.Windows.Forms.TextBox
+    Friend WithEvents labelSpecificLocation As System.Windows.Forms.TextBox
+    Friend WithEvents labelLocation As System.Windows.Forms.TextBox
+    Friend WithEvents ctlAddress As Global.Dispatch.ctlAddress
+    Friend WithEvents rtbNotes As System.Windows.Forms.TextBox
+    Friend WithEvents rtbConfidentialNotes As System.Windows.Forms.TextBox
+    Friend WithEvents chkNotAvailable As System.Windows.Forms.CheckBox
+
+    Private lv As New ListView
+
+    Private _Location As Integer
+    Private _isLoading As Boolean
+    Private _Loading_Generic_Data As Boolean
+#Region " Loading Variables "
+    Private _Sync_Data As Boolean
+#End Region
+#Region " Call_Security "
+    Private Active_Call As Security_Call
+#End Region
+#Region " Call Taking Tabs Variables "
+    ''' <summary>
+    ''' Field initializers run before the body of New, so these tab controls exist before
+    ''' InitializeComponent builds the designer controls. Unlike the other tabs, this one is Public
+    ''' and can be reached from outside the form.
+    ''' </summary>
+    Public Dispatched_Officers As New ctlDispatchedOfficers
+    Private External_Agency_Contacts As New ctlExternalAgencyContactList
+    Private Incident_Contacts As New ctlIncidentContacts
+    Private Vehicles As New ctlVehicles
+    Private Call_Information As New ctlCallInformation
+#End Region
+#Region " Call Information Tab Variables "
+    Private _Policy As String
+#End Region
+    Private _Officers_Showing As Boolean
+    Private _ActiveCallDateTime As String
+    Private _Loading_Call As Boolean = False
+    Private Advanced_Notes As New ctlAdvancedNotes
+    Private _Disposition_Id As Integer
+
+    ''' <summary>
+    ''' Starts as an empty string rather than Nothing, so string members can be called on it before
+    ''' the first assignment.
+    ''' </summary>
+    Private ReturnValue As String = ""
+    Private _Full_Notes As Boolean
+    Private _Current_Splitter_Location As Integer
+    ''' <summary>
+    ''' Empty rather than Nothing for the same reason as ReturnValue.
+    ''' </summary>
+    Private _Call_Category As String = ""
+    ''' <summary>
+    ''' Starts at 1 rather than the Integer default of 0.
+    ''' </summary>
+    Private _Available_For_Dispatch As Integer = 1
+    ''' <summary>
+    ''' Empty rather than Nothing for the same reason as ReturnValue.
+    ''' </summary>
+    Private _DailyEventLog_Synopsis As String = ""
+    Private _Abr_Call_Source_Selection As Boolean
+    Private _Abr_Call_Type_Initial_Selection As Boolean
+    Private _Abr_Call_Type_Final_Selection As Boolean
+
+    ''' <summary>
+    ''' GetKeyState returns the key's state with the high-order bit set while the key is down, so a
+    ''' negative Integer result means the key is held.
+    ''' </summary>
+    Private Declare Function GetKeyState Lib "user32" (ByVal nVirtKey As Integer) As Integer
+    ''' <summary>
+    ''' Virtual-key code of the Tab key, passed to GetKeyState.
+    ''' </summary>
+    Private Const VK_TAB As Integer = &H9
+    ''' <summary>
+    ''' Dim at class level declares a Private field.
+    ''' </summary>
+    Dim xType As String
+
+    ''' <summary>
+    ''' InitializeComponent must run before any code touches the designer controls, which are
+    ''' Nothing until it creates them.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmUserSettings
+    Inherits System.Windows.Forms.Form
+
+End Class

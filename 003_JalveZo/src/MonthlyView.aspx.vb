@@ -1,0 +1,326 @@
+Imports Telerik.WebControls
+Imports System.Drawing
+Imports JalteNor
+Imports ComponentArt.Web.UI
+Imports Telerik.WebControls.Base.Calendar.Events
+Imports Telerik.WebControls.Base.Calendar
+Imports System
+Imports System.Web.UI.WebControls
+Imports System.Web.UI
+
+Partial Class MonthlyView
+    Inherits BasePage
+
+    Protected WithEvents hdnGetSetCurrentDate As Global.System.Web.UI.WebControls.HiddenField
+    Protected WithEvents ctlReportHeader As Global.JalveZo.ScheduleReportHeader
+    Protected WithEvents Tabstrip1 As Global.ComponentArt.Web.UI.TabStrip
+    Protected WithEvents tdHeader As Global.System.Web.UI.HtmlControls.HtmlTableCell
+    Protected WithEvents trMonthlyView As Global.System.Web.UI.HtmlControls.HtmlTableRow
+    Protected WithEvents lblOfficerListLabel As Global.System.Web.UI.WebControls.Label
+    Protected WithEvents ddlOfficer As Global.JalteNor.CESIDropDown
+    Protected WithEvents RadCalendarOfficer As Global.Telerik.WebControls.RadCalendar
+    Protected WithEvents rdbtnlstMonthly As Global.System.Web.UI.WebControls.RadioButtonList
+    Protected WithEvents rdoQuickDate As Global.System.Web.UI.WebControls.RadioButton
+    Protected WithEvents tdDefaultDate As Global.System.Web.UI.HtmlControls.HtmlTableCell
+    Protected WithEvents rdoCustomRange As Global.System.Web.UI.WebControls.RadioButton
+    Protected WithEvents tdCustomRange As Global.System.Web.UI.HtmlControls.HtmlTableCell
+    Protected WithEvents qdrDateRange As Global.JalteNor.CESIQuickDateRange
+    Protected WithEvents ddlOfficerSetDateType As Global.JalteNor.CESIDropDown
+    Protected WithEvents ddlDateTypeOfficer As Global.JalteNor.CESIDropDown
+    Protected WithEvents trDateTypeDepartment1 As Global.System.Web.UI.HtmlControls.HtmlTableRow
+    Protected WithEvents Label4 As Global.System.Web.UI.WebControls.Label
+    Protected WithEvents ddlDateTypeDepartment As Global.JalteNor.CESIDropDown
+    Protected WithEvents trDateTypeDepartment2 As Global.System.Web.UI.HtmlControls.HtmlTableRow
+    Protected WithEvents btnDateTypeDep As Global.System.Web.UI.WebControls.Button
+    Protected WithEvents trClearOfficers1 As Global.System.Web.UI.HtmlControls.HtmlTableRow
+    Protected WithEvents Label5 As Global.System.Web.UI.WebControls.Label
+    Protected WithEvents ddlClearOfficers As Global.JalteNor.CESIDropDown
+    Protected WithEvents trClearOfficers2 As Global.System.Web.UI.HtmlControls.HtmlTableRow
+    Protected WithEvents Label6 As Global.System.Web.UI.WebControls.Label
+    Protected WithEvents rdbtnlstDeleteShifts As Global.System.Web.UI.WebControls.RadioButtonList
+    Protected WithEvents trClearOfficers3 As Global.System.Web.UI.HtmlControls.HtmlTableRow
+    Protected WithEvents btnClearOfficers As Global.System.Web.UI.WebControls.Button
+    Protected WithEvents trOTMonthView As Global.System.Web.UI.HtmlControls.HtmlTableRow
+    Protected WithEvents RadWindowManager1 As Global.Telerik.WebControls.RadWindowManager
+    Protected WithEvents Label1 As Global.System.Web.UI.WebControls.Label
+    Protected WithEvents trOTOfficer As Global.System.Web.UI.HtmlControls.HtmlTableRow
+    Protected WithEvents td2 As Global.System.Web.UI.HtmlControls.HtmlTableCell
+    Protected WithEvents ddOfficer As Global.JalteNor.CESIDropDown
+    Protected WithEvents RadAjaxPanel1 As Global.Telerik.WebControls.RadAjaxPanel
+    Protected WithEvents AjaxLoadingPanel2 As Global.Telerik.WebControls.AjaxLoadingPanel
+    Protected WithEvents Image1 As Global.System.Web.UI.WebControls.Image
+    Protected WithEvents RadCalendarOT As Global.Telerik.WebControls.RadCalendar
+    Protected WithEvents RadMenuOT As Global.Telerik.WebControls.RadMenu
+
+#Region " Page Properties"
+    Private IsSupervisor As Boolean
+    Private IsAdmin As Boolean
+    Private IsOfficer As Boolean
+    Private MPS As MasterPageSchedule
+
+    Public Property IsOfficerView() As Boolean
+        Get
+            Return ViewState("IsOfficerView")
+        End Get
+        Set(ByVal Value As Boolean)
+            ViewState.Add("IsOfficerView", Value)
+        End Set
+    End Property
+
+    Public Property DSShiftSchedule() As DataSet
+        Get
+            If ViewState("DSShiftSchedule") Is Nothing Then
+                Return Nothing
+            Else
+                Return CType(ViewState("DSShiftSchedule"), DataSet)
+            End If
+        End Get
+        Set(ByVal Value As DataSet)
+            ViewState.Add("DSShiftSchedule", Value)
+        End Set
+    End Property
+
+    Public Property DTOtEvents() As DataTable
+        Get
+            If ViewState("DTOtEvents") Is Nothing Then
+                Return Nothing
+            Else
+                Return CType(ViewState("DTOtEvents"), DataTable)
+            End If
+        End Get
+        Set(ByVal Value As DataTable)
+            ViewState.Add("DTOtEvents", Value)
+        End Set
+    End Property
+
+    Public Property DTAvailableOtEvents() As DataTable
+        Get
+            If ViewState("DTAvailableOtEvents") Is Nothing Then
+                Return Nothing
+            Else
+                Return CType(ViewState("DTAvailableOtEvents"), DataTable)
+            End If
+        End Get
+        Set(ByVal Value As DataTable)
+            ViewState.Add("DTAvailableOtEvents", Value)
+        End Set
+    End Property
+#End Region
+
+    Protected Overrides Sub Page_PreInit(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+        PeterBlum.PetersDatePackage.Globals.Page.Licensing = "YOUR-LICENSE-KEY"
+        RadCalendarOfficer.SkinsPath = "~/App_Themes/" & ThemeName & "/Skins/DayTime/RadControls/Calendar/Skins"
+        RadCalendarOT.SkinsPath = "~/App_Themes/" & ThemeName & "/Skins/DayTime/RadControls/Calendar/Skins"
+        If ThemeName.ToUpper = "NIGHTTHEME" Then
+            RadCalendarOT.Skin = "Inox"
+            RadCalendarOfficer.Skin = "Inox"
+        ElseIf ThemeName.ToUpper = "DEFAULTTHEME" Then
+            RadCalendarOT.Skin = "Default"
+            RadCalendarOfficer.Skin = "Default"
+        End If
+        Dim permissionObj As CESIPermissions
+
+        Dim backgroundImage As String = Request.ApplicationPath & "/App_Themes/" & ThemeName & "/Skins/" & System.Web.HttpContext.Current.Session("skinname") & "/Form/" & "formbottom.jpg"
+        tdHeader.Attributes("background") = backgroundImage
+
+        Dim intEmployeeGroupID As Integer
+        intEmployeeGroupID = Integer.Parse(CStr(IIf(Request.Params("groupid") Is Nothing, 0, Request.Params("groupid"))))
+        permissionObj = New CESIPermissions(Session("userguid"), Application("SQLConnectionString"))
+
+        IsSupervisor = permissionObj.GetRolePermission(UserRoleType.Supervisor)
+        IsAdmin = permissionObj.GetRolePermission(UserRoleType.Admin)
+        IsOfficer = permissionObj.GetRolePermission(UserRoleType.Officer)
+
+        'get master page covtrol
+        MPS = CType(Me.Master, MasterPageSchedule)
+
+        rdbtnlstMonthly.Items(0).Attributes.Add("onclick", "OnChangerdbtnlstMonthly();")
+        rdbtnlstMonthly.Items(1).Attributes.Add("onclick", "OnChangerdbtnlstMonthly();")
+        rdbtnlstMonthly.Items(2).Attributes.Add("onclick", "OnChangerdbtnlstMonthly();")
+        rdbtnlstMonthly.Items(3).Attributes.Add("onclick", "OnChangerdbtnlstMonthly();")
+        rdbtnlstMonthly.Items(4).Attributes.Add("onclick", "OnChangerdbtnlstMonthly();")
+
+        rdoQuickDate.Attributes.Add("onclick", "ShowDefault();")
+        rdoCustomRange.Attributes.Add("onclick", "ShowDateRange();")
+
+        If hdnGetSetCurrentDate.Value <> "" Then
+            If hdnGetSetCurrentDate.Value = "Default" Then
+                tdDefaultDate.Style.Add("display", "")
+                tdCustomRange.Style.Add("display", "none")
+            Else
+                tdDefaultDate.Style.Add("display", "none")
+                tdCustomRange.Style.Add("display", "")
+            End If
+        End If
+        If Not IsPostBack Then
+            qdrDateRange.SelectedQuickDate = JalteNor.CESIQuickDateRange.QuickDateType.CurrentMonth
+            rdbtnlstDeleteShifts.Items(0).Selected = True
+            Me.ViewState.Add("groupid", Integer.Parse(CStr(IIf(Request.Params("groupid") Is Nothing, 0, Request.Params("groupid")))))
+            ctlReportHeader.GroupId = Me.ViewState("groupid")
+
+            If Request.QueryString("selectedsubmenutab") = "2" Then
+                OTTab()
+                trMonthlyView.Visible = False
+                trOTMonthView.Visible = True
+                MPS.PrintCalender = RadCalendarOT
+            Else
+                Me.IsOfficerView = True
+                FillDropDownLists()
+                OfficersTab()
+                trMonthlyView.Visible = True
+                trOTMonthView.Visible = False
+                MPS.PrintCalender = RadCalendarOfficer
+                Tabstrip1.SelectedTab = Tabstrip1.Tabs(0)
+
+            End If
+        End If
+        If Tabstrip1.Tabs(0).IsSelected Then
+            MPS.PrintCalender = RadCalendarOfficer
+        Else
+            MPS.PrintCalender = RadCalendarOT
+        End If
+        ShowHideRightPaneControls()
+    End Sub
+
+    Private Sub TabStrip1_ItemSelected(ByVal sender As Object, ByVal e As TabStripTabEventArgs)
+        Dim TabText As String = Tabstrip1.SelectedTab.Text
+        If TabText = Tabstrip1.Tabs(0).Text Then
+            Me.IsOfficerView = True
+            OfficersTab()
+            trMonthlyView.Visible = True
+            trOTMonthView.Visible = False
+            RadCalendarOfficer.FocusedDate = Date.Today
+
+        ElseIf TabText = Tabstrip1.Tabs(1).Text Then
+            Me.IsOfficerView = False
+            OfficersTab()
+            trMonthlyView.Visible = True
+            trOTMonthView.Visible = False
+            RadCalendarOfficer.FocusedDate = Date.Today
+        ElseIf TabText = Tabstrip1.Tabs(2).Text Then
+            Me.IsOfficerView = True
+            trMonthlyView.Visible = False
+            trOTMonthView.Visible = True
+            OTTab()
+        End If
+
+    End Sub
+
+
+    Private Sub FillOfficers(ByVal OfficerDropDown As JalteNor.CESIDropDown, ByVal blNeedEmptyText As Boolean)
+
+        ' FillOfficersDropdown reports methods for the GetUsersByGroup Proc Fix 
+        Dim dte As SqlClient.SqlDataAdapter
+        Dim selectCMD As New SqlClient.SqlCommand
+        Dim myConnection As New SqlClient.SqlConnection(CType(Page.Application("SQLConnectionString"), String))
+        selectCMD.CommandType = CommandType.StoredProcedure
+        selectCMD.CommandText = "GetUsersByGroup"
+        selectCMD.Connection = myConnection
+        selectCMD.Parameters.Add(New SqlClient.SqlParameter("@groupid", SqlDbType.Int))
+        selectCMD.Parameters("@groupid").Value = Request.QueryString("groupid").ToString
+        myConnection.Open()
+        selectCMD.ExecuteNonQuery()
+        Dim dte_table As New DataTable("GetUsersByGroup")
+        dte = New SqlClient.SqlDataAdapter(selectCMD)
+        dte.Fill(dte_table)
+        OfficerDropDown.DropDown.DataSource = dte_table
+        OfficerDropDown.DropDown.DataTextField = "firstname"
+        OfficerDropDown.DropDown.DataValueField = "pk_User"
+        OfficerDropDown.DropDown.DataBind()
+        myConnection.Close()
+        If blNeedEmptyText Then
+            Dim rcbOfficer As New RadComboBoxItem
+            rcbOfficer.Text = ""
+            rcbOfficer.Value = "-1"
+            OfficerDropDown.DropDown.Items.Insert(0, rcbOfficer)
+        End If
+
+
+    End Sub
+    Private Sub ShowHideRightPaneControls()
+        If IsSupervisor Or IsAdmin Then
+            If Me.IsOfficerView Then
+                rdbtnlstMonthly.Items(1).Attributes.Add("style", "Display:on")
+                rdbtnlstMonthly.Items(2).Attributes.Add("style", "Display:on")
+                rdbtnlstMonthly.Items(3).Attributes.Add("style", "Display:on")
+                rdbtnlstMonthly.Items(4).Attributes.Add("style", "Display:on")
+                ddlOfficer.Visible = True
+                lblOfficerListLabel.Visible = True
+            Else
+                ddlOfficer.Visible = False
+                lblOfficerListLabel.Visible = False
+                rdbtnlstMonthly.Items(1).Attributes.Add("style", "Display:none")
+                rdbtnlstMonthly.Items(2).Attributes.Add("style", "Display:none")
+                rdbtnlstMonthly.Items(4).Attributes.Add("style", "Display:none")
+            End If
+        ElseIf IsOfficer Then
+
+            If Me.IsOfficerView Then
+                rdbtnlstMonthly.Items(1).Attributes.Add("style", "Display:on")
+                rdbtnlstMonthly.Items(2).Attributes.Add("style", "Display:none")
+                rdbtnlstMonthly.Items(3).Attributes.Add("style", "Display:none")
+                rdbtnlstMonthly.Items(4).Attributes.Add("style", "Display:none")
+
+            Else
+
+                rdbtnlstMonthly.Items(1).Attributes.Add("style", "Display:none")
+                rdbtnlstMonthly.Items(2).Attributes.Add("style", "Display:none")
+                rdbtnlstMonthly.Items(3).Attributes.Add("style", "Display:none")
+                rdbtnlstMonthly.Items(4).Attributes.Add("style", "Display:none")
+            End If
+
+        End If
+    End Sub
+
+    Private Sub FillDayTypeForOfficer()
+        Dim dayOff As New RadComboBoxItem
+        Dim sick As New RadComboBoxItem
+        Dim OT As New RadComboBoxItem
+
+        dayOff.Value = "0"
+        dayOff.Text = "Day Off"
+
+        sick.Value = "1"
+        sick.Text = "Sick"
+
+        OT.Value = "2"
+        OT.Text = "Over Time"
+
+        ddlDateTypeOfficer.DropDown.Items.Add(dayOff)
+        ddlDateTypeOfficer.DropDown.Items.Add(sick)
+        ddlDateTypeOfficer.DropDown.Items.Add(OT)
+
+
+    End Sub
+    Private Sub FillDayTypeForDepartment()
+        Dim blackOut As New RadComboBoxItem
+        Dim noMoreDayOff As New RadComboBoxItem
+        Dim holiday As New RadComboBoxItem
+
+        blackOut.Value = "0"
+        blackOut.Text = "BlackOut"
+
+        noMoreDayOff.Value = "1"
+        noMoreDayOff.Text = "No More Day Off"
+
+        holiday.Value = "2"
+        holiday.Text = "Holiday"
+
+        ddlDateTypeDepartment.DropDown.Items.Add(blackOut)
+        ddlDateTypeDepartment.DropDown.Items.Add(noMoreDayOff)
+        ddlDateTypeDepartment.DropDown.Items.Add(holiday)
+
+    End Sub
+    Private Sub FillDropDownLists()
+
+        FillDayTypeForOfficer()
+        FillDayTypeForDepartment()
+        FillOfficers(ddlOfficerSetDateType, False)
+        FillOfficers(ddlClearOfficers, False)
+
+    End Sub
+
+End Class
