@@ -1,0 +1,22 @@
+#!/bin/bash
+# Builds every project of Main.sln and runs every test project under Mono with xunit.runner.console.
+# Exits non-zero when the build or any test fails. Tests that need the database expect scripts/start-db.sh to have run.
+set -u
+cd "$(dirname "$0")/.."
+export MONO_IOMAP=all
+dotnet build Main.sln -nodeReuse:false -clp:ErrorsOnly -v:quiet || { echo "build failed"; exit 1; }
+tested=$(for p in tests/*/*.Tests.vbproj; do ls "$(dirname "$p")"/*.vb >/dev/null 2>&1 && echo "$p"; done)
+for p in $tested; do dotnet build "$p" -nodeReuse:false -clp:ErrorsOnly -v:quiet || { echo "build of $p failed"; exit 1; }; done
+runner=$(ls -d ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+rc=0; passed=0; failed=0
+for p in $tested; do
+  dll=$(dirname "$p")/bin/Debug/$(basename "$p" .vbproj).dll
+  out=$(xvfb-run -a mono "$runner" "$dll" -noshadow -parallel none 2>&1); r=$?
+  echo "$out"
+  sum=$(echo "$out" | grep -E "^ *[^ ]+ +Total: " | tail -1)
+  t=$(echo "$sum" | sed -nE 's/.*Total: ([0-9]+).*/\1/p'); f=$(echo "$sum" | sed -nE 's/.*Failed: ([0-9]+).*/\1/p'); e=$(echo "$sum" | sed -nE 's/.*Errors: ([0-9]+).*/\1/p')
+  passed=$((passed + ${t:-0} - ${f:-0})); failed=$((failed + ${f:-0}))
+  [ $r -ne 0 ] && rc=1 && [ "${f:-0}" = 0 ] && failed=$((failed + 1))
+done
+echo "$passed passed, $failed failed"
+exit $rc

@@ -1,0 +1,61 @@
+' Stand-in for PeterBlum.PetersDatePackage.TimeOfDayTextBox: a plain TextBox whose Text holds a
+' time of day. When linked to a DateTextBox (xDateTextBoxControlID) xDateTime joins that box's
+' date with this time.
+Public Class TimeOfDayTextBox
+    Inherits TextBox
+
+    Public Property xDateTextBoxControlID() As String
+        Get
+            Return CStr(If(ViewState("xDateTextBoxControlID"), ""))
+        End Get
+        Set(ByVal value As String)
+            ViewState("xDateTextBoxControlID") = value
+        End Set
+    End Property
+
+    ' True when Text holds no valid time.
+    Public ReadOnly Property xIsEmpty() As Boolean
+        Get
+            Dim value As DateTime
+            Return Not TryParseTime(value)
+        End Get
+    End Property
+
+    ' The date of the linked DateTextBox (when it has one) plus the time in Text.
+    ' Setting it writes only the time of day to Text.
+    Public Property xDateTime() As DateTime
+        Get
+            Dim time As DateTime
+            If Not TryParseTime(time) Then
+                Return DateTime.MinValue
+            End If
+            Dim result As DateTime = DateTime.MinValue.Add(time.TimeOfDay)
+            Dim tb As DateTextBox = GetDateTextBox()
+            If Not tb Is Nothing AndAlso Not tb.xIsEmpty Then
+                result = tb.xDate.Date.Add(time.TimeOfDay)
+            End If
+            Return result
+        End Get
+        Set(ByVal value As DateTime)
+            Text = value.ToString(CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern, CultureInfo.CurrentCulture)
+        End Set
+    End Property
+
+    ' Returns the DateTextBox that this time box is associated with, looked up by
+    ' xDateTextBoxControlID in this control's naming container; Nothing when there is none.
+    Public Overridable Function GetDateTextBox() As DateTextBox
+        If xDateTextBoxControlID = String.Empty OrElse NamingContainer Is Nothing Then
+            Return Nothing
+        End If
+        Return TryCast(NamingContainer.FindControl(xDateTextBoxControlID), DateTextBox)
+    End Function
+
+    Private Function TryParseTime(ByRef value As DateTime) As Boolean
+        Dim s As String = Text.Trim()
+        If s = "" Then
+            Return False
+        End If
+        Return DateTime.TryParse(s, CultureInfo.CurrentCulture, DateTimeStyles.NoCurrentDateDefault Or DateTimeStyles.AllowWhiteSpaces, value)
+    End Function
+
+End Class
