@@ -16,7 +16,7 @@ mkdir -p "$RUN"
 OPTS="--user=root --datadir=$DATA --lower-case-table-names=1 --character-set-server=utf8mb4 --collation-server=utf8mb4_general_ci"
 [ -d "$DATA/mysql" ] || mariadb-install-db $OPTS --auth-root-authentication-method=socket --skip-test-db >"$RUN/install.log" 2>&1
 mariadbd $OPTS --socket="$SOCK" --port=3306 --bind-address=127.0.0.1 --pid-file="$RUN/mariadb.pid" \
-  --log-error="$RUN/mariadb.log" --skip-log-bin --log-bin-trust-function-creators=1 --max-allowed-packet=256M &
+  --log-error="$RUN/mariadb.log" --skip-log-bin --log-bin-trust-function-creators=1 --max-allowed-packet=256M >>"$RUN/mariadb.log" 2>&1 &
 for i in $(seq 60); do mariadb -S "$SOCK" -e 'SELECT 1' >/dev/null 2>&1 && break; sleep 0.5; done
 mariadb -S "$SOCK" <<SQL
 DROP DATABASE IF EXISTS zenmerel;

@@ -64,5 +64,5 @@ Partial Public Class DataExport
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents WebFormTemplate1 As Global.WebFormTemplate
+    Protected WithEvents WebFormTemplate1 As Global.ZalleVio.WebFormTemplate
 End Class

@@ -34,7 +34,7 @@ Partial Public Class LicenseUsage
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents WebFormTemplate1 As Global.WebFormTemplate
+    Protected WithEvents WebFormTemplate1 As Global.ZalleVio.WebFormTemplate
 
     '''<summary>
     '''tdGraphLicenseUsage control.

@@ -250,5 +250,5 @@ Partial Public Class LocationAddressConfig
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents ddtLocation As Global.ZENMERELTree
+    Protected WithEvents ddtLocation As Global.ZalleVio.ZENMERELTree
 End Class

@@ -11,7 +11,7 @@ Public Class MiscellaneousConfigs
     Protected WithEvents Title As System.Web.UI.WebControls.Label
     Protected WithEvents ZENMERELVistazo1 As JalteNor.CESIvistazo
     Protected WithEvents ReportResultRepeater As System.Web.UI.WebControls.DataList
-    Protected WithEvents WebFormTemplate1 As Global.WebFormTemplate
+    Protected WithEvents WebFormTemplate1 As Global.ZalleVio.WebFormTemplate
 
     Private designerPlaceholderDeclaration As System.Object
 

@@ -3,7 +3,7 @@ Public Class RoleSearch
     Protected WithEvents SqlConnection1 As System.Data.SqlClient.SqlConnection
     Dim _ds As New DataSet
     Dim _DatabaseDS As DataSet
-    Private ED As New EncryptDecrypt
+    Private ED As New ImageDecoder
     Protected WithEvents Label1 As System.Web.UI.WebControls.Label
     Protected WithEvents ddRoleSearch As JalteNor.ZENMERELDropDown
     Protected WithEvents lblNoResults As System.Web.UI.WebControls.Label

@@ -5,62 +5,62 @@
 Public Class clsModulePermissions
     ''' <summary>
     ''' Every role case passes the same eight modules in the same order. A module added to
-    ''' EnumModules needs a line in each case.
+    ''' ModuleType needs a line in each case.
     ''' </summary>
-    Public Sub SetRolePermissions(ByVal ID As Integer, ByVal Role As EnumRole)
+    Public Sub SetRolePermissions(ByVal ID As Integer, ByVal Role As UserRoleType)
 
         Dim DR As DataRow
 
         ' Roles without a Case here are left unchanged, with no error.
         Select Case Role
-            Case EnumRole.Administrator
+            Case UserRoleType.Administrator
 
                 ' The flags are positional: read, write, print, administer, as in SetPermissions.
                 ' Swapping two of them grants the wrong right without any error.
-                SetPermissions(DR, EnumModules.Bolo, False, False, False, False)
-                SetPermissions(DR, EnumModules.Citations, False, False, False, False)
-                SetPermissions(DR, EnumModules.DailyShiftLog, False, False, False, False)
-                SetPermissions(DR, EnumModules.Dispatch, False, False, False, False)
-                SetPermissions(DR, EnumModules.PropertyX, False, False, False, False)
-                SetPermissions(DR, EnumModules.Reports, False, False, False, False)
-                SetPermissions(DR, EnumModules.Trespass, False, False, False, False)
-                SetPermissions(DR, EnumModules.VisitorTracking, False, False, False, False)
-            Case EnumRole.Supervisor
+                SetPermissions(DR, ModuleType.Bolo, False, False, False, False)
+                SetPermissions(DR, ModuleType.Citation, False, False, False, False)
+                SetPermissions(DR, ModuleType.EventShiftLog, False, False, False, False)
+                SetPermissions(DR, ModuleType.Dispatch, False, False, False, False)
+                SetPermissions(DR, ModuleType.PropertyModule, False, False, False, False)
+                SetPermissions(DR, ModuleType.CaseReport, False, False, False, False)
+                SetPermissions(DR, ModuleType.Trespass, False, False, False, False)
+                SetPermissions(DR, ModuleType.VisitorTracking, False, False, False, False)
+            Case UserRoleType.Supervisor
 
-                SetPermissions(DR, EnumModules.Bolo, False, False, False, False)
-                SetPermissions(DR, EnumModules.Citations, False, False, False, False)
-                SetPermissions(DR, EnumModules.DailyShiftLog, False, False, False, False)
-                SetPermissions(DR, EnumModules.Dispatch, False, False, False, False)
-                SetPermissions(DR, EnumModules.PropertyX, False, False, False, False)
-                SetPermissions(DR, EnumModules.Reports, False, False, False, False)
-                SetPermissions(DR, EnumModules.Trespass, False, False, False, False)
-                SetPermissions(DR, EnumModules.VisitorTracking, False, False, False, False)
-            Case EnumRole.Officer
+                SetPermissions(DR, ModuleType.Bolo, False, False, False, False)
+                SetPermissions(DR, ModuleType.Citation, False, False, False, False)
+                SetPermissions(DR, ModuleType.EventShiftLog, False, False, False, False)
+                SetPermissions(DR, ModuleType.Dispatch, False, False, False, False)
+                SetPermissions(DR, ModuleType.PropertyModule, False, False, False, False)
+                SetPermissions(DR, ModuleType.CaseReport, False, False, False, False)
+                SetPermissions(DR, ModuleType.Trespass, False, False, False, False)
+                SetPermissions(DR, ModuleType.VisitorTracking, False, False, False, False)
+            Case UserRoleType.Officer
 
-                SetPermissions(DR, EnumModules.Bolo, False, False, False, False)
-                SetPermissions(DR, EnumModules.Citations, False, False, False, False)
-                SetPermissions(DR, EnumModules.DailyShiftLog, False, False, False, False)
-                SetPermissions(DR, EnumModules.Dispatch, False, False, False, False)
-                SetPermissions(DR, EnumModules.PropertyX, False, False, False, False)
-                SetPermissions(DR, EnumModules.Reports, False, False, False, False)
-                SetPermissions(DR, EnumModules.Trespass, False, False, False, False)
-                SetPermissions(DR, EnumModules.VisitorTracking, False, False, False, False)
-            Case EnumRole.Dispatch
+                SetPermissions(DR, ModuleType.Bolo, False, False, False, False)
+                SetPermissions(DR, ModuleType.Citation, False, False, False, False)
+                SetPermissions(DR, ModuleType.EventShiftLog, False, False, False, False)
+                SetPermissions(DR, ModuleType.Dispatch, False, False, False, False)
+                SetPermissions(DR, ModuleType.PropertyModule, False, False, False, False)
+                SetPermissions(DR, ModuleType.CaseReport, False, False, False, False)
+                SetPermissions(DR, ModuleType.Trespass, False, False, False, False)
+                SetPermissions(DR, ModuleType.VisitorTracking, False, False, False, False)
+            Case UserRoleType.Dispatcher
 
-                SetPermissions(DR, EnumModules.Bolo, False, False, False, False)
-                SetPermissions(DR, EnumModules.Citations, False, False, False, False)
-                SetPermissions(DR, EnumModules.DailyShiftLog, False, False, False, False)
-                SetPermissions(DR, EnumModules.Dispatch, False, False, False, False)
-                SetPermissions(DR, EnumModules.PropertyX, False, False, False, False)
-                SetPermissions(DR, EnumModules.Reports, False, False, False, False)
-                SetPermissions(DR, EnumModules.Trespass, False, False, False, False)
-                SetPermissions(DR, EnumModules.VisitorTracking, False, False, False, False)
+                SetPermissions(DR, ModuleType.Bolo, False, False, False, False)
+                SetPermissions(DR, ModuleType.Citation, False, False, False, False)
+                SetPermissions(DR, ModuleType.EventShiftLog, False, False, False, False)
+                SetPermissions(DR, ModuleType.Dispatch, False, False, False, False)
+                SetPermissions(DR, ModuleType.PropertyModule, False, False, False, False)
+                SetPermissions(DR, ModuleType.CaseReport, False, False, False, False)
+                SetPermissions(DR, ModuleType.Trespass, False, False, False, False)
+                SetPermissions(DR, ModuleType.VisitorTracking, False, False, False, False)
         End Select
     End Sub
     ''' <summary>
     ''' Each call sets one module's four flags on the given row.
     ''' </summary>
-    Public Sub SetPermissions(ByVal DR As DataRow, ByVal ModName As EnumModules, ByVal CanRead As Boolean, ByVal CanWrite As Boolean, ByVal CanPrint As Boolean, ByVal CanAdmin As Boolean)
+    Public Sub SetPermissions(ByVal DR As DataRow, ByVal ModName As ModuleType, ByVal CanRead As Boolean, ByVal CanWrite As Boolean, ByVal CanPrint As Boolean, ByVal CanAdmin As Boolean)
 
     End Sub
 

@@ -114,4 +114,39 @@ Partial Public Class ctlCallSearch
     Friend WithEvents cbQuickCalls As System.Windows.Forms.CheckBox
     Friend WithEvents DataGridViewTextBoxColumn14 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DataGridViewTextBoxColumn15 As System.Windows.Forms.DataGridViewTextBoxColumn
+
+    ''' <summary>
+    ''' The criteria last loaded from a saved search.
+    ''' </summary>
+    Private _Criteria As clsReport_Search_Criteria
+
+    ''' <summary>
+    ''' Fills the results grid with the calls of the selected groups that match the dates, completed
+    ''' flag and dispatch number on the form.
+    ''' </summary>
+    Public Sub Search()
+        Dim Parameters As New ArrayList
+        Dim groups As String = ""
+        For Each row As DataRow In GlobalSettings.SelectedGroupList.Rows
+            groups &= If(groups = "", "", ",") & row("pk_Group").ToString
+        Next
+        Parameters.Add(New Object() {"@GroupList", SqlDbType.VarChar, 1000, groups})
+        Parameters.Add(New Object() {"@StartDate", SqlDbType.DateTime, 8, If(chkUseStartDate.Checked, CObj(dtpStartDate.Value.Date), DBNull.Value)})
+        Parameters.Add(New Object() {"@EndDate", SqlDbType.DateTime, 8, If(chkUseEndDate.Checked, CObj(dtpEndDate.Value.Date.AddDays(1)), DBNull.Value)})
+        Parameters.Add(New Object() {"@CompletedOnly", SqlDbType.Bit, 1, chkCompletedOnly.Checked})
+        Parameters.Add(New Object() {"@DispatchNumber", SqlDbType.VarChar, 50, If(cbDispatchNumber.Checked, CObj(tbDispatchNumber.Text), DBNull.Value)})
+        Dim dt As DataTable = Data_Fetcher.Get_Data("Dispatch_V2_CallSearch", Parameters)
+        dgvCallSearch.AutoGenerateColumns = False
+        dgvCallSearch.DataSource = dt
+        lblTotal.Text = dt.Rows.Count & " calls"
+        lblNoRecords.Visible = (dt.Rows.Count = 0)
+    End Sub
+
+    Private Sub btnSaved_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSaved.Click
+        Dim frm As New frmSavedSearches
+        frm.Group_ID = GlobalSettings.ActiveGroup.ID
+        frm.Caller = Me
+        frm.ShowDialog()
+    End Sub
+
 End Class

@@ -173,4 +173,12 @@ Partial Public Class frmAddEditContact
         MyBase.Dispose(disposing)
     End Sub
 
+
+    ''' <summary>
+    ''' Brings up the selected contact tab with the focus on its first field.
+    ''' </summary>
+    Private Sub Load_Tab_Data()
+        InitialTabFocus()
+    End Sub
+
 End Class

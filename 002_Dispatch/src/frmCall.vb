@@ -49,7 +49,7 @@ Partial Public Class frmCall
     Friend WithEvents ro_cbInitialCallSource As System.Windows.Forms.Label
     Friend WithEvents ro_cbPriority As System.Windows.Forms.Label
     Friend WithEvents ro_cbGroup As System.Windows.Forms.Label
-    Friend WithEvents dtpDateTime As ucDateTimePicker
+    Friend WithEvents dtpDateTime As CustomDateTimePicker
     Friend WithEvents DataGridViewTextBoxColumn4 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents btnPolicy As System.Windows.Forms.Button
     Friend WithEvents pnlNotes As System.Windows.Forms.Panel
@@ -89,7 +89,7 @@ Partial Public Class frmCall
     Friend WithEvents Tab_Page_External_Agency_Contacts As System.Windows.Forms.TabPage
     Friend WithEvents Tab_Page_Incident_Contacts As System.Windows.Forms.TabPage
     Friend WithEvents Tab_Page_Vehicles As System.Windows.Forms.TabPage
-    Friend WithEvents ctlTreeLocation As Global.Dispatch.uctlZENMERELTree
+    Friend WithEvents ctlTreeLocation As Global.Dispatch.ctlTree
     Friend WithEvents labelNotes As System.Windows.Forms.TextBox
     Friend WithEvents labelConfidentialNotes As System.Windows.Forms.TextBox
     Friend WithEvents labelInitialCallType As System.Windows.Forms.TextBox
@@ -187,5 +187,132 @@ Partial Public Class frmCall
     Public Sub New()
         InitializeComponent()
     End Sub
+
+
+#Region " Call "
+    ''' <summary>
+    ''' The call shown in this window.
+    ''' </summary>
+    Public ReadOnly Property ActiveCall As Security_Call
+        Get
+            Return Active_Call
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' "Security" for a security call, "Quick" for a quick (status) call.
+    ''' </summary>
+    Public Property Call_Category As String
+        Get
+            Return _Call_Category
+        End Get
+        Set(ByVal value As String)
+            _Call_Category = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' 1 while the officers of this call stay available for dispatch, 0 otherwise (chkNotAvailable).
+    ''' </summary>
+    Public ReadOnly Property Available_For_Dispatch As Integer
+        Get
+            Return _Available_For_Dispatch
+        End Get
+    End Property
+
+    Public ReadOnly Property Has_Officers_Dispatched As Boolean
+        Get
+            Return Dispatched_Officers.dgvDispatchedOfficers.RowCount > 0
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Starts the timer that looks for the officers' mobile acknowledgements of this call.
+    ''' </summary>
+    Public Sub Start_Mobile_Notification_Timer()
+        tmrMobileNotes.Interval = 30000
+        tmrMobileNotes.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the call with this id, or a new call of the active group for 0.
+    ''' </summary>
+    Public Sub Load_Call(ByVal callId As Integer)
+        _Loading_Call = True
+        Active_Call = New Security_Call
+        _Call_Category = "Security"
+        Dim group As Integer = GlobalSettings.ActiveGroup.ID
+        Active_Call.Group_ID = group
+        If callId <> 0 Then Active_Call.Load_Call(callId)
+        Bind_List(cbCallSource, group & ":CallSource", "DispatchCallSource", "pk_DispatchCallSource")
+        Bind_List(cbInitialCallType, group & ":CallType", "Combined", "pk_SecurityCallType")
+        Bind_List(cbFinalCallType, group & ":CallType", "Combined", "pk_SecurityCallType")
+        Bind_List(cbPriority, group & ":Priority", "Priority", "pk_SecurityCallPriority")
+        cbGroups.DataSource = GlobalSettings.SelectedGroupList
+        cbGroups.DisplayMember = "Group"
+        cbGroups.ValueMember = "pk_Group"
+        cbGroups.SelectedValue = Active_Call.Group_ID
+        With Active_Call
+            If .Call_Source <> 0 Then cbCallSource.SelectedValue = .Call_Source
+            If .Initial_Call_Type_ID <> 0 Then cbInitialCallType.SelectedValue = .Initial_Call_Type_ID
+            If .Final_Call_Type_ID <> 0 Then cbFinalCallType.SelectedValue = .Final_Call_Type_ID
+            If .Priority <> 0 Then cbPriority.SelectedValue = .Priority
+            dtpDateTime.Value = .Creation_Time
+            tbLocation2.Text = .Location
+            tbSpecificLocation.Text = .Specific_Location
+            tbFirstName.Text = .Reporting_First_Name
+            tbMiddleName.Text = .Reporting_Middle_Name
+            tbLastName.Text = .Reporting_Last_Name
+            tbPhone.Text = .Reporting_Phone
+            rtbNotes.Text = .Notes
+            rtbConfidentialNotes.Text = .Confidential_Notes
+            lblDispatchNumber.Text = .Dispatch_Number
+        End With
+        lblReadOnly.Visible = GlobalSettings.Call_Locked
+        If GlobalSettings.Call_Locked Then lblReadOnly.Text = "Read only: " & GlobalSettings.Active_Editor_Name
+        Tab_Page_Dispatched_Officers.Controls.Add(Dispatched_Officers)
+        Dispatched_Officers.Dock = DockStyle.Fill
+        If callId <> 0 Then Dispatched_Officers.Load_Data(callId)
+        Me.BackColor = UserSettings.Call_Background_Color
+        Me.ForeColor = UserSettings.Call_Font_Color
+        _Loading_Call = False
+    End Sub
+
+    Private Sub Bind_List(ByVal list As ComboBox, ByVal table As String, ByVal display As String, ByVal value As String)
+        If Not Group_Generic_Call_DataSet.Tables.Contains(table) Then Exit Sub
+        list.DataSource = Group_Generic_Call_DataSet.Tables(table)
+        list.DisplayMember = display
+        list.ValueMember = value
+        list.SelectedIndex = -1
+    End Sub
+
+    ''' <summary>
+    ''' Writes the fields into the call and stores it.
+    ''' </summary>
+    Public Sub Save_Call()
+        With Active_Call
+            .Group_ID = If(cbGroups.SelectedValue Is Nothing, GlobalSettings.ActiveGroup.ID, CInt(cbGroups.SelectedValue))
+            .Call_Source = If(cbCallSource.SelectedValue Is Nothing, 0, CInt(cbCallSource.SelectedValue))
+            .Initial_Call_Type_ID = If(cbInitialCallType.SelectedValue Is Nothing, 0, CInt(cbInitialCallType.SelectedValue))
+            .Final_Call_Type_ID = If(cbFinalCallType.SelectedValue Is Nothing, 0, CInt(cbFinalCallType.SelectedValue))
+            .Priority = If(cbPriority.SelectedValue Is Nothing, 0, CInt(cbPriority.SelectedValue))
+            .Security_Initial_Call_Type = cbInitialCallType.Text
+            .Creation_Time = dtpDateTime.Value
+            .Location = tbLocation2.Text
+            .Specific_Location = tbSpecificLocation.Text
+            .Reporting_First_Name = tbFirstName.Text
+            .Reporting_Middle_Name = tbMiddleName.Text
+            .Reporting_Last_Name = tbLastName.Text
+            .Reporting_Phone = tbPhone.Text
+            .Notes = rtbNotes.Text
+            .Confidential_Notes = rtbConfidentialNotes.Text
+            .Save_Call()
+        End With
+    End Sub
+
+    Private Sub chkNotAvailable_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkNotAvailable.CheckedChanged
+        _Available_For_Dispatch = If(chkNotAvailable.Checked, 0, 1)
+    End Sub
+#End Region
 
 End Class

@@ -206,4 +206,392 @@ Partial Public Class frmMain
     ''' </summary>
     Friend Declare Ansi Function DrawMenuBar Lib "user32" Alias "DrawMenuBar" (ByVal currentWindow As IntPtr) As Boolean
 
+
+#Region "Start"
+    ''' <summary>
+    ''' The main window: logon first, then the user's settings, the four call lists and the officers.
+    ''' </summary>
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        GroupSettings.Master_Form = Me
+        If Not Show_Logon() Then
+            _Closing = True
+            Me.Close()
+            Exit Sub
+        End If
+        Start_Session()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the logon until the dispatcher logs on (True) or cancels (False).
+    ''' </summary>
+    Private Function Show_Logon() As Boolean
+        Dim logon As New frmLogon
+        Return logon.ShowDialog() = DialogResult.OK
+    End Function
+
+    ''' <summary>
+    ''' Loads what the logged on dispatcher works with and starts the timers.
+    ''' </summary>
+    Private Sub Start_Session()
+        _firstLoad = True
+        UserSettings.Load_User_Settings()
+        GlobalSettings.Get_Location_Master()
+        Group_Generic_Call_DataSet.Tables.Clear()
+        Group_Generic_Call_Data.Load_Data()
+
+        childActiveSecurityCalls = New frmActiveSecurityCalls
+        childPendingSecurityCalls = New frmPendingSecurityCalls
+        childHistory = New frmHistory
+        childQuick = New frmQuickCalls
+        tabActivePanel.Controls.Add(childActiveSecurityCalls)
+        tabPendingPanel.Controls.Add(childPendingSecurityCalls)
+        tabHistoryPanel.Controls.Add(childHistory)
+        tabQuickPanel.Controls.Add(childQuick)
+        childActiveSecurityCalls.Show()
+        childPendingSecurityCalls.Show()
+        childHistory.Show()
+        childQuick.Show()
+
+        childOfficers = New frmOfficers
+        childOfficers.TopLevel = False
+        childOfficers.FormBorderStyle = FormBorderStyle.None
+        childOfficers.Dock = DockStyle.Fill
+        SplitContainer1.Panel2.Controls.Add(childOfficers)
+        Load_Available_Officers()
+        childOfficers.Show()
+
+        tsslCurrentUser.Text = "User: " & GlobalSettings.UserName
+        tsslActiveGroup.Text = "Group: " & GlobalSettings.ActiveGroup.Name
+        tsslSupervisor.Text = If(GlobalSettings.ActiveGroup.IsSupervisor, "Supervisor", "Dispatcher")
+        tsslMultiGroups.Text = If(GlobalSettings.DispatchingToMultipleGroups, GlobalSettings.SelectedGroupList.Rows.Count & " groups", "1 group")
+        Refresh_Theme()
+        Force_Master_Lists_Refresh()
+        Set_Call_Buttons()
+        tmrClock.Start()
+        tmrAlert.Start()
+        tmrRefresh.Start()
+        _firstLoad = False
+    End Sub
+
+    ''' <summary>
+    ''' The officers of the selected groups (Dispatch_V2_Available_Officers) in the officers list.
+    ''' </summary>
+    Private Sub Load_Available_Officers()
+        Dim groups As String = ""
+        For Each row As DataRow In GlobalSettings.SelectedGroupList.Rows
+            groups &= If(groups = "", "", ",") & row("pk_Group").ToString
+        Next
+        Dim Parameters As New ArrayList
+        Parameters.Add(New Object() {"@Groups", SqlDbType.VarChar, 500, groups})
+        _Available_Officer_Table = Data_Fetcher.Get_Data("Dispatch_V2_Available_Officers", Parameters)
+        childOfficers.dgvOfficers.AutoGenerateColumns = False
+        Dim BindSource As New BindingSource
+        BindSource.DataSource = _Available_Officer_Table
+        If Not childOfficers.ckShowNotOnDuty.Checked Then BindSource.Filter = "IsOnDuty=1"
+        childOfficers.dgvOfficers.DataSource = BindSource
+    End Sub
+
+    Private Sub Refresh_Theme()
+        Me.BackColor = UserSettings.Call_Background_Color
+        ToolStrip.BackColor = UserSettings.Toolbar_Background_Color
+        ToolStrip.ForeColor = UserSettings.Toolbar_Font_Color
+        MenuStrip.BackColor = UserSettings.Toolbar_Background_Color
+        MenuStrip.ForeColor = UserSettings.Toolbar_Font_Color
+        pnlStatusBand.BackColor = UserSettings.Toolbar_Background_Color
+        tslCallStatus.ForeColor = UserSettings.Toolbar_Font_Color
+        ToolStripClock.ForeColor = UserSettings.Clock_Fore_Color
+        ToolStripClock.BackColor = UserSettings.Clock_Back_Color
+        SplitContainer1.BackColor = UserSettings.Call_Background_Color
+        If childActiveSecurityCalls IsNot Nothing Then
+            childActiveSecurityCalls.Refresh_Theme()
+            childPendingSecurityCalls.Refresh_Theme()
+            childHistory.Refresh_Theme()
+            childQuick.Refresh_Theme()
+            childOfficers.Refresh_Style()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Applies a stock theme and keeps it as the user's settings.
+    ''' </summary>
+    Private Sub Change_Theme(ByVal theme As String)
+        UserSettings.Initilize_Theme(theme)
+        UserSettings.Save_User_Settings()
+        Refresh_Theme()
+    End Sub
+#End Region
+
+#Region "Master Lists"
+    ''' <summary>
+    ''' Reloads the four call lists and the officers.
+    ''' </summary>
+    Public Sub Force_Master_Lists_Refresh()
+        If childActiveSecurityCalls Is Nothing Then Exit Sub
+        childActiveSecurityCalls.Load_Data()
+        childPendingSecurityCalls.Load_Data()
+        childHistory.Load_Data()
+        childQuick.Load_Data()
+        Load_Available_Officers()
+        tsslActive.Text = "Active: " & childActiveSecurityCalls.Call_Count
+        tsslPending.Text = "Pending: " & childPendingSecurityCalls.Call_Count
+        tsslHistoric.Text = "History: " & childHistory.Call_Count
+    End Sub
+
+    ''' <summary>
+    ''' An officer was dispatched to the open call: its officers are reloaded.
+    ''' </summary>
+    Public Sub Officer_Dispatched_To_Call(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Call_Open() Then childCall.Dispatched_Officers.Load_Data(GlobalSettings.Active_Call_ID)
+    End Sub
+
+    ''' <summary>
+    ''' A dispatched officer's time changed: the open call's officers and the officers list reload.
+    ''' </summary>
+    Public Sub Officer_Time_Updated()
+        Officer_Dispatched_To_Call(Me, Nothing)
+        Load_Available_Officers()
+    End Sub
+
+    ''' <summary>
+    ''' Finds officers of the selected groups by name, badge or AKA (clsEmployeeCollection).
+    ''' </summary>
+    Public Sub Search_Officers(ByVal searchType As String)
+        Dim text As String = InputBox(searchType & " name, badge or AKA:", "Search Officers")
+        If text = "" Then Exit Sub
+        Dim results As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .Name = "Officers"}
+        results.DataSource = New clsEmployeeCollection().Search_Employees(text)
+        Show_Host("Search Officers", New Control() {results})
+    End Sub
+#End Region
+
+#Region "Calls"
+    ''' <summary>
+    ''' Opens the call (0 for a new call of the active group) below the lists.
+    ''' </summary>
+    Public Sub Open_Call(ByVal callId As Integer)
+        If Call_Open() Then Close_Current_Call()
+        GlobalSettings.Active_Call_ID = callId
+        If callId <> 0 Then GlobalSettings.Check_Call_Status(callId)
+        childCall = New frmCall
+        childCall.TopLevel = False
+        childCall.FormBorderStyle = FormBorderStyle.None
+        childCall.Dock = DockStyle.Fill
+        GroupSettings.Master_Call_Form = childCall
+        SplitContainer2.Panel2.Controls.Add(childCall)
+        childCall.Load_Call(callId)
+        childCall.Show()
+        Set_Call_Buttons()
+    End Sub
+
+    ''' <summary>
+    ''' Closes the open call without saving and frees its lock.
+    ''' </summary>
+    Public Sub Close_Current_Call()
+        If Call_Open() Then
+            If GlobalSettings.Active_Call_ID <> 0 AndAlso Not GlobalSettings.Call_Locked Then GlobalSettings.Unlock_Call(GlobalSettings.Authentication.ActiveUser.Id, GlobalSettings.Active_Call_ID)
+            childCall.Close()
+            childCall.Dispose()
+        End If
+        childCall = Nothing
+        GroupSettings.Master_Call_Form = Nothing
+        GlobalSettings.Active_Call_ID = 0
+        Set_Call_Buttons()
+    End Sub
+
+    Private Function Call_Open() As Boolean
+        Return childCall IsNot Nothing AndAlso Not childCall.IsDisposed
+    End Function
+
+    Private Sub Set_Call_Buttons()
+        Dim open As Boolean = Call_Open()
+        ToolStripButton_Save.Enabled = open
+        ToolStripButton_Complete.Enabled = open
+        ToolStripButton_Close.Enabled = open
+        ToolStripButton_Delete.Enabled = open
+        ToolStripButton_Print.Enabled = open AndAlso GlobalSettings.Active_Call_ID <> 0
+        ToolStripButton_Reopen.Enabled = open AndAlso GlobalSettings.Active_Call_ID <> 0
+        SaveCallToolStripMenuItem.Enabled = open
+        CloseCallToolStripMenuItem.Enabled = open
+        DeleteCallToolStripMenuItem.Enabled = open
+        PrintCallToolStripMenuItem.Enabled = ToolStripButton_Print.Enabled
+        If open Then
+            tslCallStatus.Text = If(GlobalSettings.Active_Call_ID = 0, "New call", "Call " & childCall.ActiveCall.Dispatch_Number)
+        Else
+            tslCallStatus.Text = ""
+        End If
+    End Sub
+
+    Private Sub New_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_New.Click, NewCallToolStripMenuItem.Click, SecurityCallToolStripMenuItem.Click
+        Open_Call(0)
+    End Sub
+
+    Private Sub Save_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Save.Click, SaveCallToolStripMenuItem.Click
+        If Not Call_Open() Then Exit Sub
+        lblSaving.Visible = True
+        childCall.Save_Call()
+        GlobalSettings.Active_Call_ID = childCall.ActiveCall.ID
+        lblSaving.Visible = False
+        Force_Master_Lists_Refresh()
+        Set_Call_Buttons()
+    End Sub
+
+    Private Sub Complete_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Complete.Click
+        If Not Call_Open() Then Exit Sub
+        childCall.Save_Call()
+        childCall.ActiveCall.Set_Completed(True)
+        Close_Current_Call()
+        Force_Master_Lists_Refresh()
+    End Sub
+
+    Private Sub Reopen_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Reopen.Click
+        If Not Call_Open() OrElse GlobalSettings.Active_Call_ID = 0 Then Exit Sub
+        childCall.ActiveCall.Set_Completed(False)
+        _Reopened_Call = True
+        Force_Master_Lists_Refresh()
+    End Sub
+
+    Private Sub Close_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Close.Click, CloseCallToolStripMenuItem.Click
+        Close_Current_Call()
+    End Sub
+
+    Private Sub Delete_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Delete.Click, DeleteCallToolStripMenuItem.Click
+        If Not Call_Open() Then Exit Sub
+        If GlobalSettings.Active_Call_ID <> 0 Then
+            If MessageBox.Show("Delete this call?", "Delete Call", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Exit Sub
+            childCall.ActiveCall.Delete_Call()
+        End If
+        Close_Current_Call()
+        Force_Master_Lists_Refresh()
+    End Sub
+
+    Private Sub Print_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Print.Click, PrintCallToolStripMenuItem.Click
+        If GlobalSettings.Active_Call_ID = 0 Then Exit Sub
+        Dim report As New frmCallReportWindow
+        report.Show()
+    End Sub
+#End Region
+
+#Region "Menus and Tool Bar"
+    Private Sub Search_Calls(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Search.Click, SearchToolStripMenuItem.Click
+        Dim search As New ctlCallSearch With {.Name = "Search"}
+        Show_Host("Search Calls", New Control() {search})
+    End Sub
+
+    Private Sub Reports(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Reports.Click
+        Dim selectReport As New frmReportSelect
+        selectReport.Group_ID = GlobalSettings.ActiveGroup.ID
+        If selectReport.ShowDialog() = DialogResult.OK Then Search_Calls(sender, e)
+    End Sub
+
+    Private Sub Shift_Report(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Shift.Click, ShiftSetupToolStripMenuItem1.Click
+        Dim report As New frmShiftReportWindow
+        report.Show()
+    End Sub
+
+    Private Sub Settings(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Settings.Click, UserSettingsToolStripMenuItem.Click
+        Dim frm As New frmUserSettings
+        frm.ShowDialog()
+        Refresh_Theme()
+    End Sub
+
+    Private Sub DefaultToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles DefaultToolStripMenuItem.Click
+        Change_Theme("Default")
+    End Sub
+    Private Sub SandToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SandToolStripMenuItem.Click
+        Change_Theme("Sand")
+    End Sub
+    Private Sub MintSteelToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MintSteelToolStripMenuItem.Click
+        Change_Theme("SteelMint")
+    End Sub
+    Private Sub KhakiToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles KhakiToolStripMenuItem.Click
+        Change_Theme("Khaki")
+    End Sub
+    Private Sub NightToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles NightToolStripMenuItem.Click
+        Change_Theme("Night")
+    End Sub
+
+    Private Sub GroupSettingsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles GroupSettingsToolStripMenuItem.Click
+        Show_Host("Group Settings", New Control() {New ctlCallSource, New ctlCallDispositions, New ctlQuickKeys, New ctlODBCMain, New ctlSpellCheck})
+    End Sub
+
+    Private Sub ShiftSetupToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ShiftSetupToolStripMenuItem.Click
+        Show_Host("Shift Setup", New Control() {New ctlAreaBeatSector, New ctlOfficerActivity})
+    End Sub
+
+    Private Sub ManageDispatchEmployeesToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ManageDispatchEmployeesToolStripMenuItem.Click
+        Dim employees As New DataGridView With {.ReadOnly = True, .AllowUserToAddRows = False, .Name = "Employees"}
+        employees.DataSource = New clsEmployeeCollection().Search_Employees("")
+        Show_Host("Dispatch Employees", New Control() {employees})
+    End Sub
+
+    Private Sub AboutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AboutToolStripMenuItem.Click
+        MessageBox.Show(My.Application.Info.Title & Environment.NewLine & "Version " & My.Application.Info.Version.ToString, "About", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    ''' <summary>
+    ''' A plain window with one tab per control, named after the control.
+    ''' </summary>
+    Private Sub Show_Host(ByVal title As String, ByVal controls() As Control)
+        Dim host As New Form With {.Text = title, .Size = New Size(820, 560), .StartPosition = FormStartPosition.CenterParent}
+        Dim tabs As New CustomTabControl With {.Dock = DockStyle.Fill}
+        For Each ctl As Control In controls
+            Dim page As New TabPage(If(ctl.Name = "", ctl.GetType.Name, ctl.Name))
+            ctl.Dock = DockStyle.Fill
+            page.Controls.Add(ctl)
+            tabs.TabPages.Add(page)
+        Next
+        host.Controls.Add(tabs)
+        host.Show(Me)
+    End Sub
+
+    Private Sub Logout(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Logout.Click
+        Close_Current_Call()
+        tmrClock.Stop()
+        tmrAlert.Stop()
+        tmrRefresh.Stop()
+        GlobalSettings.Authentication.Logout()
+        GlobalSettings.RemoveCurrentGroup()
+        For Each panel As Control In New Control() {tabActivePanel, tabPendingPanel, tabHistoryPanel, tabQuickPanel, SplitContainer1.Panel2}
+            panel.Controls.Clear()
+        Next
+        childActiveSecurityCalls = Nothing
+        If Show_Logon() Then
+            Start_Session()
+        Else
+            _Closing = True
+            Me.Close()
+        End If
+    End Sub
+
+    Private Sub Exit_Program(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Exit.Click, ExitToolStripMenuItem.Click
+        Me.Close()
+    End Sub
+
+    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If GlobalSettings.Authentication.IsAuthenticated Then
+            Close_Current_Call()
+            GlobalSettings.Authentication.Logout()
+        End If
+    End Sub
+#End Region
+
+#Region "Timers"
+    Private Sub tmrClock_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrClock.Tick
+        ToolStripClock.Text = UserSettings.Format_Time(Now.ToString)
+    End Sub
+
+    ''' <summary>
+    ''' Raises the pending calls of scheduled events whose time has come.
+    ''' </summary>
+    Private Sub tmrAlert_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrAlert.Tick
+        tmrAlert.Stop()
+        If New clsScheduledEvent().Check_For_Event() Then Force_Master_Lists_Refresh()
+        tmrAlert.Start()
+    End Sub
+
+    Private Sub tmrRefresh_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrRefresh.Tick
+        Force_Master_Lists_Refresh()
+    End Sub
+#End Region
+
 End Class

@@ -21,7 +21,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtEmergencySynopsis As Global.JalteNor.CESITextBox
+    Protected WithEvents txtEmergencySynopsis As Global.JalteNor.ZENMERELTextBox
 
     '''<summary>
     '''lblNotes control.
@@ -48,7 +48,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtNotes As Global.JalteNor.CESITextBox
+    Protected WithEvents txtNotes As Global.JalteNor.ZENMERELTextBox
 
     '''<summary>
     '''RapidSpellWebLauncher1 control.
@@ -192,7 +192,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtDepartment As Global.JalteNor.CESITextBox
+    Protected WithEvents txtDepartment As Global.JalteNor.ZENMERELTextBox
 
     '''<summary>
     '''lblPhone control.
@@ -210,7 +210,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtPhone As Global.JalteNor.CESITextBox
+    Protected WithEvents txtPhone As Global.JalteNor.ZENMERELTextBox
 
     '''<summary>
     '''lblContactInfo control.
@@ -228,7 +228,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtContactInfo As Global.JalteNor.CESITextBox
+    Protected WithEvents txtContactInfo As Global.JalteNor.ZENMERELTextBox
 
     '''<summary>
     '''btnTemp control.
@@ -264,7 +264,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtEmail As Global.JalteNor.CESITextBox
+    Protected WithEvents txtEmail As Global.JalteNor.ZENMERELTextBox
 
     '''<summary>
     '''btnSendMail control.
@@ -318,7 +318,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents ddlResponseLevel As Global.JalteNor.CESIDropDown
+    Protected WithEvents ddlResponseLevel As Global.JalteNor.ZENMERELDropDown
 
     '''<summary>
     '''btnAddEditResponseLevel control.
@@ -345,7 +345,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtContactName As Global.JalteNor.CESITextBox
+    Protected WithEvents txtContactName As Global.JalteNor.ZENMERELTextBox
 
     '''<summary>
     '''btnAddEditContactName control.
@@ -381,7 +381,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents dtDateNotified As Global.JalteNor.CESIDatePicker
+    Protected WithEvents dtDateNotified As Global.JalteNor.ZENMERELDatePicker
 
     '''<summary>
     '''lblNotifiedAt control.
@@ -399,7 +399,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents dtTimeNotified As Global.JalteNor.CESINewTimePicker
+    Protected WithEvents dtTimeNotified As Global.JalteNor.ZENMERELNewTimePicker
 
     '''<summary>
     '''lblNotificationMethod control.
@@ -444,7 +444,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents ddlNotificationMethod As Global.JalteNor.CESIDropDown
+    Protected WithEvents ddlNotificationMethod As Global.JalteNor.ZENMERELDropDown
 
     '''<summary>
     '''btnAddEditEmergencyNotificationType control.
@@ -471,7 +471,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents dtDateResponded As Global.JalteNor.CESIDatePicker
+    Protected WithEvents dtDateResponded As Global.JalteNor.ZENMERELDatePicker
 
     '''<summary>
     '''lblRespondedAt control.
@@ -489,7 +489,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents dtTimeResponded As Global.JalteNor.CESINewTimePicker
+    Protected WithEvents dtTimeResponded As Global.JalteNor.ZENMERELNewTimePicker
 
     '''<summary>
     '''lblLocationSentTo control.
@@ -516,7 +516,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents dtDateArrived As Global.JalteNor.CESIDatePicker
+    Protected WithEvents dtDateArrived As Global.JalteNor.ZENMERELDatePicker
 
     '''<summary>
     '''lblArrivedAt control.
@@ -534,7 +534,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents dtTimeArrived As Global.JalteNor.CESINewTimePicker
+    Protected WithEvents dtTimeArrived As Global.JalteNor.ZENMERELNewTimePicker
 
     '''<summary>
     '''RadAjaxPanel1 control.
@@ -588,7 +588,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents dtDateDeparted As Global.JalteNor.CESIDatePicker
+    Protected WithEvents dtDateDeparted As Global.JalteNor.ZENMERELDatePicker
 
     '''<summary>
     '''lblDepartedAt control.
@@ -606,6 +606,6 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents dtTimeDeparted As Global.JalteNor.CESINewTimePicker
+    Protected WithEvents dtTimeDeparted As Global.JalteNor.ZENMERELNewTimePicker
 
 End Class

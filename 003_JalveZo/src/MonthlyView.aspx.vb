@@ -17,24 +17,24 @@ Partial Class MonthlyView
     Protected WithEvents tdHeader As Global.System.Web.UI.HtmlControls.HtmlTableCell
     Protected WithEvents trMonthlyView As Global.System.Web.UI.HtmlControls.HtmlTableRow
     Protected WithEvents lblOfficerListLabel As Global.System.Web.UI.WebControls.Label
-    Protected WithEvents ddlOfficer As Global.JalteNor.CESIDropDown
+    Protected WithEvents ddlOfficer As Global.JalteNor.ZENMERELDropDown
     Protected WithEvents RadCalendarOfficer As Global.Telerik.WebControls.RadCalendar
     Protected WithEvents rdbtnlstMonthly As Global.System.Web.UI.WebControls.RadioButtonList
     Protected WithEvents rdoQuickDate As Global.System.Web.UI.WebControls.RadioButton
     Protected WithEvents tdDefaultDate As Global.System.Web.UI.HtmlControls.HtmlTableCell
     Protected WithEvents rdoCustomRange As Global.System.Web.UI.WebControls.RadioButton
     Protected WithEvents tdCustomRange As Global.System.Web.UI.HtmlControls.HtmlTableCell
-    Protected WithEvents qdrDateRange As Global.JalteNor.CESIQuickDateRange
-    Protected WithEvents ddlOfficerSetDateType As Global.JalteNor.CESIDropDown
-    Protected WithEvents ddlDateTypeOfficer As Global.JalteNor.CESIDropDown
+    Protected WithEvents qdrDateRange As Global.JalteNor.ZENMERELQuickDateRange
+    Protected WithEvents ddlOfficerSetDateType As Global.JalteNor.ZENMERELDropDown
+    Protected WithEvents ddlDateTypeOfficer As Global.JalteNor.ZENMERELDropDown
     Protected WithEvents trDateTypeDepartment1 As Global.System.Web.UI.HtmlControls.HtmlTableRow
     Protected WithEvents Label4 As Global.System.Web.UI.WebControls.Label
-    Protected WithEvents ddlDateTypeDepartment As Global.JalteNor.CESIDropDown
+    Protected WithEvents ddlDateTypeDepartment As Global.JalteNor.ZENMERELDropDown
     Protected WithEvents trDateTypeDepartment2 As Global.System.Web.UI.HtmlControls.HtmlTableRow
     Protected WithEvents btnDateTypeDep As Global.System.Web.UI.WebControls.Button
     Protected WithEvents trClearOfficers1 As Global.System.Web.UI.HtmlControls.HtmlTableRow
     Protected WithEvents Label5 As Global.System.Web.UI.WebControls.Label
-    Protected WithEvents ddlClearOfficers As Global.JalteNor.CESIDropDown
+    Protected WithEvents ddlClearOfficers As Global.JalteNor.ZENMERELDropDown
     Protected WithEvents trClearOfficers2 As Global.System.Web.UI.HtmlControls.HtmlTableRow
     Protected WithEvents Label6 As Global.System.Web.UI.WebControls.Label
     Protected WithEvents rdbtnlstDeleteShifts As Global.System.Web.UI.WebControls.RadioButtonList
@@ -45,7 +45,7 @@ Partial Class MonthlyView
     Protected WithEvents Label1 As Global.System.Web.UI.WebControls.Label
     Protected WithEvents trOTOfficer As Global.System.Web.UI.HtmlControls.HtmlTableRow
     Protected WithEvents td2 As Global.System.Web.UI.HtmlControls.HtmlTableCell
-    Protected WithEvents ddOfficer As Global.JalteNor.CESIDropDown
+    Protected WithEvents ddOfficer As Global.JalteNor.ZENMERELDropDown
     Protected WithEvents RadAjaxPanel1 As Global.Telerik.WebControls.RadAjaxPanel
     Protected WithEvents AjaxLoadingPanel2 As Global.Telerik.WebControls.AjaxLoadingPanel
     Protected WithEvents Image1 As Global.System.Web.UI.WebControls.Image
@@ -156,7 +156,7 @@ Partial Class MonthlyView
             End If
         End If
         If Not IsPostBack Then
-            qdrDateRange.SelectedQuickDate = JalteNor.CESIQuickDateRange.QuickDateType.CurrentMonth
+            qdrDateRange.SelectedQuickDate = JalteNor.ZENMERELQuickDateRange.QuickDateType.CurrentMonth
             rdbtnlstDeleteShifts.Items(0).Selected = True
             Me.ViewState.Add("groupid", Integer.Parse(CStr(IIf(Request.Params("groupid") Is Nothing, 0, Request.Params("groupid")))))
             ctlReportHeader.GroupId = Me.ViewState("groupid")
@@ -210,7 +210,7 @@ Partial Class MonthlyView
     End Sub
 
 
-    Private Sub FillOfficers(ByVal OfficerDropDown As JalteNor.CESIDropDown, ByVal blNeedEmptyText As Boolean)
+    Private Sub FillOfficers(ByVal OfficerDropDown As JalteNor.ZENMERELDropDown, ByVal blNeedEmptyText As Boolean)
 
         ' FillOfficersDropdown reports methods for the GetUsersByGroup Proc Fix 
         Dim dte As SqlClient.SqlDataAdapter

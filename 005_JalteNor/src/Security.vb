@@ -30,6 +30,29 @@ Public Enum ModuleType
     OnlinePermit = 123
     Scheduling = 125
     Profiling = 126
+    ShiftInformation = 127
+    ShiftInformationGroupSS = 128
+    ' The sites' pages name the same modules in this form.
+    Activity_Report = ActivityReport
+    BOLO_Report = Bolo
+    Case_Reports = CaseReport
+    Citation_Report = Citation
+    Daily_event = EventShiftLog
+    DailyEvents = EventShiftLog
+    Emergency_Response = EmergencyResponse
+    Follow_Up_Report = FollowUpReport
+    Found_Items_Report = FoundItemReport
+    Investigations = Investigation
+    Key_Tracking = KeyTracking
+    Lost_Item_Report = LostItemReport
+    Parking_Permit = ParkingPermit
+    Property_Manager = PropertyModule
+    Towed_Vehicle_Report = TowedVehicleReport
+    Traffic_Stop = TrafficStop
+    Training_Record = Training
+    Trespass_Report = Trespass
+    Visitor_Tracking = VisitorTracking
+    Workplace_Violence = WPVReport
 End Enum
 Public Enum ModuleTypeold
     EventShiftLog = 100
@@ -83,6 +106,28 @@ Public Enum UserRoleType
     StatscanOfficer = 121
     LostFoundPropertyEditor = 123
     UserInReviewLevel = 124
+    Add_Group_Documents = 125
+    AgencyAdmin = 126
+    EditReportReadOnly = 127
+    InformationTechnology = 128
+    InjuryTab = 129
+    InvestigationSupervisor = 130
+    OTApproveOthers = 131
+    OThighApprove = 132
+    OTlowApprove = 133
+    SS_Permission = 134
+    SeniorResponseUser = 135
+    View_Completed_investigation = 136
+    ' The sites' pages name the same roles in this form.
+    Admin = Administrator
+    GroupSupervisor = Supervisor
+    Property_Manager_search = PropertyManager
+    ReportRead = ReportReader
+    CreateReport = ReportCreator
+    Company_Dispatcher = Dispatcher
+    Company_Dispatcher_Admin = DispatchSupervisor
+    AccessReportinAnyModule = ReviewAllReports
+    MemberOfAgency = Officer
 End Enum
 Public Enum UserRoleTypeold
     Any = 0
@@ -121,6 +166,12 @@ Public Enum ReadWritePrintType
     Create = 8
     CreateOrReadOrWrite = 9
     CreateOrWrite = 10
+    UserOnly = 11
+    ' The sites' pages name the same permissions in this form.
+    [ReadOnly] = Read
+    ReadWrite = ReadOrWrite
+    ReportingOnly = Any
+    CreateUpdateDelete = CreateOrWrite
 End Enum
 ''' <summary>
 ''' These numbers are also used by DayTypes.

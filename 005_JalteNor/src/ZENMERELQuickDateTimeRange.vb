@@ -33,6 +33,7 @@ Public Class ZENMERELQuickDateTimeRange
     Private _StartRangeValidator As RangeValidator
     Event SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
     Private firstDayOfWeek As DayOfWeek = DayOfWeek.Monday
+    Private _rangeChangedRaised As Boolean = False
 #End Region
 
 
@@ -65,6 +66,9 @@ Public Class ZENMERELQuickDateTimeRange
         November = 19
         December = 20
         All = 21
+        LastWeek = 22
+        Next90Days = 23
+        CurrentMonth = ThisMonth
     End Enum
     ''' <summary>
     ''' This is held in ViewState so it survives postbacks. The first read stores False.
@@ -168,6 +172,17 @@ Public Class ZENMERELQuickDateTimeRange
 
                     CType(Me._startDate, BaseDateTextBox).xDate = return_value(0)
                     CType(Me._endDate, BaseDateTextBox).xDate = return_value(1)
+
+                Case QuickDateType.LastWeek
+                    ' Monday to Sunday of the week before the client's current week.
+                    Dim monday_of_last_week As DateTime = clientDateTime.Date.AddDays(-((clientDateTime.DayOfWeek + 6) Mod 7) - 7)
+                    CType(Me._startDate, BaseDateTextBox).xDate = monday_of_last_week
+                    CType(Me._endDate, BaseDateTextBox).xDate = monday_of_last_week.AddDays(6)
+
+                Case QuickDateType.Next90Days
+                    ' From today to 90 days ahead.
+                    CType(Me._startDate, BaseDateTextBox).xDate = clientDateTime.Date
+                    CType(Me._endDate, BaseDateTextBox).xDate = clientDateTime.Date.AddDays(90)
 
                 Case QuickDateType.ThisYear
                     'rebuild the date range
@@ -562,6 +577,9 @@ Public Class ZENMERELQuickDateTimeRange
         _endDate.xTrueBrowser.xSupportsMonthYearPickerB = False
         _endDate.xTodayCommandKeys = "SPACE T N ENTER"
         _endDate.xPopupCalendar.xCalendar.CssClass = "CSCCalendarNoFilter"
+        ' A new range posted by either box raises SelectedIndexChanged.
+        AddHandler _startDate.TextChanged, AddressOf dates_TextChanged
+        AddHandler _endDate.TextChanged, AddressOf dates_TextChanged
 
         _startTime = New ZENMERELNewTimePicker
         _startTime.ID = Me.ID & "_qt_start"
@@ -789,6 +807,16 @@ Public Class ZENMERELQuickDateTimeRange
     ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     ' Repetitious methods: called many times.
     ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
+    ''' <summary>
+    ''' Raised once for a postback in which the start or end date changed.
+    ''' </summary>
+    Private Sub dates_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Not _rangeChangedRaised Then
+            _rangeChangedRaised = True
+            RaiseEvent SelectedIndexChanged(Me, e)
+        End If
+    End Sub
+
     Protected Overrides Sub RenderChildren(ByVal writer As System.Web.UI.HtmlTextWriter)
         ' This fixed order decides the layout: menu, start date, start time, start validators,
         ' "to", end date, end time, end validators. The order controls were added in does not

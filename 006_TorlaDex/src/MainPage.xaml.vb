@@ -153,7 +153,7 @@ Partial Public Class MainPage
     Private Sub InvokeSubmitPost(ByVal asyncResult As IAsyncResult)
         Try
             Dim request As HttpWebRequest = CType(asyncResult.AsyncState, HttpWebRequest)
-            Dim postStream As IO.Stream = request.EndGetRequestStream(asyncResult)
+            Dim postStream As System.IO.Stream = request.EndGetRequestStream(asyncResult)
 
             Dim bm As New WriteableBitmap(capturedImage.ImageSource)
 
@@ -198,11 +198,11 @@ Partial Public Class MainPage
             Dim request As HttpWebRequest = TryCast(asyncResult.AsyncState, HttpWebRequest)
             Dim response As HttpWebResponse = CType(request.EndGetResponse(asyncResult), HttpWebResponse)
             Dim responseStream = response.GetResponseStream()
-            Dim readStream = New IO.StreamReader(responseStream)
+            Dim readStream = New System.IO.StreamReader(responseStream)
 
             Dim responseXML As String = readStream.ReadToEnd()
 
-            Using reader = Xml.XmlReader.Create(New IO.StringReader(responseXML))
+            Using reader = Xml.XmlReader.Create(New System.IO.StringReader(responseXML))
                 reader.ReadToFollowing("Result")
                 Dim newFileName = reader.ReadElementContentAsString()
                 HtmlPage.Window.Invoke("FileUploadComplete", newFileName, TrafficStopHiddenImageID, TrafficStopisTimer)
@@ -222,7 +222,7 @@ Partial Public Class MainPage
             isoStore.CreateDirectory("ZENMERELImages")
         End If
 
-        Dim isoStream As New IsolatedStorageFileStream("ZENMERELImages\ZENMERELWebCam.jpg", IO.FileMode.Create, isoStore)
+        Dim isoStream As New IsolatedStorageFileStream("ZENMERELImages\ZENMERELWebCam.jpg", System.IO.FileMode.Create, isoStore)
 
         Try
             isoStream.Write(FileContents, 0, FileContents.Length)
@@ -237,7 +237,7 @@ Partial Public Class MainPage
         ' All writes to IsolatedStorage are always redirected to a location known as the Isolated Storage scope. This scope is determined by the application's identity so writes by one application cannot interfere with those of another. Write access to Isolated Storage are always allowed to the application (inheriently so for Silverlight).
         Dim isoStore As IsolatedStorageFile = System.IO.IsolatedStorage.IsolatedStorageFile.GetUserStoreForApplication()
 
-        Using isoStream As New IsolatedStorageFileStream("ZENMERELImages\ZENMERELWebCam.jpg", IO.FileMode.Open, isoStore)
+        Using isoStream As New IsolatedStorageFileStream("ZENMERELImages\ZENMERELWebCam.jpg", System.IO.FileMode.Open, isoStore)
             Dim result As Byte() = New Byte(isoStream.Length - 1) {}
             isoStream.Read(result, 0, isoStream.Length)
             Return result

@@ -1,7 +1,8 @@
 ' Stand-in for PeterBlum.PetersDatePackage.QuickDateMenu: renders its items as a plain <select>
 ' that posts the form when changed. The chosen item's range is written into the DateTextBox
 ' named by xDateTextBoxControlID and into that box's range end box (xRangeEndControlID); All
-' clears both. Blank-named items are shown as separators.
+' clears both. Blank-named items are shown as separators. An option's value is its item's name,
+' since the owner may change the item list between two requests.
 Public Class QuickDateMenu
     Inherits WebControl
     Implements IPostBackDataHandler
@@ -46,27 +47,26 @@ Public Class QuickDateMenu
         writer.RenderBeginTag(HtmlTextWriterTag.Option)
         writer.Write("Quick dates")
         writer.RenderEndTag()
-        For i As Integer = 0 To _items.Count - 1
-            If _items(i).xName = "" Then
+        For Each item As QuickDateItem In _items
+            If item.xName = "" Then
                 writer.AddAttribute(HtmlTextWriterAttribute.Disabled, "disabled")
-                writer.AddAttribute(HtmlTextWriterAttribute.Value, "-")
+                writer.AddAttribute(HtmlTextWriterAttribute.Value, "")
                 writer.RenderBeginTag(HtmlTextWriterTag.Option)
                 writer.Write("----------")
             Else
-                writer.AddAttribute(HtmlTextWriterAttribute.Value, i.ToString(CultureInfo.InvariantCulture))
+                writer.AddAttribute(HtmlTextWriterAttribute.Value, item.xName)
                 writer.RenderBeginTag(HtmlTextWriterTag.Option)
-                writer.WriteEncodedText(_items(i).xName)
+                writer.WriteEncodedText(item.xName)
             End If
             writer.RenderEndTag()
         Next
     End Sub
 
     Private Function LoadPostData(ByVal postDataKey As String, ByVal postCollection As System.Collections.Specialized.NameValueCollection) As Boolean Implements IPostBackDataHandler.LoadPostData
-        Dim index As Integer
+        Dim name As String = postCollection(postDataKey)
         _chosen = Nothing
-        If Integer.TryParse(postCollection(postDataKey), NumberStyles.None, CultureInfo.InvariantCulture, index) _
-            AndAlso index < _items.Count AndAlso _items(index).xName <> "" Then
-            _chosen = _items(index)
+        If Not String.IsNullOrEmpty(name) Then
+            _chosen = _items.Find(Function(item) item.xName = name)
         End If
         Return Not _chosen Is Nothing
     End Function

@@ -20,15 +20,6 @@ Public Class RadAjaxPanel
         End Set
     End Property
 
-    Public Property EnableAJAX() As Boolean
-        Get
-            Return ViewState("EnableAJAX") Is Nothing OrElse CBool(ViewState("EnableAJAX"))
-        End Get
-        Set(ByVal value As Boolean)
-            ViewState("EnableAJAX") = value
-        End Set
-    End Property
-
     ' Scripts run on the client once the response has loaded.
     Public ReadOnly Property ResponseScripts() As StringCollection
         Get

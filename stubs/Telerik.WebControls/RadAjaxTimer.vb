@@ -22,21 +22,12 @@ Public Class RadAjaxTimer
         End Set
     End Property
 
-    Public Property AutoStart() As Boolean
-        Get
-            Return ViewState("AutoStart") Is Nothing OrElse CBool(ViewState("AutoStart"))
-        End Get
-        Set(ByVal value As Boolean)
-            ViewState("AutoStart") = value
-        End Set
-    End Property
-
     Public Sub RaisePostBackEvent(ByVal eventArgument As String) Implements IPostBackEventHandler.RaisePostBackEvent
         RaiseEvent Tick(Me, New TickEventArgs())
     End Sub
 
     Protected Overrides Sub Render(ByVal writer As HtmlTextWriter)
-        If Not AutoStart OrElse Page Is Nothing Then Return
+        If Page Is Nothing Then Return
         writer.Write("<script type=""text/javascript"">setTimeout(function(){" & Page.ClientScript.GetPostBackEventReference(Me, "") & ";}," & Interval & ");</script>")
     End Sub
 End Class

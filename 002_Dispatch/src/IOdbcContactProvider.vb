@@ -1,0 +1,5 @@
+''' <summary>
+''' An outside contact source that ctlODBCContact can query.
+''' </summary>
+Public Interface IOdbcContactProvider
+End Interface

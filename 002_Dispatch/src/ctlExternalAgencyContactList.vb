@@ -1,0 +1,17 @@
+''' <summary>
+''' The outside agencies contacted on the active call.
+''' </summary>
+Public Class ctlExternalAgencyContactList
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents dgvList As System.Windows.Forms.DataGridView
+
+    Public Sub New()
+        dgvList = New System.Windows.Forms.DataGridView
+        dgvList.Dock = DockStyle.Fill
+        dgvList.ReadOnly = True
+        dgvList.AllowUserToAddRows = False
+        Me.Controls.Add(dgvList)
+    End Sub
+
+End Class

@@ -1,0 +1,15 @@
+Option Strict On
+Option Explicit On
+
+
+Partial Public Class MasterPageModule
+
+    Protected WithEvents PageTitle As Global.System.Web.UI.HtmlControls.HtmlTitle
+    Protected WithEvents ContentHead As Global.System.Web.UI.WebControls.ContentPlaceHolder
+    Protected WithEvents form1 As Global.System.Web.UI.HtmlControls.HtmlForm
+    Protected WithEvents tblHeader As Global.System.Web.UI.HtmlControls.HtmlTable
+    Protected WithEvents lblCompanyName As Global.System.Web.UI.WebControls.Label
+    Protected WithEvents Image1 As Global.System.Web.UI.WebControls.Image
+    Protected WithEvents Title As Global.System.Web.UI.WebControls.Label
+    Protected WithEvents ContentMain As Global.System.Web.UI.WebControls.ContentPlaceHolder
+End Class

@@ -1,0 +1,44 @@
+<%@ Page Language="vb" AutoEventWireup="false" Inherits="JalveZo.BasePage" %>
+<%-- The site's navigation after logon (Main.aspx sends the user here): links on the left, the chosen page on the right. --%>
+<% If Session("userguid") Is Nothing Then Response.Redirect("logon.aspx") %>
+<!DOCTYPE html>
+<html>
+<head runat="server"><title><%= Session("companyname") %></title></head>
+<body>
+<table style="width:100%;height:95vh"><tr>
+<td id="nav" style="width:220px;vertical-align:top">
+  <p><b><%= Session("userfirstname") %> <%= Session("userlastname") %></b></p>
+  <p><a href="Dashboard.aspx" target="content">Dashboard</a><br />
+     <a href="LogOut.aspx" target="_top">Log out</a></p>
+  <p><b>Settings</b><br />
+     <a href="Themes.aspx?themeid=1" target="content">Day theme</a><br />
+     <a href="Themes.aspx?themeid=2" target="content">Night theme</a><br />
+     <a href="AddEditQuickNotes.aspx?table=QuickNotes" target="content">Quick notes</a><br />
+     <a href="AddEditLookup.aspx?table=Race" target="content">Lookup: race</a><br />
+     <a href="PasswordChangeContainer.aspx" target="_top">Change password</a><br />
+     <a href="VersionPopUp.aspx" target="content">Version</a></p>
+  <p><b>Administration</b><br />
+     <a href="Admin/MiscellaneousConfigs.aspx" target="content">Configuration</a><br />
+     <a href="Admin/User.aspx" target="content">Users</a><br />
+     <a href="Admin/Group.aspx" target="content">Groups</a><br />
+     <a href="Admin/NewGroup.aspx" target="content">New group</a><br />
+     <a href="Admin/RoleSearch.aspx" target="content">Roles</a><br />
+     <a href="Admin/TimeSettings.aspx" target="content">Time settings</a><br />
+     <a href="Admin/HierarchicalDictionaries.aspx" target="content">Lookup trees</a><br />
+     <a href="Admin/CitationStatuteConfig.aspx" target="content">Statutes</a><br />
+     <a href="Admin/CompanyListConfig.aspx" target="content">Visitor companies</a><br />
+     <a href="Admin/LocationAddressConfig.aspx" target="content">Location addresses</a><br />
+     <a href="Admin/MenuItemsConfig.aspx" target="content">Menu items</a><br />
+     <a href="Admin/ModuleAuthentication.aspx" target="content">Module authentication</a><br />
+     <a href="Admin/ReportingSubModuleNameConfig.aspx" target="content">Report sub-module names</a><br />
+     <a href="Admin/ReviewConfiguration.aspx" target="content">Review configuration</a><br />
+     <a href="Admin/DatabaseServer.aspx" target="content">Search servers</a><br />
+     <a href="Admin/OdbcConfig.aspx" target="content">ODBC</a><br />
+     <a href="Admin/DataExport.aspx" target="content">Data export</a><br />
+     <a href="Admin/LicenseUsage.aspx" target="content">Licence usage</a><br />
+     <a href="Admin/Help.aspx" target="content">Help</a></p>
+</td>
+<td style="vertical-align:top"><iframe name="content" src="Dashboard.aspx" style="width:100%;height:100%;border:0"></iframe></td>
+</tr></table>
+</body>
+</html>

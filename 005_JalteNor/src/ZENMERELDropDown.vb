@@ -1,0 +1,213 @@
+Imports System.ComponentModel
+Imports System.Data.SqlClient
+Imports System.Web.UI
+Imports System.Web.UI.WebControls
+Imports Telerik.WebControls
+
+''' <summary>
+''' Drop-down list of a lookup: a RadComboBox (DropDown) whose first item is the empty choice
+''' with value -1. TableName names a lookup table, or with the prefix "SQL:" gives a statement
+''' such as "SQL:Exec GetUsersByGroup 5"; the first column of its rows is the value and the
+''' second the text. Items and the selection are kept in the combo box's view state.
+''' </summary>
+Public Class ZENMERELDropDown
+    Inherits WebControl
+    Implements INamingContainer
+
+    Private WithEvents _dropDown As RadComboBox
+    Private WithEvents _requiredValidator As CustomValidator
+
+    Public Event SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+
+#Region " properties "
+
+    Public ReadOnly Property DropDown() As RadComboBox
+        Get
+            EnsureChildControls()
+            Return _dropDown
+        End Get
+    End Property
+
+    Public Property TableName() As String
+        Get
+            Return CStr(Me.ViewState("tablename"))
+        End Get
+        Set(ByVal Value As String)
+            Me.ViewState("tablename") = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The chosen item's value, -1 when the empty item (or nothing) is chosen.
+    ''' </summary>
+    Public Property SelectedValue() As Integer
+        Get
+            Dim result As Integer
+            If Integer.TryParse(DropDown.SelectedValue, result) Then Return result
+            Return -1
+        End Get
+        Set(ByVal Value As Integer)
+            DropDown.SelectedValue = Value.ToString()
+        End Set
+    End Property
+
+    Public ReadOnly Property SelectedText() As String
+        Get
+            If SelectedValue = -1 Then Return String.Empty
+            Return DropDown.Text
+        End Get
+    End Property
+
+    <DefaultValue(False)> _
+    Public Property IsReadOnly() As Boolean
+        Get
+            If Not (Me.ViewState("isreadonly") Is Nothing) Then
+                Return CBool(Me.ViewState("isreadonly"))
+            End If
+            Return False
+        End Get
+        Set(ByVal Value As Boolean)
+            Me.ViewState("isreadonly") = Value
+        End Set
+    End Property
+
+    <DefaultValue(False)> _
+    Public Property IsRequired() As Boolean
+        Get
+            If Not (Me.ViewState("isrequired") Is Nothing) Then
+                Return CBool(Me.ViewState("isrequired"))
+            End If
+            Return False
+        End Get
+        Set(ByVal Value As Boolean)
+            Me.ViewState("isrequired") = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' With True a new choice posts the page and raises SelectedIndexChanged.
+    ''' </summary>
+    Public Property CausesPostBack() As Boolean
+        Get
+            Return DropDown.AutoPostBack
+        End Get
+        Set(ByVal Value As Boolean)
+            DropDown.AutoPostBack = Value
+        End Set
+    End Property
+
+#End Region
+
+    Public Sub ClearValue()
+        SelectedValue = -1
+    End Sub
+
+    Public Sub SetFocus()
+        If Not Page Is Nothing Then Page.SetFocus(DropDown)
+    End Sub
+
+    ''' <summary>
+    ''' Fills the list from TableName again; the chosen value is kept when the new list has it.
+    ''' </summary>
+    Public Overridable Sub LoadData()
+        Dim selected As String = DropDown.SelectedValue
+        Dim table As DataTable = GetData()
+
+        DropDown.Items.Clear()
+        DropDown.Items.Add(New RadComboBoxItem("", "-1"))
+        If Not table Is Nothing Then
+            For Each row As DataRow In table.Rows
+                DropDown.Items.Add(New RadComboBoxItem(Convert.ToString(row(1)), Convert.ToString(row(0))))
+            Next
+        End If
+        DropDown.SelectedValue = selected
+        Me.ViewState("loaded") = True
+    End Sub
+
+    Public Overrides Sub DataBind()
+        If Not String.IsNullOrEmpty(TableName) Then LoadData()
+        MyBase.DataBind()
+    End Sub
+
+    ''' <summary>
+    ''' The rows for the list: a "SQL:" statement runs as written, a table name goes through
+    ''' DropDownListGet.
+    ''' </summary>
+    Protected Overridable Function GetData() As DataTable
+        Dim conn As New SqlConnection(CStr(Page.Application("SQLConnectionString")))
+        Dim cmd As New SqlCommand
+        Dim result As New DataTable
+
+        cmd.Connection = conn
+        If TableName.Trim().ToUpper().StartsWith("SQL:") Then
+            cmd.CommandType = CommandType.Text
+            cmd.CommandText = TableName.Trim().Substring(4).Trim()
+        Else
+            cmd.CommandType = CommandType.StoredProcedure
+            cmd.CommandText = "dbo.[DropDownListGet]"
+            cmd.Parameters.Add(New SqlParameter("@tableName", SqlDbType.VarChar, 50)).Value = TableName
+        End If
+
+        Dim adapter As New SqlDataAdapter(cmd)
+        adapter.Fill(result)
+        Return result
+    End Function
+
+    Protected Overrides Sub OnInit(ByVal e As EventArgs)
+        MyBase.OnInit(e)
+        EnsureChildControls()
+    End Sub
+
+    Protected Overrides Sub CreateChildControls()
+        _dropDown = New RadComboBox
+        _dropDown.ID = "Item"
+        Controls.Add(_dropDown)
+
+        _requiredValidator = New CustomValidator
+        _requiredValidator.ID = "RequiredValidator"
+        _requiredValidator.Display = ValidatorDisplay.Dynamic
+        _requiredValidator.CssClass = "error1"
+        _requiredValidator.Text = "*"
+        _requiredValidator.ErrorMessage = "A choice is required."
+        _requiredValidator.EnableClientScript = False
+        Controls.Add(_requiredValidator)
+    End Sub
+
+    ''' <summary>
+    ''' A list that was given a TableName and never loaded is filled here, after the page's own
+    ''' Load has set TableName.
+    ''' </summary>
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        MyBase.OnLoad(e)
+        _requiredValidator.Enabled = IsRequired AndAlso Not IsReadOnly
+        If Me.ViewState("loaded") Is Nothing AndAlso Not String.IsNullOrEmpty(TableName) Then
+            LoadData()
+        End If
+    End Sub
+
+    Private Sub _dropDown_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _dropDown.SelectedIndexChanged
+        RaiseEvent SelectedIndexChanged(Me, e)
+    End Sub
+
+    Private Sub _requiredValidator_ServerValidate(ByVal source As Object, ByVal args As ServerValidateEventArgs) Handles _requiredValidator.ServerValidate
+        args.IsValid = SelectedValue <> -1
+    End Sub
+
+    Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
+        MyBase.OnPreRender(e)
+        If Me.ViewState("loaded") Is Nothing AndAlso Not String.IsNullOrEmpty(TableName) Then
+            LoadData()
+        End If
+        _requiredValidator.Enabled = IsRequired AndAlso Not IsReadOnly
+        _dropDown.Enabled = Me.Enabled AndAlso Not IsReadOnly
+        If Not Me.Width.IsEmpty Then _dropDown.Width = Me.Width
+        If Me.CssClass <> String.Empty Then _dropDown.CssClass = Me.CssClass
+        _dropDown.ToolTip = Me.ToolTip
+    End Sub
+
+    Protected Overrides Sub Render(ByVal output As HtmlTextWriter)
+        EnsureChildControls()
+        RenderChildren(output)
+    End Sub
+
+End Class

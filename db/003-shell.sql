@@ -1,0 +1,100 @@
+-- 003_JalveZo: the web site's shell: logon and logout records, themes, company data, settings and quick notes.
+-- Tables here are this file's own; [User] and Person are db/00-core.sql's.
+
+-- The login the configuration tool (007_LanvoNix) writes into the site's web.config (user id=zenmerel_user).
+CREATE USER IF NOT EXISTS 'zenmerel_user'@'localhost' IDENTIFIED BY 'zenmerel';
+CREATE USER IF NOT EXISTS 'zenmerel_user'@'127.0.0.1' IDENTIFIED BY 'zenmerel';
+GRANT ALL PRIVILEGES ON zenmerel.* TO 'zenmerel_user'@'localhost';
+GRANT ALL PRIVILEGES ON zenmerel.* TO 'zenmerel_user'@'127.0.0.1';
+
+-- One row per web or dispatch session: written by UserLogon, closed by Logout / LogoutAllUsers,
+-- read by 001's LoginActivity (LoginDate, LastActivityDate).
+CREATE TABLE UserLogin (
+  pk_UserLogin INT AUTO_INCREMENT PRIMARY KEY,
+  fk_User INT NOT NULL,
+  SessionID VARCHAR(50) NOT NULL,
+  IPAddress VARCHAR(50) NULL,
+  LoginDate DATETIME NOT NULL,
+  LastActivityDate DATETIME NOT NULL,
+  LogoutDate DATETIME NULL,
+  IsNoDispatch BOOLEAN NOT NULL DEFAULT 1,
+  AuditMessage VARCHAR(200) NULL,
+  KEY ix_UserLogin_Session (SessionID)
+);
+
+CREATE TABLE Theme (
+  pk_Theme INT PRIMARY KEY,
+  ThemeName VARCHAR(50) NOT NULL
+);
+INSERT INTO Theme (pk_Theme, ThemeName) VALUES (1, 'DefaultTheme'), (2, 'NightTheme');
+
+CREATE TABLE UserTheme (
+  fk_User INT PRIMARY KEY,
+  fk_Theme INT NOT NULL
+);
+
+-- The registered company name, encrypted (ImageDecoder.DecryptString). No row: the site shows its demo text.
+CREATE TABLE CompanyData (
+  pk_CompanyData INT AUTO_INCREMENT PRIMARY KEY,
+  CompanyName VARBINARY(512) NOT NULL
+);
+
+-- Users who must change their password at next logon (ChangePasswordAlertCheck).
+CREATE TABLE PasswordChangeAlert (
+  fk_User INT PRIMARY KEY
+);
+
+DELIMITER //
+
+CREATE PROCEDURE UserLogon(IN `user` VARCHAR(20), IN `password` INT, IN SessionID VARCHAR(50), IN IPAddress VARCHAR(50))
+BEGIN
+  DECLARE v_user INT DEFAULT NULL;
+  SELECT u.pk_User INTO v_user FROM `User` u WHERE u.`User` = `user` AND u.Password = `password` AND u.IsInactive = 0 LIMIT 1;
+  IF v_user IS NOT NULL THEN
+    INSERT INTO UserLogin (fk_User, SessionID, IPAddress, LoginDate, LastActivityDate, IsNoDispatch)
+      VALUES (v_user, SessionID, IPAddress, NOW(), NOW(), 1);
+    SELECT u.pk_User, p.FirstName, p.LastName,
+      COALESCE((SELECT MIN(gm.fk_Group) FROM GroupMember gm WHERE gm.fk_Member = u.pk_User AND gm.IsGroup = 0), -1) AS fk_Group
+      FROM `User` u LEFT JOIN Person p ON p.pk_Person = u.fk_Person WHERE u.pk_User = v_user;
+  END IF;
+END //
+
+CREATE PROCEDURE Logout(IN SessionID VARCHAR(50), IN fk_User INT, IN IsNoDispatch BOOLEAN, IN auditMessage VARCHAR(200))
+BEGIN
+  UPDATE UserLogin l SET l.LogoutDate = NOW(), l.LastActivityDate = NOW(), l.AuditMessage = auditMessage
+    WHERE l.SessionID = SessionID AND l.fk_User = fk_User AND l.IsNoDispatch = IsNoDispatch AND l.LogoutDate IS NULL;
+END //
+
+CREATE PROCEDURE LogoutAllUsers()
+BEGIN
+  UPDATE UserLogin SET LogoutDate = NOW(), AuditMessage = 'Web: Logout at application start'
+    WHERE LogoutDate IS NULL AND IsNoDispatch = 1;
+END //
+
+CREATE PROCEDURE ChangePasswordAlertCheck(IN fk_User INT)
+BEGIN
+  SELECT EXISTS (SELECT 1 FROM PasswordChangeAlert a WHERE a.fk_User = fk_User) AS ChangePassword;
+END //
+
+CREATE PROCEDURE CompanyDataGet()
+BEGIN
+  SELECT CompanyName FROM CompanyData ORDER BY pk_CompanyData LIMIT 1;
+END //
+
+CREATE PROCEDURE GetUserTheme(IN UserID INT)
+BEGIN
+  SELECT t.ThemeName FROM UserTheme ut JOIN Theme t ON t.pk_Theme = ut.fk_Theme WHERE ut.fk_User = UserID;
+END //
+
+CREATE PROCEDURE GetThemeNameFromId(IN ThemeId INT)
+BEGIN
+  SELECT ThemeName FROM Theme WHERE pk_Theme = ThemeId;
+END //
+
+CREATE PROCEDURE UpdateUserTheme(IN UserID INT, IN fk_Theme INT)
+BEGIN
+  INSERT INTO UserTheme (fk_User, fk_Theme) VALUES (UserID, fk_Theme)
+    ON DUPLICATE KEY UPDATE fk_Theme = VALUES(fk_Theme);
+END //
+
+DELIMITER ;

@@ -1,0 +1,287 @@
+' Stand-in for CrystalDecisions.CrystalReports.Engine.ReportDocument (Crystal Reports). It does no
+' layout and reads no .rpt file: it keeps what the code hands the report (its name, parameter values,
+' data sources, logon info, subreports) and its exports list them: the report's title, its parameter
+' values and the rows of its tables, as a text PDF, HTML or plain text. A table that was given no rows
+' but has logon info applied runs the stored procedure its Location names (see Table.RunProcedure).
+Imports System.Web
+Imports CrystalDecisions.Shared
+
+Namespace CrystalDecisions.CrystalReports.Engine
+
+    Public Class ReportDocument
+        Inherits System.ComponentModel.Component
+
+        Private _fileName As String = ""
+        Private _loaded As Boolean
+        Private _reportDataSource As Object
+        Private _hasReportDataSource As Boolean
+        Private _database As Database
+        Private ReadOnly _dataDefinition As New DataDefinition
+        Private ReadOnly _reportDefinition As New ReportDefinition
+        Private _subreports As Subreports
+        Private ReadOnly _printOptions As New PrintOptions
+        Private _exportOptions As New ExportOptions
+        Private _subreportName As String
+        Friend ReadOnly SubreportList As New List(Of ReportDocument)
+
+        Public Sub New()
+            MyBase.New()
+            _database = New Database(Me)
+            _subreports = New Subreports(Me)
+        End Sub
+
+        ''' <summary>The title the stand-in shows: the report file's or resource's name without ".rpt".</summary>
+        Friend Overridable ReadOnly Property ReportName() As String
+            Get
+                If _subreportName IsNot Nothing Then Return _subreportName
+                If _fileName <> "" Then Return Path.GetFileNameWithoutExtension(_fileName)
+                Return Me.GetType().Name
+            End Get
+        End Property
+
+        Public Overridable Sub Load(ByVal filename As String)
+            _fileName = filename
+            _loaded = True
+        End Sub
+
+        Public Property FileName() As String
+            Get
+                Return _fileName
+            End Get
+            Set(ByVal value As String)
+                Load(value)
+            End Set
+        End Property
+
+        Public ReadOnly Property IsLoaded() As Boolean
+            Get
+                Return _loaded
+            End Get
+        End Property
+
+        Public ReadOnly Property Name() As String
+            Get
+                Return ReportName
+            End Get
+        End Property
+
+        Public ReadOnly Property IsSubreport() As Boolean
+            Get
+                Return _subreportName IsNot Nothing
+            End Get
+        End Property
+
+        Public ReadOnly Property Database() As Database
+            Get
+                Return _database
+            End Get
+        End Property
+
+        Public ReadOnly Property DataDefinition() As DataDefinition
+            Get
+                Return _dataDefinition
+            End Get
+        End Property
+
+        Public ReadOnly Property ReportDefinition() As ReportDefinition
+            Get
+                Return _reportDefinition
+            End Get
+        End Property
+
+        Public ReadOnly Property Subreports() As Subreports
+            Get
+                Return _subreports
+            End Get
+        End Property
+
+        Public ReadOnly Property PrintOptions() As PrintOptions
+            Get
+                Return _printOptions
+            End Get
+        End Property
+
+        Public ReadOnly Property ExportOptions() As ExportOptions
+            Get
+                Return _exportOptions
+            End Get
+        End Property
+
+        ''' <summary>The report's data: a DataSet (its tables), a DataTable, a DataView, an IDataReader or a list of objects.</summary>
+        Public Sub SetDataSource(ByVal val As Object)
+            _reportDataSource = val
+            _hasReportDataSource = True
+        End Sub
+
+        Public Sub SetParameterValue(ByVal name As String, ByVal val As Object)
+            _dataDefinition.ParameterFields.Find(name, True).Value = val
+        End Sub
+
+        Public Sub SetParameterValue(ByVal index As Integer, ByVal val As Object)
+            _dataDefinition.ParameterFields(index).Value = val
+        End Sub
+
+        Public Sub SetParameterValue(ByVal name As String, ByVal val As Object, ByVal subreport As String)
+            OpenSubreport(subreport).SetParameterValue(name, val)
+        End Sub
+
+        Public Sub SetDatabaseLogon(ByVal user As String, ByVal password As String)
+            SetDatabaseLogon(user, password, Nothing, Nothing)
+        End Sub
+
+        Public Sub SetDatabaseLogon(ByVal user As String, ByVal password As String, ByVal server As String, ByVal database As String)
+            For Each t As Table In _database.Tables
+                Dim li As TableLogOnInfo = t.LogOnInfo
+                li.ConnectionInfo.UserID = user
+                li.ConnectionInfo.Password = password
+                If server IsNot Nothing Then li.ConnectionInfo.ServerName = server
+                If database IsNot Nothing Then li.ConnectionInfo.DatabaseName = database
+                t.ApplyLogOnInfo(li)
+            Next
+        End Sub
+
+        ''' <summary>The subreport of that name (made on first use, as the stand-in has no layout).</summary>
+        Public Function OpenSubreport(ByVal subreportName As String) As ReportDocument
+            For Each s As ReportDocument In SubreportList
+                If String.Equals(s._subreportName, subreportName, StringComparison.OrdinalIgnoreCase) Then Return s
+            Next
+            Dim sr As New ReportDocument
+            sr._subreportName = subreportName
+            SubreportList.Add(sr)
+            _reportDefinition.Objects.Items.Add(New SubreportObject(Me, subreportName))
+            Return sr
+        End Function
+
+        Public Sub Refresh()
+        End Sub
+
+        Public Sub Close()
+            _loaded = False
+        End Sub
+
+#Region "Content"
+
+        Private Function ParameterList() As List(Of KeyValuePair(Of String, Object))
+            Dim l As New List(Of KeyValuePair(Of String, Object))
+            For Each p As ParameterFieldDefinition In _dataDefinition.ParameterFields
+                l.Add(New KeyValuePair(Of String, Object)(p.Name, p.Value))
+            Next
+            Return l
+        End Function
+
+        Private Sub AddContent(ByVal c As StandIn.ReportContent, ByVal prefix As String)
+            For Each p As KeyValuePair(Of String, Object) In ParameterList()
+                c.AddParameter(prefix & p.Key, p.Value)
+            Next
+            If _hasReportDataSource Then
+                If TypeOf _reportDataSource Is DataSet Then
+                    For Each dt As DataTable In CType(_reportDataSource, DataSet).Tables
+                        c.Tables.Add(StandIn.ReportTable.FromData(prefix & dt.TableName, dt))
+                    Next
+                Else
+                    c.Tables.Add(StandIn.ReportTable.FromData(prefix & ReportName, _reportDataSource))
+                End If
+            End If
+            For Each t As Table In _database.Tables.Items
+                If t.HasDataSource Then
+                    c.Tables.Add(StandIn.ReportTable.FromData(prefix & t.Name, t.DataSource))
+                ElseIf Not _hasReportDataSource AndAlso t.LogOnApplied AndAlso Not String.IsNullOrEmpty(t.Location) Then
+                    Try
+                        Dim rt As StandIn.ReportTable = t.RunProcedure(ParameterList())
+                        rt.Caption = prefix & rt.Caption
+                        c.Tables.Add(rt)
+                    Catch ex As Exception
+                        c.Notes.Add(prefix & t.Name & ": procedure " & t.Location & " failed: " & ex.Message)
+                    End Try
+                End If
+            Next
+            For Each s As ReportDocument In SubreportList
+                s.AddContent(c, prefix & s._subreportName & ": ")
+            Next
+        End Sub
+
+        Friend Function BuildContent() As StandIn.ReportContent
+            Dim c As New StandIn.ReportContent(ReportName)
+            c.Landscape = (_printOptions.PaperOrientation = PaperOrientation.Landscape)
+            AddContent(c, "")
+            Return c
+        End Function
+
+#End Region
+
+#Region "Export"
+
+        Private Sub WriteFormat(ByVal format As ExportFormatType, ByVal output As Stream)
+            Dim c As StandIn.ReportContent = BuildContent()
+            Select Case format
+                Case ExportFormatType.PortableDocFormat
+                    c.WritePdf(output)
+                Case ExportFormatType.HTML32, ExportFormatType.HTML40
+                    c.WriteHtml(output)
+                Case Else
+                    c.WriteText(output)
+            End Select
+        End Sub
+
+        Public Function ExportToStream(ByVal formatType As ExportFormatType) As Stream
+            Dim ms As New MemoryStream
+            WriteFormat(formatType, ms)
+            ms.Position = 0
+            Return ms
+        End Function
+
+        Public Sub ExportToDisk(ByVal formatType As ExportFormatType, ByVal fileName As String)
+            Using fs As New FileStream(fileName, FileMode.Create, FileAccess.Write)
+                WriteFormat(formatType, fs)
+            End Using
+        End Sub
+
+        Public Sub Export()
+            Export(_exportOptions)
+        End Sub
+
+        ''' <summary>Writes the report to the disk file that the options name.</summary>
+        Public Sub Export(ByVal options As ExportOptions)
+            If options Is Nothing Then Throw New ArgumentNullException("options")
+            _exportOptions = options
+            Dim disk As DiskFileDestinationOptions = TryCast(options.ExportDestinationOptions, DiskFileDestinationOptions)
+            If options.ExportDestinationType <> ExportDestinationType.DiskFile OrElse disk Is Nothing OrElse String.IsNullOrEmpty(disk.DiskFileName) Then
+                Throw New InvalidOperationException("Export needs a disk file destination.")
+            End If
+            ExportToDisk(options.ExportFormatType, disk.DiskFileName)
+        End Sub
+
+        Public Sub ExportToHttpResponse(ByVal formatType As ExportFormatType, ByVal response As HttpResponse, ByVal asAttachment As Boolean, ByVal attachmentName As String)
+            Dim o As New ExportOptions
+            o.ExportFormatType = formatType
+            ExportToHttpResponse(o, response, asAttachment, attachmentName)
+        End Sub
+
+        Public Sub ExportToHttpResponse(ByVal options As ExportOptions, ByVal response As HttpResponse, ByVal asAttachment As Boolean, ByVal attachmentName As String)
+            Dim ms As New MemoryStream
+            WriteFormat(options.ExportFormatType, ms)
+            Dim ext As String
+            Select Case options.ExportFormatType
+                Case ExportFormatType.PortableDocFormat
+                    response.ContentType = "application/pdf"
+                    ext = ".pdf"
+                Case ExportFormatType.HTML32, ExportFormatType.HTML40
+                    response.ContentType = "text/html"
+                    ext = ".htm"
+                Case Else
+                    response.ContentType = "text/plain"
+                    ext = ".txt"
+            End Select
+            response.Clear()
+            If asAttachment Then
+                response.AddHeader("content-disposition", "attachment; filename=" & If(String.IsNullOrEmpty(attachmentName), ReportName, attachmentName) & ext)
+            End If
+            response.BinaryWrite(ms.ToArray())
+            response.End()
+        End Sub
+
+#End Region
+
+    End Class
+
+End Namespace
