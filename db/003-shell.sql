@@ -98,3 +98,34 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- Quick notes: short texts a user picks from, one list per TableName (AddEditQuickNotes.aspx?TableName=...).
+CREATE TABLE QuickNote (
+  pk_QuickNote INT AUTO_INCREMENT PRIMARY KEY,
+  TableName VARCHAR(50) NOT NULL,
+  Item VARCHAR(100) NOT NULL,
+  IsInActive BOOLEAN NOT NULL DEFAULT 0,
+  Recorder INT NULL,
+  RecordDate DATETIME(3) NOT NULL DEFAULT CURRENT_TIMESTAMP(3),
+  KEY ix_QuickNote_TableName (TableName)
+);
+
+DELIMITER //
+
+CREATE PROCEDURE QuickNotesList(IN tableName VARCHAR(50))
+BEGIN
+  SELECT q.pk_QuickNote, q.Item, q.IsInActive FROM QuickNote q WHERE q.TableName = tableName ORDER BY q.Item;
+END //
+
+CREATE PROCEDURE QuickNotesInsert(IN fk_User INT, IN tableName VARCHAR(50), IN Item VARCHAR(100))
+BEGIN
+  INSERT INTO QuickNote (TableName, Item, Recorder) VALUES (tableName, Item, fk_User);
+END //
+
+CREATE PROCEDURE QuickNotesUpdate(IN fk_User INT, IN tableName VARCHAR(50), IN fk_Item INT, IN Item VARCHAR(100), IN IsInActive BOOLEAN)
+BEGIN
+  UPDATE QuickNote q SET q.Item = Item, q.IsInActive = IsInActive, q.Recorder = fk_User
+    WHERE q.pk_QuickNote = fk_Item AND q.TableName = tableName;
+END //
+
+DELIMITER ;

@@ -32,8 +32,10 @@ for f in db/*.sql; do
 done
 dotnet build stubs/SqlServer/SqlServer.vbproj -c Release -clp:ErrorsOnly -nodeReuse:false -v q >"$RUN/build.log" 2>&1 \
   || { cat "$RUN/build.log" >&2; exit 1; }
+(exec 3<>/dev/tcp/127.0.0.1/$TDS_PORT) 2>/dev/null && { echo "start-db: port $TDS_PORT is taken by another program" >&2; exit 1; }
 MARIADB_SOCKET=$SOCK nohup dotnet stubs/SqlServer/bin/Release/SqlServer.dll "$TDS_PORT" >"$RUN/sqlserver.log" 2>&1 &
 echo $! >"$RUN/sqlserver.pid"
 for i in $(seq 60); do (exec 3<>/dev/tcp/127.0.0.1/$TDS_PORT) 2>/dev/null && break; sleep 0.5; done
-(exec 3<>/dev/tcp/127.0.0.1/$TDS_PORT) 2>/dev/null || { echo "start-db: stand-in did not start, see $RUN/sqlserver.log" >&2; exit 1; }
+kill -0 "$(cat "$RUN/sqlserver.pid")" 2>/dev/null && (exec 3<>/dev/tcp/127.0.0.1/$TDS_PORT) 2>/dev/null \
+  || { cat "$RUN/sqlserver.log" >&2; echo "start-db: the SQL Server stand-in did not start" >&2; exit 1; }
 echo "start-db: MariaDB ($SOCK) and the SQL Server stand-in (127.0.0.1:$TDS_PORT) are up; logs in $RUN"

@@ -162,7 +162,7 @@ Public Class CompanyListConfig
         PnlAddCompany.Visible = False
         pnl.Visible = True
     End Sub
-    Private Sub btnCancelAddCompany_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCancelAddCompany_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelAddCompany.Click
         Call clearfields()
         PnlAddCompany.Visible = False
         pnlCompanies.Visible = True

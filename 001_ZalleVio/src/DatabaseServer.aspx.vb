@@ -418,7 +418,7 @@ Public Class DatabaseServerConfig
             If (isValidatedLinkServer <= 0) Then
                 isLinkServerVerified = False
                 Me.lblError.Visible = True
-                Me.lblError.Text = Server.HtmlEncode("Login failed for user " + usr)
+                Me.lblError.Text = Me.Server.HtmlEncode("Login failed for user " + usr)
                 If Me.SqlConnection1.State = ConnectionState.Open Then
                     Me.SqlConnection1.Close()
                 End If
@@ -428,7 +428,7 @@ Public Class DatabaseServerConfig
         Catch ex As Exception
             isLinkServerVerified = False
             Me.lblError.Visible = True
-            Me.lblError.Text = Server.HtmlEncode(ex.Message)
+            Me.lblError.Text = Me.Server.HtmlEncode(ex.Message)
             ' test for connection open and close it
             If Me.SqlConnection1.State = ConnectionState.Open Then
                 Me.SqlConnection1.Close()

@@ -103,7 +103,7 @@ Public Class DigitalMedia
                 ' *** Save the file in the server directory.
                 Dim hasher As New System.Text.UnicodeEncoding
                 Dim RijndaelAlg As New System.Security.Cryptography.RijndaelManaged()
-                Dim bKey() As Byte = hasher.GetBytes(ZENMEREL.ImageDecoder.d40e3())
+                Dim bKey() As Byte = hasher.GetBytes(ImageDecoder.d40e3())
                 Dim encryptor As System.Security.Cryptography.ICryptoTransform = RijndaelAlg.CreateEncryptor(bKey, bKey)
 
                 Dim bInput(postedFile.InputStream.Length) As Byte

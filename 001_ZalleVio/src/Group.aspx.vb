@@ -59,8 +59,8 @@ Public Class Group
         sc.Parameters.Add(New SqlParameter("@fk_Group", SqlDbType.Int, 4))
         sc.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4))
 
-        sc.Parameters(0).Value = Session("userguid")
-        sc.Parameters(1).Value = ViewState("group")
+        sc.Parameters(0).Value = ViewState("group")
+        sc.Parameters(1).Value = Session("userguid")
 
 
         SqlConnection1.Open()
@@ -197,7 +197,7 @@ Public Class Group
 #Region " Button Handlers "
 
     Private Sub lblGoToModules_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblGoToModules.Click
-        Response.Redirect("GroupModules.aspx?groupid=" + ViewState("group").ToString)
+        Response.Redirect("GroupRoles.aspx?groupid=" + ViewState("group").ToString)
 
     End Sub
 
@@ -207,7 +207,7 @@ Public Class Group
 
 #End Region
 
-    Private Sub btnEditGroup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnEditGroup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditGroup.Click
         ' Getting the list of pictures
         Dim objDataTable As New DataTable
         objDataTable.Columns.Add(New DataColumn("pk_Image", GetType(Guid)))
@@ -265,7 +265,7 @@ Public Class Group
 
     End Sub
 
-    Private Sub btnUpdateGroup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnUpdateGroup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdateGroup.Click
         ' checking that there is at least 1 character in the group name
         If tbGroupName.Text.Trim.Length < 1 Then
             Exit Sub

@@ -108,7 +108,7 @@ Public Class GroupMenu
         v_MemberdDataReader.Close()
         'Add SubMenu startup page for Modules.
 
-        GMenu = "<a style='width:100%;height:100%;' Class='Menu' href='GroupModules.aspx?groupid=" & GroupID & "'>Group Modules</a>"
+        GMenu = "<a style='width:100%;height:100%;' Class='Menu' href='GroupRoles.aspx?groupid=" & GroupID & "'>Group Modules</a>"
 
         'Get ROLES for GROUP
         cmd_RoleList.Parameters("@fk_User").Value = 101
@@ -118,7 +118,7 @@ Public Class GroupMenu
         v_rolesDatareader = cmd_RoleList.ExecuteReader(CommandBehavior.CloseConnection)
         While v_rolesDatareader.Read
             v_UserName = v_rolesDatareader.Item(1).ToString
-            GMenu = "<a style='width:100%;height:100%;' Class='Menu' href='GroupRoles.aspx?groupid=" & _groupid & "&roleid=" & v_rolesDatareader.Item(0) & "'>" & v_UserName & "</a>"
+            GMenu = "<a style='width:100%;height:100%;' Class='Menu' href='GroupModules.aspx?groupid=" & _groupid & "&roleid=" & v_rolesDatareader.Item(0) & "'>" & v_UserName & "</a>"
         End While
         v_rolesDatareader.Close()
         GMenu = ""

@@ -261,7 +261,7 @@ Public Class GroupModules
 
     End Sub
 
-    Private Sub btnAddAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnAddAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddAll.Click
 
         ' The array holds one slot per repeater row. With zero rows, Dim x(-1) gives an empty,
         ' non-Nothing array, so the batch branch runs with no calls.
@@ -281,7 +281,7 @@ Public Class GroupModules
         InsertMemberIntoRole(-1, idTolimit)
     End Sub
 
-    Private Sub btnRemoveAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRemoveAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveAll.Click
 
         ' The array is sized from the rows bound on the last request, which is the list the
         ' administrator saw.

@@ -237,7 +237,7 @@ Public Class GroupUser
     ''' Any error from the delete is caught and dropped, so the redirect back to the same group's
     ''' assignment page runs either way.
     ''' </summary>
-    Private Sub btnRemoveUser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRemoveUser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveUser.Click
 
         Dim cmd2 As New SqlClient.SqlCommand
 

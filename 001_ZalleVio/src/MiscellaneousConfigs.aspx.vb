@@ -89,7 +89,7 @@ Public Class MiscellaneousConfigs
         resultdt.Rows.Add(dr)
 
         dr = resultdt.NewRow
-        dr(0) = "DatabaseServerConfig"
+        dr(0) = "DatabaseServer"
         dr(1) = "Database Server Configuration"
         dr(2) = "Allows to adding, modifying, and removing Data server for multiple search in system"
         resultdt.Rows.Add(dr)

@@ -93,7 +93,7 @@ Public Class NewGroup
 
     End Sub
 
-    Private Sub btnAddNewGroup_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnAddNewGroup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddNewGroup.Click
         If tbGroupName.Text = String.Empty Then
             Exit Sub
         End If

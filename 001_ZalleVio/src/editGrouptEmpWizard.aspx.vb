@@ -318,6 +318,13 @@ Partial Class EditGroupWizard
     '''</summary>
     Protected WithEvents lblTestEMailResult As Global.System.Web.UI.WebControls.Label
 
+    Protected WithEvents SQLConnection1 As System.Data.SqlClient.SqlConnection
+
+    'This call is required by the Web Form Designer.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+
+    End Sub
+
     ''' <summary>
     ''' Runs on the page's Init event, which fires before Load and before any postback handler of
     ''' the wizard's buttons. Anything the page does with the database later in the request can

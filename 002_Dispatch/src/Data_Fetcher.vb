@@ -27,12 +27,16 @@ Public Module Data_Fetcher
     End Function
 
     ''' <summary>
-    ''' The first result set of the procedure; an empty table when it returns none.
+    ''' The first result set of the procedure in a table of its own (no DataSet holds it); an empty
+    ''' table when it returns none.
     ''' </summary>
     Public Function Get_Data(ByVal procName As String, ByVal parameters As IEnumerable) As DataTable
-        Dim ds As DataSet = Get_DataSet(procName, parameters)
-        If ds.Tables.Count = 0 Then Return New DataTable
-        Return ds.Tables(0)
+        Dim dt As New DataTable
+        Using cn As SqlConnection = GetSQLConnection()
+            Dim adapter As New SqlDataAdapter(Build_Command(procName, parameters, cn))
+            adapter.Fill(dt)
+        End Using
+        Return dt
     End Function
 
     ''' <summary>

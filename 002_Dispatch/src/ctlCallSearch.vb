@@ -149,4 +149,512 @@ Partial Public Class ctlCallSearch
         frm.ShowDialog()
     End Sub
 
+
+    Friend WithEvents DataGridViewTextBoxColumn16 As System.Windows.Forms.DataGridViewTextBoxColumn
+    ''' <summary>
+    ''' Open_Call reads the Call_Key and Group_Key cells by these column names.
+    ''' </summary>
+    Friend WithEvents Call_Key As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Group_Key As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Dispatcher As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents RcvdTime As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents CallSource As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DispatchNumber As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents CallType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents FinalCallType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Primary As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents RptRef As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Location As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Priority As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Group As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ReportingPerson As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ReportingPersonPhone As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ReportingPersonLocation As System.Windows.Forms.DataGridViewTextBoxColumn
+
+#Region "Properties"
+
+    Private _Reviewing As Boolean
+    Public Property Reviewing() As Boolean
+        Get
+            Return _Reviewing
+        End Get
+        Set(ByVal value As Boolean)
+            _Reviewing = value
+        End Set
+    End Property
+
+    Private _Show_Conf_Notes As Boolean
+    Public Property Show_Conf_Notes() As Boolean
+        Get
+            Return _Show_Conf_Notes
+        End Get
+        Set(ByVal value As Boolean)
+            _Show_Conf_Notes = value
+        End Set
+    End Property
+    Private _Group_ID As Integer
+    Public Property Group_ID() As Integer
+        Get
+            Return _Group_ID
+        End Get
+        Set(ByVal value As Integer)
+            _Group_ID = value
+        End Set
+    End Property
+
+
+#End Region
+
+#Region "Public Functions"
+
+    ''' <summary>
+    ''' Nothing is passed as the event arguments, so btnSaved_Click must not read e.
+    ''' </summary>
+    Public Sub Saved_Searches()
+        btnSaved_Click(Me, Nothing)
+    End Sub
+
+    Public Sub Load_Criteria(ByVal Criteria As clsReport_Search_Criteria)
+
+        _Criteria = Criteria
+
+        'Load the quick search options
+        If Criteria.QuickDate IsNot Nothing Then
+            chkQuickSearch.CheckState = CheckState.Checked
+            ' QuickDate is used as an index into cboQuickSearch, so the order of its items must
+            ' match the saved values.
+            cboQuickSearch.SelectedIndex = Criteria.QuickDate
+        Else
+            chkQuickSearch.CheckState = CheckState.Unchecked
+            ' An unset start date leaves the checkbox cleared and the pickers unchanged.
+            If Criteria.Start_Date <> Nothing Then
+                chkUseStartDate.CheckState = CheckState.Checked
+                ' The same value goes to both the date and the time picker, and each shows its own
+                ' part.
+                dtpStartDate.Value = Criteria.Start_Date
+                dtpStartTime.Value = Criteria.Start_Date
+            Else
+                chkUseStartDate.CheckState = CheckState.Unchecked
+            End If
+            If Criteria.End_Date <> Nothing Then
+                chkUseEndDate.CheckState = CheckState.Checked
+                dtpEndDate.Value = Criteria.End_Date
+                dtpEndTime.Value = Criteria.End_Date
+            Else
+                chkUseEndDate.CheckState = CheckState.Unchecked
+            End If
+        End If
+
+        'Load Dispatch Person
+        If Not Criteria.Dispatcher_ID = Nothing Then
+            rbDispatcher_Any.Checked = False
+            rbDispatcher_Specific.Checked = True
+            cbDispatcher_List.SelectedValue = Criteria.Dispatcher_ID
+        Else
+            rbDispatcher_Any.Checked = True
+            rbDispatcher_Specific.Checked = False
+        End If
+
+
+        'Load Locations
+        If Not Criteria.Location_ID = Nothing Then
+            rbLocation_Any.Checked = False
+            rbLocation_Specific.Checked = True
+
+            ' Location_ID holds a comma-separated list of IDs. Entries are compared exactly as
+            ' stored, without trimming, against each node's Selected_Location_ID.
+            Dim Loc() As String = Criteria.Location_ID.ToString.Split(",")
+            Dim MasterNode As TreeNode
+            Dim Loc_Node As clsLocationNode
+
+            ' Top-level nodes are tested here, and Loop_Locations covers every level below them.
+            For Each MasterNode In Me.ctlLocation_Tree.tvContent.Nodes
+                Loc_Node = New clsLocationNode
+                Loc_Node = CType(MasterNode.Tag, clsLocationNode)
+
+                ' Matching only ever checks nodes. Nodes checked before the load stay checked.
+                For l = 0 To Loc.Length - 1
+                    If Loc_Node.Selected_Location_ID = Loc(l).ToString Then
+                        MasterNode.Checked = True
+                    End If
+                Next
+
+                'recursively look for selected nodes
+                Loop_Locations(MasterNode, Loc)
+            Next
+        Else
+            rbLocation_Any.Checked = True
+            rbLocation_Specific.Checked = False
+        End If
+
+
+        'Load Call Types
+        If Not Criteria.Security_Call_Types = Nothing Then
+            rbIncident_Any.Checked = False
+            rbIncident_Specific.Checked = True
+
+            ' The saved call types form a comma-separated list. Each list item must be a
+            ' DataRowView whose first column holds the key being matched. As with locations, items
+            ' are only checked, never cleared.
+            Dim Groups_Criteria() As String = Criteria.Security_Call_Types.ToString.Split(",")
+
+            For cT = 0 To clbCallTypes.Items.Count - 1
+                Dim myRow As DataRowView = clbCallTypes.Items.Item(cT)
+                For t = 0 To Groups_Criteria.Length - 1
+                    If Groups_Criteria(t).ToString = myRow(0).ToString Then
+                        clbCallTypes.SetItemChecked(cT, True)
+                    End If
+                Next
+            Next
+
+
+        Else
+            rbIncident_Any.Checked = True
+            rbIncident_Specific.Checked = False
+        End If
+
+        'Load Completed Only
+        If Criteria.Show_Only_CompletedCalls = True Then
+            chkCompletedOnly.CheckState = CheckState.Checked
+        Else
+            chkCompletedOnly.CheckState = CheckState.Unchecked
+        End If
+
+        'Load Issued in Error
+        If Criteria.ShowIssuedInError = True Then
+            cbIssuesInError.CheckState = CheckState.Checked
+        Else
+            cbIssuesInError.CheckState = CheckState.Unchecked
+        End If
+
+        'Load Officer Number
+        If Not Criteria.Officer_ID = Nothing Then
+            rbOfficer_Any.Checked = False
+            rbOfficer_Specific.Checked = True
+            cbOfficer_List.SelectedValue = Criteria.Officer_ID
+
+        Else
+            rbOfficer_Any.Checked = True
+            rbOfficer_Specific.Checked = False
+        End If
+
+        'Load Call Source
+        If Not Criteria.Call_Source = Nothing Then
+            rbCallSource_Any.Checked = False
+            rbCallSource_Specific.Checked = True
+            cbCallSource_List.SelectedValue = Criteria.Call_Source
+        Else
+            rbCallSource_Any.Checked = True
+            rbCallSource_Specific.Checked = False
+        End If
+
+        'Load Priority
+        If Criteria.Priority_From IsNot DBNull.Value Then
+            chkPriority.CheckState = CheckState.Checked
+            tbPriority1.Text = Criteria.Priority_From.ToString
+        Else
+            chkPriority.CheckState = CheckState.Unchecked
+        End If
+
+        ' This second test decides the final state of chkPriority. A missing upper bound unchecks
+        ' the filter even when a lower bound was just loaded.
+        If Criteria.Priority_To IsNot DBNull.Value Then
+            chkPriority.CheckState = CheckState.Checked
+            ' An upper bound of 0 is shown as 10, so a saved range of 3 to 0 appears as 3 to 10.
+            If Criteria.Priority_To = 0 Then
+                tbPriority2.Text = "10"
+            Else
+                tbPriority2.Text = Criteria.Priority_To.ToString
+            End If
+        Else
+            chkPriority.CheckState = CheckState.Unchecked
+        End If
+
+        'Load Groups
+        If Not Criteria.Group_ID = Nothing Then
+            cbGroups.SelectedValue = Criteria.Group_ID
+        Else
+            ' With no group saved, the entry whose value is 0 is selected.
+            cbGroups.SelectedValue = 0
+        End If
+
+
+        'Load Dispatch Number
+        If Criteria.DispatchNumber = Nothing Then
+            cbDispatchNumber.CheckState = CheckState.Unchecked
+            tbDispatchNumber.Text = ""
+        Else
+            cbDispatchNumber.CheckState = CheckState.Checked
+            tbDispatchNumber.Text = Criteria.DispatchNumber
+        End If
+
+        'Load Search both Incident
+        If Criteria.SearchBothIncidents = False Then
+            cbBothIncident.Checked = False
+        Else
+            cbBothIncident.Checked = True
+        End If
+
+        'Load Quick Calls data
+        If Criteria.Include_Quick_Calls = False Then
+            cbQuickCalls.Checked = False
+            rbIncludeQuick.Enabled = False
+            rbQuickOnly.Enabled = False
+        Else
+            cbQuickCalls.Checked = True
+            rbIncludeQuick.Enabled = True
+            rbQuickOnly.Enabled = True
+            ' Only_Quick_Calls is read only when Include_Quick_Calls is True.
+            If Criteria.Only_Quick_Calls = True Then
+                rbQuickOnly.Checked = True
+            Else
+                rbIncludeQuick.Checked = True
+            End If
+        End If
+
+        ' Loading criteria always ends by running the search, so a caller gets results without a
+        ' separate Search call.
+        Search()
+    End Sub
+
+#End Region
+
+#Region "Private Functions"
+
+    ''' <summary>
+    ''' This depth-first walk checks every descendant of n whose Selected_Location_ID is in cLoc, at
+    ''' any depth.
+    ''' </summary>
+    Private Sub Loop_Locations(ByVal n As TreeNode, ByVal cLoc() As String)
+
+        Dim SubNode As TreeNode
+        Dim Loc_Node As clsLocationNode
+
+        For Each SubNode In n.Nodes
+            Loc_Node = New clsLocationNode
+            Loc_Node = CType(SubNode.Tag, clsLocationNode)
+
+            For l = 0 To cLoc.Length - 1
+                If Loc_Node.Selected_Location_ID = cLoc(l).ToString Then
+                    SubNode.Checked = True
+                End If
+            Next
+
+            If SubNode.Nodes.Count > 0 Then
+                Loop_Locations(SubNode, cLoc)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Checkboxes, pickers and text boxes use the panel colours, while lists and combo boxes use
+    ''' the control colours. lblNoRecords is always red, whatever the theme.
+    ''' </summary>
+    Private Sub Refresh_Theme()
+        Me.BackColor = UserSettings.Call_Background_Color
+        chkQuickSearch.BackColor = UserSettings.Call_Background_Color
+        chkQuickSearch.ForeColor = UserSettings.Call_Font_Color
+        cboQuickSearch.BackColor = UserSettings.Call_Control_Background_Color
+        cboQuickSearch.ForeColor = UserSettings.Call_Control_Font_Color
+        lblGroups.BackColor = UserSettings.Call_Background_Color
+        lblGroups.ForeColor = UserSettings.Call_Font_Color
+        cbGroups.BackColor = UserSettings.Call_Control_Background_Color
+        cbGroups.ForeColor = UserSettings.Call_Control_Font_Color
+        chkUseStartDate.BackColor = UserSettings.Call_Background_Color
+        chkUseStartDate.ForeColor = UserSettings.Call_Font_Color
+        dtpStartDate.BackColor = UserSettings.Call_Background_Color
+        dtpStartDate.ForeColor = UserSettings.Call_Font_Color
+        dtpStartTime.BackColor = UserSettings.Call_Background_Color
+        dtpStartTime.ForeColor = UserSettings.Call_Font_Color
+        chkUseEndDate.BackColor = UserSettings.Call_Background_Color
+        chkUseEndDate.ForeColor = UserSettings.Call_Font_Color
+        dtpEndDate.BackColor = UserSettings.Call_Background_Color
+        dtpEndDate.ForeColor = UserSettings.Call_Font_Color
+        dtpEndTime.BackColor = UserSettings.Call_Background_Color
+        dtpEndTime.ForeColor = UserSettings.Call_Font_Color
+        rbDispatcher_Any.BackColor = UserSettings.Call_Background_Color
+        rbDispatcher_Any.ForeColor = UserSettings.Call_Font_Color
+        rbDispatcher_Specific.BackColor = UserSettings.Call_Background_Color
+        rbDispatcher_Specific.ForeColor = UserSettings.Call_Font_Color
+        cbDispatcher_List.BackColor = UserSettings.Call_Control_Background_Color
+        cbDispatcher_List.ForeColor = UserSettings.Call_Control_Font_Color
+        rbOfficer_Any.BackColor = UserSettings.Call_Background_Color
+        rbOfficer_Any.ForeColor = UserSettings.Call_Font_Color
+        rbOfficer_Specific.BackColor = UserSettings.Call_Background_Color
+        rbOfficer_Specific.ForeColor = UserSettings.Call_Font_Color
+        cbOfficer_List.BackColor = UserSettings.Call_Control_Background_Color
+        cbOfficer_List.ForeColor = UserSettings.Call_Control_Font_Color
+        rbCallSource_Any.BackColor = UserSettings.Call_Background_Color
+        rbCallSource_Any.ForeColor = UserSettings.Call_Font_Color
+        rbCallSource_Specific.BackColor = UserSettings.Call_Background_Color
+        rbCallSource_Specific.ForeColor = UserSettings.Call_Font_Color
+        cbCallSource_List.BackColor = UserSettings.Call_Control_Background_Color
+        cbCallSource_List.ForeColor = UserSettings.Call_Control_Font_Color
+        cbQuickCalls.BackColor = UserSettings.Call_Background_Color
+        cbQuickCalls.ForeColor = UserSettings.Call_Font_Color
+        rbIncludeQuick.BackColor = UserSettings.Call_Background_Color
+        rbIncludeQuick.ForeColor = UserSettings.Call_Font_Color
+        rbQuickOnly.BackColor = UserSettings.Call_Background_Color
+        rbQuickOnly.ForeColor = UserSettings.Call_Font_Color
+        rbIncident_Any.BackColor = UserSettings.Call_Background_Color
+        rbIncident_Any.ForeColor = UserSettings.Call_Font_Color
+        rbIncident_Specific.BackColor = UserSettings.Call_Background_Color
+        rbIncident_Specific.ForeColor = UserSettings.Call_Font_Color
+        clbCallTypes.BackColor = UserSettings.Call_Control_Background_Color
+        clbCallTypes.ForeColor = UserSettings.Call_Control_Font_Color
+        rbLocation_Any.BackColor = UserSettings.Call_Background_Color
+        rbLocation_Any.ForeColor = UserSettings.Call_Font_Color
+        rbLocation_Specific.BackColor = UserSettings.Call_Background_Color
+        rbLocation_Specific.ForeColor = UserSettings.Call_Font_Color
+        chkPriority.BackColor = UserSettings.Call_Background_Color
+        chkPriority.ForeColor = UserSettings.Call_Font_Color
+        tbPriority1.BackColor = UserSettings.Call_Background_Color
+        tbPriority1.ForeColor = UserSettings.Call_Font_Color
+        tbPriority2.BackColor = UserSettings.Call_Background_Color
+        tbPriority2.ForeColor = UserSettings.Call_Font_Color
+        Label1.BackColor = UserSettings.Call_Background_Color
+        Label1.ForeColor = UserSettings.Call_Font_Color
+        chkCompletedOnly.BackColor = UserSettings.Call_Background_Color
+        chkCompletedOnly.ForeColor = UserSettings.Call_Font_Color
+        cbIssuesInError.BackColor = UserSettings.Call_Background_Color
+        cbIssuesInError.ForeColor = UserSettings.Call_Font_Color
+        lblNoRecords.BackColor = UserSettings.Call_Background_Color
+        lblNoRecords.ForeColor = Color.Red
+        cbDispatchNumber.BackColor = UserSettings.Call_Background_Color
+        cbDispatchNumber.ForeColor = UserSettings.Call_Font_Color
+        tbDispatchNumber.BackColor = UserSettings.Call_Background_Color
+        tbDispatchNumber.ForeColor = UserSettings.Call_Font_Color
+
+        Group_Advanced.ForeColor = UserSettings.Call_Control_Font_Color
+        gbDispatcher.ForeColor = UserSettings.Call_Control_Font_Color
+
+        GroupBox1.ForeColor = UserSettings.Call_Control_Font_Color
+        GroupBox2.ForeColor = UserSettings.Call_Control_Font_Color
+        GroupBox3.ForeColor = UserSettings.Call_Control_Font_Color
+        GroupBox4.ForeColor = UserSettings.Call_Control_Font_Color
+
+        dgvCallSearch.BackgroundColor = UserSettings.Call_Background_Color
+        dgvCallSearch.ColumnHeadersDefaultCellStyle.BackColor = UserSettings.List_Header_Background_Color
+        dgvCallSearch.ColumnHeadersDefaultCellStyle.ForeColor = UserSettings.List_Header_Font_Color
+        dgvCallSearch.DefaultCellStyle.SelectionBackColor = UserSettings.List_Selection_Background_Color
+        dgvCallSearch.DefaultCellStyle.SelectionForeColor = UserSettings.List_Selection_Font_Color
+        dgvCallSearch.AlternatingRowsDefaultCellStyle.SelectionBackColor = UserSettings.List_Selection_Background_Color
+        dgvCallSearch.AlternatingRowsDefaultCellStyle.SelectionForeColor = UserSettings.List_Selection_Font_Color
+
+        dgvCallSearch.DefaultCellStyle.BackColor = UserSettings.Active_Security_List_Background_Color
+        dgvCallSearch.DefaultCellStyle.ForeColor = UserSettings.Active_Security_List_Font_Color
+        dgvCallSearch.AlternatingRowsDefaultCellStyle.BackColor = UserSettings.Active_Security_Alternating_List_Background_Color
+        dgvCallSearch.AlternatingRowsDefaultCellStyle.ForeColor = UserSettings.Active_Security_Alternating_List_Font_Color
+
+        cbQuickCalls.Text = GroupSettings.Officer_Status_Title
+        ' The radio captions change only when the title is exactly "Officer Status". For any other
+        ' title they keep their current text.
+        If GroupSettings.Officer_Status_Title = "Officer Status" Then
+            rbIncludeQuick.Text = "Include Status Calls"
+            rbQuickOnly.Text = "Only Status Calls"
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' True switches to quick-date mode and disables the whole custom date range. Both modes clear
+    ''' the start and end checkboxes, so switching drops any range already entered. In custom mode
+    ''' the pickers stay disabled here, and only the checkboxes are enabled.
+    ''' </summary>
+    Private Sub HideShow_Advanced(ByVal val As Boolean)
+        'Visible advanced calendar settings
+        If val Then
+            chkUseStartDate.CheckState = CheckState.Unchecked
+            chkUseEndDate.CheckState = CheckState.Unchecked
+            chkUseStartDate.Enabled = False
+            chkUseEndDate.Enabled = False
+            dtpStartDate.Enabled = False
+            dtpStartTime.Enabled = False
+            dtpEndDate.Enabled = False
+            dtpEndTime.Enabled = False
+
+            cboQuickSearch.Enabled = True
+        Else
+            chkUseStartDate.CheckState = CheckState.Unchecked
+            chkUseEndDate.CheckState = CheckState.Unchecked
+            chkUseStartDate.Enabled = True
+            chkUseEndDate.Enabled = True
+            dtpStartDate.Enabled = False
+            dtpStartTime.Enabled = False
+            dtpEndDate.Enabled = False
+            dtpEndTime.Enabled = False
+
+            cboQuickSearch.Enabled = False
+        End If
+
+    End Sub
+
+    Private Sub Open_Call()
+
+        ' The review flag is copied globally even when no row is selected. This method only ever
+        ' sets Read_Only to True and never clears it.
+        GlobalSettings.Reviewing = _Reviewing
+        If _Reviewing Then
+            GlobalSettings.Read_Only = True
+        End If
+
+        If dgvCallSearch.SelectedRows.Count > 0 Then
+
+            ' Any call already open is closed before the new one is set, with no save prompt.
+            If GlobalSettings.Active_Call_ID <> Nothing Then
+                'close current call without offering save
+                GroupSettings.Master_Form.Close_Current_Call()
+            End If
+
+            ' The grid must be bound directly to a DataTable. The selected grid row's index is
+            ' used as a table row index, which assumes the grid shows rows in table order.
+            Dim dt As DataTable = DirectCast(dgvCallSearch.DataSource, DataTable)
+
+            ' A null or empty CallCompletionTime marks the call as still open; any other value
+            ' opens it as a completed call.
+            If dt.Rows(dgvCallSearch.SelectedRows(0).Index)("CallCompletionTime").ToString = "" Then
+                GlobalSettings.SetCurrentGroup(dgvCallSearch.SelectedRows(0).Cells("Group_Key").Value)
+                GlobalSettings.Active_Call_ID = dgvCallSearch.SelectedRows(0).Cells("Call_Key").Value
+                GlobalSettings.Completed_Call = False
+            Else
+                GlobalSettings.SetCurrentGroup(dgvCallSearch.SelectedRows(0).Cells("Group_Key").Value)
+                GlobalSettings.Active_Call_ID = dgvCallSearch.SelectedRows(0).Cells("Call_Key").Value
+                GlobalSettings.Completed_Call = True
+            End If
+
+            ' In review mode the opened call is removed from the results so it is not picked
+            ' twice. AcceptChanges turns the deletion into a real removal instead of leaving a row
+            ' marked Deleted in the table.
+            If GlobalSettings.Reviewing Then
+                dgvCallSearch.Rows.RemoveAt(dgvCallSearch.SelectedRows(0).Index)
+                dt.AcceptChanges()
+            End If
+
+        Else
+            MessageBox.Show("Please select a call!", "Open Call Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            dgvCallSearch.Focus()
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' This adds the ID of every checked node to _Tree_Multi_Values, parent before children. The
+    ''' list is never cleared here, so the caller must empty it before a new walk.
+    ''' </summary>
+    Private Sub Tree_View_Loop(ByVal MasterNode As TreeNode)
+        Dim SubNode As TreeNode
+        If MasterNode.Checked Then
+            Dim Loc_Node As New clsLocationNode
+            Loc_Node = CType(MasterNode.Tag, clsLocationNode)
+            _Tree_Multi_Values.Add(Loc_Node.Selected_Location_ID)
+        End If
+
+        If MasterNode.Nodes.Count > 0 Then
+            For Each SubNode In MasterNode.Nodes
+                Tree_View_Loop(SubNode)
+            Next
+        End If
+    End Sub
+
+#End Region
+
 End Class

@@ -1,3 +1,11 @@
+Option Strict On
+Imports System.Net.Mime.MediaTypeNames
+Imports System.Net.Mail
+Imports Keyoti.RapidSpell
+Imports Microsoft.Win32
+Imports System.Data.OleDb
+Imports System.Data.SqlClient
+Imports System.Threading
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
@@ -226,6 +234,8 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function Show_Logon() As Boolean
         Dim logon As New frmLogon
+        Dim splash As Form = My.Application.SplashScreen
+        If splash IsNot Nothing AndAlso splash.IsHandleCreated Then splash.Invoke(New MethodInvoker(AddressOf splash.Hide))
         Return logon.ShowDialog() = DialogResult.OK
     End Function
 
@@ -593,5 +603,12 @@ Partial Public Class frmMain
         Force_Master_Lists_Refresh()
     End Sub
 #End Region
+
+
+    ''' <summary>
+    ''' ToolStrip is Private while the other fields are Friend, so other classes in the assembly
+    ''' cannot reach it directly.
+    ''' </summary>
+    Private WithEvents ToolStrip As System.Windows.Forms.ToolStrip
 
 End Class

@@ -873,4 +873,6 @@ Partial Class frmUserSettings
     End Sub
     Friend WithEvents pnlLayout As System.Windows.Forms.FlowLayoutPanel
 
+
+
 End Class

@@ -97,6 +97,19 @@ Public Class ZENMERELDatePicker
         End Set
     End Property
 
+    <DefaultValue(False)> _
+    Public Property ValidateClientSide() As Boolean
+        Get
+            If Not (Me.ViewState("validateclientside") Is Nothing) Then
+                Return CBool(Me.ViewState("validateclientside"))
+            End If
+            Return False
+        End Get
+        Set(ByVal Value As Boolean)
+            Me.ViewState("validateclientside") = Value
+        End Set
+    End Property
+
 #End Region
 
     Public Overrides Sub Focus()
@@ -131,6 +144,7 @@ Public Class ZENMERELDatePicker
     Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
         MyBase.OnPreRender(e)
         _requiredValidator.Enabled = IsRequired AndAlso Not IsReadOnly
+        _requiredValidator.EnableClientScript = ValidateClientSide
         _dateTextBox.ReadOnly = IsReadOnly
         If Not Me.Width.IsEmpty Then _dateTextBox.Width = Me.Width
         If Me.CssClass <> String.Empty Then _dateTextBox.CssClass = Me.CssClass

@@ -96,6 +96,19 @@ Public Class ZENMERELDropDown
         End Set
     End Property
 
+    <DefaultValue(False)> _
+    Public Property ValidateClientSide() As Boolean
+        Get
+            If Not (Me.ViewState("validateclientside") Is Nothing) Then
+                Return CBool(Me.ViewState("validateclientside"))
+            End If
+            Return False
+        End Get
+        Set(ByVal Value As Boolean)
+            Me.ViewState("validateclientside") = Value
+        End Set
+    End Property
+
 #End Region
 
     Public Sub ClearValue()
@@ -169,7 +182,6 @@ Public Class ZENMERELDropDown
         _requiredValidator.CssClass = "error1"
         _requiredValidator.Text = "*"
         _requiredValidator.ErrorMessage = "A choice is required."
-        _requiredValidator.EnableClientScript = False
         Controls.Add(_requiredValidator)
     End Sub
 
@@ -199,6 +211,13 @@ Public Class ZENMERELDropDown
             LoadData()
         End If
         _requiredValidator.Enabled = IsRequired AndAlso Not IsReadOnly
+        _requiredValidator.EnableClientScript = ValidateClientSide
+        If ValidateClientSide Then
+            _requiredValidator.ClientValidationFunction = "ZENMERELDropDownRequired"
+            _requiredValidator.Attributes("dropdownid") = _dropDown.ClientID
+            Page.ClientScript.RegisterClientScriptBlock(GetType(ZENMERELDropDown), "ZENMERELDropDownRequired", _
+                "function ZENMERELDropDownRequired(source, args) { var s = document.getElementById(source.getAttribute('dropdownid')); args.IsValid = (s == null || s.value != '-1'); }", True)
+        End If
         _dropDown.Enabled = Me.Enabled AndAlso Not IsReadOnly
         If Not Me.Width.IsEmpty Then _dropDown.Width = Me.Width
         If Me.CssClass <> String.Empty Then _dropDown.CssClass = Me.CssClass

@@ -70,10 +70,29 @@ Public Module ZENMERELGlobals
     End Function
 
     ''' <summary>
-    ''' Gives every table of the report the database logon of the site's connection.
+    ''' Gives every table of the report, and of its subreports, the database logon of the site's
+    ''' connection.
     ''' </summary>
     Public Sub Logon(ByVal report As CrystalDecisions.CrystalReports.Engine.ReportDocument, ByVal server As String, ByVal database As String, ByVal userId As String, ByVal password As String)
-        report.SetDatabaseLogon(userId, password, server, database)
+        Dim logonInfo As CrystalDecisions.Shared.TableLogOnInfo
+
+        For Each table As CrystalDecisions.CrystalReports.Engine.Table In report.Database.Tables
+            logonInfo = table.LogOnInfo
+            logonInfo.ConnectionInfo.ServerName = server
+            logonInfo.ConnectionInfo.DatabaseName = database
+            logonInfo.ConnectionInfo.UserID = userId
+            logonInfo.ConnectionInfo.Password = password
+            table.ApplyLogOnInfo(logonInfo)
+        Next
+
+        For Each section As CrystalDecisions.CrystalReports.Engine.Section In report.ReportDefinition.Sections
+            For Each item As CrystalDecisions.CrystalReports.Engine.ReportObject In section.ReportObjects
+                If item.Kind = CrystalDecisions.Shared.ReportObjectKind.SubreportObject Then
+                    Dim subreport As CrystalDecisions.CrystalReports.Engine.SubreportObject = CType(item, CrystalDecisions.CrystalReports.Engine.SubreportObject)
+                    Logon(subreport.OpenSubreport(subreport.SubreportName), server, database, userId, password)
+                End If
+            Next
+        Next
     End Sub
 
     ''' <summary>

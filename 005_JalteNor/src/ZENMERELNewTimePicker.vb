@@ -84,6 +84,19 @@ Public Class ZENMERELNewTimePicker
         End Set
     End Property
 
+    <DefaultValue(False)> _
+    Public Property ValidateClientSide() As Boolean
+        Get
+            If Not (Me.ViewState("validateclientside") Is Nothing) Then
+                Return CBool(Me.ViewState("validateclientside"))
+            End If
+            Return False
+        End Get
+        Set(ByVal Value As Boolean)
+            Me.ViewState("validateclientside") = Value
+        End Set
+    End Property
+
 #End Region
 
     Protected Overrides Sub OnInit(ByVal e As EventArgs)
@@ -114,6 +127,7 @@ Public Class ZENMERELNewTimePicker
     Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
         MyBase.OnPreRender(e)
         _requiredValidator.Enabled = IsRequired AndAlso Not IsReadOnly
+        _requiredValidator.EnableClientScript = ValidateClientSide
         _timeBox.ReadOnly = IsReadOnly
         If Not Me.Width.IsEmpty Then _timeBox.Width = Me.Width
         If Me.CssClass <> String.Empty Then _timeBox.CssClass = Me.CssClass

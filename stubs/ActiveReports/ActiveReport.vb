@@ -1,10 +1,10 @@
 ' Stand-in for DataDynamics.ActiveReports.ActiveReport (ActiveReports). It does no layout. LoadLayout
 ' reads the sections and controls of an .rpx layout (ActiveReports' XML layout file) embedded in the
 ' report's assembly. Run walks the rows of DataSource (a DataSet with DataMember, DataTable, DataView,
-' IDataReader or list), raising ReportStart, DataInitialize, FetchData, NoData and the sections' Format
-' and BeforePrint as ActiveReports does; it starts a group where a group
-' header's DataField changes, binds controls to their DataField, sums summary text boxes, runs
-' subreports, and records the text of each printed section's visible controls in Document.
+' IDataReader or list), raising ReportStart, DataInitialize, FetchData, NoData and the sections'
+' Format and BeforePrint as ActiveReports does; it starts a group where a group header's DataField
+' changes, binds controls to their DataField, sums summary text boxes, runs subreports, and records
+' the text of each printed section's visible controls in Document.
 Imports System.Xml.Linq
 
 Namespace DataDynamics.ActiveReports
@@ -27,7 +27,7 @@ Namespace DataDynamics.ActiveReports
         Private ReadOnly _sections As New SectionCollection
         Private ReadOnly _fields As New FieldCollection
         Private ReadOnly _pageSettings As New PageSettings
-        Private _document As New Document.Document
+        Private ReadOnly _document As New Document.Document
         Private _cancelled As Boolean
         Private _body As List(Of String)
 
@@ -53,13 +53,10 @@ Namespace DataDynamics.ActiveReports
             End Get
         End Property
 
-        Public Property Document() As Document.Document
+        Public ReadOnly Property Document() As Document.Document
             Get
                 Return _document
             End Get
-            Set(ByVal value As Document.Document)
-                _document = value
-            End Set
         End Property
 
         ''' <summary>Stops the run; a report cancelled before it printed anything leaves an empty document.</summary>

@@ -1,9 +1,9 @@
 ' Stand-in for Microsoft.Reporting.WinForms.LocalReport, ReportDataSource, ReportParameter and the
 ' subreport event (the WinForms ReportViewer). The stand-in does no layout; it lists what the code
-' handed the report. When the report definition (.rdlc, from ReportPath or an embedded resource) can be
-' read, the subreports it names are processed through SubreportProcessing; without one (the project
-' ships no .rdlc), SubreportProcessing is raised once with an empty ReportPath, so the rows a handler
-' hands in are listed too.
+' handed the report. When the report definition (the embedded .rdlc resource) can be read, each
+' subreport it names is processed through SubreportProcessing; without one (the project ships no
+' .rdlc), SubreportProcessing is raised once with an empty ReportPath, so the rows a handler hands in
+' are listed too.
 Imports System.Collections.ObjectModel
 Imports System.Collections.Specialized
 Imports System.Xml.Linq
@@ -12,10 +12,6 @@ Namespace Microsoft.Reporting.WinForms
 
     Public Class ReportDataSource
         Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal name As String)
-            Me.Name = name
         End Sub
 
         Public Sub New(ByVal name As String, ByVal dataSourceValue As Object)
@@ -29,45 +25,17 @@ Namespace Microsoft.Reporting.WinForms
 
     Public Class ReportDataSourceCollection
         Inherits Collection(Of ReportDataSource)
-
-        Default Public Overloads ReadOnly Property Item(ByVal name As String) As ReportDataSource
-            Get
-                For Each d As ReportDataSource In Me
-                    If String.Equals(d.Name, name, StringComparison.OrdinalIgnoreCase) Then Return d
-                Next
-                Return Nothing
-            End Get
-        End Property
     End Class
 
     Public Class ReportParameter
         Private ReadOnly _values As New StringCollection
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal name As String)
-            Me.Name = name
-        End Sub
-
-        Public Sub New(ByVal name As String, ByVal value As String)
-            Me.New(name, value, True)
-        End Sub
-
         Public Sub New(ByVal name As String, ByVal value As String, ByVal visible As Boolean)
             Me.Name = name
             _values.Add(value)
-            Me.Visible = visible
-        End Sub
-
-        Public Sub New(ByVal name As String, ByVal values As String())
-            Me.Name = name
-            _values.AddRange(values)
-            Me.Visible = True
         End Sub
 
         Public Property Name() As String
-        Public Property Visible() As Boolean = True
 
         Public ReadOnly Property Values() As StringCollection
             Get
@@ -82,7 +50,7 @@ Namespace Microsoft.Reporting.WinForms
         Private ReadOnly _reportPath As String
         Private ReadOnly _dataSources As New ReportDataSourceCollection
 
-        Public Sub New(ByVal reportPath As String)
+        Friend Sub New(ByVal reportPath As String)
             _reportPath = reportPath
         End Sub
 
@@ -107,9 +75,7 @@ Namespace Microsoft.Reporting.WinForms
 
         Public Event SubreportProcessing As SubreportProcessingEventHandler
 
-        Public Property ReportPath() As String
         Public Property ReportEmbeddedResource() As String
-        Public Property DisplayName() As String
 
         Public ReadOnly Property DataSources() As ReportDataSourceCollection
             Get
@@ -125,16 +91,8 @@ Namespace Microsoft.Reporting.WinForms
             Next
         End Sub
 
-        Public Sub SetParameters(ByVal parameter As ReportParameter)
-            SetParameters(New ReportParameter() {parameter})
-        End Sub
-
-        Public Sub Refresh()
-        End Sub
-
         Private Function Title() As String
-            If Not String.IsNullOrEmpty(DisplayName) Then Return DisplayName
-            Dim n As String = If(Not String.IsNullOrEmpty(ReportPath), Path.GetFileNameWithoutExtension(ReportPath), ReportEmbeddedResource)
+            Dim n As String = ReportEmbeddedResource
             If String.IsNullOrEmpty(n) Then Return "Report"
             If n.EndsWith(".rdlc", StringComparison.OrdinalIgnoreCase) Then n = n.Substring(0, n.Length - 5)
             Return n.Substring(n.LastIndexOf("."c) + 1)
@@ -143,7 +101,6 @@ Namespace Microsoft.Reporting.WinForms
         ''' <summary>The report definition's XML, when it can be found.</summary>
         Private Function Definition() As XDocument
             Try
-                If Not String.IsNullOrEmpty(ReportPath) AndAlso File.Exists(ReportPath) Then Return XDocument.Load(ReportPath)
                 If Not String.IsNullOrEmpty(ReportEmbeddedResource) Then
                     For Each a As System.Reflection.Assembly In AppDomain.CurrentDomain.GetAssemblies()
                         If a.IsDynamic Then Continue For

@@ -15,15 +15,19 @@
 '   An OUT parameter named RETURN_VALUE becomes the procedure's return status.
 '   A procedure whose COMMENT is 'tsql:<param>' gets that argument's T-SQL text translated (below)
 '   before the call, for procedures that run SQL text handed to them (PREPARE ... EXECUTE).
-' - UNIQUEIDENTIFIER is CHAR(36) in MariaDB (or UUID); such columns come back as UNIQUEIDENTIFIER.
-'   BIT is BOOLEAN/TINYINT(1); other types map by their .NET type (see TdsSession.ColumnFor).
-' - SQL text (batches, sp_executesql) runs with sql_mode MSSQL, so [names] and "names" work.
+'   In a procedure body a bare name that is also a parameter means the parameter: qualify columns.
+' - UNIQUEIDENTIFIER is CHAR(36) in MariaDB (or UUID); such columns come back as UNIQUEIDENTIFIER,
+'   so they hold GUIDs or NULL, never ''. BIT is BOOLEAN/TINYINT(1); other types map by their .NET
+'   type (see TdsType.ForColumn).
+' - SQL text (batches, sp_executesql) runs with sql_mode MSSQL and NO_BACKSLASH_ESCAPES, so [names]
+'   and "names" work and 'C:\x' stays as written.
 '   @Name parameters of sp_executesql become MariaDB user variables set from the typed values.
 '   T-SQL forms translated (TSqlTranslator): dbo./[dbo]. prefixes, N'..', TOP n (as LIMIT), ISNULL,
 '   GETDATE, GETUTCDATE, NEWID, LEN, DATALENGTH, CHARINDEX, SCOPE_IDENTITY/@@IDENTITY, @@ROWCOUNT,
 '   string concatenation with +, CONVERT(type, x[, style]), CAST(x AS varchar/int/...), DATEADD,
 '   DATEDIFF, DATEPART, WITH (NOLOCK), SET NOCOUNT/ANSI_NULLS/QUOTED_IDENTIFIER/DATEFORMAT,
-'   DELETE without FROM, EXEC name args.
+'   DELETE without FROM, EXEC name args (a batch that is one EXEC calls the procedure as an RPC
+'   does, arguments by position or @name = value), and the table function fn_Split(list, delimiter).
 
 Module Program
 
@@ -37,7 +41,6 @@ Module Program
         Encoding.RegisterProvider(CodePagesEncodingProvider.Instance)
 
         Dim listener As New TcpListener(IPAddress.Loopback, port)
-        listener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
         listener.Start()
         Console.WriteLine("SQL Server stand-in listening on 127.0.0.1:" & port)
         Do

@@ -225,11 +225,16 @@ Public Class TSqlTranslator
                         t.Text = Renames(t.Text)
                     ElseIf t.Is("CONVERT") Then
                         RewriteConvert(i)
+                    ElseIf t.Is("fn_Split") AndAlso Args(i + 1).Count = 2 Then
+                        RewriteSplit(i)
                     ElseIf t.Is("CAST") Then
                         RewriteCast(i)
                     ElseIf t.Is("DATEADD", "DATEDIFF", "DATEPART", "DATENAME") Then
                         RewriteDateFunction(i)
                     End If
+                End If
+                If t.Is("EXEC", "EXECUTE") AndAlso (i = 0 OrElse At(i - 1).Is(";")) AndAlso (At(i + 1).Kind = Kind.Word OrElse At(i + 1).Kind = Kind.Quoted) Then
+                    RewriteExec(i)
                 End If
                 If t.Is("SELECT", "UPDATE", "DELETE") AndAlso (At(i + 1).Is("TOP") OrElse (At(i + 1).Is("DISTINCT", "ALL") AndAlso At(i + 2).Is("TOP"))) Then
                     RewriteTop(i, If(At(i + 1).Is("TOP"), i + 1, i + 2))
@@ -284,6 +289,50 @@ Public Class TSqlTranslator
         End Select
         Return New List(Of Token) From {W(mapped, " ")}
     End Function
+
+    ''' <summary>EXEC name arg, @name = arg (a statement of its own) becomes CALL name(arg, arg).</summary>
+    Private Sub RewriteExec(ByVal i As Integer)
+        Dim name As Integer = i + 1
+        While At(name + 1).Is(".") AndAlso name + 2 < _t.Count
+            name += 2
+        End While
+        Dim e As Integer = name + 1
+        While e < _t.Count AndAlso Not _t(e).Is(";")
+            e += 1
+        End While
+        Dim r As New List(Of Token) From {W("CALL"), _t(name), S("(")}
+        For j As Integer = name + 1 To e - 1
+            If _t(j).Kind = Kind.Var AndAlso At(j + 1).Is("=") Then
+                j += 1
+                Continue For
+            End If
+            r.Add(_t(j))
+        Next
+        r.Add(S(")"))
+        r(1).Pre = " "
+        If r.Count > 3 Then r(3).Pre = ""
+        Replace(i, e - 1, r)
+    End Sub
+
+    ''' <summary>The table function fn_Split(list, delimiter) (a column "item" per piece) as JSON_TABLE.</summary>
+    Private Sub RewriteSplit(ByVal i As Integer)
+        Dim a As List(Of List(Of Token)) = Args(i + 1)
+        Dim close As Integer = Me.Close(i + 1)
+        Dim str = Function(text As String) New Token With {.Kind = Kind.Str, .Text = text}
+        Dim r As New List(Of Token) From {W("JSON_TABLE"), S("("), W("CONCAT"), S("("), str("'[""'"), S(","), W("REPLACE"), S("("),
+                                          W("REPLACE"), S("(")}
+        r.AddRange(a(0))
+        r.AddRange({S(","), str("'""'"), S(","), str("''"), S(")"), S(",")})
+        r.AddRange(a(1))
+        r.AddRange({S(","), str("'"",""'"), S(")"), S(","), str("'""]'"), S(")"), S(","), str("'$[*]'"),
+                    W("COLUMNS", " "), S("(", " "), W("item"), W("VARCHAR(4000)", " "), W("PATH", " "), str("'$'"), S(")"), S(")")})
+        Dim next1 As Token = At(close + 1)
+        If Not (next1.Is("AS") OrElse (next1.Kind = Kind.Word AndAlso Not next1.Is("WHERE", "ON", "JOIN", "INNER", "LEFT", "RIGHT", "CROSS", "ORDER", "GROUP", "UNION")) OrElse next1.Kind = Kind.Quoted) Then
+            r.Add(W("AS", " "))
+            r.Add(W("fn_Split", " "))
+        End If
+        Replace(i, close, r)
+    End Sub
 
     ''' <summary>CAST(x AS type): the T-SQL type names MariaDB lacks.</summary>
     Private Sub RewriteCast(ByVal i As Integer)

@@ -31,11 +31,6 @@ Public Class TdsReader
         Return BitConverter.ToUInt16(_data, Position - 2)
     End Function
 
-    Public Function I16() As Short
-        Position += 2
-        Return BitConverter.ToInt16(_data, Position - 2)
-    End Function
-
     Public Function U32() As UInteger
         Position += 4
         Return BitConverter.ToUInt32(_data, Position - 4)

@@ -42,6 +42,9 @@ Public Class TdsSession
     Private _tdsVersion As UInteger = &H74000004UI
     Private _lastDone As Integer = -1
     Private _db As MySqlConnection
+    Private ReadOnly _inbox As New System.Collections.Concurrent.BlockingCollection(Of KeyValuePair(Of Integer, Byte()))
+    Private _pendingAttention As Integer
+    Private _running As MySqlCommand
 
     Public Sub New(ByVal client As TcpClient)
         _client = client
@@ -56,37 +59,66 @@ Public Class TdsSession
         End Get
     End Property
 
-    Private ReadOnly Property Tds73 As Boolean
-        Get
-            Return (_tdsVersion >> 24) >= &H73
-        End Get
-    End Property
-
     Public Sub Run()
+        Dim reader As New Thread(AddressOf ReadLoop)
+        reader.IsBackground = True
+        reader.Start()
         Try
-            Do
-                Dim type As Integer
-                Dim data As Byte() = ReadMessage(type)
-                If data Is Nothing Then Exit Do
+            For Each message As KeyValuePair(Of Integer, Byte()) In _inbox.GetConsumingEnumerable()
+                Dim type As Integer = message.Key
+                Dim data As Byte() = message.Value
+                If type <> &H6 AndAlso Volatile.Read(_pendingAttention) > 0 Then Continue For ' cancelled before it ran
                 Select Case type
                     Case &H12 : PreLogin()
                     Case &H10
-                        If Not Login(data) Then Exit Do
+                        If Not Login(data) Then Exit For
                     Case &H1 : SqlBatch(data)
                     Case &H3 : Rpc(data)
-                    Case &H6 : WriteDone(TokenDone, DoneAttn, 0, 0)
+                    Case &H6
+                        Interlocked.Decrement(_pendingAttention)
+                        WriteDone(TokenDone, DoneAttn, 0, 0)
                     Case Else
                         WriteError(50000, "The SQL Server stand-in does not handle TDS message type 0x" & type.ToString("X2") & ".")
                         WriteDone(TokenDone, DoneError, 0, 0)
                 End Select
                 Flush()
-            Loop
+            Next
         Catch ex As IOException
         Catch ex As Exception
             Console.Error.WriteLine("session " & _spid & ": " & ex.ToString())
         Finally
             If _db IsNot Nothing Then _db.Dispose()
             _client.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Reads the client's messages while the session runs them, so that an attention
+    ''' cancels the statement MariaDB is running (KILL QUERY through MySqlCommand.Cancel).</summary>
+    Private Sub ReadLoop()
+        Try
+            Do
+                Dim type As Integer
+                Dim data As Byte() = ReadMessage(type)
+                If data Is Nothing Then Exit Do
+                If type = &H6 Then
+                    Interlocked.Increment(_pendingAttention)
+                    CancelRunning()
+                End If
+                _inbox.Add(New KeyValuePair(Of Integer, Byte())(type, data))
+            Loop
+        Catch ex As Exception
+        Finally
+            CancelRunning()
+            _inbox.CompleteAdding()
+        End Try
+    End Sub
+
+    Private Sub CancelRunning()
+        Dim cmd As MySqlCommand = _running
+        If cmd Is Nothing Then Return
+        Try
+            cmd.Cancel()
+        Catch ex As Exception
         End Try
     End Sub
 
@@ -385,8 +417,14 @@ Public Class TdsSession
                     Exit Do
                 End If
                 Dim p As New RpcParam With {.Name = r.BVarChar(), .Status = r.U8()}
-                p.Type = TdsType.ReadTypeInfo(r)
-                p.Value = p.Type.ReadValue(r)
+                Try
+                    p.Type = TdsType.ReadTypeInfo(r)
+                    p.Value = p.Type.ReadValue(r)
+                Catch ex As NotSupportedException
+                    WriteFailure(ex, name)
+                    WriteDone(TokenDoneProc, DoneError, 0, 0)
+                    Return
+                End Try
                 params.Add(p)
             Loop
             If Trace Then Console.WriteLine("session " & _spid & " rpc " & name & "(" & String.Join(", ", params.Select(Function(p) p.Name & "=" & If(TypeOf p.Value Is DBNull, "NULL", Convert.ToString(p.Value)))) & ")")
@@ -485,34 +523,40 @@ Public Class TdsSession
         If sql.Trim().Trim(";"c).Trim() = "" Then Return -1
         If Trace Then Console.WriteLine("session " & _spid & " mariadb: " & sql)
         Using cmd As New MySqlCommand(sql, _db)
-            Using rdr As MySqlDataReader = cmd.ExecuteReader()
-                Do
-                    If rdr.FieldCount > 0 Then
-                        Dim schema = rdr.GetColumnSchema()
-                        Dim names As New List(Of String)
-                        Dim types As New List(Of TdsType)
-                        For i As Integer = 0 To rdr.FieldCount - 1
-                            Dim c = schema(i)
-                            names.Add(rdr.GetName(i))
-                            types.Add(TdsType.ForColumn(rdr.GetFieldType(i), c.DataTypeName, If(c.ColumnSize, 0), If(c.NumericPrecision, 0), If(c.NumericScale, 0)))
-                        Next
-                        WriteColumns(names, types)
-                        Dim count As Long = 0
-                        Dim row As New TdsWriter()
-                        While rdr.Read()
-                            row.Clear()
-                            row.U8(&HD1)
-                            For i As Integer = 0 To types.Count - 1
-                                types(i).WriteValue(row, If(rdr.IsDBNull(i), Nothing, rdr.GetValue(i)))
+            _running = cmd
+            Try
+                If Volatile.Read(_pendingAttention) > 0 Then Throw New ProcedureException(3980, "Operation cancelled by user.")
+                Using rdr As MySqlDataReader = cmd.ExecuteReader()
+                    Do
+                        If rdr.FieldCount > 0 Then
+                            Dim schema = rdr.GetColumnSchema()
+                            Dim names As New List(Of String)
+                            Dim types As New List(Of TdsType)
+                            For i As Integer = 0 To rdr.FieldCount - 1
+                                Dim c = schema(i)
+                                names.Add(rdr.GetName(i))
+                                types.Add(TdsType.ForColumn(rdr.GetFieldType(i), c.DataTypeName, If(c.ColumnSize, 0), If(c.NumericPrecision, 0), If(c.NumericScale, 0)))
                             Next
-                            _out.Bytes(row.ToArray())
-                            count += 1
-                        End While
-                        WriteDone(doneToken, DoneCount, CmdSelect, count)
-                    End If
-                Loop While rdr.NextResult()
-                Return rdr.RecordsAffected
-            End Using
+                            WriteColumns(names, types)
+                            Dim count As Long = 0
+                            Dim row As New TdsWriter()
+                            While rdr.Read()
+                                row.Clear()
+                                row.U8(&HD1)
+                                For i As Integer = 0 To types.Count - 1
+                                    types(i).WriteValue(row, If(rdr.IsDBNull(i), Nothing, rdr.GetValue(i)))
+                                Next
+                                _out.Bytes(row.ToArray())
+                                count += 1
+                            End While
+                            WriteDone(doneToken, DoneCount, CmdSelect, count)
+                        End If
+                    Loop While rdr.NextResult()
+                    Return rdr.RecordsAffected
+                End Using
+            Finally
+                _running = Nothing
+            End Try
         End Using
     End Function
 

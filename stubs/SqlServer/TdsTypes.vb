@@ -252,7 +252,8 @@ Public Class TdsType
                 End Select
             Case BitN
                 w.U8(1)
-                w.U8(If(Convert.ToBoolean(value), 1, 0))
+                Dim text As String = TryCast(value, String)
+                w.U8(If(If(text Is Nothing, Convert.ToBoolean(value), text = "1" OrElse text.Equals("true", StringComparison.OrdinalIgnoreCase)), 1, 0))
             Case FltN
                 w.U8(MaxLength)
                 If MaxLength = 4 Then w.Bytes(BitConverter.GetBytes(Convert.ToSingle(value))) Else w.Bytes(BitConverter.GetBytes(Convert.ToDouble(value)))

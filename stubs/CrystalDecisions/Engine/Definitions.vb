@@ -37,13 +37,6 @@ Namespace CrystalDecisions.CrystalReports.Engine
             If Items.Count = 0 Then Items.Add(New Table(_report, _report.ReportName))
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As Table
-            Get
-                EnsureDefault()
-                Return Items(index)
-            End Get
-        End Property
-
         Default Public ReadOnly Property Item(ByVal name As String) As Table
             Get
                 For Each t As Table In Items
@@ -52,13 +45,6 @@ Namespace CrystalDecisions.CrystalReports.Engine
                 Dim nt As New Table(_report, name)
                 Items.Add(nt)
                 Return nt
-            End Get
-        End Property
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                EnsureDefault()
-                Return Items.Count
             End Get
         End Property
 
@@ -81,7 +67,6 @@ Namespace CrystalDecisions.CrystalReports.Engine
             _report = report
             Me.Name = name
             Me.Location = name
-            _logOnInfo.TableName = name
         End Sub
 
         Public Property Name() As String
@@ -114,7 +99,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
             Dim b As New SqlConnectionStringBuilder
             b.DataSource = ci.ServerName
             If Not String.IsNullOrEmpty(ci.DatabaseName) Then b.InitialCatalog = ci.DatabaseName
-            If ci.IntegratedSecurity OrElse String.IsNullOrEmpty(ci.UserID) Then
+            If String.IsNullOrEmpty(ci.UserID) Then
                 b.IntegratedSecurity = True
             Else
                 b.UserID = ci.UserID
@@ -182,13 +167,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
             _name = name
         End Sub
 
-        Public ReadOnly Property Name() As String Implements IParameterField.Name
-            Get
-                Return _name
-            End Get
-        End Property
-
-        Public ReadOnly Property ParameterFieldName() As String Implements IParameterField.ParameterFieldName
+        Friend ReadOnly Property Name() As String
             Get
                 Return _name
             End Get
@@ -204,18 +183,6 @@ Namespace CrystalDecisions.CrystalReports.Engine
         Default Public ReadOnly Property Item(ByVal index As Integer) As ParameterFieldDefinition
             Get
                 Return Items(index)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal name As String) As ParameterFieldDefinition
-            Get
-                Return Find(name, True)
-            End Get
-        End Property
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Items.Count
             End Get
         End Property
 
@@ -282,24 +249,6 @@ Namespace CrystalDecisions.CrystalReports.Engine
 
         Friend ReadOnly Items As New List(Of ReportObject)
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ReportObject
-            Get
-                Return Items(index)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal name As String) As ReportObject
-            Get
-                Return Items.Find(Function(o) String.Equals(o.Name, name, StringComparison.OrdinalIgnoreCase))
-            End Get
-        End Property
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Items.Count
-            End Get
-        End Property
-
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Items.ToArray().GetEnumerator()
         End Function
@@ -328,18 +277,6 @@ Namespace CrystalDecisions.CrystalReports.Engine
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(ByVal name As String) As Section
-            Get
-                Return Items.Find(Function(s) String.Equals(s.Name, name, StringComparison.OrdinalIgnoreCase))
-            End Get
-        End Property
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Items.Count
-            End Get
-        End Property
-
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Items.GetEnumerator()
         End Function
@@ -361,38 +298,6 @@ Namespace CrystalDecisions.CrystalReports.Engine
                 Return Objects
             End Get
         End Property
-    End Class
-
-    Public Class Subreports
-        Implements IEnumerable
-
-        Private ReadOnly _parent As ReportDocument
-
-        Friend Sub New(ByVal parent As ReportDocument)
-            _parent = parent
-        End Sub
-
-        Default Public ReadOnly Property Item(ByVal name As String) As ReportDocument
-            Get
-                Return _parent.OpenSubreport(name)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ReportDocument
-            Get
-                Return _parent.SubreportList(index)
-            End Get
-        End Property
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return _parent.SubreportList.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _parent.SubreportList.ToArray().GetEnumerator()
-        End Function
     End Class
 
     Public Class PrintOptions

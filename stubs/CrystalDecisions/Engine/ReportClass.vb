@@ -40,7 +40,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
 
         Friend Overrides ReadOnly Property ReportName() As String
             Get
-                If Not IsSubreport AndAlso FileName = "" AndAlso Not String.IsNullOrEmpty(ResourceName) Then
+                If Not IsSubreport AndAlso Not IsLoadedFromFile AndAlso Not String.IsNullOrEmpty(ResourceName) Then
                     Return Path.GetFileNameWithoutExtension(ResourceName)
                 End If
                 Return MyBase.ReportName

@@ -12,28 +12,29 @@ Namespace CrystalDecisions.CrystalReports.Engine
         Inherits System.ComponentModel.Component
 
         Private _fileName As String = ""
-        Private _loaded As Boolean
         Private _reportDataSource As Object
         Private _hasReportDataSource As Boolean
         Private _database As Database
         Private ReadOnly _dataDefinition As New DataDefinition
         Private ReadOnly _reportDefinition As New ReportDefinition
-        Private _subreports As Subreports
         Private ReadOnly _printOptions As New PrintOptions
-        Private _exportOptions As New ExportOptions
+        Private ReadOnly _exportOptions As New ExportOptions
         Private _subreportName As String
+        Private _parent As ReportDocument
         Friend ReadOnly SubreportList As New List(Of ReportDocument)
 
         Public Sub New()
             MyBase.New()
             _database = New Database(Me)
-            _subreports = New Subreports(Me)
         End Sub
 
         ''' <summary>The title the stand-in shows: the report file's or resource's name without ".rpt".</summary>
         Friend Overridable ReadOnly Property ReportName() As String
             Get
-                If _subreportName IsNot Nothing Then Return _subreportName
+                If _subreportName IsNot Nothing Then
+                    If _subreportName.EndsWith(".rpt", StringComparison.OrdinalIgnoreCase) Then Return _subreportName.Substring(0, _subreportName.Length - 4)
+                    Return _subreportName
+                End If
                 If _fileName <> "" Then Return Path.GetFileNameWithoutExtension(_fileName)
                 Return Me.GetType().Name
             End Get
@@ -41,31 +42,15 @@ Namespace CrystalDecisions.CrystalReports.Engine
 
         Public Overridable Sub Load(ByVal filename As String)
             _fileName = filename
-            _loaded = True
         End Sub
 
-        Public Property FileName() As String
+        Friend ReadOnly Property IsLoadedFromFile() As Boolean
             Get
-                Return _fileName
-            End Get
-            Set(ByVal value As String)
-                Load(value)
-            End Set
-        End Property
-
-        Public ReadOnly Property IsLoaded() As Boolean
-            Get
-                Return _loaded
+                Return _fileName <> ""
             End Get
         End Property
 
-        Public ReadOnly Property Name() As String
-            Get
-                Return ReportName
-            End Get
-        End Property
-
-        Public ReadOnly Property IsSubreport() As Boolean
+        Friend ReadOnly Property IsSubreport() As Boolean
             Get
                 Return _subreportName IsNot Nothing
             End Get
@@ -86,12 +71,6 @@ Namespace CrystalDecisions.CrystalReports.Engine
         Public ReadOnly Property ReportDefinition() As ReportDefinition
             Get
                 Return _reportDefinition
-            End Get
-        End Property
-
-        Public ReadOnly Property Subreports() As Subreports
-            Get
-                Return _subreports
             End Get
         End Property
 
@@ -117,27 +96,16 @@ Namespace CrystalDecisions.CrystalReports.Engine
             _dataDefinition.ParameterFields.Find(name, True).Value = val
         End Sub
 
-        Public Sub SetParameterValue(ByVal index As Integer, ByVal val As Object)
-            _dataDefinition.ParameterFields(index).Value = val
-        End Sub
-
         Public Sub SetParameterValue(ByVal name As String, ByVal val As Object, ByVal subreport As String)
             OpenSubreport(subreport).SetParameterValue(name, val)
         End Sub
 
-        Public Sub SetDatabaseLogon(ByVal user As String, ByVal password As String)
-            SetDatabaseLogon(user, password, Nothing, Nothing)
-        End Sub
-
-        Public Sub SetDatabaseLogon(ByVal user As String, ByVal password As String, ByVal server As String, ByVal database As String)
-            For Each t As Table In _database.Tables
-                Dim li As TableLogOnInfo = t.LogOnInfo
-                li.ConnectionInfo.UserID = user
-                li.ConnectionInfo.Password = password
-                If server IsNot Nothing Then li.ConnectionInfo.ServerName = server
-                If database IsNot Nothing Then li.ConnectionInfo.DatabaseName = database
-                t.ApplyLogOnInfo(li)
-            Next
+        ''' <summary>Frees the report's data; it can be given new data and exported again.</summary>
+        Public Sub Close()
+            _reportDataSource = Nothing
+            _hasReportDataSource = False
+            SubreportList.Clear()
+            _reportDefinition.Objects.Items.Clear()
         End Sub
 
         ''' <summary>The subreport of that name (made on first use, as the stand-in has no layout).</summary>
@@ -147,21 +115,15 @@ Namespace CrystalDecisions.CrystalReports.Engine
             Next
             Dim sr As New ReportDocument
             sr._subreportName = subreportName
+            sr._parent = Me
             SubreportList.Add(sr)
             _reportDefinition.Objects.Items.Add(New SubreportObject(Me, subreportName))
             Return sr
         End Function
 
-        Public Sub Refresh()
-        End Sub
-
-        Public Sub Close()
-            _loaded = False
-        End Sub
-
 #Region "Content"
 
-        Private Function ParameterList() As List(Of KeyValuePair(Of String, Object))
+        Private Function OwnParameters() As List(Of KeyValuePair(Of String, Object))
             Dim l As New List(Of KeyValuePair(Of String, Object))
             For Each p As ParameterFieldDefinition In _dataDefinition.ParameterFields
                 l.Add(New KeyValuePair(Of String, Object)(p.Name, p.Value))
@@ -169,8 +131,20 @@ Namespace CrystalDecisions.CrystalReports.Engine
             Return l
         End Function
 
+        ''' <summary>The values a table's procedure may take: the report's own parameters, and for a
+        ''' subreport also those of its main report that it does not set itself.</summary>
+        Private Function ParameterList() As List(Of KeyValuePair(Of String, Object))
+            Dim l As List(Of KeyValuePair(Of String, Object)) = OwnParameters()
+            If _parent IsNot Nothing Then
+                For Each p As KeyValuePair(Of String, Object) In _parent.ParameterList()
+                    If Not l.Exists(Function(x) String.Equals(x.Key, p.Key, StringComparison.OrdinalIgnoreCase)) Then l.Add(p)
+                Next
+            End If
+            Return l
+        End Function
+
         Private Sub AddContent(ByVal c As StandIn.ReportContent, ByVal prefix As String)
-            For Each p As KeyValuePair(Of String, Object) In ParameterList()
+            For Each p As KeyValuePair(Of String, Object) In OwnParameters()
                 c.AddParameter(prefix & p.Key, p.Value)
             Next
             If _hasReportDataSource Then
@@ -230,31 +204,15 @@ Namespace CrystalDecisions.CrystalReports.Engine
             Return ms
         End Function
 
-        Public Sub ExportToDisk(ByVal formatType As ExportFormatType, ByVal fileName As String)
-            Using fs As New FileStream(fileName, FileMode.Create, FileAccess.Write)
-                WriteFormat(formatType, fs)
-            End Using
-        End Sub
-
+        ''' <summary>Writes the report to the disk file that ExportOptions names.</summary>
         Public Sub Export()
-            Export(_exportOptions)
-        End Sub
-
-        ''' <summary>Writes the report to the disk file that the options name.</summary>
-        Public Sub Export(ByVal options As ExportOptions)
-            If options Is Nothing Then Throw New ArgumentNullException("options")
-            _exportOptions = options
-            Dim disk As DiskFileDestinationOptions = TryCast(options.ExportDestinationOptions, DiskFileDestinationOptions)
-            If options.ExportDestinationType <> ExportDestinationType.DiskFile OrElse disk Is Nothing OrElse String.IsNullOrEmpty(disk.DiskFileName) Then
+            Dim disk As DiskFileDestinationOptions = TryCast(_exportOptions.DestinationOptions, DiskFileDestinationOptions)
+            If _exportOptions.ExportDestinationType <> ExportDestinationType.DiskFile OrElse disk Is Nothing OrElse String.IsNullOrEmpty(disk.DiskFileName) Then
                 Throw New InvalidOperationException("Export needs a disk file destination.")
             End If
-            ExportToDisk(options.ExportFormatType, disk.DiskFileName)
-        End Sub
-
-        Public Sub ExportToHttpResponse(ByVal formatType As ExportFormatType, ByVal response As HttpResponse, ByVal asAttachment As Boolean, ByVal attachmentName As String)
-            Dim o As New ExportOptions
-            o.ExportFormatType = formatType
-            ExportToHttpResponse(o, response, asAttachment, attachmentName)
+            Using fs As New FileStream(disk.DiskFileName, FileMode.Create, FileAccess.Write)
+                WriteFormat(_exportOptions.ExportFormatType, fs)
+            End Using
         End Sub
 
         Public Sub ExportToHttpResponse(ByVal options As ExportOptions, ByVal response As HttpResponse, ByVal asAttachment As Boolean, ByVal attachmentName As String)

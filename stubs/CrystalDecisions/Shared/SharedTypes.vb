@@ -52,56 +52,28 @@ Namespace CrystalDecisions.Shared
         Public Property DatabaseName As String = ""
         Public Property UserID As String = ""
         Public Property Password As String = ""
-        Public Property IntegratedSecurity As Boolean
     End Class
 
     Public Class TableLogOnInfo
         Public Property ConnectionInfo As New ConnectionInfo
-        Public Property TableName As String = ""
-        Public Property ReportName As String = ""
-    End Class
-
-    Public Class ExportFormatOptions
-    End Class
-
-    Public Class ExportDestinationOptions
     End Class
 
     Public Class DiskFileDestinationOptions
-        Inherits ExportDestinationOptions
         Public Property DiskFileName As String
     End Class
 
     Public Class ExportOptions
         Public Property ExportFormatType As ExportFormatType = ExportFormatType.NoFormat
         Public Property ExportDestinationType As ExportDestinationType = ExportDestinationType.NoDestination
-        Public Property ExportDestinationOptions As ExportDestinationOptions
         Public Property DestinationOptions As Object
-            Get
-                Return ExportDestinationOptions
-            End Get
-            Set(ByVal value As Object)
-                ExportDestinationOptions = CType(value, ExportDestinationOptions)
-            End Set
-        End Property
-        Public Property ExportFormatOptions As ExportFormatOptions
-        Public Property FormatOptions As Object
-            Get
-                Return ExportFormatOptions
-            End Get
-            Set(ByVal value As Object)
-                ExportFormatOptions = CType(value, ExportFormatOptions)
-            End Set
-        End Property
     End Class
 
     ''' <summary>What a viewer passes to a cached report when it asks for its cache key.</summary>
     Public Class RequestContext
     End Class
 
+    ''' <summary>A report's parameter field, as the typed reports' accessors return it.</summary>
     Public Interface IParameterField
-        ReadOnly Property Name() As String
-        ReadOnly Property ParameterFieldName() As String
     End Interface
 
 End Namespace

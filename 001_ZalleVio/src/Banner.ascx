@@ -1,0 +1,2 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="Banner.ascx.vb" Inherits="ZalleVio.Banner" %>
+

@@ -1,0 +1,7 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="Location.ascx.vb" Inherits="ZalleVio.Location" %>
+<%@ Register Assembly="Telerik.WebControls" Namespace="Telerik.WebControls" TagPrefix="rad" %>
+  <asp:TextBox ID="TextBox1" runat="server" />
+  <asp:Label ID="fk_Location" runat="server" />
+  <rad:RadWindowManager ID="RadWindowManager1" runat="server" />
+  <asp:Label ID="tbLocation" runat="server" />
+  <rad:RadAjaxPanel ID="RadAjaxPanel1" runat="server" />

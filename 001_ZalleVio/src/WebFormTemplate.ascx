@@ -1,0 +1,2 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="WebFormTemplate.ascx.vb" Inherits="ZalleVio.WebFormTemplate" %>
+

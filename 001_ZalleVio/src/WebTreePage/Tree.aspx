@@ -1,0 +1,14 @@
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="Tree.aspx.vb" Inherits="ZalleVio.Tree" %>
+<%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="jn" %>
+<%@ Register Assembly="Telerik.WebControls" Namespace="Telerik.WebControls" TagPrefix="rad" %>
+<!DOCTYPE html>
+<html>
+<head runat="server"><title>Tree</title></head>
+<body>
+<form id="Form1" runat="server">
+  <jn:ZENMERELDropDown ID="dd1" runat="server" />
+  <rad:RadTreeView ID="RadTreeView1" runat="server" />
+  <asp:Button ID="Button1" runat="server" />
+</form>
+</body>
+</html>

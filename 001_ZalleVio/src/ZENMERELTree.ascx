@@ -1,0 +1,13 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="ZENMERELTree.ascx.vb" Inherits="ZalleVio.ZENMERELTree" %>
+<%@ Register Assembly="Telerik.WebControls" Namespace="Telerik.WebControls" TagPrefix="rad" %>
+  <rad:RadTreeView ID="RadTreeView1" runat="server" />
+  <asp:Label ID="lblLocation" runat="server" />
+  <asp:TextBox ID="tbLocation" runat="server" />
+  <rad:RadAjaxPanel ID="RadAjaxPanel1" runat="server" />
+  <div id="Div1" runat="server"></div>
+  <asp:TextBox ID="TextBox1" runat="server" />
+  <rad:RadAjaxPanel ID="Radajaxpanel3" runat="server" />
+  <asp:ImageButton ID="ImageButton1" runat="server" />
+  <asp:Image ID="Image1" runat="server" />
+  <rad:AjaxLoadingPanel ID="LoadingPanel1" runat="server" />
+  <asp:Label ID="lblHeader" runat="server" />

@@ -1,4 +1,0 @@
-Partial Class frmUserSettings
-    Inherits System.Windows.Forms.Form
-
-End Class

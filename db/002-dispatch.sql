@@ -1,0 +1,501 @@
+-- 002_Dispatch: the dispatch program's tables, procedures and first data (MariaDB dialect).
+-- Users, people, groups and their members are db/00-core.sql's; the logon records (UserLogin) and
+-- Logout are db/003-shell.sql's. A dispatcher is a group member with the role Dispatcher (108) or
+-- Dispatch Supervisor (109); the supervisor is the group's dispatch administrator.
+-- Procedure parameters are the T-SQL names without '@'; columns that share a parameter's name are
+-- qualified.
+
+-- The dispatch settings of a group (GroupSettings.Load_Data); pk_DispatcherGroup is the group's key.
+CREATE TABLE DispatcherGroup (
+    pk_DispatcherGroup INT PRIMARY KEY,
+    TimeFormat INT NOT NULL DEFAULT 0,
+    DispatchMode INT NOT NULL DEFAULT 0,
+    OfficerStatusTitle VARCHAR(50) NOT NULL DEFAULT 'Officer Status',
+    SilentDispatch BOOLEAN NOT NULL DEFAULT 0,
+    AssignReportPrimary BOOLEAN NOT NULL DEFAULT 0,
+    EnableQuickCalls BOOLEAN NOT NULL DEFAULT 1,
+    UseSingleContactAddress BOOLEAN NOT NULL DEFAULT 0,
+    UseAdvancedNotes BOOLEAN NOT NULL DEFAULT 0,
+    AllowAdvancedEditDelete BOOLEAN NOT NULL DEFAULT 0,
+    F1 INT NOT NULL DEFAULT 0, F2 INT NOT NULL DEFAULT 0, F3 INT NOT NULL DEFAULT 0, F4 INT NOT NULL DEFAULT 0,
+    F5 INT NOT NULL DEFAULT 0, F6 INT NOT NULL DEFAULT 0, F7 INT NOT NULL DEFAULT 0, F8 INT NOT NULL DEFAULT 0,
+    F9 INT NOT NULL DEFAULT 0, F10 INT NOT NULL DEFAULT 0, F11 INT NOT NULL DEFAULT 0, F12 INT NOT NULL DEFAULT 0,
+    IssuedInError VARCHAR(50) NOT NULL DEFAULT 'Issued In Error',
+    DispatchNumberPrefix VARCHAR(10) NOT NULL DEFAULT '',
+    LastDispatchNumber INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE DispatchCallSource (
+    pk_DispatchCallSource INT AUTO_INCREMENT PRIMARY KEY,
+    DispatchCallSource VARCHAR(50) NOT NULL,
+    abbreviation VARCHAR(10) NULL,
+    fk_DispatcherGroup INT NOT NULL
+);
+
+CREATE TABLE SecurityCallType (
+    pk_SecurityCallType INT AUTO_INCREMENT PRIMARY KEY,
+    SecurityCallType VARCHAR(100) NOT NULL,
+    Abbreviation VARCHAR(10) NULL,
+    fk_DispatcherGroup INT NOT NULL,
+    IsQuickCall BOOLEAN NOT NULL DEFAULT 0,
+    IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+
+CREATE TABLE SecurityCallPriority (
+    pk_SecurityCallPriority INT PRIMARY KEY,
+    Priority VARCHAR(20) NOT NULL
+);
+
+-- One call. Pending: no officer actively dispatched; active: dispatched and not completed.
+CREATE TABLE DispatchCall (
+    pk_DispatchCall INT AUTO_INCREMENT PRIMARY KEY,
+    fk_Group INT NOT NULL,
+    fk_Report CHAR(36) NULL,
+    DispatchNumber VARCHAR(20) NULL,
+    CallDateTime DATETIME NOT NULL,
+    fk_CallSource INT NULL,
+    Priority INT NULL,
+    fk_InitialCallType INT NULL,
+    fk_FinalCallType INT NULL,
+    Location VARCHAR(255) NULL,
+    SpecificLocation VARCHAR(255) NULL,
+    ReportingFirstName VARCHAR(50) NULL,
+    ReportingMiddleName VARCHAR(50) NULL,
+    ReportingLastName VARCHAR(50) NULL,
+    ReportingPhone VARCHAR(30) NULL,
+    Notes TEXT NULL,
+    ConfidentialNotes TEXT NULL,
+    IsQuickCall BOOLEAN NOT NULL DEFAULT 0,
+    IsCompleted BOOLEAN NOT NULL DEFAULT 0,
+    CallCompletionTime DATETIME NULL,
+    IsDeleted BOOLEAN NOT NULL DEFAULT 0,
+    fk_CurrentEditor INT NULL,
+    fk_Dispatcher INT NULL,
+    RecordDate DATETIME NOT NULL DEFAULT CURRENT_TIMESTAMP
+);
+
+-- An officer's dispatch state in one group (frmOfficers writes it).
+CREATE TABLE DispatchUser (
+    pk_DispatchUser INT AUTO_INCREMENT PRIMARY KEY,
+    fk_User INT NOT NULL,
+    fk_Group INT NOT NULL,
+    fk_AreaBeatSector INT NULL,
+    IsOnDuty BOOLEAN NOT NULL DEFAULT 0,
+    AvailableForDispatch BOOLEAN NOT NULL DEFAULT 1,
+    fk_DispatchOfficerActivity INT NULL,
+    Recorder INT NULL,
+    RecordDate DATETIME NULL,
+    Note VARCHAR(500) NULL
+);
+
+CREATE TABLE DispatchedOfficer (
+    pk_DispatchedOfficer INT AUTO_INCREMENT PRIMARY KEY,
+    fk_DispatchCall INT NOT NULL,
+    fk_User INT NOT NULL,
+    fk_Group INT NOT NULL,
+    DispatchTime DATETIME NULL,
+    EnRouteTime DATETIME NULL,
+    ArrivalTime DATETIME NULL,
+    CompletedTime DATETIME NULL,
+    fk_DispatchDisposition INT NULL,
+    fk_DispatchOfficerActivity INT NULL,
+    IsActivelyDispatched BOOLEAN NOT NULL DEFAULT 1,
+    IsPrimary BOOLEAN NOT NULL DEFAULT 0,
+    IsAssociate BOOLEAN NOT NULL DEFAULT 0,
+    AvailableForDispatch BOOLEAN NOT NULL DEFAULT 1,
+    Recorder INT NULL,
+    RecordDate DATETIME NULL
+);
+
+-- The captions of the call and contact windows (Label, DefaultValue, CustomValue).
+CREATE TABLE DispatchLabelTitles (
+    Label VARCHAR(100) PRIMARY KEY,
+    DefaultValue VARCHAR(100) NOT NULL,
+    CustomValue VARCHAR(100) NULL
+);
+
+-- Events that raise pending calls at their time (clsScheduledEvent).
+CREATE TABLE DispatchScheduledEvent (
+    pk_DispatchScheduledEvent INT AUTO_INCREMENT PRIMARY KEY,
+    fk_Group INT NOT NULL,
+    CallDateTime DATETIME NOT NULL,
+    PreAlert INT NOT NULL DEFAULT 1,
+    Recurring BOOLEAN NOT NULL DEFAULT 0,
+    RecurType INT NULL,
+    fk_CallSource INT NULL,
+    fk_CallType INT NULL,
+    Priority INT NULL,
+    fk_Location INT NULL,
+    Note VARCHAR(500) NULL
+);
+
+-- The change marker the dispatch stations compare (GlobalSettings.Update_Refresh_GUID).
+CREATE TABLE DispatchRefresh (
+    pk_DispatchRefresh INT PRIMARY KEY,
+    RefreshGUID VARCHAR(50) NULL
+);
+
+-- Procedures ---------------------------------------------------------------------
+
+DELIMITER $$
+
+-- Runs the SQL text the program builds (T-SQL, translated by the SQL Server stand-in).
+CREATE PROCEDURE Dispatch_V2_Master_SQL_Engine_Select(IN strSQL LONGTEXT) COMMENT 'tsql:strSQL'
+BEGIN
+    SET @dispatch_sql = strSQL;
+    PREPARE dispatch_stmt FROM @dispatch_sql;
+    EXECUTE dispatch_stmt;
+    DEALLOCATE PREPARE dispatch_stmt;
+END$$
+
+-- Logon: the user with this name and password hash; the session is recorded as a dispatch logon.
+CREATE PROCEDURE Dispatch_V2_Logon(IN `User` VARCHAR(20), IN `Password` INT, IN SessionID VARCHAR(50))
+BEGIN
+    DECLARE v_user INT DEFAULT NULL;
+    SELECT u.pk_User INTO v_user FROM `User` u
+        WHERE u.`User` = `User` AND u.Password = `Password` AND u.IsInactive = 0 LIMIT 1;
+    IF v_user IS NOT NULL THEN
+        INSERT INTO UserLogin (fk_User, SessionID, IPAddress, LoginDate, LastActivityDate, IsNoDispatch)
+            VALUES (v_user, SessionID, NULL, NOW(), NOW(), 0);
+        SELECT u.pk_User, u.`User`, p.FirstName, p.LastName
+            FROM `User` u LEFT JOIN Person p ON p.pk_Person = u.fk_Person WHERE u.pk_User = v_user;
+    ELSE
+        SELECT u.pk_User, u.`User`, NULL AS FirstName, NULL AS LastName FROM `User` u WHERE 1 = 0;
+    END IF;
+END$$
+
+-- The groups a user dispatches for (role Dispatcher or Dispatch Supervisor).
+CREATE PROCEDURE Dispatch_V2_UserGroupList(IN fk_User INT)
+BEGIN
+    SELECT g.pk_Group, g.`Group`,
+           MAX(r.fk_Role = 109) AS IsSupervisor, CAST(0 AS INT) AS IsSelected, '' AS Color
+        FROM GroupMember gm
+        JOIN GroupMemberRole r ON r.fk_GroupMember = gm.pk_GroupMember AND r.fk_Role IN (108, 109)
+        JOIN `Group` g ON g.pk_Group = gm.fk_Group AND g.IsInactive = 0
+        WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0
+        GROUP BY g.pk_Group, g.`Group`
+        ORDER BY g.`Group`;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_IsGroupAdministrator(IN fk_User INT, IN fk_Group INT)
+BEGIN
+    SELECT EXISTS (SELECT 1 FROM GroupMember gm
+        JOIN GroupMemberRole r ON r.fk_GroupMember = gm.pk_GroupMember AND r.fk_Role = 109
+        WHERE gm.fk_Member = fk_User AND gm.fk_Group = fk_Group AND gm.IsGroup = 0) AS IsAdministrator;
+END$$
+
+-- A group's dispatch settings row is made on first use.
+CREATE PROCEDURE Dispatch_DispatcherGroupInitialize(IN fk_DispatcherGroup INT)
+BEGIN
+    INSERT IGNORE INTO DispatcherGroup (pk_DispatcherGroup) VALUES (fk_DispatcherGroup);
+END$$
+
+CREATE PROCEDURE Dispatch_GetGroupName(IN pk_Group INT)
+BEGIN
+    SELECT g.`Group` FROM `Group` g WHERE g.pk_Group = pk_Group;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_GroupSettings_Get(IN fk_DispatcherGroup INT)
+BEGIN
+    SELECT * FROM DispatcherGroup d WHERE d.pk_DispatcherGroup = fk_DispatcherGroup;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_GroupSettings_Save(IN fk_DispatcherGroup INT,
+    IN F1 INT, IN F2 INT, IN F3 INT, IN F4 INT, IN F5 INT, IN F6 INT,
+    IN F7 INT, IN F8 INT, IN F9 INT, IN F10 INT, IN F11 INT, IN F12 INT)
+BEGIN
+    UPDATE DispatcherGroup d SET d.F1 = F1, d.F2 = F2, d.F3 = F3, d.F4 = F4, d.F5 = F5, d.F6 = F6,
+        d.F7 = F7, d.F8 = F8, d.F9 = F9, d.F10 = F10, d.F11 = F11, d.F12 = F12
+        WHERE d.pk_DispatcherGroup = fk_DispatcherGroup;
+END$$
+
+-- Lists of the group data the call window offers (a comma-separated list of group keys).
+CREATE PROCEDURE Dispatch_V2_DispatchCallSourceList(IN fk_DispatcherGroup VARCHAR(500))
+BEGIN
+    SELECT s.pk_DispatchCallSource, s.DispatchCallSource, s.abbreviation, s.fk_DispatcherGroup
+        FROM DispatchCallSource s WHERE FIND_IN_SET(s.fk_DispatcherGroup, fk_DispatcherGroup)
+        ORDER BY s.fk_DispatcherGroup, s.DispatchCallSource;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_SecurityCallPriorityList()
+BEGIN
+    SELECT p.pk_SecurityCallPriority, p.Priority FROM SecurityCallPriority p ORDER BY p.pk_SecurityCallPriority;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_SecurityCallTypeList(IN fk_DispatcherGroup VARCHAR(500))
+BEGIN
+    SELECT t.pk_SecurityCallType, t.SecurityCallType, t.Abbreviation, t.fk_DispatcherGroup
+        FROM SecurityCallType t
+        WHERE FIND_IN_SET(t.fk_DispatcherGroup, fk_DispatcherGroup) AND t.IsQuickCall = 0 AND t.IsInactive = 0
+        ORDER BY t.fk_DispatcherGroup, t.SecurityCallType;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_SecurityCallTypeList_Quick(IN fk_DispatcherGroup VARCHAR(500))
+BEGIN
+    SELECT t.pk_SecurityCallType, t.SecurityCallType, t.Abbreviation, t.fk_DispatcherGroup
+        FROM SecurityCallType t
+        WHERE FIND_IN_SET(t.fk_DispatcherGroup, fk_DispatcherGroup) AND t.IsQuickCall = 1 AND t.IsInactive = 0
+        ORDER BY t.fk_DispatcherGroup, t.SecurityCallType;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_IssuedInError_Check(IN fk_DispatcherGroup INT)
+BEGIN
+    SELECT COALESCE((SELECT d.IssuedInError FROM DispatcherGroup d WHERE d.pk_DispatcherGroup = fk_DispatcherGroup),
+                    'Issued In Error') AS IssuedInError;
+END$$
+
+-- The four call lists of the main window, for a comma-separated list of group keys.
+CREATE PROCEDURE Dispatch_V2_SecurityCall_ActiveList(IN `Groups` VARCHAR(500))
+BEGIN
+    SELECT c.pk_DispatchCall, c.fk_Group, p.Priority, 'Active' AS `Call Status`, t.SecurityCallType AS `Call Type`,
+           (SELECT GROUP_CONCAT(u.`User` ORDER BY o.pk_DispatchedOfficer SEPARATOR ', ')
+              FROM DispatchedOfficer o JOIN `User` u ON u.pk_User = o.fk_User
+             WHERE o.fk_DispatchCall = c.pk_DispatchCall AND o.IsActivelyDispatched = 1) AS `Dispatched Officers`,
+           g.`Group` AS `Dispatch Group`, c.Location, c.SpecificLocation AS `Specific Location`,
+           c.CallDateTime AS `Dispatch Time`, c.DispatchNumber AS `Dispatch Number`, e.`User` AS `Current Editor`
+        FROM DispatchCall c
+        JOIN `Group` g ON g.pk_Group = c.fk_Group
+        LEFT JOIN SecurityCallPriority p ON p.pk_SecurityCallPriority = c.Priority
+        LEFT JOIN SecurityCallType t ON t.pk_SecurityCallType = COALESCE(c.fk_FinalCallType, c.fk_InitialCallType)
+        LEFT JOIN `User` e ON e.pk_User = c.fk_CurrentEditor
+        WHERE FIND_IN_SET(c.fk_Group, `Groups`) AND c.IsDeleted = 0 AND c.IsCompleted = 0 AND c.IsQuickCall = 0
+          AND EXISTS (SELECT 1 FROM DispatchedOfficer o WHERE o.fk_DispatchCall = c.pk_DispatchCall AND o.IsActivelyDispatched = 1)
+        ORDER BY c.Priority, c.CallDateTime;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_SecurityCall_PendingList(IN `Groups` VARCHAR(500))
+BEGIN
+    SELECT c.pk_DispatchCall, c.fk_Group, p.Priority, t.SecurityCallType AS `Call Type`,
+           g.`Group` AS `Dispatch Group`, c.Location, c.SpecificLocation AS `Specific Location`,
+           c.CallDateTime AS `Dispatch Time`, TIMEDIFF(NOW(), c.CallDateTime) AS `Time On Hold`,
+           e.`User` AS `Current Editor`
+        FROM DispatchCall c
+        JOIN `Group` g ON g.pk_Group = c.fk_Group
+        LEFT JOIN SecurityCallPriority p ON p.pk_SecurityCallPriority = c.Priority
+        LEFT JOIN SecurityCallType t ON t.pk_SecurityCallType = COALESCE(c.fk_FinalCallType, c.fk_InitialCallType)
+        LEFT JOIN `User` e ON e.pk_User = c.fk_CurrentEditor
+        WHERE FIND_IN_SET(c.fk_Group, `Groups`) AND c.IsDeleted = 0 AND c.IsCompleted = 0 AND c.IsQuickCall = 0
+          AND NOT EXISTS (SELECT 1 FROM DispatchedOfficer o WHERE o.fk_DispatchCall = c.pk_DispatchCall AND o.IsActivelyDispatched = 1)
+        ORDER BY c.Priority, c.CallDateTime;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_SecurityCall_HistoryList(IN `Groups` VARCHAR(500))
+BEGIN
+    SELECT c.pk_DispatchCall, c.fk_Group, c.DispatchNumber AS `Dispatch Number`, t.SecurityCallType AS `Call Type`,
+           g.`Group` AS `Dispatch Group`, c.Location, c.CallDateTime AS `Dispatch Time`,
+           c.CallCompletionTime AS `Completed`
+        FROM DispatchCall c
+        JOIN `Group` g ON g.pk_Group = c.fk_Group
+        LEFT JOIN SecurityCallType t ON t.pk_SecurityCallType = COALESCE(c.fk_FinalCallType, c.fk_InitialCallType)
+        WHERE FIND_IN_SET(c.fk_Group, `Groups`) AND c.IsDeleted = 0 AND c.IsCompleted = 1
+          AND c.CallCompletionTime >= NOW() - INTERVAL 1 DAY
+        ORDER BY c.CallCompletionTime DESC;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_QuickCall_List(IN `Groups` VARCHAR(500))
+BEGIN
+    SELECT c.pk_DispatchCall, c.fk_Group, t.SecurityCallType AS `Call Type`, g.`Group` AS `Dispatch Group`,
+           c.Location, c.CallDateTime AS `Time`, c.IsCompleted AS `Completed`
+        FROM DispatchCall c
+        JOIN `Group` g ON g.pk_Group = c.fk_Group
+        LEFT JOIN SecurityCallType t ON t.pk_SecurityCallType = COALESCE(c.fk_FinalCallType, c.fk_InitialCallType)
+        WHERE FIND_IN_SET(c.fk_Group, `Groups`) AND c.IsDeleted = 0 AND c.IsQuickCall = 1
+          AND (c.IsCompleted = 0 OR c.CallCompletionTime >= NOW() - INTERVAL 1 DAY)
+        ORDER BY c.CallDateTime DESC;
+END$$
+
+-- The officers panel: every member of the groups with a dispatch role, with the dispatch state.
+CREATE PROCEDURE Dispatch_V2_Available_Officers(IN `Groups` VARCHAR(500))
+BEGIN
+    SELECT u.pk_User AS fk_User, p.LastName, p.FirstName, u.`User` AS BadgeNumber, u.AKA,
+           NULL AS AreaBeatSector, gm.fk_Group, g.`Group`, NULL AS fk_Department, NULL AS Department,
+           du.fk_AreaBeatSector, du.Note, u.`User` AS UserID,
+           COALESCE(du.AvailableForDispatch, 1) AS AvailableForDispatch, COALESCE(du.IsOnDuty, 0) AS IsOnDuty,
+           du.fk_DispatchOfficerActivity, NULL AS Activity,
+           (SELECT o.fk_DispatchCall FROM DispatchedOfficer o JOIN DispatchCall c ON c.pk_DispatchCall = o.fk_DispatchCall
+             WHERE o.fk_User = u.pk_User AND o.IsActivelyDispatched = 1 AND c.IsCompleted = 0 AND c.IsDeleted = 0
+             ORDER BY o.pk_DispatchedOfficer DESC LIMIT 1) AS fk_DispatchCall,
+           EXISTS (SELECT 1 FROM DispatchedOfficer o JOIN DispatchCall c ON c.pk_DispatchCall = o.fk_DispatchCall
+             WHERE o.fk_User = u.pk_User AND o.IsActivelyDispatched = 1 AND c.IsCompleted = 0 AND c.IsDeleted = 0) AS IsActivelyDispatched,
+           NULL AS SecurityCallType, NULL AS NotificationType, CAST(0 AS INT) AS AutoNotify
+        FROM GroupMember gm
+        JOIN `Group` g ON g.pk_Group = gm.fk_Group
+        JOIN `User` u ON u.pk_User = gm.fk_Member AND u.IsInactive = 0
+        LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+        LEFT JOIN DispatchUser du ON du.fk_User = u.pk_User AND du.fk_Group = gm.fk_Group
+        WHERE gm.IsGroup = 0 AND FIND_IN_SET(gm.fk_Group, `Groups`)
+        ORDER BY p.LastName, p.FirstName;
+END$$
+
+-- The open calls an officer is actively dispatched to, in the groups.
+CREATE PROCEDURE Dispatch_V2_OfficerCallList(IN OfficerID INT, IN `Groups` VARCHAR(500))
+BEGIN
+    SELECT o.pk_DispatchedOfficer, o.fk_DispatchCall, c.DispatchNumber, o.fk_Group
+        FROM DispatchedOfficer o JOIN DispatchCall c ON c.pk_DispatchCall = o.fk_DispatchCall
+        WHERE o.fk_User = OfficerID AND o.IsActivelyDispatched = 1 AND c.IsCompleted = 0 AND c.IsDeleted = 0
+          AND FIND_IN_SET(o.fk_Group, `Groups`);
+END$$
+
+-- The officers dispatched to a call (and the group's, when pk_Group is given).
+CREATE PROCEDURE Dispatch_V2_Dispatched_Officers_New(IN pk_DispatchCall INT, IN pk_Group INT)
+BEGIN
+    SELECT o.pk_DispatchedOfficer, o.fk_DispatchDisposition, o.fk_User, o.IsAssociate, p.FirstName, p.LastName,
+           u.AKA, u.`User` AS BadgeNumber, o.fk_Group, o.DispatchTime, o.EnRouteTime, o.ArrivalTime,
+           o.CompletedTime, o.fk_DispatchOfficerActivity, o.IsPrimary, o.IsActivelyDispatched
+        FROM DispatchedOfficer o
+        JOIN `User` u ON u.pk_User = o.fk_User
+        LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+        WHERE o.fk_DispatchCall = pk_DispatchCall AND (pk_Group IS NULL OR o.fk_Group = pk_Group)
+        ORDER BY o.IsPrimary DESC, o.pk_DispatchedOfficer;
+END$$
+
+-- Call editing lock.
+CREATE PROCEDURE Dispatch_V2_CheckCallStatus(IN Call_ID INT)
+BEGIN
+    SELECT c.fk_CurrentEditor, u.`User` FROM DispatchCall c LEFT JOIN `User` u ON u.pk_User = c.fk_CurrentEditor
+        WHERE c.pk_DispatchCall = Call_ID;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_LockCall(IN Call_ID INT, IN Current_Editor INT)
+BEGIN
+    UPDATE DispatchCall c SET c.fk_CurrentEditor = Current_Editor WHERE c.pk_DispatchCall = Call_ID;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_RefreshGUID_Set(IN `GUID` VARCHAR(50))
+BEGIN
+    INSERT INTO DispatchRefresh (pk_DispatchRefresh, RefreshGUID) VALUES (1, `GUID`)
+        ON DUPLICATE KEY UPDATE RefreshGUID = VALUES(RefreshGUID);
+END$$
+
+-- One call (Security_Call).
+CREATE PROCEDURE Dispatch_V2_SecurityCall_Get(IN pk_DispatchCall INT)
+BEGIN
+    SELECT c.*, t.SecurityCallType AS InitialCallType,
+           NOT EXISTS (SELECT 1 FROM DispatchedOfficer o WHERE o.fk_DispatchCall = c.pk_DispatchCall AND o.IsActivelyDispatched = 1) AS IsPending
+        FROM DispatchCall c LEFT JOIN SecurityCallType t ON t.pk_SecurityCallType = c.fk_InitialCallType
+        WHERE c.pk_DispatchCall = pk_DispatchCall;
+END$$
+
+-- Inserts (pk_DispatchCall 0 or NULL, with the group's next dispatch number) or updates a call;
+-- returns its key.
+CREATE PROCEDURE Dispatch_V2_SecurityCall_Save(IN pk_DispatchCall INT, IN fk_Group INT, IN fk_User INT,
+    IN CallDateTime DATETIME, IN fk_CallSource INT, IN Priority INT, IN fk_InitialCallType INT,
+    IN fk_FinalCallType INT, IN Location VARCHAR(255), IN SpecificLocation VARCHAR(255),
+    IN ReportingFirstName VARCHAR(50), IN ReportingMiddleName VARCHAR(50), IN ReportingLastName VARCHAR(50),
+    IN ReportingPhone VARCHAR(30), IN Notes LONGTEXT, IN ConfidentialNotes LONGTEXT)
+BEGIN
+    DECLARE v_number INT;
+    IF COALESCE(pk_DispatchCall, 0) = 0 THEN
+        INSERT IGNORE INTO DispatcherGroup (pk_DispatcherGroup) VALUES (fk_Group);
+        UPDATE DispatcherGroup d SET d.LastDispatchNumber = d.LastDispatchNumber + 1 WHERE d.pk_DispatcherGroup = fk_Group;
+        SELECT d.LastDispatchNumber INTO v_number FROM DispatcherGroup d WHERE d.pk_DispatcherGroup = fk_Group;
+        INSERT INTO DispatchCall (fk_Group, fk_Report, DispatchNumber, CallDateTime, fk_CallSource, Priority,
+            fk_InitialCallType, fk_FinalCallType, Location, SpecificLocation, ReportingFirstName, ReportingMiddleName,
+            ReportingLastName, ReportingPhone, Notes, ConfidentialNotes, fk_CurrentEditor, fk_Dispatcher)
+        VALUES (fk_Group, UUID(), CONCAT(DATE_FORMAT(CallDateTime, '%y'), '-', LPAD(v_number, 5, '0')), CallDateTime,
+            fk_CallSource, Priority, fk_InitialCallType, fk_FinalCallType, Location, SpecificLocation, ReportingFirstName,
+            ReportingMiddleName, ReportingLastName, ReportingPhone, Notes, ConfidentialNotes, fk_User, fk_User);
+        SELECT LAST_INSERT_ID() AS pk_DispatchCall;
+    ELSE
+        UPDATE DispatchCall c SET c.fk_Group = fk_Group, c.CallDateTime = CallDateTime, c.fk_CallSource = fk_CallSource,
+            c.Priority = Priority, c.fk_InitialCallType = fk_InitialCallType, c.fk_FinalCallType = fk_FinalCallType,
+            c.Location = Location, c.SpecificLocation = SpecificLocation, c.ReportingFirstName = ReportingFirstName,
+            c.ReportingMiddleName = ReportingMiddleName, c.ReportingLastName = ReportingLastName,
+            c.ReportingPhone = ReportingPhone, c.Notes = Notes, c.ConfidentialNotes = ConfidentialNotes
+            WHERE c.pk_DispatchCall = pk_DispatchCall;
+        SELECT pk_DispatchCall AS pk_DispatchCall;
+    END IF;
+END$$
+
+-- Completing a call also ends its officers' active dispatch; reopening clears the completion.
+CREATE PROCEDURE Dispatch_V2_SecurityCall_Complete(IN pk_DispatchCall INT, IN IsCompleted BOOLEAN)
+BEGIN
+    UPDATE DispatchCall c SET c.IsCompleted = IsCompleted, c.CallCompletionTime = IF(IsCompleted, NOW(), NULL),
+        c.fk_CurrentEditor = NULL WHERE c.pk_DispatchCall = pk_DispatchCall;
+    IF IsCompleted THEN
+        UPDATE DispatchedOfficer o SET o.IsActivelyDispatched = 0, o.CompletedTime = COALESCE(o.CompletedTime, NOW())
+            WHERE o.fk_DispatchCall = pk_DispatchCall;
+    END IF;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_SecurityCall_Delete(IN pk_DispatchCall INT)
+BEGIN
+    UPDATE DispatchCall c SET c.IsDeleted = 1, c.fk_CurrentEditor = NULL WHERE c.pk_DispatchCall = pk_DispatchCall;
+    UPDATE DispatchedOfficer o SET o.IsActivelyDispatched = 0 WHERE o.fk_DispatchCall = pk_DispatchCall;
+END$$
+
+-- The call search (ctlCallSearch); the columns are the grid's.
+CREATE PROCEDURE Dispatch_V2_CallSearch(IN GroupList VARCHAR(1000), IN StartDate DATETIME, IN EndDate DATETIME,
+    IN CompletedOnly BOOLEAN, IN DispatchNumber VARCHAR(50))
+BEGIN
+    SELECT c.pk_DispatchCall AS Call_Key, c.fk_Group AS Group_Key, d.`User` AS Dispatcher,
+           c.CallDateTime AS RcvdTime, s.DispatchCallSource AS CallSource, c.DispatchNumber,
+           ti.SecurityCallType AS CallType, tf.SecurityCallType AS FinalCallType,
+           (SELECT u.`User` FROM DispatchedOfficer o JOIN `User` u ON u.pk_User = o.fk_User
+             WHERE o.fk_DispatchCall = c.pk_DispatchCall AND o.IsPrimary = 1 LIMIT 1) AS `Primary`,
+           c.fk_Report AS RptRef, c.Location, c.Priority, g.`Group`, c.CallCompletionTime
+        FROM DispatchCall c
+        JOIN `Group` g ON g.pk_Group = c.fk_Group
+        LEFT JOIN `User` d ON d.pk_User = c.fk_Dispatcher
+        LEFT JOIN DispatchCallSource s ON s.pk_DispatchCallSource = c.fk_CallSource
+        LEFT JOIN SecurityCallType ti ON ti.pk_SecurityCallType = c.fk_InitialCallType
+        LEFT JOIN SecurityCallType tf ON tf.pk_SecurityCallType = c.fk_FinalCallType
+        WHERE FIND_IN_SET(c.fk_Group, GroupList) AND c.IsDeleted = 0
+          AND (StartDate IS NULL OR c.CallDateTime >= StartDate) AND (EndDate IS NULL OR c.CallDateTime < EndDate)
+          AND (NOT CompletedOnly OR c.IsCompleted = 1)
+          AND (DispatchNumber IS NULL OR c.DispatchNumber = DispatchNumber)
+        ORDER BY c.CallDateTime DESC;
+END$$
+
+-- The scheduled events the alert timer checks.
+CREATE PROCEDURE Dispatch_V2_Scheduling_GetList()
+BEGIN
+    SELECT e.pk_DispatchScheduledEvent, e.fk_Group, e.CallDateTime, e.PreAlert, e.Recurring, e.RecurType,
+           e.fk_CallSource, e.fk_CallType, e.Priority, e.fk_Location, e.Note
+        FROM DispatchScheduledEvent e ORDER BY e.CallDateTime;
+END$$
+
+DELIMITER ;
+
+-- First data -------------------------------------------------------------------------------------
+
+-- The seeded dispatcher: user "dispatcher", password "dispatch" (String.GetHashCode under Mono),
+-- Dispatch Supervisor of the group Campus Security; the administrator dispatches there too.
+INSERT INTO Person (pk_Person, FirstName, LastName) VALUES
+    (200, 'Dana', 'Dispatcher'), (201, 'Oscar', 'Officer'), (202, 'Olivia', 'Patrol');
+INSERT INTO `User` (pk_User, fk_Person, `User`, Password, AKA) VALUES
+    (200, 200, 'dispatcher', -1034209870, 'Dana'), (201, 201, 'officer1', NULL, 'Unit 1'), (202, 202, 'officer2', NULL, 'Unit 2');
+INSERT INTO `Group` (pk_Group, `Group`, Description) VALUES (200, 'Campus Security', 'Security dispatch');
+INSERT INTO GroupMember (pk_GroupMember, fk_Group, fk_Member, IsGroup) VALUES
+    (200, 200, 200, 0), (201, 200, 201, 0), (202, 200, 202, 0), (203, 200, 1, 0);
+INSERT INTO GroupMemberRole (fk_GroupMember, fk_Role) VALUES
+    (200, 108), (200, 109), (201, 116), (202, 116), (203, 108);
+
+INSERT INTO DispatcherGroup (pk_DispatcherGroup, TimeFormat, DispatchMode) VALUES (200, 0, 1);
+INSERT INTO DispatchCallSource (DispatchCallSource, abbreviation, fk_DispatcherGroup) VALUES
+    ('Phone', 'PH', 200), ('Radio', 'RD', 200), ('Walk In', 'WI', 200);
+INSERT INTO SecurityCallType (SecurityCallType, Abbreviation, fk_DispatcherGroup, IsQuickCall) VALUES
+    ('Alarm', 'ALM', 200, 0), ('Suspicious Person', 'SUS', 200, 0), ('Theft', 'THF', 200, 0),
+    ('Building Check', 'BC', 200, 1), ('Lock Up', 'LU', 200, 1);
+INSERT INTO SecurityCallPriority (pk_SecurityCallPriority, Priority) VALUES (1, '1 - High'), (2, '2 - Medium'), (3, '3 - Low');
+
+INSERT INTO DispatchUser (fk_User, fk_Group, IsOnDuty, AvailableForDispatch, RecordDate) VALUES
+    (201, 200, 1, 1, NOW()), (202, 200, 1, 1, NOW());
+
+-- One call of each list: active (officer 1 dispatched), pending, completed today, quick.
+INSERT INTO DispatchCall (pk_DispatchCall, fk_Group, fk_Report, DispatchNumber, CallDateTime, fk_CallSource, Priority,
+    fk_InitialCallType, Location, SpecificLocation, ReportingLastName, Notes, IsQuickCall, IsCompleted, CallCompletionTime, fk_Dispatcher)
+VALUES
+    (200, 200, UUID(), '26-00001', NOW() - INTERVAL 40 MINUTE, 1, 1, 1, 'Library', 'North entrance', 'Smith', 'Alarm sounding', 0, 0, NULL, 200),
+    (201, 200, UUID(), '26-00002', NOW() - INTERVAL 10 MINUTE, 1, 2, 2, 'Parking Lot B', 'Row 4', 'Jones', 'Person looking into cars', 0, 0, NULL, 200),
+    (202, 200, UUID(), '26-00003', NOW() - INTERVAL 3 HOUR, 2, 3, 3, 'Student Center', NULL, 'Brown', 'Bicycle stolen', 0, 1, NOW() - INTERVAL 2 HOUR, 200),
+    (203, 200, UUID(), '26-00004', NOW() - INTERVAL 5 MINUTE, 2, 3, 4, 'Science Hall', NULL, NULL, NULL, 1, 0, NULL, 200);
+UPDATE DispatcherGroup SET LastDispatchNumber = 4 WHERE pk_DispatcherGroup = 200;
+INSERT INTO DispatchedOfficer (fk_DispatchCall, fk_User, fk_Group, DispatchTime, IsActivelyDispatched, IsPrimary, RecordDate) VALUES
+    (200, 201, 200, NOW() - INTERVAL 35 MINUTE, 1, 1, NOW()),
+    (202, 202, 200, NOW() - INTERVAL 170 MINUTE, 0, 1, NOW());
+
+INSERT INTO DispatchLabelTitles (Label, DefaultValue) VALUES
+    ('labelCallSource', 'Call Source'), ('labelInitialCallType', 'Initial Call Type'), ('labelFinalCallType', 'Final Call Type'),
+    ('labelPriority', 'Priority'), ('labelGroup', 'Group'), ('labelLocation', 'Location'),
+    ('labelSpecificLocation', 'Specific Location'), ('labelNotes', 'Notes'), ('labelConfidentialNotes', 'Confidential Notes');
