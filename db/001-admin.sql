@@ -113,7 +113,7 @@ END$$
 
 CREATE PROCEDURE GroupAllList(IN fk_User INT)
 BEGIN
-    SELECT g.pk_Group, g.`Group`, g.IsInactive FROM `Group` g ORDER BY g.`Group`;
+    SELECT g.pk_Group, g.`Group`, g.fk_Image, g.Description, g.IsInactive FROM `Group` g ORDER BY g.`Group`;
 END$$
 
 CREATE PROCEDURE GroupActivate(IN fk_User INT, IN fk_Group INT)
@@ -401,6 +401,7 @@ BEGIN
         SET @parent = fk_ParentItem, @item = Item, @abbr = Abbreviation, @full = NULL;
         SET @s = CONCAT('SELECT FullString INTO @full FROM h_', TableName, ' WHERE pk_', TableName, ' = ?');
         PREPARE st FROM @s; EXECUTE st USING @parent; DEALLOCATE PREPARE st;
+        SET @parent = IF(@full IS NULL, NULL, @parent);
         SET @full = IF(@full IS NULL, @item, CONCAT(@full, ' - ', @item));
         SET @s = CONCAT('INSERT INTO h_', TableName, ' (`', TableName, '`, Abbreviation, FullString, ParentID) VALUES (?, ?, ?, ?)');
         PREPARE st FROM @s; EXECUTE st USING @item, @abbr, @full, @parent; DEALLOCATE PREPARE st;
@@ -427,6 +428,26 @@ BEGIN
         SET @id = fk_Item;
         SET @s = CONCAT('UPDATE h_', tableName, ' SET IsInactive = 1 WHERE pk_', tableName, ' = ? OR ParentID = ?');
         PREPARE st FROM @s; EXECUTE st USING @id, @id; DEALLOCATE PREPARE st;
+    END IF;
+END$$
+
+-- A lookup tree in depth-first order, from the roots or under ParentNode: Id, Name, Abbreviation,
+-- Level (1 for the top rows), IsInactive (ZENMERELDropDownTree, WebTree, ZENMERELTreeDropDown).
+CREATE PROCEDURE HierarchicalTableList2(IN TableName VARCHAR(50), IN ParentNode INT)
+BEGIN
+    DECLARE t VARCHAR(64);
+    SELECT i.TABLE_NAME INTO t FROM information_schema.TABLES i
+     WHERE i.TABLE_SCHEMA = DATABASE() AND i.TABLE_NAME = CONCAT('h_', IF(TableName LIKE 'h\_%', SUBSTRING(TableName, 3), TableName)) LIMIT 1;
+    IF t IS NOT NULL THEN
+        SET @n = SUBSTRING(t, 3), @parent = ParentNode;
+        SET @s = CONCAT('WITH RECURSIVE tr AS (',
+            'SELECT pk_', @n, ' AS Id, `', @n, '` AS Name, IFNULL(Abbreviation, '''') AS Abbreviation, 1 AS Level, IsInactive, ',
+            'CAST(CONCAT(`', @n, '`, ''#'', LPAD(pk_', @n, ', 10, ''0'')) AS CHAR(2000)) AS SortPath FROM ', t,
+            ' WHERE IF(? IS NULL, IFNULL(ParentID, 0) = 0, ParentID = ?) ',
+            'UNION ALL SELECT c.pk_', @n, ', c.`', @n, '`, IFNULL(c.Abbreviation, ''''), tr.Level + 1, c.IsInactive, ',
+            'CONCAT(tr.SortPath, ''/'', c.`', @n, '`, ''#'', LPAD(c.pk_', @n, ', 10, ''0'')) FROM ', t, ' c JOIN tr ON c.ParentID = tr.Id AND c.pk_', @n, ' <> tr.Id) ',
+            'SELECT Id, Name, Abbreviation, Level, IsInactive FROM tr ORDER BY SortPath');
+        PREPARE st FROM @s; EXECUTE st USING @parent, @parent; DEALLOCATE PREPARE st;
     END IF;
 END$$
 

@@ -139,10 +139,17 @@ CREATE TABLE DispatchRefresh (
 
 DELIMITER $$
 
--- Runs the SQL text the program builds (T-SQL, translated by the SQL Server stand-in).
+-- Runs the SQL text the program builds (T-SQL, translated by the SQL Server stand-in). The text
+-- uses the dispatch database's two table functions, which MariaDB has no form for; they stand here
+-- as the derived tables they return:
+--   fn_Split('1,2', ',')               -> the items of the list (column item)
+--   fn_GroupUserList_ByGroup2('1,2')   -> the user members of the groups (fk_User, fk_Group)
 CREATE PROCEDURE Dispatch_V2_Master_SQL_Engine_Select(IN strSQL LONGTEXT) COMMENT 'tsql:strSQL'
 BEGIN
-    SET @dispatch_sql = strSQL;
+    SET @dispatch_sql = REGEXP_REPLACE(strSQL, 'fn_Split\\(\'([^\']*)\',\\s*\'[^\']*\'\\)',
+        '(SELECT j.item FROM JSON_TABLE(CONCAT(\'["\', REPLACE(\'\\1\', \',\', \'","\'), \'"]\'), \'$[*]\' COLUMNS (item VARCHAR(100) PATH \'$\')) j) AS fn_Split_items');
+    SET @dispatch_sql = REGEXP_REPLACE(@dispatch_sql, 'fn_GroupUserList_ByGroup2\\(\'([^\']*)\'\\)',
+        '(SELECT gm.fk_Member AS fk_User, gm.fk_Group FROM GroupMember gm WHERE gm.IsGroup = 0 AND FIND_IN_SET(gm.fk_Group, \'\\1\'))');
     PREPARE dispatch_stmt FROM @dispatch_sql;
     EXECUTE dispatch_stmt;
     DEALLOCATE PREPARE dispatch_stmt;

@@ -129,3 +129,93 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- Flat lookup tables (AddEditLookup.aspx?TableName=<Name>): <Name>(pk_<Name>, <Name>, Abbreviation, IsInactive),
+-- as 005's DropDownListGet reads them. AccessLevel also has a colour.
+CREATE TABLE AccessLevel (
+  pk_AccessLevel INT AUTO_INCREMENT PRIMARY KEY,
+  AccessLevel VARCHAR(50) NOT NULL,
+  Abbreviation VARCHAR(10) NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0,
+  ColorCode VARCHAR(50) NULL
+);
+INSERT INTO AccessLevel (AccessLevel, Abbreviation, ColorCode) VALUES ('Public', 'PUB', '#00a000'), ('Restricted', 'RES', '#d00000');
+
+DELIMITER //
+
+-- The rows of one lookup table: key, name, abbreviation, inactive flag (4th column), colour (AccessLevel) or NULL.
+CREATE PROCEDURE DictionaryItemsList(IN tableName VARCHAR(50))
+BEGIN
+  IF tableName REGEXP '^[A-Za-z0-9_]+$' AND EXISTS (SELECT 1 FROM information_schema.TABLES i
+      WHERE i.TABLE_SCHEMA = DATABASE() AND i.TABLE_NAME = tableName) THEN
+    SET @dictionarySql = CONCAT('SELECT `pk_', tableName, '` AS pk_Item, `', tableName, '` AS Item, Abbreviation, IsInactive AS IsInActive, ',
+      IF(EXISTS (SELECT 1 FROM information_schema.COLUMNS c WHERE c.TABLE_SCHEMA = DATABASE() AND c.TABLE_NAME = tableName AND c.COLUMN_NAME = 'ColorCode'),
+         'ColorCode', 'NULL AS ColorCode'),
+      ' FROM `', tableName, '` ORDER BY `', tableName, '`');
+    PREPARE dictionaryStatement FROM @dictionarySql;
+    EXECUTE dictionaryStatement;
+    DEALLOCATE PREPARE dictionaryStatement;
+  END IF;
+END //
+
+CREATE PROCEDURE DictionaryInsert(IN fk_User INT, IN tableName VARCHAR(50), IN Item VARCHAR(50), IN abbreviation VARCHAR(10), IN ColorCode VARCHAR(50))
+BEGIN
+  IF tableName REGEXP '^[A-Za-z0-9_]+$' THEN
+    SET @dictionaryItem = Item, @dictionaryAbbreviation = abbreviation, @dictionaryColor = ColorCode;
+    IF tableName = 'AccessLevel' THEN
+      SET @dictionarySql = 'INSERT INTO AccessLevel (AccessLevel, Abbreviation, ColorCode) VALUES (?, ?, ?)';
+      PREPARE dictionaryStatement FROM @dictionarySql;
+      EXECUTE dictionaryStatement USING @dictionaryItem, @dictionaryAbbreviation, @dictionaryColor;
+    ELSE
+      SET @dictionarySql = CONCAT('INSERT INTO `', tableName, '` (`', tableName, '`, Abbreviation) VALUES (?, ?)');
+      PREPARE dictionaryStatement FROM @dictionarySql;
+      EXECUTE dictionaryStatement USING @dictionaryItem, @dictionaryAbbreviation;
+    END IF;
+    DEALLOCATE PREPARE dictionaryStatement;
+  END IF;
+END //
+
+CREATE PROCEDURE DictionaryUpdate(IN fk_User INT, IN tableName VARCHAR(50), IN fk_Item INT, IN Item VARCHAR(50), IN abbreviation VARCHAR(10),
+                                  IN IsInActive BOOLEAN, IN ColorCode VARCHAR(50))
+BEGIN
+  IF tableName REGEXP '^[A-Za-z0-9_]+$' THEN
+    SET @dictionaryItem = Item, @dictionaryAbbreviation = abbreviation, @dictionaryInactive = IsInActive,
+        @dictionaryColor = ColorCode, @dictionaryKey = fk_Item;
+    IF tableName = 'AccessLevel' THEN
+      SET @dictionarySql = 'UPDATE AccessLevel SET AccessLevel = ?, Abbreviation = ?, IsInactive = ?, ColorCode = ? WHERE pk_AccessLevel = ?';
+      PREPARE dictionaryStatement FROM @dictionarySql;
+      EXECUTE dictionaryStatement USING @dictionaryItem, @dictionaryAbbreviation, @dictionaryInactive, @dictionaryColor, @dictionaryKey;
+    ELSE
+      SET @dictionarySql = CONCAT('UPDATE `', tableName, '` SET `', tableName, '` = ?, Abbreviation = ?, IsInactive = ? WHERE `pk_', tableName, '` = ?');
+      PREPARE dictionaryStatement FROM @dictionarySql;
+      EXECUTE dictionaryStatement USING @dictionaryItem, @dictionaryAbbreviation, @dictionaryInactive, @dictionaryKey;
+    END IF;
+    DEALLOCATE PREPARE dictionaryStatement;
+  END IF;
+END //
+
+DELIMITER ;
+
+-- A user's tasks and their notes (TaskNotes.aspx?id=<pk_Task>&isEdit=1, the Tasks menu count).
+CREATE TABLE Task (
+  pk_Task INT AUTO_INCREMENT PRIMARY KEY,
+  fk_User INT NOT NULL,
+  Task VARCHAR(200) NOT NULL,
+  Notes TEXT NULL,
+  IsComplete BOOLEAN NOT NULL DEFAULT 0,
+  RecordDate DATETIME(3) NOT NULL DEFAULT CURRENT_TIMESTAMP(3)
+);
+
+DELIMITER //
+
+CREATE PROCEDURE TaskNotesGet(IN pk_Task INT)
+BEGIN
+  SELECT t.Notes FROM Task t WHERE t.pk_Task = pk_Task;
+END //
+
+CREATE PROCEDURE TaskUpdateNotes(IN pk_Task INT, IN Notes TEXT)
+BEGIN
+  UPDATE Task t SET t.Notes = Notes WHERE t.pk_Task = pk_Task;
+END //
+
+DELIMITER ;

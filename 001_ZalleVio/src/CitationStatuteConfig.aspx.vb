@@ -61,7 +61,7 @@ Public Class CitationStatuteConfig
             lblCurrentStatutes.Text = String.Empty
         Else
             lblCurrentStatutes.Text = "No Statutes on record"
-            rptrStatutes.DataSource = Nothing
+            rptrStatutes.DataSource = New DataTable ' an empty source: Mono's DataList keeps no item count across postbacks after binding Nothing
             rptrStatutes.DataBind()
         End If
         reader.Close()

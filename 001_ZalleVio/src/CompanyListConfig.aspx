@@ -17,7 +17,7 @@
   <asp:DataList ID="rptrCompanies" runat="server" />
   <asp:Label ID="lblCurrentCompanies" runat="server" />
   <asp:Panel ID="pnlCompanies" runat="server" />
-  <asp:Label ID="Title" runat="server" />
+  
   <asp:Button ID="btnAddCompany" runat="server" />
   <asp:Button ID="btnCancelAddCompany" runat="server" />
 </form>

@@ -58,7 +58,7 @@ Public Class CompanyListConfig
             lblCurrentCompanies.Text = "No companies on record"
             ' Binding Nothing empties the list, so rows left over from before the last delete are
             ' not shown.
-            rptrCompanies.DataSource = Nothing
+            rptrCompanies.DataSource = New DataTable ' an empty source: Mono's DataList keeps no item count across postbacks after binding Nothing
             rptrCompanies.DataBind()
         End If
         objReader.Close()

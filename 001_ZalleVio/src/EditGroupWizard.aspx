@@ -81,7 +81,7 @@
   <asp:Panel ID="pnlPickGroup" runat="server" />
   <asp:Label ID="lblSelectAUser" runat="server" />
   <asp:Label ID="lblNoResults" runat="server" />
-  <asp:Label ID="Title" runat="server" />
+  
   <asp:Label ID="Label2" runat="server" />
   <asp:Panel ID="PnlAssignUsers" runat="server" />
   <asp:Panel ID="PnlAssignGroups" runat="server" />

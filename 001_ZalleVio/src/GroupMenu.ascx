@@ -1,2 +1,2 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="GroupMenu.ascx.vb" Inherits="ZalleVio.GroupMenu" %>
-  <asp:Label ID="Label1" runat="server" />
+<div class="GroupMenu"><asp:Label ID="Label1" runat="server" /></div>

@@ -89,7 +89,7 @@ Public Class GroupMenu
         cmd_MemberList.Parameters("@fk_User").Value = 101
         cmd_MemberList.Parameters("@fk_Group").Value = _groupid
 
-        GMenu = "<a style='width:100%;height:100%;' Class='Menu' href='GroupMemberassignment.aspx?groupid=" & _groupid & "'>Add/Remove User</a>"
+        GMenu &= "<a style='width:100%;height:100%;' Class='Menu' href='GroupMemberassignment.aspx?groupid=" & _groupid & "'>Add/Remove User</a>"
         cn_Inner.Open()
         ' CloseConnection makes closing this reader also close cn_Inner. That is why the
         ' connection can be opened again for the roles.
@@ -99,16 +99,16 @@ Public Class GroupMenu
             ' Column 2 is read as a flag that bolds the member's name. Column 0 is the member id
             ' placed in the link.
             If v_MemberdDataReader.Item(2) = True Then
-                GMenu = "<a style='width:100%;height:100%;' Class='Menu' href='GroupUser.aspx?groupid=" & _groupid & "&groupmember=" & v_MemberdDataReader.Item(0) & "'><b>" & v_UserName & "</b></a>"
+                GMenu &= "<a style='width:100%;height:100%;' Class='Menu' href='GroupUser.aspx?groupid=" & _groupid & "&groupmember=" & v_MemberdDataReader.Item(0) & "'><b>" & v_UserName & "</b></a>"
 
             Else
-                GMenu = "<a style='width:100%;height:100%;' Class='Menu' href='GroupUser.aspx?groupid=" & _groupid & "&groupmember=" & v_MemberdDataReader.Item(0) & "'>" & v_UserName & "</a>"
+                GMenu &= "<a style='width:100%;height:100%;' Class='Menu' href='GroupUser.aspx?groupid=" & _groupid & "&groupmember=" & v_MemberdDataReader.Item(0) & "'>" & v_UserName & "</a>"
             End If
         End While
         v_MemberdDataReader.Close()
         'Add SubMenu startup page for Modules.
 
-        GMenu = "<a style='width:100%;height:100%;' Class='Menu' href='GroupRoles.aspx?groupid=" & GroupID & "'>Group Modules</a>"
+        GMenu &= "<a style='width:100%;height:100%;' Class='Menu' href='GroupRoles.aspx?groupid=" & GroupID & "'>Group Modules</a>"
 
         'Get ROLES for GROUP
         cmd_RoleList.Parameters("@fk_User").Value = 101
@@ -118,11 +118,11 @@ Public Class GroupMenu
         v_rolesDatareader = cmd_RoleList.ExecuteReader(CommandBehavior.CloseConnection)
         While v_rolesDatareader.Read
             v_UserName = v_rolesDatareader.Item(1).ToString
-            GMenu = "<a style='width:100%;height:100%;' Class='Menu' href='GroupModules.aspx?groupid=" & _groupid & "&roleid=" & v_rolesDatareader.Item(0) & "'>" & v_UserName & "</a>"
+            GMenu &= "<a style='width:100%;height:100%;' Class='Menu' href='GroupModules.aspx?groupid=" & _groupid & "&roleid=" & v_rolesDatareader.Item(0) & "'>" & v_UserName & "</a>"
         End While
         v_rolesDatareader.Close()
-        GMenu = ""
-        GMenu = "<a style='width:100%;height:100%;' Class='Menu' href='javascript: window.close()'>Return</a>"
+        GMenu &= "<a style='width:100%;height:100%;' Class='Menu' href='javascript: window.close()'>Return</a>"
+        Label1.Text = GMenu
 
         ' The postback script is registered only on postbacks. Its fixed key makes several copies
         ' of this control on one page share one block.

@@ -10,7 +10,7 @@
   <asp:Panel ID="pnlLocations" runat="server" />
   <asp:Label ID="lblCurrentGroup" runat="server" />
   <jn:ZENMERELDropDown ID="ddGroupType" runat="server" />
-  <asp:Label ID="Title" runat="server" />
+  
   <jn:ZENMERELDropDown ID="ddPropertyLocations" runat="server" />
   <asp:Button ID="btnAddGo" runat="server" />
 </form>

@@ -72,7 +72,7 @@ Public Class GroupPropertyLocationConfig
 
             lblCurrentLocationsForGroup.Text = "No locations on record"
             ' Binding Nothing clears the items left over from the previous group.
-            rptrLocations.DataSource = Nothing
+            rptrLocations.DataSource = New DataTable ' an empty source: Mono's DataList keeps no item count across postbacks after binding Nothing
             rptrLocations.DataBind()
 
         End If

@@ -10,7 +10,7 @@
   <asp:Label ID="lblCurrentLocation" runat="server" />
   <asp:Panel ID="pnlLocationInput" runat="server" />
   <asp:Panel ID="pnlLocationSelection" runat="server" />
-  <asp:Label ID="Title" runat="server" />
+  
   <jn:ZENMERELTextBox ID="tbCity" runat="server" />
   <asp:Button ID="btnUpdate" runat="server" />
   <jn:ZENMERELTextBox ID="tbState" runat="server" />

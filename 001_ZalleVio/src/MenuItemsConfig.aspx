@@ -5,7 +5,7 @@
 <head runat="server"><title>MenuItemsConfig</title></head>
 <body>
 <form id="Form1" runat="server">
-  <asp:Label ID="Title" runat="server" />
+  
   <jn:ZENMERELDropDown ID="ddlModule" runat="server" />
   <asp:Button ID="btnReset" runat="server" />
   <asp:Button ID="btnUpdate" runat="server" />

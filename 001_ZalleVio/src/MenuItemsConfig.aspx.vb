@@ -115,7 +115,7 @@ Public Class MenuItemsConfig
                 btnReset.Visible = True
 
             Else
-                dlMenuItems.DataSource = Nothing
+                dlMenuItems.DataSource = New DataTable ' an empty source: Mono's DataList keeps no item count across postbacks after binding Nothing
                 dlMenuItems.DataBind()
 
                 btnUpdate.Visible = False

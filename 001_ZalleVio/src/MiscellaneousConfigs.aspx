@@ -3,13 +3,18 @@
 <%@ Register Src="WebFormTemplate.ascx" TagName="WebFormTemplate" TagPrefix="zv" %>
 <!DOCTYPE html>
 <html>
-<head runat="server"><title>MiscellaneousConfigs</title></head>
+<head runat="server"><title>Configuration</title></head>
 <body>
 <form id="Form1" runat="server">
-  <asp:Label ID="Title" runat="server" />
-  <jn:CESIvistazo ID="ZENMERELVistazo1" runat="server" />
-  <asp:DataList ID="ReportResultRepeater" runat="server" />
   <zv:WebFormTemplate ID="WebFormTemplate1" runat="server" />
+  <b>Configuration</b>
+  <jn:CESIvistazo ID="ZENMERELVistazo1" runat="server" />
+  <asp:DataList ID="ReportResultRepeater" runat="server">
+    <ItemTemplate>
+      <asp:HyperLink ID="lnkPage" runat="server" />
+      <asp:Label ID="lblDesc" runat="server" />
+    </ItemTemplate>
+  </asp:DataList>
 </form>
 </body>
 </html>

@@ -6,7 +6,7 @@
 <head runat="server"><title>ModuleAuthentication</title></head>
 <body>
 <form id="Form1" runat="server">
-  <asp:Label ID="Title" runat="server" />
+  
   <rad:RadAjaxPanel ID="AjaxPanel1" runat="server" />
   <rad:AjaxLoadingPanel ID="AjaxLoadingPanel" runat="server" />
   <asp:Image ID="imgPersonInfoLoading" runat="server" />

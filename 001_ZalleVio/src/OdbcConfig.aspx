@@ -16,7 +16,7 @@
   <asp:Label ID="lblNotes" runat="server" />
   <asp:Panel ID="pnlQueryConfig" runat="server" />
   <asp:Button ID="btnViewQuery" runat="server" />
-  <asp:Label ID="Title" runat="server" />
+  
   <jn:ZENMERELDropDown ID="ddQueryTypes" runat="server" />
 </form>
 </body>

@@ -8,7 +8,7 @@
   <asp:Button ID="btnReset" runat="server" />
   <asp:DataList ID="dlSubModules" runat="server" />
   <asp:Panel ID="PagePanel" runat="server" />
-  <asp:Label ID="Title" runat="server" />
+  
 </form>
 </body>
 </html>

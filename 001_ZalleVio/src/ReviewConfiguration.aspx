@@ -16,7 +16,7 @@
   <jn:CESIvistazo ID="CESIvistazo1" runat="server" />
   <asp:Button ID="btnSubmitNewItem" runat="server" />
   <asp:Panel ID="Panel1" runat="server" />
-  <asp:Label ID="Title" runat="server" />
+  
   <asp:Panel ID="pnlReviewLevels" runat="server" />
   <asp:Button ID="Button1" runat="server" />
   <asp:Button ID="btnTolbGroups" runat="server" />

@@ -1,6 +1,6 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="ZENMERELMessageBox.ascx.vb" Inherits="ZalleVio.ZENMERELMessageBox" %>
   <div id="DivX1" runat="server"></div>
-  <asp:Label ID="Title" runat="server" />
+  
   <div id="Iframe1" runat="server"></div>
   <asp:Button ID="Button4" runat="server" />
   <asp:Button ID="Button3" runat="server" />

@@ -14,8 +14,7 @@
      <a href="Themes.aspx?themeid=1" target="content">Day theme</a><br />
      <a href="Themes.aspx?themeid=2" target="content">Night theme</a><br />
      <a href="AddEditQuickNotes.aspx?TableName=DailyEvent" target="content">Quick notes</a><br />
-     <a href="AddEditLookup.aspx?TableName=AccessLevel" target="content">Lookup: race</a><br />
-     <a href="PasswordChangeContainer.aspx" target="_top">Change password</a><br />
+     <a href="AddEditLookup.aspx?TableName=AccessLevel" target="content">Lookup: access levels</a><br />
      <a href="VersionPopUp.aspx" target="content">Version</a></p>
   <p><b>Administration</b><br />
      <a href="Admin/MiscellaneousConfigs.aspx" target="content">Configuration</a><br />

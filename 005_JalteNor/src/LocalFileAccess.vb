@@ -18,14 +18,14 @@ Public Class LocalFileAccess
         'if we are running as an application get the application directory
         Dim strDataFolderPath As String = ""
         Dim strFolderPath As String = AppDomain.CurrentDomain.BaseDirectory.ToString.ToUpper
-        Dim dir As New System.IO.DirectoryInfo(Replace(System.AppDomain.CurrentDomain.BaseDirectory.ToUpper, "ZALLEVIO", "JALVEZO"))
+        Dim dir As New System.IO.DirectoryInfo(Replace(System.AppDomain.CurrentDomain.BaseDirectory, "ZALLEVIO", "JalveZo", 1, -1, CompareMethod.Text))
         If strFolderPath.IndexOf("ZALLEVIO") <> -1 Then
             Dim intIndex As Integer = strFolderPath.IndexOf("ZALLEVIO")
             strFolderPath = AppDomain.CurrentDomain.BaseDirectory.Remove(intIndex, 19)
             strFolderPath = strFolderPath.Insert(intIndex, "JalveZo")
             dir = New System.IO.DirectoryInfo(strFolderPath)
         Else
-            dir = New System.IO.DirectoryInfo(Replace(System.AppDomain.CurrentDomain.BaseDirectory.ToUpper, "ZALLEVIO", "JALVEZO"))
+            dir = New System.IO.DirectoryInfo(Replace(System.AppDomain.CurrentDomain.BaseDirectory, "ZALLEVIO", "JalveZo", 1, -1, CompareMethod.Text))
         End If
         Dim folders() As System.IO.DirectoryInfo = dir.GetDirectories()
         For i As Integer = 0 To folders.Length - 1
@@ -48,8 +48,8 @@ Public Class LocalFileAccess
         Dim Key() As Byte = UE.GetBytes(ImageDecoder.d40e3())
         Dim DE As ICryptoTransform = RM.CreateDecryptor(Key, Key)
 
-        If File.Exists(strFolderPath & "\" & filename) Then
-            Dim FS As New FileStream(strFolderPath & "\" & filename, FileMode.Open, FileAccess.Read)
+        If File.Exists(strFolderPath & "/" & filename) Then
+            Dim FS As New FileStream(strFolderPath & "/" & filename, FileMode.Open, FileAccess.Read)
             Dim CS As New CryptoStream(FS, DE, CryptoStreamMode.Read)
 
             filelength = FS.Length
@@ -63,8 +63,8 @@ Public Class LocalFileAccess
         Else
             filename = "11111111-1111-1111-1111-111111111111.jpg"
 
-            If File.Exists(strFolderPath & "\" & filename) Then
-                Dim FS As New FileStream(strFolderPath & "\" & filename, FileMode.Open, FileAccess.Read)
+            If File.Exists(strFolderPath & "/" & filename) Then
+                Dim FS As New FileStream(strFolderPath & "/" & filename, FileMode.Open, FileAccess.Read)
                 Dim CS As New CryptoStream(FS, DE, CryptoStreamMode.Read)
 
                 filelength = FS.Length
@@ -189,12 +189,12 @@ Public Class LocalFileAccess
     Public Function GetEncryptedFilePath(ByVal filename As String, ByRef filelength As Integer) As String Implements DocumentManager.GetEncryptedFilePath
         Dim strFolderPath As String = FindDataFolderPath() + _path
 
-        If File.Exists(strFolderPath & "\" & filename) Then
-            Return strFolderPath & "\" & filename
+        If File.Exists(strFolderPath & "/" & filename) Then
+            Return strFolderPath & "/" & filename
         Else
             filename = "11111111-1111-1111-1111-111111111111.jpg"
 
-            Return strFolderPath & "\" & filename
+            Return strFolderPath & "/" & filename
         End If
     End Function
 

@@ -147,7 +147,7 @@ Public Class ZENMERELDropDown
     ''' DropDownListGet.
     ''' </summary>
     Protected Overridable Function GetData() As DataTable
-        Dim conn As New SqlConnection(CStr(Page.Application("SQLConnectionString")))
+        Dim conn As New SqlConnection(CStr(HttpContext.Current.Application("SQLConnectionString")))
         Dim cmd As New SqlCommand
         Dim result As New DataTable
 

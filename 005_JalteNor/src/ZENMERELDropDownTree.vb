@@ -24,7 +24,7 @@ Public Class ZENMERELDropDownTree
     End Property
 
     Protected Overrides Function GetData() As DataTable
-        Dim conn As New SqlConnection(CStr(Page.Application("SQLConnectionString")))
+        Dim conn As New SqlConnection(CStr(HttpContext.Current.Application("SQLConnectionString")))
         Dim cmd As New SqlCommand("dbo.[HierarchicalTableList2]", conn)
         Dim dr As SqlDataReader
         Dim result As New DataTable

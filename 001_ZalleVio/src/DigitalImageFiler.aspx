@@ -1,0 +1,1 @@
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="DigitalImageFiler.aspx.vb" Inherits="ZalleVio.DigitalImageFiler" %>

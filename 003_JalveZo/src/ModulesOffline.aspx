@@ -1,0 +1,14 @@
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="ModulesOffline.aspx.vb" Inherits="JalveZo.ModulesOffline" %>
+<!DOCTYPE html>
+<html>
+<head runat="server">
+  <title>ModulesOffline</title>
+</head>
+<body>
+<form id="form1" runat="server">
+  <input type="hidden" id="hdnXML" runat="server" />
+  <iframe id="iframeReport" runat="server" style="width:100%;height:90vh;border:0"></iframe>
+  <asp:Image ID="imgLoading" runat="server" Visible="false" />
+</form>
+</body>
+</html>
