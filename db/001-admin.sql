@@ -62,6 +62,96 @@ CREATE TABLE HierarchicalTable (
 );
 INSERT INTO HierarchicalTable (TableName) VALUES ('Location'), ('Agency');
 
+-- Tables of the other configuration pages: linked search servers, report sub-module names, ODBC
+-- queries, menu items, group property locations, location street addresses.
+CREATE TABLE DatabaseServer (
+    pk_DatabaseServer INT AUTO_INCREMENT PRIMARY KEY,
+    EnableSearch BOOLEAN NOT NULL DEFAULT 0,
+    AliasName VARCHAR(100) NULL,
+    Name VARCHAR(100) NOT NULL,
+    `Database` VARCHAR(100) NOT NULL,
+    Authentication BOOLEAN NOT NULL DEFAULT 0,
+    UserName VARCHAR(100) NULL,
+    Password VARCHAR(100) NULL,
+    RecordDate DATETIME(3) NOT NULL DEFAULT CURRENT_TIMESTAMP(3)
+);
+
+CREATE TABLE SubReportType (
+    pk_SubReportType INT PRIMARY KEY,
+    SubReportType VARCHAR(100) NOT NULL,
+    CustomLabel VARCHAR(100) NULL
+);
+
+CREATE TABLE OdbcQueryType (
+    pk_OdbcQueryType INT PRIMARY KEY,
+    OdbcQueryType VARCHAR(100) NOT NULL,
+    Notes VARCHAR(500) NOT NULL DEFAULT '',
+    DSN VARCHAR(100) NOT NULL DEFAULT '',
+    UserName VARCHAR(100) NOT NULL DEFAULT '',
+    Password VARCHAR(100) NOT NULL DEFAULT '',
+    IsActive BOOLEAN NOT NULL DEFAULT 0
+);
+
+CREATE TABLE MenuItemConfig (
+    pk_MenuItemConfig INT AUTO_INCREMENT PRIMARY KEY,
+    fk_FieldDefModule INT NOT NULL,
+    MenuItem VARCHAR(100) NOT NULL,
+    CustomLabel VARCHAR(100) NULL,
+    IsVisible BOOLEAN NOT NULL DEFAULT 1
+);
+
+CREATE TABLE h_PropertyLocation (
+    pk_PropertyLocation INT AUTO_INCREMENT PRIMARY KEY,
+    PropertyLocation VARCHAR(200) NOT NULL,
+    Abbreviation VARCHAR(10) NULL,
+    FullString VARCHAR(1000) NULL,
+    ParentID INT NULL,
+    IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO HierarchicalTable (TableName) VALUES ('PropertyLocation');
+
+CREATE TABLE GroupPropertyLocation (
+    pk_GroupPropertyLocation INT AUTO_INCREMENT PRIMARY KEY,
+    fk_Group INT NOT NULL,
+    fk_PropertyLocation INT NOT NULL
+);
+
+CREATE TABLE LocationAddress (
+    fk_Location INT PRIMARY KEY,
+    City VARCHAR(50) NULL, State VARCHAR(50) NULL, Zip VARCHAR(20) NULL, Phone VARCHAR(30) NULL, Fax VARCHAR(30) NULL,
+    Email VARCHAR(100) NULL, StreetNumber VARCHAR(20) NULL, Direction INT NULL, StreetName VARCHAR(100) NULL,
+    StreetType INT NULL, Appartment VARCHAR(20) NULL, isCaseReport BOOLEAN NULL, isDispatchCall BOOLEAN NULL
+);
+
+-- A dispatch report waiting to be shown once (CrystalReportDispatch reads and deletes it by ID).
+CREATE TABLE DispatchMasterSQLEngineSelect (
+    ID CHAR(36) PRIMARY KEY,
+    SQLText LONGTEXT NOT NULL,
+    CrystalFileName VARCHAR(200) NOT NULL,
+    Agencies_Show VARCHAR(5) NOT NULL DEFAULT 'False',
+    Confidential_Show VARCHAR(5) NOT NULL DEFAULT 'False',
+    Contacts_Show VARCHAR(5) NOT NULL DEFAULT 'False',
+    Graphs_Show VARCHAR(5) NOT NULL DEFAULT 'False',
+    Officers_Show VARCHAR(5) NOT NULL DEFAULT 'False',
+    Vehicles_Show VARCHAR(5) NOT NULL DEFAULT 'False',
+    AdvancedNotes_Show VARCHAR(5) NOT NULL DEFAULT 'False'
+);
+
+-- Review levels of a group (ReviewConfiguration, EditGroupWizard) and the users who review at each.
+CREATE TABLE ReviewGroupLevel (
+    fk_Group INT NOT NULL,
+    ReviewLevel INT NOT NULL,
+    LevelName VARCHAR(50) NULL,
+    PRIMARY KEY (fk_Group, ReviewLevel)
+);
+
+CREATE TABLE Reviewer (
+    fk_Group INT NOT NULL,
+    ReviewLevel INT NOT NULL,
+    fk_User INT NOT NULL,
+    PRIMARY KEY (fk_Group, ReviewLevel, fk_User)
+);
+
 DELIMITER $$
 
 -- Settings -----------------------------------------------------------------------------------------
@@ -122,19 +212,28 @@ BEGIN
 END$$
 
 -- Members of groups: a user (IsGroup 0) or a group (IsGroup 1), named as the lists show them.
+-- ReturnUsers: none for both kinds, 1 for the users only, 0 for the groups only.
 
 CREATE PROCEDURE GroupMemberList(IN fk_User INT, IN fk_Group INT, IN ReturnUsers BOOLEAN)
 BEGIN
-    SELECT m.pk_GroupMember,
-           CASE WHEN m.IsGroup = 1 THEN g.`Group`
-                ELSE COALESCE(NULLIF(CONCAT_WS(', ', p.LastName, p.FirstName), ''), u.`User`) END AS Member,
-           m.IsGroup, m.fk_Member
-      FROM GroupMember m
-      LEFT JOIN `User` u ON m.IsGroup = 0 AND u.pk_User = m.fk_Member
-      LEFT JOIN Person p ON p.pk_Person = u.fk_Person
-      LEFT JOIN `Group` g ON m.IsGroup = 1 AND g.pk_Group = m.fk_Member
-     WHERE m.fk_Group = fk_Group AND (IFNULL(ReturnUsers, 0) = 0 OR m.IsGroup = 0)
-     ORDER BY m.IsGroup DESC, Member;
+    IF ReturnUsers = 1 THEN
+        -- The users of the group only, as the review pages read them: (member, fk_User, Name).
+        SELECT m.pk_GroupMember, m.fk_Member AS fk_User,
+               COALESCE(NULLIF(CONCAT_WS(', ', p.LastName, p.FirstName), ''), u.`User`) AS Name
+          FROM GroupMember m JOIN `User` u ON u.pk_User = m.fk_Member LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+         WHERE m.fk_Group = fk_Group AND m.IsGroup = 0 ORDER BY Name;
+    ELSE
+        SELECT m.pk_GroupMember,
+               CASE WHEN m.IsGroup = 1 THEN g.`Group`
+                    ELSE COALESCE(NULLIF(CONCAT_WS(', ', p.LastName, p.FirstName), ''), u.`User`) END AS Member,
+               m.IsGroup, m.fk_Member
+          FROM GroupMember m
+          LEFT JOIN `User` u ON m.IsGroup = 0 AND u.pk_User = m.fk_Member
+          LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+          LEFT JOIN `Group` g ON m.IsGroup = 1 AND g.pk_Group = m.fk_Member
+         WHERE m.fk_Group = fk_Group AND (ReturnUsers IS NULL OR m.IsGroup = 1)
+         ORDER BY m.IsGroup DESC, Member;
+    END IF;
 END$$
 
 CREATE PROCEDURE MemberNotInGroupList(IN fk_User INT, IN fk_Group INT, IN ReturnUsers BOOLEAN)
@@ -143,7 +242,7 @@ BEGIN
         SELECT u.pk_User AS fk_Member,
                COALESCE(NULLIF(CONCAT_WS(', ', p.LastName, p.FirstName), ''), u.`User`) AS Member, 0 AS IsGroup
           FROM `User` u LEFT JOIN Person p ON p.pk_Person = u.fk_Person
-         WHERE u.IsInactive = 0
+         WHERE u.IsInactive = 0 AND IFNULL(ReturnUsers, 1) = 1
            AND NOT EXISTS (SELECT 1 FROM GroupMember m WHERE m.fk_Group = fk_Group AND m.IsGroup = 0 AND m.fk_Member = u.pk_User)
         UNION ALL
         SELECT g.pk_Group, g.`Group`, 1
@@ -385,11 +484,12 @@ BEGIN
      WHERE IsEditable IS NULL OR t.IsEditable = IsEditable ORDER BY t.TableName;
 END$$
 
+-- In the order the items were added: Add Root selects the row after the last one shown.
 CREATE PROCEDURE HierachicalTableItemList(IN fk_user INT, IN tablename VARCHAR(50))
 BEGIN
     IF EXISTS (SELECT 1 FROM HierarchicalTable t WHERE t.TableName = tablename) THEN
         SET @s = CONCAT('SELECT pk_', tablename, ' AS ID, `', tablename, '` AS Name, Abbreviation, FullString, ParentID FROM h_',
-                        tablename, ' WHERE IsInactive = 0 ORDER BY FullString');
+                        tablename, ' WHERE IsInactive = 0 ORDER BY pk_', tablename);
         PREPARE st FROM @s; EXECUTE st; DEALLOCATE PREPARE st;
     END IF;
 END$$
@@ -449,6 +549,255 @@ BEGIN
             'SELECT Id, Name, Abbreviation, Level, IsInactive FROM tr ORDER BY SortPath');
         PREPARE st FROM @s; EXECUTE st USING @parent, @parent; DEALLOCATE PREPARE st;
     END IF;
+END$$
+
+-- Trees of the tree controls (ZENMERELTree, AddEditNode): a level of h_<TableName> under ParentID
+-- (ParentItem in the first request of a tree; none or 0: the top level), each row with its number
+-- of children.
+CREATE PROCEDURE TreeLoadRootNodes(IN TableName VARCHAR(50), IN ParentID INT, IN ParentItem INT, IN UseTopLevel BOOLEAN)
+BEGIN
+    IF EXISTS (SELECT 1 FROM information_schema.TABLES i WHERE i.TABLE_SCHEMA = DATABASE() AND i.TABLE_NAME = CONCAT('h_', TableName)) THEN
+        SET @parent = NULLIF(COALESCE(ParentID, ParentItem), 0);
+        SET @s = CONCAT('SELECT t.pk_', TableName, ', t.`', TableName, '`, t.Abbreviation AS abbreviation, t.FullString, ',
+                        '(SELECT COUNT(*) FROM h_', TableName, ' c WHERE c.ParentID = t.pk_', TableName, ' AND c.IsInactive = 0) AS HasChildren ',
+                        'FROM h_', TableName, ' t WHERE t.IsInactive = 0 AND IF(? IS NULL, IFNULL(t.ParentID, 0) = 0, t.ParentID = ?) ',
+                        'ORDER BY t.`', TableName, '`');
+        PREPARE st FROM @s; EXECUTE st USING @parent, @parent; DEALLOCATE PREPARE st;
+    END IF;
+END$$
+
+CREATE PROCEDURE LocationGet(IN fk_location INT, IN TableName VARCHAR(50))
+BEGIN
+    SET @t = IFNULL(TableName, 'Location');
+    IF EXISTS (SELECT 1 FROM information_schema.TABLES i WHERE i.TABLE_SCHEMA = DATABASE() AND i.TABLE_NAME = CONCAT('h_', @t)) THEN
+        SET @id = fk_location;
+        SET @s = CONCAT('SELECT pk_', @t, ', `', @t, '`, FullString, Abbreviation FROM h_', @t, ' WHERE pk_', @t, ' = ?');
+        PREPARE st FROM @s; EXECUTE st USING @id; DEALLOCATE PREPARE st;
+    END IF;
+END$$
+
+CREATE PROCEDURE TreeGetItemByQuickCode(IN TableName VARCHAR(50), IN AbrvQuickCode VARCHAR(20))
+BEGIN
+    IF EXISTS (SELECT 1 FROM information_schema.TABLES i WHERE i.TABLE_SCHEMA = DATABASE() AND i.TABLE_NAME = CONCAT('h_', TableName)) THEN
+        SET @code = AbrvQuickCode;
+        SET @s = CONCAT('SELECT pk_', TableName, ', FullString FROM h_', TableName, ' WHERE IsInactive = 0 AND Abbreviation = ? LIMIT 1');
+        PREPARE st FROM @s; EXECUTE st USING @code; DEALLOCATE PREPARE st;
+    END IF;
+END$$
+
+CREATE PROCEDURE TreeAbbreviationExists(IN Abbr VARCHAR(20), IN TableName VARCHAR(50))
+BEGIN
+    IF EXISTS (SELECT 1 FROM information_schema.TABLES i WHERE i.TABLE_SCHEMA = DATABASE() AND i.TABLE_NAME = CONCAT('h_', TableName)) THEN
+        SET @code = Abbr;
+        SET @s = CONCAT('SELECT COUNT(*) FROM h_', TableName, ' WHERE IsInactive = 0 AND Abbreviation = ?');
+        PREPARE st FROM @s; EXECUTE st USING @code; DEALLOCATE PREPARE st;
+    END IF;
+END$$
+
+-- Review levels of a group and the reviewers of each level (ReviewConfiguration, EditGroupWizard).
+
+CREATE PROCEDURE ReviewGroupLevelCount(IN fk_Group INT)
+BEGIN
+    SELECT COUNT(*) FROM ReviewGroupLevel l WHERE l.fk_Group = fk_Group;
+END$$
+
+CREATE PROCEDURE ReviewGroupLevelsGet(IN fk_Group INT)
+BEGIN
+    SELECT l.ReviewLevel, l.LevelName FROM ReviewGroupLevel l WHERE l.fk_Group = fk_Group ORDER BY l.ReviewLevel;
+END$$
+
+CREATE PROCEDURE ReviewGroupLevelsClear(IN fk_Group INT)
+BEGIN
+    DELETE FROM ReviewGroupLevel WHERE ReviewGroupLevel.fk_Group = fk_Group;
+END$$
+
+CREATE PROCEDURE ReviewGroupLevelsInsert(IN ReviewLevel INT, IN fk_Group INT, IN LevelName VARCHAR(50))
+BEGIN
+    INSERT INTO ReviewGroupLevel (fk_Group, ReviewLevel, LevelName) VALUES (fk_Group, ReviewLevel, LevelName);
+END$$
+
+CREATE PROCEDURE ReviewersGet(IN fk_Group INT)
+BEGIN
+    SELECT r.ReviewLevel, r.fk_User, COALESCE(NULLIF(CONCAT_WS(', ', p.LastName, p.FirstName), ''), u.`User`) AS Name
+      FROM Reviewer r JOIN `User` u ON u.pk_User = r.fk_User LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+     WHERE r.fk_Group = fk_Group ORDER BY r.ReviewLevel, Name;
+END$$
+
+CREATE PROCEDURE ReviewersClear(IN fk_Group INT)
+BEGIN
+    DELETE FROM Reviewer WHERE Reviewer.fk_Group = fk_Group;
+END$$
+
+CREATE PROCEDURE ReviewersInsert(IN fk_Group INT, IN ReviewLevel INT, IN fk_User INT)
+BEGIN
+    INSERT INTO Reviewer (fk_Group, ReviewLevel, fk_User) VALUES (fk_Group, ReviewLevel, fk_User);
+END$$
+
+-- EditGroupWizard: a group takes the modules and review levels of another group.
+CREATE PROCEDURE GroupCopySettings(IN fk_User INT, IN fk_Group INT, IN fk_FromGroup INT)
+BEGIN
+    INSERT INTO GroupModule (fk_Group, fk_Module, IsReader, IsPrinter, IsWriter)
+    SELECT fk_Group, gm.fk_Module, gm.IsReader, gm.IsPrinter, gm.IsWriter FROM GroupModule gm
+     WHERE gm.fk_Group = fk_FromGroup
+       AND NOT EXISTS (SELECT 1 FROM GroupModule x WHERE x.fk_Group = fk_Group AND x.fk_Module = gm.fk_Module);
+    DELETE FROM ReviewGroupLevel WHERE ReviewGroupLevel.fk_Group = fk_Group;
+    INSERT INTO ReviewGroupLevel (fk_Group, ReviewLevel, LevelName)
+    SELECT fk_Group, l.ReviewLevel, l.LevelName FROM ReviewGroupLevel l WHERE l.fk_Group = fk_FromGroup;
+END$$
+
+-- EditGroupWizard: where the group's documents are kept (the table is db/005-controls.sql's).
+CREATE PROCEDURE GroupFileConfigurationUpdate(IN fk_User INT, IN fk_Group INT, IN FileAccessType INT, IN FileConfiguration VARCHAR(2000))
+BEGIN
+    INSERT INTO GroupFileConfiguration (fk_Group, FileAccessType, FileConfiguration) VALUES (fk_Group, FileAccessType, FileConfiguration)
+        ON DUPLICATE KEY UPDATE FileAccessType = VALUES(FileAccessType), FileConfiguration = VALUES(FileConfiguration);
+END$$
+
+-- Linked search servers (DatabaseServer). Test: the named database answers on this server.
+
+CREATE PROCEDURE DatabaseServer_GetList()
+BEGIN
+    SELECT d.pk_DatabaseServer, d.EnableSearch, d.AliasName, d.Name, d.`Database`, d.Authentication, d.UserName, d.Password
+      FROM DatabaseServer d ORDER BY d.AliasName;
+END$$
+
+CREATE PROCEDURE DatabaseServer_Insert(IN EnableSearch BOOLEAN, IN AliasName VARCHAR(100), IN Name VARCHAR(100), IN `Database` VARCHAR(100),
+                                       IN Authentication BOOLEAN, IN UserName VARCHAR(100), IN Password VARCHAR(100), IN RecordDate DATETIME)
+BEGIN
+    INSERT INTO DatabaseServer (EnableSearch, AliasName, Name, `Database`, Authentication, UserName, Password, RecordDate)
+    VALUES (IFNULL(EnableSearch, 0), AliasName, Name, `Database`, IFNULL(Authentication, 0), UserName, Password, IFNULL(RecordDate, NOW(3)));
+END$$
+
+CREATE PROCEDURE DatabaseServer_Update(IN pk_DatabaseServer INT, IN EnableSearch BOOLEAN, IN AliasName VARCHAR(100), IN Name VARCHAR(100),
+                                       IN `Database` VARCHAR(100), IN Authentication BOOLEAN, IN UserName VARCHAR(100), IN Password VARCHAR(100))
+BEGIN
+    UPDATE DatabaseServer d SET d.EnableSearch = IFNULL(EnableSearch, 0), d.AliasName = AliasName, d.Name = Name, d.`Database` = `Database`,
+           d.Authentication = IFNULL(Authentication, 0), d.UserName = UserName, d.Password = Password
+     WHERE d.pk_DatabaseServer = pk_DatabaseServer;
+END$$
+
+CREATE PROCEDURE DatabaseServer_Delete(IN pk_DatabaseServer INT)
+BEGIN
+    DELETE FROM DatabaseServer WHERE DatabaseServer.pk_DatabaseServer = pk_DatabaseServer;
+END$$
+
+CREATE PROCEDURE DatabaseServer_Test(IN Name VARCHAR(100), IN `Database` VARCHAR(100), IN UserName VARCHAR(100), IN Password VARCHAR(100), IN EnableSearch BOOLEAN)
+BEGIN
+    SELECT 1 FROM information_schema.SCHEMATA s WHERE s.SCHEMA_NAME = `Database`;
+END$$
+
+-- Names of the reports' sub-modules (ReportingSubModuleNameConfig).
+
+CREATE PROCEDURE SubReportTypeListAll()
+BEGIN
+    SELECT s.pk_SubReportType, s.SubReportType, IFNULL(s.CustomLabel, s.SubReportType) AS CustomLabel FROM SubReportType s ORDER BY s.SubReportType;
+END$$
+
+CREATE PROCEDURE SubReportTypeUpdate(IN fk_User INT, IN fk_SubReportType INT, IN CustomLabel VARCHAR(100))
+BEGIN
+    UPDATE SubReportType s SET s.CustomLabel = CustomLabel WHERE s.pk_SubReportType = fk_SubReportType;
+END$$
+
+-- ODBC queries against an outside data source (OdbcConfig).
+
+CREATE PROCEDURE OdbcQueryTypeList(IN fk_User INT)
+BEGIN
+    SELECT q.pk_OdbcQueryType, q.OdbcQueryType FROM OdbcQueryType q ORDER BY q.OdbcQueryType;
+END$$
+
+CREATE PROCEDURE OdbcQueryGet(IN fk_User INT, IN pk_OdbcQueryType INT)
+BEGIN
+    SELECT q.Notes, q.DSN, q.UserName, q.Password, q.IsActive FROM OdbcQueryType q WHERE q.pk_OdbcQueryType = pk_OdbcQueryType;
+END$$
+
+CREATE PROCEDURE OdbcQueryUpdate(IN fk_User INT, IN fk_OdbcQueryType INT, IN DSN VARCHAR(100), IN UserName VARCHAR(100),
+                                 IN Password VARCHAR(100), IN IsActive BOOLEAN)
+BEGIN
+    UPDATE OdbcQueryType q SET q.DSN = DSN, q.UserName = UserName, q.Password = Password, q.IsActive = IFNULL(IsActive, 0)
+     WHERE q.pk_OdbcQueryType = fk_OdbcQueryType;
+END$$
+
+-- Menu items per module (MenuItemsConfig).
+
+CREATE PROCEDURE GetModuleList(IN fk_Module INT)
+BEGIN
+    SELECT m.pk_Module, m.Module FROM Module m WHERE m.pk_Module <> 1 AND m.IsEnabled = 1 ORDER BY m.Module;
+END$$
+
+CREATE PROCEDURE GetMenuItems(IN ModuleId INT)
+BEGIN
+    SELECT i.pk_MenuItemConfig, i.IsVisible, IFNULL(i.CustomLabel, i.MenuItem) AS MenuItemDisplay, i.fk_FieldDefModule
+      FROM MenuItemConfig i WHERE i.fk_FieldDefModule = ModuleId ORDER BY i.pk_MenuItemConfig;
+END$$
+
+CREATE PROCEDURE MenuItemUpdate(IN Id INT, IN fk_User INT, IN IsVisible BOOLEAN, IN CustomLabel VARCHAR(100))
+BEGIN
+    UPDATE MenuItemConfig i SET i.IsVisible = IFNULL(IsVisible, 1), i.CustomLabel = NULLIF(CustomLabel, '') WHERE i.pk_MenuItemConfig = Id;
+END$$
+
+-- Where groups keep property (GroupPropertyLocationConfig): h_PropertyLocation items given to groups.
+
+CREATE PROCEDURE GroupsWithPropertyList(IN fk_User INT)
+BEGIN
+    SELECT g.pk_Group, g.`Group` FROM `Group` g
+     WHERE g.IsInactive = 0 AND EXISTS (SELECT 1 FROM GroupModule gm WHERE gm.fk_Group = g.pk_Group AND gm.fk_Module = 106)
+     ORDER BY g.`Group`;
+END$$
+
+CREATE PROCEDURE PropertyLocationNotInGroupList(IN fk_Group INT)
+BEGIN
+    SELECT p.pk_PropertyLocation, p.FullString FROM h_PropertyLocation p
+     WHERE p.IsInactive = 0
+       AND NOT EXISTS (SELECT 1 FROM GroupPropertyLocation x WHERE x.fk_Group = fk_Group AND x.fk_PropertyLocation = p.pk_PropertyLocation)
+     ORDER BY p.FullString;
+END$$
+
+CREATE PROCEDURE PropertyLocationByGroupList(IN fk_Group INT)
+BEGIN
+    SELECT p.pk_PropertyLocation, p.FullString, x.fk_Group, x.pk_GroupPropertyLocation
+      FROM GroupPropertyLocation x JOIN h_PropertyLocation p ON p.pk_PropertyLocation = x.fk_PropertyLocation
+     WHERE x.fk_Group = fk_Group ORDER BY p.FullString;
+END$$
+
+CREATE PROCEDURE GroupPropertyLocationInsert(IN fk_user INT, IN fk_Group INT, IN fk_Propertylocation INT)
+BEGIN
+    INSERT INTO GroupPropertyLocation (fk_Group, fk_PropertyLocation) VALUES (fk_Group, fk_Propertylocation);
+END$$
+
+CREATE PROCEDURE GroupPropertyLocationDelete(IN fk_user INT, IN fk_GroupPropertyLocation INT)
+BEGIN
+    DELETE FROM GroupPropertyLocation WHERE pk_GroupPropertyLocation = fk_GroupPropertyLocation;
+END$$
+
+-- Street addresses of locations (LocationAddressConfig).
+
+CREATE PROCEDURE LocationAddressGet(IN fk_User INT, IN fk_Location INT)
+BEGIN
+    SELECT a.* FROM LocationAddress a WHERE a.fk_Location = fk_Location;
+END$$
+
+CREATE PROCEDURE LocationAddressInsert(IN fk_User INT, IN fk_Location INT, IN City VARCHAR(50), IN State VARCHAR(50), IN Zip VARCHAR(20),
+                                       IN Phone VARCHAR(30), IN Fax VARCHAR(30), IN Email VARCHAR(100), IN StreetNumber VARCHAR(20),
+                                       IN Direction INT, IN StreetName VARCHAR(100), IN StreetType INT, IN Appartment VARCHAR(20),
+                                       IN isCaseReport BOOLEAN, IN isDispatchCall BOOLEAN)
+BEGIN
+    INSERT INTO LocationAddress (fk_Location, City, State, Zip, Phone, Fax, Email, StreetNumber, Direction, StreetName, StreetType, Appartment, isCaseReport, isDispatchCall)
+    VALUES (fk_Location, City, State, Zip, Phone, Fax, Email, StreetNumber, Direction, StreetName, StreetType, Appartment, isCaseReport, isDispatchCall);
+END$$
+
+CREATE PROCEDURE LocationAddressUpdate(IN fk_User INT, IN fk_Location INT, IN City VARCHAR(50), IN State VARCHAR(50), IN Zip VARCHAR(20),
+                                       IN Phone VARCHAR(30), IN Fax VARCHAR(30), IN Email VARCHAR(100), IN StreetNumber VARCHAR(20),
+                                       IN Direction INT, IN StreetName VARCHAR(100), IN StreetType INT, IN Appartment VARCHAR(20),
+                                       IN isCaseReport BOOLEAN, IN isDispatchCall BOOLEAN)
+BEGIN
+    UPDATE LocationAddress a SET a.City = City, a.State = State, a.Zip = Zip, a.Phone = Phone, a.Fax = Fax, a.Email = Email,
+           a.StreetNumber = StreetNumber, a.Direction = Direction, a.StreetName = StreetName, a.StreetType = StreetType,
+           a.Appartment = Appartment, a.isCaseReport = isCaseReport, a.isDispatchCall = isDispatchCall
+     WHERE a.fk_Location = fk_Location;
+END$$
+
+CREATE PROCEDURE LocationAddressDelete(IN fk_User INT, IN fk_Location INT)
+BEGIN
+    DELETE FROM LocationAddress WHERE LocationAddress.fk_Location = fk_Location;
 END$$
 
 -- Media files ------------------------------------------------------------------------------------------

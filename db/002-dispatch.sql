@@ -135,6 +135,56 @@ CREATE TABLE DispatchRefresh (
     RefreshGUID VARCHAR(50) NULL
 );
 
+-- The group settings lists (ctlCallDispositions, ctlAreaBeatSector, ctlOfficerActivity, ctlQuickKeys).
+CREATE TABLE DispatchDisposition (
+    pk_DispatchDisposition INT AUTO_INCREMENT PRIMARY KEY,
+    DispatchDisposition VARCHAR(50) NOT NULL,
+    Abbreviation VARCHAR(10) NULL,
+    fk_DispatcherGroup INT NOT NULL,
+    fk_DispatchDispositionType INT NOT NULL DEFAULT 100
+);
+
+CREATE TABLE AreaBeatSector (
+    pk_AreaBeatSector INT AUTO_INCREMENT PRIMARY KEY,
+    AreaBeatSector VARCHAR(50) NOT NULL,
+    Abbreviation VARCHAR(10) NULL,
+    fk_Group INT NOT NULL
+);
+
+CREATE TABLE DispatchOfficerActivity (
+    pk_DispatchOfficerActivity INT AUTO_INCREMENT PRIMARY KEY,
+    DispatchOfficerActivity VARCHAR(50) NOT NULL,
+    Abbreviation VARCHAR(10) NULL,
+    fk_DispatcherGroup INT NOT NULL
+);
+
+CREATE TABLE DispatchShortcutAction (
+    pk_DispatchShortcutAction INT PRIMARY KEY,
+    DispatchShortcutAction VARCHAR(50) NOT NULL,
+    Description VARCHAR(100) NOT NULL
+);
+
+-- The timestamped notes of a call (ctlNote, ctlAdvancedNotes).
+CREATE TABLE DispatchAdvancedNote (
+    pk_Note INT AUTO_INCREMENT PRIMARY KEY,
+    fk_DispatchCall INT NOT NULL,
+    fk_User INT NULL,
+    Note TEXT NULL,
+    `TimeStamp` DATETIME NULL,
+    `User` VARCHAR(50) NULL
+);
+
+-- Address dictionaries (ctlAddress, Translate_Address_Format_To_String).
+CREATE TABLE _Direction (
+    pk_Direction INT AUTO_INCREMENT PRIMARY KEY,
+    Direction VARCHAR(20) NOT NULL
+);
+
+CREATE TABLE _StreetType (
+    pk_StreetType INT AUTO_INCREMENT PRIMARY KEY,
+    StreetType VARCHAR(20) NOT NULL
+);
+
 -- Procedures ---------------------------------------------------------------------
 
 DELIMITER $$
@@ -216,10 +266,108 @@ BEGIN
         WHERE d.pk_DispatcherGroup = fk_DispatcherGroup;
 END$$
 
--- Lists of the group data the call window offers (a comma-separated list of group keys).
-CREATE PROCEDURE Dispatch_V2_DispatchCallSourceList(IN fk_DispatcherGroup VARCHAR(500))
+-- Group settings: call sources, dispositions, area/beat/sectors, officer activities, shortcut actions.
+CREATE PROCEDURE Dispatch_V2_DispatchCallSourceInsert(IN fk_User INT, IN fk_DispatcherGroup INT,
+    IN DispatchCallSource VARCHAR(50), IN Abbreviation VARCHAR(10))
 BEGIN
-    SELECT s.pk_DispatchCallSource, s.DispatchCallSource, s.abbreviation, s.fk_DispatcherGroup
+    INSERT INTO DispatchCallSource (DispatchCallSource, abbreviation, fk_DispatcherGroup)
+        VALUES (DispatchCallSource, Abbreviation, fk_DispatcherGroup);
+END$$
+
+CREATE PROCEDURE Dispatch_V2_DispatchCallSourceUpdate(IN pk_DispatchCallSource INT, IN DispatchCallSource VARCHAR(50), IN Abbreviation VARCHAR(10))
+BEGIN
+    UPDATE DispatchCallSource s SET s.DispatchCallSource = DispatchCallSource, s.abbreviation = Abbreviation
+        WHERE s.pk_DispatchCallSource = pk_DispatchCallSource;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_DispatchCallSourceDelete(IN pk_DispatchCallSource INT)
+BEGIN
+    DELETE FROM DispatchCallSource WHERE DispatchCallSource.pk_DispatchCallSource = pk_DispatchCallSource;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_DispositionList(IN fk_DispatcherGroup INT, IN fk_DispatchDispositionType INT)
+BEGIN
+    SELECT d.pk_DispatchDisposition, d.DispatchDisposition, d.Abbreviation FROM DispatchDisposition d
+        WHERE d.fk_DispatcherGroup = fk_DispatcherGroup AND d.fk_DispatchDispositionType = fk_DispatchDispositionType
+        ORDER BY d.DispatchDisposition;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_DispositionInsert(IN fk_User INT, IN DispatchDisposition VARCHAR(50), IN Abbreviation VARCHAR(10),
+    IN fk_DispatcherGroup INT, IN fk_DispatchDispositionType INT)
+BEGIN
+    INSERT INTO DispatchDisposition (DispatchDisposition, Abbreviation, fk_DispatcherGroup, fk_DispatchDispositionType)
+        VALUES (DispatchDisposition, Abbreviation, fk_DispatcherGroup, fk_DispatchDispositionType);
+END$$
+
+CREATE PROCEDURE Dispatch_V2_DispositionUpdate(IN pk_DispatchDisposition INT, IN DispatchDisposition VARCHAR(50), IN Abbreviation VARCHAR(10))
+BEGIN
+    UPDATE DispatchDisposition d SET d.DispatchDisposition = DispatchDisposition, d.Abbreviation = Abbreviation
+        WHERE d.pk_DispatchDisposition = pk_DispatchDisposition;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_DispositionDelete(IN pk_DispatchDisposition INT)
+BEGIN
+    DELETE FROM DispatchDisposition WHERE DispatchDisposition.pk_DispatchDisposition = pk_DispatchDisposition;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_AreaBeatSectorList(IN fk_DispatcherGroup INT)
+BEGIN
+    SELECT a.pk_AreaBeatSector, a.AreaBeatSector, a.Abbreviation FROM AreaBeatSector a
+        WHERE a.fk_Group = fk_DispatcherGroup ORDER BY a.AreaBeatSector;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_AreaBeatSectorInsert(IN fk_User INT, IN fk_Group INT, IN AreaBeatSector VARCHAR(50), IN Abbreviation VARCHAR(10))
+BEGIN
+    INSERT INTO AreaBeatSector (AreaBeatSector, Abbreviation, fk_Group) VALUES (AreaBeatSector, Abbreviation, fk_Group);
+END$$
+
+CREATE PROCEDURE Dispatch_V2_AreaBeatSectorUpdate(IN pk_AreaBeatSector INT, IN fk_Group INT, IN AreaBeatSector VARCHAR(50), IN Abbreviation VARCHAR(10))
+BEGIN
+    UPDATE AreaBeatSector a SET a.AreaBeatSector = AreaBeatSector, a.Abbreviation = Abbreviation
+        WHERE a.pk_AreaBeatSector = pk_AreaBeatSector;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_AreaBeatSectorDelete(IN pk_AreaBeatSector INT)
+BEGIN
+    DELETE FROM AreaBeatSector WHERE AreaBeatSector.pk_AreaBeatSector = pk_AreaBeatSector;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_OfficerActivityList(IN fk_DispatcherGroup INT)
+BEGIN
+    SELECT a.pk_DispatchOfficerActivity, a.DispatchOfficerActivity, a.Abbreviation FROM DispatchOfficerActivity a
+        WHERE a.fk_DispatcherGroup = fk_DispatcherGroup ORDER BY a.DispatchOfficerActivity;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_OfficerActivityInsert(IN fk_User INT, IN fk_DispatcherGroup INT,
+    IN DispatchOfficerActivity VARCHAR(50), IN Abbreviation VARCHAR(10))
+BEGIN
+    INSERT INTO DispatchOfficerActivity (DispatchOfficerActivity, Abbreviation, fk_DispatcherGroup)
+        VALUES (DispatchOfficerActivity, Abbreviation, fk_DispatcherGroup);
+END$$
+
+CREATE PROCEDURE Dispatch_V2_OfficerActivityUpdate(IN pk_DispatchOfficerActivity INT, IN DispatchOfficerActivity VARCHAR(50), IN Abbreviation VARCHAR(10))
+BEGIN
+    UPDATE DispatchOfficerActivity a SET a.DispatchOfficerActivity = DispatchOfficerActivity, a.Abbreviation = Abbreviation
+        WHERE a.pk_DispatchOfficerActivity = pk_DispatchOfficerActivity;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_OfficerActivityDelete(IN pk_DispatchOfficerActivity INT)
+BEGIN
+    DELETE FROM DispatchOfficerActivity WHERE DispatchOfficerActivity.pk_DispatchOfficerActivity = pk_DispatchOfficerActivity;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_ShortcutActionList()
+BEGIN
+    SELECT a.pk_DispatchShortcutAction, a.Description, a.DispatchShortcutAction FROM DispatchShortcutAction a
+        ORDER BY a.pk_DispatchShortcutAction;
+END$$
+
+-- Lists of the group data the call window offers (a comma-separated list of group keys).
+CREATE PROCEDURE Dispatch_V2_DispatchCallSourceList(IN fk_DispatcherGroup VARCHAR(500), IN CombineAbbreviation BOOLEAN)
+BEGIN
+    SELECT s.pk_DispatchCallSource,
+           IF(COALESCE(CombineAbbreviation, 0) AND s.abbreviation <> '', CONCAT(s.DispatchCallSource, ' (', s.abbreviation, ')'), s.DispatchCallSource) AS DispatchCallSource,
+           s.abbreviation, s.fk_DispatcherGroup
         FROM DispatchCallSource s WHERE FIND_IN_SET(s.fk_DispatcherGroup, fk_DispatcherGroup)
         ORDER BY s.fk_DispatcherGroup, s.DispatchCallSource;
 END$$
@@ -374,6 +522,34 @@ BEGIN
         ON DUPLICATE KEY UPDATE RefreshGUID = VALUES(RefreshGUID);
 END$$
 
+-- The items of an address dictionary (TableName Direction or StreetType).
+CREATE PROCEDURE Dispatch_V2_DictionaryList(IN TableName VARCHAR(50))
+BEGIN
+    IF TableName = 'Direction' THEN
+        SELECT d.pk_Direction AS ItemID, d.Direction AS Item FROM _Direction d ORDER BY d.pk_Direction;
+    ELSE
+        SELECT t.pk_StreetType AS ItemID, t.StreetType AS Item FROM _StreetType t ORDER BY t.StreetType;
+    END IF;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_Translate_Address(IN pk_Direction INT, IN pk_StreetType INT)
+BEGIN
+    SELECT d.Direction FROM _Direction d WHERE d.pk_Direction = pk_Direction;
+    SELECT t.StreetType FROM _StreetType t WHERE t.pk_StreetType = pk_StreetType;
+END$$
+
+-- A lookup tree h_<TableName> for Tree_Helper, which reads the columns by position: 3 the key,
+-- 4 the name, 7 FullString, 8 Abbreviation, 9 ParentID (1 for the top rows, whose key 1 is the root).
+CREATE PROCEDURE HierarchicalTableListTemp(IN TableName VARCHAR(100), IN pk_Item INT)
+BEGIN
+    IF EXISTS (SELECT 1 FROM information_schema.TABLES i WHERE i.TABLE_SCHEMA = DATABASE() AND i.TABLE_NAME = CONCAT('h_', TableName)) THEN
+        SET @s = CONCAT('SELECT ''', TableName, ''' AS TableName, 0 AS Level, 0 AS Sort, t.pk_', TableName, ' AS ID, t.`', TableName,
+                        '` AS Item, t.IsInactive, NULL AS Note, t.FullString, t.Abbreviation, IFNULL(t.ParentID, 1) AS ParentID ',
+                        'FROM h_', TableName, ' t WHERE t.IsInactive = 0');
+        PREPARE st FROM @s; EXECUTE st; DEALLOCATE PREPARE st;
+    END IF;
+END$$
+
 -- One call (Security_Call).
 CREATE PROCEDURE Dispatch_V2_SecurityCall_Get(IN pk_DispatchCall INT)
 BEGIN
@@ -429,6 +605,34 @@ CREATE PROCEDURE Dispatch_V2_SecurityCall_Delete(IN pk_DispatchCall INT)
 BEGIN
     UPDATE DispatchCall c SET c.IsDeleted = 1, c.fk_CurrentEditor = NULL WHERE c.pk_DispatchCall = pk_DispatchCall;
     UPDATE DispatchedOfficer o SET o.IsActivelyDispatched = 0 WHERE o.fk_DispatchCall = pk_DispatchCall;
+END$$
+
+-- The call report (frmCallReportWindow): the call, its notes and its officers.
+CREATE PROCEDURE Dispatch_V2_CallReport(IN Call_ID INT)
+BEGIN
+    SELECT c.pk_DispatchCall, c.DispatchNumber, c.CallDateTime, g.`Group`, s.DispatchCallSource AS CallSource,
+           ti.SecurityCallType AS InitialCallType, tf.SecurityCallType AS FinalCallType, p.Priority, c.Location,
+           c.SpecificLocation, c.ReportingFirstName, c.ReportingLastName, c.ReportingPhone, c.Notes, c.ConfidentialNotes,
+           d.`User` AS Dispatcher
+        FROM DispatchCall c
+        JOIN `Group` g ON g.pk_Group = c.fk_Group
+        LEFT JOIN DispatchCallSource s ON s.pk_DispatchCallSource = c.fk_CallSource
+        LEFT JOIN SecurityCallType ti ON ti.pk_SecurityCallType = c.fk_InitialCallType
+        LEFT JOIN SecurityCallType tf ON tf.pk_SecurityCallType = c.fk_FinalCallType
+        LEFT JOIN SecurityCallPriority p ON p.pk_SecurityCallPriority = c.Priority
+        LEFT JOIN `User` d ON d.pk_User = c.fk_Dispatcher
+        WHERE c.pk_DispatchCall = Call_ID;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_AdvancedNote_Get_All(IN fk_DispatchCall INT)
+BEGIN
+    SELECT n.pk_Note, n.fk_DispatchCall, n.fk_User, n.Note, n.`TimeStamp`, n.`User`
+        FROM DispatchAdvancedNote n WHERE n.fk_DispatchCall = fk_DispatchCall ORDER BY n.`TimeStamp` DESC;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_Dispatched_Officers(IN pk_DispatchCall INT, IN pk_Group INT)
+BEGIN
+    CALL Dispatch_V2_Dispatched_Officers_New(pk_DispatchCall, pk_Group);
 END$$
 
 -- The call search (ctlCallSearch); the columns are the grid's.
@@ -501,6 +705,23 @@ UPDATE DispatcherGroup SET LastDispatchNumber = 4 WHERE pk_DispatcherGroup = 200
 INSERT INTO DispatchedOfficer (fk_DispatchCall, fk_User, fk_Group, DispatchTime, IsActivelyDispatched, IsPrimary, RecordDate) VALUES
     (200, 201, 200, NOW() - INTERVAL 35 MINUTE, 1, 1, NOW()),
     (202, 202, 200, NOW() - INTERVAL 170 MINUTE, 0, 1, NOW());
+
+INSERT INTO h_Location (pk_Location, Location, Abbreviation, FullString, ParentID) VALUES
+    (200, 'Campus', 'CMP', 'Campus', NULL), (201, 'Library', 'LIB', 'Campus - Library', 200),
+    (202, 'Parking Lot B', 'PLB', 'Campus - Parking Lot B', 200), (203, 'Student Center', 'STC', 'Campus - Student Center', 200),
+    (204, 'Science Hall', 'SCH', 'Campus - Science Hall', 200);
+INSERT INTO _Direction (Direction) VALUES ('N'), ('S'), ('E'), ('W'), ('NE'), ('NW'), ('SE'), ('SW');
+INSERT INTO _StreetType (StreetType) VALUES ('Ave'), ('Blvd'), ('Ct'), ('Dr'), ('Ln'), ('Rd'), ('St'), ('Way');
+
+INSERT INTO DispatchShortcutAction (pk_DispatchShortcutAction, DispatchShortcutAction, Description) VALUES
+    (1, 'AddSecurityCall', 'New security call'), (2, 'SaveCall', 'Save call'), (3, 'CloseCall', 'Close call'),
+    (4, 'CompleteCall', 'Complete call'), (5, 'DispatchOfficer', 'Dispatch officer'), (6, 'SearchCalls', 'Search calls'),
+    (7, 'NextActiveCall', 'Next active call'), (8, 'PreviousActiveCall', 'Previous active call');
+INSERT INTO DispatchDisposition (DispatchDisposition, Abbreviation, fk_DispatcherGroup) VALUES
+    ('REPORT TAKEN', 'RT', 200), ('UNFOUNDED', 'UF', 200), ('ASSISTED', 'AS', 200);
+INSERT INTO AreaBeatSector (AreaBeatSector, Abbreviation, fk_Group) VALUES ('NORTH CAMPUS', 'N', 200), ('SOUTH CAMPUS', 'S', 200);
+INSERT INTO DispatchOfficerActivity (DispatchOfficerActivity, Abbreviation, fk_DispatcherGroup) VALUES
+    ('PATROL', 'PAT', 200), ('BREAK', 'BRK', 200), ('REPORT WRITING', 'RW', 200);
 
 INSERT INTO DispatchLabelTitles (Label, DefaultValue) VALUES
     ('labelCallSource', 'Call Source'), ('labelInitialCallType', 'Initial Call Type'), ('labelFinalCallType', 'Final Call Type'),

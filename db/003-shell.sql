@@ -219,3 +219,30 @@ BEGIN
 END //
 
 DELIMITER ;
+
+DELIMITER //
+
+-- The offline tree pickers (ZENMERELTreeOffline, ZENMERELTreeIncidentOffline): the rows of h_<TABLEName>
+-- as ID, ParentID, Item, Abbrev, FineAmount; ParentNode 1 gives the whole tree, another key the tree under
+-- that item (the item itself as its root). Inactive rows only when IsInactive is set.
+CREATE PROCEDURE HierarchicalTABLEListLoadUser(IN TABLEName VARCHAR(50), IN ParentNode INT, IN IsInactive BOOLEAN)
+BEGIN
+  DECLARE t VARCHAR(64) DEFAULT CONCAT('h_', TABLEName);
+  IF TABLEName REGEXP '^[A-Za-z0-9_]+$' AND EXISTS (SELECT 1 FROM information_schema.TABLES i
+      WHERE i.TABLE_SCHEMA = DATABASE() AND i.TABLE_NAME = t) THEN
+    SET @treeRoot = IFNULL(ParentNode, 1), @treeInactive = IFNULL(IsInactive, 0);
+    SET @treeSql = CONCAT('WITH RECURSIVE tree AS (',
+      'SELECT h.*, CASE WHEN ? = 1 THEN h.ParentID ELSE NULL END AS TreeParent FROM `', t, '` h ',
+      'WHERE (? = 1 AND h.ParentID IS NULL) OR h.`pk_', TABLEName, '` = ? ',
+      'UNION ALL SELECT c.*, c.ParentID FROM `', t, '` c JOIN tree p ON c.ParentID = p.`pk_', TABLEName, '`) ',
+      'SELECT `pk_', TABLEName, '` AS ID, TreeParent AS ParentID, `', TABLEName, '` AS Item, Abbreviation AS Abbrev, ',
+      IF(EXISTS (SELECT 1 FROM information_schema.COLUMNS c WHERE c.TABLE_SCHEMA = DATABASE() AND c.TABLE_NAME = t AND c.COLUMN_NAME = 'FineAmount'),
+         'FineAmount', 'NULL AS FineAmount'),
+      ' FROM tree WHERE IsInactive = 0 OR ? = 1 ORDER BY `', TABLEName, '`');
+    PREPARE treeStatement FROM @treeSql;
+    EXECUTE treeStatement USING @treeRoot, @treeRoot, @treeRoot, @treeInactive;
+    DEALLOCATE PREPARE treeStatement;
+  END IF;
+END //
+
+DELIMITER ;

@@ -50,8 +50,10 @@ mkdir -p "$site/Data/Thumbnail" "$site/TempReports"
 [ -x scripts/start-db.sh ] && { scripts/start-db.sh || { echo "start-db.sh failed"; exit 1; }; }
 
 # Mono compiles the Language="vb" pages with vbnc: ours (scripts/vbnc) comes first on PATH.
+# Its compiled pages go under out/run/tmp.
+mkdir -p "$run/tmp"
 export PATH="$root/scripts:$PATH" MONO_IOMAP=all
-setsid fastcgi-mono-server4 /applications=/:"$site" /socket=tcp:127.0.0.1:$fcgi /printlog=True \
+TMPDIR="$run/tmp" setsid fastcgi-mono-server4 /applications=/:"$site" /socket=tcp:127.0.0.1:$fcgi /printlog=True \
   >"$run/fcgi.log" 2>&1 < /dev/null &
 echo $! > "$run/fcgi.pid"
 sed -e "s|@RUN@|$run|g;s|@PORT@|$port|g;s|@FCGI@|$fcgi|g" scripts/nginx-site.conf > "$run/nginx.conf"

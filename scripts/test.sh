@@ -1,12 +1,14 @@
 #!/bin/bash
 # Builds every project of Main.sln and runs every test project under Mono with xunit.runner.console.
-# Exits non-zero when the build or any test fails. Tests that need the database expect scripts/start-db.sh to have run.
+# Exits non-zero when the build or any test fails. Starts the site (and with it MariaDB and the SQL Server stand-in)
+# with scripts/start-site.sh when it is not answering, since the site and database tests drive them.
 set -u
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 dotnet build Main.sln -nodeReuse:false -clp:ErrorsOnly -v:quiet || { echo "build failed"; exit 1; }
 tested=$(for p in tests/*/*.Tests.vbproj; do ls "$(dirname "$p")"/*.vb >/dev/null 2>&1 && echo "$p"; done)
 for p in $tested; do dotnet build "$p" -nodeReuse:false -clp:ErrorsOnly -v:quiet || { echo "build of $p failed"; exit 1; }; done
+curl -s -o /dev/null "http://127.0.0.1:${SITE_PORT:-8080}/logon.aspx" || scripts/start-site.sh || { echo "site start failed"; exit 1; }
 runner=$(ls -d ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 rc=0; passed=0; failed=0
 for p in $tested; do

@@ -3,7 +3,7 @@
 <html>
 <head runat="server"><title>CrystalReportDispatch</title></head>
 <body>
-<form id="Form1" runat="server">
+<form id="form1" runat="server">
 
 </form>
 </body>

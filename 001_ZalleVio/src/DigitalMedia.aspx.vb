@@ -54,8 +54,6 @@ Public Class DigitalMedia
             loaddata()
 
         Else
-            tbDescription.Text = String.Empty
-            tbTitle.Text = String.Empty
             _em = CType(ViewState("em"), Boolean)
             controlsreadonly(Not _em)
         End If
@@ -231,7 +229,8 @@ Public Class DigitalMedia
 
             End If
 
-
+            tbDescription.Text = String.Empty
+            tbTitle.Text = String.Empty
             loaddata()
         End If
     End Sub
@@ -298,7 +297,7 @@ Public Class DigitalMedia
                                 lnkImage.HRef = ""
                             Else
                                 imgImage.Src = ZenmerelGlobals.GetDefaultIconFileName(reportdatarecord.Item("extension").ToString())
-                                lnkImage.HRef = "DigitalImageFiler.aspx?filename=" + reportdatarecord.Item("pk_DigitalMedia").ToString + "&amp;contentType=" & reportdatarecord.Item("contentType") & "&amp;fileExtension=" & reportdatarecord.Item("extension") & "&amp;ist=0"
+                                lnkImage.HRef = "DigitalImageFiler.aspx?filename=" + reportdatarecord.Item("pk_DigitalMedia").ToString + "&contentType=" & reportdatarecord.Item("contentType") & "&fileExtension=" & reportdatarecord.Item("extension") & "&ist=0"
                             End If
                         Else
                             imgImage.Src = "Images/iconFolderNotPresentWithError.jpg"
@@ -306,8 +305,8 @@ Public Class DigitalMedia
                         End If
                     End If
                 Else
-                    lnkImage.HRef = "DigitalImageFiler.aspx?filename=" + reportdatarecord.Item("pk_DigitalMedia").ToString + "&amp;contentType=" & reportdatarecord.Item("contentType") & "&amp;fileExtension=" & reportdatarecord.Item("extension") & "&amp;ist=0"
-                    imgImage.Src = "DigitalImageFiler.aspx?filename=" + reportdatarecord.Item("pk_DigitalMedia").ToString + "&amp;contentType=" & reportdatarecord.Item("contentType") & "&amp;fileExtension=" & reportdatarecord.Item("extension") & "&amp;ist=1"
+                    lnkImage.HRef = "DigitalImageFiler.aspx?filename=" + reportdatarecord.Item("pk_DigitalMedia").ToString + "&contentType=" & reportdatarecord.Item("contentType") & "&fileExtension=" & reportdatarecord.Item("extension") & "&ist=0"
+                    imgImage.Src = "DigitalImageFiler.aspx?filename=" + reportdatarecord.Item("pk_DigitalMedia").ToString + "&contentType=" & reportdatarecord.Item("contentType") & "&fileExtension=" & reportdatarecord.Item("extension") & "&ist=1"
                 End If
 
             End If

@@ -7,12 +7,77 @@
 <%@ Register Src="ZENMERELTreeIncident.ascx" TagName="ZENMERELTreeIncident" TagPrefix="zv" %>
 <!DOCTYPE html>
 <html>
-<head runat="server"><title>EditGroupWizard</title></head>
+<head runat="server"><title>Edit group</title></head>
 <body>
 <form id="Form1" runat="server">
-  <zv:ZENMERELTree ID="dtGroupViolation1" runat="server" />
-  <zv:ZENMERELTree ID="dtGroupLocation" runat="server" />
-  <zv:ZENMERELTreeIncident ID="dtGroupIncident" runat="server" />
+  <zv:WebFormTemplate ID="WebFormTemplate1" runat="server" />
+  <asp:Panel ID="MenuPanel" runat="server">
+    <b>Group: <asp:Label ID="Label2" runat="server" /></b>
+    <asp:Repeater ID="Repeater" runat="server">
+      <ItemTemplate><asp:LinkButton ID="lnkStep" runat="server" CausesValidation="false" CommandName="step" CommandArgument='<%# Container.DataItem %>' Text='<%# Container.DataItem %>' /> </ItemTemplate>
+    </asp:Repeater>
+  </asp:Panel>
+  <asp:Label ID="lblOprMessage" runat="server" ForeColor="Green" />
+  <zv:ZENMERELMessageBox ID="mbAdd1" runat="server" Visible="false" WindowTitle="Add members" />
+  <zv:ZENMERELMessageBox ID="mbDelete1" runat="server" Visible="false" WindowTitle="Remove members" />
+  <asp:Panel ID="PnlAssignUsers" runat="server">
+    <h4>Users</h4>
+    <asp:DropDownList ID="DropDownList1" runat="server" /> Role <jn:ZENMERELDropDown ID="ddRoleSelect" runat="server" />
+    <asp:Button ID="BtnAddToGrid1" runat="server" Text="Add user" CausesValidation="false" />
+    <asp:DataList ID="dlUsers" runat="server"><ItemTemplate><asp:CheckBox ID="cbMember" runat="server" /><asp:HiddenField ID="hdnMember" runat="server" /></ItemTemplate></asp:DataList>
+    <asp:Button ID="BtnAddToLBUsers" runat="server" Text="Remove checked users" CausesValidation="false" />
+    <asp:Label ID="lblNoResults" runat="server" Text="The group has no members." />
+  </asp:Panel>
+  <asp:Panel ID="PnlAssignGroups" runat="server">
+    <h4>Groups</h4>
+    <asp:ListBox ID="lbGroups" runat="server" SelectionMode="Multiple" />
+    <asp:Button ID="BtnAddToGrid2" runat="server" Text="Add groups" CausesValidation="false" />
+    <asp:DataList ID="dlGroups" runat="server"><ItemTemplate><asp:CheckBox ID="cbMember" runat="server" /><asp:HiddenField ID="hdnMember" runat="server" /></ItemTemplate></asp:DataList>
+    <asp:Button ID="BtnAddToLBGroups" runat="server" Text="Remove checked groups" CausesValidation="false" />
+  </asp:Panel>
+  <asp:Panel ID="pnlGroupModules" runat="server">
+    <h4><asp:Label ID="Label4" runat="server" Text="Modules" /></h4>
+    <asp:Panel ID="AvailableModulesPanel" runat="server">
+      <asp:DataList ID="dlModules" runat="server" RepeatColumns="3"><ItemTemplate><asp:CheckBox ID="cbModule" runat="server" /><asp:HiddenField ID="hdnGroupModule" runat="server" /><asp:HiddenField ID="hdnModule" runat="server" /></ItemTemplate></asp:DataList>
+    </asp:Panel>
+    <table><tr id="trCopyGroup" runat="server"><td><asp:CheckBox ID="chkCopySettings" runat="server" Text="Copy from" /> <jn:ZENMERELDropDown ID="ddCopyFromGroup" runat="server" />
+      <asp:Button ID="btnCopyGroup" runat="server" Text="Copy modules and review levels" CausesValidation="false" /></td></tr></table>
+  </asp:Panel>
+  <asp:Panel ID="pnlReviewLevels" runat="server">
+    <h4>Review levels</h4>
+    Number of levels <jn:ZENMERELDropDown ID="ddLevelCount" runat="server" CausesPostBack="true" />
+    <asp:CheckBox ID="chkIncludeFinalReviewer" runat="server" Text="Include final reviewer" />
+    <asp:Panel ID="pnlLevelNamesList" runat="server">
+      <asp:DataList ID="dlLevels" runat="server"><ItemTemplate><asp:Label ID="lblLevel" runat="server" /> <jn:ZENMERELTextBox ID="tbLevel" runat="server" /></ItemTemplate></asp:DataList>
+    </asp:Panel>
+    <asp:Panel ID="PnlAssignReviewers" runat="server">
+      Level <jn:ZENMERELDropDown ID="ddLevelSelect" runat="server" CausesPostBack="true" />
+      <table><tr><td><asp:ListBox ID="lbGroupUsers" runat="server" SelectionMode="Multiple" /></td>
+        <td><asp:Button ID="btnToAssignedUsers" runat="server" Text="&gt;&gt;" CausesValidation="false" /><br /><asp:Button ID="btnTolbGroups" runat="server" Text="&lt;&lt;" CausesValidation="false" /></td>
+        <td><asp:ListBox ID="lbUsersAssignedToLevel" runat="server" SelectionMode="Multiple" /></td></tr></table>
+    </asp:Panel>
+  </asp:Panel>
+  <asp:Panel ID="PnlGroupAddress" runat="server">
+    <h4>Files and e-mail</h4>
+    <asp:CheckBox ID="chkFileConfig" runat="server" Text="Save this file configuration" />
+    <asp:RadioButtonList ID="FileConfiguration" runat="server" RepeatDirection="Horizontal">
+      <asp:ListItem Value="0" Selected="True" Text="Site folder" /><asp:ListItem Value="1" Text="Server" /><asp:ListItem Value="2" Text="UNC share" />
+    </asp:RadioButtonList>
+    <asp:Panel ID="LocalServerPnl" runat="server">Folder <jn:ZENMERELTextBox ID="tbpath" runat="server" /></asp:Panel>
+    <asp:Panel ID="UncPnl" runat="server">UNC path <jn:ZENMERELTextBox ID="tbUncPath" runat="server" /> User <jn:ZENMERELTextBox ID="tbUsername" runat="server" />
+      Password <jn:ZENMERELTextBox ID="tbPassword" runat="server" /> Domain <jn:ZENMERELTextBox ID="tbDomain" runat="server" /></asp:Panel>
+    <asp:Panel ID="RemoteServerPnl" runat="server">URL <jn:ZENMERELTextBox ID="tbUrl" runat="server" /> FTP <jn:ZENMERELTextBox ID="tbFtp" runat="server" /></asp:Panel>
+    <asp:Button ID="btnTestFileConfig" runat="server" Text="Test file configuration" CausesValidation="false" /> <asp:Label ID="lblTestFileConfig" runat="server" />
+    <table><tr id="EmailSetupRow" runat="server"><td>E-mail <jn:ZENMERELTextBox ID="txtEmailIds" runat="server" />
+      <asp:Button ID="btnTestEmailSetup" runat="server" Text="Send test e-mail" CausesValidation="false" /> <asp:Label ID="lblTestEMailResult" runat="server" /></td></tr></table>
+  </asp:Panel>
+  <asp:Panel ID="PnlUpdateCancel" runat="server">
+    <asp:Button ID="BtnUpdate" runat="server" Text="Update" /> <asp:Button ID="BtnCancel" runat="server" Text="Cancel" CausesValidation="false" />
+  </asp:Panel>
+  <zv:ZENMERELTree ID="dtGroupLocation" runat="server" TableName="Location" IsRequired="false" />
+  <zv:ZENMERELTree ID="dtGroupViolation1" runat="server" TableName="Violation" IsRequired="false" />
+  <zv:ZENMERELTreeIncident ID="dtGroupIncident" runat="server" TableName="IncidentType" IsRequired="false" />
+  <div style="display:none">
   <jn:ZENMERELTextBox ID="tbURLPath" runat="server" />
   <table><tr id="trURLPath" runat="server"><td></td></tr></table>
   <table><tr id="trURLUser" runat="server"><td></td></tr></table>
@@ -34,21 +99,13 @@
   <jn:ZENMERELDropDown ID="ddPermitNumbering" runat="server" />
   <jn:ZENMERELDropDown ID="ddWorkPlaceNumbering" runat="server" />
   <asp:CheckBox ID="chkSelectAll" runat="server" />
-  <asp:CheckBox ID="chkFileConfig" runat="server" />
   <jn:ZENMERELTextBox ID="ZENMERELTxtReport" runat="server" />
   <jn:ZENMERELTextBox ID="ZENMERELTxtBolo" runat="server" />
   <jn:ZENMERELTextBox ID="ZENMERELTxtTasks" runat="server" />
   <jn:ZENMERELTextBox ID="ZENMERELTxtMsg" runat="server" />
-  <asp:CheckBox ID="chkCopySettings" runat="server" />
-  <jn:ZENMERELDropDown ID="ddCopyFromGroup" runat="server" />
-  <asp:Button ID="btnCopyGroup" runat="server" />
-  <table><tr id="trCopyGroup" runat="server"><td></td></tr></table>
-  <asp:CheckBox ID="chkIncludeFinalReviewer" runat="server" />
   <table><tr id="trPathNote" runat="server"><td></td></tr></table>
   <table><tr id="trURLWebExample" runat="server"><td></td></tr></table>
   <table><tr id="trURLFtpExample" runat="server"><td></td></tr></table>
-  <asp:Button ID="btnTestFileConfig" runat="server" />
-  <asp:Label ID="lblTestFileConfig" runat="server" />
   <asp:TextBox ID="txtWebSpinner" runat="server" />
   <asp:TextBox ID="txtDispatchSpinner" runat="server" />
   <asp:Label ID="lblDispatchLicenseNote" runat="server" />
@@ -69,70 +126,18 @@
   <asp:RadioButton ID="rdo2of5" runat="server" />
   <jn:ZENMERELDropDown ID="ddInvestigation" runat="server" />
   <jn:ZENMERELTextBox ID="txtBenchMarkValue" runat="server" />
-  <jn:ZENMERELTextBox ID="txtEmailIds" runat="server" />
-  <table><tr id="EmailSetupRow" runat="server"><td></td></tr></table>
-  <asp:Button ID="btnTestEmailSetup" runat="server" />
-  <asp:Label ID="lblTestEMailResult" runat="server" />
   <asp:HiddenField ID="hdnERInclude" runat="server" />
   <asp:HiddenField ID="hdnERIncludeId" runat="server" />
   <asp:HiddenField ID="hdnWPVInclude" runat="server" />
   <asp:HiddenField ID="hdnWPVIncludeId" runat="server" />
-  <asp:Panel ID="MenuPanel" runat="server" />
   <asp:Panel ID="pnlPickGroup" runat="server" />
   <asp:Label ID="lblSelectAUser" runat="server" />
-  <asp:Label ID="lblNoResults" runat="server" />
-  
-  <asp:Label ID="Label2" runat="server" />
-  <asp:Panel ID="PnlAssignUsers" runat="server" />
-  <asp:Panel ID="PnlAssignGroups" runat="server" />
-  <asp:ListBox ID="lbGroups" runat="server" />
-  <asp:Button ID="BtnAddToGrid1" runat="server" />
-  <asp:Button ID="BtnAddToLBUsers" runat="server" />
-  <asp:Button ID="BtnAddToGrid2" runat="server" />
-  <asp:Button ID="BtnAddToLBGroups" runat="server" />
-  <asp:Button ID="BtnUpdate" runat="server" />
-  <asp:Button ID="BtnCancel" runat="server" />
-  <asp:Panel ID="PnlUpdateCancel" runat="server" />
   <ca:Grid ID="Grid1" runat="server" />
   <asp:Label ID="lblErrorMsg" runat="server" />
-  <asp:Repeater ID="Repeater" runat="server" />
-  <zv:WebFormTemplate ID="WebFormTemplate1" runat="server" />
-  <zv:ZENMERELMessageBox ID="mbAdd1" runat="server" />
-  <jn:ZENMERELDropDown ID="ddRoleSelect" runat="server" />
   <asp:Label ID="Label3" runat="server" />
-  <asp:DropDownList ID="DropDownList1" runat="server" />
-  <asp:DataList ID="dlUsers" runat="server" />
-  <asp:DataList ID="dlGroups" runat="server" />
-  <asp:Panel ID="AvailableModulesPanel" runat="server" />
-  <asp:Panel ID="PnlGroupAddress" runat="server" />
-  <asp:Panel ID="pnlGroupModules" runat="server" />
-  <asp:Label ID="Label4" runat="server" />
-  <asp:DataList ID="dlModules" runat="server" />
-  <asp:DataList ID="dlLevels" runat="server" />
-  <asp:Panel ID="pnlLevelNamesList" runat="server" />
-  <jn:ZENMERELDropDown ID="ddLevelCount" runat="server" />
-  <asp:Panel ID="pnlReviewLevels" runat="server" />
-  <asp:ListBox ID="lbUsersAssignedToLevel" runat="server" />
-  <asp:Button ID="btnTolbGroups" runat="server" />
-  <asp:Button ID="btnToAssignedUsers" runat="server" />
-  <asp:ListBox ID="lbGroupUsers" runat="server" />
-  <jn:ZENMERELDropDown ID="ddLevelSelect" runat="server" />
-  <asp:Panel ID="PnlAssignReviewers" runat="server" />
-  <zv:ZENMERELMessageBox ID="mbDelete1" runat="server" />
-  <asp:Label ID="lblOprMessage" runat="server" />
-  <asp:Panel ID="RemoteServerPnl" runat="server" />
-  <asp:Panel ID="UncPnl" runat="server" />
-  <asp:Panel ID="LocalServerPnl" runat="server" />
-  <asp:RadioButtonList ID="FileConfiguration" runat="server" />
-  <jn:ZENMERELTextBox ID="tbUrl" runat="server" />
-  <jn:ZENMERELTextBox ID="tbFtp" runat="server" />
-  <jn:ZENMERELTextBox ID="tbUsername" runat="server" />
-  <jn:ZENMERELTextBox ID="tbPassword" runat="server" />
-  <jn:ZENMERELTextBox ID="tbDomain" runat="server" />
-  <jn:ZENMERELTextBox ID="tbUncPath" runat="server" />
-  <jn:ZENMERELTextBox ID="tbpath" runat="server" />
   <jn:ZENMERELTextBox ID="tbURLUser" runat="server" />
   <jn:ZENMERELTextBox ID="tbURLPassword" runat="server" />
+  </div>
 </form>
 </body>
 </html>

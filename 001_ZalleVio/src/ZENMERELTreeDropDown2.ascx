@@ -4,5 +4,6 @@
   <div id="Div1" runat="server"></div>
   <asp:ImageButton ID="ImageButton1" runat="server" />
   <asp:TextBox ID="TextBox1" runat="server" />
+  <asp:RequiredFieldValidator ID="RequiredFieldValidator2" runat="server" ControlToValidate="TextBox1" ErrorMessage="A value is required." Text="*" />
   <asp:Image ID="Image1" runat="server" />
   <input type="text" id="tbSelectedNodeID2" runat="server" />

@@ -77,9 +77,9 @@ Public Class ctlTree
     Private Sub Load_Tree()
         Dim helper As New Tree_Helper
         If _Tree_Type = "External Agency" Then
-            helper.TableName = "h_Agency"
+            helper.TableName = "Agency"
         Else
-            helper.TableName = "h_Location"
+            helper.TableName = "Location"
         End If
         helper.Load(0)
         tvContent.Nodes.Clear()

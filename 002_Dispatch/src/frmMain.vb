@@ -312,6 +312,10 @@ Partial Public Class frmMain
         ToolStripClock.ForeColor = UserSettings.Clock_Fore_Color
         ToolStripClock.BackColor = UserSettings.Clock_Back_Color
         SplitContainer1.BackColor = UserSettings.Call_Background_Color
+        _Resize_From_Code = True
+        If UserSettings.Vertical_Divider_Position > 0 AndAlso UserSettings.Vertical_Divider_Position < SplitContainer1.Width Then SplitContainer1.SplitterDistance = UserSettings.Vertical_Divider_Position
+        If UserSettings.Horizontal_Divider_Position > 0 AndAlso UserSettings.Horizontal_Divider_Position < SplitContainer2.Height Then SplitContainer2.SplitterDistance = UserSettings.Horizontal_Divider_Position
+        _Resize_From_Code = False
         If childActiveSecurityCalls IsNot Nothing Then
             childActiveSecurityCalls.Refresh_Theme()
             childPendingSecurityCalls.Refresh_Theme()
@@ -485,6 +489,7 @@ Partial Public Class frmMain
     Private Sub Search_Calls(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Search.Click, SearchToolStripMenuItem.Click
         Dim search As New ctlCallSearch With {.Name = "Search"}
         Show_Host("Search Calls", New Control() {search})
+        search.Search()
     End Sub
 
     Private Sub Reports(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Reports.Click
@@ -521,11 +526,11 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub GroupSettingsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles GroupSettingsToolStripMenuItem.Click
-        Show_Host("Group Settings", New Control() {New ctlCallSource, New ctlCallDispositions, New ctlQuickKeys, New ctlODBCMain, New ctlSpellCheck})
+        Show_Host("Group Settings", New Control() {New ctlCallSource With {.Name = "Call Sources"}, New ctlCallDispositions With {.Name = "Call Dispositions"}, New ctlQuickKeys With {.Name = "Quick Keys"}, New ctlODBCMain With {.Name = "ODBC"}, New ctlSpellCheck With {.Name = "Spelling"}})
     End Sub
 
     Private Sub ShiftSetupToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ShiftSetupToolStripMenuItem.Click
-        Show_Host("Shift Setup", New Control() {New ctlAreaBeatSector, New ctlOfficerActivity})
+        Show_Host("Shift Setup", New Control() {New ctlAreaBeatSector With {.Name = "Area/Beat/Sector"}, New ctlOfficerActivity With {.Name = "Officer Activities"}})
     End Sub
 
     Private Sub ManageDispatchEmployeesToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ManageDispatchEmployeesToolStripMenuItem.Click
@@ -561,6 +566,7 @@ Partial Public Class frmMain
         tmrRefresh.Stop()
         GlobalSettings.Authentication.Logout()
         GlobalSettings.RemoveCurrentGroup()
+        GlobalSettings.Issued_In_Error.Clear()
         For Each panel As Control In New Control() {tabActivePanel, tabPendingPanel, tabHistoryPanel, tabQuickPanel, SplitContainer1.Panel2}
             panel.Controls.Clear()
         Next

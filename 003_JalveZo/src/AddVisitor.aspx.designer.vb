@@ -317,7 +317,7 @@ Partial Public Class AddVisitor
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents ddTreeCheckedInLocation As Global.JalveZo.ZENMERELTree
+    Protected WithEvents ddTreeCheckedInLocation As Global.ZalleVio.ZENMERELTree
 
     '''<summary>
     '''ddTreeDestinationLocation control.
@@ -326,7 +326,7 @@ Partial Public Class AddVisitor
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents ddTreeDestinationLocation As Global.JalveZo.ZENMERELTree
+    Protected WithEvents ddTreeDestinationLocation As Global.ZalleVio.ZENMERELTree
 
     '''<summary>
     '''btnPrintFloorPlan control.

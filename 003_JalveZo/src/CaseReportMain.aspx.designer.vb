@@ -197,7 +197,7 @@ Partial Public Class CaseReportMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents Location1 As Global.AutoTypeTextBoxLocation
+    Protected WithEvents Location1 As Global.JalveZo.AutoTypeTextBoxLocation
 
     '''<summary>
     '''lblSpecificLocation control.
@@ -467,7 +467,7 @@ Partial Public Class CaseReportMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents Location1Secondary As Global.AutoTypeTextBoxLocation
+    Protected WithEvents Location1Secondary As Global.JalveZo.AutoTypeTextBoxLocation
 
     '''<summary>
     '''trSpecificLocationSecondary1 control.
@@ -675,5 +675,761 @@ Partial Public Class CaseReportMain
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
     Protected WithEvents tbAptSuiteSecondary As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''HateCrimeRepeater control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents HateCrimeRepeater As Global.System.Web.UI.WebControls.Repeater
+
+    '''<summary>
+    '''IncidentCostRepeater control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents IncidentCostRepeater As Global.System.Web.UI.WebControls.Repeater
+
+    '''<summary>
+    '''IncidentRepeater control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents IncidentRepeater As Global.System.Web.UI.WebControls.Repeater
+
+    '''<summary>
+    '''IncidentTypes1 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents IncidentTypes1 As Global.JalveZo.AutoTypeTextBoxIncidentTypes
+
+    '''<summary>
+    '''InjuredRepeater control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents InjuredRepeater As Global.System.Web.UI.WebControls.Repeater
+
+    '''<summary>
+    '''OfficerWitnessRepeater control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents OfficerWitnessRepeater As Global.System.Web.UI.WebControls.Repeater
+
+    '''<summary>
+    '''TextBox1 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents TextBox1 As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
+    '''cbAccidentAreaWasWellLit control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents cbAccidentAreaWasWellLit As Global.JalteNor.ZENMERELCheckbox
+
+    '''<summary>
+    '''cbAlarm control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents cbAlarm As Global.System.Web.UI.WebControls.CheckBox
+
+    '''<summary>
+    '''cbAttempted control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents cbAttempted As Global.JalteNor.ZENMERELCheckbox
+
+    '''<summary>
+    '''cbDamage control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents cbDamage As Global.System.Web.UI.WebControls.CheckBox
+
+    '''<summary>
+    '''cbDomesticViolence control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents cbDomesticViolence As Global.JalteNor.ZENMERELCheckbox
+
+    '''<summary>
+    '''cbFalseAlarm control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents cbFalseAlarm As Global.System.Web.UI.WebControls.CheckBox
+
+    '''<summary>
+    '''cbFire control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents cbFire As Global.System.Web.UI.WebControls.CheckBox
+
+    '''<summary>
+    '''cbHateCrimeRelated control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents cbHateCrimeRelated As Global.JalteNor.ZENMERELCheckbox
+
+    '''<summary>
+    '''cbInjury control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents cbInjury As Global.System.Web.UI.WebControls.CheckBox
+
+    '''<summary>
+    '''cbIsConfidential control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents cbIsConfidential As Global.JalteNor.ZENMERELCheckbox
+
+    '''<summary>
+    '''cbIsJuvenileRelated control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents cbIsJuvenileRelated As Global.JalteNor.ZENMERELCheckbox
+
+    '''<summary>
+    '''cbTheft control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents cbTheft As Global.System.Web.UI.WebControls.CheckBox
+
+    '''<summary>
+    '''ddAlarmStartedBy control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddAlarmStartedBy As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddAlarmType control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddAlarmType As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddApprehendedBy control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddApprehendedBy As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddDisposition control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddDisposition As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddExceptionallyClearedType control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddExceptionallyClearedType As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddHateCrimeIncidents control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddHateCrimeIncidents As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddIncidentCost control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddIncidentCost As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddKeyHoldersIDType control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddKeyHoldersIDType As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddKeyholder control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddKeyholder As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddLighting control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddLighting As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddManagerNotified control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddManagerNotified As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddManagerOnDuty control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddManagerOnDuty As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddOffender control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddOffender As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddOffenderInvolved control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddOffenderInvolved As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddOfficerGivingFirstAid control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddOfficerGivingFirstAid As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddOfficerWitness control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddOfficerWitness As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddSceneofAccidentExaminedBy control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddSceneofAccidentExaminedBy As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddSubjectsName control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddSubjectsName As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddSurfaceType control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddSurfaceType As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddUCRDisposition control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddUCRDisposition As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddUCRRelatedCode control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddUCRRelatedCode As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddUserList control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddUserList As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddWeather control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddWeather As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''ddWhoWasInjured control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ddWhoWasInjured As Global.JalteNor.ZENMERELDropDown
+
+    '''<summary>
+    '''dpArrived control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents dpArrived As Global.JalteNor.ZENMERELDatePicker
+
+    '''<summary>
+    '''dpKeyHolderArrived control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents dpKeyHolderArrived As Global.JalteNor.ZENMERELDatePicker
+
+    '''<summary>
+    '''dpKeyHolderDepTime control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents dpKeyHolderDepTime As Global.JalteNor.ZENMERELDatePicker
+
+    '''<summary>
+    '''dtApp control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents dtApp As Global.JalteNor.ZENMERELDatePicker
+
+    '''<summary>
+    '''dtConc control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents dtConc As Global.JalteNor.ZENMERELDatePicker
+
+    '''<summary>
+    '''dtFO control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents dtFO As Global.JalteNor.ZENMERELDatePicker
+
+    '''<summary>
+    '''hdnXML control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents hdnXML As Global.System.Web.UI.HtmlControls.HtmlInputHidden
+
+    '''<summary>
+    '''personmoneylbl control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents personmoneylbl As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''pnlTheftcb control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents pnlTheftcb As Global.System.Web.UI.WebControls.Panel
+
+    '''<summary>
+    '''stolenmoneylbl control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents stolenmoneylbl As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''tbAccidentSceneWasNotExamined control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbAccidentSceneWasNotExamined As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbAlarmTrigger control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbAlarmTrigger As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbAmountMoneyonPerson control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbAmountMoneyonPerson As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbApprehension control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbApprehension As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbCaseNumber control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbCaseNumber As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbConcealment control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbConcealment As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbContributingFactors control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbContributingFactors As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbExplainWhyNotWellLit control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbExplainWhyNotWellLit As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbFirstAidRendered control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbFirstAidRendered As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbFirstObservedTime control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbFirstObservedTime As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbForeignMaterials control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbForeignMaterials As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbIDNumber control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbIDNumber As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbIncidentCost control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbIncidentCost As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbLocationofAlarm control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbLocationofAlarm As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbLocationofInjury control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbLocationofInjury As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbOtherOfficers control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbOtherOfficers As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbPoliceCaseNumber control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbPoliceCaseNumber As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbSurfaceCondition control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbSurfaceCondition As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbSurfaceDamage control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbSurfaceDamage As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbTemperature control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbTemperature As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''tbWhatwasStolen control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tbWhatwasStolen As Global.JalteNor.ZENMERELTextBox
+
+    '''<summary>
+    '''timeArrived control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents timeArrived As Global.JalteNor.ZENMERELNewTimePicker
+
+    '''<summary>
+    '''timeDispatched control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents timeDispatched As Global.JalteNor.ZENMERELNewTimePicker
+
+    '''<summary>
+    '''tmApp control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tmApp As Global.JalteNor.ZENMERELNewTimePicker
+
+    '''<summary>
+    '''tmConc control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tmConc As Global.JalteNor.ZENMERELNewTimePicker
+
+    '''<summary>
+    '''tmFO control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tmFO As Global.JalteNor.ZENMERELNewTimePicker
+
+    '''<summary>
+    '''tmKeyAr control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tmKeyAr As Global.JalteNor.ZENMERELNewTimePicker
+
+    '''<summary>
+    '''tmKeyDep control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tmKeyDep As Global.JalteNor.ZENMERELNewTimePicker
+
+    '''<summary>
+    '''tmOffAr control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tmOffAr As Global.JalteNor.ZENMERELNewTimePicker
+
+    '''<summary>
+    '''tmOffIn control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tmOffIn As Global.JalteNor.ZENMERELNewTimePicker
+
+    '''<summary>
+    '''tmOffOut control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents tmOffOut As Global.JalteNor.ZENMERELNewTimePicker
 
 End Class

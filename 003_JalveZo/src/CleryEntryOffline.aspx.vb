@@ -18,14 +18,27 @@ Partial Public Class CleryEntryOffline
         AddHandler Me.Load, AddressOf Page_Load
     End Sub
 
+    ''' <summary>
+    ''' Joined to Load in the constructor: binds the report master and the report id, and starts
+    ''' the hidden-field data on first load.
+    ''' </summary>
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        MPR = CType(Me.Master, MasterPageReportOffline)
+        MPR.GetScreenPermission()
+        _reportId = New Guid(Request.Params("reportid"))
+        If Not IsPostBack Then
+            MakeInitialXML()
+        End If
+    End Sub
+
     'Disable the Add button until page has finished loading
     Private Sub Page_PreRenderComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRenderComplete
 
-        MPR.ReportToolBar.ButtonVisibility(ZENMERELToolBar.ZENMERELToolBarButton.ADD, False)
-        MPR.ReportToolBar.ButtonVisibility(ZENMERELToolBar.ZENMERELToolBarButton.SUBMIT, False)
+        MPR.ReportToolBar.ButtonVisibility(ReportToolBarOffline.ToolBarButton.New, False)
+        MPR.ReportToolBar.ButtonVisibility(ReportToolBarOffline.ToolBarButton.Finish, False)
     End Sub
     Private Sub CleryEntry_PreRenderComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRenderComplete
-        MPR.ReportToolBar.ButtonVisibility(ZENMERELToolBar.ZENMERELToolBarButton.SAVEDRAFT, True)
+        MPR.ReportToolBar.ButtonVisibility(ReportToolBarOffline.ToolBarButton.Save, True)
     End Sub
 
     ''' <summary>

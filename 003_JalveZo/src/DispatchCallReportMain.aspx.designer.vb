@@ -73,5 +73,5 @@ Partial Public Class DispatchCallReportMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents Location1 As Global.JalveZo.ZENMERELTree
+    Protected WithEvents Location1 As Global.ZalleVio.ZENMERELTree
 End Class

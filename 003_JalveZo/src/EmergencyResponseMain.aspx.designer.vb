@@ -570,7 +570,7 @@ Partial Public Class EmergencyResponseMain
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents ctrlLocationSentTo As CESITree
+    Protected WithEvents ctrlLocationSentTo As Global.ZalleVio.ZENMERELTree
 
     '''<summary>
     '''lblDepartedDateTime control.

@@ -8,6 +8,12 @@ Imports System.Web.UI.WebControls.WebControl
 Imports System.Web.UI.HtmlControls
 Imports Telerik.WebControls
 Imports ZENMEREL.Web.scripting
+Imports System.Data
+Imports Microsoft.VisualBasic
+Imports Business.Helper
+Imports DataAccess.Helper
+Imports JalteNor
+Imports System.Data.SqlTypes
 
 Partial Public Class EntitySingle
     Inherits BasePage
@@ -94,6 +100,879 @@ Partial Public Class EntitySingle
     Protected WithEvents RadAjaxPanelEntitySingle As RadAjaxPanel
     Protected WithEvents AjaxLoadingPanel2 As AjaxLoadingPanel
     Protected WithEvents Image2 As System.Web.UI.WebControls.Image
-    Protected WithEvents ddtReason As ZENMERELTreeIncident
+    Protected WithEvents ddtReason As ZalleVio.ZENMERELTreeIncident
     Protected WithEvents btnAddReason As Button
+#Region "Fields"
+    Private SqlConnection1 As SqlConnection
+
+#End Region
+
+#Region "Methods"
+    Private WithEvents MPR As MasterPageReport
+
+    Protected WithEvents cbIncludeArrest As CheckBox
+    Protected WithEvents cbIncludeInjury As CheckBox
+    Protected WithEvents cbIncludeForce As CheckBox
+    Protected WithEvents cbIncludeTrespass As CheckBox
+    Protected WithEvents cbIncludeRestrain As CheckBox
+    Protected WithEvents btnBPhoneAdd As Button
+    Protected WithEvents pnlArrestMain As Panel
+    Protected WithEvents pnlCharges As Panel
+    Protected WithEvents pnlProbableCause As Panel
+    Protected WithEvents pnlWarrant As Panel
+    Protected WithEvents pnlForceMain As Panel
+
+    Private Sub SaveLastSelectedTabs(ByVal panelName As String)
+
+        ' Only the "Save" validation group is checked here, and each tab below saves only if it
+        ' passes.
+        Page.Validate("Save")
+        Select Case panelName
+            Case "NameAddress", "BusinessName", "AgencyRepresentative"
+                If (Page.IsValid) Then
+
+                    ' An entityid of 0 means no entity is stored yet, so it is inserted; any other
+                    ' value updates the existing one.
+                    If (ViewState("entityid") = 0) Then
+                        InsertEntity()
+                    Else
+                        UpdateEntity(False, False)
+                    End If
+
+                    ' The phone handlers are called directly with no EventArgs, so they must not
+                    ' rely on e.
+                    If (panelName = "NameAddress") Then
+                        btnAddPhone_Click(btnAddPhone, Nothing)
+                    ElseIf (panelName = "BusinessName") Then
+                        btnBPhoneAdd_Click(btnBPhoneAdd, Nothing)
+                    End If
+
+                End If
+
+                ' Validation runs again before the address insert, so this IsValid and the display
+                ' check at the end reflect this second pass, not only the "Save" group.
+                Page.Validate()
+                If (Page.IsValid) Then
+                    InsertAddress(False)
+                End If
+
+            Case "Description"
+                If (Page.IsValid) Then
+                    SaveRepeaterEntries()
+                    UpdateEntity(False, False)
+                End If
+
+            Case "Injury"
+
+                If (Page.IsValid) Then
+                    If (pnlInjuredMORecord.Visible) Then
+                        If ViewState("MORecordID") = 0 Or ViewState("MORecordID") Is Nothing Then
+                            InsertMOData()
+                        Else
+                            UpdateMOData()
+                        End If
+                    Else
+                        SaveMainInfo("SaveInjuryInfo")
+                    End If
+                End If
+
+            Case "Arrest"
+
+                If (Page.IsValid) Then
+
+                    ' Only the first visible panel in this chain is saved, so the order of the
+                    ' checks decides which one wins.
+                    If (pnlArrestMain.Visible) Then
+                        SaveMainInfo("SaveArrestInfo")
+                    ElseIf (pnlCharges.Visible) Then
+                        If (ViewState("PKArrestCharges") <> Nothing And ViewState("PKArrestCharges") > 0) Then
+                            UpdateCharges()
+                        Else
+                            InsertCharges()
+                        End If
+                    ElseIf (pnlProbableCause.Visible) Then
+                        InsertProbableCause()
+                    ElseIf (pnlIntakeInformation.Visible) Then
+                        InsertIntakeInformation()
+                    ElseIf (pnlWarrant.Visible) Then
+                        SaveWarrantCall()
+                    End If
+
+
+                End If
+            Case "Force"
+                If (Page.IsValid) Then
+
+                    If (pnlForceMain.Visible) Then
+                        SaveMainInfo("SaveUsedForcedDetail")
+                    ElseIf (pnlOfficerForceAdditionalInfo.Visible _
+                                OrElse pnlOffenderForceAdditionalInfo.Visible) Then
+                        SaveOfficerForceAdditionalInfo()
+                    ElseIf (pnlLocationInfo.Visible) Then
+                        SaveLocationInfo()
+                    End If
+                End If
+
+            Case "Trespass"
+                If (Page.IsValid) Then
+                    If (pnlTrespassInfo.Visible) Then
+                        SaveMainInfo("SaveTrespassInfo")
+                        ' The trespass tab writes both trespass and restrain data, each gated by
+                        ' its own checkbox and each opening and closing the connection on its own.
+                        SaveMainInfo("SaveRestrainInfo")
+                    End If
+                End If
+        End Select
+
+        ' vsMaster is hidden after a valid save and shown otherwise.
+        If (Page.IsValid) Then
+            MPR.vsMaster.Style.Add("display", "none")
+        Else
+            MPR.vsMaster.Style.Add("display", "block")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Opens the connection only if needed and always closes it in Finally. An unchecked include
+    ''' box or an unknown name writes nothing.
+    ''' </summary>
+    Private Sub SaveMainInfo(ByVal panelName As String)
+        Try
+            If (SqlConnection1.State <> ConnectionState.Open) Then
+                SqlConnection1.Open()
+            End If
+            Select Case panelName
+                Case "SaveArrestInfo"
+                    If (cbIncludeArrest.Checked) Then
+                        SaveArrestInfo(SqlConnection1)
+                    End If
+
+                Case "SaveInjuryInfo"
+                    If (cbIncludeInjury.Checked) Then
+                        SaveInjuryInfo(SqlConnection1)
+                    End If
+
+                Case "SaveRestrainInfo"
+                    If (cbIncludeRestrain.Checked) Then
+                        SaveRestrainInfo(SqlConnection1)
+                    End If
+
+                Case "SaveTrespassInfo"
+                    If (cbIncludeTrespass.Checked) Then
+                        SaveTrespassInfo(SqlConnection1)
+                    End If
+
+                Case "SaveUsedForcedDetail"
+                    If (cbIncludeForce.Checked) Then
+                        SaveUsedForcedDetail(SqlConnection1)
+                    End If
+            End Select
+        Finally
+            If (SqlConnection1.State = ConnectionState.Open) Then
+                SqlConnection1.Close()
+            End If
+        End Try
+    End Sub
+    ''' <summary>
+    ''' A report-level save does the same as the side Save button.
+    ''' </summary>
+    Private Sub MPR_ReportSave()
+        MPR_SideButtonSaveClick()
+    End Sub
+
+    Private Sub btnPrintBarring_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintBarring.Click
+        Try
+            SqlConnection1.Open()
+
+            ' Trespass details are saved only for an entity that already exists; with no entityid,
+            ' nothing is written.
+            If ViewState("entityid") IsNot Nothing AndAlso ViewState("entityid") > 0 Then
+                SaveTrespassInfo(SqlConnection1)
+            End If
+            SqlConnection1.Close()
+
+        Finally
+            If (SqlConnection1.State = ConnectionState.Open) Then
+                SqlConnection1.Close()
+            End If
+        End Try
+    End Sub
+
+#End Region
+
+    Dim LoggedInuser As JalteNor.ZENMERELPermissions
+    Private _changeEntityTo As Integer
+    Private _changeEntityToType As Integer
+    'to set the next focus control in the page
+    Private _firstfocuscontrol As Control
+
+
+    ''' <summary>
+    ''' A hidden value of 0 leaves _changeEntityTo at its previous value. The type is parsed every
+    ''' time, so an empty or non-numeric entityChangeType throws FormatException.
+    ''' </summary>
+    Private Sub entitychange_ServerChange(ByVal sender As Object, ByVal e As System.EventArgs)
+        If entitychange.Value <> 0 Then
+            _changeEntityTo = Integer.Parse(entitychange.Value)
+        End If
+        _changeEntityToType = Integer.Parse(entityChangeType.Value)
+    End Sub
+
+
+#Region "Set Panels Visible"
+
+    Private Sub DeterminePanelToShow(ByVal PanelId As String)
+        ' Every section is hidden first, so only the section picked below is shown. An unknown
+        ' PanelId leaves all of them hidden.
+        hidepanels()
+        ' The selected tab is kept in ViewState so it survives postbacks.
+        Me.ViewState("tabSelected") = PanelId
+        Select Case PanelId
+            Case "NameAddress"
+                NameAddressPanel.Visible = True
+
+                CautionsPanel.Visible = True
+                AliasPanel.Visible = True
+                PanelOtherIDS.Visible = True
+                _firstfocuscontrol = ddlContactType
+                ddlContactType.Focus()
+
+                ' When focusId is in the query string, the date of birth gets focus instead,
+                ' because the later Focus call wins.
+                If (Request.QueryString("focusId") IsNot Nothing) Then
+                    _firstfocuscontrol = dateDOB
+                    dateDOB.Focus()
+                End If
+            Case "Description"
+                DescriptionPanel.Visible = True
+                FeaturesPanel.Visible = True
+                AssociatesPanel.Visible = True
+                _firstfocuscontrol = tbDriversLicense
+            Case "Injury"
+                InjuryPanel.Visible = True
+                _firstfocuscontrol = ddlInjuryStatus
+                ' The permissions object is only built the first time it is needed, from the
+                ' session user and the application connection string.
+                If LoggedInuser Is Nothing Then
+                    LoggedInuser = New JalteNor.ZENMERELPermissions(Session("userguid"), Application("SQLConnectionString"))
+                End If
+
+                ' New Guid throws if reportid is missing or not in GUID format.
+                Dim iGroupID As Integer = LoggedInuser.GetGroupID(New Guid((Request.Params("reportid"))))
+                Dim canPerformInjuryTab As Boolean = LoggedInuser.GetRolePermission(UserRoleType.InjuryTab, iGroupID)
+                ' Only the second tab depends on the role permission. The Injury panel itself is
+                ' always shown.
+                tabStripInjured.Tabs(1).Visible = canPerformInjuryTab
+            Case "Arrest"
+                ArrestPanel.Visible = True
+                _firstfocuscontrol = ddIsArrested
+            Case "Force"
+                ForcePanel.Visible = True
+
+            Case "BusinessName"
+                BusinessNamePanel.Visible = True
+                _firstfocuscontrol = tbBusinessName
+                tbBusinessName.TextBox1.Focus()
+            Case "AgencyRepresentative"
+                AgencyRepPanel.Visible = True
+                _firstfocuscontrol = tbAFirstName
+                tbAFirstName.TextBox1.Focus()
+            Case "Trespass"
+                pnlTrespassInfo.Visible = True
+                _firstfocuscontrol = dtTresExp
+        End Select
+
+    End Sub
+
+    Private Sub hidepanels()
+        DescriptionPanel.Visible = False
+        ArrestPanel.Visible = False
+        ForcePanel.Visible = False
+        InjuryPanel.Visible = False
+        NameAddressPanel.Visible = False
+        BusinessNamePanel.Visible = False
+        AgencyRepPanel.Visible = False
+        pnlTrespassInfo.Visible = False
+        Dim body As HtmlControls.HtmlGenericControl
+        body = FindControl("Body")
+
+    End Sub
+
+#End Region
+
+#Region "Set Label values if available"
+    Private Sub SetLabels()
+        ' While the screen is editable, the plain heading is always used. The "No ... on Record"
+        ' text appears only when the screen is read-only and the flag is not "True". The same rule
+        ' applies to the four headings below.
+        If (Me.ViewState("isotherid") IsNot Nothing AndAlso Me.ViewState("isotherid").ToString() = "True") Or Not MPR.IsScreenReadOnly Then
+            lblOtherIDS.Text = "Other Id Numbers"
+
+        Else
+            lblOtherIDS.Text = "No Other Id Numbers on Record"
+
+        End If
+
+        If (Me.ViewState("isfeatures") IsNot Nothing AndAlso Me.ViewState("isfeatures").ToString() = "True") Or Not MPR.IsScreenReadOnly Then
+            lblFeatures.Text = "Distinguishing Features"
+
+        Else
+            lblFeatures.Text = "No Distinguishing Features on Record"
+
+        End If
+
+        If (Me.ViewState("isalias") IsNot Nothing AndAlso Me.ViewState("isalias").ToString() = "True") Or Not MPR.IsScreenReadOnly Then
+            lblAlias.Text = "Alias, Nicknames, Other Names"
+
+        Else
+            lblAlias.Text = "No Alias, Nicknames, Other Names on Record"
+
+        End If
+
+        If (Me.ViewState("isassociate") IsNot Nothing AndAlso Me.ViewState("isassociate").ToString() = "True") Or Not MPR.IsScreenReadOnly Then
+            lblassociate.Text = "Known Associates"
+
+        Else
+            lblassociate.Text = "No Known Associates on Record"
+
+        End If
+
+        If (Me.ViewState("iscaution") IsNot Nothing AndAlso Me.ViewState("iscaution").ToString() = "True") Or Not MPR.IsScreenReadOnly Then
+            lblCautionPanel.Text = "Cautions"
+
+        Else
+            lblCautionPanel.Text = "No Cautions on Record"
+
+        End If
+
+    End Sub
+
+#End Region
+
+    ''' <summary>
+    ''' This maps the dropdown to a nullable database bit. For example, -1 gives DBNull, 0 gives
+    ''' False, and any other value, such as 1, gives True.
+    ''' </summary>
+    Private Function GetBooleanValue(ByVal ddl As ZENMERELDropDown) As Object
+        If (ddl.SelectedValue = -1) Then
+            Return DBNull.Value
+        End If
+        If (ddl.SelectedValue = 0) Then
+            Return False
+        End If
+        Return True
+    End Function
+
+    Private Sub databindrepeaters()
+        Try
+            ' One open connection is shared by all the loaders below.
+            Me.SqlConnection1.Open()
+            'bind repeaters
+            LoadAliasData()
+            LoadAssociatesData()
+            LoadFeaturesData()
+            LoadOfficerForceRepeater()
+            LoadOtherIDSData()
+            LoadPhoneData()
+            LoadCautionData()
+        Finally
+            ' The connection is closed even if a loader throws. The exception still propagates to
+            ' the caller.
+            If (Me.SqlConnection1.State = ConnectionState.Open) Then
+                Me.SqlConnection1.Close()
+            End If
+        End Try
+    End Sub
+    Public Sub ShowDefaultPanel()
+        ' Nothing is shown when there are no tabs. An EntityTypeId other than 100, 101 or 102 also
+        ' leaves every section hidden.
+        If dlTabs.Items.Count > 0 Then
+            Select Case Me.ViewState("EntityTypeId")
+                Case 100
+                    DeterminePanelToShow("NameAddress")
+                Case 101
+                    DeterminePanelToShow("BusinessName")
+                Case 102
+                    DeterminePanelToShow("AgencyRepresentative")
+            End Select
+        End If
+
+    End Sub
+    Protected WithEvents tbAFirstName As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddlContactType As JalteNor.ZENMERELDropDown
+    Protected WithEvents tabStripInjured As ComponentArt.Web.UI.TabStrip
+    Protected WithEvents lblAlias As System.Web.UI.WebControls.Label
+    Protected WithEvents lblOtherIDS As System.Web.UI.WebControls.Label
+    Protected WithEvents lblCautionPanel As System.Web.UI.WebControls.Label
+    Protected WithEvents lblassociate As System.Web.UI.WebControls.Label
+    Protected WithEvents NameAddressPanel As System.Web.UI.WebControls.Panel
+    Protected WithEvents PanelOtherIDS As System.Web.UI.WebControls.Panel
+    Protected WithEvents AliasPanel As System.Web.UI.WebControls.Panel
+    Protected WithEvents CautionsPanel As System.Web.UI.WebControls.Panel
+    Protected WithEvents AssociatesPanel As System.Web.UI.WebControls.Panel
+    Protected WithEvents tbBusinessName As JalteNor.ZENMERELTextBox
+    Protected WithEvents AgencyRepPanel As System.Web.UI.WebControls.Panel
+    Protected WithEvents BusinessNamePanel As System.Web.UI.WebControls.Panel
+    Protected WithEvents dateDOB As JalteNor.ZENMERELDatePicker
+
+
+    Protected WithEvents entitychange As System.Web.UI.HtmlControls.HtmlInputHidden
+    Protected WithEvents entityChangeType As System.Web.UI.HtmlControls.HtmlInputHidden
+    Protected WithEvents ddlInjuryStatus As JalteNor.ZENMERELDropDown
+    Protected WithEvents ArrestPanel As System.Web.UI.WebControls.Panel
+    Protected WithEvents ddIsArrested As JalteNor.ZENMERELDropDown
+    Protected WithEvents InjuryPanel As System.Web.UI.WebControls.Panel
+    Protected WithEvents dlTabs As System.Web.UI.WebControls.DataList
+    Protected WithEvents ForcePanel As System.Web.UI.WebControls.Panel
+
+
+#Enable Warning BC42105 ' Function doesn't return a value on all code paths
+#Enable Warning BC42105 ' Function doesn't return a value on all code paths
+#Enable Warning BC42105 ' Function doesn't return a value on all code paths
+
+    Protected WithEvents lblRecordDate As System.Web.UI.WebControls.Label
+    Protected WithEvents btn_ActivateDigitalmedia As System.Web.UI.WebControls.Button
+    Protected WithEvents tbFirstName As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbMiddleName As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbLastName As JalteNor.ZENMERELTextBox
+    Protected WithEvents txtBusinessNumber As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddBusinessType As JalteNor.ZENMERELDropDown
+    Protected WithEvents tbAMiddleName As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbALastName As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbAgencyTitle As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbABadgeNumber As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddtAgency As Agency
+
+#Region "insert Methods"
+    ''' <summary>
+    ''' Saves the entity on this page as a new record through dbo.[EntityInsert] and stores the id
+    ''' the procedure returns in view state under "entityid". A date of birth before the picker's
+    ''' MinDate or after today ends the method with nothing saved and no message. The label date and
+    ''' the hidden media button have already changed by then.
+    ''' </summary>
+    Private Sub InsertEntity()
+        Dim bLogData As Boolean = True
+
+
+        If Me.ViewState("EntityTypeId") = 100 Then
+            bLogData = True
+        End If
+
+        If bLogData Then
+            Dim myCMD As New SqlCommand
+            btn_ActivateDigitalmedia.Visible = False
+
+            myCMD.CommandText = "dbo.[EntityInsert]"
+            myCMD.CommandType = System.Data.CommandType.StoredProcedure
+
+            myCMD.Connection = SqlConnection1
+            ' From here on, most values are set by position, so the order of these Add calls is
+            ' the contract. For example, index 27 is @fk_Gender, 31 is @Height and 39 is @ProxyID.
+            ' Inserting or removing a parameter above any of them shifts every later index, so
+            ' update the numeric Item calls below to match. The trailing numbers on these lines do
+            ' not give those positions.
+            myCMD.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4))                 ' 0
+            myCMD.Parameters.Add(New SqlParameter("@fk_Report", SqlDbType.UniqueIdentifier, 16))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@fk_ContactType", SqlDbType.Int, 4))          ' 2
+            myCMD.Parameters.Add(New SqlParameter("@fk_EntityType", SqlDbType.Int, 4))           ' 3
+            myCMD.Parameters.Add(New SqlParameter("@FirstName", SqlDbType.VarChar, 50))           ' 4
+            myCMD.Parameters.Add(New SqlParameter("@MiddleName", SqlDbType.VarChar, 50))          ' 5
+            myCMD.Parameters.Add(New SqlParameter("@LastName", SqlDbType.VarChar, 50))            ' 6
+            myCMD.Parameters.Add(New SqlParameter("@DateOfBirth", SqlDbType.VarChar, 50))         ' 7
+            myCMD.Parameters.Add(New SqlParameter("@AgencyFirstName", SqlDbType.VarChar, 50))      ' 8
+            myCMD.Parameters.Add(New SqlParameter("@AgencyMiddleName", SqlDbType.VarChar, 50))     ' 9
+            myCMD.Parameters.Add(New SqlParameter("@AgencyLastName", SqlDbType.VarChar, 50))       ' 0
+            myCMD.Parameters.Add(New SqlParameter("@StreetNumber", SqlDbType.VarChar, 20))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@fk_Direction", SqlDbType.Int, 4))            ' 2
+            myCMD.Parameters.Add(New SqlParameter("@Street", SqlDbType.VarChar, 200))              ' 3
+            myCMD.Parameters.Add(New SqlParameter("@fk_StreetType", SqlDbType.Int, 4))           ' 4
+            myCMD.Parameters.Add(New SqlParameter("@Apartment", SqlDbType.VarChar, 50))           ' 5
+            myCMD.Parameters.Add(New SqlParameter("@City", SqlDbType.VarChar, 50))                ' 6
+            myCMD.Parameters.Add(New SqlParameter("@State", SqlDbType.VarChar, 5))                ' 7
+            myCMD.Parameters.Add(New SqlParameter("@ZIP", SqlDbType.VarChar, 20))                 ' 8
+            myCMD.Parameters.Add(New SqlParameter("@BusinessStreetNumber", SqlDbType.VarChar, 20))              ' 1
+            myCMD.Parameters.Add(New SqlParameter("@Businessfk_Direction", SqlDbType.Int, 4))               ' 2
+            myCMD.Parameters.Add(New SqlParameter("@BusinessStreet", SqlDbType.VarChar, 50))             ' 3
+            myCMD.Parameters.Add(New SqlParameter("@Businessfk_StreetType", SqlDbType.Int, 4))              ' 4
+            myCMD.Parameters.Add(New SqlParameter("@BusinessApartment", SqlDbType.VarChar, 50))           ' 5
+            myCMD.Parameters.Add(New SqlParameter("@BusinessCity", SqlDbType.VarChar, 50))                ' 6
+            myCMD.Parameters.Add(New SqlParameter("@BusinessState", SqlDbType.VarChar, 5))                ' 7
+            myCMD.Parameters.Add(New SqlParameter("@BusinessZIP", SqlDbType.VarChar, 20))                 ' 8
+            myCMD.Parameters.Add(New SqlParameter("@fk_Gender", SqlDbType.Int, 4))               ' 9
+            myCMD.Parameters.Add(New SqlParameter("@fk_Race", SqlDbType.Int, 4))                 ' 0
+            myCMD.Parameters.Add(New SqlParameter("@fk_HairColor", SqlDbType.Int, 4))            ' 1
+            myCMD.Parameters.Add(New SqlParameter("@fk_EyeColor", SqlDbType.Int, 4))             ' 2
+            myCMD.Parameters.Add(New SqlParameter("@Height", SqlDbType.Int, 4))                  ' 3
+            myCMD.Parameters.Add(New SqlParameter("@Weight", SqlDbType.Decimal))                 ' 4
+            myCMD.Parameters.Add(New SqlParameter("@DriversLicenseNumber", SqlDbType.VarChar, 50))  ' 5
+            myCMD.Parameters.Add(New SqlParameter("@DriversLicenseState", SqlDbType.VarChar, 50))   ' 6
+            myCMD.Parameters.Add(New SqlParameter("@Business", SqlDbType.VarChar, 50))            ' 7
+            myCMD.Parameters.Add(New SqlParameter("@Title", SqlDbType.VarChar, 50))               ' 8
+            myCMD.Parameters.Add(New SqlParameter("@BadgeNumber", SqlDbType.VarChar, 50))         ' 8
+            myCMD.Parameters.Add(New SqlParameter("@fk_Agency", SqlDbType.Int, 4))              ' 9
+            myCMD.Parameters.Add(New SqlParameter("@ProxyID", SqlDbType.UniqueIdentifier, 16))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@fk_OffenderForce", SqlDbType.Int, 4))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@IsInjured", SqlDbType.Bit, 1))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@IsArrested", SqlDbType.Bit, 1))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@IsForceUsed", SqlDbType.Bit, 1))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@IsTrespasser", SqlDbType.Bit, 1))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@IsRestrained", SqlDbType.Bit, 1))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@SSNumber", SqlDbType.VarChar, 40))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@ForceComments", SqlDbType.VarChar, 500))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@Notes", SqlDbType.VarChar, 2000))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@RecordDate", SqlDbType.SmallDateTime, 8))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@BusinessNumber", SqlDbType.VarChar, 50))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@EncryptionKey", SqlDbType.VarChar, 50))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@Email", SqlDbType.VarChar, 150))        ' 1
+
+            ' The label and @RecordDate both come from GetClientDate. The label is set before the
+            ' date-of-birth check, so it changes even when that check stops the save.
+            lblRecordDate.Text = ZENMERELTimeFormat.formatZENMERELDateTime(ZENMERELGlobals.GetClientDate, False)
+
+            ' SqlClient does not send a parameter whose Value is left as Nothing, so the
+            ' procedure's own default applies. The address parameters and @fk_OffenderForce are
+            ' never set here. Cleared dropdowns (-1) also stay unset.
+            With myCMD.Parameters
+                .Item("@EncryptionKey").Value = ZENMERELGlobals.EncryptionKey
+                .Item("@RecordDate").Value = ZENMERELGlobals.GetClientDate
+
+                .Item(0).Value = Session("userguid")
+                .Item(1).Value = New Guid(Me.ViewState("reportid").ToString)
+                ' Entity type 100 takes @fk_ContactType from the contact dropdown and type 101
+                ' from the business type dropdown. For any other type, the parameter stays unset.
+                If Me.ViewState("EntityTypeId") = 100 And Not ddlContactType.SelectedValue = -1 Then
+                    .Item(2).Value = ddlContactType.SelectedValue
+                End If
+                If Me.ViewState("EntityTypeId") = 101 And Not ddBusinessType.SelectedValue = -1 Then
+                    .Item(2).Value = ddBusinessType.SelectedValue
+                End If
+                .Item(3).Value = Me.ViewState("EntityTypeId")
+                .Item(4).Value = Me.tbFirstName.Text.Trim
+                .Item(5).Value = Me.tbMiddleName.Text.Trim
+                .Item(6).Value = Me.tbLastName.Text.Trim
+
+                ' The date of birth is sent as text in M/d/yyyy form; for example, 3 July 1985
+                ' becomes "7/3/1985". An empty picker leaves @DateOfBirth unset.
+                If Not dateDOB.xIsEmpty Then
+                    If dateDOB.xDate < dateDOB.MinDate Or dateDOB.xDate > Date.Today.Date Then
+                        Exit Sub
+                    End If
+
+                    .Item(7).Value = dateDOB.xDate.ToString("M/d/yyyy")
+                End If
+                .Item(8).Value = Me.tbAFirstName.Text
+                .Item(9).Value = Me.tbAMiddleName.Text
+                .Item(10).Value = Me.tbALastName.Text
+
+                If Not ddlGender.SelectedValue = -1 Then
+                    .Item(27).Value = Me.ddlGender.SelectedValue
+                End If
+
+                If Not ddlRace.SelectedValue = -1 Then
+                    .Item(28).Value = Me.ddlRace.SelectedValue
+                End If
+
+                If Not ddlHaircolor.SelectedValue = -1 Then
+                    .Item(29).Value = Me.ddlHaircolor.SelectedValue
+                End If
+
+                If Not ddlEyeColor.SelectedValue = -1 Then
+                    .Item(30).Value = Me.ddlEyeColor.SelectedValue
+                End If
+
+                ' Only the digit characters of the height are kept, so "72 in" is sent as 72. An
+                ' empty box sends DBNull explicitly rather than leaving the parameter unset.
+                If Me.tbHeight.TextBox1.Text <> String.Empty Then
+                    Dim str As String
+                    For iLoop As Integer = 0 To Me.tbHeight.TextBox1.Text.Length - 1 Step 1
+                        If Char.IsDigit(Me.tbHeight.TextBox1.Text(iLoop)) = True Then
+                            str = str & CStr(Me.tbHeight.TextBox1.Text(iLoop))
+                        End If
+                    Next
+                    If ZENMERELGlobals.ConvertToInteger(str) <> -1 Then
+                        myCMD.Parameters(31).Value = Integer.Parse(str)
+                    End If
+
+
+                Else
+                    myCMD.Parameters(31).Value = DBNull.Value
+                End If
+
+
+                ' A result of -1 from ConvertToDecimal is taken as "not a number", and @Weight is
+                ' then left unset.
+                If Me.tbWeight.TextBox1.Text <> String.Empty Then
+                    If ZENMERELGlobals.ConvertToDecimal(Me.tbWeight.TextBox1.Text) <> -1 Then
+                        .Item(32).Value = Decimal.Parse(Me.tbWeight.TextBox1.Text)
+                    End If
+                End If
+
+                .Item(33).Value = Me.tbDriversLicense.TextBox1.Text
+                .Item(34).Value = Me.tbDriversLicenseState.TextBox1.Text
+                .Item(35).Value = Me.tbBusinessName.Text
+                .Item(36).Value = Me.tbAgencyTitle.Text
+                .Item(37).Value = Me.tbABadgeNumber.Text
+                If Not ddtAgency.SelectedValue = -1 Then
+                    .Item(38).Value = Me.ddtAgency.SelectedValue
+                End If
+                ' A new ProxyID is generated on every insert, so repeated saves never share one.
+                .Item(39).Value = Guid.NewGuid()
+
+                ' An empty text box sends DBNull rather than an empty string.
+                If tbForceComments.Text <> "" Then
+                    .Item("@ForceComments").Value = tbForceComments.Text
+                Else
+                    .Item("@ForceComments").Value = DBNull.Value
+                End If
+
+                If tbDescriptionNotes.Text <> "" Then
+                    .Item("@Notes").Value = tbDescriptionNotes.Text
+                Else
+                    .Item("@Notes").Value = DBNull.Value
+                End If
+
+                ' Positions 41 to 43 are @IsInjured, @IsArrested and @IsForceUsed, in that order.
+                .Item(41).Value = cbIncludeInjury.Checked
+                .Item(42).Value = cbIncludeArrest.Checked
+                .Item(43).Value = cbIncludeForce.Checked
+                .Item("@IsTrespasser").Value = cbIncludeTrespass.Checked
+                .Item("@IsRestrained").Value = cbIncludeRestrain.Checked
+
+
+                ' The SSN is sent only when the box has text; otherwise the parameter stays unset.
+                If Me.tbSSNumber.TextBox1.Text.Length > 0 Then
+                    .Item("@SSNumber").Value = Me.tbSSNumber.TextBox1.Text
+
+                End If
+                .Item("@BusinessNumber").Value = Me.txtBusinessNumber.Text
+                .Item("@Email").Value = Me.txtEmail.Text
+            End With
+
+            Try
+                SqlConnection1.Open()
+                ' The procedure's scalar result is the new entity key. Later saves on this page
+                ' read it back from view state.
+                Dim i As Integer = CInt(myCMD.ExecuteScalar())
+                Me.ViewState.Add("entityid", i)
+
+                SqlConnection1.Close()
+
+            Finally
+                If SqlConnection1.State = ConnectionState.Open Then
+                    SqlConnection1.Close()
+                End If
+            End Try
+
+
+
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Replaces the current entity with a record that has only the name, entity type and date of
+    ''' birth. It then saves the checked arrest, injury, restraint, trespass and force details and
+    ''' deletes the earlier record. The order matters: the new record and its details are written
+    ''' before the old one is removed. If anything throws before the delete, the earlier record is
+    ''' kept.
+    ''' </summary>
+    Private Sub InsertEntityWithOnlyName()
+        Dim bLogData As Boolean = True
+
+
+        If Me.ViewState("EntityTypeId") = 100 Then
+            bLogData = True
+
+        End If
+
+        ' The earlier id has to be read before the insert below overwrites "entityid" in view
+        ' state. "entityid" must already be present, or this line throws.
+        Dim currentEntityId As Integer = Convert.ToInt32(Me.ViewState("entityid").ToString)
+
+
+        If bLogData Then
+
+            Dim myCMD As New SqlCommand
+
+            btn_ActivateDigitalmedia.Visible = False
+
+            myCMD.CommandText = "dbo.[EntityInsert]"
+            myCMD.CommandType = System.Data.CommandType.StoredProcedure
+
+            myCMD.Connection = SqlConnection1
+            myCMD.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4))                 ' 0
+            myCMD.Parameters.Add(New SqlParameter("@fk_Report", SqlDbType.UniqueIdentifier, 16))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@fk_ContactType", SqlDbType.Int, 4))          ' 2
+            myCMD.Parameters.Add(New SqlParameter("@fk_EntityType", SqlDbType.Int, 4))           ' 3
+            myCMD.Parameters.Add(New SqlParameter("@FirstName", SqlDbType.VarChar, 50))           ' 4
+            myCMD.Parameters.Add(New SqlParameter("@MiddleName", SqlDbType.VarChar, 50))          ' 5
+            myCMD.Parameters.Add(New SqlParameter("@LastName", SqlDbType.VarChar, 50))            ' 6
+            myCMD.Parameters.Add(New SqlParameter("@DateOfBirth", SqlDbType.VarChar, 50))         ' 7
+            myCMD.Parameters.Add(New SqlParameter("@AgencyFirstName", SqlDbType.VarChar, 50))      ' 8
+            myCMD.Parameters.Add(New SqlParameter("@AgencyMiddleName", SqlDbType.VarChar, 50))     ' 9
+            myCMD.Parameters.Add(New SqlParameter("@AgencyLastName", SqlDbType.VarChar, 50))       ' 0
+            myCMD.Parameters.Add(New SqlParameter("@StreetNumber", SqlDbType.VarChar, 20))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@fk_Direction", SqlDbType.Int, 4))            ' 2
+            myCMD.Parameters.Add(New SqlParameter("@Street", SqlDbType.VarChar, 200))              ' 3
+            myCMD.Parameters.Add(New SqlParameter("@fk_StreetType", SqlDbType.Int, 4))           ' 4
+            myCMD.Parameters.Add(New SqlParameter("@Apartment", SqlDbType.VarChar, 50))           ' 5
+            myCMD.Parameters.Add(New SqlParameter("@City", SqlDbType.VarChar, 50))                ' 6
+            myCMD.Parameters.Add(New SqlParameter("@State", SqlDbType.VarChar, 5))                ' 7
+            myCMD.Parameters.Add(New SqlParameter("@ZIP", SqlDbType.VarChar, 20))                 ' 8
+            myCMD.Parameters.Add(New SqlParameter("@BusinessStreetNumber", SqlDbType.VarChar, 20))              ' 1
+            myCMD.Parameters.Add(New SqlParameter("@Businessfk_Direction", SqlDbType.Int, 4))               ' 2
+            myCMD.Parameters.Add(New SqlParameter("@BusinessStreet", SqlDbType.VarChar, 50))             ' 3
+            myCMD.Parameters.Add(New SqlParameter("@Businessfk_StreetType", SqlDbType.Int, 4))              ' 4
+            myCMD.Parameters.Add(New SqlParameter("@BusinessApartment", SqlDbType.VarChar, 50))           ' 5
+            myCMD.Parameters.Add(New SqlParameter("@BusinessCity", SqlDbType.VarChar, 50))                ' 6
+            myCMD.Parameters.Add(New SqlParameter("@BusinessState", SqlDbType.VarChar, 5))                ' 7
+            myCMD.Parameters.Add(New SqlParameter("@BusinessZIP", SqlDbType.VarChar, 20))                 ' 8
+            myCMD.Parameters.Add(New SqlParameter("@fk_Gender", SqlDbType.Int, 4))               ' 9
+            myCMD.Parameters.Add(New SqlParameter("@fk_Race", SqlDbType.Int, 4))                 ' 0
+            myCMD.Parameters.Add(New SqlParameter("@fk_HairColor", SqlDbType.Int, 4))            ' 1
+            myCMD.Parameters.Add(New SqlParameter("@fk_EyeColor", SqlDbType.Int, 4))             ' 2
+            myCMD.Parameters.Add(New SqlParameter("@Height", SqlDbType.Int, 4))                  ' 3
+            myCMD.Parameters.Add(New SqlParameter("@Weight", SqlDbType.Decimal))                 ' 4
+            myCMD.Parameters.Add(New SqlParameter("@DriversLicenseNumber", SqlDbType.VarChar, 50))  ' 5
+            myCMD.Parameters.Add(New SqlParameter("@DriversLicenseState", SqlDbType.VarChar, 50))   ' 6
+            myCMD.Parameters.Add(New SqlParameter("@Business", SqlDbType.VarChar, 50))            ' 7
+            myCMD.Parameters.Add(New SqlParameter("@Title", SqlDbType.VarChar, 50))               ' 8
+            myCMD.Parameters.Add(New SqlParameter("@BadgeNumber", SqlDbType.VarChar, 50))         ' 8
+            myCMD.Parameters.Add(New SqlParameter("@fk_Agency", SqlDbType.Int, 4))              ' 9
+            myCMD.Parameters.Add(New SqlParameter("@ProxyID", SqlDbType.UniqueIdentifier, 16))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@fk_OffenderForce", SqlDbType.Int, 4))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@IsInjured", SqlDbType.Bit, 1))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@IsArrested", SqlDbType.Bit, 1))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@IsForceUsed", SqlDbType.Bit, 1))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@IsTrespasser", SqlDbType.Bit, 1))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@IsRestrained", SqlDbType.Bit, 1))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@SSNumber", SqlDbType.VarChar, 40))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@ForceComments", SqlDbType.VarChar, 500))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@Notes", SqlDbType.VarChar, 500))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@RecordDate", SqlDbType.SmallDateTime, 8))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@BusinessNumber", SqlDbType.VarChar, 50))        ' 1
+            myCMD.Parameters.Add(New SqlParameter("@EncryptionKey", SqlDbType.VarChar, 50))        ' 1
+
+
+            ' As in InsertEntity, this label is set before the date-of-birth check. If that check
+            ' exits, nothing is inserted or deleted and the page is not reloaded.
+            lblRecordDate.Text = ZENMERELTimeFormat.formatZENMERELDateTime(ZENMERELGlobals.GetClientDate, False)
+
+            With myCMD.Parameters
+                .Item("@EncryptionKey").Value = ZENMERELGlobals.EncryptionKey
+                .Item("@RecordDate").Value = ZENMERELGlobals.GetClientDate
+
+                .Item(0).Value = Session("userguid")
+                .Item(1).Value = New Guid(Me.ViewState("reportid").ToString)
+
+                ' Contact type, physical description, agency and flag parameters are deliberately
+                ' left unset here. Only the name and date of birth carry over into the new record.
+                .Item(3).Value = Me.ViewState("EntityTypeId")
+                .Item(4).Value = Me.tbFirstName.Text
+                .Item(5).Value = Me.tbMiddleName.Text
+                .Item(6).Value = Me.tbLastName.Text
+
+                If Not dateDOB.xIsEmpty Then
+                    If dateDOB.xDate < dateDOB.MinDate Or dateDOB.xDate > Date.Today.Date Then
+                        Exit Sub
+                    End If
+
+                    .Item(7).Value = dateDOB.xDate.ToString("M/d/yyyy")
+                End If
+
+
+            End With
+
+            Try
+                SqlConnection1.Open()
+                ' The new id goes into view state before the detail saves run. Any of them that
+                ' read "entityid" therefore see the new record, not the one being replaced.
+                Dim newEntityId As Integer = CInt(myCMD.ExecuteScalar())
+                Me.ViewState.Add("entityid", newEntityId)
+
+                ' Each checkbox decides whether its detail is saved for the new record. All of
+                ' these saves share the one open connection, which is closed once they are done.
+                If cbIncludeArrest.Checked Then
+                    SaveArrestInfo(SqlConnection1)
+                End If
+
+                If cbIncludeInjury.Checked Then
+                    SaveInjuryInfo(SqlConnection1)
+                End If
+
+                If cbIncludeRestrain.Checked Then
+                    SaveRestrainInfo(SqlConnection1)
+                End If
+
+                If cbIncludeTrespass.Checked Then
+                    SaveTrespassInfo(SqlConnection1)
+                End If
+
+                If cbIncludeForce.Checked Then
+                    SaveUsedForcedDetail(SqlConnection1)
+                End If
+
+                SqlConnection1.Close()
+
+            Finally
+                If SqlConnection1.State = ConnectionState.Open Then
+                    SqlConnection1.Close()
+                End If
+            End Try
+
+            Dim entityDeleteCmd As New SqlCommand
+
+            ' An earlier id of 0 means there is no prior record to remove.
+            If currentEntityId <> 0 Then
+
+
+                entityDeleteCmd.CommandText = "dbo.[EntityDelete]"
+                entityDeleteCmd.CommandType = System.Data.CommandType.StoredProcedure
+
+                entityDeleteCmd.Connection = SqlConnection1
+                entityDeleteCmd.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4))                 ' 0
+                entityDeleteCmd.Parameters.Add(New SqlParameter("@pk_Entity", SqlDbType.Int, 4))                 ' 1
+
+                ' The earlier record is deleted in its own open/close cycle, after the insert's
+                ' connection has been closed.
+                entityDeleteCmd.Parameters(0).Value = Session("userguid")
+                entityDeleteCmd.Parameters(1).Value = currentEntityId
+
+                Try
+                    SqlConnection1.Open()
+                    entityDeleteCmd.ExecuteNonQuery()
+
+                    SqlConnection1.Close()
+
+                Finally
+                    If SqlConnection1.State = ConnectionState.Open Then
+                        SqlConnection1.Close()
+                    End If
+
+                End Try
+
+            End If
+
+        End If
+
+        ' The page is reloaded from the database so the controls show the new record. The
+        ' connection is opened only around LoadPhoneData; the other two loads run with it closed.
+        LoadEntity()
+
+        SqlConnection1.Open()
+        LoadPhoneData()
+        SqlConnection1.Close()
+        LoadAddressData()
+
+    End Sub
+
+
+#End Region
+
+#Disable Warning BC42105 ' Function doesn't return a value on all code paths
+#Disable Warning BC42105 ' Function doesn't return a value on all code paths
+#Disable Warning BC42105 ' Function doesn't return a value on all code paths
 End Class
+#Enable Warning BC42105 ' Function doesn't return a value on all code paths
+#Enable Warning BC42105 ' Function doesn't return a value on all code paths
+#Enable Warning BC42105 ' Function doesn't return a value on all code paths

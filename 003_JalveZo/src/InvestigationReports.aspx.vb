@@ -10,6 +10,13 @@ Public Class InvestigationReports
     Protected Overrides Sub Page_PreInit(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreInit
     End Sub
 
+    ' The id of the user of this session, as logon stores it.
+    Private ReadOnly Property LoggedInUserId() As Integer
+        Get
+            Return CInt(Session("userguid"))
+        End Get
+    End Property
+
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Session("SetIframeUrl") = Convert.ToString(Request.Url.AbsoluteUri)

@@ -1351,7 +1351,7 @@ Partial Public Class MasterPageModuleOffline
         Dim culturei As System.Globalization.CultureInfo
         culturei = New System.Globalization.CultureInfo("en-US")
 
-        adt = Date.Parse(tbClientDateTime.Text, culturei, Globalization.DateTimeStyles.NoCurrentDateDefault)
+        adt = Date.Parse(tbClientDateTime.Text, culturei, System.Globalization.DateTimeStyles.NoCurrentDateDefault)
         ' The offset is client time minus server time. For example, a client at 10:05:00 and a
         ' server at 10:00:00 store 300 seconds.
         adtOffset = adt.Subtract(Date.Now)

@@ -408,7 +408,7 @@ Public Partial Class MasterPageReportOffline
             Me.Response.Redirect("Logon.aspx")
         End If
 
-        Globals.Page.Licensing = "YOUR-PETERS-DATE-LICENSE-KEY"
+        PeterBlum.PetersDatePackage.Globals.Page.Licensing = "YOUR-PETERS-DATE-LICENSE-KEY"
 
         ' Once read from the request, the id stays in view state across postbacks that do not
         ' carry it.
@@ -448,7 +448,7 @@ Public Partial Class MasterPageReportOffline
 
         ' Ticket reports force these three buttons on. Other report types keep whatever visibility
         ' the markup or content page set.
-        If ReportToolBar.ReportType = ReportTypes.Ticket Then
+        If ReportToolBar.ReportType = ReportType.CitationReport Then
             SideBtnCancelTicket.Visible = True
             SideBtnPaid.Visible = True
             SideBtnUnPaid.Visible = True

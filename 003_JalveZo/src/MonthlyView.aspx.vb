@@ -110,7 +110,7 @@ Partial Class MonthlyView
     Protected Overrides Sub Page_PreInit(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
 
-    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         PeterBlum.PetersDatePackage.Globals.Page.Licensing = "YOUR-LICENSE-KEY"
         RadCalendarOfficer.SkinsPath = "~/App_Themes/" & ThemeName & "/Skins/DayTime/RadControls/Calendar/Skins"
         RadCalendarOT.SkinsPath = "~/App_Themes/" & ThemeName & "/Skins/DayTime/RadControls/Calendar/Skins"
@@ -121,14 +121,14 @@ Partial Class MonthlyView
             RadCalendarOT.Skin = "Default"
             RadCalendarOfficer.Skin = "Default"
         End If
-        Dim permissionObj As CESIPermissions
+        Dim permissionObj As ZENMERELPermissions
 
         Dim backgroundImage As String = Request.ApplicationPath & "/App_Themes/" & ThemeName & "/Skins/" & System.Web.HttpContext.Current.Session("skinname") & "/Form/" & "formbottom.jpg"
         tdHeader.Attributes("background") = backgroundImage
 
         Dim intEmployeeGroupID As Integer
         intEmployeeGroupID = Integer.Parse(CStr(IIf(Request.Params("groupid") Is Nothing, 0, Request.Params("groupid"))))
-        permissionObj = New CESIPermissions(Session("userguid"), Application("SQLConnectionString"))
+        permissionObj = New ZENMERELPermissions(Session("userguid"), Application("SQLConnectionString"))
 
         IsSupervisor = permissionObj.GetRolePermission(UserRoleType.Supervisor)
         IsAdmin = permissionObj.GetRolePermission(UserRoleType.Admin)
@@ -185,7 +185,7 @@ Partial Class MonthlyView
         ShowHideRightPaneControls()
     End Sub
 
-    Private Sub TabStrip1_ItemSelected(ByVal sender As Object, ByVal e As TabStripTabEventArgs)
+    Private Sub TabStrip1_ItemSelected(ByVal sender As Object, ByVal e As TabStripTabEventArgs) Handles Tabstrip1.ItemSelected
         Dim TabText As String = Tabstrip1.SelectedTab.Text
         If TabText = Tabstrip1.Tabs(0).Text Then
             Me.IsOfficerView = True
@@ -314,6 +314,21 @@ Partial Class MonthlyView
         ddlDateTypeDepartment.DropDown.Items.Add(holiday)
 
     End Sub
+    ''' <summary>
+    ''' Readies the Officers and Department tabs: the officer list of the group for the calendar.
+    ''' </summary>
+    Private Sub OfficersTab()
+        FillOfficers(ddlOfficer, True)
+    End Sub
+
+    ''' <summary>
+    ''' Readies the Over Time tab: the officer list of the group, with the tab selected.
+    ''' </summary>
+    Private Sub OTTab()
+        FillOfficers(ddOfficer, True)
+        Tabstrip1.SelectedTab = Tabstrip1.Tabs(2)
+    End Sub
+
     Private Sub FillDropDownLists()
 
         FillDayTypeForOfficer()

@@ -113,7 +113,7 @@ Public Class OTDetails : Inherits BasePage
         cmdSEdit.Parameters("@fk_officer_id").Value = Session.Item("userguid")
         cmdSEdit.Parameters("@rqst_on").Value = System.DateTime.Now
         cmdSEdit.Parameters("@rqst_4_dt").Value = Request.QueryString.Item("SELECTEDDATE")
-        cmdSEdit.Parameters("@rqst_typ").Value = Convert.ToInt32(RequestType.OT).ToString
+        cmdSEdit.Parameters("@rqst_typ").Value = Convert.ToInt32(RequestTypes.OverTime).ToString
         cmdSEdit.Parameters("@fk_swap_with").Value = DBNull.Value
         cmdSEdit.Parameters("@fk_sft_rqstd").Value = DBNull.Value
         cmdSEdit.Parameters("@is_of2_rdy").Value = DBNull.Value
@@ -158,7 +158,7 @@ Public Class OTDetails : Inherits BasePage
             cmdSEdit2.Parameters.Add(New SqlParameter("@fk_OTEventID", SqlDbType.Int))
 
             cmdSEdit2.Parameters("@fk_officer_id").Value = Session.Item("userguid")
-            cmdSEdit2.Parameters("@fk_day_type").Value = Convert.ToInt32(RequestType.OT).ToString
+            cmdSEdit2.Parameters("@fk_day_type").Value = Convert.ToInt32(RequestTypes.OverTime).ToString
             cmdSEdit2.Parameters("@date").Value = Request.QueryString.Item("SELECTEDDATE")
             cmdSEdit2.Parameters("@notes").Value = "OT Event for officer"
             cmdSEdit2.Parameters("@fk_groupid").Value = Request.QueryString.Item("groupid").ToString

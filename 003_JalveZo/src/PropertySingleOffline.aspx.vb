@@ -63,14 +63,14 @@ Public Class PropertySingleOffline
     End Sub
 
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
-        MPR.ReportToolBar.ButtonVisibility(ZENMERELReportToolbar.ReportToolBar.ToolBarItem.Delete, False)
-        MPR.ReportToolBar.ButtonVisibility(ZENMERELReportToolbar.ReportToolBar.ToolBarItem.Save, False)
+        MPR.ReportToolBar.ButtonVisibility(ReportToolBarOffline.ToolBarButton.Delete, False)
+        MPR.ReportToolBar.ButtonVisibility(ReportToolBarOffline.ToolBarButton.Save, False)
 
         MPR = Master
         MPR.SideBtnDelete.Visible = True
         MPR.SideBtnSave.Visible = True
 
-        MPR.ReportToolBar.ButtonVisibility(ZENMERELReportToolbar.ReportToolBar.ToolBarItem.New, False)
+        MPR.ReportToolBar.ButtonVisibility(ReportToolBarOffline.ToolBarButton.New, False)
 
         ' The report id is parsed into a Guid and formatted again before being joined into the SQL
         ' text, so only GUID characters reach it; a missing or malformed reportid throws here.
@@ -92,9 +92,9 @@ Public Class PropertySingleOffline
     Private Sub Page_PreRenderComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRenderComplete
         ' This repeats the PreRender hiding, so the toolbar buttons stay hidden even if something
         ' turns them back on between the two events.
-        MPR.ReportToolBar.ButtonVisibility(ZENMERELReportToolbar.ReportToolBar.ToolBarItem.New, False)
-        MPR.ReportToolBar.ButtonVisibility(ZENMERELReportToolbar.ReportToolBar.ToolBarItem.Delete, False)
-        MPR.ReportToolBar.ButtonVisibility(ZENMERELReportToolbar.ReportToolBar.ToolBarItem.Save, False)
+        MPR.ReportToolBar.ButtonVisibility(ReportToolBarOffline.ToolBarButton.New, False)
+        MPR.ReportToolBar.ButtonVisibility(ReportToolBarOffline.ToolBarButton.Delete, False)
+        MPR.ReportToolBar.ButtonVisibility(ReportToolBarOffline.ToolBarButton.Save, False)
     End Sub
 
 #End Region

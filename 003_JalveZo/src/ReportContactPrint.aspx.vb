@@ -190,7 +190,7 @@ Partial Class ReportContactPrint
         Dim sqlCon As SqlConnection = New SqlConnection(HttpContext.Current.Application("SQLConnectionString"))
 
 
-        Logon(RptDoc, sqlCon.DataSource, sqlCon.Database, GetConnectionUserId(), GetConnectionPassword())
+        ZENMERELGlobals.Logon(RptDoc, sqlCon.DataSource, sqlCon.Database, GetConnectionUserId(), GetConnectionPassword())
 
         ' The viewer page picks the report up from this session key, so the key must match there.
         Session("Myreport") = RptDoc

@@ -178,7 +178,7 @@ Partial Public Class ReportNotificationSetup
 
                 If Not lblcode Is Nothing Then
                     lblcode.Text = mynode.Text
-                    If Row("abbreviation") IsNot DBNull.Value Then
+                    If Row("abbreviation") IsNot System.DBNull.Value Then
                         lbldes.Text = CStr(Row("abbreviation"))
 
                     Else
@@ -242,7 +242,7 @@ Partial Public Class ReportNotificationSetup
 
                 conn.Open()
                 Dim aggregateByResult As Object = cmd.ExecuteScalar()
-                If (Not aggregateByResult Is DBNull.Value And Not IsNothing(aggregateByResult)) Then
+                If (Not aggregateByResult Is System.DBNull.Value And Not IsNothing(aggregateByResult)) Then
                     incidentSetupPkID = CInt(aggregateByResult)
                 End If
 

@@ -12,6 +12,26 @@ Imports JalteNor
 Partial Public Class ReportToolBarOffline
     Inherits System.Web.UI.UserControl
 
+    ''' <summary>
+    ''' Positions of the tabs in RadTabStrip1 as the Setup methods below show and hide them:
+    ''' Save 0, Delete 1, Finish 3; New is the tab no Setup method touches and ReverseSubmit
+    ''' the one Page_Load always hides.
+    ''' </summary>
+    Public Enum ToolBarButton
+        Save = 0
+        Delete = 1
+        Finish = 3
+        [New] = 4
+        ReverseSubmit = 9
+    End Enum
+
+    ''' <summary>
+    ''' MessageReason of UserMessageInsert; ReportSync sends 3 for the same review message.
+    ''' </summary>
+    Public Enum ReviewMessageReason
+        SendToReview = 3
+    End Enum
+
     Public Property LoggedInUserCanReview() As Boolean
 
         Get

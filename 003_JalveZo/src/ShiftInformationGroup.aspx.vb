@@ -7,7 +7,7 @@ Public Class ShiftInformationGroup
     Inherits BasePage
 
     Protected WithEvents hdnXML As System.Web.UI.HtmlControls.HtmlInputHidden
-    Protected WithEvents ModuleToolBar1 As ModuleToolBar
+    Protected WithEvents ModuleToolBar1 As ModuleToolBarOffline
     Protected WithEvents lblGroupName As System.Web.UI.WebControls.Label
     Protected WithEvents lblShiftStartTime As System.Web.UI.WebControls.Label
     Protected WithEvents dateShiftStartTime As JalteNor.ZENMERELDatePicker
@@ -323,11 +323,11 @@ Public Class ShiftInformationGroup
     End Sub
 
     Private Sub SaveXML()
-        Dim xmlDoc As New Xml.XmlDocument
+        Dim xmlDoc As New System.Xml.XmlDocument
         xmlDoc.XmlResolver = Nothing
         xmlDoc.LoadXml(hdnXML.Value)
-        Dim rootElement As Xml.XmlElement = xmlDoc.DocumentElement
-        Dim xn As Xml.XmlElement
+        Dim rootElement As System.Xml.XmlElement = xmlDoc.DocumentElement
+        Dim xn As System.Xml.XmlElement
 
         xn = rootElement.SelectSingleNode("/ModuleMainInfo")
 

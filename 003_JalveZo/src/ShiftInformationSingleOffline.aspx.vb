@@ -2,7 +2,6 @@ Option Strict Off
 
 Imports System.Data.SqlClient
 Imports System.Web.UI.HtmlControls
-Imports System.Web.UI.WebControls
 
 Partial Class ShiftInformationSingleOffline
     Inherits System.Web.UI.Page

@@ -553,4 +553,25 @@ Partial Public Class SyncOfflineXml
 
 #End Region
 
+#Region "Shared with ReportSync"
+
+	' The time and digital media rows are written the way ReportSync writes them.
+	Private Function CheckTimeFormat(ByVal strTime As String) As String
+		Return New ReportSync().CheckTimeFormat(strTime)
+	End Function
+
+	Private Sub InsertDigitalMedia(ByVal xmlFile As XmlElement, ByVal xmlReport As XmlElement)
+		Call New ReportSync().InsertDigitalMedia(xmlFile, xmlReport)
+	End Sub
+
+	Private Sub UpdatedigitalMedia(ByVal xmlFile As XmlElement, ByVal xmlReport As XmlElement)
+		Call New ReportSync().UpdatedigitalMedia(xmlFile, xmlReport)
+	End Sub
+
+	Private Sub DeleteDigitalMedia(ByVal xmlFile As XmlElement, ByVal xmlReport As XmlElement)
+		Call New ReportSync().DeleteDigitalMedia(xmlFile, xmlReport)
+	End Sub
+
+#End Region
+
 End Class

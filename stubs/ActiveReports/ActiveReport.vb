@@ -169,6 +169,8 @@ Namespace DataDynamics.ActiveReports
                 Return
             End If
 
+            ' DataInitialize comes before the data is read: the code may set DataSource there.
+            RaiseEvent DataInitialize(Me, EventArgs.Empty)
             Dim columns As New List(Of String)
             Dim rows As List(Of Object()) = Nothing
             If DataSource IsNot Nothing Then
@@ -177,7 +179,6 @@ Namespace DataDynamics.ActiveReports
                     _fields.Add(c)
                 Next
             End If
-            RaiseEvent DataInitialize(Me, EventArgs.Empty)
 
             Dim headers As List(Of GroupHeader) = _sections.OfType(Of GroupHeader)().ToList()
             Dim footers As List(Of GroupFooter) = _sections.OfType(Of GroupFooter)().ToList()

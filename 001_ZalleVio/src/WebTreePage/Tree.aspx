@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="Tree.aspx.vb" Inherits="ZalleVio.Tree" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="Tree.aspx.vb" Inherits="ZalleVio.WebTreePage.Tree" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="jn" %>
 <%@ Register Assembly="Telerik.WebControls" Namespace="Telerik.WebControls" TagPrefix="rad" %>
 <!DOCTYPE html>

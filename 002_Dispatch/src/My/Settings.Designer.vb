@@ -22,7 +22,6 @@ Namespace My
         ''' The dispatch database (SQL Server, here its stand-in on 127.0.0.1).
         ''' </summary>
         <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
-         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString), _
          Global.System.Configuration.DefaultSettingValueAttribute("Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026")> _
         Public ReadOnly Property ConnectionString() As String
             Get

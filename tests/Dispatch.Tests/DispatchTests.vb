@@ -1,0 +1,57 @@
+Imports Dispatch
+
+' Drives the dispatch program's logon, group load, call lists and call saving through its own
+' classes, against the database of scripts/start-db.sh (the seeded dispatcher of db/002-dispatch.sql).
+Public Class DispatchTests
+
+    Private Shared Function Log_On() As frmLogon
+        Dim logon As New frmLogon
+        Assert.True(logon.Logon("dispatcher", "dispatch"))
+        Assert.True(logon.Select_Groups({0}))
+        Return logon
+    End Function
+
+    ' The rows the list form's grid (its only control) shows.
+    Private Shared Function Rows_Of(ByVal list As System.Windows.Forms.Form) As IEnumerable(Of DataRow)
+        Return CType(CType(list.Controls(0), System.Windows.Forms.DataGridView).DataSource, DataTable).Rows.Cast(Of DataRow)()
+    End Function
+
+    <Fact>
+    Public Sub Logon_Accepts_The_Dispatcher_And_Loads_The_Group()
+        Log_On()
+        Assert.Equal(200, GlobalSettings.Authentication.ActiveUser.Id)
+        Assert.Equal("dispatcher", GlobalSettings.UserName)
+        Assert.False(String.IsNullOrEmpty(GlobalSettings.Session_Id))
+        Assert.Equal("Campus Security", GlobalSettings.ActiveGroup.Name)
+        Assert.True(GlobalSettings.ActiveGroup.IsSupervisor)
+        Assert.Equal(Global_OfficerDispatchMode.Single_Call, GroupSettings.Dispatch_Mode)
+        Assert.Equal(200, CInt(GlobalSettings.SelectedGroupList.Rows(0)("pk_Group")))
+    End Sub
+
+    <Fact>
+    Public Sub Logon_Refuses_A_Wrong_Password()
+        Dim logon As New frmLogon
+        Assert.False(logon.Logon("dispatcher", "wrong"))
+        Assert.Null(GlobalSettings.Authentication.ActiveUser)
+    End Sub
+
+    <Fact>
+    Public Sub Call_Lists_Are_Filled_And_A_Saved_Call_Is_Pending()
+        Log_On()
+        Dim active As New frmActiveSecurityCalls
+        active.Load_Data()
+        Assert.Contains(Rows_Of(active), Function(r) r("Dispatch Number").ToString = "26-00001")
+
+        Dim newCall As New Security_Call With {.Group_ID = 200, .Location = "Test Hall " & Guid.NewGuid.ToString("N"), .Priority = 2}
+        newCall.Save_Call()
+        Assert.True(newCall.ID > 0)
+        Dim pending As New frmPendingSecurityCalls
+        pending.Load_Data()
+        Assert.Contains(Rows_Of(pending), Function(r) CInt(r("pk_DispatchCall")) = newCall.ID)
+
+        newCall.Set_Completed(True)
+        pending.Load_Data()
+        Assert.DoesNotContain(Rows_Of(pending), Function(r) CInt(r("pk_DispatchCall")) = newCall.ID)
+    End Sub
+
+End Class

@@ -1,0 +1,91 @@
+Imports System.Net
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' Drives the running site (scripts/start-site.sh; address from SITE_URL, default
+''' http://127.0.0.1:8080/) as a browser does: logon, Main and the navigation, a theme change, LogOut.
+''' The seeded user is admin / admin (db/00-core.sql).
+''' </summary>
+Public Class SiteTests
+
+    Private Shared ReadOnly SiteUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
+
+    ''' <summary>A browser session: keeps the session cookie and tells where redirects ended.</summary>
+    Private Class Browser
+        Inherits WebClient
+        Private ReadOnly _cookies As New CookieContainer
+        Public LastUrl As Uri
+
+        Protected Overrides Function GetWebRequest(ByVal address As Uri) As WebRequest
+            Dim request As HttpWebRequest = CType(MyBase.GetWebRequest(address), HttpWebRequest)
+            request.CookieContainer = _cookies
+            Return request
+        End Function
+
+        Protected Overrides Function GetWebResponse(ByVal request As WebRequest) As WebResponse
+            Dim response As WebResponse = MyBase.GetWebResponse(request)
+            LastUrl = response.ResponseUri
+            Return response
+        End Function
+
+        Public Function [Get](ByVal page As String) As String
+            Return DownloadString(SiteUrl & page)
+        End Function
+
+        ''' <summary>Posts the logon form the way its Log on button does.</summary>
+        Public Function Logon(ByVal user As String, ByVal password As String) As String
+            Dim form As String = [Get]("logon.aspx")
+            Dim values As New Specialized.NameValueCollection
+            For Each field As String In New String() {"__VIEWSTATE", "__EVENTVALIDATION", "__VIEWSTATEGENERATOR"}
+                Dim m As Match = Regex.Match(form, "id=""" & field & """ value=""([^""]*)""")
+                If m.Success Then values.Add(field, m.Groups(1).Value)
+            Next
+            values.Add("tbUserName", user)
+            values.Add("tbPassword", password)
+            values.Add("tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture))
+            values.Add("btnLogon", "Log on")
+            Return Encoding.UTF8.GetString(UploadValues(SiteUrl & "logon.aspx", values))
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub WrongPasswordIsRefused()
+        Dim b As New Browser
+        Dim page As String = b.Logon("admin", "not-the-password")
+        Assert.EndsWith("/logon.aspx", b.LastUrl.AbsolutePath)
+        Assert.Contains("The user name or password is not correct.", page)
+        b.Get("Dashboard.aspx")
+        Assert.EndsWith("/logon.aspx", b.LastUrl.AbsolutePath)
+    End Sub
+
+    <Fact>
+    Public Sub RightPasswordReachesMainAndNavigationAndLogOutEndsTheSession()
+        Dim b As New Browser
+        Dim page As String = b.Logon("admin", "admin")
+        Assert.EndsWith("/frameleft.aspx", b.LastUrl.AbsolutePath)
+        Assert.Contains("System Administrator", page)
+        Assert.Contains("Admin/MiscellaneousConfigs.aspx", page)
+
+        b.Get("LogOut.aspx")
+        Assert.EndsWith("/logon.aspx", b.LastUrl.AbsolutePath)
+        b.Get("frameleft.aspx")
+        Assert.EndsWith("/logon.aspx", b.LastUrl.AbsolutePath)
+    End Sub
+
+    <Fact>
+    Public Sub ThemeChangeIsSavedAndShownAtTheNextLogon()
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        b.Get("Themes.aspx?themeid=2")
+        b.Get("LogOut.aspx")
+
+        Dim again As New Browser
+        again.Logon("admin", "admin")
+        Assert.Contains("Theme: NightTheme", again.Get("Dashboard.aspx"))
+        Assert.Contains("App_Themes/NightTheme/AppStyle.css", again.Get("Dashboard.aspx"))
+
+        again.Get("Themes.aspx?themeid=1")
+        Assert.Contains("Theme: DefaultTheme", again.Get("Dashboard.aspx"))
+    End Sub
+
+End Class

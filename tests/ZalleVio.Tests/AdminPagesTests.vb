@@ -1,0 +1,202 @@
+
+''' <summary>
+''' The administration pages as the running site serves them under Admin/ (scripts/start-site.sh;
+''' address from SITE_URL, default http://127.0.0.1:8080/), driven as a browser posts them, logged on
+''' as the seeded admin / admin. Each test makes its own names, so runs do not meet.
+''' </summary>
+Public Class AdminPagesTests
+
+    Private Shared ReadOnly SiteUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
+
+    ''' <summary>A browser session: keeps the cookie and the last page, posts back its forms.</summary>
+    Private Class Browser
+        Inherits WebClient
+        Private ReadOnly _cookies As New CookieContainer
+        Public Page As String
+        Public Url As String
+
+        Protected Overrides Function GetWebRequest(ByVal address As Uri) As WebRequest
+            Dim request As HttpWebRequest = CType(MyBase.GetWebRequest(address), HttpWebRequest)
+            request.CookieContainer = _cookies
+            Return request
+        End Function
+
+        Protected Overrides Function GetWebResponse(ByVal request As WebRequest) As WebResponse
+            Dim response As WebResponse = MyBase.GetWebResponse(request)
+            Url = response.ResponseUri.ToString()
+            Return response
+        End Function
+
+        Public Function Open(ByVal relativeUrl As String) As String
+            Page = DownloadString(SiteUrl & relativeUrl)
+            Return Page
+        End Function
+
+        ''' <summary>Posts the last page's form back with its hidden fields and the given ones.</summary>
+        Public Function Post(ByVal ParamArray fields() As String) As String
+            Dim values As New Specialized.NameValueCollection
+            For Each m As Match In Regex.Matches(Page, "<input type=""hidden"" name=""([^""]+)"" id=""[^""]*"" value=""([^""]*)""")
+                values(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value)
+            Next
+            For i As Integer = 0 To fields.Length - 1 Step 2
+                values(fields(i)) = fields(i + 1)
+            Next
+            Page = Encoding.UTF8.GetString(UploadValues(Url, values))
+            Return Page
+        End Function
+
+        ''' <summary>Clicks a link button (a __doPostBack link) whose text is given.</summary>
+        Public Function Click(ByVal linkText As String) As String
+            Dim m As Match = Regex.Match(Page, "__doPostBack\(&#39;([^&]+)&#39;[^>]*>" & Regex.Escape(linkText) & "<")
+            Assert.True(m.Success, "no link " & linkText)
+            Return Post("__EVENTTARGET", m.Groups(1).Value, "__EVENTARGUMENT", "")
+        End Function
+
+        ''' <summary>The form name of the field whose name ends as given.</summary>
+        Public Function Field(ByVal nameEnd As String) As String
+            Return Regex.Match(Page, "name=""([^""]*" & Regex.Escape(nameEnd) & ")""").Groups(1).Value
+        End Function
+
+        Public Sub Logon()
+            Open("logon.aspx")
+            Post("tbUserName", "admin", "tbPassword", "admin", "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        End Sub
+    End Class
+
+    Private Shared Function Tag() As String
+        Return Guid.NewGuid().ToString("N").Substring(0, 8)
+    End Function
+
+    ''' <summary>Makes a group on NewGroup and returns its id as GroupChoose links it.</summary>
+    Private Shared Function NewGroup(ByVal b As Browser, ByVal name As String) As String
+        b.Open("Admin/NewGroup.aspx")
+        Assert.Contains("The " & name & " group has been sucessfully added.", b.Post("tbGroupName$Textbox1", name, "btnAddNewGroup", "Add group"))
+        Return Regex.Match(b.Open("Admin/GroupChoose.aspx"), "editgroupwizard\.aspx\?groupid=(\d+)"">" & name & "<").Groups(1).Value
+    End Function
+
+    Private Shared Sub NewUser(ByVal b As Browser, ByVal userName As String)
+        b.Open("Admin/User.aspx?userid=0")
+        b.Post("tbFirstName$Textbox1", "Jane", "tbLastName$Textbox1", userName, "tbUserName$Textbox1", userName, "tbPassword$Textbox1", "pw", "CESIvistazo1$btnSave", "Save")
+    End Sub
+
+    <Fact>
+    Public Sub GroupIsCreatedAndItsOverviewShowsThatGroup()
+        Dim b As New Browser
+        b.Logon()
+        Dim name As String = "g" & Tag()
+        Dim id As String = NewGroup(b, name)
+        ' GetGroupInfo passes the group as @fk_Group: the overview names this group, not the user's.
+        Assert.Contains("id=""WelcomeLabel"" style=""font-weight:bold;"">" & name & "<", b.Open("Admin/Group.aspx?groupid=" & id))
+    End Sub
+
+    <Fact>
+    Public Sub UserIsCreatedAndFoundAndAnEmptyUserNameIsRefused()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/User.aspx?userid=0")
+        Assert.Contains("A value is required.", b.Post("tbLastName$Textbox1", "Doe", "tbUserName$Textbox1", "", "CESIvistazo1$btnSave", "Save"))
+        Dim name As String = "u" & Tag()
+        NewUser(b, name)
+        b.Open("Admin/User.aspx?userid=-1")
+        Assert.Contains(">" & name & "</a>", b.Post("tbSearchUsername$Textbox1", name, "btnSearch", "Search"))
+    End Sub
+
+    <Fact>
+    Public Sub UserJoinsGroupWithRoleAndGroupGetsModule()
+        Dim b As New Browser
+        b.Logon()
+        Dim userName As String = "u" & Tag()
+        NewUser(b, userName)
+        Dim id As String = NewGroup(b, "g" & Tag())
+        b.Open("Admin/GroupMemberAssignment.aspx?groupid=" & id)
+        b.Click("Add " & userName & ", Jane")
+        Dim member As String = Regex.Match(b.Page, "GroupUser\.aspx\?groupid=" & id & "&groupmember=(\d+)").Groups(1).Value
+        b.Open("Admin/GroupUser.aspx?groupid=" & id & "&groupmember=" & member)
+        Assert.Contains("Remove Officer", b.Click("Add Officer"))
+        b.Open("Admin/Group.aspx?groupid=" & id)
+        Assert.Contains("Add Case Report", b.Click("Group modules"))
+        Assert.Contains(">Remove<", b.Click("Add Case Report"))
+        ' The role links of the group menu lead to the members of that role.
+        Assert.Contains("Remove " & userName & ", Jane", b.Open("Admin/GroupModules.aspx?groupid=" & id & "&roleid=116"))
+        Assert.Contains("GroupModules.aspx?groupid=" & id & "&roleid=116", b.Page)
+    End Sub
+
+    <Fact>
+    Public Sub LookupTreeItemGetsChildAndNewName()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/HierarchicalDictionaries.aspx")
+        b.Post("ddTableSelect$Item", Regex.Match(b.Page, "<option value=""(\d+)"">Agency<").Groups(1).Value, "__EVENTTARGET", "ddTableSelect$Item")
+        Dim root As String = "r" & Tag()
+        b.Post("btnAddRoot", "Add root")
+        b.Post(b.Field("tbNameChange"), root, b.Field("tbAbbreviationChange"), "R", b.Field("btnUpdateItem"), "Save")
+        b.Post(b.Field("btnCancelItem"), "Cancel")
+        Dim rows() As String = Regex.Split(b.Page, "<tr>")
+        Dim row As String = rows.First(Function(r) r.Contains(root & " R"))
+        Dim target As String = Regex.Match(row, "__doPostBack\(&#39;([^&]+)&#39;[^>]*>Add child<").Groups(1).Value
+        b.Post("__EVENTTARGET", target, "__EVENTARGUMENT", "")
+        Assert.Contains(root & " - Gate K", b.Post(b.Field("tbChildName"), "Gate K", b.Field("tbChildAbbreviation"), "GK", b.Field("btnAddChildItem"), "Add"))
+    End Sub
+
+    <Fact>
+    Public Sub StatuteIsAddedAndItsFineEditedAndAnEmptyTitleIsRefused()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/CitationStatuteConfig.aspx")
+        Assert.Contains("You must specify a statute title.", b.Post("tbStatuteTitle$Textbox1", "", "btnAddStatute", "Add statute"))
+        Dim statute As String = "s" & Tag()
+        b.Post("tbStatuteTitle$Textbox1", statute, "tbFineAmount$Textbox1", "75", "btnAddStatute", "Add statute")
+        Dim item As String = Regex.Match(b.Page, "name=""(rptrStatutes\$ctl\d+)\$btnEdit""[^>]*/>\s*<input[^>]*/>\s*<span[^>]*>" & statute & "<").Groups(1).Value
+        b.Post(item & "$btnEdit", "Edit Amount")
+        Assert.Matches(statute & "</span>\s*<span[^>]*>\D*90\.50<", b.Post(item & "$tbEditFine$Textbox1", "90.50", item & "$btnSubmit", "Submit"))
+    End Sub
+
+    <Fact>
+    Public Sub TimeSettingsAreSavedAndShownAgain()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/TimeSettings.aspx")
+        b.Post("ddlTimeZone", "MST", "TimeMode", "rdoMilitary", "btnSave", "Save")
+        b.Open("Admin/TimeSettings.aspx")
+        Assert.Contains("<option selected=""selected"" value=""MST"">", b.Page)
+        Assert.Matches("value=""rdoMilitary"" checked=""checked""", b.Page)
+        b.Post("ddlTimeZone", "CST", "TimeMode", "rdoAMPM", "btnSave", "Save")
+    End Sub
+
+    <Fact>
+    Public Sub MediaFileIsUploadedAndOpenedAgain()
+        Dim b As New Browser
+        b.Logon()
+        Dim item As String = "i" & Tag()
+        b.Open("Admin/DigitalMedia.aspx?itemtype=1&itemid=" & item & "&em=1")
+        Dim content() As Byte = Encoding.ASCII.GetBytes("media " & item)
+        Dim boundary As String = "----" & Tag()
+        Dim body As New Text.StringBuilder
+        For Each m As Match In Regex.Matches(b.Page, "<input type=""hidden"" name=""([^""]+)"" id=""[^""]*"" value=""([^""]*)""")
+            body.Append("--" & boundary & vbCrLf & "Content-Disposition: form-data; name=""" & m.Groups(1).Value & """" & vbCrLf & vbCrLf & WebUtility.HtmlDecode(m.Groups(2).Value) & vbCrLf)
+        Next
+        body.Append("--" & boundary & vbCrLf & "Content-Disposition: form-data; name=""btnAddFile""" & vbCrLf & vbCrLf & "Add file" & vbCrLf)
+        body.Append("--" & boundary & vbCrLf & "Content-Disposition: form-data; name=""tbTitle$Textbox1""" & vbCrLf & vbCrLf & "Title " & item & vbCrLf)
+        body.Append("--" & boundary & vbCrLf & "Content-Disposition: form-data; name=""filetoinput""; filename=""note.txt""" & vbCrLf & "Content-Type: text/plain" & vbCrLf & vbCrLf & Encoding.ASCII.GetString(content) & vbCrLf & "--" & boundary & "--" & vbCrLf)
+        b.Headers(HttpRequestHeader.ContentType) = "multipart/form-data; boundary=" & boundary
+        Dim page As String = Encoding.UTF8.GetString(b.UploadData(b.Url, Encoding.UTF8.GetBytes(body.ToString())))
+        Assert.Contains("Title " & item, page)
+        Dim link As String = WebUtility.HtmlDecode(Regex.Match(page, "href=""(DigitalImageFiler\.aspx[^""]+)""").Groups(1).Value)
+        ' The store encrypts with the key it decrypts with, so the bytes come back as they went in.
+        Dim stored() As Byte = b.DownloadData(SiteUrl & "Admin/" & link)
+        Assert.Equal("text/plain", b.ResponseHeaders(HttpResponseHeader.ContentType).Split(";"c)(0))
+        Assert.Equal(content, stored.Take(content.Length).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub LicenceUsageChartShowsTheLoginsOfTheRange()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/LicenseUsage.aspx")
+        Dim today As String = Date.Today.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture)
+        b.Post("dtDateRange$dtDateRange_QuickDateTimeRange_start", today, "dtDateRange$dtDateRange_QuickDateTimeRange_end", today, "btnCreateReport", "Create report")
+        Assert.Contains("<div class=""verticaltext"">Licenses</div>", b.Page)
+        Assert.Contains("admin", Regex.Match(b.Page, "BlueDot\.png"" alt=""([^""]*)""").Groups(1).Value)
+    End Sub
+
+End Class
