@@ -174,6 +174,70 @@ CREATE TABLE DispatchAdvancedNote (
     `User` VARCHAR(50) NULL
 );
 
+-- The people, outside agencies and vehicles recorded on a call's report (fk_Report), as the call
+-- report lists them; the contact and vehicle windows keep them.
+CREATE TABLE Entity (
+    pk_Entity INT AUTO_INCREMENT PRIMARY KEY,
+    fk_Report CHAR(36) NOT NULL,
+    fk_EntityType INT NULL,
+    fk_ContactType INT NULL,
+    FirstName VARCHAR(50) NULL,
+    MiddleName VARCHAR(50) NULL,
+    LastName VARCHAR(50) NULL,
+    BusinessName VARCHAR(100) NULL,
+    DateOfBirth DATETIME NULL,
+    StreetNumber VARCHAR(20) NULL,
+    fk_Direction INT NULL,
+    Street VARCHAR(100) NULL,
+    fk_StreetType INT NULL,
+    Apartment VARCHAR(20) NULL,
+    City VARCHAR(50) NULL,
+    State VARCHAR(20) NULL,
+    Zip VARCHAR(20) NULL,
+    RecordDate DATETIME NOT NULL DEFAULT CURRENT_TIMESTAMP
+);
+
+CREATE TABLE ReportAgency (
+    pk_ReportAgency INT AUTO_INCREMENT PRIMARY KEY,
+    fk_Report CHAR(36) NOT NULL,
+    fk_Agency INT NULL,
+    ContactName VARCHAR(100) NULL,
+    ContactId VARCHAR(50) NULL,
+    CaseNumber VARCHAR(50) NULL,
+    ContactTime DATETIME NULL,
+    ArrivalTime DATETIME NULL,
+    ClearedTime DATETIME NULL,
+    SpecificInfo VARCHAR(500) NULL,
+    Note TEXT NULL
+);
+
+CREATE TABLE Vehicle (
+    pk_Vehicle INT AUTO_INCREMENT PRIMARY KEY,
+    fk_Report CHAR(36) NOT NULL,
+    fk_Entity INT NULL,
+    Plate VARCHAR(20) NULL,
+    PlateState VARCHAR(20) NULL,
+    PlateExpiration DATETIME NULL,
+    fk_PlateType INT NULL,
+    VIN VARCHAR(30) NULL,
+    VehicleYear VARCHAR(4) NULL,
+    fk_VehicleMake INT NULL,
+    Model VARCHAR(50) NULL,
+    fk_VehicleStyle INT NULL,
+    fk_VehicleColor INT NULL,
+    Note TEXT NULL,
+    RecordDate DATETIME NULL
+);
+
+-- Officers' shifts (frmOfficers writes them on duty changes; the shift report reads them).
+CREATE TABLE DispatchShift (
+    pk_DispatchShift INT AUTO_INCREMENT PRIMARY KEY,
+    fk_Officer INT NOT NULL,
+    fk_Group INT NOT NULL,
+    StartShift DATETIME NOT NULL,
+    EndShift DATETIME NULL
+);
+
 -- Address dictionaries (ctlAddress, Translate_Address_Format_To_String).
 CREATE TABLE _Direction (
     pk_Direction INT AUTO_INCREMENT PRIMARY KEY,
@@ -635,6 +699,48 @@ BEGIN
     CALL Dispatch_V2_Dispatched_Officers_New(pk_DispatchCall, pk_Group);
 END$$
 
+CREATE PROCEDURE Dispatch_V2_ReportEntityList(IN fk_Report CHAR(36))
+BEGIN
+    SELECT e.pk_Entity, COALESCE(e.BusinessName, CONCAT_WS(' ', e.FirstName, e.MiddleName, e.LastName)) AS Name,
+           e.DateOfBirth, CONCAT_WS(' ', e.StreetNumber, d.Direction, e.Street, t.StreetType, e.Apartment) AS Address,
+           e.City, e.State, e.Zip
+        FROM Entity e
+        LEFT JOIN _Direction d ON d.pk_Direction = e.fk_Direction
+        LEFT JOIN _StreetType t ON t.pk_StreetType = e.fk_StreetType
+        WHERE e.fk_Report = fk_Report ORDER BY e.pk_Entity;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_ReportAgencyList(IN fk_Report CHAR(36))
+BEGIN
+    SELECT r.pk_ReportAgency, a.Agency, r.ContactName, r.ContactId, r.CaseNumber, r.ContactTime, r.ArrivalTime, r.ClearedTime
+        FROM ReportAgency r LEFT JOIN h_Agency a ON a.pk_Agency = r.fk_Agency
+        WHERE r.fk_Report = fk_Report ORDER BY r.pk_ReportAgency;
+END$$
+
+CREATE PROCEDURE Dispatch_V2_ReportVehicleList(IN fk_Report CHAR(36))
+BEGIN
+    SELECT v.pk_Vehicle, v.Plate, v.PlateState, v.VIN, v.VehicleYear, v.Model, v.Note
+        FROM Vehicle v WHERE v.fk_Report = fk_Report ORDER BY v.pk_Vehicle;
+END$$
+
+-- The shift report: the shifts of the period in the groups (one officer, or all for 0), with the
+-- calls each officer was dispatched to during the shift; OnDutyOnly keeps the shifts still open.
+CREATE PROCEDURE Dispatch_V2_ShiftReport(IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT,
+    IN OnDutyOnly BOOLEAN, IN GroupList VARCHAR(1000))
+BEGIN
+    SELECT s.fk_Officer AS fk_User, CONCAT_WS(', ', p.LastName, p.FirstName) AS Officer, g.`Group`,
+           s.StartShift AS OnDutyTime, s.EndShift AS OffDutyTime,
+           (SELECT COUNT(*) FROM DispatchedOfficer o WHERE o.fk_User = s.fk_Officer AND o.fk_Group = s.fk_Group
+               AND o.DispatchTime >= s.StartShift AND (s.EndShift IS NULL OR o.DispatchTime <= s.EndShift)) AS Calls
+        FROM DispatchShift s
+        JOIN `User` u ON u.pk_User = s.fk_Officer
+        LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+        JOIN `Group` g ON g.pk_Group = s.fk_Group
+        WHERE FIND_IN_SET(s.fk_Group, GroupList) AND s.StartShift < EndDate AND (s.EndShift IS NULL OR s.EndShift >= StartDate)
+          AND (COALESCE(fk_User, 0) = 0 OR s.fk_Officer = fk_User) AND (NOT COALESCE(OnDutyOnly, 0) OR s.EndShift IS NULL)
+        ORDER BY s.StartShift;
+END$$
+
 -- The call search (ctlCallSearch); the columns are the grid's.
 CREATE PROCEDURE Dispatch_V2_CallSearch(IN GroupList VARCHAR(1000), IN StartDate DATETIME, IN EndDate DATETIME,
     IN CompletedOnly BOOLEAN, IN DispatchNumber VARCHAR(50))
@@ -692,6 +798,8 @@ INSERT INTO SecurityCallPriority (pk_SecurityCallPriority, Priority) VALUES (1, 
 
 INSERT INTO DispatchUser (fk_User, fk_Group, IsOnDuty, AvailableForDispatch, RecordDate) VALUES
     (201, 200, 1, 1, NOW()), (202, 200, 1, 1, NOW());
+INSERT INTO DispatchShift (fk_Officer, fk_Group, StartShift, EndShift) VALUES
+    (201, 200, NOW() - INTERVAL 4 HOUR, NULL), (202, 200, NOW() - INTERVAL 4 HOUR, NULL);
 
 -- One call of each list: active (officer 1 dispatched), pending, completed today, quick.
 INSERT INTO DispatchCall (pk_DispatchCall, fk_Group, fk_Report, DispatchNumber, CallDateTime, fk_CallSource, Priority,

@@ -169,6 +169,170 @@ CREATE TABLE CaseReport (
   IsDeleted BOOLEAN NOT NULL DEFAULT 0
 );
 
+-- A case report's alarm, damage, fire, injury and theft sections: one row each per report, the
+-- columns as the pages and ReportSync send them.
+CREATE TABLE AlarmInfoReport (
+  fk_Report CHAR(36) PRIMARY KEY,
+  AlarmTrigger VARCHAR(200) NULL,
+  AlarmLocation VARCHAR(200) NULL,
+  fk_AlarmType INT NULL,
+  fk_AlarmStarter INT NULL,
+  fk_Keyholder INT NULL,
+  KeyholderArrivalTime DATETIME(3) NULL,
+  KeyholderLeftTime DATETIME(3) NULL,
+  OfficerArrivalTime DATETIME(3) NULL,
+  fk_KeyholderIdType INT NULL,
+  KeyholderId VARCHAR(100) NULL,
+  FalseAlarm BOOLEAN NULL
+);
+
+CREATE TABLE DamageInfoReport (
+  fk_Report CHAR(36) PRIMARY KEY,
+  DamageLocation VARCHAR(100) NULL,
+  DamagedItems VARCHAR(100) NULL,
+  EstDamageAmount DECIMAL(19,4) NULL,
+  SourceOfDamage VARCHAR(100) NULL,
+  fk_PersonResponsible INT NULL,
+  WasDamageOnPurpose BOOLEAN NULL
+);
+
+CREATE TABLE FireInfoReport (
+  fk_Report CHAR(36) PRIMARY KEY,
+  IgnitionLocation VARCHAR(200) NULL,
+  IgnitionSource VARCHAR(200) NULL,
+  fk_StructureType INT NULL,
+  TimeFireControlled DATETIME(3) NULL,
+  TimeFireDeptArrived DATETIME(3) NULL,
+  TimeAllClear DATETIME(3) NULL,
+  EstDamageAmount DECIMAL(19,4) NULL,
+  WasFireOutOnArrival BOOLEAN NULL,
+  DamagedPropertyDesc VARCHAR(100) NULL,
+  fk_PersonStartedFire INT NULL,
+  IsArsonSuspected BOOLEAN NULL,
+  fk_AlarmNature INT NULL,
+  fk_AlarmMethod INT NULL,
+  fk_PersonReported INT NULL,
+  AlarmPoint VARCHAR(100) NULL,
+  WasFireDeptNotified BOOLEAN NULL,
+  WasSecurityDeptNotified BOOLEAN NULL,
+  WasMaintenanceNotified BOOLEAN NULL,
+  WasAnyoneInjured BOOLEAN NULL,
+  DamagedItems VARCHAR(100) NULL,
+  ItemRepairRequestNeeded BOOLEAN NULL,
+  ItemRepairSubmitDate DATETIME(3) NULL,
+  SmokeSource VARCHAR(100) NULL,
+  FireExtinguishedBy VARCHAR(100) NULL,
+  WasFireExtUsed BOOLEAN NULL,
+  fk_FireExtType INT NULL,
+  WasFireExtCorrectType BOOLEAN NULL,
+  WasFireExtReplaced BOOLEAN NULL,
+  FireExtLocation VARCHAR(100) NULL,
+  WasFirePreventable BOOLEAN NULL,
+  HowWasFirePreventable VARCHAR(100) NULL
+);
+
+CREATE TABLE InjuryInfoReport (
+  fk_Report CHAR(36) PRIMARY KEY,
+  fk_SurfaceType INT NULL,
+  SurfaceCondition VARCHAR(250) NULL,
+  ForeignMaterial VARCHAR(250) NULL,
+  fk_Lighting INT NULL,
+  fk_Weather INT NULL,
+  Temperature INT NULL,
+  ContributingFactors TEXT NULL,
+  fk_FirstAidOfficer INT NULL,
+  fk_SceneOfficer INT NULL,
+  WasWellLit BOOLEAN NULL,
+  WasOffenderInvolved BOOLEAN NULL,
+  fk_Offender INT NULL,
+  SurfaceDamage VARCHAR(250) NULL,
+  LocationOfInjury VARCHAR(100) NULL,
+  WellLitExplanation VARCHAR(100) NULL,
+  FirstAidGiven TEXT NULL,
+  SceneNotExaminedExplain VARCHAR(250) NULL
+);
+
+CREATE TABLE TheftInfoReport (
+  fk_Report CHAR(36) PRIMARY KEY,
+  fk_ApprehendedBy INT NULL,
+  TimeSubjectEnteredOffice DATETIME(3) NULL,
+  TimeSubjectLeftOffice DATETIME(3) NULL,
+  MoneyOnPerson DECIMAL(19,4) NULL,
+  fk_Subject INT NULL,
+  PoliceCaseNumber VARCHAR(30) NULL,
+  StolenItemDescription VARCHAR(100) NULL,
+  StolenItemValue DECIMAL(19,4) NULL,
+  LocationOfConcealment VARCHAR(100) NULL,
+  TimeOfConcealment DATETIME(3) NULL,
+  LocationOfApprehension VARCHAR(100) NULL,
+  TimeOfApprehension DATETIME(3) NULL,
+  LocationFirstObserved VARCHAR(100) NULL,
+  TimeFirstObserved DATETIME(3) NULL,
+  IsRetailTheft BOOLEAN NULL
+);
+
+-- The sections a report type's menu lists (ReportMenuOffline through SubReportTypeList), in order;
+-- fk_SubReportType is db/001-admin.sql's SubReportType (1004 case report, 1017 activity report,
+-- 1008 narrative, 1006 digital media).
+CREATE TABLE ReportTypeSection (
+  fk_ReportType INT NOT NULL,
+  fk_SubReportType INT NOT NULL,
+  SortOrder INT NOT NULL,
+  PRIMARY KEY (fk_ReportType, fk_SubReportType)
+);
+INSERT IGNORE INTO SubReportType (pk_SubReportType, SubReportType) VALUES
+  (1004, 'Case Report'), (1017, 'Activity Report'), (1008, 'Narrative'), (1006, 'Digital Media');
+INSERT INTO ReportTypeSection (fk_ReportType, fk_SubReportType, SortOrder) VALUES
+  (103, 1004, 1), (103, 1008, 2), (103, 1006, 3),
+  (104, 1017, 1), (104, 1008, 2), (104, 1006, 3);
+
+-- A report's narratives (ReportSync's narrative sync); Version counts the updates.
+CREATE TABLE ReportNarrative (
+  pk_ReportNarrative INT AUTO_INCREMENT PRIMARY KEY,
+  fk_Report CHAR(36) NOT NULL,
+  fk_User INT NOT NULL,
+  Narrative LONGTEXT NULL,
+  Version INT NOT NULL DEFAULT 1,
+  RecordDate DATETIME(3) NOT NULL DEFAULT CURRENT_TIMESTAMP(3),
+  KEY ix_ReportNarrative_Report (fk_Report)
+);
+
+-- A case report's incident types, costs, hate crime types and theft observers.
+CREATE TABLE ReportIncident (
+  fk_Report CHAR(36) NOT NULL,
+  fk_IncidentType INT NOT NULL,
+  IsAttempted BOOLEAN NULL,
+  PRIMARY KEY (fk_Report, fk_IncidentType)
+);
+
+CREATE TABLE IncidentCost (
+  pk_IncidentCost INT AUTO_INCREMENT PRIMARY KEY,
+  fk_Report CHAR(36) NOT NULL,
+  fk_IncidentCostItem INT NULL,
+  ItemCost VARCHAR(20) NULL,
+  KEY ix_IncidentCost_Report (fk_Report)
+);
+
+CREATE TABLE ReportHateCrime (
+  fk_Report CHAR(36) NOT NULL,
+  fk_HateCrimeType INT NOT NULL,
+  PRIMARY KEY (fk_Report, fk_HateCrimeType)
+);
+
+CREATE TABLE ReportTheftObserver (
+  fk_Report CHAR(36) NOT NULL,
+  fk_Officer INT NOT NULL,
+  PRIMARY KEY (fk_Report, fk_Officer)
+);
+
+-- Who is mailed a report's PDF when it is written (IsFinish 0) or finished (IsFinish 1), by incident type.
+CREATE TABLE IncidentTypeEmail (
+  fk_IncidentType INT NOT NULL,
+  EmailAddress VARCHAR(200) NOT NULL,
+  IsFinish BOOLEAN NOT NULL DEFAULT 1,
+  PRIMARY KEY (fk_IncidentType, EmailAddress, IsFinish)
+);
+
 -- Whether report writers may change a new report's reference number (ZenmerelReportData).
 INSERT INTO SystemData (DataType, Data) VALUES ('ReportReferenceEditable', 'FALSE');
 
@@ -494,6 +658,284 @@ END$$
 CREATE PROCEDURE CaseReportDelete(IN fk_User INT, IN fk_Report CHAR(36))
 BEGIN
     UPDATE CaseReport c SET c.IsDeleted = 1 WHERE c.fk_Report = fk_Report;
+END$$
+
+-- Case report sections: Get returns the row by column name, Update writes the whole row.
+
+CREATE PROCEDURE AlarmInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
+BEGIN
+    SELECT x.* FROM AlarmInfoReport x WHERE x.fk_Report = fk_Report;
+END$$
+
+CREATE PROCEDURE AlarmInfoReportUpdate(IN fk_User INT,
+    IN fk_Report CHAR(36),
+    IN AlarmTrigger VARCHAR(200),
+    IN AlarmLocation VARCHAR(200),
+    IN fk_AlarmType INT,
+    IN fk_AlarmStarter INT,
+    IN fk_Keyholder INT,
+    IN KeyholderArrivalTime DATETIME,
+    IN KeyholderLeftTime DATETIME,
+    IN OfficerArrivalTime DATETIME,
+    IN fk_KeyholderIdType INT,
+    IN KeyholderId VARCHAR(100),
+    IN FalseAlarm BOOLEAN)
+BEGIN
+    REPLACE INTO AlarmInfoReport (fk_Report, AlarmTrigger, AlarmLocation, fk_AlarmType, fk_AlarmStarter, fk_Keyholder, KeyholderArrivalTime, KeyholderLeftTime, OfficerArrivalTime, fk_KeyholderIdType, KeyholderId, FalseAlarm)
+    VALUES (fk_Report, AlarmTrigger, AlarmLocation, fk_AlarmType, fk_AlarmStarter, fk_Keyholder, KeyholderArrivalTime, KeyholderLeftTime, OfficerArrivalTime, fk_KeyholderIdType, KeyholderId, FalseAlarm);
+END$$
+
+CREATE PROCEDURE DamageInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
+BEGIN
+    SELECT x.* FROM DamageInfoReport x WHERE x.fk_Report = fk_Report;
+END$$
+
+CREATE PROCEDURE DamageInfoReportUpdate(IN fk_User INT,
+    IN fk_Report CHAR(36),
+    IN DamageLocation VARCHAR(100),
+    IN DamagedItems VARCHAR(100),
+    IN EstDamageAmount DECIMAL(19,4),
+    IN SourceOfDamage VARCHAR(100),
+    IN fk_PersonResponsible INT,
+    IN WasDamageOnPurpose BOOLEAN)
+BEGIN
+    REPLACE INTO DamageInfoReport (fk_Report, DamageLocation, DamagedItems, EstDamageAmount, SourceOfDamage, fk_PersonResponsible, WasDamageOnPurpose)
+    VALUES (fk_Report, DamageLocation, DamagedItems, EstDamageAmount, SourceOfDamage, fk_PersonResponsible, WasDamageOnPurpose);
+END$$
+
+CREATE PROCEDURE FireInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
+BEGIN
+    SELECT x.* FROM FireInfoReport x WHERE x.fk_Report = fk_Report;
+END$$
+
+CREATE PROCEDURE FireInfoReportUpdate(IN fk_User INT,
+    IN fk_Report CHAR(36),
+    IN IgnitionLocation VARCHAR(200),
+    IN IgnitionSource VARCHAR(200),
+    IN fk_StructureType INT,
+    IN TimeFireControlled DATETIME,
+    IN TimeFireDeptArrived DATETIME,
+    IN TimeAllClear DATETIME,
+    IN EstDamageAmount DECIMAL(19,4),
+    IN WasFireOutOnArrival BOOLEAN,
+    IN DamagedPropertyDesc VARCHAR(100),
+    IN fk_PersonStartedFire INT,
+    IN IsArsonSuspected BOOLEAN,
+    IN fk_AlarmNature INT,
+    IN fk_AlarmMethod INT,
+    IN fk_PersonReported INT,
+    IN AlarmPoint VARCHAR(100),
+    IN WasFireDeptNotified BOOLEAN,
+    IN WasSecurityDeptNotified BOOLEAN,
+    IN WasMaintenanceNotified BOOLEAN,
+    IN WasAnyoneInjured BOOLEAN,
+    IN DamagedItems VARCHAR(100),
+    IN ItemRepairRequestNeeded BOOLEAN,
+    IN ItemRepairSubmitDate DATETIME,
+    IN SmokeSource VARCHAR(100),
+    IN FireExtinguishedBy VARCHAR(100),
+    IN WasFireExtUsed BOOLEAN,
+    IN fk_FireExtType INT,
+    IN WasFireExtCorrectType BOOLEAN,
+    IN WasFireExtReplaced BOOLEAN,
+    IN FireExtLocation VARCHAR(100),
+    IN WasFirePreventable BOOLEAN,
+    IN HowWasFirePreventable VARCHAR(100))
+BEGIN
+    REPLACE INTO FireInfoReport (fk_Report, IgnitionLocation, IgnitionSource, fk_StructureType, TimeFireControlled, TimeFireDeptArrived, TimeAllClear, EstDamageAmount, WasFireOutOnArrival, DamagedPropertyDesc, fk_PersonStartedFire, IsArsonSuspected, fk_AlarmNature, fk_AlarmMethod, fk_PersonReported, AlarmPoint, WasFireDeptNotified, WasSecurityDeptNotified, WasMaintenanceNotified, WasAnyoneInjured, DamagedItems, ItemRepairRequestNeeded, ItemRepairSubmitDate, SmokeSource, FireExtinguishedBy, WasFireExtUsed, fk_FireExtType, WasFireExtCorrectType, WasFireExtReplaced, FireExtLocation, WasFirePreventable, HowWasFirePreventable)
+    VALUES (fk_Report, IgnitionLocation, IgnitionSource, fk_StructureType, TimeFireControlled, TimeFireDeptArrived, TimeAllClear, EstDamageAmount, WasFireOutOnArrival, DamagedPropertyDesc, fk_PersonStartedFire, IsArsonSuspected, fk_AlarmNature, fk_AlarmMethod, fk_PersonReported, AlarmPoint, WasFireDeptNotified, WasSecurityDeptNotified, WasMaintenanceNotified, WasAnyoneInjured, DamagedItems, ItemRepairRequestNeeded, ItemRepairSubmitDate, SmokeSource, FireExtinguishedBy, WasFireExtUsed, fk_FireExtType, WasFireExtCorrectType, WasFireExtReplaced, FireExtLocation, WasFirePreventable, HowWasFirePreventable);
+END$$
+
+CREATE PROCEDURE InjuryInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
+BEGIN
+    SELECT x.* FROM InjuryInfoReport x WHERE x.fk_Report = fk_Report;
+END$$
+
+CREATE PROCEDURE InjuryInfoReportUpdate(IN fk_User INT,
+    IN fk_Report CHAR(36),
+    IN fk_SurfaceType INT,
+    IN SurfaceCondition VARCHAR(250),
+    IN ForeignMaterial VARCHAR(250),
+    IN fk_Lighting INT,
+    IN fk_Weather INT,
+    IN Temperature INT,
+    IN ContributingFactors TEXT,
+    IN fk_FirstAidOfficer INT,
+    IN fk_SceneOfficer INT,
+    IN WasWellLit BOOLEAN,
+    IN WasOffenderInvolved BOOLEAN,
+    IN fk_Offender INT,
+    IN SurfaceDamage VARCHAR(250),
+    IN LocationOfInjury VARCHAR(100),
+    IN WellLitExplanation VARCHAR(100),
+    IN FirstAidGiven TEXT,
+    IN SceneNotExaminedExplain VARCHAR(250))
+BEGIN
+    REPLACE INTO InjuryInfoReport (fk_Report, fk_SurfaceType, SurfaceCondition, ForeignMaterial, fk_Lighting, fk_Weather, Temperature, ContributingFactors, fk_FirstAidOfficer, fk_SceneOfficer, WasWellLit, WasOffenderInvolved, fk_Offender, SurfaceDamage, LocationOfInjury, WellLitExplanation, FirstAidGiven, SceneNotExaminedExplain)
+    VALUES (fk_Report, fk_SurfaceType, SurfaceCondition, ForeignMaterial, fk_Lighting, fk_Weather, Temperature, ContributingFactors, fk_FirstAidOfficer, fk_SceneOfficer, WasWellLit, WasOffenderInvolved, fk_Offender, SurfaceDamage, LocationOfInjury, WellLitExplanation, FirstAidGiven, SceneNotExaminedExplain);
+END$$
+
+CREATE PROCEDURE TheftInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
+BEGIN
+    SELECT x.* FROM TheftInfoReport x WHERE x.fk_Report = fk_Report;
+END$$
+
+CREATE PROCEDURE TheftInfoReportUpdate(IN fk_User INT,
+    IN fk_Report CHAR(36),
+    IN fk_ApprehendedBy INT,
+    IN TimeSubjectEnteredOffice DATETIME,
+    IN TimeSubjectLeftOffice DATETIME,
+    IN MoneyOnPerson DECIMAL(19,4),
+    IN fk_Subject INT,
+    IN PoliceCaseNumber VARCHAR(30),
+    IN StolenItemDescription VARCHAR(100),
+    IN StolenItemValue DECIMAL(19,4),
+    IN LocationOfConcealment VARCHAR(100),
+    IN TimeOfConcealment DATETIME,
+    IN LocationOfApprehension VARCHAR(100),
+    IN TimeOfApprehension DATETIME,
+    IN LocationFirstObserved VARCHAR(100),
+    IN TimeFirstObserved DATETIME,
+    IN IsRetailTheft BOOLEAN)
+BEGIN
+    REPLACE INTO TheftInfoReport (fk_Report, fk_ApprehendedBy, TimeSubjectEnteredOffice, TimeSubjectLeftOffice, MoneyOnPerson, fk_Subject, PoliceCaseNumber, StolenItemDescription, StolenItemValue, LocationOfConcealment, TimeOfConcealment, LocationOfApprehension, TimeOfApprehension, LocationFirstObserved, TimeFirstObserved, IsRetailTheft)
+    VALUES (fk_Report, fk_ApprehendedBy, TimeSubjectEnteredOffice, TimeSubjectLeftOffice, MoneyOnPerson, fk_Subject, PoliceCaseNumber, StolenItemDescription, StolenItemValue, LocationOfConcealment, TimeOfConcealment, LocationOfApprehension, TimeOfApprehension, LocationFirstObserved, TimeFirstObserved, IsRetailTheft);
+END$$
+
+-- Report menu ---------------------------------------------------------------------------------------
+
+-- The report's sections: code, label.
+CREATE PROCEDURE SubReportTypeList(IN fk_Report CHAR(36), IN fk_User INT)
+BEGIN
+    SELECT s.pk_SubReportType, IFNULL(s.CustomLabel, s.SubReportType) AS Label
+      FROM Report r
+      JOIN ReportTypeSection t ON t.fk_ReportType = r.fk_ReportType
+      JOIN SubReportType s ON s.pk_SubReportType = t.fk_SubReportType
+     WHERE r.pk_Report = fk_Report
+     ORDER BY t.SortOrder;
+END$$
+
+CREATE PROCEDURE ReportNarrativeCount(IN fk_Report CHAR(36))
+BEGIN
+    SELECT CAST(COUNT(*) AS INT) FROM ReportNarrative n WHERE n.fk_Report = fk_Report;
+END$$
+
+CREATE PROCEDURE ReportDigitalMediaCount(IN fk_Report CHAR(36))
+BEGIN
+    SELECT CAST(COUNT(*) AS INT) FROM DigitalMedia d WHERE d.ParentID = fk_Report AND d.IsDeleted = 0;
+END$$
+
+CREATE PROCEDURE ReportNarrativeInsertOffline(IN fk_User INT, IN fk_Report CHAR(36), IN Narrative LONGTEXT, IN RecordDate DATETIME)
+BEGIN
+    INSERT INTO ReportNarrative (fk_Report, fk_User, Narrative, RecordDate) VALUES (fk_Report, fk_User, Narrative, IFNULL(RecordDate, NOW(3)));
+END$$
+
+-- The report's latest narrative gets the new text.
+CREATE PROCEDURE ReportNarrativeUpdateOffline(IN fk_User INT, IN fk_Report CHAR(36), IN Narrative LONGTEXT, IN Version INT)
+BEGIN
+    UPDATE ReportNarrative n SET n.Narrative = Narrative, n.Version = IFNULL(Version, n.Version + 1)
+     WHERE n.fk_Report = fk_Report ORDER BY n.pk_ReportNarrative DESC LIMIT 1;
+END$$
+
+-- The offline module master's menus ---------------------------------------------------------------
+
+-- Module id, label, name.
+CREATE PROCEDURE ModuleMenuListGet(IN fk_user INT)
+BEGIN
+    SELECT m.pk_Module, m.Module AS CustomLabel, m.Module FROM Module m WHERE m.IsEnabled = 1 ORDER BY m.pk_Module;
+END$$
+
+-- Report type id, label, name (ReportType is db/005-controls.sql's).
+CREATE PROCEDURE ReportTypeList(IN input INT)
+BEGIN
+    SELECT t.pk_ReportType, t.ReportType AS CustomLabel, t.ReportType FROM ReportType t ORDER BY t.ReportType;
+END$$
+
+-- The report types that can be written offline: id, name.
+CREATE PROCEDURE ReportTypeForReportingList(IN input INT)
+BEGIN
+    SELECT t.pk_ReportType, t.ReportType FROM ReportType t WHERE t.HasOfflineSupport = 1 ORDER BY t.ReportType;
+END$$
+
+-- Non-zero when the user reviews reports in any group.
+CREATE PROCEDURE ReviewIsReviewer(IN fk_User INT)
+BEGIN
+    SELECT CAST(COUNT(*) AS INT) FROM Reviewer r WHERE r.fk_User = fk_User;
+END$$
+
+-- The user's reports in progress, the reports waiting in review at a level the user reviews in
+-- that group, and the user's completed reports.
+CREATE PROCEDURE UserReportCount(IN fk_User INT, OUT ReportsToComplete INT, OUT ReportsForReview INT, OUT ReportsCompleted INT)
+BEGIN
+    SELECT COUNT(*) INTO ReportsToComplete FROM Report r
+     WHERE r.fk_User = fk_User AND r.fk_ReportStatus = 102 AND r.IsIssuedInError = 0;
+    SELECT COUNT(*) INTO ReportsForReview FROM Report r
+      JOIN ReviewReport v ON v.fk_Report = r.pk_Report
+      JOIN Reviewer w ON w.fk_Group = r.fk_Group AND w.ReviewLevel = v.ReviewLevel AND w.fk_User = fk_User;
+    SELECT COUNT(*) INTO ReportsCompleted FROM Report r
+     WHERE r.fk_User = fk_User AND r.fk_ReportStatus = 110;
+END$$
+
+-- The user's open tasks (Task is db/003-shell.sql's).
+CREATE PROCEDURE TaskCountByUser(IN fk_User INT)
+BEGIN
+    SELECT CAST(COUNT(*) AS INT) FROM Task k WHERE k.fk_User = fk_User AND k.IsComplete = 0;
+END$$
+
+-- Case report lists ---------------------------------------------------------------------------------
+
+CREATE PROCEDURE ReportIncidentInsert(IN fk_User INT, IN fk_Report CHAR(36), IN fk_IncidentType INT, IN IsAttempted BOOLEAN)
+BEGIN
+    INSERT INTO ReportIncident (fk_Report, fk_IncidentType, IsAttempted) VALUES (fk_Report, fk_IncidentType, IsAttempted)
+        ON DUPLICATE KEY UPDATE IsAttempted = VALUES(IsAttempted);
+END$$
+
+CREATE PROCEDURE ReportIncidentDelete(IN fk_User INT, IN fk_Report CHAR(36), IN fk_IncidentType INT)
+BEGIN
+    DELETE FROM ReportIncident WHERE ReportIncident.fk_Report = fk_Report AND ReportIncident.fk_IncidentType = fk_IncidentType;
+END$$
+
+CREATE PROCEDURE IncidentCostInsert(IN fk_User INT, IN fk_Report CHAR(36), IN fk_IncidentCostItem INT, IN ItemCost VARCHAR(20))
+BEGIN
+    INSERT INTO IncidentCost (fk_Report, fk_IncidentCostItem, ItemCost) VALUES (fk_Report, fk_IncidentCostItem, ItemCost);
+END$$
+
+CREATE PROCEDURE IncidentCostDelete(IN fk_User INT, IN pk_IncidentCost INT)
+BEGIN
+    DELETE FROM IncidentCost WHERE IncidentCost.pk_IncidentCost = pk_IncidentCost;
+END$$
+
+CREATE PROCEDURE ReportHateCrimeInsert(IN fk_User INT, IN fk_Report CHAR(36), IN fk_HateCrimeType INT)
+BEGIN
+    INSERT IGNORE INTO ReportHateCrime (fk_Report, fk_HateCrimeType) VALUES (fk_Report, fk_HateCrimeType);
+END$$
+
+CREATE PROCEDURE ReportHateCrimeDelete(IN fk_User INT, IN fk_Report CHAR(36), IN fk_HateCrimeType INT)
+BEGIN
+    DELETE FROM ReportHateCrime WHERE ReportHateCrime.fk_Report = fk_Report AND ReportHateCrime.fk_HateCrimeType = fk_HateCrimeType;
+END$$
+
+CREATE PROCEDURE ReportTheftObserverInsert(IN fk_User INT, IN fk_Officer INT, IN fk_Report CHAR(36))
+BEGIN
+    INSERT IGNORE INTO ReportTheftObserver (fk_Report, fk_Officer) VALUES (fk_Report, fk_Officer);
+END$$
+
+CREATE PROCEDURE ReportTheftObserverDelete(IN fk_User INT, IN fk_Officer INT, IN fk_Report CHAR(36))
+BEGIN
+    DELETE FROM ReportTheftObserver WHERE ReportTheftObserver.fk_Report = fk_Report AND ReportTheftObserver.fk_Officer = fk_Officer;
+END$$
+
+CREATE PROCEDURE ReportRecordDateUpdate(IN pk_Report CHAR(36), IN RecordDate DATETIME)
+BEGIN
+    UPDATE Report r SET r.RecordDate = RecordDate WHERE r.pk_Report = pk_Report;
+END$$
+
+-- The addresses for the report's incident types, separated by ';' (NULL when there are none).
+CREATE PROCEDURE ReportIncidentEmailAddressesGet(IN pk_Report CHAR(36), IN GetFinish BOOLEAN)
+BEGIN
+    SELECT GROUP_CONCAT(DISTINCT e.EmailAddress SEPARATOR ';') AS EmailAddresses
+      FROM ReportIncident i JOIN IncidentTypeEmail e ON e.fk_IncidentType = i.fk_IncidentType
+     WHERE i.fk_Report = pk_Report AND e.IsFinish = IFNULL(GetFinish, 1);
 END$$
 
 -- Messages and digital media ------------------------------------------------------------------------

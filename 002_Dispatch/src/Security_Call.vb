@@ -82,6 +82,8 @@ Public Class Security_Call
         qr.Add(New Object() {"@Notes", SqlDbType.Text, Integer.MaxValue, Notes})
         qr.Add(New Object() {"@ConfidentialNotes", SqlDbType.Text, Integer.MaxValue, Confidential_Notes})
         ID = CInt(Data_Fetcher.Execute("Dispatch_V2_SecurityCall_Save", qr))
+        ' Reloaded for what the database gives a new call: its dispatch number and report key.
+        Load_Call(ID)
     End Sub
 
     ''' <summary>

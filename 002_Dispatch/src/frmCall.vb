@@ -257,6 +257,7 @@ Partial Public Class frmCall
         Dim group As Integer = GlobalSettings.ActiveGroup.ID
         Active_Call.Group_ID = group
         If callId <> 0 Then Active_Call.Load_Call(callId)
+        GlobalSettings.Active_Report_ID = Active_Call.Report_ID
         Bind_List(cbCallSource, group & ":CallSource", "DispatchCallSource", "pk_DispatchCallSource")
         Bind_List(cbInitialCallType, group & ":CallType", "Combined", "pk_SecurityCallType")
         Bind_List(cbFinalCallType, group & ":CallType", "Combined", "pk_SecurityCallType")
@@ -321,6 +322,7 @@ Partial Public Class frmCall
             .Confidential_Notes = rtbConfidentialNotes.Text
             .Save_Call()
         End With
+        GlobalSettings.Active_Report_ID = Active_Call.Report_ID
     End Sub
 
     Private Sub chkNotAvailable_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkNotAvailable.CheckedChanged

@@ -478,6 +478,8 @@ Partial Class frmUserSettings
         Me.lblOfficersDispatched.AutoSize = True
         Me.pnlLayout.Controls.Add(Me.lblOfficersDispatched)
         Me.tvActiveOfficers.Name = "tvActiveOfficers"
+        Me.tvActiveOfficers.Nodes.Add(New System.Windows.Forms.TreeNode("Group", New System.Windows.Forms.TreeNode() {New System.Windows.Forms.TreeNode("Available Officer"), New System.Windows.Forms.TreeNode("Dispatched Officer")}))
+        Me.tvActiveOfficers.ExpandAll()
         Me.tvActiveOfficers.Size = New System.Drawing.Size(220, 120)
         Me.pnlLayout.Controls.Add(Me.tvActiveOfficers)
         Me.lblActiveTab.Name = "lblActiveTab"
@@ -521,6 +523,7 @@ Partial Class frmUserSettings
         Me.Label2.AutoSize = True
         Me.pnlLayout.Controls.Add(Me.Label2)
         Me.cbFontSize.Name = "cbFontSize"
+        Me.cbFontSize.Items.AddRange(New Object() {"8", "9", "10", "11", "12", "14", "16"})
         Me.cbFontSize.Size = New System.Drawing.Size(160, 21)
         Me.pnlLayout.Controls.Add(Me.cbFontSize)
         Me.GroupBox8.Name = "GroupBox8"

@@ -2,6 +2,7 @@ Option Strict Off
 
 Imports System.Data.SqlClient
 Imports System.Web.UI.HtmlControls
+Imports System.Web.UI.WebControls
 
 Partial Class ShiftInformationSingleOffline
     Inherits System.Web.UI.Page
@@ -877,17 +878,17 @@ Partial Class ShiftInformationSingleOffline
     Private Sub AddAdditionalInformationsXml(ByVal dt As DataTable)
 
 
-        Dim doc As New Xml.XmlDocument
+        Dim doc As New System.Xml.XmlDocument
         doc.LoadXml(hdnXML.Value)
-        Dim docElement As Xml.XmlElement
+        Dim docElement As System.Xml.XmlElement
         docElement = doc.DocumentElement
 
-        Dim myNodes As Xml.XmlElement = docElement.SelectSingleNode("ShiftInformationSingle/AdditionalInfo")
+        Dim myNodes As System.Xml.XmlElement = docElement.SelectSingleNode("ShiftInformationSingle/AdditionalInfo")
         ' RemoveAll drops both the children and the attributes of AdditionalInfo, so repeated
         ' calls do not duplicate entries.
         myNodes.RemoveAll()
 
-        Dim x As Xml.XmlElement
+        Dim x As System.Xml.XmlElement
         Dim j As Integer
         Dim questionId As Integer
         Dim questionType As Integer

@@ -1,0 +1,8 @@
+Imports System.Reflection
+
+' The program's name and version (My.Application.Info, the About box).
+<Assembly: AssemblyTitle("Dispatch")>
+<Assembly: AssemblyDescription("Dispatch program for security and police departments")>
+<Assembly: AssemblyProduct("Dispatch")>
+<Assembly: AssemblyVersion("1.0.0.0")>
+<Assembly: AssemblyFileVersion("1.0.0.0")>

@@ -1,0 +1,11 @@
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="InvestigationReports.aspx.vb" Inherits="JalveZo.InvestigationReports" MasterPageFile="~/MasterPageModule.Master" Title="Investigation Reports" %>
+<%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
+<asp:Content ContentPlaceHolderID="ContentMain" runat="server">
+  <div><asp:Label ID="lblSelectReport" runat="server" Text="Select Report" /></div>
+  <div><asp:CheckBox ID="chkGroupIndependent" runat="server" Text="Group Independent" /></div>
+  <div>Rdbtn Reports <asp:RadioButtonList ID="rdbtnReports" runat="server" /></div>
+  <table><tr id="trOfficer" runat="server"><td></td></tr></table>
+  <div>Officer <zen:ZENMERELDropDown ID="ddOfficer" runat="server" TableName="Officer" /></div>
+  <div><asp:Button ID="btnGetReport" runat="server" Text="Get Report" /></div>
+</asp:Content>
+

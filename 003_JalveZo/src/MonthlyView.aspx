@@ -1,0 +1,47 @@
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="MonthlyView.aspx.vb" Inherits="JalveZo.MonthlyView" MasterPageFile="~/MasterPageSchedule.Master" Title="Monthly View" %>
+<%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
+<%@ Register Assembly="Telerik.WebControls" Namespace="Telerik.WebControls" TagPrefix="rad" %>
+<%@ Register Assembly="ComponentArt.Web.UI" Namespace="ComponentArt.Web.UI" TagPrefix="ComponentArt" %>
+<%@ Register TagPrefix="uc" TagName="ScheduleReportHeader" Src="~/ScheduleReportHeader.ascx" %>
+<asp:Content ContentPlaceHolderID="ContentMain" runat="server">
+  <div><asp:HiddenField ID="hdnGetSetCurrentDate" runat="server" /></div>
+  <div><uc:ScheduleReportHeader ID="ctlReportHeader" runat="server" /></div>
+  <div><ComponentArt:TabStrip ID="Tabstrip1" runat="server"><Tabs></Tabs></ComponentArt:TabStrip></div>
+  <table><tr><td id="tdHeader" runat="server"></td></tr></table>
+  <table><tr id="trMonthlyView" runat="server"><td></td></tr></table>
+  <div><asp:Label ID="lblOfficerListLabel" runat="server" Text="Officer List Label" /> <zen:ZENMERELDropDown ID="ddlOfficer" runat="server" TableName="Officer" /></div>
+  <div><rad:RadCalendar ID="RadCalendarOfficer" runat="server" /></div>
+  <div>Rdbtnlst Monthly <asp:RadioButtonList ID="rdbtnlstMonthly" runat="server" /></div>
+  <div><asp:RadioButton ID="rdoQuickDate" runat="server" Text="Rdo Quick Date" /></div>
+  <table><tr><td id="tdDefaultDate" runat="server"></td></tr></table>
+  <div><asp:RadioButton ID="rdoCustomRange" runat="server" Text="Rdo Custom Range" /></div>
+  <table><tr><td id="tdCustomRange" runat="server"></td></tr></table>
+  <div>Date Range <zen:ZENMERELQuickDateRange ID="qdrDateRange" runat="server" /></div>
+  <div>Officer Set Date Type <zen:ZENMERELDropDown ID="ddlOfficerSetDateType" runat="server" TableName="OfficerSetDateType" /></div>
+  <div>Date Type Officer <zen:ZENMERELDropDown ID="ddlDateTypeOfficer" runat="server" TableName="DateTypeOfficer" /></div>
+  <table><tr id="trDateTypeDepartment1" runat="server"><td></td></tr></table>
+  <div><asp:Label ID="Label4" runat="server" /></div>
+  <div>Date Type Department <zen:ZENMERELDropDown ID="ddlDateTypeDepartment" runat="server" TableName="DateTypeDepartment" /></div>
+  <table><tr id="trDateTypeDepartment2" runat="server"><td></td></tr></table>
+  <div><asp:Button ID="btnDateTypeDep" runat="server" Text="Date Type Dep" /></div>
+  <table><tr id="trClearOfficers1" runat="server"><td></td></tr></table>
+  <div><asp:Label ID="Label5" runat="server" /></div>
+  <div>Clear Officers <zen:ZENMERELDropDown ID="ddlClearOfficers" runat="server" TableName="ClearOfficers" /></div>
+  <table><tr id="trClearOfficers2" runat="server"><td></td></tr></table>
+  <div><asp:Label ID="Label6" runat="server" /></div>
+  <div>Rdbtnlst Delete Shifts <asp:RadioButtonList ID="rdbtnlstDeleteShifts" runat="server" /></div>
+  <table><tr id="trClearOfficers3" runat="server"><td></td></tr></table>
+  <div><asp:Button ID="btnClearOfficers" runat="server" Text="Clear Officers" /></div>
+  <table><tr id="trOTMonthView" runat="server"><td></td></tr></table>
+  <div><rad:RadWindowManager ID="RadWindowManager1" runat="server" /></div>
+  <div><asp:Label ID="Label1" runat="server" /></div>
+  <table><tr id="trOTOfficer" runat="server"><td></td></tr></table>
+  <table><tr><td id="td2" runat="server"></td></tr></table>
+  <div>Officer <zen:ZENMERELDropDown ID="ddOfficer" runat="server" TableName="Officer" /></div>
+  <div><rad:RadAjaxPanel ID="RadAjaxPanel1" runat="server" /></div>
+  <div><rad:AjaxLoadingPanel ID="AjaxLoadingPanel2" runat="server" /></div>
+  <div><asp:Image ID="Image1" runat="server" /></div>
+  <div><rad:RadCalendar ID="RadCalendarOT" runat="server" /></div>
+  <div><rad:RadMenu ID="RadMenuOT" runat="server" /></div>
+</asp:Content>
+

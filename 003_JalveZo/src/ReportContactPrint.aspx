@@ -1,0 +1,22 @@
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="ReportContactPrint.aspx.vb" Inherits="JalveZo.ReportContactPrint" %>
+<!DOCTYPE html>
+<html>
+<head id="Head1" runat="server"><title>Report Contact Print</title><link id="Link1" runat="server" rel="stylesheet" type="text/css" href="" /><link id="Style1" runat="server" rel="stylesheet" type="text/css" href="" /><link id="NavMenu1_Style1" runat="server" rel="stylesheet" type="text/css" href="" /></head>
+<body>
+<form id="form1" runat="server">
+  <div><asp:Image ID="Image2" runat="server" /></div>
+  <div><asp:Image ID="Image3" runat="server" /></div>
+  <div><asp:Image ID="Image5" runat="server" /></div>
+  <div><asp:Label ID="Label2" runat="server" /></div>
+  <div><asp:Panel ID="pnlSupplement" runat="server" /></div>
+  <asp:GridView ID="gvSupplements" runat="server">
+    <Columns><asp:TemplateField><ItemTemplate><asp:Label ID="chk" runat="server" Text="Chk" /> <asp:HiddenField ID="hdnPkid" runat="server" /> <asp:HiddenField ID="hdnEaidToPrint" runat="server" /></ItemTemplate></asp:TemplateField></Columns>
+  </asp:GridView>
+  <div><asp:CheckBox ID="chkAll" runat="server" Text="All" /></div>
+  <div><asp:Button ID="btnPrint" runat="server" Text="Print" /></div>
+  <div><asp:Image ID="Image4" runat="server" /></div>
+  <div><asp:Image ID="Image6" runat="server" /></div>
+</form>
+</body>
+</html>
+

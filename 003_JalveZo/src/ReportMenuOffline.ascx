@@ -1,0 +1,3 @@
+<%@ Control Language="vb" AutoEventWireup="false" CodeBehind="ReportMenuOffline.ascx.vb" Inherits="JalveZo.ReportMenuOffline" %>
+<div id="PlaceHolder" runat="server"></div>
+
