@@ -463,49 +463,48 @@ BEGIN
                     'Issued In Error') AS IssuedInError;
 END$$
 
--- The four call lists of the main window, for a comma-separated list of group keys.
-CREATE PROCEDURE Dispatch_V2_SecurityCall_ActiveList(IN `Groups` VARCHAR(500))
-BEGIN
-    SELECT c.pk_DispatchCall, c.fk_Group, p.Priority, 'Active' AS `Call Status`, t.SecurityCallType AS `Call Type`,
-           (SELECT GROUP_CONCAT(u.`User` ORDER BY o.pk_DispatchedOfficer SEPARATOR ', ')
-              FROM DispatchedOfficer o JOIN `User` u ON u.pk_User = o.fk_User
-             WHERE o.fk_DispatchCall = c.pk_DispatchCall AND o.IsActivelyDispatched = 1) AS `Dispatched Officers`,
-           g.`Group` AS `Dispatch Group`, c.Location, c.SpecificLocation AS `Specific Location`,
-           c.CallDateTime AS `Dispatch Time`, c.DispatchNumber AS `Dispatch Number`, e.`User` AS `Current Editor`
+-- The four call lists of the main window, for a comma-separated list of group keys. They read a
+-- call with the names they show and whether an officer is actively dispatched to it.
+CREATE VIEW DispatchCallList AS
+    SELECT c.*, g.`Group` AS GroupName, p.Priority AS PriorityName, t.SecurityCallType AS CallTypeName,
+           e.`User` AS EditorName,
+           EXISTS (SELECT 1 FROM DispatchedOfficer o WHERE o.fk_DispatchCall = c.pk_DispatchCall AND o.IsActivelyDispatched = 1) AS IsDispatched
         FROM DispatchCall c
         JOIN `Group` g ON g.pk_Group = c.fk_Group
         LEFT JOIN SecurityCallPriority p ON p.pk_SecurityCallPriority = c.Priority
         LEFT JOIN SecurityCallType t ON t.pk_SecurityCallType = COALESCE(c.fk_FinalCallType, c.fk_InitialCallType)
-        LEFT JOIN `User` e ON e.pk_User = c.fk_CurrentEditor
-        WHERE FIND_IN_SET(c.fk_Group, `Groups`) AND c.IsDeleted = 0 AND c.IsCompleted = 0 AND c.IsQuickCall = 0
-          AND EXISTS (SELECT 1 FROM DispatchedOfficer o WHERE o.fk_DispatchCall = c.pk_DispatchCall AND o.IsActivelyDispatched = 1)
+        LEFT JOIN `User` e ON e.pk_User = c.fk_CurrentEditor$$
+
+CREATE PROCEDURE Dispatch_V2_SecurityCall_ActiveList(IN `Groups` VARCHAR(500))
+BEGIN
+    SELECT c.pk_DispatchCall, c.fk_Group, c.PriorityName AS Priority, 'Active' AS `Call Status`, c.CallTypeName AS `Call Type`,
+           (SELECT GROUP_CONCAT(u.`User` ORDER BY o.pk_DispatchedOfficer SEPARATOR ', ')
+              FROM DispatchedOfficer o JOIN `User` u ON u.pk_User = o.fk_User
+             WHERE o.fk_DispatchCall = c.pk_DispatchCall AND o.IsActivelyDispatched = 1) AS `Dispatched Officers`,
+           c.GroupName AS `Dispatch Group`, c.Location, c.SpecificLocation AS `Specific Location`,
+           c.CallDateTime AS `Dispatch Time`, c.DispatchNumber AS `Dispatch Number`, c.EditorName AS `Current Editor`
+        FROM DispatchCallList c
+        WHERE FIND_IN_SET(c.fk_Group, `Groups`) AND c.IsDeleted = 0 AND c.IsCompleted = 0 AND c.IsQuickCall = 0 AND c.IsDispatched
         ORDER BY c.Priority, c.CallDateTime;
 END$$
 
 CREATE PROCEDURE Dispatch_V2_SecurityCall_PendingList(IN `Groups` VARCHAR(500))
 BEGIN
-    SELECT c.pk_DispatchCall, c.fk_Group, p.Priority, t.SecurityCallType AS `Call Type`,
-           g.`Group` AS `Dispatch Group`, c.Location, c.SpecificLocation AS `Specific Location`,
+    SELECT c.pk_DispatchCall, c.fk_Group, c.PriorityName AS Priority, c.CallTypeName AS `Call Type`,
+           c.GroupName AS `Dispatch Group`, c.Location, c.SpecificLocation AS `Specific Location`,
            c.CallDateTime AS `Dispatch Time`, TIMEDIFF(NOW(), c.CallDateTime) AS `Time On Hold`,
-           e.`User` AS `Current Editor`
-        FROM DispatchCall c
-        JOIN `Group` g ON g.pk_Group = c.fk_Group
-        LEFT JOIN SecurityCallPriority p ON p.pk_SecurityCallPriority = c.Priority
-        LEFT JOIN SecurityCallType t ON t.pk_SecurityCallType = COALESCE(c.fk_FinalCallType, c.fk_InitialCallType)
-        LEFT JOIN `User` e ON e.pk_User = c.fk_CurrentEditor
-        WHERE FIND_IN_SET(c.fk_Group, `Groups`) AND c.IsDeleted = 0 AND c.IsCompleted = 0 AND c.IsQuickCall = 0
-          AND NOT EXISTS (SELECT 1 FROM DispatchedOfficer o WHERE o.fk_DispatchCall = c.pk_DispatchCall AND o.IsActivelyDispatched = 1)
+           c.EditorName AS `Current Editor`
+        FROM DispatchCallList c
+        WHERE FIND_IN_SET(c.fk_Group, `Groups`) AND c.IsDeleted = 0 AND c.IsCompleted = 0 AND c.IsQuickCall = 0 AND NOT c.IsDispatched
         ORDER BY c.Priority, c.CallDateTime;
 END$$
 
 CREATE PROCEDURE Dispatch_V2_SecurityCall_HistoryList(IN `Groups` VARCHAR(500))
 BEGIN
-    SELECT c.pk_DispatchCall, c.fk_Group, c.DispatchNumber AS `Dispatch Number`, t.SecurityCallType AS `Call Type`,
-           g.`Group` AS `Dispatch Group`, c.Location, c.CallDateTime AS `Dispatch Time`,
+    SELECT c.pk_DispatchCall, c.fk_Group, c.DispatchNumber AS `Dispatch Number`, c.CallTypeName AS `Call Type`,
+           c.GroupName AS `Dispatch Group`, c.Location, c.CallDateTime AS `Dispatch Time`,
            c.CallCompletionTime AS `Completed`
-        FROM DispatchCall c
-        JOIN `Group` g ON g.pk_Group = c.fk_Group
-        LEFT JOIN SecurityCallType t ON t.pk_SecurityCallType = COALESCE(c.fk_FinalCallType, c.fk_InitialCallType)
+        FROM DispatchCallList c
         WHERE FIND_IN_SET(c.fk_Group, `Groups`) AND c.IsDeleted = 0 AND c.IsCompleted = 1
           AND c.CallCompletionTime >= NOW() - INTERVAL 1 DAY
         ORDER BY c.CallCompletionTime DESC;
@@ -513,11 +512,9 @@ END$$
 
 CREATE PROCEDURE Dispatch_V2_QuickCall_List(IN `Groups` VARCHAR(500))
 BEGIN
-    SELECT c.pk_DispatchCall, c.fk_Group, t.SecurityCallType AS `Call Type`, g.`Group` AS `Dispatch Group`,
+    SELECT c.pk_DispatchCall, c.fk_Group, c.CallTypeName AS `Call Type`, c.GroupName AS `Dispatch Group`,
            c.Location, c.CallDateTime AS `Time`, c.IsCompleted AS `Completed`
-        FROM DispatchCall c
-        JOIN `Group` g ON g.pk_Group = c.fk_Group
-        LEFT JOIN SecurityCallType t ON t.pk_SecurityCallType = COALESCE(c.fk_FinalCallType, c.fk_InitialCallType)
+        FROM DispatchCallList c
         WHERE FIND_IN_SET(c.fk_Group, `Groups`) AND c.IsDeleted = 0 AND c.IsQuickCall = 1
           AND (c.IsCompleted = 0 OR c.CallCompletionTime >= NOW() - INTERVAL 1 DAY)
         ORDER BY c.CallDateTime DESC;

@@ -1,10 +1,11 @@
 -- 005_JalteNor: what the shared web controls and classes read. The permissions of a user
 -- (UserPermissionsGet for ZENMERELPermissions), the drop-down lists (DropDownListGet for
 -- ZENMERELDropDown's TableName), the roots of the location and incident-type trees
--- (HierarchialParentItem), the group of a report, report-type names, the report types with
+-- (HierarchialParentItem), report-type names, the report types with
 -- offline pages, the users granted a role, and each group's document store
 -- (GroupFileConfigurationGet for ZENMERELGlobals.getDocumentManagerObject). Group names come from
--- GroupNameGet (db/001-admin.sql). MariaDB dialect, see db/00-core.sql for the conventions. The
+-- GroupNameGet (db/001-admin.sql), the group of a report from ReportGroupAndStatusGet
+-- (db/003-offline.sql). MariaDB dialect, see db/00-core.sql for the conventions. The
 -- Report table these read a report's group from is the records part's (pk_Report, fk_Group).
 
 -- The incident-type tree a group's pages start from (0 or NULL: the whole tree).
@@ -96,12 +97,6 @@ END$$
 CREATE PROCEDURE ReportLocationParentGet(IN pk_Report CHAR(36))
 BEGIN
     SELECT g.fk_ParentLocation FROM Report r JOIN `Group` g ON g.pk_Group = r.fk_Group WHERE r.pk_Report = pk_Report;
-END$$
-
--- ZENMERELPermissions.GetGroupID and ZENMERELGlobals.getGroupId: the group of a report.
-CREATE PROCEDURE ReportGroupGet(IN pk_Report CHAR(36))
-BEGIN
-    SELECT r.fk_Group FROM Report r WHERE r.pk_Report = pk_Report;
 END$$
 
 CREATE PROCEDURE ReportNameGet(IN pk_ReportType INT)

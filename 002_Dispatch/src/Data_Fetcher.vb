@@ -66,13 +66,9 @@ Public Module Data_Fetcher
     ''' True when the procedure's first value is a true or non-zero value.
     ''' </summary>
     Public Function ExecuteWithBoolReturn(ByVal procName As String, ByVal parameters As IEnumerable) As Boolean
-        Using cn As SqlConnection = GetSQLConnection()
-            Dim cmd As SqlCommand = Build_Command(procName, parameters, cn)
-            cn.Open()
-            Dim result As Object = cmd.ExecuteScalar()
-            If result Is Nothing OrElse result Is DBNull.Value Then Return False
-            Return CBool(result)
-        End Using
+        Dim result As Object = Execute(procName, parameters)
+        If result Is Nothing OrElse result Is DBNull.Value Then Return False
+        Return CBool(result)
     End Function
 #End Region
 

@@ -33,6 +33,16 @@ Public Class GlobalSettings
     Private Shared _demoStatus As Enums.DemoValidationResult
 
     Public Shared Property SelectedGroupList As DataTable
+    ''' <summary>
+    ''' The keys of SelectedGroupList as a comma list, as the procedures' @Groups take them.
+    ''' </summary>
+    Public Shared Function Selected_Group_IDs() As String
+        Dim groups As String = ""
+        For Each row As DataRow In SelectedGroupList.Rows
+            groups &= If(groups = "", "", ",") & row("pk_Group").ToString
+        Next
+        Return groups
+    End Function
     Public Shared Property DispatchingToMultipleGroups As Boolean
     Public Shared Property DemoStatus As Enums.DemoValidationResult
         Get

@@ -9,10 +9,6 @@ Public Class ctlAbbreviatedDropDown
     Friend WithEvents tbAbbreviation As System.Windows.Forms.TextBox
     Friend WithEvents cbData As System.Windows.Forms.ComboBox
 
-    Private _DataTable As DataTable
-    Private _Value_Member As String
-    Private _Display_Member As String
-
     Public Sub New()
         lblTitle = New System.Windows.Forms.Label
         tbAbbreviation = New System.Windows.Forms.TextBox
@@ -40,29 +36,8 @@ Public Class ctlAbbreviatedDropDown
         End Set
     End Property
     Public Property DataTable As DataTable
-        Get
-            Return _DataTable
-        End Get
-        Set(value As DataTable)
-            _DataTable = value
-        End Set
-    End Property
     Public Property Value_Member As String
-        Get
-            Return _Value_Member
-        End Get
-        Set(value As String)
-            _Value_Member = value
-        End Set
-    End Property
     Public Property Display_Member As String
-        Get
-            Return _Display_Member
-        End Get
-        Set(value As String)
-            _Display_Member = value
-        End Set
-    End Property
     Public Property Selected_Value As Integer
         Get
             If cbData.SelectedValue Is Nothing OrElse Not IsNumeric(cbData.SelectedValue) Then Return 0

@@ -103,352 +103,97 @@ Partial Public Class ctlCallSearch
         Me.pnlLayout.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlLayout.AutoScroll = True
         Me.pnlLayout.Name = "pnlLayout"
-        Me.ctlLocation_Tree.Name = "ctlLocation_Tree"
-        Me.ctlLocation_Tree.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.ctlLocation_Tree)
-        Me.btnNewSearch.Name = "btnNewSearch"
-        Me.btnNewSearch.Text = "New Search"
-        Me.btnNewSearch.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnNewSearch)
-        Me.lblGroups.Name = "lblGroups"
-        Me.lblGroups.Text = "Groups"
-        Me.lblGroups.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblGroups)
-        Me.cbGroups.Name = "cbGroups"
-        Me.cbGroups.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbGroups)
-        Me.btnSaved.Name = "btnSaved"
-        Me.btnSaved.Text = "Saved"
-        Me.btnSaved.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnSaved)
-        Me.btnPrintReport.Name = "btnPrintReport"
-        Me.btnPrintReport.Text = "Print Report"
-        Me.btnPrintReport.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnPrintReport)
-        Me.btnOpen.Name = "btnOpen"
-        Me.btnOpen.Text = "Open"
-        Me.btnOpen.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOpen)
-        Me.lblNoRecords.Name = "lblNoRecords"
-        Me.lblNoRecords.Text = "No Records"
-        Me.lblNoRecords.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblNoRecords)
-        Me.cboQuickSearch.Name = "cboQuickSearch"
-        Me.cboQuickSearch.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cboQuickSearch)
-        Me.Group_Advanced.Name = "Group_Advanced"
-        Me.Group_Advanced.Text = "Group Advanced"
-        Me.Group_Advanced.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Group_Advanced)
-        Me.lblTotal.Name = "lblTotal"
-        Me.lblTotal.Text = "Total"
-        Me.lblTotal.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblTotal)
-        Me.btnSearch.Name = "btnSearch"
-        Me.btnSearch.Text = "Search"
-        Me.btnSearch.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnSearch)
-        Me.chkCompletedOnly.Name = "chkCompletedOnly"
-        Me.chkCompletedOnly.Text = "Completed Only"
-        Me.chkCompletedOnly.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.chkCompletedOnly)
-        Me.GroupBox4.Name = "GroupBox4"
-        Me.GroupBox4.Text = "Group Box4"
-        Me.GroupBox4.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox4)
-        Me.tbPriority2.Name = "tbPriority2"
-        Me.tbPriority2.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbPriority2)
-        Me.tbPriority1.Name = "tbPriority1"
-        Me.tbPriority1.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbPriority1)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Text = "Label1"
-        Me.Label1.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label1)
-        Me.chkPriority.Name = "chkPriority"
-        Me.chkPriority.Text = "Priority"
-        Me.chkPriority.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.chkPriority)
-        Me.GroupBox2.Name = "GroupBox2"
-        Me.GroupBox2.Text = "Group Box2"
-        Me.GroupBox2.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox2)
-        Me.btnSelectAll.Name = "btnSelectAll"
-        Me.btnSelectAll.Text = "Select All"
-        Me.btnSelectAll.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnSelectAll)
-        Me.clbCallTypes.Name = "clbCallTypes"
-        Me.clbCallTypes.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.clbCallTypes)
-        Me.rbIncident_Specific.Name = "rbIncident_Specific"
-        Me.rbIncident_Specific.Text = "Incident Specific"
-        Me.rbIncident_Specific.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.rbIncident_Specific)
-        Me.rbIncident_Any.Name = "rbIncident_Any"
-        Me.rbIncident_Any.Text = "Incident Any"
-        Me.rbIncident_Any.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.rbIncident_Any)
-        Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Text = "Group Box1"
-        Me.GroupBox1.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox1)
-        Me.rbOfficer_Specific.Name = "rbOfficer_Specific"
-        Me.rbOfficer_Specific.Text = "Officer Specific"
-        Me.rbOfficer_Specific.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.rbOfficer_Specific)
-        Me.rbOfficer_Any.Name = "rbOfficer_Any"
-        Me.rbOfficer_Any.Text = "Officer Any"
-        Me.rbOfficer_Any.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.rbOfficer_Any)
-        Me.cbOfficer_List.Name = "cbOfficer_List"
-        Me.cbOfficer_List.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbOfficer_List)
-        Me.gbDispatcher.Name = "gbDispatcher"
-        Me.gbDispatcher.Text = "Dispatcher"
-        Me.gbDispatcher.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.gbDispatcher)
-        Me.rbDispatcher_Specific.Name = "rbDispatcher_Specific"
-        Me.rbDispatcher_Specific.Text = "Dispatcher Specific"
-        Me.rbDispatcher_Specific.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.rbDispatcher_Specific)
-        Me.rbDispatcher_Any.Name = "rbDispatcher_Any"
-        Me.rbDispatcher_Any.Text = "Dispatcher Any"
-        Me.rbDispatcher_Any.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.rbDispatcher_Any)
-        Me.cbDispatcher_List.Name = "cbDispatcher_List"
-        Me.cbDispatcher_List.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbDispatcher_List)
-        Me.dtpEndTime.Name = "dtpEndTime"
-        Me.dtpEndTime.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.dtpEndTime)
-        Me.dtpStartTime.Name = "dtpStartTime"
-        Me.dtpStartTime.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.dtpStartTime)
-        Me.dtpEndDate.Name = "dtpEndDate"
-        Me.dtpEndDate.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.dtpEndDate)
-        Me.dtpStartDate.Name = "dtpStartDate"
-        Me.dtpStartDate.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.dtpStartDate)
-        Me.chkUseEndDate.Name = "chkUseEndDate"
-        Me.chkUseEndDate.Text = "Use End Date"
-        Me.chkUseEndDate.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.chkUseEndDate)
-        Me.chkUseStartDate.Name = "chkUseStartDate"
-        Me.chkUseStartDate.Text = "Use Start Date"
-        Me.chkUseStartDate.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.chkUseStartDate)
-        Me.GroupBox3.Name = "GroupBox3"
-        Me.GroupBox3.Text = "Group Box3"
-        Me.GroupBox3.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox3)
-        Me.rbLocation_Specific.Name = "rbLocation_Specific"
-        Me.rbLocation_Specific.Text = "Location Specific"
-        Me.rbLocation_Specific.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.rbLocation_Specific)
-        Me.rbLocation_Any.Name = "rbLocation_Any"
-        Me.rbLocation_Any.Text = "Location Any"
-        Me.rbLocation_Any.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.rbLocation_Any)
-        Me.chkQuickSearch.Name = "chkQuickSearch"
-        Me.chkQuickSearch.Text = "Quick Search"
-        Me.chkQuickSearch.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.chkQuickSearch)
-        Me.dgvCallSearch.Name = "dgvCallSearch"
-        Me.dgvCallSearch.Size = New System.Drawing.Size(640, 220)
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlLocation_Tree, "ctlLocation_Tree", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnNewSearch, "btnNewSearch", "New Search")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblGroups, "lblGroups", "Groups")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbGroups, "cbGroups", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnSaved, "btnSaved", "Saved")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnPrintReport, "btnPrintReport", "Print Report")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOpen, "btnOpen", "Open")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblNoRecords, "lblNoRecords", "No Records")
+        Layout_Helper.Place(Me.pnlLayout, Me.cboQuickSearch, "cboQuickSearch", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Group_Advanced, "Group_Advanced", "Group Advanced", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.lblTotal, "lblTotal", "Total")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnSearch, "btnSearch", "Search")
+        Layout_Helper.Place(Me.pnlLayout, Me.chkCompletedOnly, "chkCompletedOnly", "Completed Only")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox4, "GroupBox4", "Group Box4", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbPriority2, "tbPriority2", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbPriority1, "tbPriority1", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label1, "Label1", "Label1")
+        Layout_Helper.Place(Me.pnlLayout, Me.chkPriority, "chkPriority", "Priority")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox2, "GroupBox2", "Group Box2", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnSelectAll, "btnSelectAll", "Select All")
+        Layout_Helper.Place(Me.pnlLayout, Me.clbCallTypes, "clbCallTypes", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.rbIncident_Specific, "rbIncident_Specific", "Incident Specific")
+        Layout_Helper.Place(Me.pnlLayout, Me.rbIncident_Any, "rbIncident_Any", "Incident Any")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox1, "GroupBox1", "Group Box1", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.rbOfficer_Specific, "rbOfficer_Specific", "Officer Specific")
+        Layout_Helper.Place(Me.pnlLayout, Me.rbOfficer_Any, "rbOfficer_Any", "Officer Any")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbOfficer_List, "cbOfficer_List", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.gbDispatcher, "gbDispatcher", "Dispatcher", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.rbDispatcher_Specific, "rbDispatcher_Specific", "Dispatcher Specific")
+        Layout_Helper.Place(Me.pnlLayout, Me.rbDispatcher_Any, "rbDispatcher_Any", "Dispatcher Any")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbDispatcher_List, "cbDispatcher_List", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.dtpEndTime, "dtpEndTime", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.dtpStartTime, "dtpStartTime", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.dtpEndDate, "dtpEndDate", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.dtpStartDate, "dtpStartDate", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.chkUseEndDate, "chkUseEndDate", "Use End Date")
+        Layout_Helper.Place(Me.pnlLayout, Me.chkUseStartDate, "chkUseStartDate", "Use Start Date")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox3, "GroupBox3", "Group Box3", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.rbLocation_Specific, "rbLocation_Specific", "Location Specific")
+        Layout_Helper.Place(Me.pnlLayout, Me.rbLocation_Any, "rbLocation_Any", "Location Any")
+        Layout_Helper.Place(Me.pnlLayout, Me.chkQuickSearch, "chkQuickSearch", "Quick Search")
         Me.dgvCallSearch.AllowUserToAddRows = False
-        Me.pnlLayout.Controls.Add(Me.dgvCallSearch)
-        Me.DataGridViewTextBoxColumn1.Name = "DataGridViewTextBoxColumn1"
-        Me.DataGridViewTextBoxColumn1.HeaderText = "Data Grid View Text Box Column1"
-        Me.DataGridViewTextBoxColumn1.DataPropertyName = "DataGridViewTextBoxColumn1"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn1)
-        Me.DataGridViewTextBoxColumn2.Name = "DataGridViewTextBoxColumn2"
-        Me.DataGridViewTextBoxColumn2.HeaderText = "Data Grid View Text Box Column2"
-        Me.DataGridViewTextBoxColumn2.DataPropertyName = "DataGridViewTextBoxColumn2"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn2)
-        Me.DataGridViewTextBoxColumn3.Name = "DataGridViewTextBoxColumn3"
-        Me.DataGridViewTextBoxColumn3.HeaderText = "Data Grid View Text Box Column3"
-        Me.DataGridViewTextBoxColumn3.DataPropertyName = "DataGridViewTextBoxColumn3"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn3)
-        Me.DataGridViewTextBoxColumn4.Name = "DataGridViewTextBoxColumn4"
-        Me.DataGridViewTextBoxColumn4.HeaderText = "Data Grid View Text Box Column4"
-        Me.DataGridViewTextBoxColumn4.DataPropertyName = "DataGridViewTextBoxColumn4"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn4)
-        Me.DataGridViewTextBoxColumn5.Name = "DataGridViewTextBoxColumn5"
-        Me.DataGridViewTextBoxColumn5.HeaderText = "Data Grid View Text Box Column5"
-        Me.DataGridViewTextBoxColumn5.DataPropertyName = "DataGridViewTextBoxColumn5"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn5)
-        Me.DataGridViewTextBoxColumn6.Name = "DataGridViewTextBoxColumn6"
-        Me.DataGridViewTextBoxColumn6.HeaderText = "Data Grid View Text Box Column6"
-        Me.DataGridViewTextBoxColumn6.DataPropertyName = "DataGridViewTextBoxColumn6"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn6)
-        Me.DataGridViewTextBoxColumn7.Name = "DataGridViewTextBoxColumn7"
-        Me.DataGridViewTextBoxColumn7.HeaderText = "Data Grid View Text Box Column7"
-        Me.DataGridViewTextBoxColumn7.DataPropertyName = "DataGridViewTextBoxColumn7"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn7)
-        Me.DataGridViewTextBoxColumn8.Name = "DataGridViewTextBoxColumn8"
-        Me.DataGridViewTextBoxColumn8.HeaderText = "Data Grid View Text Box Column8"
-        Me.DataGridViewTextBoxColumn8.DataPropertyName = "DataGridViewTextBoxColumn8"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn8)
-        Me.DataGridViewTextBoxColumn9.Name = "DataGridViewTextBoxColumn9"
-        Me.DataGridViewTextBoxColumn9.HeaderText = "Data Grid View Text Box Column9"
-        Me.DataGridViewTextBoxColumn9.DataPropertyName = "DataGridViewTextBoxColumn9"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn9)
-        Me.DataGridViewTextBoxColumn10.Name = "DataGridViewTextBoxColumn10"
-        Me.DataGridViewTextBoxColumn10.HeaderText = "Data Grid View Text Box Column10"
-        Me.DataGridViewTextBoxColumn10.DataPropertyName = "DataGridViewTextBoxColumn10"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn10)
-        Me.DataGridViewTextBoxColumn11.Name = "DataGridViewTextBoxColumn11"
-        Me.DataGridViewTextBoxColumn11.HeaderText = "Data Grid View Text Box Column11"
-        Me.DataGridViewTextBoxColumn11.DataPropertyName = "DataGridViewTextBoxColumn11"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn11)
-        Me.GroupBox5.Name = "GroupBox5"
-        Me.GroupBox5.Text = "Group Box5"
-        Me.GroupBox5.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox5)
-        Me.tbDispatchNumber.Name = "tbDispatchNumber"
-        Me.tbDispatchNumber.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbDispatchNumber)
-        Me.cbDispatchNumber.Name = "cbDispatchNumber"
-        Me.cbDispatchNumber.Text = "Dispatch Number"
-        Me.cbDispatchNumber.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.cbDispatchNumber)
-        Me.btnCallAverageReport.Name = "btnCallAverageReport"
-        Me.btnCallAverageReport.Text = "Call Average Report"
-        Me.btnCallAverageReport.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnCallAverageReport)
-        Me.GroupBox6.Name = "GroupBox6"
-        Me.GroupBox6.Text = "Group Box6"
-        Me.GroupBox6.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox6)
-        Me.rbCallSource_Specific.Name = "rbCallSource_Specific"
-        Me.rbCallSource_Specific.Text = "Call Source Specific"
-        Me.rbCallSource_Specific.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.rbCallSource_Specific)
-        Me.rbCallSource_Any.Name = "rbCallSource_Any"
-        Me.rbCallSource_Any.Text = "Call Source Any"
-        Me.rbCallSource_Any.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.rbCallSource_Any)
-        Me.cbCallSource_List.Name = "cbCallSource_List"
-        Me.cbCallSource_List.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbCallSource_List)
-        Me.cbIssuesInError.Name = "cbIssuesInError"
-        Me.cbIssuesInError.Text = "Issues In Error"
-        Me.cbIssuesInError.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.cbIssuesInError)
-        Me.DataGridViewTextBoxColumn12.Name = "DataGridViewTextBoxColumn12"
-        Me.DataGridViewTextBoxColumn12.HeaderText = "Data Grid View Text Box Column12"
-        Me.DataGridViewTextBoxColumn12.DataPropertyName = "DataGridViewTextBoxColumn12"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn12)
-        Me.btnExport.Name = "btnExport"
-        Me.btnExport.Text = "Export"
-        Me.btnExport.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnExport)
-        Me.cbBothIncident.Name = "cbBothIncident"
-        Me.cbBothIncident.Text = "Both Incident"
-        Me.cbBothIncident.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.cbBothIncident)
-        Me.DataGridViewTextBoxColumn13.Name = "DataGridViewTextBoxColumn13"
-        Me.DataGridViewTextBoxColumn13.HeaderText = "Data Grid View Text Box Column13"
-        Me.DataGridViewTextBoxColumn13.DataPropertyName = "DataGridViewTextBoxColumn13"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn13)
-        Me.btnClose.Name = "btnClose"
-        Me.btnClose.Text = "Close"
-        Me.btnClose.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnClose)
-        Me.rbQuickOnly.Name = "rbQuickOnly"
-        Me.rbQuickOnly.Text = "Quick Only"
-        Me.rbQuickOnly.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.rbQuickOnly)
-        Me.rbIncludeQuick.Name = "rbIncludeQuick"
-        Me.rbIncludeQuick.Text = "Include Quick"
-        Me.rbIncludeQuick.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.rbIncludeQuick)
-        Me.GroupBox7.Name = "GroupBox7"
-        Me.GroupBox7.Text = "Group Box7"
-        Me.GroupBox7.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox7)
-        Me.cbQuickCalls.Name = "cbQuickCalls"
-        Me.cbQuickCalls.Text = "Quick Calls"
-        Me.cbQuickCalls.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.cbQuickCalls)
-        Me.DataGridViewTextBoxColumn14.Name = "DataGridViewTextBoxColumn14"
-        Me.DataGridViewTextBoxColumn14.HeaderText = "Data Grid View Text Box Column14"
-        Me.DataGridViewTextBoxColumn14.DataPropertyName = "DataGridViewTextBoxColumn14"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn14)
-        Me.DataGridViewTextBoxColumn15.Name = "DataGridViewTextBoxColumn15"
-        Me.DataGridViewTextBoxColumn15.HeaderText = "Data Grid View Text Box Column15"
-        Me.DataGridViewTextBoxColumn15.DataPropertyName = "DataGridViewTextBoxColumn15"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn15)
-        Me.DataGridViewTextBoxColumn16.Name = "DataGridViewTextBoxColumn16"
-        Me.DataGridViewTextBoxColumn16.HeaderText = "Data Grid View Text Box Column16"
-        Me.DataGridViewTextBoxColumn16.DataPropertyName = "DataGridViewTextBoxColumn16"
-        Me.dgvCallSearch.Columns.Add(Me.DataGridViewTextBoxColumn16)
-        Me.Call_Key.Name = "Call_Key"
-        Me.Call_Key.HeaderText = "Call Key"
-        Me.Call_Key.DataPropertyName = "Call_Key"
-        Me.dgvCallSearch.Columns.Add(Me.Call_Key)
-        Me.Group_Key.Name = "Group_Key"
-        Me.Group_Key.HeaderText = "Group Key"
-        Me.Group_Key.DataPropertyName = "Group_Key"
-        Me.dgvCallSearch.Columns.Add(Me.Group_Key)
-        Me.Dispatcher.Name = "Dispatcher"
-        Me.Dispatcher.HeaderText = "Dispatcher"
-        Me.Dispatcher.DataPropertyName = "Dispatcher"
-        Me.dgvCallSearch.Columns.Add(Me.Dispatcher)
-        Me.RcvdTime.Name = "RcvdTime"
-        Me.RcvdTime.HeaderText = "Rcvd Time"
-        Me.RcvdTime.DataPropertyName = "RcvdTime"
-        Me.dgvCallSearch.Columns.Add(Me.RcvdTime)
-        Me.CallSource.Name = "CallSource"
-        Me.CallSource.HeaderText = "Call Source"
-        Me.CallSource.DataPropertyName = "CallSource"
-        Me.dgvCallSearch.Columns.Add(Me.CallSource)
-        Me.DispatchNumber.Name = "DispatchNumber"
-        Me.DispatchNumber.HeaderText = "Dispatch Number"
-        Me.DispatchNumber.DataPropertyName = "DispatchNumber"
-        Me.dgvCallSearch.Columns.Add(Me.DispatchNumber)
-        Me.CallType.Name = "CallType"
-        Me.CallType.HeaderText = "Call Type"
-        Me.CallType.DataPropertyName = "CallType"
-        Me.dgvCallSearch.Columns.Add(Me.CallType)
-        Me.FinalCallType.Name = "FinalCallType"
-        Me.FinalCallType.HeaderText = "Final Call Type"
-        Me.FinalCallType.DataPropertyName = "FinalCallType"
-        Me.dgvCallSearch.Columns.Add(Me.FinalCallType)
-        Me.Primary.Name = "Primary"
-        Me.Primary.HeaderText = "Primary"
-        Me.Primary.DataPropertyName = "Primary"
-        Me.dgvCallSearch.Columns.Add(Me.Primary)
-        Me.RptRef.Name = "RptRef"
-        Me.RptRef.HeaderText = "Rpt Ref"
-        Me.RptRef.DataPropertyName = "RptRef"
-        Me.dgvCallSearch.Columns.Add(Me.RptRef)
-        Me.Location.Name = "Location"
-        Me.Location.HeaderText = "Location"
-        Me.Location.DataPropertyName = "Location"
-        Me.dgvCallSearch.Columns.Add(Me.Location)
-        Me.Priority.Name = "Priority"
-        Me.Priority.HeaderText = "Priority"
-        Me.Priority.DataPropertyName = "Priority"
-        Me.dgvCallSearch.Columns.Add(Me.Priority)
-        Me.Group.Name = "Group"
-        Me.Group.HeaderText = "Group"
-        Me.Group.DataPropertyName = "Group"
-        Me.dgvCallSearch.Columns.Add(Me.Group)
-        Me.ReportingPerson.Name = "ReportingPerson"
-        Me.ReportingPerson.HeaderText = "Reporting Person"
-        Me.ReportingPerson.DataPropertyName = "ReportingPerson"
-        Me.dgvCallSearch.Columns.Add(Me.ReportingPerson)
-        Me.ReportingPersonPhone.Name = "ReportingPersonPhone"
-        Me.ReportingPersonPhone.HeaderText = "Reporting Person Phone"
-        Me.ReportingPersonPhone.DataPropertyName = "ReportingPersonPhone"
-        Me.dgvCallSearch.Columns.Add(Me.ReportingPersonPhone)
-        Me.ReportingPersonLocation.Name = "ReportingPersonLocation"
-        Me.ReportingPersonLocation.HeaderText = "Reporting Person Location"
-        Me.ReportingPersonLocation.DataPropertyName = "ReportingPersonLocation"
-        Me.dgvCallSearch.Columns.Add(Me.ReportingPersonLocation)
+        Layout_Helper.Place(Me.pnlLayout, Me.dgvCallSearch, "dgvCallSearch", New System.Drawing.Size(640, 220))
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn1, "DataGridViewTextBoxColumn1", "Data Grid View Text Box Column1", "DataGridViewTextBoxColumn1")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn2, "DataGridViewTextBoxColumn2", "Data Grid View Text Box Column2", "DataGridViewTextBoxColumn2")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn3, "DataGridViewTextBoxColumn3", "Data Grid View Text Box Column3", "DataGridViewTextBoxColumn3")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn4, "DataGridViewTextBoxColumn4", "Data Grid View Text Box Column4", "DataGridViewTextBoxColumn4")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn5, "DataGridViewTextBoxColumn5", "Data Grid View Text Box Column5", "DataGridViewTextBoxColumn5")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn6, "DataGridViewTextBoxColumn6", "Data Grid View Text Box Column6", "DataGridViewTextBoxColumn6")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn7, "DataGridViewTextBoxColumn7", "Data Grid View Text Box Column7", "DataGridViewTextBoxColumn7")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn8, "DataGridViewTextBoxColumn8", "Data Grid View Text Box Column8", "DataGridViewTextBoxColumn8")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn9, "DataGridViewTextBoxColumn9", "Data Grid View Text Box Column9", "DataGridViewTextBoxColumn9")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn10, "DataGridViewTextBoxColumn10", "Data Grid View Text Box Column10", "DataGridViewTextBoxColumn10")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn11, "DataGridViewTextBoxColumn11", "Data Grid View Text Box Column11", "DataGridViewTextBoxColumn11")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox5, "GroupBox5", "Group Box5", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbDispatchNumber, "tbDispatchNumber", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.cbDispatchNumber, "cbDispatchNumber", "Dispatch Number")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnCallAverageReport, "btnCallAverageReport", "Call Average Report")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox6, "GroupBox6", "Group Box6", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.rbCallSource_Specific, "rbCallSource_Specific", "Call Source Specific")
+        Layout_Helper.Place(Me.pnlLayout, Me.rbCallSource_Any, "rbCallSource_Any", "Call Source Any")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbCallSource_List, "cbCallSource_List", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.cbIssuesInError, "cbIssuesInError", "Issues In Error")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn12, "DataGridViewTextBoxColumn12", "Data Grid View Text Box Column12", "DataGridViewTextBoxColumn12")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnExport, "btnExport", "Export")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbBothIncident, "cbBothIncident", "Both Incident")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn13, "DataGridViewTextBoxColumn13", "Data Grid View Text Box Column13", "DataGridViewTextBoxColumn13")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnClose, "btnClose", "Close")
+        Layout_Helper.Place(Me.pnlLayout, Me.rbQuickOnly, "rbQuickOnly", "Quick Only")
+        Layout_Helper.Place(Me.pnlLayout, Me.rbIncludeQuick, "rbIncludeQuick", "Include Quick")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox7, "GroupBox7", "Group Box7", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.cbQuickCalls, "cbQuickCalls", "Quick Calls")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn14, "DataGridViewTextBoxColumn14", "Data Grid View Text Box Column14", "DataGridViewTextBoxColumn14")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn15, "DataGridViewTextBoxColumn15", "Data Grid View Text Box Column15", "DataGridViewTextBoxColumn15")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DataGridViewTextBoxColumn16, "DataGridViewTextBoxColumn16", "Data Grid View Text Box Column16", "DataGridViewTextBoxColumn16")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.Call_Key, "Call_Key", "Call Key", "Call_Key")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.Group_Key, "Group_Key", "Group Key", "Group_Key")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.Dispatcher, "Dispatcher", "Dispatcher", "Dispatcher")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.RcvdTime, "RcvdTime", "Rcvd Time", "RcvdTime")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.CallSource, "CallSource", "Call Source", "CallSource")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.DispatchNumber, "DispatchNumber", "Dispatch Number", "DispatchNumber")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.CallType, "CallType", "Call Type", "CallType")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.FinalCallType, "FinalCallType", "Final Call Type", "FinalCallType")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.Primary, "Primary", "Primary", "Primary")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.RptRef, "RptRef", "Rpt Ref", "RptRef")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.Location, "Location", "Location", "Location")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.Priority, "Priority", "Priority", "Priority")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.Group, "Group", "Group", "Group")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.ReportingPerson, "ReportingPerson", "Reporting Person", "ReportingPerson")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.ReportingPersonPhone, "ReportingPersonPhone", "Reporting Person Phone", "ReportingPersonPhone")
+        Layout_Helper.Add_Column(Me.dgvCallSearch, Me.ReportingPersonLocation, "ReportingPersonLocation", "Reporting Person Location", "ReportingPersonLocation")
         Me.Controls.Add(Me.pnlLayout)
         Me.Name = "ctlCallSearch"
         Me.Size = New System.Drawing.Size(800, 500)

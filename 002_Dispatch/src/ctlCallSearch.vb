@@ -126,11 +126,7 @@ Partial Public Class ctlCallSearch
     ''' </summary>
     Public Sub Search()
         Dim Parameters As New ArrayList
-        Dim groups As String = ""
-        For Each row As DataRow In GlobalSettings.SelectedGroupList.Rows
-            groups &= If(groups = "", "", ",") & row("pk_Group").ToString
-        Next
-        Parameters.Add(New Object() {"@GroupList", SqlDbType.VarChar, 1000, groups})
+        Parameters.Add(New Object() {"@GroupList", SqlDbType.VarChar, 1000, GlobalSettings.Selected_Group_IDs()})
         Parameters.Add(New Object() {"@StartDate", SqlDbType.DateTime, 8, If(chkUseStartDate.Checked, CObj(dtpStartDate.Value.Date), DBNull.Value)})
         Parameters.Add(New Object() {"@EndDate", SqlDbType.DateTime, 8, If(chkUseEndDate.Checked, CObj(dtpEndDate.Value.Date.AddDays(1)), DBNull.Value)})
         Parameters.Add(New Object() {"@CompletedOnly", SqlDbType.Bit, 1, chkCompletedOnly.Checked})

@@ -9,9 +9,6 @@ Public Class ctlTree
 
     Public Event EnterKeyDownChangeFocus()
 
-    Private _Tree_Type As String = "Location"
-    Private _Selected_Agency_ID As Integer
-    Private _Selected_Location_ID As Integer
     Private _Loaded As Boolean
 
     Public Sub New()
@@ -23,30 +20,9 @@ Public Class ctlTree
     End Sub
 
 #Region "Properties"
-    Public Property Tree_Type As String
-        Get
-            Return _Tree_Type
-        End Get
-        Set(value As String)
-            _Tree_Type = value
-        End Set
-    End Property
+    Public Property Tree_Type As String = "Location"
     Public Property Selected_Agency_ID As Integer
-        Get
-            Return _Selected_Agency_ID
-        End Get
-        Set(value As Integer)
-            _Selected_Agency_ID = value
-        End Set
-    End Property
     Public Property Selected_Location_ID As Integer
-        Get
-            Return _Selected_Location_ID
-        End Get
-        Set(value As Integer)
-            _Selected_Location_ID = value
-        End Set
-    End Property
     Public Property Show_Check_Boxes As Boolean
         Get
             Return tvContent.CheckBoxes

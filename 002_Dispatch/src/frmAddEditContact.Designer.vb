@@ -266,459 +266,143 @@ Partial Class frmAddEditContact
         Me.pnlLayout.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlLayout.AutoScroll = True
         Me.pnlLayout.Name = "pnlLayout"
-        Me.tbBusinessName.Name = "tbBusinessName"
-        Me.tbBusinessName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbBusinessName)
-        Me.tpBusinessContact.Name = "tpBusinessContact"
-        Me.tpBusinessContact.Text = "tp Business Contact"
-        Me.TabControl_Entity.TabPages.Add(Me.tpBusinessContact)
-        Me.btnBPhoneRemove.Name = "btnBPhoneRemove"
-        Me.btnBPhoneRemove.Text = "BPhone Remove"
-        Me.btnBPhoneRemove.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnBPhoneRemove)
-        Me.btnBPhoneAdd.Name = "btnBPhoneAdd"
-        Me.btnBPhoneAdd.Text = "BPhone Add"
-        Me.btnBPhoneAdd.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnBPhoneAdd)
-        Me.ctlBPhoneType.Name = "ctlBPhoneType"
-        Me.pnlLayout.Controls.Add(Me.ctlBPhoneType)
-        Me.Label33.Name = "Label33"
-        Me.Label33.Text = "Label33"
-        Me.Label33.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label33)
-        Me.tbBExt.Name = "tbBExt"
-        Me.tbBExt.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbBExt)
-        Me.Label34.Name = "Label34"
-        Me.Label34.Text = "Label34"
-        Me.Label34.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label34)
-        Me.tbBPhone.Name = "tbBPhone"
-        Me.tbBPhone.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbBPhone)
-        Me.TabPage1.Name = "TabPage1"
-        Me.TabPage1.Text = "Tab Page1"
-        Me.TabControl_Entity.TabPages.Add(Me.TabPage1)
-        Me.DataGridView1.Name = "DataGridView1"
-        Me.DataGridView1.Size = New System.Drawing.Size(640, 220)
+        Layout_Helper.Place(Me.pnlLayout, Me.tbBusinessName, "tbBusinessName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.tpBusinessContact, "tpBusinessContact", "tp Business Contact")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnBPhoneRemove, "btnBPhoneRemove", "BPhone Remove")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnBPhoneAdd, "btnBPhoneAdd", "BPhone Add")
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlBPhoneType, "ctlBPhoneType")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label33, "Label33", "Label33")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbBExt, "tbBExt", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label34, "Label34", "Label34")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbBPhone, "tbBPhone", New System.Drawing.Size(160, 21))
+        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.TabPage1, "TabPage1", "Tab Page1")
         Me.DataGridView1.AllowUserToAddRows = False
-        Me.pnlLayout.Controls.Add(Me.DataGridView1)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Text = "Button1"
-        Me.Button1.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Button1)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Text = "Button2"
-        Me.Button2.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Button2)
-        Me.CtlAbbreviatedDropDown1.Name = "CtlAbbreviatedDropDown1"
-        Me.pnlLayout.Controls.Add(Me.CtlAbbreviatedDropDown1)
-        Me.Label30.Name = "Label30"
-        Me.Label30.Text = "Label30"
-        Me.Label30.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label30)
-        Me.TextBox7.Name = "TextBox7"
-        Me.TextBox7.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.TextBox7)
-        Me.Label31.Name = "Label31"
-        Me.Label31.Text = "Label31"
-        Me.Label31.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label31)
-        Me.TextBox8.Name = "TextBox8"
-        Me.TextBox8.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.TextBox8)
-        Me.TabPage2.Name = "TabPage2"
-        Me.TabPage2.Text = "Tab Page2"
-        Me.TabControl_Entity.TabPages.Add(Me.TabPage2)
-        Me.DataGridView2.Name = "DataGridView2"
-        Me.DataGridView2.Size = New System.Drawing.Size(640, 220)
+        Layout_Helper.Place(Me.pnlLayout, Me.DataGridView1, "DataGridView1", New System.Drawing.Size(640, 220))
+        Layout_Helper.Place(Me.pnlLayout, Me.Button1, "Button1", "Button1")
+        Layout_Helper.Place(Me.pnlLayout, Me.Button2, "Button2", "Button2")
+        Layout_Helper.Place(Me.pnlLayout, Me.CtlAbbreviatedDropDown1, "CtlAbbreviatedDropDown1")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label30, "Label30", "Label30")
+        Layout_Helper.Place(Me.pnlLayout, Me.TextBox7, "TextBox7", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label31, "Label31", "Label31")
+        Layout_Helper.Place(Me.pnlLayout, Me.TextBox8, "TextBox8", New System.Drawing.Size(160, 21))
+        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.TabPage2, "TabPage2", "Tab Page2")
         Me.DataGridView2.AllowUserToAddRows = False
-        Me.pnlLayout.Controls.Add(Me.DataGridView2)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Text = "Button3"
-        Me.Button3.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Button3)
-        Me.Button4.Name = "Button4"
-        Me.Button4.Text = "Button4"
-        Me.Button4.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Button4)
-        Me.CtlAbbreviatedDropDown2.Name = "CtlAbbreviatedDropDown2"
-        Me.pnlLayout.Controls.Add(Me.CtlAbbreviatedDropDown2)
-        Me.Label32.Name = "Label32"
-        Me.Label32.Text = "Label32"
-        Me.Label32.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label32)
-        Me.TextBox9.Name = "TextBox9"
-        Me.TextBox9.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.TextBox9)
-        Me.GroupBox2.Name = "GroupBox2"
-        Me.GroupBox2.Text = "Group Box2"
-        Me.GroupBox2.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox2)
-        Me.Label35.Name = "Label35"
-        Me.Label35.Text = "Label35"
-        Me.Label35.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label35)
-        Me.tbRepBadge.Name = "tbRepBadge"
-        Me.tbRepBadge.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbRepBadge)
-        Me.Label36.Name = "Label36"
-        Me.Label36.Text = "Label36"
-        Me.Label36.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label36)
-        Me.tbRepTitle.Name = "tbRepTitle"
-        Me.tbRepTitle.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbRepTitle)
-        Me.Label37.Name = "Label37"
-        Me.Label37.Text = "Label37"
-        Me.Label37.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label37)
-        Me.Label38.Name = "Label38"
-        Me.Label38.Text = "Label38"
-        Me.Label38.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label38)
-        Me.Label39.Name = "Label39"
-        Me.Label39.Text = "Label39"
-        Me.Label39.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label39)
-        Me.tbRepMiddleName.Name = "tbRepMiddleName"
-        Me.tbRepMiddleName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbRepMiddleName)
-        Me.tbRepFirstName.Name = "tbRepFirstName"
-        Me.tbRepFirstName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbRepFirstName)
-        Me.tbRepLastName.Name = "tbRepLastName"
-        Me.tbRepLastName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbRepLastName)
-        Me.dgvBusinessPhoneNumbers.Name = "dgvBusinessPhoneNumbers"
-        Me.dgvBusinessPhoneNumbers.Size = New System.Drawing.Size(640, 220)
+        Layout_Helper.Place(Me.pnlLayout, Me.DataGridView2, "DataGridView2", New System.Drawing.Size(640, 220))
+        Layout_Helper.Place(Me.pnlLayout, Me.Button3, "Button3", "Button3")
+        Layout_Helper.Place(Me.pnlLayout, Me.Button4, "Button4", "Button4")
+        Layout_Helper.Place(Me.pnlLayout, Me.CtlAbbreviatedDropDown2, "CtlAbbreviatedDropDown2")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label32, "Label32", "Label32")
+        Layout_Helper.Place(Me.pnlLayout, Me.TextBox9, "TextBox9", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox2, "GroupBox2", "Group Box2", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label35, "Label35", "Label35")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbRepBadge, "tbRepBadge", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label36, "Label36", "Label36")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbRepTitle, "tbRepTitle", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label37, "Label37", "Label37")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label38, "Label38", "Label38")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label39, "Label39", "Label39")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbRepMiddleName, "tbRepMiddleName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbRepFirstName, "tbRepFirstName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbRepLastName, "tbRepLastName", New System.Drawing.Size(160, 21))
         Me.dgvBusinessPhoneNumbers.AllowUserToAddRows = False
-        Me.pnlLayout.Controls.Add(Me.dgvBusinessPhoneNumbers)
-        Me.ctlRepAgency.Name = "ctlRepAgency"
-        Me.ctlRepAgency.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.ctlRepAgency)
-        Me.Label40.Name = "Label40"
-        Me.Label40.Text = "Label40"
-        Me.Label40.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label40)
-        Me.ctlGender.Name = "ctlGender"
-        Me.pnlLayout.Controls.Add(Me.ctlGender)
-        Me.lblCautionType.Name = "lblCautionType"
-        Me.lblCautionType.Text = "Caution Type"
-        Me.lblCautionType.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblCautionType)
-        Me.lblCautionNote.Name = "lblCautionNote"
-        Me.lblCautionNote.Text = "Caution Note"
-        Me.lblCautionNote.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblCautionNote)
-        Me.lblCautionNoteB.Name = "lblCautionNoteB"
-        Me.lblCautionNoteB.Text = "Caution Note B"
-        Me.lblCautionNoteB.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblCautionNoteB)
-        Me.lblCautionTypeB.Name = "lblCautionTypeB"
-        Me.lblCautionTypeB.Text = "Caution Type B"
-        Me.lblCautionTypeB.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblCautionTypeB)
-        Me.cbContactTypeB.Name = "cbContactTypeB"
-        Me.cbContactTypeB.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbContactTypeB)
-        Me.Label43.Name = "Label43"
-        Me.Label43.Text = "Label43"
-        Me.Label43.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label43)
-        Me.tbDOB.Name = "tbDOB"
-        Me.tbDOB.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbDOB)
-        Me.btnPhoneEdit.Name = "btnPhoneEdit"
-        Me.btnPhoneEdit.Text = "Phone Edit"
-        Me.btnPhoneEdit.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnPhoneEdit)
-        Me.btnBPhoneEdit.Name = "btnBPhoneEdit"
-        Me.btnBPhoneEdit.Text = "BPhone Edit"
-        Me.btnBPhoneEdit.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnBPhoneEdit)
-        Me.btnOtherEdit.Name = "btnOtherEdit"
-        Me.btnOtherEdit.Text = "Other Edit"
-        Me.btnOtherEdit.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOtherEdit)
-        Me.TabControl_Entity.Name = "TabControl_Entity"
-        Me.TabControl_Entity.Size = New System.Drawing.Size(640, 260)
-        Me.pnlLayout.Controls.Add(Me.TabControl_Entity)
-        Me.TabControl1.Name = "TabControl1"
-        Me.TabControl1.Size = New System.Drawing.Size(640, 260)
-        Me.pnlLayout.Controls.Add(Me.TabControl1)
-        Me.TabControl2.Name = "TabControl2"
-        Me.TabControl2.Size = New System.Drawing.Size(640, 260)
-        Me.pnlLayout.Controls.Add(Me.TabControl2)
-        Me.lblNoRecords.Name = "lblNoRecords"
-        Me.lblNoRecords.Text = "No Records"
-        Me.lblNoRecords.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblNoRecords)
-        Me.labelContactZip.Name = "labelContactZip"
-        Me.labelContactZip.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelContactZip)
-        Me.labelContactState.Name = "labelContactState"
-        Me.labelContactState.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelContactState)
-        Me.cbContactType.Name = "cbContactType"
-        Me.cbContactType.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbContactType)
-        Me.lblContactType.Name = "lblContactType"
-        Me.lblContactType.Text = "Contact Type"
-        Me.lblContactType.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblContactType)
-        Me.TabPage_Person.Name = "TabPage_Person"
-        Me.TabPage_Person.Text = "Tab Page Person"
-        Me.TabControl_Entity.TabPages.Add(Me.TabPage_Person)
-        Me.TabPage_Business.Name = "TabPage_Business"
-        Me.TabPage_Business.Text = "Tab Page Business"
-        Me.TabControl_Entity.TabPages.Add(Me.TabPage_Business)
-        Me.TabPage_Agency.Name = "TabPage_Agency"
-        Me.TabPage_Agency.Text = "Tab Page Agency"
-        Me.TabControl_Entity.TabPages.Add(Me.TabPage_Agency)
-        Me.btnOK.Name = "btnOK"
-        Me.btnOK.Text = "OK"
-        Me.btnOK.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOK)
-        Me.btnCancel.Name = "btnCancel"
-        Me.btnCancel.Text = "Cancel"
-        Me.btnCancel.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnCancel)
-        Me.gbPersonalInformation.Name = "gbPersonalInformation"
-        Me.gbPersonalInformation.Text = "Personal Information"
-        Me.gbPersonalInformation.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.gbPersonalInformation)
-        Me.btnSearch.Name = "btnSearch"
-        Me.btnSearch.Text = "Search"
-        Me.btnSearch.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnSearch)
-        Me.tbMiddleName.Name = "tbMiddleName"
-        Me.tbMiddleName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbMiddleName)
-        Me.tbFirstName.Name = "tbFirstName"
-        Me.tbFirstName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbFirstName)
-        Me.tbLastName.Name = "tbLastName"
-        Me.tbLastName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbLastName)
-        Me.Label4.Name = "Label4"
-        Me.Label4.Text = "Label4"
-        Me.Label4.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label4)
-        Me.Label3.Name = "Label3"
-        Me.Label3.Text = "Label3"
-        Me.Label3.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label3)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Text = "Label2"
-        Me.Label2.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label2)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Text = "Label1"
-        Me.Label1.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label1)
-        Me.tbWeight.Name = "tbWeight"
-        Me.tbWeight.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbWeight)
-        Me.Label8.Name = "Label8"
-        Me.Label8.Text = "Label8"
-        Me.Label8.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label8)
-        Me.tbLicState.Name = "tbLicState"
-        Me.tbLicState.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbLicState)
-        Me.tbLicenseNumber.Name = "tbLicenseNumber"
-        Me.tbLicenseNumber.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbLicenseNumber)
-        Me.tbHeight.Name = "tbHeight"
-        Me.tbHeight.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbHeight)
-        Me.ctlRace.Name = "ctlRace"
-        Me.pnlLayout.Controls.Add(Me.ctlRace)
-        Me.ctlEyeColor.Name = "ctlEyeColor"
-        Me.pnlLayout.Controls.Add(Me.ctlEyeColor)
-        Me.ctlHairColor.Name = "ctlHairColor"
-        Me.pnlLayout.Controls.Add(Me.ctlHairColor)
-        Me.gbAddress.Name = "gbAddress"
-        Me.gbAddress.Text = "Address"
-        Me.gbAddress.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.gbAddress)
-        Me.Label10.Name = "Label10"
-        Me.Label10.Text = "Label10"
-        Me.Label10.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label10)
-        Me.Label11.Name = "Label11"
-        Me.Label11.Text = "Label11"
-        Me.Label11.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label11)
-        Me.Label12.Name = "Label12"
-        Me.Label12.Text = "Label12"
-        Me.Label12.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label12)
-        Me.tbAptNumber.Name = "tbAptNumber"
-        Me.tbAptNumber.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbAptNumber)
-        Me.tbStreet.Name = "tbStreet"
-        Me.tbStreet.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbStreet)
-        Me.tbStreetNumber.Name = "tbStreetNumber"
-        Me.tbStreetNumber.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbStreetNumber)
-        Me.Label14.Name = "Label14"
-        Me.Label14.Text = "Label14"
-        Me.Label14.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label14)
-        Me.cbStreetType.Name = "cbStreetType"
-        Me.cbStreetType.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbStreetType)
-        Me.Label13.Name = "Label13"
-        Me.Label13.Text = "Label13"
-        Me.Label13.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label13)
-        Me.cbDirection.Name = "cbDirection"
-        Me.cbDirection.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbDirection)
-        Me.Label15.Name = "Label15"
-        Me.Label15.Text = "Label15"
-        Me.Label15.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label15)
-        Me.tbCity.Name = "tbCity"
-        Me.tbCity.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbCity)
-        Me.tbZip.Name = "tbZip"
-        Me.tbZip.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbZip)
-        Me.tbState.Name = "tbState"
-        Me.tbState.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbState)
-        Me.tpPhoneNumbers.Name = "tpPhoneNumbers"
-        Me.tpPhoneNumbers.Text = "tp Phone Numbers"
-        Me.TabControl_Entity.TabPages.Add(Me.tpPhoneNumbers)
-        Me.tpOtherIDs.Name = "tpOtherIDs"
-        Me.tpOtherIDs.Text = "tp Other IDs"
-        Me.TabControl_Entity.TabPages.Add(Me.tpOtherIDs)
-        Me.ctlPhoneType.Name = "ctlPhoneType"
-        Me.pnlLayout.Controls.Add(Me.ctlPhoneType)
-        Me.Label19.Name = "Label19"
-        Me.Label19.Text = "Label19"
-        Me.Label19.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label19)
-        Me.tbPhoneExt.Name = "tbPhoneExt"
-        Me.tbPhoneExt.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbPhoneExt)
-        Me.Label18.Name = "Label18"
-        Me.Label18.Text = "Label18"
-        Me.Label18.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label18)
-        Me.tbPhone.Name = "tbPhone"
-        Me.tbPhone.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbPhone)
-        Me.btnPhoneAdd.Name = "btnPhoneAdd"
-        Me.btnPhoneAdd.Text = "Phone Add"
-        Me.btnPhoneAdd.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnPhoneAdd)
-        Me.btnRemovePhone.Name = "btnRemovePhone"
-        Me.btnRemovePhone.Text = "Remove Phone"
-        Me.btnRemovePhone.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnRemovePhone)
-        Me.dgvPhoneNumbers.Name = "dgvPhoneNumbers"
-        Me.dgvPhoneNumbers.Size = New System.Drawing.Size(640, 220)
+        Layout_Helper.Place(Me.pnlLayout, Me.dgvBusinessPhoneNumbers, "dgvBusinessPhoneNumbers", New System.Drawing.Size(640, 220))
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlRepAgency, "ctlRepAgency", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label40, "Label40", "Label40")
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlGender, "ctlGender")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblCautionType, "lblCautionType", "Caution Type")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblCautionNote, "lblCautionNote", "Caution Note")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblCautionNoteB, "lblCautionNoteB", "Caution Note B")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblCautionTypeB, "lblCautionTypeB", "Caution Type B")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbContactTypeB, "cbContactTypeB", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label43, "Label43", "Label43")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbDOB, "tbDOB", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnPhoneEdit, "btnPhoneEdit", "Phone Edit")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnBPhoneEdit, "btnBPhoneEdit", "BPhone Edit")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOtherEdit, "btnOtherEdit", "Other Edit")
+        Layout_Helper.Place(Me.pnlLayout, Me.TabControl_Entity, "TabControl_Entity", New System.Drawing.Size(640, 260))
+        Layout_Helper.Place(Me.pnlLayout, Me.TabControl1, "TabControl1", New System.Drawing.Size(640, 260))
+        Layout_Helper.Place(Me.pnlLayout, Me.TabControl2, "TabControl2", New System.Drawing.Size(640, 260))
+        Layout_Helper.Place(Me.pnlLayout, Me.lblNoRecords, "lblNoRecords", "No Records")
+        Layout_Helper.Place(Me.pnlLayout, Me.labelContactZip, "labelContactZip", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelContactState, "labelContactState", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.cbContactType, "cbContactType", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.lblContactType, "lblContactType", "Contact Type")
+        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.TabPage_Person, "TabPage_Person", "Tab Page Person")
+        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.TabPage_Business, "TabPage_Business", "Tab Page Business")
+        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.TabPage_Agency, "TabPage_Agency", "Tab Page Agency")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOK, "btnOK", "OK")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnCancel, "btnCancel", "Cancel")
+        Layout_Helper.Place(Me.pnlLayout, Me.gbPersonalInformation, "gbPersonalInformation", "Personal Information", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnSearch, "btnSearch", "Search")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbMiddleName, "tbMiddleName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbFirstName, "tbFirstName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbLastName, "tbLastName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label4, "Label4", "Label4")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label3, "Label3", "Label3")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label2, "Label2", "Label2")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label1, "Label1", "Label1")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbWeight, "tbWeight", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label8, "Label8", "Label8")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbLicState, "tbLicState", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbLicenseNumber, "tbLicenseNumber", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbHeight, "tbHeight", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlRace, "ctlRace")
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlEyeColor, "ctlEyeColor")
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlHairColor, "ctlHairColor")
+        Layout_Helper.Place(Me.pnlLayout, Me.gbAddress, "gbAddress", "Address", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label10, "Label10", "Label10")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label11, "Label11", "Label11")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label12, "Label12", "Label12")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbAptNumber, "tbAptNumber", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbStreet, "tbStreet", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbStreetNumber, "tbStreetNumber", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label14, "Label14", "Label14")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbStreetType, "cbStreetType", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label13, "Label13", "Label13")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbDirection, "cbDirection", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label15, "Label15", "Label15")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbCity, "tbCity", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbZip, "tbZip", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbState, "tbState", New System.Drawing.Size(160, 21))
+        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.tpPhoneNumbers, "tpPhoneNumbers", "tp Phone Numbers")
+        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.tpOtherIDs, "tpOtherIDs", "tp Other IDs")
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlPhoneType, "ctlPhoneType")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label19, "Label19", "Label19")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbPhoneExt, "tbPhoneExt", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label18, "Label18", "Label18")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbPhone, "tbPhone", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnPhoneAdd, "btnPhoneAdd", "Phone Add")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnRemovePhone, "btnRemovePhone", "Remove Phone")
         Me.dgvPhoneNumbers.AllowUserToAddRows = False
-        Me.pnlLayout.Controls.Add(Me.dgvPhoneNumbers)
-        Me.btnOtherRemove.Name = "btnOtherRemove"
-        Me.btnOtherRemove.Text = "Other Remove"
-        Me.btnOtherRemove.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOtherRemove)
-        Me.btnOtherAdd.Name = "btnOtherAdd"
-        Me.btnOtherAdd.Text = "Other Add"
-        Me.btnOtherAdd.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOtherAdd)
-        Me.ctlOtherType.Name = "ctlOtherType"
-        Me.pnlLayout.Controls.Add(Me.ctlOtherType)
-        Me.Label20.Name = "Label20"
-        Me.Label20.Text = "Label20"
-        Me.Label20.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label20)
-        Me.tbOtherNumber.Name = "tbOtherNumber"
-        Me.tbOtherNumber.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbOtherNumber)
-        Me.dgvOther.Name = "dgvOther"
-        Me.dgvOther.Size = New System.Drawing.Size(640, 220)
+        Layout_Helper.Place(Me.pnlLayout, Me.dgvPhoneNumbers, "dgvPhoneNumbers", New System.Drawing.Size(640, 220))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOtherRemove, "btnOtherRemove", "Other Remove")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOtherAdd, "btnOtherAdd", "Other Add")
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlOtherType, "ctlOtherType")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label20, "Label20", "Label20")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbOtherNumber, "tbOtherNumber", New System.Drawing.Size(160, 21))
         Me.dgvOther.AllowUserToAddRows = False
-        Me.pnlLayout.Controls.Add(Me.dgvOther)
-        Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Text = "Group Box1"
-        Me.GroupBox1.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox1)
-        Me.Label22.Name = "Label22"
-        Me.Label22.Text = "Label22"
-        Me.Label22.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label22)
-        Me.tbBusinessZip.Name = "tbBusinessZip"
-        Me.tbBusinessZip.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbBusinessZip)
-        Me.Label23.Name = "Label23"
-        Me.Label23.Text = "Label23"
-        Me.Label23.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label23)
-        Me.tbBusinessState.Name = "tbBusinessState"
-        Me.tbBusinessState.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbBusinessState)
-        Me.Label24.Name = "Label24"
-        Me.Label24.Text = "Label24"
-        Me.Label24.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label24)
-        Me.tbBusinessCity.Name = "tbBusinessCity"
-        Me.tbBusinessCity.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbBusinessCity)
-        Me.Label25.Name = "Label25"
-        Me.Label25.Text = "Label25"
-        Me.Label25.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label25)
-        Me.cbBusinessStreetType.Name = "cbBusinessStreetType"
-        Me.cbBusinessStreetType.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbBusinessStreetType)
-        Me.Label26.Name = "Label26"
-        Me.Label26.Text = "Label26"
-        Me.Label26.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label26)
-        Me.cbBusinessStreetDirection.Name = "cbBusinessStreetDirection"
-        Me.cbBusinessStreetDirection.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbBusinessStreetDirection)
-        Me.Label27.Name = "Label27"
-        Me.Label27.Text = "Label27"
-        Me.Label27.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label27)
-        Me.Label28.Name = "Label28"
-        Me.Label28.Text = "Label28"
-        Me.Label28.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label28)
-        Me.Label29.Name = "Label29"
-        Me.Label29.Text = "Label29"
-        Me.Label29.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label29)
-        Me.tbBusinessApartment.Name = "tbBusinessApartment"
-        Me.tbBusinessApartment.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbBusinessApartment)
-        Me.tbBusinessStreet.Name = "tbBusinessStreet"
-        Me.tbBusinessStreet.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbBusinessStreet)
-        Me.tbBusinessStreetNumber.Name = "tbBusinessStreetNumber"
-        Me.tbBusinessStreetNumber.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbBusinessStreetNumber)
-        Me.Label21.Name = "Label21"
-        Me.Label21.Text = "Label21"
-        Me.Label21.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label21)
-        Me.labelContactWeight.Name = "labelContactWeight"
-        Me.labelContactWeight.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelContactWeight)
-        Me.labelContactHeight.Name = "labelContactHeight"
-        Me.labelContactHeight.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelContactHeight)
-        Me.labelContactDLState.Name = "labelContactDLState"
-        Me.labelContactDLState.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelContactDLState)
+        Layout_Helper.Place(Me.pnlLayout, Me.dgvOther, "dgvOther", New System.Drawing.Size(640, 220))
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox1, "GroupBox1", "Group Box1", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label22, "Label22", "Label22")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbBusinessZip, "tbBusinessZip", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label23, "Label23", "Label23")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbBusinessState, "tbBusinessState", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label24, "Label24", "Label24")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbBusinessCity, "tbBusinessCity", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label25, "Label25", "Label25")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbBusinessStreetType, "cbBusinessStreetType", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label26, "Label26", "Label26")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbBusinessStreetDirection, "cbBusinessStreetDirection", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label27, "Label27", "Label27")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label28, "Label28", "Label28")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label29, "Label29", "Label29")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbBusinessApartment, "tbBusinessApartment", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbBusinessStreet, "tbBusinessStreet", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbBusinessStreetNumber, "tbBusinessStreetNumber", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label21, "Label21", "Label21")
+        Layout_Helper.Place(Me.pnlLayout, Me.labelContactWeight, "labelContactWeight", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelContactHeight, "labelContactHeight", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelContactDLState, "labelContactDLState", New System.Drawing.Size(160, 21))
         Me.Controls.Add(Me.pnlLayout)
         Me.Name = "frmAddEditContact"
         Me.Size = New System.Drawing.Size(900, 640)

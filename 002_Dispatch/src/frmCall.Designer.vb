@@ -90,224 +90,72 @@ Partial Public Class frmCall
         Me.pnlLayout.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlLayout.AutoScroll = True
         Me.pnlLayout.Name = "pnlLayout"
-        Me.tbCallSourceA.Name = "tbCallSourceA"
-        Me.tbCallSourceA.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbCallSourceA)
-        Me.cbCallSource.Name = "cbCallSource"
-        Me.cbCallSource.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbCallSource)
-        Me.cbInitialCallType.Name = "cbInitialCallType"
-        Me.cbInitialCallType.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbInitialCallType)
-        Me.tbInitialCallTypeA.Name = "tbInitialCallTypeA"
-        Me.tbInitialCallTypeA.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbInitialCallTypeA)
-        Me.cbFinalCallType.Name = "cbFinalCallType"
-        Me.cbFinalCallType.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbFinalCallType)
-        Me.tbFinalCallTypeA.Name = "tbFinalCallTypeA"
-        Me.tbFinalCallTypeA.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbFinalCallTypeA)
-        Me.cbPriority.Name = "cbPriority"
-        Me.cbPriority.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbPriority)
-        Me.cbGroups.Name = "cbGroups"
-        Me.cbGroups.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbGroups)
-        Me.gbComplainantInfromation.Name = "gbComplainantInfromation"
-        Me.gbComplainantInfromation.Text = "Complainant Infromation"
-        Me.gbComplainantInfromation.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.gbComplainantInfromation)
-        Me.ro_cbCallSource.Name = "ro_cbCallSource"
-        Me.ro_cbCallSource.Text = "cb Call Source"
-        Me.ro_cbCallSource.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.ro_cbCallSource)
-        Me.ro_tbCallSourceA.Name = "ro_tbCallSourceA"
-        Me.ro_tbCallSourceA.Text = "tb Call Source A"
-        Me.ro_tbCallSourceA.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.ro_tbCallSourceA)
-        Me.ro_cbFinalCallSource.Name = "ro_cbFinalCallSource"
-        Me.ro_cbFinalCallSource.Text = "cb Final Call Source"
-        Me.ro_cbFinalCallSource.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.ro_cbFinalCallSource)
-        Me.ro_tbFinalCallSourceA.Name = "ro_tbFinalCallSourceA"
-        Me.ro_tbFinalCallSourceA.Text = "tb Final Call Source A"
-        Me.ro_tbFinalCallSourceA.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.ro_tbFinalCallSourceA)
-        Me.ro_tbInitialCallSourceA.Name = "ro_tbInitialCallSourceA"
-        Me.ro_tbInitialCallSourceA.Text = "tb Initial Call Source A"
-        Me.ro_tbInitialCallSourceA.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.ro_tbInitialCallSourceA)
-        Me.ro_cbInitialCallSource.Name = "ro_cbInitialCallSource"
-        Me.ro_cbInitialCallSource.Text = "cb Initial Call Source"
-        Me.ro_cbInitialCallSource.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.ro_cbInitialCallSource)
-        Me.ro_cbPriority.Name = "ro_cbPriority"
-        Me.ro_cbPriority.Text = "cb Priority"
-        Me.ro_cbPriority.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.ro_cbPriority)
-        Me.ro_cbGroup.Name = "ro_cbGroup"
-        Me.ro_cbGroup.Text = "cb Group"
-        Me.ro_cbGroup.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.ro_cbGroup)
-        Me.dtpDateTime.Name = "dtpDateTime"
-        Me.dtpDateTime.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.dtpDateTime)
-        Me.btnPolicy.Name = "btnPolicy"
-        Me.btnPolicy.Text = "Policy"
-        Me.btnPolicy.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnPolicy)
-        Me.pnlNotes.Name = "pnlNotes"
-        Me.pnlNotes.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.pnlNotes)
-        Me.pnlCall.Name = "pnlCall"
-        Me.pnlCall.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.pnlCall)
-        Me.btnNotes_SpellCheck.Name = "btnNotes_SpellCheck"
-        Me.btnNotes_SpellCheck.Text = "Notes Spell Check"
-        Me.btnNotes_SpellCheck.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnNotes_SpellCheck)
-        Me.btnNotes_Timestamp.Name = "btnNotes_Timestamp"
-        Me.btnNotes_Timestamp.Text = "Notes Timestamp"
-        Me.btnNotes_Timestamp.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnNotes_Timestamp)
-        Me.btnConfNotes_SpellCheck.Name = "btnConfNotes_SpellCheck"
-        Me.btnConfNotes_SpellCheck.Text = "Conf Notes Spell Check"
-        Me.btnConfNotes_SpellCheck.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnConfNotes_SpellCheck)
-        Me.btnConfNotes_Timestamp.Name = "btnConfNotes_Timestamp"
-        Me.btnConfNotes_Timestamp.Text = "Conf Notes Timestamp"
-        Me.btnConfNotes_Timestamp.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnConfNotes_Timestamp)
-        Me.tbLocation2.Name = "tbLocation2"
-        Me.tbLocation2.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbLocation2)
-        Me.tbMiddleName.Name = "tbMiddleName"
-        Me.tbMiddleName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbMiddleName)
-        Me.tbFirstName.Name = "tbFirstName"
-        Me.tbFirstName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbFirstName)
-        Me.tbLastName.Name = "tbLastName"
-        Me.tbLastName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbLastName)
-        Me.tbPhone.Name = "tbPhone"
-        Me.tbPhone.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbPhone)
-        Me.tbSpecificLocation.Name = "tbSpecificLocation"
-        Me.tbSpecificLocation.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbSpecificLocation)
-        Me.lblDispatchNumber.Name = "lblDispatchNumber"
-        Me.lblDispatchNumber.Text = "Dispatch Number"
-        Me.lblDispatchNumber.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblDispatchNumber)
-        Me.lblReadOnly.Name = "lblReadOnly"
-        Me.lblReadOnly.Text = "Read Only"
-        Me.lblReadOnly.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblReadOnly)
-        Me.lblReportReference.Name = "lblReportReference"
-        Me.lblReportReference.Text = "Report Reference"
-        Me.lblReportReference.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblReportReference)
-        Me.btnSilentDisatch.Name = "btnSilentDisatch"
-        Me.btnSilentDisatch.Text = "Silent Disatch"
-        Me.btnSilentDisatch.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnSilentDisatch)
-        Me.cbReviewed.Name = "cbReviewed"
-        Me.cbReviewed.Text = "Reviewed"
-        Me.cbReviewed.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.cbReviewed)
-        Me.cbNoOfficers.Name = "cbNoOfficers"
-        Me.cbNoOfficers.Text = "No Officers"
-        Me.cbNoOfficers.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.cbNoOfficers)
-        Me.scCall.Name = "scCall"
-        Me.scCall.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.scCall)
-        Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Panel1)
-        Me.Tab_Control_Call.Name = "Tab_Control_Call"
-        Me.Tab_Control_Call.Size = New System.Drawing.Size(640, 260)
-        Me.pnlLayout.Controls.Add(Me.Tab_Control_Call)
-        Me.Tab_Page_Dispatched_Officers.Name = "Tab_Page_Dispatched_Officers"
-        Me.Tab_Page_Dispatched_Officers.Text = "Dispatched Officers"
-        Me.Tab_Control_Call.TabPages.Add(Me.Tab_Page_Dispatched_Officers)
-        Me.Tab_Page_Call_Info.Name = "Tab_Page_Call_Info"
-        Me.Tab_Page_Call_Info.Text = "Call Info"
-        Me.Tab_Control_Call.TabPages.Add(Me.Tab_Page_Call_Info)
-        Me.Tab_Page_External_Agency_Contacts.Name = "Tab_Page_External_Agency_Contacts"
-        Me.Tab_Page_External_Agency_Contacts.Text = "External Agency Contacts"
-        Me.Tab_Control_Call.TabPages.Add(Me.Tab_Page_External_Agency_Contacts)
-        Me.Tab_Page_Incident_Contacts.Name = "Tab_Page_Incident_Contacts"
-        Me.Tab_Page_Incident_Contacts.Text = "Incident Contacts"
-        Me.Tab_Control_Call.TabPages.Add(Me.Tab_Page_Incident_Contacts)
-        Me.Tab_Page_Vehicles.Name = "Tab_Page_Vehicles"
-        Me.Tab_Page_Vehicles.Text = "Vehicles"
-        Me.Tab_Control_Call.TabPages.Add(Me.Tab_Page_Vehicles)
-        Me.ctlTreeLocation.Name = "ctlTreeLocation"
-        Me.ctlTreeLocation.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.ctlTreeLocation)
-        Me.labelNotes.Name = "labelNotes"
-        Me.labelNotes.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelNotes)
-        Me.labelConfidentialNotes.Name = "labelConfidentialNotes"
-        Me.labelConfidentialNotes.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelConfidentialNotes)
-        Me.labelInitialCallType.Name = "labelInitialCallType"
-        Me.labelInitialCallType.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelInitialCallType)
-        Me.labelFinalCallType.Name = "labelFinalCallType"
-        Me.labelFinalCallType.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelFinalCallType)
-        Me.labelCallSource.Name = "labelCallSource"
-        Me.labelCallSource.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelCallSource)
-        Me.labelGroup.Name = "labelGroup"
-        Me.labelGroup.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelGroup)
-        Me.labelPriority.Name = "labelPriority"
-        Me.labelPriority.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelPriority)
-        Me.labelDispatchNumber.Name = "labelDispatchNumber"
-        Me.labelDispatchNumber.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelDispatchNumber)
-        Me.labelReportReference.Name = "labelReportReference"
-        Me.labelReportReference.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelReportReference)
-        Me.labelReportingLocation.Name = "labelReportingLocation"
-        Me.labelReportingLocation.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelReportingLocation)
-        Me.labelReportingPhone.Name = "labelReportingPhone"
-        Me.labelReportingPhone.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelReportingPhone)
-        Me.labelReportingLastName.Name = "labelReportingLastName"
-        Me.labelReportingLastName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelReportingLastName)
-        Me.labelReportingMiddleName.Name = "labelReportingMiddleName"
-        Me.labelReportingMiddleName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelReportingMiddleName)
-        Me.labelReportingFirstName.Name = "labelReportingFirstName"
-        Me.labelReportingFirstName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelReportingFirstName)
-        Me.labelSpecificLocation.Name = "labelSpecificLocation"
-        Me.labelSpecificLocation.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelSpecificLocation)
-        Me.labelLocation.Name = "labelLocation"
-        Me.labelLocation.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelLocation)
-        Me.ctlAddress.Name = "ctlAddress"
-        Me.pnlLayout.Controls.Add(Me.ctlAddress)
-        Me.rtbNotes.Name = "rtbNotes"
-        Me.rtbNotes.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.rtbNotes)
-        Me.rtbConfidentialNotes.Name = "rtbConfidentialNotes"
-        Me.rtbConfidentialNotes.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.rtbConfidentialNotes)
-        Me.chkNotAvailable.Name = "chkNotAvailable"
-        Me.chkNotAvailable.Text = "Not Available"
-        Me.chkNotAvailable.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.chkNotAvailable)
+        Layout_Helper.Place(Me.pnlLayout, Me.tbCallSourceA, "tbCallSourceA", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.cbCallSource, "cbCallSource", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.cbInitialCallType, "cbInitialCallType", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbInitialCallTypeA, "tbInitialCallTypeA", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.cbFinalCallType, "cbFinalCallType", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbFinalCallTypeA, "tbFinalCallTypeA", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.cbPriority, "cbPriority", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.cbGroups, "cbGroups", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.gbComplainantInfromation, "gbComplainantInfromation", "Complainant Infromation", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.ro_cbCallSource, "ro_cbCallSource", "cb Call Source")
+        Layout_Helper.Place(Me.pnlLayout, Me.ro_tbCallSourceA, "ro_tbCallSourceA", "tb Call Source A")
+        Layout_Helper.Place(Me.pnlLayout, Me.ro_cbFinalCallSource, "ro_cbFinalCallSource", "cb Final Call Source")
+        Layout_Helper.Place(Me.pnlLayout, Me.ro_tbFinalCallSourceA, "ro_tbFinalCallSourceA", "tb Final Call Source A")
+        Layout_Helper.Place(Me.pnlLayout, Me.ro_tbInitialCallSourceA, "ro_tbInitialCallSourceA", "tb Initial Call Source A")
+        Layout_Helper.Place(Me.pnlLayout, Me.ro_cbInitialCallSource, "ro_cbInitialCallSource", "cb Initial Call Source")
+        Layout_Helper.Place(Me.pnlLayout, Me.ro_cbPriority, "ro_cbPriority", "cb Priority")
+        Layout_Helper.Place(Me.pnlLayout, Me.ro_cbGroup, "ro_cbGroup", "cb Group")
+        Layout_Helper.Place(Me.pnlLayout, Me.dtpDateTime, "dtpDateTime", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnPolicy, "btnPolicy", "Policy")
+        Layout_Helper.Place(Me.pnlLayout, Me.pnlNotes, "pnlNotes", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.pnlCall, "pnlCall", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnNotes_SpellCheck, "btnNotes_SpellCheck", "Notes Spell Check")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnNotes_Timestamp, "btnNotes_Timestamp", "Notes Timestamp")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnConfNotes_SpellCheck, "btnConfNotes_SpellCheck", "Conf Notes Spell Check")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnConfNotes_Timestamp, "btnConfNotes_Timestamp", "Conf Notes Timestamp")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbLocation2, "tbLocation2", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbMiddleName, "tbMiddleName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbFirstName, "tbFirstName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbLastName, "tbLastName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbPhone, "tbPhone", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbSpecificLocation, "tbSpecificLocation", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.lblDispatchNumber, "lblDispatchNumber", "Dispatch Number")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblReadOnly, "lblReadOnly", "Read Only")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblReportReference, "lblReportReference", "Report Reference")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnSilentDisatch, "btnSilentDisatch", "Silent Disatch")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbReviewed, "cbReviewed", "Reviewed")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbNoOfficers, "cbNoOfficers", "No Officers")
+        Layout_Helper.Place(Me.pnlLayout, Me.scCall, "scCall", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Panel1, "Panel1", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Tab_Control_Call, "Tab_Control_Call", New System.Drawing.Size(640, 260))
+        Layout_Helper.Add_Page(Me.Tab_Control_Call, Me.Tab_Page_Dispatched_Officers, "Tab_Page_Dispatched_Officers", "Dispatched Officers")
+        Layout_Helper.Add_Page(Me.Tab_Control_Call, Me.Tab_Page_Call_Info, "Tab_Page_Call_Info", "Call Info")
+        Layout_Helper.Add_Page(Me.Tab_Control_Call, Me.Tab_Page_External_Agency_Contacts, "Tab_Page_External_Agency_Contacts", "External Agency Contacts")
+        Layout_Helper.Add_Page(Me.Tab_Control_Call, Me.Tab_Page_Incident_Contacts, "Tab_Page_Incident_Contacts", "Incident Contacts")
+        Layout_Helper.Add_Page(Me.Tab_Control_Call, Me.Tab_Page_Vehicles, "Tab_Page_Vehicles", "Vehicles")
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlTreeLocation, "ctlTreeLocation", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelNotes, "labelNotes", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelConfidentialNotes, "labelConfidentialNotes", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelInitialCallType, "labelInitialCallType", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelFinalCallType, "labelFinalCallType", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelCallSource, "labelCallSource", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelGroup, "labelGroup", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelPriority, "labelPriority", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelDispatchNumber, "labelDispatchNumber", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelReportReference, "labelReportReference", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelReportingLocation, "labelReportingLocation", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelReportingPhone, "labelReportingPhone", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelReportingLastName, "labelReportingLastName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelReportingMiddleName, "labelReportingMiddleName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelReportingFirstName, "labelReportingFirstName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelSpecificLocation, "labelSpecificLocation", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelLocation, "labelLocation", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlAddress, "ctlAddress")
+        Layout_Helper.Place(Me.pnlLayout, Me.rtbNotes, "rtbNotes", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.rtbConfidentialNotes, "rtbConfidentialNotes", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.chkNotAvailable, "chkNotAvailable", "Not Available")
         Me.Controls.Add(Me.pnlLayout)
         Me.Name = "frmCall"
         Me.Size = New System.Drawing.Size(900, 640)

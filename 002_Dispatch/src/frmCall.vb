@@ -287,8 +287,7 @@ Partial Public Class frmCall
         Tab_Page_Dispatched_Officers.Controls.Add(Dispatched_Officers)
         Dispatched_Officers.Dock = DockStyle.Fill
         If callId <> 0 Then Dispatched_Officers.Load_Data(callId)
-        Me.BackColor = UserSettings.Call_Background_Color
-        Me.ForeColor = UserSettings.Call_Font_Color
+        Apply_Theme(Me)
         _Loading_Call = False
     End Sub
 

@@ -128,243 +128,83 @@ Partial Public Class frmContactDetails
         Me.pnlLayout.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlLayout.AutoScroll = True
         Me.pnlLayout.Name = "pnlLayout"
-        Me.btnOK.Name = "btnOK"
-        Me.btnOK.Text = "OK"
-        Me.btnOK.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOK)
-        Me.TabPage_General.Name = "TabPage_General"
-        Me.TabPage_General.Text = "Tab Page General"
-        Me.TabControl_Entity.TabPages.Add(Me.TabPage_General)
-        Me.tpPhoneNumbers.Name = "tpPhoneNumbers"
-        Me.tpPhoneNumbers.Text = "tp Phone Numbers"
-        Me.TabControl_Entity.TabPages.Add(Me.tpPhoneNumbers)
-        Me.dgvPhoneNumbers.Name = "dgvPhoneNumbers"
-        Me.dgvPhoneNumbers.Size = New System.Drawing.Size(640, 220)
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOK, "btnOK", "OK")
+        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.TabPage_General, "TabPage_General", "Tab Page General")
+        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.tpPhoneNumbers, "tpPhoneNumbers", "tp Phone Numbers")
         Me.dgvPhoneNumbers.AllowUserToAddRows = False
-        Me.pnlLayout.Controls.Add(Me.dgvPhoneNumbers)
-        Me.btnRemovePhone.Name = "btnRemovePhone"
-        Me.btnRemovePhone.Text = "Remove Phone"
-        Me.btnRemovePhone.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnRemovePhone)
-        Me.btnPhoneAdd.Name = "btnPhoneAdd"
-        Me.btnPhoneAdd.Text = "Phone Add"
-        Me.btnPhoneAdd.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnPhoneAdd)
-        Me.ctlPhoneType.Name = "ctlPhoneType"
-        Me.pnlLayout.Controls.Add(Me.ctlPhoneType)
-        Me.Label19.Name = "Label19"
-        Me.Label19.Text = "Label19"
-        Me.Label19.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label19)
-        Me.tbPhoneExt.Name = "tbPhoneExt"
-        Me.tbPhoneExt.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbPhoneExt)
-        Me.Label18.Name = "Label18"
-        Me.Label18.Text = "Label18"
-        Me.Label18.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label18)
-        Me.tbPhone.Name = "tbPhone"
-        Me.tbPhone.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbPhone)
-        Me.tpOtherIDs.Name = "tpOtherIDs"
-        Me.tpOtherIDs.Text = "tp Other IDs"
-        Me.TabControl_Entity.TabPages.Add(Me.tpOtherIDs)
-        Me.dgvOther.Name = "dgvOther"
-        Me.dgvOther.Size = New System.Drawing.Size(640, 220)
+        Layout_Helper.Place(Me.pnlLayout, Me.dgvPhoneNumbers, "dgvPhoneNumbers", New System.Drawing.Size(640, 220))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnRemovePhone, "btnRemovePhone", "Remove Phone")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnPhoneAdd, "btnPhoneAdd", "Phone Add")
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlPhoneType, "ctlPhoneType")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label19, "Label19", "Label19")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbPhoneExt, "tbPhoneExt", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label18, "Label18", "Label18")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbPhone, "tbPhone", New System.Drawing.Size(160, 21))
+        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.tpOtherIDs, "tpOtherIDs", "tp Other IDs")
         Me.dgvOther.AllowUserToAddRows = False
-        Me.pnlLayout.Controls.Add(Me.dgvOther)
-        Me.btnOtherRemove.Name = "btnOtherRemove"
-        Me.btnOtherRemove.Text = "Other Remove"
-        Me.btnOtherRemove.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOtherRemove)
-        Me.btnOtherAdd.Name = "btnOtherAdd"
-        Me.btnOtherAdd.Text = "Other Add"
-        Me.btnOtherAdd.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOtherAdd)
-        Me.Label20.Name = "Label20"
-        Me.Label20.Text = "Label20"
-        Me.Label20.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label20)
-        Me.tbOtherNumber.Name = "tbOtherNumber"
-        Me.tbOtherNumber.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbOtherNumber)
-        Me.ctlOtherType.Name = "ctlOtherType"
-        Me.pnlLayout.Controls.Add(Me.ctlOtherType)
-        Me.gbAddress.Name = "gbAddress"
-        Me.gbAddress.Text = "Address"
-        Me.gbAddress.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.gbAddress)
-        Me.tbZip.Name = "tbZip"
-        Me.tbZip.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbZip)
-        Me.tbState.Name = "tbState"
-        Me.tbState.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbState)
-        Me.Label15.Name = "Label15"
-        Me.Label15.Text = "Label15"
-        Me.Label15.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label15)
-        Me.tbCity.Name = "tbCity"
-        Me.tbCity.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbCity)
-        Me.Label14.Name = "Label14"
-        Me.Label14.Text = "Label14"
-        Me.Label14.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label14)
-        Me.cbStreetType.Name = "cbStreetType"
-        Me.cbStreetType.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbStreetType)
-        Me.Label13.Name = "Label13"
-        Me.Label13.Text = "Label13"
-        Me.Label13.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label13)
-        Me.cbDirection.Name = "cbDirection"
-        Me.cbDirection.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.cbDirection)
-        Me.Label10.Name = "Label10"
-        Me.Label10.Text = "Label10"
-        Me.Label10.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label10)
-        Me.Label11.Name = "Label11"
-        Me.Label11.Text = "Label11"
-        Me.Label11.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label11)
-        Me.Label12.Name = "Label12"
-        Me.Label12.Text = "Label12"
-        Me.Label12.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label12)
-        Me.tbAptNumber.Name = "tbAptNumber"
-        Me.tbAptNumber.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbAptNumber)
-        Me.tbStreet.Name = "tbStreet"
-        Me.tbStreet.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbStreet)
-        Me.tbStreetNumber.Name = "tbStreetNumber"
-        Me.tbStreetNumber.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbStreetNumber)
-        Me.gbPersonalInformation.Name = "gbPersonalInformation"
-        Me.gbPersonalInformation.Text = "Personal Information"
-        Me.gbPersonalInformation.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.gbPersonalInformation)
-        Me.ctlEyeColor.Name = "ctlEyeColor"
-        Me.pnlLayout.Controls.Add(Me.ctlEyeColor)
-        Me.ctlHairColor.Name = "ctlHairColor"
-        Me.pnlLayout.Controls.Add(Me.ctlHairColor)
-        Me.ctlRace.Name = "ctlRace"
-        Me.pnlLayout.Controls.Add(Me.ctlRace)
-        Me.ctlGender.Name = "ctlGender"
-        Me.pnlLayout.Controls.Add(Me.ctlGender)
-        Me.tbHeight.Name = "tbHeight"
-        Me.tbHeight.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbHeight)
-        Me.tbWeight.Name = "tbWeight"
-        Me.tbWeight.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbWeight)
-        Me.Label8.Name = "Label8"
-        Me.Label8.Text = "Label8"
-        Me.Label8.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label8)
-        Me.tbLicState.Name = "tbLicState"
-        Me.tbLicState.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbLicState)
-        Me.tbLicenseNumber.Name = "tbLicenseNumber"
-        Me.tbLicenseNumber.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbLicenseNumber)
-        Me.Label4.Name = "Label4"
-        Me.Label4.Text = "Label4"
-        Me.Label4.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label4)
-        Me.Label3.Name = "Label3"
-        Me.Label3.Text = "Label3"
-        Me.Label3.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label3)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Text = "Label2"
-        Me.Label2.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label2)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Text = "Label1"
-        Me.Label1.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label1)
-        Me.tbDOB.Name = "tbDOB"
-        Me.tbDOB.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbDOB)
-        Me.tbMiddleName.Name = "tbMiddleName"
-        Me.tbMiddleName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbMiddleName)
-        Me.tbFirstName.Name = "tbFirstName"
-        Me.tbFirstName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbFirstName)
-        Me.tbLastName.Name = "tbLastName"
-        Me.tbLastName.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbLastName)
-        Me.TabPage_Additional.Name = "TabPage_Additional"
-        Me.TabPage_Additional.Text = "Tab Page Additional"
-        Me.TabControl_Entity.TabPages.Add(Me.TabPage_Additional)
-        Me.TabPage_History.Name = "TabPage_History"
-        Me.TabPage_History.Text = "Tab Page History"
-        Me.TabControl_Entity.TabPages.Add(Me.TabPage_History)
-        Me.dgvFeatures.Name = "dgvFeatures"
-        Me.dgvFeatures.Size = New System.Drawing.Size(640, 220)
+        Layout_Helper.Place(Me.pnlLayout, Me.dgvOther, "dgvOther", New System.Drawing.Size(640, 220))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOtherRemove, "btnOtherRemove", "Other Remove")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOtherAdd, "btnOtherAdd", "Other Add")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label20, "Label20", "Label20")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbOtherNumber, "tbOtherNumber", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlOtherType, "ctlOtherType")
+        Layout_Helper.Place(Me.pnlLayout, Me.gbAddress, "gbAddress", "Address", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbZip, "tbZip", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbState, "tbState", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label15, "Label15", "Label15")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbCity, "tbCity", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label14, "Label14", "Label14")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbStreetType, "cbStreetType", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label13, "Label13", "Label13")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbDirection, "cbDirection", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label10, "Label10", "Label10")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label11, "Label11", "Label11")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label12, "Label12", "Label12")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbAptNumber, "tbAptNumber", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbStreet, "tbStreet", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbStreetNumber, "tbStreetNumber", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.gbPersonalInformation, "gbPersonalInformation", "Personal Information", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlEyeColor, "ctlEyeColor")
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlHairColor, "ctlHairColor")
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlRace, "ctlRace")
+        Layout_Helper.Place(Me.pnlLayout, Me.ctlGender, "ctlGender")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbHeight, "tbHeight", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbWeight, "tbWeight", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label8, "Label8", "Label8")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbLicState, "tbLicState", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbLicenseNumber, "tbLicenseNumber", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label4, "Label4", "Label4")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label3, "Label3", "Label3")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label2, "Label2", "Label2")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label1, "Label1", "Label1")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbDOB, "tbDOB", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbMiddleName, "tbMiddleName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbFirstName, "tbFirstName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.tbLastName, "tbLastName", New System.Drawing.Size(160, 21))
+        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.TabPage_Additional, "TabPage_Additional", "Tab Page Additional")
+        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.TabPage_History, "TabPage_History", "Tab Page History")
         Me.dgvFeatures.AllowUserToAddRows = False
-        Me.pnlLayout.Controls.Add(Me.dgvFeatures)
-        Me.Label21.Name = "Label21"
-        Me.Label21.Text = "Label21"
-        Me.Label21.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label21)
-        Me.dgvAlias.Name = "dgvAlias"
-        Me.dgvAlias.Size = New System.Drawing.Size(640, 220)
+        Layout_Helper.Place(Me.pnlLayout, Me.dgvFeatures, "dgvFeatures", New System.Drawing.Size(640, 220))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label21, "Label21", "Label21")
         Me.dgvAlias.AllowUserToAddRows = False
-        Me.pnlLayout.Controls.Add(Me.dgvAlias)
-        Me.Label24.Name = "Label24"
-        Me.Label24.Text = "Label24"
-        Me.Label24.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label24)
-        Me.dgvCautions.Name = "dgvCautions"
-        Me.dgvCautions.Size = New System.Drawing.Size(640, 220)
+        Layout_Helper.Place(Me.pnlLayout, Me.dgvAlias, "dgvAlias", New System.Drawing.Size(640, 220))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label24, "Label24", "Label24")
         Me.dgvCautions.AllowUserToAddRows = False
-        Me.pnlLayout.Controls.Add(Me.dgvCautions)
-        Me.Label23.Name = "Label23"
-        Me.Label23.Text = "Label23"
-        Me.Label23.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label23)
-        Me.dgvAssociates.Name = "dgvAssociates"
-        Me.dgvAssociates.Size = New System.Drawing.Size(640, 220)
+        Layout_Helper.Place(Me.pnlLayout, Me.dgvCautions, "dgvCautions", New System.Drawing.Size(640, 220))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label23, "Label23", "Label23")
         Me.dgvAssociates.AllowUserToAddRows = False
-        Me.pnlLayout.Controls.Add(Me.dgvAssociates)
-        Me.Label22.Name = "Label22"
-        Me.Label22.Text = "Label22"
-        Me.Label22.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label22)
-        Me.dgvReports.Name = "dgvReports"
-        Me.dgvReports.Size = New System.Drawing.Size(640, 220)
+        Layout_Helper.Place(Me.pnlLayout, Me.dgvAssociates, "dgvAssociates", New System.Drawing.Size(640, 220))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label22, "Label22", "Label22")
         Me.dgvReports.AllowUserToAddRows = False
-        Me.pnlLayout.Controls.Add(Me.dgvReports)
-        Me.TabControl_Entity.Name = "TabControl_Entity"
-        Me.TabControl_Entity.Size = New System.Drawing.Size(640, 260)
-        Me.pnlLayout.Controls.Add(Me.TabControl_Entity)
-        Me.TabControl1.Name = "TabControl1"
-        Me.TabControl1.Size = New System.Drawing.Size(640, 260)
-        Me.pnlLayout.Controls.Add(Me.TabControl1)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Text = "Button1"
-        Me.Button1.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Button1)
-        Me.labelContactZip.Name = "labelContactZip"
-        Me.labelContactZip.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelContactZip)
-        Me.labelContactState.Name = "labelContactState"
-        Me.labelContactState.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelContactState)
-        Me.labelContactWeight.Name = "labelContactWeight"
-        Me.labelContactWeight.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelContactWeight)
-        Me.labelContactHeight.Name = "labelContactHeight"
-        Me.labelContactHeight.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelContactHeight)
-        Me.labelContactDLState.Name = "labelContactDLState"
-        Me.labelContactDLState.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.labelContactDLState)
+        Layout_Helper.Place(Me.pnlLayout, Me.dgvReports, "dgvReports", New System.Drawing.Size(640, 220))
+        Layout_Helper.Place(Me.pnlLayout, Me.TabControl_Entity, "TabControl_Entity", New System.Drawing.Size(640, 260))
+        Layout_Helper.Place(Me.pnlLayout, Me.TabControl1, "TabControl1", New System.Drawing.Size(640, 260))
+        Layout_Helper.Place(Me.pnlLayout, Me.Button1, "Button1", "Button1")
+        Layout_Helper.Place(Me.pnlLayout, Me.labelContactZip, "labelContactZip", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelContactState, "labelContactState", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelContactWeight, "labelContactWeight", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelContactHeight, "labelContactHeight", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.labelContactDLState, "labelContactDLState", New System.Drawing.Size(160, 21))
         Me.Controls.Add(Me.pnlLayout)
         MyBase.Name = "frmContactDetails"
         Me.Size = New System.Drawing.Size(900, 640)

@@ -36,8 +36,7 @@ Public Class frmContextMenu
 
     Private Sub frmContextMenu_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.Location = Spot
-        Me.BackColor = UserSettings.Call_Background_Color
-        Me.ForeColor = UserSettings.Call_Font_Color
+        frmTemplateForm.Apply_Theme(Me)
         Me.btnDispatch.Enabled = GroupSettings.Master_Call_Form IsNot Nothing AndAlso Not GroupSettings.Master_Call_Form.IsDisposed
     End Sub
 

@@ -222,7 +222,6 @@ Partial Public Class frmMain
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         GroupSettings.Master_Form = Me
         If Not Show_Logon() Then
-            _Closing = True
             Me.Close()
             Exit Sub
         End If
@@ -243,7 +242,6 @@ Partial Public Class frmMain
     ''' Loads what the logged on dispatcher works with and starts the timers.
     ''' </summary>
     Private Sub Start_Session()
-        _firstLoad = True
         UserSettings.Load_User_Settings()
         GlobalSettings.Get_Location_Master()
         Group_Generic_Call_DataSet.Tables.Clear()
@@ -280,19 +278,14 @@ Partial Public Class frmMain
         tmrClock.Start()
         tmrAlert.Start()
         tmrRefresh.Start()
-        _firstLoad = False
     End Sub
 
     ''' <summary>
     ''' The officers of the selected groups (Dispatch_V2_Available_Officers) in the officers list.
     ''' </summary>
     Private Sub Load_Available_Officers()
-        Dim groups As String = ""
-        For Each row As DataRow In GlobalSettings.SelectedGroupList.Rows
-            groups &= If(groups = "", "", ",") & row("pk_Group").ToString
-        Next
         Dim Parameters As New ArrayList
-        Parameters.Add(New Object() {"@Groups", SqlDbType.VarChar, 500, groups})
+        Parameters.Add(New Object() {"@Groups", SqlDbType.VarChar, 500, GlobalSettings.Selected_Group_IDs()})
         _Available_Officer_Table = Data_Fetcher.Get_Data("Dispatch_V2_Available_Officers", Parameters)
         childOfficers.dgvOfficers.AutoGenerateColumns = False
         Dim BindSource As New BindingSource
@@ -312,10 +305,8 @@ Partial Public Class frmMain
         ToolStripClock.ForeColor = UserSettings.Clock_Fore_Color
         ToolStripClock.BackColor = UserSettings.Clock_Back_Color
         SplitContainer1.BackColor = UserSettings.Call_Background_Color
-        _Resize_From_Code = True
         If UserSettings.Vertical_Divider_Position > 0 AndAlso UserSettings.Vertical_Divider_Position < SplitContainer1.Width Then SplitContainer1.SplitterDistance = UserSettings.Vertical_Divider_Position
         If UserSettings.Horizontal_Divider_Position > 0 AndAlso UserSettings.Horizontal_Divider_Position < SplitContainer2.Height Then SplitContainer2.SplitterDistance = UserSettings.Horizontal_Divider_Position
-        _Resize_From_Code = False
         If childActiveSecurityCalls IsNot Nothing Then
             childActiveSecurityCalls.Refresh_Theme()
             childPendingSecurityCalls.Refresh_Theme()
@@ -460,7 +451,6 @@ Partial Public Class frmMain
     Private Sub Reopen_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Reopen.Click
         If Not Call_Open() OrElse GlobalSettings.Active_Call_ID = 0 Then Exit Sub
         childCall.ActiveCall.Set_Completed(False)
-        _Reopened_Call = True
         Force_Master_Lists_Refresh()
     End Sub
 
@@ -574,7 +564,6 @@ Partial Public Class frmMain
         If Show_Logon() Then
             Start_Session()
         Else
-            _Closing = True
             Me.Close()
         End If
     End Sub

@@ -321,553 +321,156 @@ Partial Class frmUserSettings
         Me.pnlLayout.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlLayout.AutoScroll = True
         Me.pnlLayout.Name = "pnlLayout"
-        Me.btnOK.Name = "btnOK"
-        Me.btnOK.Text = "OK"
-        Me.btnOK.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOK)
-        Me.btnCancel.Name = "btnCancel"
-        Me.btnCancel.Text = "Cancel"
-        Me.btnCancel.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnCancel)
-        Me.lblClock.Name = "lblClock"
-        Me.lblClock.Text = "Clock"
-        Me.lblClock.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblClock)
-        Me.lblClockFore.Name = "lblClockFore"
-        Me.lblClockFore.Text = "Clock Fore"
-        Me.lblClockFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblClockFore)
-        Me.lblClockBack.Name = "lblClockBack"
-        Me.lblClockBack.Text = "Clock Back"
-        Me.lblClockBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblClockBack)
-        Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Text = "Group Box1"
-        Me.GroupBox1.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox1)
-        Me.btnClockFore.Name = "btnClockFore"
-        Me.btnClockFore.Text = "Clock Fore"
-        Me.btnClockFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnClockFore)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Text = "Label1"
-        Me.Label1.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label1)
-        Me.btnClockBack.Name = "btnClockBack"
-        Me.btnClockBack.Text = "Clock Back"
-        Me.btnClockBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnClockBack)
-        Me.GroupBox2.Name = "GroupBox2"
-        Me.GroupBox2.Text = "Group Box2"
-        Me.GroupBox2.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox2)
-        Me.btnToolbarBack.Name = "btnToolbarBack"
-        Me.btnToolbarBack.Text = "Toolbar Back"
-        Me.btnToolbarBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnToolbarBack)
-        Me.lblToolbarBack.Name = "lblToolbarBack"
-        Me.lblToolbarBack.Text = "Toolbar Back"
-        Me.lblToolbarBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblToolbarBack)
-        Me.btnToolbarFore.Name = "btnToolbarFore"
-        Me.btnToolbarFore.Text = "Toolbar Fore"
-        Me.btnToolbarFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnToolbarFore)
-        Me.lblToolbarFore.Name = "lblToolbarFore"
-        Me.lblToolbarFore.Text = "Toolbar Fore"
-        Me.lblToolbarFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblToolbarFore)
-        Me.lblToolbar.Name = "lblToolbar"
-        Me.lblToolbar.Text = "Toolbar"
-        Me.lblToolbar.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblToolbar)
-        Me.GroupBox3.Name = "GroupBox3"
-        Me.GroupBox3.Text = "Group Box3"
-        Me.GroupBox3.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox3)
-        Me.btnCallBack.Name = "btnCallBack"
-        Me.btnCallBack.Text = "Call Back"
-        Me.btnCallBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnCallBack)
-        Me.lblCallBack.Name = "lblCallBack"
-        Me.lblCallBack.Text = "Call Back"
-        Me.lblCallBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblCallBack)
-        Me.btnCallFore.Name = "btnCallFore"
-        Me.btnCallFore.Text = "Call Fore"
-        Me.btnCallFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnCallFore)
-        Me.lblCallFore.Name = "lblCallFore"
-        Me.lblCallFore.Text = "Call Fore"
-        Me.lblCallFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblCallFore)
-        Me.lblCall.Name = "lblCall"
-        Me.lblCall.Text = "Call"
-        Me.lblCall.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblCall)
-        Me.GroupBox4.Name = "GroupBox4"
-        Me.GroupBox4.Text = "Group Box4"
-        Me.GroupBox4.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox4)
-        Me.btnActiveTabBack.Name = "btnActiveTabBack"
-        Me.btnActiveTabBack.Text = "Active Tab Back"
-        Me.btnActiveTabBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnActiveTabBack)
-        Me.lblActiveTabBack.Name = "lblActiveTabBack"
-        Me.lblActiveTabBack.Text = "Active Tab Back"
-        Me.lblActiveTabBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblActiveTabBack)
-        Me.GroupBox5.Name = "GroupBox5"
-        Me.GroupBox5.Text = "Group Box5"
-        Me.GroupBox5.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox5)
-        Me.btnPendingTabBack.Name = "btnPendingTabBack"
-        Me.btnPendingTabBack.Text = "Pending Tab Back"
-        Me.btnPendingTabBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnPendingTabBack)
-        Me.lblPendingTabBack.Name = "lblPendingTabBack"
-        Me.lblPendingTabBack.Text = "Pending Tab Back"
-        Me.lblPendingTabBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblPendingTabBack)
-        Me.GroupBox6.Name = "GroupBox6"
-        Me.GroupBox6.Text = "Group Box6"
-        Me.GroupBox6.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox6)
-        Me.btnHistoricalTabBack.Name = "btnHistoricalTabBack"
-        Me.btnHistoricalTabBack.Text = "Historical Tab Back"
-        Me.btnHistoricalTabBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnHistoricalTabBack)
-        Me.lblHistoricalTabBack.Name = "lblHistoricalTabBack"
-        Me.lblHistoricalTabBack.Text = "Historical Tab Back"
-        Me.lblHistoricalTabBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblHistoricalTabBack)
-        Me.GroupBox7.Name = "GroupBox7"
-        Me.GroupBox7.Text = "Group Box7"
-        Me.GroupBox7.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox7)
-        Me.btnOfficersAvailable.Name = "btnOfficersAvailable"
-        Me.btnOfficersAvailable.Text = "Officers Available"
-        Me.btnOfficersAvailable.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOfficersAvailable)
-        Me.lblOfficersAvailable.Name = "lblOfficersAvailable"
-        Me.lblOfficersAvailable.Text = "Officers Available"
-        Me.lblOfficersAvailable.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblOfficersAvailable)
-        Me.btnOfficersDefault.Name = "btnOfficersDefault"
-        Me.btnOfficersDefault.Text = "Officers Default"
-        Me.btnOfficersDefault.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOfficersDefault)
-        Me.lblOfficersDefault.Name = "lblOfficersDefault"
-        Me.lblOfficersDefault.Text = "Officers Default"
-        Me.lblOfficersDefault.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblOfficersDefault)
-        Me.btnOfficersBack.Name = "btnOfficersBack"
-        Me.btnOfficersBack.Text = "Officers Back"
-        Me.btnOfficersBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOfficersBack)
-        Me.lblOfficersBack.Name = "lblOfficersBack"
-        Me.lblOfficersBack.Text = "Officers Back"
-        Me.lblOfficersBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblOfficersBack)
-        Me.btnOfficersDispatched.Name = "btnOfficersDispatched"
-        Me.btnOfficersDispatched.Text = "Officers Dispatched"
-        Me.btnOfficersDispatched.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOfficersDispatched)
-        Me.lblOfficersDispatched.Name = "lblOfficersDispatched"
-        Me.lblOfficersDispatched.Text = "Officers Dispatched"
-        Me.lblOfficersDispatched.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblOfficersDispatched)
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOK, "btnOK", "OK")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnCancel, "btnCancel", "Cancel")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblClock, "lblClock", "Clock")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblClockFore, "lblClockFore", "Clock Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblClockBack, "lblClockBack", "Clock Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox1, "GroupBox1", "Group Box1", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnClockFore, "btnClockFore", "Clock Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label1, "Label1", "Label1")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnClockBack, "btnClockBack", "Clock Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox2, "GroupBox2", "Group Box2", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnToolbarBack, "btnToolbarBack", "Toolbar Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblToolbarBack, "lblToolbarBack", "Toolbar Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnToolbarFore, "btnToolbarFore", "Toolbar Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblToolbarFore, "lblToolbarFore", "Toolbar Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblToolbar, "lblToolbar", "Toolbar")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox3, "GroupBox3", "Group Box3", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnCallBack, "btnCallBack", "Call Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblCallBack, "lblCallBack", "Call Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnCallFore, "btnCallFore", "Call Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblCallFore, "lblCallFore", "Call Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblCall, "lblCall", "Call")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox4, "GroupBox4", "Group Box4", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnActiveTabBack, "btnActiveTabBack", "Active Tab Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblActiveTabBack, "lblActiveTabBack", "Active Tab Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox5, "GroupBox5", "Group Box5", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnPendingTabBack, "btnPendingTabBack", "Pending Tab Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblPendingTabBack, "lblPendingTabBack", "Pending Tab Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox6, "GroupBox6", "Group Box6", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnHistoricalTabBack, "btnHistoricalTabBack", "Historical Tab Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblHistoricalTabBack, "lblHistoricalTabBack", "Historical Tab Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox7, "GroupBox7", "Group Box7", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOfficersAvailable, "btnOfficersAvailable", "Officers Available")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblOfficersAvailable, "lblOfficersAvailable", "Officers Available")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOfficersDefault, "btnOfficersDefault", "Officers Default")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblOfficersDefault, "lblOfficersDefault", "Officers Default")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOfficersBack, "btnOfficersBack", "Officers Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblOfficersBack, "lblOfficersBack", "Officers Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOfficersDispatched, "btnOfficersDispatched", "Officers Dispatched")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblOfficersDispatched, "lblOfficersDispatched", "Officers Dispatched")
         Me.tvActiveOfficers.Name = "tvActiveOfficers"
         Me.tvActiveOfficers.Nodes.Add(New System.Windows.Forms.TreeNode("Group", New System.Windows.Forms.TreeNode() {New System.Windows.Forms.TreeNode("Available Officer"), New System.Windows.Forms.TreeNode("Dispatched Officer")}))
         Me.tvActiveOfficers.ExpandAll()
         Me.tvActiveOfficers.Size = New System.Drawing.Size(220, 120)
         Me.pnlLayout.Controls.Add(Me.tvActiveOfficers)
-        Me.lblActiveTab.Name = "lblActiveTab"
-        Me.lblActiveTab.Text = "Active Tab"
-        Me.lblActiveTab.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblActiveTab)
-        Me.btnActiveTabFore.Name = "btnActiveTabFore"
-        Me.btnActiveTabFore.Text = "Active Tab Fore"
-        Me.btnActiveTabFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnActiveTabFore)
-        Me.lblActiveTabFore.Name = "lblActiveTabFore"
-        Me.lblActiveTabFore.Text = "Active Tab Fore"
-        Me.lblActiveTabFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblActiveTabFore)
-        Me.lblPendingTab.Name = "lblPendingTab"
-        Me.lblPendingTab.Text = "Pending Tab"
-        Me.lblPendingTab.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblPendingTab)
-        Me.btnPendingTabFore.Name = "btnPendingTabFore"
-        Me.btnPendingTabFore.Text = "Pending Tab Fore"
-        Me.btnPendingTabFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnPendingTabFore)
-        Me.lblPendingTabFore.Name = "lblPendingTabFore"
-        Me.lblPendingTabFore.Text = "Pending Tab Fore"
-        Me.lblPendingTabFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblPendingTabFore)
-        Me.lblHistoricalTab.Name = "lblHistoricalTab"
-        Me.lblHistoricalTab.Text = "Historical Tab"
-        Me.lblHistoricalTab.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblHistoricalTab)
-        Me.btnHistoricalTabFore.Name = "btnHistoricalTabFore"
-        Me.btnHistoricalTabFore.Text = "Historical Tab Fore"
-        Me.btnHistoricalTabFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnHistoricalTabFore)
-        Me.lblHistoricalTabFore.Name = "lblHistoricalTabFore"
-        Me.lblHistoricalTabFore.Text = "Historical Tab Fore"
-        Me.lblHistoricalTabFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblHistoricalTabFore)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Text = "Label2"
-        Me.Label2.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label2)
+        Layout_Helper.Place(Me.pnlLayout, Me.lblActiveTab, "lblActiveTab", "Active Tab")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnActiveTabFore, "btnActiveTabFore", "Active Tab Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblActiveTabFore, "lblActiveTabFore", "Active Tab Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblPendingTab, "lblPendingTab", "Pending Tab")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnPendingTabFore, "btnPendingTabFore", "Pending Tab Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblPendingTabFore, "lblPendingTabFore", "Pending Tab Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblHistoricalTab, "lblHistoricalTab", "Historical Tab")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnHistoricalTabFore, "btnHistoricalTabFore", "Historical Tab Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblHistoricalTabFore, "lblHistoricalTabFore", "Historical Tab Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.Label2, "Label2", "Label2")
         Me.cbFontSize.Name = "cbFontSize"
         Me.cbFontSize.Items.AddRange(New Object() {"8", "9", "10", "11", "12", "14", "16"})
         Me.cbFontSize.Size = New System.Drawing.Size(160, 21)
         Me.pnlLayout.Controls.Add(Me.cbFontSize)
-        Me.GroupBox8.Name = "GroupBox8"
-        Me.GroupBox8.Text = "Group Box8"
-        Me.GroupBox8.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox8)
-        Me.btnHeaderBack.Name = "btnHeaderBack"
-        Me.btnHeaderBack.Text = "Header Back"
-        Me.btnHeaderBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnHeaderBack)
-        Me.lblHeaderBack.Name = "lblHeaderBack"
-        Me.lblHeaderBack.Text = "Header Back"
-        Me.lblHeaderBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblHeaderBack)
-        Me.btnHeaderFore.Name = "btnHeaderFore"
-        Me.btnHeaderFore.Text = "Header Fore"
-        Me.btnHeaderFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnHeaderFore)
-        Me.lblHeaderFore.Name = "lblHeaderFore"
-        Me.lblHeaderFore.Text = "Header Fore"
-        Me.lblHeaderFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblHeaderFore)
-        Me.lblHeader.Name = "lblHeader"
-        Me.lblHeader.Text = "Header"
-        Me.lblHeader.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblHeader)
-        Me.GroupBox9.Name = "GroupBox9"
-        Me.GroupBox9.Text = "Group Box9"
-        Me.GroupBox9.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox9)
-        Me.btnListActiveBack.Name = "btnListActiveBack"
-        Me.btnListActiveBack.Text = "List Active Back"
-        Me.btnListActiveBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnListActiveBack)
-        Me.lblListActiveBack.Name = "lblListActiveBack"
-        Me.lblListActiveBack.Text = "List Active Back"
-        Me.lblListActiveBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblListActiveBack)
-        Me.btnListActiveFore.Name = "btnListActiveFore"
-        Me.btnListActiveFore.Text = "List Active Fore"
-        Me.btnListActiveFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnListActiveFore)
-        Me.lblListActiveFore.Name = "lblListActiveFore"
-        Me.lblListActiveFore.Text = "List Active Fore"
-        Me.lblListActiveFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblListActiveFore)
-        Me.lblListActive.Name = "lblListActive"
-        Me.lblListActive.Text = "List Active"
-        Me.lblListActive.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblListActive)
-        Me.GroupBox10.Name = "GroupBox10"
-        Me.GroupBox10.Text = "Group Box10"
-        Me.GroupBox10.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.GroupBox10)
-        Me.lblListSelection.Name = "lblListSelection"
-        Me.lblListSelection.Text = "List Selection"
-        Me.lblListSelection.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblListSelection)
-        Me.btnListSelectionFore.Name = "btnListSelectionFore"
-        Me.btnListSelectionFore.Text = "List Selection Fore"
-        Me.btnListSelectionFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnListSelectionFore)
-        Me.lblListSelectionFore.Name = "lblListSelectionFore"
-        Me.lblListSelectionFore.Text = "List Selection Fore"
-        Me.lblListSelectionFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblListSelectionFore)
-        Me.btnListSelectionBack.Name = "btnListSelectionBack"
-        Me.btnListSelectionBack.Text = "List Selection Back"
-        Me.btnListSelectionBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnListSelectionBack)
-        Me.lblListSelectionBack.Name = "lblListSelectionBack"
-        Me.lblListSelectionBack.Text = "List Selection Back"
-        Me.lblListSelectionBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblListSelectionBack)
-        Me.lblActiveList.Name = "lblActiveList"
-        Me.lblActiveList.Text = "Active List"
-        Me.lblActiveList.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblActiveList)
-        Me.btnActiveListFore.Name = "btnActiveListFore"
-        Me.btnActiveListFore.Text = "Active List Fore"
-        Me.btnActiveListFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnActiveListFore)
-        Me.lblActiveListFore.Name = "lblActiveListFore"
-        Me.lblActiveListFore.Text = "Active List Fore"
-        Me.lblActiveListFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblActiveListFore)
-        Me.btnActiveListBack.Name = "btnActiveListBack"
-        Me.btnActiveListBack.Text = "Active List Back"
-        Me.btnActiveListBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnActiveListBack)
-        Me.lblActiveListBack.Name = "lblActiveListBack"
-        Me.lblActiveListBack.Text = "Active List Back"
-        Me.lblActiveListBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblActiveListBack)
-        Me.btnNotesBack.Name = "btnNotesBack"
-        Me.btnNotesBack.Text = "Notes Back"
-        Me.btnNotesBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnNotesBack)
-        Me.lblNotesBack.Name = "lblNotesBack"
-        Me.lblNotesBack.Text = "Notes Back"
-        Me.lblNotesBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblNotesBack)
-        Me.btnNotesFore.Name = "btnNotesFore"
-        Me.btnNotesFore.Text = "Notes Fore"
-        Me.btnNotesFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnNotesFore)
-        Me.lblNotesFore.Name = "lblNotesFore"
-        Me.lblNotesFore.Text = "Notes Fore"
-        Me.lblNotesFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblNotesFore)
-        Me.lblNotes.Name = "lblNotes"
-        Me.lblNotes.Text = "Notes"
-        Me.lblNotes.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblNotes)
-        Me.lblPendingList.Name = "lblPendingList"
-        Me.lblPendingList.Text = "Pending List"
-        Me.lblPendingList.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblPendingList)
-        Me.btnPendingListFore.Name = "btnPendingListFore"
-        Me.btnPendingListFore.Text = "Pending List Fore"
-        Me.btnPendingListFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnPendingListFore)
-        Me.lblPendingListFore.Name = "lblPendingListFore"
-        Me.lblPendingListFore.Text = "Pending List Fore"
-        Me.lblPendingListFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblPendingListFore)
-        Me.btnPendingListBack.Name = "btnPendingListBack"
-        Me.btnPendingListBack.Text = "Pending List Back"
-        Me.btnPendingListBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnPendingListBack)
-        Me.lblPendingListBack.Name = "lblPendingListBack"
-        Me.lblPendingListBack.Text = "Pending List Back"
-        Me.lblPendingListBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblPendingListBack)
-        Me.lblHistoricalList.Name = "lblHistoricalList"
-        Me.lblHistoricalList.Text = "Historical List"
-        Me.lblHistoricalList.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblHistoricalList)
-        Me.btnHistoricalListFore.Name = "btnHistoricalListFore"
-        Me.btnHistoricalListFore.Text = "Historical List Fore"
-        Me.btnHistoricalListFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnHistoricalListFore)
-        Me.lblHistoricalListFore.Name = "lblHistoricalListFore"
-        Me.lblHistoricalListFore.Text = "Historical List Fore"
-        Me.lblHistoricalListFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblHistoricalListFore)
-        Me.btnHistoricalListBack.Name = "btnHistoricalListBack"
-        Me.btnHistoricalListBack.Text = "Historical List Back"
-        Me.btnHistoricalListBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnHistoricalListBack)
-        Me.lblHistoricalListBack.Name = "lblHistoricalListBack"
-        Me.lblHistoricalListBack.Text = "Historical List Back"
-        Me.lblHistoricalListBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblHistoricalListBack)
-        Me.lblAActiveList.Name = "lblAActiveList"
-        Me.lblAActiveList.Text = "AActive List"
-        Me.lblAActiveList.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblAActiveList)
-        Me.btnAActiveListFore.Name = "btnAActiveListFore"
-        Me.btnAActiveListFore.Text = "AActive List Fore"
-        Me.btnAActiveListFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnAActiveListFore)
-        Me.lblAActiveListFore.Name = "lblAActiveListFore"
-        Me.lblAActiveListFore.Text = "AActive List Fore"
-        Me.lblAActiveListFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblAActiveListFore)
-        Me.btnAActiveListBack.Name = "btnAActiveListBack"
-        Me.btnAActiveListBack.Text = "AActive List Back"
-        Me.btnAActiveListBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnAActiveListBack)
-        Me.lblAActiveListBack.Name = "lblAActiveListBack"
-        Me.lblAActiveListBack.Text = "AActive List Back"
-        Me.lblAActiveListBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblAActiveListBack)
-        Me.lblAPendingList.Name = "lblAPendingList"
-        Me.lblAPendingList.Text = "APending List"
-        Me.lblAPendingList.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblAPendingList)
-        Me.btnAPendingListFore.Name = "btnAPendingListFore"
-        Me.btnAPendingListFore.Text = "APending List Fore"
-        Me.btnAPendingListFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnAPendingListFore)
-        Me.lblAPendingListFore.Name = "lblAPendingListFore"
-        Me.lblAPendingListFore.Text = "APending List Fore"
-        Me.lblAPendingListFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblAPendingListFore)
-        Me.btnAPendingListBack.Name = "btnAPendingListBack"
-        Me.btnAPendingListBack.Text = "APending List Back"
-        Me.btnAPendingListBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnAPendingListBack)
-        Me.lblAPendingListBack.Name = "lblAPendingListBack"
-        Me.lblAPendingListBack.Text = "APending List Back"
-        Me.lblAPendingListBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblAPendingListBack)
-        Me.lblAHistoricalList.Name = "lblAHistoricalList"
-        Me.lblAHistoricalList.Text = "AHistorical List"
-        Me.lblAHistoricalList.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblAHistoricalList)
-        Me.btnAHistoricalListFore.Name = "btnAHistoricalListFore"
-        Me.btnAHistoricalListFore.Text = "AHistorical List Fore"
-        Me.btnAHistoricalListFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnAHistoricalListFore)
-        Me.lblAHistoricalListFore.Name = "lblAHistoricalListFore"
-        Me.lblAHistoricalListFore.Text = "AHistorical List Fore"
-        Me.lblAHistoricalListFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblAHistoricalListFore)
-        Me.btnAHistoricalListBack.Name = "btnAHistoricalListBack"
-        Me.btnAHistoricalListBack.Text = "AHistorical List Back"
-        Me.btnAHistoricalListBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnAHistoricalListBack)
-        Me.lblAHistoricalListBack.Name = "lblAHistoricalListBack"
-        Me.lblAHistoricalListBack.Text = "AHistorical List Back"
-        Me.lblAHistoricalListBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblAHistoricalListBack)
-        Me.btnCallControlBack.Name = "btnCallControlBack"
-        Me.btnCallControlBack.Text = "Call Control Back"
-        Me.btnCallControlBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnCallControlBack)
-        Me.lblCallControlBack.Name = "lblCallControlBack"
-        Me.lblCallControlBack.Text = "Call Control Back"
-        Me.lblCallControlBack.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblCallControlBack)
-        Me.btnCallControlFore.Name = "btnCallControlFore"
-        Me.btnCallControlFore.Text = "Call Control Fore"
-        Me.btnCallControlFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnCallControlFore)
-        Me.lblCallControlFore.Name = "lblCallControlFore"
-        Me.lblCallControlFore.Text = "Call Control Fore"
-        Me.lblCallControlFore.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblCallControlFore)
-        Me.lblCallControl.Name = "lblCallControl"
-        Me.lblCallControl.Text = "Call Control"
-        Me.lblCallControl.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.lblCallControl)
-        Me.TabControl.Name = "TabControl"
-        Me.TabControl.Size = New System.Drawing.Size(640, 260)
-        Me.pnlLayout.Controls.Add(Me.TabControl)
-        Me.TabPage_Active_Call_List_Colors.Name = "TabPage_Active_Call_List_Colors"
-        Me.TabPage_Active_Call_List_Colors.Text = "Tab Page Active Call List Colors"
-        Me.TabControl.TabPages.Add(Me.TabPage_Active_Call_List_Colors)
-        Me.TabPage_Pending_Call_List_Colors.Name = "TabPage_Pending_Call_List_Colors"
-        Me.TabPage_Pending_Call_List_Colors.Text = "Tab Page Pending Call List Colors"
-        Me.TabControl.TabPages.Add(Me.TabPage_Pending_Call_List_Colors)
-        Me.TabPage_Historical_Call_List_Colors.Name = "TabPage_Historical_Call_List_Colors"
-        Me.TabPage_Historical_Call_List_Colors.Text = "Tab Page Historical Call List Colors"
-        Me.TabControl.TabPages.Add(Me.TabPage_Historical_Call_List_Colors)
-        Me.TabPage_Active_Officer_List_Colors.Name = "TabPage_Active_Officer_List_Colors"
-        Me.TabPage_Active_Officer_List_Colors.Text = "Tab Page Active Officer List Colors"
-        Me.TabControl.TabPages.Add(Me.TabPage_Active_Officer_List_Colors)
-        Me.TabPage_Active_Call_Colors.Name = "TabPage_Active_Call_Colors"
-        Me.TabPage_Active_Call_Colors.Text = "Tab Page Active Call Colors"
-        Me.TabControl.TabPages.Add(Me.TabPage_Active_Call_Colors)
-        Me.TabControl_List_Selection_Colors.Name = "TabControl_List_Selection_Colors"
-        Me.TabControl_List_Selection_Colors.Size = New System.Drawing.Size(640, 260)
-        Me.pnlLayout.Controls.Add(Me.TabControl_List_Selection_Colors)
-        Me.TabPage_Clock_Colors.Name = "TabPage_Clock_Colors"
-        Me.TabPage_Clock_Colors.Text = "Tab Page Clock Colors"
-        Me.TabControl.TabPages.Add(Me.TabPage_Clock_Colors)
-        Me.TabPage_Toolbar_Colors.Name = "TabPage_Toolbar_Colors"
-        Me.TabPage_Toolbar_Colors.Text = "Tab Page Toolbar Colors"
-        Me.TabControl.TabPages.Add(Me.TabPage_Toolbar_Colors)
-        Me.TabPage_List_Header_Colors.Name = "TabPage_List_Header_Colors"
-        Me.TabPage_List_Header_Colors.Text = "Tab Page List Header Colors"
-        Me.TabControl.TabPages.Add(Me.TabPage_List_Header_Colors)
-        Me.TabPage_Active_Call_Marker_Colors.Name = "TabPage_Active_Call_Marker_Colors"
-        Me.TabPage_Active_Call_Marker_Colors.Text = "Tab Page Active Call Marker Colors"
-        Me.TabControl.TabPages.Add(Me.TabPage_Active_Call_Marker_Colors)
-        Me.TabPage5.Name = "TabPage5"
-        Me.TabPage5.Text = "Tab Page5"
-        Me.TabControl.TabPages.Add(Me.TabPage5)
-        Me.Panel3.Name = "Panel3"
-        Me.Panel3.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Panel3)
-        Me.Panel2.Name = "Panel2"
-        Me.Panel2.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Panel2)
-        Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Panel1)
-        Me.Panel4.Name = "Panel4"
-        Me.Panel4.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Panel4)
-        Me.Panel11.Name = "Panel11"
-        Me.Panel11.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Panel11)
-        Me.Panel12.Name = "Panel12"
-        Me.Panel12.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Panel12)
-        Me.Panel10.Name = "Panel10"
-        Me.Panel10.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Panel10)
-        Me.Panel6.Name = "Panel6"
-        Me.Panel6.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Panel6)
-        Me.Panel5.Name = "Panel5"
-        Me.Panel5.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Panel5)
-        Me.Panel8.Name = "Panel8"
-        Me.Panel8.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Panel8)
-        Me.Panel9.Name = "Panel9"
-        Me.Panel9.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Panel9)
-        Me.Panel7.Name = "Panel7"
-        Me.Panel7.Size = New System.Drawing.Size(220, 120)
-        Me.pnlLayout.Controls.Add(Me.Panel7)
-        Me.TabPage_SpellCheck_Settings.Name = "TabPage_SpellCheck_Settings"
-        Me.TabPage_SpellCheck_Settings.Text = "Tab Page Spell Check Settings"
-        Me.TabControl.TabPages.Add(Me.TabPage_SpellCheck_Settings)
-        Me.btnSave.Name = "btnSave"
-        Me.btnSave.Text = "Save"
-        Me.btnSave.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnSave)
-        Me.btnOpen.Name = "btnOpen"
-        Me.btnOpen.Text = "Open"
-        Me.btnOpen.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.btnOpen)
-        Me.tbLocation.Name = "tbLocation"
-        Me.tbLocation.Size = New System.Drawing.Size(160, 21)
-        Me.pnlLayout.Controls.Add(Me.tbLocation)
-        Me.Label3.Name = "Label3"
-        Me.Label3.Text = "Label3"
-        Me.Label3.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.Label3)
-        Me.cbDictionary.Name = "cbDictionary"
-        Me.cbDictionary.Text = "Dictionary"
-        Me.cbDictionary.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.cbDictionary)
-        Me.cbDigits.Name = "cbDigits"
-        Me.cbDigits.Text = "Digits"
-        Me.cbDigits.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.cbDigits)
-        Me.cbIgnoreURL.Name = "cbIgnoreURL"
-        Me.cbIgnoreURL.Text = "Ignore URL"
-        Me.cbIgnoreURL.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.cbIgnoreURL)
-        Me.cbIgnoreCap.Name = "cbIgnoreCap"
-        Me.cbIgnoreCap.Text = "Ignore Cap"
-        Me.cbIgnoreCap.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.cbIgnoreCap)
-        Me.cbAutoCheck.Name = "cbAutoCheck"
-        Me.cbAutoCheck.Text = "Auto Check"
-        Me.cbAutoCheck.AutoSize = True
-        Me.pnlLayout.Controls.Add(Me.cbAutoCheck)
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox8, "GroupBox8", "Group Box8", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnHeaderBack, "btnHeaderBack", "Header Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblHeaderBack, "lblHeaderBack", "Header Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnHeaderFore, "btnHeaderFore", "Header Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblHeaderFore, "lblHeaderFore", "Header Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblHeader, "lblHeader", "Header")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox9, "GroupBox9", "Group Box9", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.btnListActiveBack, "btnListActiveBack", "List Active Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblListActiveBack, "lblListActiveBack", "List Active Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnListActiveFore, "btnListActiveFore", "List Active Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblListActiveFore, "lblListActiveFore", "List Active Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblListActive, "lblListActive", "List Active")
+        Layout_Helper.Place(Me.pnlLayout, Me.GroupBox10, "GroupBox10", "Group Box10", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.lblListSelection, "lblListSelection", "List Selection")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnListSelectionFore, "btnListSelectionFore", "List Selection Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblListSelectionFore, "lblListSelectionFore", "List Selection Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnListSelectionBack, "btnListSelectionBack", "List Selection Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblListSelectionBack, "lblListSelectionBack", "List Selection Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblActiveList, "lblActiveList", "Active List")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnActiveListFore, "btnActiveListFore", "Active List Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblActiveListFore, "lblActiveListFore", "Active List Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnActiveListBack, "btnActiveListBack", "Active List Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblActiveListBack, "lblActiveListBack", "Active List Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnNotesBack, "btnNotesBack", "Notes Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblNotesBack, "lblNotesBack", "Notes Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnNotesFore, "btnNotesFore", "Notes Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblNotesFore, "lblNotesFore", "Notes Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblNotes, "lblNotes", "Notes")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblPendingList, "lblPendingList", "Pending List")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnPendingListFore, "btnPendingListFore", "Pending List Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblPendingListFore, "lblPendingListFore", "Pending List Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnPendingListBack, "btnPendingListBack", "Pending List Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblPendingListBack, "lblPendingListBack", "Pending List Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblHistoricalList, "lblHistoricalList", "Historical List")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnHistoricalListFore, "btnHistoricalListFore", "Historical List Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblHistoricalListFore, "lblHistoricalListFore", "Historical List Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnHistoricalListBack, "btnHistoricalListBack", "Historical List Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblHistoricalListBack, "lblHistoricalListBack", "Historical List Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblAActiveList, "lblAActiveList", "AActive List")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnAActiveListFore, "btnAActiveListFore", "AActive List Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblAActiveListFore, "lblAActiveListFore", "AActive List Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnAActiveListBack, "btnAActiveListBack", "AActive List Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblAActiveListBack, "lblAActiveListBack", "AActive List Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblAPendingList, "lblAPendingList", "APending List")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnAPendingListFore, "btnAPendingListFore", "APending List Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblAPendingListFore, "lblAPendingListFore", "APending List Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnAPendingListBack, "btnAPendingListBack", "APending List Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblAPendingListBack, "lblAPendingListBack", "APending List Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblAHistoricalList, "lblAHistoricalList", "AHistorical List")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnAHistoricalListFore, "btnAHistoricalListFore", "AHistorical List Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblAHistoricalListFore, "lblAHistoricalListFore", "AHistorical List Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnAHistoricalListBack, "btnAHistoricalListBack", "AHistorical List Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblAHistoricalListBack, "lblAHistoricalListBack", "AHistorical List Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnCallControlBack, "btnCallControlBack", "Call Control Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblCallControlBack, "lblCallControlBack", "Call Control Back")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnCallControlFore, "btnCallControlFore", "Call Control Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblCallControlFore, "lblCallControlFore", "Call Control Fore")
+        Layout_Helper.Place(Me.pnlLayout, Me.lblCallControl, "lblCallControl", "Call Control")
+        Layout_Helper.Place(Me.pnlLayout, Me.TabControl, "TabControl", New System.Drawing.Size(640, 260))
+        Layout_Helper.Add_Page(Me.TabControl, Me.TabPage_Active_Call_List_Colors, "TabPage_Active_Call_List_Colors", "Tab Page Active Call List Colors")
+        Layout_Helper.Add_Page(Me.TabControl, Me.TabPage_Pending_Call_List_Colors, "TabPage_Pending_Call_List_Colors", "Tab Page Pending Call List Colors")
+        Layout_Helper.Add_Page(Me.TabControl, Me.TabPage_Historical_Call_List_Colors, "TabPage_Historical_Call_List_Colors", "Tab Page Historical Call List Colors")
+        Layout_Helper.Add_Page(Me.TabControl, Me.TabPage_Active_Officer_List_Colors, "TabPage_Active_Officer_List_Colors", "Tab Page Active Officer List Colors")
+        Layout_Helper.Add_Page(Me.TabControl, Me.TabPage_Active_Call_Colors, "TabPage_Active_Call_Colors", "Tab Page Active Call Colors")
+        Layout_Helper.Place(Me.pnlLayout, Me.TabControl_List_Selection_Colors, "TabControl_List_Selection_Colors", New System.Drawing.Size(640, 260))
+        Layout_Helper.Add_Page(Me.TabControl, Me.TabPage_Clock_Colors, "TabPage_Clock_Colors", "Tab Page Clock Colors")
+        Layout_Helper.Add_Page(Me.TabControl, Me.TabPage_Toolbar_Colors, "TabPage_Toolbar_Colors", "Tab Page Toolbar Colors")
+        Layout_Helper.Add_Page(Me.TabControl, Me.TabPage_List_Header_Colors, "TabPage_List_Header_Colors", "Tab Page List Header Colors")
+        Layout_Helper.Add_Page(Me.TabControl, Me.TabPage_Active_Call_Marker_Colors, "TabPage_Active_Call_Marker_Colors", "Tab Page Active Call Marker Colors")
+        Layout_Helper.Add_Page(Me.TabControl, Me.TabPage5, "TabPage5", "Tab Page5")
+        Layout_Helper.Place(Me.pnlLayout, Me.Panel3, "Panel3", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Panel2, "Panel2", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Panel1, "Panel1", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Panel4, "Panel4", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Panel11, "Panel11", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Panel12, "Panel12", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Panel10, "Panel10", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Panel6, "Panel6", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Panel5, "Panel5", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Panel8, "Panel8", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Panel9, "Panel9", New System.Drawing.Size(220, 120))
+        Layout_Helper.Place(Me.pnlLayout, Me.Panel7, "Panel7", New System.Drawing.Size(220, 120))
+        Layout_Helper.Add_Page(Me.TabControl, Me.TabPage_SpellCheck_Settings, "TabPage_SpellCheck_Settings", "Tab Page Spell Check Settings")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnSave, "btnSave", "Save")
+        Layout_Helper.Place(Me.pnlLayout, Me.btnOpen, "btnOpen", "Open")
+        Layout_Helper.Place(Me.pnlLayout, Me.tbLocation, "tbLocation", New System.Drawing.Size(160, 21))
+        Layout_Helper.Place(Me.pnlLayout, Me.Label3, "Label3", "Label3")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbDictionary, "cbDictionary", "Dictionary")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbDigits, "cbDigits", "Digits")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbIgnoreURL, "cbIgnoreURL", "Ignore URL")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbIgnoreCap, "cbIgnoreCap", "Ignore Cap")
+        Layout_Helper.Place(Me.pnlLayout, Me.cbAutoCheck, "cbAutoCheck", "Auto Check")
         Me.Controls.Add(Me.pnlLayout)
         Me.Name = "frmUserSettings"
         Me.Size = New System.Drawing.Size(900, 640)

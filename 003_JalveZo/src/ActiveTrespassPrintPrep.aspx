@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="ActiveTrespassPrintPrep.aspx.vb" Inherits="JalveZo.ActiveTrespassPrintPrep" MasterPageFile="~/MasterPageModule.Master" Title="Active Trespass Print Prep" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="ActiveTrespassPrintPrep.aspx.vb" Inherits="JalveZo.ActiveTrespassPrintPrep" MasterPageFile="~/ZENMEREL.Master" Title="Active Trespass Print Prep" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <div><asp:Label ID="lblOptions" runat="server" Text="Options" /></div>

@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="CleryReportsReviewList.aspx.vb" Inherits="JalveZo.CleryReportsReviewList" MasterPageFile="~/MasterPageModule.Master" Title="Clery Reports Review List" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="CleryReportsReviewList.aspx.vb" Inherits="JalveZo.CleryReportsReviewList" MasterPageFile="~/ZENMEREL.Master" Title="Clery Reports Review List" %>
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <div><asp:Label ID="lblStatusMessage" runat="server" /></div>
   <asp:DataGrid ID="grdReportsBrowse" runat="server" AutoGenerateColumns="false" AllowSorting="true" AllowPaging="true" PageSize="25">

@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="CleryReviewSearch.aspx.vb" Inherits="JalveZo.CleryReviewSearch" MasterPageFile="~/MasterPageModule.Master" Title="Clery Review Search" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="CleryReviewSearch.aspx.vb" Inherits="JalveZo.CleryReviewSearch" MasterPageFile="~/ZENMEREL.Master" Title="Clery Review Search" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <div><asp:Label ID="lblDateRange" runat="server" Text="Date Range" /> <zen:ZENMERELQuickDateRange ID="qdDateSelection" runat="server" /></div>

@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="CleryStats.aspx.vb" Inherits="JalveZo.CleryStats" MasterPageFile="~/MasterPageModule.Master" Title="Clery Stats" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="CleryStats.aspx.vb" Inherits="JalveZo.CleryStats" MasterPageFile="~/ZENMEREL.Master" Title="Clery Stats" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <div><asp:Label ID="lblHeading" runat="server" Text="Heading" /></div>

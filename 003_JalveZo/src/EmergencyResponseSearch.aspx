@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="EmergencyResponseSearch.aspx.vb" Inherits="JalveZo.EmergencyResponseSearch" MasterPageFile="~/MasterPageModule.Master" Title="Emergency Response Search" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="EmergencyResponseSearch.aspx.vb" Inherits="JalveZo.EmergencyResponseSearch" MasterPageFile="~/ZENMEREL.Master" Title="Emergency Response Search" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <div><asp:Label ID="lblSearch" runat="server" Text="Search" /></div>

@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="EntitySearchMain.aspx.vb" Inherits="JalveZo.EntitySearchMain" MasterPageFile="~/MasterPageModule.Master" Title="Entity Search Main" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="EntitySearchMain.aspx.vb" Inherits="JalveZo.EntitySearchMain" MasterPageFile="~/ZENMEREL.Master" Title="Entity Search Main" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <zen:CESIvistazo ID="ZENMERELVistazo1" runat="server" />

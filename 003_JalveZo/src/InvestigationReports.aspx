@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="InvestigationReports.aspx.vb" Inherits="JalveZo.InvestigationReports" MasterPageFile="~/MasterPageModule.Master" Title="Investigation Reports" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="InvestigationReports.aspx.vb" Inherits="JalveZo.InvestigationReports" MasterPageFile="~/ZENMEREL.Master" Title="Investigation Reports" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <div><asp:Label ID="lblSelectReport" runat="server" Text="Select Report" /></div>

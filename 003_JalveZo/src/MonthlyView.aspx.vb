@@ -8,7 +8,7 @@ Imports System
 Imports System.Web.UI.WebControls
 Imports System.Web.UI
 
-Partial Class MonthlyView
+Partial Public Class MonthlyView
     Inherits BasePage
 
     Protected WithEvents hdnGetSetCurrentDate As Global.System.Web.UI.WebControls.HiddenField

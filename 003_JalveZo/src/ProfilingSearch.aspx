@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="ProfilingSearch.aspx.vb" Inherits="JalveZo.ProfilingSearch" MasterPageFile="~/MasterPageModule.Master" Title="Profiling Search" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="ProfilingSearch.aspx.vb" Inherits="JalveZo.ProfilingSearch" MasterPageFile="~/ZENMEREL.Master" Title="Profiling Search" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <div><asp:Label ID="lblSearch" runat="server" Text="Search" /></div>

@@ -1,7 +1,7 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="ShiftInformationGroup.aspx.vb" Inherits="JalveZo.ShiftInformationGroup" MasterPageFile="~/MasterPageModule.Master" Title="Shift Information Group" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="ShiftInformationGroup.aspx.vb" Inherits="JalveZo.ShiftInformationGroup" MasterPageFile="~/ZENMEREL.Master" Title="Shift Information Group" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <%@ Register Assembly="RapidSpell.Web" Namespace="Com.Keyoti.RapidSpell" TagPrefix="RapidSpellWeb" %>
-<%@ Register TagPrefix="uc" TagName="ModuleToolBar" Src="~/ModuleToolBar.ascx" %>
+<%@ Register TagPrefix="uc" TagName="ModuleToolBar" Src="~/ModuleToolBarOffline.ascx" %>
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <div><input type="hidden" id="hdnXML" runat="server" /></div>
   <div><uc:ModuleToolBar ID="ModuleToolBar1" runat="server" /></div>

@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="TrainingReporting.aspx.vb" Inherits="JalveZo.TrainingReporting" MasterPageFile="~/MasterPageModule.Master" Title="Training Reporting" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="TrainingReporting.aspx.vb" Inherits="JalveZo.TrainingReporting" MasterPageFile="~/ZENMEREL.Master" Title="Training Reporting" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <div><asp:Label ID="lbl_UserName" runat="server" /></div>

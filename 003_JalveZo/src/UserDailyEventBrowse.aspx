@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="UserDailyEventBrowse.aspx.vb" Inherits="JalveZo.UserDailyEventBrowse" MasterPageFile="~/MasterPageModule.Master" Title="User Daily Event Browse" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="UserDailyEventBrowse.aspx.vb" Inherits="JalveZo.UserDailyEventBrowse" MasterPageFile="~/ZENMEREL.Master" Title="User Daily Event Browse" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <div><asp:RadioButtonList ID="rdoList" runat="server" RepeatDirection="Horizontal">

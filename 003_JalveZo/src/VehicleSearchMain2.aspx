@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="VehicleSearchMain2.aspx.vb" Inherits="JalveZo.VehicleSearchMain2" MasterPageFile="~/MasterPageModule.Master" Title="Vehicle Search Main2" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="VehicleSearchMain2.aspx.vb" Inherits="JalveZo.VehicleSearchMain2" MasterPageFile="~/ZENMEREL.Master" Title="Vehicle Search Main2" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <div>Plate <zen:ZENMERELTextBox ID="tbPlate" runat="server" /></div>

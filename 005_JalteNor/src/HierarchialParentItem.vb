@@ -1,5 +1,3 @@
-Imports System.Data.SqlClient
-
 ''' <summary>
 ''' Finds the tree item a location or incident-type tree is rooted at for a group or a report.
 ''' Each lookup returns 0 when nothing is configured, which the trees read as "whole tree".
@@ -19,18 +17,7 @@ Public Class HierarchialParentItem
     End Function
 
     Private Function GetParentItem(ByVal procedure As String, ByVal parameter As String, ByVal value As Object, ByVal page As Page) As Integer
-        Dim conn As New SqlConnection(CStr(page.Application("SQLConnectionString")))
-        Dim cmd As New SqlCommand(procedure, conn)
-        Dim result As Object
-
-        cmd.CommandType = CommandType.StoredProcedure
-        cmd.Parameters.AddWithValue(parameter, value)
-        Try
-            conn.Open()
-            result = cmd.ExecuteScalar()
-        Finally
-            conn.Close()
-        End Try
+        Dim result As Object = ZENMERELGlobals.ExecuteScalar(procedure, parameter, value, CStr(page.Application("SQLConnectionString")))
 
         If result Is Nothing OrElse result Is DBNull.Value Then
             Return 0

@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports PeterBlum.PetersDatePackage
@@ -8,11 +7,9 @@ Imports PeterBlum.PetersDatePackage
 ''' can join its date). The date lives in the date box, which reads back the posted text.
 ''' </summary>
 Public Class ZENMERELDatePicker
-    Inherits WebControl
-    Implements INamingContainer
+    Inherits ZENMERELEntryControl
 
     Private _dateTextBox As DateTextBox
-    Private _requiredValidator As RequiredFieldValidator
 
 #Region " properties "
 
@@ -71,54 +68,10 @@ Public Class ZENMERELDatePicker
         End Set
     End Property
 
-    <DefaultValue(False)> _
-    Public Property IsReadOnly() As Boolean
-        Get
-            If Not (Me.ViewState("isreadonly") Is Nothing) Then
-                Return CBool(Me.ViewState("isreadonly"))
-            End If
-            Return False
-        End Get
-        Set(ByVal Value As Boolean)
-            Me.ViewState("isreadonly") = Value
-        End Set
-    End Property
-
-    <DefaultValue(False)> _
-    Public Property IsRequired() As Boolean
-        Get
-            If Not (Me.ViewState("isrequired") Is Nothing) Then
-                Return CBool(Me.ViewState("isrequired"))
-            End If
-            Return False
-        End Get
-        Set(ByVal Value As Boolean)
-            Me.ViewState("isrequired") = Value
-        End Set
-    End Property
-
-    <DefaultValue(False)> _
-    Public Property ValidateClientSide() As Boolean
-        Get
-            If Not (Me.ViewState("validateclientside") Is Nothing) Then
-                Return CBool(Me.ViewState("validateclientside"))
-            End If
-            Return False
-        End Get
-        Set(ByVal Value As Boolean)
-            Me.ViewState("validateclientside") = Value
-        End Set
-    End Property
-
 #End Region
 
     Public Overrides Sub Focus()
         DateTextBox.Focus()
-    End Sub
-
-    Protected Overrides Sub OnInit(ByVal e As EventArgs)
-        MyBase.OnInit(e)
-        EnsureChildControls()
     End Sub
 
     Protected Overrides Sub CreateChildControls()
@@ -126,33 +79,13 @@ Public Class ZENMERELDatePicker
         _dateTextBox.ID = "DateTextBox"
         Controls.Add(_dateTextBox)
 
-        _requiredValidator = New RequiredFieldValidator
-        _requiredValidator.ID = "RequiredFieldValidator1"
-        _requiredValidator.ControlToValidate = "DateTextBox"
-        _requiredValidator.Display = ValidatorDisplay.Dynamic
-        _requiredValidator.CssClass = "error1"
-        _requiredValidator.Text = "*"
-        _requiredValidator.ErrorMessage = "A date is required."
-        Controls.Add(_requiredValidator)
-    End Sub
-
-    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
-        MyBase.OnLoad(e)
-        _requiredValidator.Enabled = IsRequired AndAlso Not IsReadOnly
+        AddRequiredValidator(Of RequiredFieldValidator)("RequiredFieldValidator1", "DateTextBox", "A date is required.")
     End Sub
 
     Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
         MyBase.OnPreRender(e)
-        _requiredValidator.Enabled = IsRequired AndAlso Not IsReadOnly
-        _requiredValidator.EnableClientScript = ValidateClientSide
         _dateTextBox.ReadOnly = IsReadOnly
-        If Not Me.Width.IsEmpty Then _dateTextBox.Width = Me.Width
-        If Me.CssClass <> String.Empty Then _dateTextBox.CssClass = Me.CssClass
-    End Sub
-
-    Protected Overrides Sub Render(ByVal output As HtmlTextWriter)
-        EnsureChildControls()
-        RenderChildren(output)
+        ApplyLook(_dateTextBox)
     End Sub
 
 End Class

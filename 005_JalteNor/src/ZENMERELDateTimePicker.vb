@@ -8,12 +8,17 @@ Imports PeterBlum.PetersDatePackage
 ''' DateOnly, a time box joined to it. DateTimeValue is DateTime.MinValue when no date is entered.
 ''' </summary>
 Public Class ZENMERELDateTimePicker
-    Inherits WebControl
-    Implements INamingContainer
+    Inherits ZENMERELEntryControl
 
     Private _dateBox As DateTextBox
     Private _timeBox As TimeOfDayTextBox
-    Private _requiredValidator As RequiredFieldValidator
+
+    ''' <summary>
+    ''' Unlike the other entry controls, this one checks a required date in the browser unless told not to.
+    ''' </summary>
+    Public Sub New()
+        ValidateClientSide = True
+    End Sub
 
 #Region " properties "
 
@@ -45,26 +50,10 @@ Public Class ZENMERELDateTimePicker
     <DefaultValue(False)> _
     Public Property DateOnly() As Boolean
         Get
-            If Not (Me.ViewState("dateonly") Is Nothing) Then
-                Return CBool(Me.ViewState("dateonly"))
-            End If
-            Return False
+            Return GetFlag("dateonly")
         End Get
         Set(ByVal Value As Boolean)
             Me.ViewState("dateonly") = Value
-        End Set
-    End Property
-
-    <DefaultValue(False)> _
-    Public Property IsRequired() As Boolean
-        Get
-            If Not (Me.ViewState("isrequired") Is Nothing) Then
-                Return CBool(Me.ViewState("isrequired"))
-            End If
-            Return False
-        End Get
-        Set(ByVal Value As Boolean)
-            Me.ViewState("isrequired") = Value
         End Set
     End Property
 
@@ -74,11 +63,6 @@ Public Class ZENMERELDateTimePicker
         EnsureChildControls()
         _dateBox.Text = String.Empty
         _timeBox.Text = String.Empty
-    End Sub
-
-    Protected Overrides Sub OnInit(ByVal e As EventArgs)
-        MyBase.OnInit(e)
-        EnsureChildControls()
     End Sub
 
     Protected Overrides Sub CreateChildControls()
@@ -91,24 +75,13 @@ Public Class ZENMERELDateTimePicker
         _timeBox.xDateTextBoxControlID = "DateBox"
         Controls.Add(_timeBox)
 
-        _requiredValidator = New RequiredFieldValidator
-        _requiredValidator.ID = "RequiredFieldValidator1"
-        _requiredValidator.ControlToValidate = "DateBox"
-        _requiredValidator.Display = ValidatorDisplay.Dynamic
-        _requiredValidator.CssClass = "error1"
-        _requiredValidator.Text = "*"
-        _requiredValidator.ErrorMessage = "A date is required."
-        Controls.Add(_requiredValidator)
-    End Sub
-
-    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
-        MyBase.OnLoad(e)
-        _requiredValidator.Enabled = IsRequired
+        AddRequiredValidator(Of RequiredFieldValidator)("RequiredFieldValidator1", "DateBox", "A date is required.")
     End Sub
 
     Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
         MyBase.OnPreRender(e)
-        _requiredValidator.Enabled = IsRequired
+        _dateBox.ReadOnly = IsReadOnly
+        _timeBox.ReadOnly = IsReadOnly
         _timeBox.Visible = Not DateOnly
         If Me.CssClass <> String.Empty Then
             _dateBox.CssClass = Me.CssClass
@@ -117,11 +90,6 @@ Public Class ZENMERELDateTimePicker
         For Each key As String In Me.Attributes.Keys
             _dateBox.Attributes(key) = Me.Attributes(key)
         Next
-    End Sub
-
-    Protected Overrides Sub Render(ByVal output As HtmlTextWriter)
-        EnsureChildControls()
-        RenderChildren(output)
     End Sub
 
 End Class

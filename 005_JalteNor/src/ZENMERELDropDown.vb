@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 Imports System.Data.SqlClient
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
@@ -11,8 +10,7 @@ Imports Telerik.WebControls
 ''' second the text. Items and the selection are kept in the combo box's view state.
 ''' </summary>
 Public Class ZENMERELDropDown
-    Inherits WebControl
-    Implements INamingContainer
+    Inherits ZENMERELEntryControl
 
     Private WithEvents _dropDown As RadComboBox
     Private WithEvents _requiredValidator As CustomValidator
@@ -58,32 +56,6 @@ Public Class ZENMERELDropDown
         End Get
     End Property
 
-    <DefaultValue(False)> _
-    Public Property IsReadOnly() As Boolean
-        Get
-            If Not (Me.ViewState("isreadonly") Is Nothing) Then
-                Return CBool(Me.ViewState("isreadonly"))
-            End If
-            Return False
-        End Get
-        Set(ByVal Value As Boolean)
-            Me.ViewState("isreadonly") = Value
-        End Set
-    End Property
-
-    <DefaultValue(False)> _
-    Public Property IsRequired() As Boolean
-        Get
-            If Not (Me.ViewState("isrequired") Is Nothing) Then
-                Return CBool(Me.ViewState("isrequired"))
-            End If
-            Return False
-        End Get
-        Set(ByVal Value As Boolean)
-            Me.ViewState("isrequired") = Value
-        End Set
-    End Property
-
     ''' <summary>
     ''' With True a new choice posts the page and raises SelectedIndexChanged.
     ''' </summary>
@@ -93,19 +65,6 @@ Public Class ZENMERELDropDown
         End Get
         Set(ByVal Value As Boolean)
             DropDown.AutoPostBack = Value
-        End Set
-    End Property
-
-    <DefaultValue(False)> _
-    Public Property ValidateClientSide() As Boolean
-        Get
-            If Not (Me.ViewState("validateclientside") Is Nothing) Then
-                Return CBool(Me.ViewState("validateclientside"))
-            End If
-            Return False
-        End Get
-        Set(ByVal Value As Boolean)
-            Me.ViewState("validateclientside") = Value
         End Set
     End Property
 
@@ -166,35 +125,27 @@ Public Class ZENMERELDropDown
         Return result
     End Function
 
-    Protected Overrides Sub OnInit(ByVal e As EventArgs)
-        MyBase.OnInit(e)
-        EnsureChildControls()
-    End Sub
-
     Protected Overrides Sub CreateChildControls()
         _dropDown = New RadComboBox
         _dropDown.ID = "Item"
         Controls.Add(_dropDown)
 
-        _requiredValidator = New CustomValidator
-        _requiredValidator.ID = "RequiredValidator"
-        _requiredValidator.Display = ValidatorDisplay.Dynamic
-        _requiredValidator.CssClass = "error1"
-        _requiredValidator.Text = "*"
-        _requiredValidator.ErrorMessage = "A choice is required."
-        Controls.Add(_requiredValidator)
+        _requiredValidator = AddRequiredValidator(Of CustomValidator)("RequiredValidator", String.Empty, "A choice is required.")
     End Sub
 
     ''' <summary>
-    ''' A list that was given a TableName and never loaded is filled here, after the page's own
-    ''' Load has set TableName.
+    ''' A list that was given a TableName and never loaded is filled at Load, after the page's own
+    ''' Load has set TableName, or at PreRender where an event handler set it.
     ''' </summary>
-    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
-        MyBase.OnLoad(e)
-        _requiredValidator.Enabled = IsRequired AndAlso Not IsReadOnly
+    Private Sub LoadIfNotLoaded()
         If Me.ViewState("loaded") Is Nothing AndAlso Not String.IsNullOrEmpty(TableName) Then
             LoadData()
         End If
+    End Sub
+
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        MyBase.OnLoad(e)
+        LoadIfNotLoaded()
     End Sub
 
     Private Sub _dropDown_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _dropDown.SelectedIndexChanged
@@ -207,11 +158,7 @@ Public Class ZENMERELDropDown
 
     Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
         MyBase.OnPreRender(e)
-        If Me.ViewState("loaded") Is Nothing AndAlso Not String.IsNullOrEmpty(TableName) Then
-            LoadData()
-        End If
-        _requiredValidator.Enabled = IsRequired AndAlso Not IsReadOnly
-        _requiredValidator.EnableClientScript = ValidateClientSide
+        LoadIfNotLoaded()
         If ValidateClientSide Then
             _requiredValidator.ClientValidationFunction = "ZENMERELDropDownRequired"
             _requiredValidator.Attributes("dropdownid") = _dropDown.ClientID
@@ -219,14 +166,8 @@ Public Class ZENMERELDropDown
                 "function ZENMERELDropDownRequired(source, args) { var s = document.getElementById(source.getAttribute('dropdownid')); args.IsValid = (s == null || s.value != '-1'); }", True)
         End If
         _dropDown.Enabled = Me.Enabled AndAlso Not IsReadOnly
-        If Not Me.Width.IsEmpty Then _dropDown.Width = Me.Width
-        If Me.CssClass <> String.Empty Then _dropDown.CssClass = Me.CssClass
+        ApplyLook(_dropDown)
         _dropDown.ToolTip = Me.ToolTip
-    End Sub
-
-    Protected Overrides Sub Render(ByVal output As HtmlTextWriter)
-        EnsureChildControls()
-        RenderChildren(output)
     End Sub
 
 End Class

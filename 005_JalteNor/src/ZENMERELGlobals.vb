@@ -115,34 +115,10 @@ Public Module ZENMERELGlobals
     ''' site's own is used.
     ''' </summary>
     Public Function LoadSystemSetting(ByVal FieldText As String, ByVal toUpper As Boolean, ByVal ConnectionString As String) As String
-        Dim cmdUpdateOrgOption As New SqlClient.SqlCommand
-        Dim strRtn As String
-        If ConnectionString Is Nothing Then ConnectionString = ZENMERELGlobals.ConnectionString()
-        Dim connUpdateOrgOptions As New SqlClient.SqlConnection(ConnectionString)
-
-        With cmdUpdateOrgOption
-            .Connection = connUpdateOrgOptions
-            .CommandType = CommandType.StoredProcedure
-            .CommandText = "DataGet"
-            .Parameters.Add("@dataType", SqlDbType.VarChar, 50)
-            Try
-                connUpdateOrgOptions.Open()
-                .Parameters(0).Value = FieldText
-                Dim value As Object = .ExecuteScalar()
-                If value Is Nothing OrElse value Is DBNull.Value Then
-                    strRtn = Nothing
-                Else
-                    strRtn = CStr(value)
-                End If
-                If Not strRtn Is Nothing AndAlso toUpper Then
-                    strRtn = strRtn.ToUpper()
-                End If
-            Finally
-                connUpdateOrgOptions.Close()
-            End Try
-        End With
-
-        Return strRtn
+        Dim value As Object = ExecuteScalar("DataGet", "@dataType", FieldText, ConnectionString)
+        If value Is Nothing OrElse value Is DBNull.Value Then Return Nothing
+        If toUpper Then Return CStr(value).ToUpper()
+        Return CStr(value)
     End Function
 
     Public Function GetGroupName(ByVal groupId As Integer) As String
@@ -157,11 +133,15 @@ Public Module ZENMERELGlobals
         Return CStr(value)
     End Function
 
-    ''' <summary>
-    ''' The group a report belongs to, 0 when it is not found.
-    ''' </summary>
     Public Function getGroupId(ByVal reportId As Guid) As Integer
-        Dim value As Object = ExecuteScalar("ReportGroupAndStatusGet", "@pk_Report", reportId)
+        Return ReportGroupId(reportId, Nothing)
+    End Function
+
+    ''' <summary>
+    ''' The group a report belongs to, 0 when it is not found (ZENMERELPermissions.GetGroupID too).
+    ''' </summary>
+    Friend Function ReportGroupId(ByVal reportId As Guid, ByVal connectionString As String) As Integer
+        Dim value As Object = ExecuteScalar("ReportGroupAndStatusGet", "@pk_Report", reportId, connectionString)
         If value Is Nothing OrElse value Is DBNull.Value Then Return 0
         Return CInt(value)
     End Function
@@ -181,8 +161,12 @@ Public Module ZENMERELGlobals
         Return result
     End Function
 
-    Private Function ExecuteScalar(ByVal procedure As String, ByVal parameter As String, ByVal value As Object) As Object
-        Dim conn As New SqlConnection(ConnectionString())
+    ''' <summary>
+    ''' The first column of the procedure's first row, over the given connection or the site's own.
+    ''' </summary>
+    Friend Function ExecuteScalar(ByVal procedure As String, ByVal parameter As String, ByVal value As Object, Optional ByVal connectionString As String = Nothing) As Object
+        If connectionString Is Nothing Then connectionString = ZENMERELGlobals.ConnectionString()
+        Dim conn As New SqlConnection(connectionString)
         Dim cmd As New SqlCommand(procedure, conn)
         cmd.CommandType = CommandType.StoredProcedure
         cmd.Parameters.AddWithValue(parameter, value)

@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
 
@@ -7,11 +6,9 @@ Imports System.Web.UI.WebControls
 ''' (or quick date range box) whose date xDateTime joins with the time entered here.
 ''' </summary>
 Public Class ZENMERELNewTimePicker
-    Inherits WebControl
-    Implements INamingContainer
+    Inherits ZENMERELEntryControl
 
     Private _timeBox As NewTimeOfDayTextBox
-    Private _requiredValidator As RequiredFieldValidator
 
 #Region " properties "
 
@@ -58,84 +55,20 @@ Public Class ZENMERELNewTimePicker
         End Set
     End Property
 
-    <DefaultValue(False)> _
-    Public Property IsRequired() As Boolean
-        Get
-            If Not (Me.ViewState("isrequired") Is Nothing) Then
-                Return CBool(Me.ViewState("isrequired"))
-            End If
-            Return False
-        End Get
-        Set(ByVal Value As Boolean)
-            Me.ViewState("isrequired") = Value
-        End Set
-    End Property
-
-    <DefaultValue(False)> _
-    Public Property IsReadOnly() As Boolean
-        Get
-            If Not (Me.ViewState("isreadonly") Is Nothing) Then
-                Return CBool(Me.ViewState("isreadonly"))
-            End If
-            Return False
-        End Get
-        Set(ByVal Value As Boolean)
-            Me.ViewState("isreadonly") = Value
-        End Set
-    End Property
-
-    <DefaultValue(False)> _
-    Public Property ValidateClientSide() As Boolean
-        Get
-            If Not (Me.ViewState("validateclientside") Is Nothing) Then
-                Return CBool(Me.ViewState("validateclientside"))
-            End If
-            Return False
-        End Get
-        Set(ByVal Value As Boolean)
-            Me.ViewState("validateclientside") = Value
-        End Set
-    End Property
-
 #End Region
-
-    Protected Overrides Sub OnInit(ByVal e As EventArgs)
-        MyBase.OnInit(e)
-        EnsureChildControls()
-    End Sub
 
     Protected Overrides Sub CreateChildControls()
         _timeBox = New NewTimeOfDayTextBox
         _timeBox.ID = "TimeBox"
         Controls.Add(_timeBox)
 
-        _requiredValidator = New RequiredFieldValidator
-        _requiredValidator.ID = "RequiredFieldValidator1"
-        _requiredValidator.ControlToValidate = "TimeBox"
-        _requiredValidator.Display = ValidatorDisplay.Dynamic
-        _requiredValidator.CssClass = "error1"
-        _requiredValidator.Text = "*"
-        _requiredValidator.ErrorMessage = "A time is required."
-        Controls.Add(_requiredValidator)
-    End Sub
-
-    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
-        MyBase.OnLoad(e)
-        _requiredValidator.Enabled = IsRequired AndAlso Not IsReadOnly
+        AddRequiredValidator(Of RequiredFieldValidator)("RequiredFieldValidator1", "TimeBox", "A time is required.")
     End Sub
 
     Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
         MyBase.OnPreRender(e)
-        _requiredValidator.Enabled = IsRequired AndAlso Not IsReadOnly
-        _requiredValidator.EnableClientScript = ValidateClientSide
         _timeBox.ReadOnly = IsReadOnly
-        If Not Me.Width.IsEmpty Then _timeBox.Width = Me.Width
-        If Me.CssClass <> String.Empty Then _timeBox.CssClass = Me.CssClass
-    End Sub
-
-    Protected Overrides Sub Render(ByVal output As HtmlTextWriter)
-        EnsureChildControls()
-        RenderChildren(output)
+        ApplyLook(_timeBox)
     End Sub
 
 End Class

@@ -144,25 +144,7 @@ Public Class ZENMERELPermissions
     ''' The group a report belongs to, 0 when the report is not found.
     ''' </summary>
     Public Function GetGroupID(ByVal reportId As Guid) As Integer
-        Dim conn As New SqlConnection(_connectionString)
-        Dim cmd As New SqlCommand("dbo.[ReportGroupAndStatusGet]", conn)
-        Dim dr As SqlDataReader
-        Dim result As Integer = 0
-
-        cmd.CommandType = CommandType.StoredProcedure
-        cmd.Parameters.Add(New SqlParameter("@pk_Report", SqlDbType.UniqueIdentifier, 16))
-        cmd.Parameters(0).Value = reportId
-        Try
-            conn.Open()
-            dr = cmd.ExecuteReader()
-            If dr.Read() AndAlso Not dr(0) Is DBNull.Value Then
-                result = CInt(dr(0))
-            End If
-            dr.Close()
-        Finally
-            conn.Close()
-        End Try
-        Return result
+        Return ZENMERELGlobals.ReportGroupId(reportId, _connectionString)
     End Function
 
     ''' <summary>

@@ -54,4 +54,24 @@ Public Class DispatchTests
         Assert.DoesNotContain(Rows_Of(pending), Function(r) CInt(r("pk_DispatchCall")) = newCall.ID)
     End Sub
 
+    <Fact>
+    Public Sub A_Theme_Changes_The_Colours()
+        ' Initilize_Theme reads <Application.StartupPath>\Settings\Themes, the runner's folder here:
+        ' the stock themes built next to this test go there first.
+        Dim themes As String = IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "Settings", "Themes")
+        IO.Directory.CreateDirectory(themes)
+        For Each file As String In IO.Directory.GetFiles(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(UserSettings).Assembly.Location), "Settings", "Themes"))
+            IO.File.Copy(file, IO.Path.Combine(themes, IO.Path.GetFileName(file)), True)
+        Next
+        Log_On()
+        Dim pending As New frmPendingSecurityCalls
+        UserSettings.Initilize_Theme("Default")
+        pending.Refresh_Theme()
+        Dim before As System.Drawing.Color = pending.BackColor
+        UserSettings.Initilize_Theme("Night")
+        pending.Refresh_Theme()
+        Assert.NotEqual(before, pending.BackColor)
+        Assert.Equal(System.Drawing.Color.FromArgb(-14803416), pending.BackColor)
+    End Sub
+
 End Class
