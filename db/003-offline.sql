@@ -36,9 +36,10 @@ CREATE TABLE UserMessage (
   fk_ToUser INT NOT NULL,
   fk_Report CHAR(36) NULL,
   MessageReason INT NULL,
-  HumanMessage VARCHAR(500) NULL,
+  HumanMessage VARCHAR(8000) NULL,
   SentDate DATETIME(3) NOT NULL DEFAULT CURRENT_TIMESTAMP(3),
   IsRead BOOLEAN NOT NULL DEFAULT 0,
+  IsPriority BOOLEAN NOT NULL DEFAULT 0,
   KEY ix_UserMessage_ToUser (fk_ToUser)
 );
 
@@ -109,6 +110,7 @@ CREATE TABLE GroupShiftInformation (
   fk_Group INT NOT NULL,
   fk_User INT NOT NULL,
   ShiftStart DATETIME(3) NULL,
+  ShiftEnd DATETIME(3) NULL,
   Narrative LONGTEXT NULL,
   RecordDate DATETIME(3) NOT NULL DEFAULT CURRENT_TIMESTAMP(3)
 );
@@ -228,7 +230,11 @@ CREATE TABLE FireInfoReport (
   WasFireExtReplaced BOOLEAN NULL,
   FireExtLocation VARCHAR(100) NULL,
   WasFirePreventable BOOLEAN NULL,
-  HowWasFirePreventable VARCHAR(100) NULL
+  HowWasFirePreventable VARCHAR(100) NULL,
+  IsOnCampus BOOLEAN NULL,
+  RequiresTreatment INT NULL,
+  WereDeathsRelatedToFire BOOLEAN NULL,
+  NoOfDeaths INT NULL
 );
 
 CREATE TABLE InjuryInfoReport (
@@ -249,7 +255,10 @@ CREATE TABLE InjuryInfoReport (
   LocationOfInjury VARCHAR(100) NULL,
   WellLitExplanation VARCHAR(100) NULL,
   FirstAidGiven TEXT NULL,
-  SceneNotExaminedExplain VARCHAR(250) NULL
+  SceneNotExaminedExplain VARCHAR(250) NULL,
+  OfficerDispatchedDate DATETIME(3) NULL,
+  OfficerArrivedDate DATETIME(3) NULL,
+  OtherOfficers VARCHAR(500) NULL
 );
 
 CREATE TABLE TheftInfoReport (
@@ -564,16 +573,18 @@ BEGIN
 END$$
 
 -- Returns the new group shift entry's id.
-CREATE PROCEDURE GroupShiftInformationInsert(IN fk_user INT, IN fk_Group INT, IN ShiftStart DATETIME, IN Narrative LONGTEXT, IN RecordDate DATETIME)
+CREATE PROCEDURE GroupShiftInformationInsert(IN fk_user INT, IN fk_Group INT, IN ShiftStart DATETIME, IN Narrative LONGTEXT,
+                                             IN RecordDate DATETIME, IN ShiftEnd DATETIME)
 BEGIN
-    INSERT INTO GroupShiftInformation (fk_Group, fk_User, ShiftStart, Narrative, RecordDate)
-    VALUES (fk_Group, fk_user, ShiftStart, Narrative, IFNULL(RecordDate, NOW(3)));
+    INSERT INTO GroupShiftInformation (fk_Group, fk_User, ShiftStart, ShiftEnd, Narrative, RecordDate)
+    VALUES (fk_Group, fk_user, ShiftStart, ShiftEnd, Narrative, IFNULL(RecordDate, NOW(3)));
     SELECT CAST(LAST_INSERT_ID() AS INT) AS pk_GroupShiftInformation;
 END$$
 
-CREATE PROCEDURE GroupShiftInformationUpdate(IN fk_GroupShiftInformation INT, IN ShiftStart DATETIME, IN Narrative LONGTEXT, IN fk_User INT)
+CREATE PROCEDURE GroupShiftInformationUpdate(IN fk_GroupShiftInformation INT, IN ShiftStart DATETIME, IN Narrative LONGTEXT, IN fk_User INT,
+                                             IN ShiftEnd DATETIME)
 BEGIN
-    UPDATE GroupShiftInformation g SET g.ShiftStart = ShiftStart, g.Narrative = Narrative
+    UPDATE GroupShiftInformation g SET g.ShiftStart = ShiftStart, g.ShiftEnd = IFNULL(ShiftEnd, g.ShiftEnd), g.Narrative = Narrative
      WHERE g.pk_GroupShiftInformation = fk_GroupShiftInformation;
 END$$
 
@@ -681,8 +692,20 @@ CREATE PROCEDURE AlarmInfoReportUpdate(IN fk_User INT,
     IN KeyholderId VARCHAR(100),
     IN FalseAlarm BOOLEAN)
 BEGIN
-    REPLACE INTO AlarmInfoReport (fk_Report, AlarmTrigger, AlarmLocation, fk_AlarmType, fk_AlarmStarter, fk_Keyholder, KeyholderArrivalTime, KeyholderLeftTime, OfficerArrivalTime, fk_KeyholderIdType, KeyholderId, FalseAlarm)
-    VALUES (fk_Report, AlarmTrigger, AlarmLocation, fk_AlarmType, fk_AlarmStarter, fk_Keyholder, KeyholderArrivalTime, KeyholderLeftTime, OfficerArrivalTime, fk_KeyholderIdType, KeyholderId, FalseAlarm);
+    INSERT INTO AlarmInfoReport (fk_Report, AlarmTrigger, AlarmLocation, fk_AlarmType, fk_AlarmStarter, fk_Keyholder, KeyholderArrivalTime, KeyholderLeftTime, OfficerArrivalTime, fk_KeyholderIdType, KeyholderId, FalseAlarm)
+    VALUES (fk_Report, AlarmTrigger, AlarmLocation, fk_AlarmType, fk_AlarmStarter, fk_Keyholder, KeyholderArrivalTime, KeyholderLeftTime, OfficerArrivalTime, fk_KeyholderIdType, KeyholderId, FalseAlarm)
+    ON DUPLICATE KEY UPDATE
+        AlarmTrigger = VALUES(AlarmTrigger),
+        AlarmLocation = VALUES(AlarmLocation),
+        fk_AlarmType = VALUES(fk_AlarmType),
+        fk_AlarmStarter = VALUES(fk_AlarmStarter),
+        fk_Keyholder = VALUES(fk_Keyholder),
+        KeyholderArrivalTime = VALUES(KeyholderArrivalTime),
+        KeyholderLeftTime = VALUES(KeyholderLeftTime),
+        OfficerArrivalTime = VALUES(OfficerArrivalTime),
+        fk_KeyholderIdType = VALUES(fk_KeyholderIdType),
+        KeyholderId = VALUES(KeyholderId),
+        FalseAlarm = VALUES(FalseAlarm);
 END$$
 
 CREATE PROCEDURE DamageInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
@@ -699,8 +722,15 @@ CREATE PROCEDURE DamageInfoReportUpdate(IN fk_User INT,
     IN fk_PersonResponsible INT,
     IN WasDamageOnPurpose BOOLEAN)
 BEGIN
-    REPLACE INTO DamageInfoReport (fk_Report, DamageLocation, DamagedItems, EstDamageAmount, SourceOfDamage, fk_PersonResponsible, WasDamageOnPurpose)
-    VALUES (fk_Report, DamageLocation, DamagedItems, EstDamageAmount, SourceOfDamage, fk_PersonResponsible, WasDamageOnPurpose);
+    INSERT INTO DamageInfoReport (fk_Report, DamageLocation, DamagedItems, EstDamageAmount, SourceOfDamage, fk_PersonResponsible, WasDamageOnPurpose)
+    VALUES (fk_Report, DamageLocation, DamagedItems, EstDamageAmount, SourceOfDamage, fk_PersonResponsible, WasDamageOnPurpose)
+    ON DUPLICATE KEY UPDATE
+        DamageLocation = VALUES(DamageLocation),
+        DamagedItems = VALUES(DamagedItems),
+        EstDamageAmount = VALUES(EstDamageAmount),
+        SourceOfDamage = VALUES(SourceOfDamage),
+        fk_PersonResponsible = VALUES(fk_PersonResponsible),
+        WasDamageOnPurpose = VALUES(WasDamageOnPurpose);
 END$$
 
 CREATE PROCEDURE FireInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
@@ -740,10 +770,50 @@ CREATE PROCEDURE FireInfoReportUpdate(IN fk_User INT,
     IN WasFireExtReplaced BOOLEAN,
     IN FireExtLocation VARCHAR(100),
     IN WasFirePreventable BOOLEAN,
-    IN HowWasFirePreventable VARCHAR(100))
+    IN HowWasFirePreventable VARCHAR(100),
+    IN IsOnCampus BOOLEAN,
+    IN RequiresTreatment INT,
+    IN WereDeathsRelatedToFire BOOLEAN,
+    IN NoOfDeaths INT)
 BEGIN
-    REPLACE INTO FireInfoReport (fk_Report, IgnitionLocation, IgnitionSource, fk_StructureType, TimeFireControlled, TimeFireDeptArrived, TimeAllClear, EstDamageAmount, WasFireOutOnArrival, DamagedPropertyDesc, fk_PersonStartedFire, IsArsonSuspected, fk_AlarmNature, fk_AlarmMethod, fk_PersonReported, AlarmPoint, WasFireDeptNotified, WasSecurityDeptNotified, WasMaintenanceNotified, WasAnyoneInjured, DamagedItems, ItemRepairRequestNeeded, ItemRepairSubmitDate, SmokeSource, FireExtinguishedBy, WasFireExtUsed, fk_FireExtType, WasFireExtCorrectType, WasFireExtReplaced, FireExtLocation, WasFirePreventable, HowWasFirePreventable)
-    VALUES (fk_Report, IgnitionLocation, IgnitionSource, fk_StructureType, TimeFireControlled, TimeFireDeptArrived, TimeAllClear, EstDamageAmount, WasFireOutOnArrival, DamagedPropertyDesc, fk_PersonStartedFire, IsArsonSuspected, fk_AlarmNature, fk_AlarmMethod, fk_PersonReported, AlarmPoint, WasFireDeptNotified, WasSecurityDeptNotified, WasMaintenanceNotified, WasAnyoneInjured, DamagedItems, ItemRepairRequestNeeded, ItemRepairSubmitDate, SmokeSource, FireExtinguishedBy, WasFireExtUsed, fk_FireExtType, WasFireExtCorrectType, WasFireExtReplaced, FireExtLocation, WasFirePreventable, HowWasFirePreventable);
+    INSERT INTO FireInfoReport (fk_Report, IgnitionLocation, IgnitionSource, fk_StructureType, TimeFireControlled, TimeFireDeptArrived, TimeAllClear, EstDamageAmount, WasFireOutOnArrival, DamagedPropertyDesc, fk_PersonStartedFire, IsArsonSuspected, fk_AlarmNature, fk_AlarmMethod, fk_PersonReported, AlarmPoint, WasFireDeptNotified, WasSecurityDeptNotified, WasMaintenanceNotified, WasAnyoneInjured, DamagedItems, ItemRepairRequestNeeded, ItemRepairSubmitDate, SmokeSource, FireExtinguishedBy, WasFireExtUsed, fk_FireExtType, WasFireExtCorrectType, WasFireExtReplaced, FireExtLocation, WasFirePreventable, HowWasFirePreventable, IsOnCampus, RequiresTreatment, WereDeathsRelatedToFire, NoOfDeaths)
+    VALUES (fk_Report, IgnitionLocation, IgnitionSource, fk_StructureType, TimeFireControlled, TimeFireDeptArrived, TimeAllClear, EstDamageAmount, WasFireOutOnArrival, DamagedPropertyDesc, fk_PersonStartedFire, IsArsonSuspected, fk_AlarmNature, fk_AlarmMethod, fk_PersonReported, AlarmPoint, WasFireDeptNotified, WasSecurityDeptNotified, WasMaintenanceNotified, WasAnyoneInjured, DamagedItems, ItemRepairRequestNeeded, ItemRepairSubmitDate, SmokeSource, FireExtinguishedBy, WasFireExtUsed, fk_FireExtType, WasFireExtCorrectType, WasFireExtReplaced, FireExtLocation, WasFirePreventable, HowWasFirePreventable, IsOnCampus, RequiresTreatment, WereDeathsRelatedToFire, NoOfDeaths)
+    ON DUPLICATE KEY UPDATE
+        IgnitionLocation = VALUES(IgnitionLocation),
+        IgnitionSource = VALUES(IgnitionSource),
+        fk_StructureType = VALUES(fk_StructureType),
+        TimeFireControlled = VALUES(TimeFireControlled),
+        TimeFireDeptArrived = VALUES(TimeFireDeptArrived),
+        TimeAllClear = VALUES(TimeAllClear),
+        EstDamageAmount = VALUES(EstDamageAmount),
+        WasFireOutOnArrival = VALUES(WasFireOutOnArrival),
+        DamagedPropertyDesc = VALUES(DamagedPropertyDesc),
+        fk_PersonStartedFire = VALUES(fk_PersonStartedFire),
+        IsArsonSuspected = VALUES(IsArsonSuspected),
+        fk_AlarmNature = VALUES(fk_AlarmNature),
+        fk_AlarmMethod = VALUES(fk_AlarmMethod),
+        fk_PersonReported = VALUES(fk_PersonReported),
+        AlarmPoint = VALUES(AlarmPoint),
+        WasFireDeptNotified = VALUES(WasFireDeptNotified),
+        WasSecurityDeptNotified = VALUES(WasSecurityDeptNotified),
+        WasMaintenanceNotified = VALUES(WasMaintenanceNotified),
+        WasAnyoneInjured = VALUES(WasAnyoneInjured),
+        DamagedItems = VALUES(DamagedItems),
+        ItemRepairRequestNeeded = VALUES(ItemRepairRequestNeeded),
+        ItemRepairSubmitDate = VALUES(ItemRepairSubmitDate),
+        SmokeSource = VALUES(SmokeSource),
+        FireExtinguishedBy = VALUES(FireExtinguishedBy),
+        WasFireExtUsed = VALUES(WasFireExtUsed),
+        fk_FireExtType = VALUES(fk_FireExtType),
+        WasFireExtCorrectType = VALUES(WasFireExtCorrectType),
+        WasFireExtReplaced = VALUES(WasFireExtReplaced),
+        FireExtLocation = VALUES(FireExtLocation),
+        WasFirePreventable = VALUES(WasFirePreventable),
+        HowWasFirePreventable = VALUES(HowWasFirePreventable),
+        IsOnCampus = IFNULL(VALUES(IsOnCampus), FireInfoReport.IsOnCampus),
+        RequiresTreatment = IFNULL(VALUES(RequiresTreatment), FireInfoReport.RequiresTreatment),
+        WereDeathsRelatedToFire = IFNULL(VALUES(WereDeathsRelatedToFire), FireInfoReport.WereDeathsRelatedToFire),
+        NoOfDeaths = IFNULL(VALUES(NoOfDeaths), FireInfoReport.NoOfDeaths);
 END$$
 
 CREATE PROCEDURE InjuryInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
@@ -769,10 +839,34 @@ CREATE PROCEDURE InjuryInfoReportUpdate(IN fk_User INT,
     IN LocationOfInjury VARCHAR(100),
     IN WellLitExplanation VARCHAR(100),
     IN FirstAidGiven TEXT,
-    IN SceneNotExaminedExplain VARCHAR(250))
+    IN SceneNotExaminedExplain VARCHAR(250),
+    IN OfficerDispatchedDate DATETIME,
+    IN OfficerArrivedDate DATETIME,
+    IN OtherOfficers VARCHAR(500))
 BEGIN
-    REPLACE INTO InjuryInfoReport (fk_Report, fk_SurfaceType, SurfaceCondition, ForeignMaterial, fk_Lighting, fk_Weather, Temperature, ContributingFactors, fk_FirstAidOfficer, fk_SceneOfficer, WasWellLit, WasOffenderInvolved, fk_Offender, SurfaceDamage, LocationOfInjury, WellLitExplanation, FirstAidGiven, SceneNotExaminedExplain)
-    VALUES (fk_Report, fk_SurfaceType, SurfaceCondition, ForeignMaterial, fk_Lighting, fk_Weather, Temperature, ContributingFactors, fk_FirstAidOfficer, fk_SceneOfficer, WasWellLit, WasOffenderInvolved, fk_Offender, SurfaceDamage, LocationOfInjury, WellLitExplanation, FirstAidGiven, SceneNotExaminedExplain);
+    INSERT INTO InjuryInfoReport (fk_Report, fk_SurfaceType, SurfaceCondition, ForeignMaterial, fk_Lighting, fk_Weather, Temperature, ContributingFactors, fk_FirstAidOfficer, fk_SceneOfficer, WasWellLit, WasOffenderInvolved, fk_Offender, SurfaceDamage, LocationOfInjury, WellLitExplanation, FirstAidGiven, SceneNotExaminedExplain, OfficerDispatchedDate, OfficerArrivedDate, OtherOfficers)
+    VALUES (fk_Report, fk_SurfaceType, SurfaceCondition, ForeignMaterial, fk_Lighting, fk_Weather, Temperature, ContributingFactors, fk_FirstAidOfficer, fk_SceneOfficer, WasWellLit, WasOffenderInvolved, fk_Offender, SurfaceDamage, LocationOfInjury, WellLitExplanation, FirstAidGiven, SceneNotExaminedExplain, OfficerDispatchedDate, OfficerArrivedDate, OtherOfficers)
+    ON DUPLICATE KEY UPDATE
+        fk_SurfaceType = VALUES(fk_SurfaceType),
+        SurfaceCondition = VALUES(SurfaceCondition),
+        ForeignMaterial = VALUES(ForeignMaterial),
+        fk_Lighting = VALUES(fk_Lighting),
+        fk_Weather = VALUES(fk_Weather),
+        Temperature = VALUES(Temperature),
+        ContributingFactors = VALUES(ContributingFactors),
+        fk_FirstAidOfficer = VALUES(fk_FirstAidOfficer),
+        fk_SceneOfficer = VALUES(fk_SceneOfficer),
+        WasWellLit = VALUES(WasWellLit),
+        WasOffenderInvolved = VALUES(WasOffenderInvolved),
+        fk_Offender = VALUES(fk_Offender),
+        SurfaceDamage = VALUES(SurfaceDamage),
+        LocationOfInjury = VALUES(LocationOfInjury),
+        WellLitExplanation = VALUES(WellLitExplanation),
+        FirstAidGiven = VALUES(FirstAidGiven),
+        SceneNotExaminedExplain = VALUES(SceneNotExaminedExplain),
+        OfficerDispatchedDate = IFNULL(VALUES(OfficerDispatchedDate), InjuryInfoReport.OfficerDispatchedDate),
+        OfficerArrivedDate = IFNULL(VALUES(OfficerArrivedDate), InjuryInfoReport.OfficerArrivedDate),
+        OtherOfficers = IFNULL(VALUES(OtherOfficers), InjuryInfoReport.OtherOfficers);
 END$$
 
 CREATE PROCEDURE TheftInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
@@ -798,8 +892,24 @@ CREATE PROCEDURE TheftInfoReportUpdate(IN fk_User INT,
     IN TimeFirstObserved DATETIME,
     IN IsRetailTheft BOOLEAN)
 BEGIN
-    REPLACE INTO TheftInfoReport (fk_Report, fk_ApprehendedBy, TimeSubjectEnteredOffice, TimeSubjectLeftOffice, MoneyOnPerson, fk_Subject, PoliceCaseNumber, StolenItemDescription, StolenItemValue, LocationOfConcealment, TimeOfConcealment, LocationOfApprehension, TimeOfApprehension, LocationFirstObserved, TimeFirstObserved, IsRetailTheft)
-    VALUES (fk_Report, fk_ApprehendedBy, TimeSubjectEnteredOffice, TimeSubjectLeftOffice, MoneyOnPerson, fk_Subject, PoliceCaseNumber, StolenItemDescription, StolenItemValue, LocationOfConcealment, TimeOfConcealment, LocationOfApprehension, TimeOfApprehension, LocationFirstObserved, TimeFirstObserved, IsRetailTheft);
+    INSERT INTO TheftInfoReport (fk_Report, fk_ApprehendedBy, TimeSubjectEnteredOffice, TimeSubjectLeftOffice, MoneyOnPerson, fk_Subject, PoliceCaseNumber, StolenItemDescription, StolenItemValue, LocationOfConcealment, TimeOfConcealment, LocationOfApprehension, TimeOfApprehension, LocationFirstObserved, TimeFirstObserved, IsRetailTheft)
+    VALUES (fk_Report, fk_ApprehendedBy, TimeSubjectEnteredOffice, TimeSubjectLeftOffice, MoneyOnPerson, fk_Subject, PoliceCaseNumber, StolenItemDescription, StolenItemValue, LocationOfConcealment, TimeOfConcealment, LocationOfApprehension, TimeOfApprehension, LocationFirstObserved, TimeFirstObserved, IsRetailTheft)
+    ON DUPLICATE KEY UPDATE
+        fk_ApprehendedBy = VALUES(fk_ApprehendedBy),
+        TimeSubjectEnteredOffice = VALUES(TimeSubjectEnteredOffice),
+        TimeSubjectLeftOffice = VALUES(TimeSubjectLeftOffice),
+        MoneyOnPerson = VALUES(MoneyOnPerson),
+        fk_Subject = VALUES(fk_Subject),
+        PoliceCaseNumber = VALUES(PoliceCaseNumber),
+        StolenItemDescription = VALUES(StolenItemDescription),
+        StolenItemValue = VALUES(StolenItemValue),
+        LocationOfConcealment = VALUES(LocationOfConcealment),
+        TimeOfConcealment = VALUES(TimeOfConcealment),
+        LocationOfApprehension = VALUES(LocationOfApprehension),
+        TimeOfApprehension = VALUES(TimeOfApprehension),
+        LocationFirstObserved = VALUES(LocationFirstObserved),
+        TimeFirstObserved = VALUES(TimeFirstObserved),
+        IsRetailTheft = VALUES(IsRetailTheft);
 END$$
 
 -- Report menu ---------------------------------------------------------------------------------------
@@ -941,10 +1051,11 @@ END$$
 -- Messages and digital media ------------------------------------------------------------------------
 
 CREATE PROCEDURE UserMessageInsert(IN fk_UserSender INT, IN fk_Report CHAR(36), IN MessageReason INT,
-                                   IN humanMessage VARCHAR(500), IN fk_ToUser INT)
+                                   IN humanMessage VARCHAR(8000), IN fk_ToUser INT, IN isPriority BOOLEAN,
+                                   IN MessageDateSent DATETIME)
 BEGIN
-    INSERT INTO UserMessage (fk_UserSender, fk_ToUser, fk_Report, MessageReason, HumanMessage)
-    VALUES (fk_UserSender, fk_ToUser, fk_Report, MessageReason, humanMessage);
+    INSERT INTO UserMessage (fk_UserSender, fk_ToUser, fk_Report, MessageReason, HumanMessage, IsPriority, SentDate)
+    VALUES (fk_UserSender, fk_ToUser, fk_Report, MessageReason, humanMessage, IFNULL(isPriority, 0), IFNULL(MessageDateSent, NOW(3)));
 END$$
 
 -- ReportSync.UpdatedigitalMedia: a synced file's new title and description.

@@ -22,7 +22,7 @@ if [ "${1:-}" = "stop" ]; then stop; exit 0; fi
 
 # What a new machine lacks (Debian packages).
 need=""
-for p in mono-runtime mono-fastcgi-server4 nginx-light libmono-system-web4.0-cil libmono-system-web-services4.0-cil \
+for p in curl mono-runtime mono-fastcgi-server4 nginx-light libmono-system-web4.0-cil libmono-system-web-services4.0-cil \
          libmono-system-data4.0-cil libmono-system-drawing4.0-cil libmono-system-xml-linq4.0-cil \
          libmono-system-web-extensions4.0-cil mariadb-server; do
   dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
@@ -39,7 +39,8 @@ rm -rf "$site"; mkdir -p "$site/bin" "$site/Admin" "$run"
 copy_markup() {  # $1 = source folder, $2 = destination folder
   (cd "$1" && find . \( -path ./bin -o -path ./obj \) -prune -o -type f \
      \( -iname '*.aspx' -o -iname '*.ascx' -o -iname '*.master' -o -iname '*.asmx' -o -iname '*.ashx' \
-        -o -iname 'Global.asax' -o -iname 'web.config' -o -path './App_Themes/*' -o -iname '*.js' -o -iname '*.css' \) -print) |
+        -o -iname 'Global.asax' -o -iname 'web.config' -o -path './App_Themes/*' -o -iname '*.js' -o -iname '*.css' \
+        -o -iname '*.png' -o -iname '*.gif' -o -iname '*.jpg' \) -print) |
   while read -r f; do mkdir -p "$2/$(dirname "$f")"; cp "$1/$f" "$2/$f"; done
 }
 copy_markup 003_JalveZo/src "$site"

@@ -34,7 +34,8 @@
   <div>Time Ticket <zen:ZENMERELNewTimePicker ID="dtTimeTicket" runat="server" /></div>
   <div><input type="hidden" id="zipQueryType" runat="server" /></div>
   <div><input type="hidden" id="zipQueryValue" runat="server" /></div>
-  <div><asp:Label ID="lblCautions" runat="server" Text="Cautions" /> <zen:ZENMERELTextBox ID="txtNote" runat="server" /></div>
+  <div><asp:Label ID="lblCautions" runat="server" Text="Cautions" /></div>
+  <div>Note <zen:ZENMERELTextBox ID="txtNote" runat="server" /></div>
   <div><asp:Button ID="btnAddCaution" runat="server" Text="Add Caution" /></div>
   <div><asp:Button ID="btnDeleteCaution" runat="server" Text="Delete Caution" /></div>
   <div>Notes <asp:ListBox ID="lbNotes" runat="server" /></div>

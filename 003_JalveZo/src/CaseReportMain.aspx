@@ -2,6 +2,7 @@
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <%@ Register Assembly="ComponentArt.Web.UI" Namespace="ComponentArt.Web.UI" TagPrefix="ComponentArt" %>
 <%@ Register Assembly="RapidSpell.Web" Namespace="Com.Keyoti.RapidSpell" TagPrefix="RapidSpellWeb" %>
+<%@ Register TagPrefix="uc" TagName="AutoTypeTextBoxIncidentTypes" Src="~/AutoTypeTextBoxIncidentTypes.ascx" %>
 <%@ Register TagPrefix="uc" TagName="AutoTypeTextBoxLocation" Src="~/AutoTypeTextBoxLocation.ascx" %>
 <asp:Content ContentPlaceHolderID="ContentPlaceHolder1" runat="server">
   <div><asp:Label ID="lblCaseNumber2" runat="server" Text="Case Number2" /> <zen:ZENMERELTextBox ID="tbCaseNumber1" runat="server" /></div>
@@ -14,7 +15,8 @@
   <div><asp:Label ID="lblIncidentOccuredBetween" runat="server" Text="Incident Occured Between" /></div>
   <div><asp:Label ID="lbldtIOBat" runat="server" Text="Lbldt IOBat" /></div>
   <div><asp:Label ID="lblIOBAnd" runat="server" Text="IOBAnd" /></div>
-  <div><asp:Label ID="lblIOEat" runat="server" Text="IOEat" /> <zen:ZENMERELDatePicker ID="dtID" runat="server" /></div>
+  <div><asp:Label ID="lblIOEat" runat="server" Text="IOEat" /></div>
+  <div>ID <zen:ZENMERELDatePicker ID="dtID" runat="server" /></div>
   <div>Tm ID <zen:ZENMERELNewTimePicker ID="tmID" runat="server" /></div>
   <div>IOB <zen:ZENMERELDatePicker ID="dtIOB" runat="server" /></div>
   <div>Tm IOB <zen:ZENMERELNewTimePicker ID="tmIOB" runat="server" /></div>
@@ -75,6 +77,100 @@
   <div>Street Type Secondary <zen:ZENMERELDropDown ID="ddStreetTypeSecondary" runat="server" TableName="StreetTypeSecondary" /></div>
   <table><tr><td id="Td9" runat="server"></td></tr></table>
   <div>Apt Suite Secondary <zen:ZENMERELTextBox ID="tbAptSuiteSecondary" runat="server" /></div>
+  <asp:Repeater ID="HateCrimeRepeater" runat="server">
+    <ItemTemplate><div></div></ItemTemplate>
+  </asp:Repeater>
+  <asp:Repeater ID="IncidentCostRepeater" runat="server">
+    <ItemTemplate><div></div></ItemTemplate>
+  </asp:Repeater>
+  <asp:Repeater ID="IncidentRepeater" runat="server">
+    <ItemTemplate><div></div></ItemTemplate>
+  </asp:Repeater>
+  <div><uc:AutoTypeTextBoxIncidentTypes ID="IncidentTypes1" runat="server" /></div>
+  <asp:Repeater ID="InjuredRepeater" runat="server">
+    <ItemTemplate><div></div></ItemTemplate>
+  </asp:Repeater>
+  <asp:Repeater ID="OfficerWitnessRepeater" runat="server">
+    <ItemTemplate><div></div></ItemTemplate>
+  </asp:Repeater>
+  <div>Text Box1 <asp:TextBox ID="TextBox1" runat="server" /></div>
+  <div><zen:ZENMERELCheckbox ID="cbAccidentAreaWasWellLit" runat="server" Text="Accident Area Was Well Lit" /></div>
+  <div><asp:CheckBox ID="cbAlarm" runat="server" Text="Alarm" /></div>
+  <div><zen:ZENMERELCheckbox ID="cbAttempted" runat="server" Text="Attempted" /></div>
+  <div><asp:CheckBox ID="cbDamage" runat="server" Text="Damage" /></div>
+  <div><zen:ZENMERELCheckbox ID="cbDomesticViolence" runat="server" Text="Domestic Violence" /></div>
+  <div><asp:CheckBox ID="cbFalseAlarm" runat="server" Text="False Alarm" /></div>
+  <div><asp:CheckBox ID="cbFire" runat="server" Text="Fire" /></div>
+  <div><zen:ZENMERELCheckbox ID="cbHateCrimeRelated" runat="server" Text="Hate Crime Related" /></div>
+  <div><asp:CheckBox ID="cbInjury" runat="server" Text="Injury" /></div>
+  <div><zen:ZENMERELCheckbox ID="cbIsConfidential" runat="server" Text="Is Confidential" /></div>
+  <div><zen:ZENMERELCheckbox ID="cbIsJuvenileRelated" runat="server" Text="Is Juvenile Related" /></div>
+  <div><asp:CheckBox ID="cbTheft" runat="server" Text="Theft" /></div>
+  <div>Alarm Started By <zen:ZENMERELDropDown ID="ddAlarmStartedBy" runat="server" TableName="AlarmStartedBy" /></div>
+  <div>Alarm Type <zen:ZENMERELDropDown ID="ddAlarmType" runat="server" TableName="AlarmType" /></div>
+  <div>Apprehended By <zen:ZENMERELDropDown ID="ddApprehendedBy" runat="server" TableName="ApprehendedBy" /></div>
+  <div>Disposition <zen:ZENMERELDropDown ID="ddDisposition" runat="server" TableName="Disposition" /></div>
+  <div>Exceptionally Cleared Type <zen:ZENMERELDropDown ID="ddExceptionallyClearedType" runat="server" TableName="ExceptionallyClearedType" /></div>
+  <div>Hate Crime Incidents <zen:ZENMERELDropDown ID="ddHateCrimeIncidents" runat="server" TableName="HateCrimeIncidents" /></div>
+  <div>Incident Cost <zen:ZENMERELDropDown ID="ddIncidentCost" runat="server" TableName="IncidentCostItem" /></div>
+  <div>Key Holders IDType <zen:ZENMERELDropDown ID="ddKeyHoldersIDType" runat="server" TableName="KeyHoldersIDType" /></div>
+  <div>Keyholder <zen:ZENMERELDropDown ID="ddKeyholder" runat="server" TableName="Keyholder" /></div>
+  <div>Lighting <zen:ZENMERELDropDown ID="ddLighting" runat="server" TableName="Lighting" /></div>
+  <div>Manager Notified <zen:ZENMERELDropDown ID="ddManagerNotified" runat="server" TableName="ManagerNotified" /></div>
+  <div>Manager On Duty <zen:ZENMERELDropDown ID="ddManagerOnDuty" runat="server" TableName="ManagerOnDuty" /></div>
+  <div>Offender <zen:ZENMERELDropDown ID="ddOffender" runat="server" TableName="Offender" /></div>
+  <div>Offender Involved <zen:ZENMERELDropDown ID="ddOffenderInvolved" runat="server" TableName="OffenderInvolved" /></div>
+  <div>Officer Giving First Aid <zen:ZENMERELDropDown ID="ddOfficerGivingFirstAid" runat="server" TableName="FirstAidOfficer" /></div>
+  <div>Officer Witness <zen:ZENMERELDropDown ID="ddOfficerWitness" runat="server" TableName="OfficerWitness" /></div>
+  <div>Sceneof Accident Examined By <zen:ZENMERELDropDown ID="ddSceneofAccidentExaminedBy" runat="server" TableName="SceneOfficer" /></div>
+  <div>Subjects Name <zen:ZENMERELDropDown ID="ddSubjectsName" runat="server" TableName="Subject" /></div>
+  <div>Surface Type <zen:ZENMERELDropDown ID="ddSurfaceType" runat="server" TableName="SurfaceType" /></div>
+  <div>UCRDisposition <zen:ZENMERELDropDown ID="ddUCRDisposition" runat="server" TableName="UCRDisposition" /></div>
+  <div>UCRRelated Code <zen:ZENMERELDropDown ID="ddUCRRelatedCode" runat="server" TableName="UCRRelatedCode" /></div>
+  <div>User List <zen:ZENMERELDropDown ID="ddUserList" runat="server" TableName="UserList" /></div>
+  <div>Weather <zen:ZENMERELDropDown ID="ddWeather" runat="server" TableName="Weather" /></div>
+  <div>Who Was Injured <zen:ZENMERELDropDown ID="ddWhoWasInjured" runat="server" TableName="WhoWasInjured" /></div>
+  <div>Arrived <zen:ZENMERELDatePicker ID="dpArrived" runat="server" /></div>
+  <div>Key Holder Arrived <zen:ZENMERELDatePicker ID="dpKeyHolderArrived" runat="server" /></div>
+  <div>Key Holder Dep Time <zen:ZENMERELDatePicker ID="dpKeyHolderDepTime" runat="server" /></div>
+  <div>App <zen:ZENMERELDatePicker ID="dtApp" runat="server" /></div>
+  <div>Conc <zen:ZENMERELDatePicker ID="dtConc" runat="server" /></div>
+  <div>FO <zen:ZENMERELDatePicker ID="dtFO" runat="server" /></div>
+  <div><input type="hidden" id="hdnXML" runat="server" /></div>
+  <div><asp:Label ID="personmoneylbl" runat="server" /></div>
+  <div><asp:Panel ID="pnlTheftcb" runat="server" /></div>
+  <div><asp:Label ID="stolenmoneylbl" runat="server" /></div>
+  <div>Accident Scene Was Not Examined <zen:ZENMERELTextBox ID="tbAccidentSceneWasNotExamined" runat="server" /></div>
+  <div>Alarm Trigger <zen:ZENMERELTextBox ID="tbAlarmTrigger" runat="server" /></div>
+  <div>Amount Moneyon Person <zen:ZENMERELTextBox ID="tbAmountMoneyonPerson" runat="server" /></div>
+  <div>Apprehension <zen:ZENMERELTextBox ID="tbApprehension" runat="server" /></div>
+  <div>Case Number <zen:ZENMERELTextBox ID="tbCaseNumber" runat="server" /></div>
+  <div>Concealment <zen:ZENMERELTextBox ID="tbConcealment" runat="server" /></div>
+  <div>Contributing Factors <zen:ZENMERELTextBox ID="tbContributingFactors" runat="server" /></div>
+  <div>Explain Why Not Well Lit <zen:ZENMERELTextBox ID="tbExplainWhyNotWellLit" runat="server" /></div>
+  <div>First Aid Rendered <zen:ZENMERELTextBox ID="tbFirstAidRendered" runat="server" /></div>
+  <div>First Observed Time <zen:ZENMERELTextBox ID="tbFirstObservedTime" runat="server" /></div>
+  <div>Foreign Materials <zen:ZENMERELTextBox ID="tbForeignMaterials" runat="server" /></div>
+  <div>IDNumber <zen:ZENMERELTextBox ID="tbIDNumber" runat="server" /></div>
+  <div>Incident Cost <zen:ZENMERELTextBox ID="tbIncidentCost" runat="server" /></div>
+  <div>Locationof Alarm <zen:ZENMERELTextBox ID="tbLocationofAlarm" runat="server" /></div>
+  <div>Locationof Injury <zen:ZENMERELTextBox ID="tbLocationofInjury" runat="server" /></div>
+  <div>Other Officers <zen:ZENMERELTextBox ID="tbOtherOfficers" runat="server" /></div>
+  <div>Police Case Number <zen:ZENMERELTextBox ID="tbPoliceCaseNumber" runat="server" /></div>
+  <div>Surface Condition <zen:ZENMERELTextBox ID="tbSurfaceCondition" runat="server" /></div>
+  <div>Surface Damage <zen:ZENMERELTextBox ID="tbSurfaceDamage" runat="server" /></div>
+  <div>Temperature <zen:ZENMERELTextBox ID="tbTemperature" runat="server" /></div>
+  <div>Whatwas Stolen <zen:ZENMERELTextBox ID="tbWhatwasStolen" runat="server" /></div>
+  <div>Time Arrived <zen:ZENMERELNewTimePicker ID="timeArrived" runat="server" /></div>
+  <div>Time Dispatched <zen:ZENMERELNewTimePicker ID="timeDispatched" runat="server" /></div>
+  <div>Tm App <zen:ZENMERELNewTimePicker ID="tmApp" runat="server" /></div>
+  <div>Tm Conc <zen:ZENMERELNewTimePicker ID="tmConc" runat="server" /></div>
+  <div>Tm FO <zen:ZENMERELNewTimePicker ID="tmFO" runat="server" /></div>
+  <div>Tm Key Ar <zen:ZENMERELNewTimePicker ID="tmKeyAr" runat="server" /></div>
+  <div>Tm Key Dep <zen:ZENMERELNewTimePicker ID="tmKeyDep" runat="server" /></div>
+  <div>Tm Off Ar <zen:ZENMERELNewTimePicker ID="tmOffAr" runat="server" /></div>
+  <div>Tm Off In <zen:ZENMERELNewTimePicker ID="tmOffIn" runat="server" /></div>
+  <div>Tm Off Out <zen:ZENMERELNewTimePicker ID="tmOffOut" runat="server" /></div>
   <div><zen:ZENMERELCheckbox ID="cbRetailTheft" runat="server" Text="Retail Theft" /></div>
   <div>Stolen Items Value <zen:ZENMERELTextBox ID="tbStolenItemsValue" runat="server" /></div>
   <div><asp:Panel ID="pnlDamage" runat="server" /></div>
@@ -92,9 +188,11 @@
   <div><asp:Panel ID="pnlFireMain" runat="server" /></div>
   <div><asp:HyperLink ID="HyperLink3" runat="server" Text="Hyper Link3" /></div>
   <div><asp:Label ID="lblDeptArrived" runat="server" Text="Dept Arrived" /> <zen:ZENMERELDatePicker ID="dpDeptArrived" runat="server" /></div>
-  <div><asp:Label ID="lblDeptArrivedat" runat="server" Text="Dept Arrivedat" /> <zen:ZENMERELNewTimePicker ID="tmFDArr" runat="server" /></div>
+  <div><asp:Label ID="lblDeptArrivedat" runat="server" Text="Dept Arrivedat" /></div>
+  <div>Tm FDArr <zen:ZENMERELNewTimePicker ID="tmFDArr" runat="server" /></div>
   <div><asp:Label ID="lblFireControlled" runat="server" Text="Fire Controlled" /> <zen:ZENMERELDatePicker ID="dpFireControlled" runat="server" /></div>
-  <div><asp:Label ID="lblFireControledat" runat="server" Text="Fire Controledat" /> <zen:ZENMERELNewTimePicker ID="tmFDCont" runat="server" /></div>
+  <div><asp:Label ID="lblFireControledat" runat="server" Text="Fire Controledat" /></div>
+  <div>Tm FDCont <zen:ZENMERELNewTimePicker ID="tmFDCont" runat="server" /></div>
   <div><asp:Label ID="lblStructureType" runat="server" Text="Structure Type" /> <zen:ZENMERELDropDown ID="ddStructureType" runat="server" TableName="StructureType" /></div>
   <div><asp:CheckBox ID="cbIsOnCampus" runat="server" Text="Is On Campus" /></div>
   <div><asp:Label ID="lblIgnitionLocation" runat="server" Text="Ignition Location" /> <zen:ZENMERELTextBox ID="tbIgnitionLocation" runat="server" /></div>
@@ -121,7 +219,8 @@
   <div><asp:Label ID="lblWasanyoneInjured" runat="server" Text="Wasanyone Injured" /> <zen:ZENMERELDropDown ID="ddWasAnyoneInjured" runat="server" TableName="WasAnyoneInjured" /></div>
   <table><tr id="trRequiresTreatment" runat="server"><td></td></tr></table>
   <div><asp:Label ID="lblRequiresTreatment" runat="server" Text="Requires Treatment" /> <zen:ZENMERELTextBox ID="tbRequiresTreatment" runat="server" /></div>
-  <div><asp:Label ID="lblItemsthatweredamaged" runat="server" Text="Itemsthatweredamaged" /> <zen:ZENMERELTextBox ID="tbItemsthatwereDamaged" runat="server" /></div>
+  <div><asp:Label ID="lblItemsthatweredamaged" runat="server" Text="Itemsthatweredamaged" /></div>
+  <div>Itemsthatwere Damaged <zen:ZENMERELTextBox ID="tbItemsthatwereDamaged" runat="server" /></div>
   <div>Death Related To Fire <zen:ZENMERELDropDown ID="ddDeathRelatedToFire" runat="server" TableName="DeathRelatedToFire" /></div>
   <table><tr id="trNoOfDeaths" runat="server"><td></td></tr></table>
   <div>Tbno Of Deaths <zen:ZENMERELTextBox ID="tbnoOfDeaths" runat="server" /></div>

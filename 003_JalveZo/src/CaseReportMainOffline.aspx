@@ -9,7 +9,7 @@
   <div>Text Box1 <asp:TextBox ID="TextBox1" runat="server" /></div>
   <div><asp:Label ID="lblCostDepatment" runat="server" Text="Cost Depatment" /></div>
   <div><asp:Label ID="lblIncidentCostItem" runat="server" Text="Incident Cost Item" /></div>
-  <div><asp:Label ID="lblIncidentCost" runat="server" Text="Incident Cost" /> <zen:ZENMERELDropDownOffline ID="ddIncidentCost" runat="server" TableName="IncidentCost" /></div>
+  <div><asp:Label ID="lblIncidentCost" runat="server" Text="Incident Cost" /> <zen:ZENMERELDropDownOffline ID="ddIncidentCost" runat="server" TableName="IncidentCostItem" /></div>
   <div>Incident Cost <zen:ZENMERELTextBox ID="tbIncidentCost" runat="server" /></div>
   <div><asp:Button ID="btnAddCostItem" runat="server" Text="Add Cost Item" /></div>
   <div><asp:Label ID="lblUCR" runat="server" Text="UCR" /></div>
@@ -97,7 +97,7 @@
   <div id="DivFirePrevented" runat="server"></div>
   <div><asp:Label ID="lblHow" runat="server" Text="How" /> <zen:ZENMERELTextBox ID="tbHow" runat="server" /></div>
   <div><asp:Panel ID="pnlInjury" runat="server" /></div>
-  <div><ComponentArt:TabStrip ID="TabStrip3" runat="server"><Tabs></Tabs></ComponentArt:TabStrip></div>
+  <div><ComponentArt:TabStrip ID="TabStrip3" runat="server"><Tabs><ComponentArt:TabStripTab Text="Report" /><ComponentArt:TabStripTab Text="Supplements" /></Tabs></ComponentArt:TabStrip></div>
   <div><asp:Panel ID="pnlInjuredPerson" runat="server" /></div>
   <div><a id="hlnkAddNew" runat="server">Hlnk Add New</a></div>
   <div><asp:Label ID="lblWhoWasInjured" runat="server" Text="Who Was Injured" /> <zen:ZENMERELDropDownOffline ID="ddWhoWasInjured" runat="server" /></div>

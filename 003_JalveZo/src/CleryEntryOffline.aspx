@@ -4,8 +4,9 @@
   <div><input type="hidden" id="hdnXML" runat="server" /></div>
   <div><asp:Label ID="lblRecorder" runat="server" Text="Recorder" /></div>
   <div><asp:Label ID="lblCleryReviewer" runat="server" Text="Clery Reviewer" /></div>
-  <div><asp:Label ID="lblCaseNumber" runat="server" Text="Case Number" /> <asp:RadioButtonList ID="rdoCleryNeeded" runat="server" /></div>
-  <div><asp:RequiredFieldValidator ID="reqCleryYesNo" runat="server" ControlToValidate="FIXME" ErrorMessage="Required" /></div>
+  <div><asp:Label ID="lblCaseNumber" runat="server" Text="Case Number" /></div>
+  <div>Clery report needed <asp:RadioButtonList ID="rdoCleryNeeded" runat="server" RepeatDirection="Horizontal"><asp:ListItem Value="1">Yes</asp:ListItem><asp:ListItem Value="0">No</asp:ListItem></asp:RadioButtonList></div>
+  <div><asp:RequiredFieldValidator ID="reqCleryYesNo" runat="server" ControlToValidate="rdoCleryNeeded" ErrorMessage="Required" /></div>
   <div><asp:Panel ID="pnlCleryInfo" runat="server" /></div>
   <div><asp:Label ID="lblHeader" runat="server" Text="Header" /></div>
   <div><asp:Label ID="lblLocationType" runat="server" Text="Location Type" /> <zen:ZENMERELDropDownOffline ID="ddLocationType" runat="server" TableName="LocationType" /></div>

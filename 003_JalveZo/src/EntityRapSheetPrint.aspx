@@ -19,7 +19,7 @@
   <div><asp:Label ID="Label1" runat="server" /></div>
   <div><zen:ZENMERELCheckbox ID="ZENMERELCheckbox1" runat="server" Text="ZENMERELCheckbox1" /></div>
   <div><zen:ZENMERELCheckbox ID="ZENMERELCheckbox2" runat="server" Text="ZENMERELCheckbox2" /></div>
-  <div>Radio Button List1 <asp:RadioButtonList ID="RadioButtonList1" runat="server" /></div>
+  <div>Radio Button List1 <asp:RadioButtonList ID="RadioButtonList1" runat="server" RepeatDirection="Horizontal"><asp:ListItem Value="pdf" Selected="True">PDF</asp:ListItem><asp:ListItem Value="html">HTML</asp:ListItem><asp:ListItem Value="screen">Screen</asp:ListItem></asp:RadioButtonList></div>
   <div><asp:Button ID="btnPrint" runat="server" Text="Print" /></div>
   <div><asp:Image ID="Image4" runat="server" /></div>
   <div><asp:Image ID="Image6" runat="server" /></div>

@@ -236,7 +236,8 @@
   <div>Phone Type <zen:ZENMERELDropDown ID="ddlPhoneType" runat="server" TableName="PhoneType" /></div>
   <div><asp:Button ID="btnAddPhone" runat="server" Text="Add Phone" /></div>
   <asp:Repeater ID="PhoneRepeater" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div>
+      <asp:Button runat="server" Text="Delete" OnClientClick="return false;" /> <%# DataBinder.Eval(Container.DataItem, "[1]") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Label ID="lblEmail" runat="server" Text="Email" /> <zen:ZENMERELTextBox ID="txtEmail" runat="server" /></div>
   <div><asp:Label ID="lblDescription1" runat="server" Text="Description1" /></div>
@@ -285,7 +286,7 @@
   <div><asp:Panel ID="pnlForceMain" runat="server" /></div>
   <div>AFirst Name <zen:ZENMERELTextBox ID="tbAFirstName" runat="server" /></div>
   <div>Contact Type <zen:ZENMERELDropDown ID="ddlContactType" runat="server" TableName="ContactType" /></div>
-  <div><ComponentArt:TabStrip ID="tabStripInjured" runat="server"><Tabs></Tabs></ComponentArt:TabStrip></div>
+  <div><ComponentArt:TabStrip ID="tabStripInjured" runat="server"><Tabs><ComponentArt:TabStripTab Text="Person" /><ComponentArt:TabStripTab Text="Injury" /></Tabs></ComponentArt:TabStrip></div>
   <div><asp:Label ID="lblAlias" runat="server" /></div>
   <div><asp:Label ID="lblOtherIDS" runat="server" /></div>
   <div><asp:Label ID="lblCautionPanel" runat="server" /></div>

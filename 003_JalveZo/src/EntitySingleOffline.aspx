@@ -46,8 +46,10 @@
   <div><asp:Label ID="lblArrestInformation" runat="server" Text="Arrest Information" /></div>
   <div><asp:Label ID="lblWasSubjectArrested" runat="server" Text="Was Subject Arrested" /> <zen:ZENMERELDropDownOffline ID="ddIsArrested" runat="server" TableName="IsArrested" /></div>
   <div><asp:Label ID="lblDateOfArrest" runat="server" Text="Date Of Arrest" /> <zen:ZENMERELDatePicker ID="dateArrest" runat="server" /></div>
-  <div><asp:Label ID="lblArresrat" runat="server" Text="Arresrat" /> <zen:ZENMERELNewTimePicker ID="timeArrest" runat="server" /></div>
-  <div><asp:Label ID="lblSubjectResisted" runat="server" Text="Subject Resisted" /> <zen:ZENMERELDropDownOffline ID="ddArrestResist" runat="server" TableName="ArrestResist" /></div>
+  <div><asp:Label ID="lblArresrat" runat="server" Text="Arresrat" /></div>
+  <div>Time Arrest <zen:ZENMERELNewTimePicker ID="timeArrest" runat="server" /></div>
+  <div><asp:Label ID="lblSubjectResisted" runat="server" Text="Subject Resisted" /></div>
+  <div>Arrest Resist <zen:ZENMERELDropDownOffline ID="ddArrestResist" runat="server" TableName="ArrestResist" /></div>
   <div><asp:Label ID="lblHandcuffsUsed" runat="server" Text="Handcuffs Used" /> <zen:ZENMERELDropDownOffline ID="ddArrestHandcuffs" runat="server" TableName="ArrestHandcuffs" /></div>
   <div><asp:Label ID="lblReasonForArrest" runat="server" Text="Reason For Arrest" /> <zen:ZENMERELTextBox ID="tbArrestReason" runat="server" /></div>
   <div><asp:Label ID="lblOffenderForceUsed" runat="server" Text="Offender Force Used" /></div>
@@ -60,7 +62,8 @@
   <div><asp:Label ID="lblForceComments" runat="server" Text="Force Comments" /> <zen:ZENMERELTextBox ID="tbForceComments" runat="server" /></div>
   <div><asp:Panel ID="pnlTrespassInfo" runat="server" /></div>
   <div><asp:Label ID="lblTrespasserInformation" runat="server" Text="Trespasser Information" /></div>
-  <div><asp:Label ID="lblTrespassExpiresDate" runat="server" Text="Trespass Expires Date" /> <zen:ZENMERELDatePicker ID="dtTresExp" runat="server" /></div>
+  <div><asp:Label ID="lblTrespassExpiresDate" runat="server" Text="Trespass Expires Date" /></div>
+  <div>Tres Exp <zen:ZENMERELDatePicker ID="dtTresExp" runat="server" /></div>
   <div><asp:Button ID="btnPrintTres" runat="server" Text="Print Tres" /></div>
   <div>Ddtrespass Quick Date <asp:DropDownList ID="ddtrespassQuickDate" runat="server" /></div>
   <div><asp:CheckBox ID="chkQuickDate" runat="server" Text="Quick Date" /></div>
@@ -70,20 +73,26 @@
   <div><asp:Label ID="lblPrimaryPoliceOfficer" runat="server" Text="Primary Police Officer" /> <zen:ZENMERELTextBox ID="tbPoliceOfficer" runat="server" /></div>
   <div><asp:Label ID="lblReasonForBarring" runat="server" Text="Reason For Barring" /></div>
   <div><uc:AutoTypeTextboxOffline ID="ddtReason" runat="server" /></div>
-  <div><asp:Label ID="lblAdditionalComments" runat="server" Text="Additional Comments" /> <zen:ZENMERELTextBox ID="tbTresCond" runat="server" /></div>
+  <div><asp:Label ID="lblAdditionalComments" runat="server" Text="Additional Comments" /></div>
+  <div>Tres Cond <zen:ZENMERELTextBox ID="tbTresCond" runat="server" /></div>
   <div><asp:Label ID="lblRestrainingInformation" runat="server" Text="Restraining Information" /></div>
-  <div><asp:Label ID="lblRestrainingOrderIssued" runat="server" Text="Restraining Order Issued" /> <zen:ZENMERELDropDownOffline ID="ddHasRestrain" runat="server" TableName="HasRestrain" /></div>
-  <div><asp:Label ID="lblIssuingCourt" runat="server" Text="Issuing Court" /> <zen:ZENMERELTextBox ID="tbIssueCrt" runat="server" /></div>
-  <div><asp:Label ID="lblRestrainingOrder" runat="server" Text="Restraining Order" /> <zen:ZENMERELTextBox ID="tbRestrainNum" runat="server" /></div>
+  <div><asp:Label ID="lblRestrainingOrderIssued" runat="server" Text="Restraining Order Issued" /></div>
+  <div>Has Restrain <zen:ZENMERELDropDownOffline ID="ddHasRestrain" runat="server" TableName="HasRestrain" /></div>
+  <div><asp:Label ID="lblIssuingCourt" runat="server" Text="Issuing Court" /></div>
+  <div>Issue Crt <zen:ZENMERELTextBox ID="tbIssueCrt" runat="server" /></div>
+  <div><asp:Label ID="lblRestrainingOrder" runat="server" Text="Restraining Order" /></div>
+  <div>Restrain Num <zen:ZENMERELTextBox ID="tbRestrainNum" runat="server" /></div>
   <div><asp:Label ID="lblDateRestrainExpires" runat="server" Text="Date Restrain Expires" /> <zen:ZENMERELDatePicker ID="dtRestrainExp" runat="server" /></div>
-  <div><asp:Label ID="lblConditionsOfRestrainingOrder" runat="server" Text="Conditions Of Restraining Order" /> <zen:ZENMERELTextBox ID="tbResCond" runat="server" /></div>
+  <div><asp:Label ID="lblConditionsOfRestrainingOrder" runat="server" Text="Conditions Of Restraining Order" /></div>
+  <div>Res Cond <zen:ZENMERELTextBox ID="tbResCond" runat="server" /></div>
   <div><asp:Label ID="lblVictim" runat="server" Text="Victim" /> <zen:ZENMERELDropDownOffline ID="ddResVictim" runat="server" TableName="ResVictim" /></div>
   <div><asp:Panel ID="AgencyRepPanel" runat="server" /></div>
   <div><asp:Label ID="lblAName" runat="server" Text="AName" /></div>
   <div><asp:Label ID="lblFirst" runat="server" Text="First" /></div>
   <div><asp:Label ID="lblMiddle" runat="server" Text="Middle" /></div>
   <div><asp:Label ID="lblLast" runat="server" Text="Last" /></div>
-  <div><asp:Label ID="lblAName1" runat="server" Text="AName1" /> <zen:ZENMERELTextBox ID="tbAFirstName" runat="server" /></div>
+  <div><asp:Label ID="lblAName1" runat="server" Text="AName1" /></div>
+  <div>AFirst Name <zen:ZENMERELTextBox ID="tbAFirstName" runat="server" /></div>
   <div>AMiddle Name <zen:ZENMERELTextBox ID="tbAMiddleName" runat="server" /></div>
   <div>ALast Name <zen:ZENMERELTextBox ID="tbALastName" runat="server" /></div>
   <div><asp:Label ID="lblTitle" runat="server" Text="Title" /> <zen:ZENMERELTextBox ID="tbAgencyTitle" runat="server" /></div>
@@ -94,7 +103,8 @@
   <div><input type="hidden" id="entityChangeType" runat="server" /></div>
   <div><input type="hidden" id="zipQueryType" runat="server" /></div>
   <div><input type="hidden" id="zipQueryValue" runat="server" /></div>
-  <div><asp:Label ID="lblEyecolor" runat="server" Text="Eyecolor" /> <zen:ZENMERELDropDownOffline ID="ddlGender" runat="server" TableName="Gender" /></div>
+  <div><asp:Label ID="lblEyecolor" runat="server" Text="Eyecolor" /></div>
+  <div>Gender <zen:ZENMERELDropDownOffline ID="ddlGender" runat="server" TableName="Gender" /></div>
   <div>Race <zen:ZENMERELDropDownOffline ID="ddlRace" runat="server" TableName="Race" /></div>
   <div>Height <zen:ZENMERELTextBox ID="tbHeight" runat="server" /></div>
   <div>Weight <zen:ZENMERELTextBox ID="tbWeight" runat="server" /></div>
@@ -120,7 +130,8 @@
   <div><asp:Label ID="lblCautionPanel" runat="server" Text="Caution Panel" /></div>
   <div><asp:Panel ID="CautionsInputPanel" runat="server" /></div>
   <div><asp:Label ID="lblCautionType" runat="server" Text="Caution Type" /> <zen:ZENMERELDropDownOffline ID="ddlCautionType" runat="server" TableName="CautionType" /></div>
-  <div><asp:Label ID="lblNote" runat="server" Text="Note" /> <zen:ZENMERELTextBox ID="tbCaution" runat="server" /></div>
+  <div><asp:Label ID="lblNote" runat="server" Text="Note" /></div>
+  <div>Caution <zen:ZENMERELTextBox ID="tbCaution" runat="server" /></div>
   <div><input type="button" id="btnAddCaution" runat="server" value="Add Caution" /></div>
   <div><asp:Panel ID="AliasPanel" runat="server" /></div>
   <div><asp:Label ID="lblAlias" runat="server" Text="Alias" /></div>
@@ -142,7 +153,8 @@
   <div><asp:Label ID="lblBDirection" runat="server" Text="BDirection" /></div>
   <div><asp:Label ID="lblBStreetName" runat="server" Text="BStreet Name" /></div>
   <div><asp:Label ID="lblBStreetType" runat="server" Text="BStreet Type" /></div>
-  <div><asp:Label ID="lblBAptSte" runat="server" Text="BApt Ste" /> <zen:ZENMERELTextBox ID="tbBStreetNumber" runat="server" /></div>
+  <div><asp:Label ID="lblBAptSte" runat="server" Text="BApt Ste" /></div>
+  <div>BStreet Number <zen:ZENMERELTextBox ID="tbBStreetNumber" runat="server" /></div>
   <div>BStreet Direction <zen:ZENMERELDropDownOffline ID="ddlBStreetDirection" runat="server" TableName="BStreetDirection" /></div>
   <div>BStreet Name <zen:ZENMERELTextBox ID="tbBStreetName" runat="server" /></div>
   <div>BStreet Type <zen:ZENMERELDropDownOffline ID="ddlBStreetType" runat="server" TableName="BStreetType" /></div>
@@ -150,10 +162,12 @@
   <div><asp:Label ID="lblBCity" runat="server" Text="BCity" /></div>
   <div><asp:Label ID="lblBState" runat="server" Text="BState" /></div>
   <div><asp:Label ID="lblBZipCode" runat="server" Text="BZip Code" /></div>
-  <div><asp:Label ID="lblBAddressType" runat="server" Text="BAddress Type" /> <zen:ZENMERELTextBox ID="tbBCity" runat="server" /></div>
+  <div><asp:Label ID="lblBAddressType" runat="server" Text="BAddress Type" /></div>
+  <div>BCity <zen:ZENMERELTextBox ID="tbBCity" runat="server" /></div>
   <div>BState <zen:ZENMERELTextBox ID="tbBState" runat="server" /></div>
   <div>BZip <zen:ZENMERELTextBox ID="tbBZip" runat="server" /></div>
-  <div><asp:Label ID="Label1B" runat="server" Text="Label1 B" /> <zen:ZENMERELDropDownOffline ID="ddlBAddressType" runat="server" TableName="BAddressType" /></div>
+  <div><asp:Label ID="Label1B" runat="server" Text="Label1 B" /></div>
+  <div>BAddress Type <zen:ZENMERELDropDownOffline ID="ddlBAddressType" runat="server" TableName="BAddressType" /></div>
   <div><asp:CheckBox ID="chkBHasCaution" runat="server" Text="BHas Caution" /></div>
   <div><input type="hidden" id="hdnXML" runat="server" /></div>
   <div><asp:Label ID="lbl_EntityName" runat="server" Text="Entity Name" /></div>
@@ -177,7 +191,8 @@
   <div><asp:Label ID="lblMiddleName" runat="server" Text="Middle Name" /></div>
   <div><asp:Label ID="lblLastName" runat="server" Text="Last Name" /></div>
   <div><asp:Label ID="lblDOB" runat="server" Text="DOB" /></div>
-  <div><asp:Label ID="lblAge" runat="server" Text="Age" /> <zen:ZENMERELTextBox ID="tbFirstName" runat="server" /></div>
+  <div><asp:Label ID="lblAge" runat="server" Text="Age" /></div>
+  <div>First Name <zen:ZENMERELTextBox ID="tbFirstName" runat="server" /></div>
   <div>Middle Name <zen:ZENMERELTextBox ID="tbMiddleName" runat="server" /></div>
   <div>Last Name <zen:ZENMERELTextBox ID="tbLastName" runat="server" /></div>
   <div>Date DOB <zen:ZENMERELDatePicker ID="dateDOB" runat="server" /></div>
@@ -187,7 +202,8 @@
   <div><asp:Label ID="lblStreetDirection" runat="server" Text="Street Direction" /></div>
   <div><asp:Label ID="lblStreetName" runat="server" Text="Street Name" /></div>
   <div><asp:Label ID="lblStreetType" runat="server" Text="Street Type" /></div>
-  <div><asp:Label ID="lblAptSte" runat="server" Text="Apt Ste" /> <zen:ZENMERELTextBox ID="tbStreetNumber" runat="server" /></div>
+  <div><asp:Label ID="lblAptSte" runat="server" Text="Apt Ste" /></div>
+  <div>Street Number <zen:ZENMERELTextBox ID="tbStreetNumber" runat="server" /></div>
   <div>Street Direction <zen:ZENMERELDropDownOffline ID="ddlStreetDirection" runat="server" TableName="StreetDirection" /></div>
   <div>Street Name <zen:ZENMERELTextBox ID="tbStreetName" runat="server" /></div>
   <div>Street Type <zen:ZENMERELDropDownOffline ID="ddlStreetType" runat="server" TableName="StreetType" /></div>
@@ -195,10 +211,12 @@
   <div><asp:Label ID="lblCity" runat="server" Text="City" /></div>
   <div><asp:Label ID="lblState" runat="server" Text="State" /></div>
   <div><asp:Label ID="lblZip" runat="server" Text="Zip" /></div>
-  <div><asp:Label ID="lblAddressType" runat="server" Text="Address Type" /> <zen:ZENMERELTextBox ID="tbCity" runat="server" /></div>
+  <div><asp:Label ID="lblAddressType" runat="server" Text="Address Type" /></div>
+  <div>City <zen:ZENMERELTextBox ID="tbCity" runat="server" /></div>
   <div>State <zen:ZENMERELTextBox ID="tbState" runat="server" /></div>
   <div>Zip <zen:ZENMERELTextBox ID="tbZip" runat="server" /></div>
-  <div><asp:Label ID="zipCheck" runat="server" Text="Zip Check" /> <zen:ZENMERELDropDownOffline ID="ddlAddressType" runat="server" TableName="AddressType" /></div>
+  <div><asp:Label ID="zipCheck" runat="server" Text="Zip Check" /></div>
+  <div>Address Type <zen:ZENMERELDropDownOffline ID="ddlAddressType" runat="server" TableName="AddressType" /></div>
   <div><asp:CheckBox ID="chkHasCaution" runat="server" Text="Has Caution" /></div>
   <table><tr><td id="tdAddressCaution" runat="server"></td></tr></table>
   <div>Address Caution <zen:ZENMERELTextBox ID="tbAddressCaution" runat="server" /></div>
@@ -215,7 +233,8 @@
   <div><asp:Label ID="lblDriverLicense1" runat="server" Text="Driver License1" /></div>
   <div><asp:Label ID="lblDriversLicense" runat="server" Text="Drivers License" /></div>
   <div><asp:Label ID="lblDriversLicenseState" runat="server" Text="Drivers License State" /></div>
-  <div><asp:Label ID="lblSSNumber" runat="server" Text="SSNumber" /> <zen:ZENMERELTextBox ID="tbDriversLicense" runat="server" /></div>
+  <div><asp:Label ID="lblSSNumber" runat="server" Text="SSNumber" /></div>
+  <div>Drivers License <zen:ZENMERELTextBox ID="tbDriversLicense" runat="server" /></div>
   <div>Drivers License State <zen:ZENMERELTextBox ID="tbDriversLicenseState" runat="server" /></div>
   <div>SSNumber <zen:ZENMERELTextBox ID="tbSSNumber" runat="server" /></div>
   <div><asp:Label ID="lblDescription2" runat="server" Text="Description2" /></div>

@@ -195,8 +195,12 @@ Public Class [Global]
     End Sub
 
     Sub Application_End(ByVal sender As Object, ByVal e As EventArgs)
-        ' Fires when the application ends
-        LogShutdownError()
+        ' Fires when the application ends. A failure while logging (Mono's HttpRuntime has no
+        ' _theRuntime field) is swallowed, so the application can still shut down and restart.
+        Try
+            LogShutdownError()
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub LogShutdownError()

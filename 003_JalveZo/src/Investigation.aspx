@@ -8,7 +8,8 @@
 <form id="form1" runat="server">
   <div><asp:Label ID="Label3" runat="server" /></div>
   <div><asp:Label ID="lblUserText" runat="server" Text="User Text" /></div>
-  <div><asp:Label ID="lblMakeLead" runat="server" Text="Make Lead" /> <asp:ListBox ID="lbAvailInvestigators" runat="server" /></div>
+  <div><asp:Label ID="lblMakeLead" runat="server" Text="Make Lead" /></div>
+  <div>Avail Investigators <asp:ListBox ID="lbAvailInvestigators" runat="server" /></div>
   <div><asp:Button ID="BtnToInvestigation" runat="server" Text="Btn To Investigation" /></div>
   <div><asp:Button ID="btnRemoveInvestigators" runat="server" Text="Remove Investigators" /></div>
   <asp:DataList ID="dlInvestigators" runat="server">
@@ -56,7 +57,8 @@
   <div><asp:Button ID="BtnSearchUser" runat="server" Text="Btn Search User" /></div>
   <div><asp:Button ID="btnViewTasks" runat="server" Text="View Tasks" /></div>
   <div><asp:Panel ID="pnlResults" runat="server" /></div>
-  <div><asp:Label ID="lblSearchResult" runat="server" Text="Search Result" /> <asp:ListBox ID="lbTaskUsers" runat="server" /></div>
+  <div><asp:Label ID="lblSearchResult" runat="server" Text="Search Result" /></div>
+  <div>Task Users <asp:ListBox ID="lbTaskUsers" runat="server" /></div>
   <div><asp:Panel ID="pnlTaskInfo" runat="server" /></div>
   <div><asp:Label ID="lblTaskDueDate" runat="server" Text="Task Due Date" /> <zen:ZENMERELDatePicker ID="dpDueDate" runat="server" /></div>
 </form>

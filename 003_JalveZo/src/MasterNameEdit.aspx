@@ -17,7 +17,8 @@
   <div><asp:Label ID="lblFirstName" runat="server" Text="First Name" /></div>
   <div><asp:Label ID="lblMiddleName" runat="server" Text="Middle Name" /></div>
   <div><asp:Label ID="lblLastName" runat="server" Text="Last Name" /></div>
-  <div><asp:Label ID="lblDOB" runat="server" Text="DOB" /> <zen:ZENMERELTextBox ID="tbFirstName" runat="server" /></div>
+  <div><asp:Label ID="lblDOB" runat="server" Text="DOB" /></div>
+  <div>First Name <zen:ZENMERELTextBox ID="tbFirstName" runat="server" /></div>
   <div>Middle Name <zen:ZENMERELTextBox ID="tbMiddleName" runat="server" /></div>
   <div>Last Name <zen:ZENMERELTextBox ID="tbLastName" runat="server" /></div>
   <div>Date DOB <zen:ZENMERELDatePicker ID="dateDOB" runat="server" /></div>
@@ -30,7 +31,8 @@
   <div><asp:Label ID="lblStreetDirection" runat="server" Text="Street Direction" /></div>
   <div><asp:Label ID="lblStreetName" runat="server" Text="Street Name" /></div>
   <div><asp:Label ID="lblStreetType" runat="server" Text="Street Type" /></div>
-  <div><asp:Label ID="lblAptSte" runat="server" Text="Apt Ste" /> <zen:ZENMERELTextBox ID="tbStreetNumber" runat="server" /></div>
+  <div><asp:Label ID="lblAptSte" runat="server" Text="Apt Ste" /></div>
+  <div>Street Number <zen:ZENMERELTextBox ID="tbStreetNumber" runat="server" /></div>
   <div>Street Direction <zen:ZENMERELDropDown ID="ddlStreetDirection" runat="server" TableName="StreetDirection" /></div>
   <div>Street Name <zen:ZENMERELTextBox ID="tbStreetName" runat="server" /></div>
   <div>Street Type <zen:ZENMERELDropDown ID="ddlStreetType" runat="server" TableName="StreetType" /></div>
@@ -38,10 +40,12 @@
   <div><asp:Label ID="lblCity" runat="server" Text="City" /></div>
   <div><asp:Label ID="lblState" runat="server" Text="State" /></div>
   <div><asp:Label ID="lblZip" runat="server" Text="Zip" /></div>
-  <div><asp:Label ID="lblAddressType" runat="server" Text="Address Type" /> <zen:ZENMERELTextBox ID="tbCity" runat="server" /></div>
+  <div><asp:Label ID="lblAddressType" runat="server" Text="Address Type" /></div>
+  <div>City <zen:ZENMERELTextBox ID="tbCity" runat="server" /></div>
   <div>State <zen:ZENMERELTextBox ID="tbState" runat="server" /></div>
   <div>Zip <zen:ZENMERELTextBox ID="tbZip" runat="server" /></div>
-  <div><asp:Label ID="zipCheck" runat="server" Text="Zip Check" /> <zen:ZENMERELDropDown ID="ddlAddressType" runat="server" TableName="AddressType" /></div>
+  <div><asp:Label ID="zipCheck" runat="server" Text="Zip Check" /></div>
+  <div>Address Type <zen:ZENMERELDropDown ID="ddlAddressType" runat="server" TableName="AddressType" /></div>
   <div><asp:CheckBox ID="chkHasCaution" runat="server" Text="Has Caution" /></div>
   <table><tr><td id="tdAddressCaution" runat="server"></td></tr></table>
   <div>Address Caution <zen:ZENMERELTextBox ID="tbAddressCaution" runat="server" /></div>
@@ -70,7 +74,8 @@
   <div><asp:Label ID="lblDriverLicense1" runat="server" Text="Driver License1" /></div>
   <div><asp:Label ID="lblDriversLicense" runat="server" Text="Drivers License" /></div>
   <div><asp:Label ID="lblDriversLicenseState" runat="server" Text="Drivers License State" /></div>
-  <div><asp:Label ID="lblSSNumber" runat="server" Text="SSNumber" /> <zen:ZENMERELTextBox ID="tbDriversLicense" runat="server" /></div>
+  <div><asp:Label ID="lblSSNumber" runat="server" Text="SSNumber" /></div>
+  <div>Drivers License <zen:ZENMERELTextBox ID="tbDriversLicense" runat="server" /></div>
   <div>Drivers License State <zen:ZENMERELTextBox ID="tbDriversLicenseState" runat="server" /></div>
   <div>SSNumber <zen:ZENMERELTextBox ID="tbSSNumber" runat="server" /></div>
   <div><asp:Label ID="lblDescription2" runat="server" Text="Description2" /></div>
@@ -79,7 +84,8 @@
   <div><asp:Label ID="lblHeight" runat="server" Text="Height" /></div>
   <div><asp:Label ID="lblWeight" runat="server" Text="Weight" /></div>
   <div><asp:Label ID="lblHairColor" runat="server" Text="Hair Color" /></div>
-  <div><asp:Label ID="lblEyecolor" runat="server" Text="Eyecolor" /> <zen:ZENMERELDropDown ID="ddlGender" runat="server" TableName="Gender" /></div>
+  <div><asp:Label ID="lblEyecolor" runat="server" Text="Eyecolor" /></div>
+  <div>Gender <zen:ZENMERELDropDown ID="ddlGender" runat="server" TableName="Gender" /></div>
   <div>Race <zen:ZENMERELDropDown ID="ddlRace" runat="server" TableName="Race" /></div>
   <div>Height <zen:ZENMERELTextBox ID="tbHeight" runat="server" /></div>
   <div>Weight <zen:ZENMERELTextBox ID="tbWeight" runat="server" /></div>
@@ -100,7 +106,8 @@
   <div><asp:Label ID="lblDescription" runat="server" Text="Description" /> <zen:ZENMERELTextBox ID="tbFeatureDescription" runat="server" /></div>
   <div><asp:Button ID="btnAddFeature" runat="server" Text="Add Feature" /></div>
   <asp:Repeater ID="FeatureRepeater" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div>
+      <asp:Button runat="server" Text="Delete" OnClientClick="return false;" /> <%# DataBinder.Eval(Container.DataItem, "[1]") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Panel ID="AssociatesPanel" runat="server" /></div>
   <div><asp:Panel ID="AssociateInputPanel" runat="server" /></div>
@@ -108,15 +115,18 @@
   <div><asp:Label ID="lblAssociateName" runat="server" Text="Associate Name" /> <zen:ZENMERELTextBox ID="tbAssociateName" runat="server" /></div>
   <div><asp:Button ID="btnAddAssociate" runat="server" Text="Add Associate" /></div>
   <asp:Repeater ID="AssociateRepeater" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div>
+      <asp:Button runat="server" Text="Delete" OnClientClick="return false;" /> <%# DataBinder.Eval(Container.DataItem, "[1]") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Panel ID="CautionsPanel" runat="server" /></div>
   <div><asp:Panel ID="CautionsInputPanel" runat="server" /></div>
   <div><asp:Label ID="lblCautionType" runat="server" Text="Caution Type" /> <zen:ZENMERELDropDown ID="ddlCautionType" runat="server" TableName="CautionType" /></div>
-  <div><asp:Label ID="lblNote" runat="server" Text="Note" /> <zen:ZENMERELTextBox ID="tbCaution" runat="server" /></div>
+  <div><asp:Label ID="lblNote" runat="server" Text="Note" /></div>
+  <div>Caution <zen:ZENMERELTextBox ID="tbCaution" runat="server" /></div>
   <div><asp:Button ID="btnAddCaution" runat="server" Text="Add Caution" /></div>
   <asp:Repeater ID="CautionRepeater" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div>
+      <asp:Button runat="server" Text="Delete" OnClientClick="return false;" /> <%# DataBinder.Eval(Container.DataItem, "[1]") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Panel ID="AliasPanel" runat="server" /></div>
   <div><asp:Panel ID="AliasInputPanel" runat="server" /></div>
@@ -124,7 +134,8 @@
   <div><asp:Label ID="lblName" runat="server" Text="Name" /> <zen:ZENMERELTextBox ID="tbAliasName" runat="server" /></div>
   <div><asp:Button ID="btnAddAlias" runat="server" Text="Add Alias" /></div>
   <asp:Repeater ID="AliasRepeater" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div>
+      <asp:Button runat="server" Text="Delete" OnClientClick="return false;" /> <%# DataBinder.Eval(Container.DataItem, "[1]") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Panel ID="PanelOtherIDS" runat="server" /></div>
   <div><asp:Panel ID="OtherIDSInputPanel" runat="server" /></div>
@@ -132,7 +143,8 @@
   <div><asp:Label ID="lblOtherIDNumber" runat="server" Text="Other IDNumber" /> <zen:ZENMERELTextBox ID="tbOtherIDS" runat="server" /></div>
   <div><asp:Button ID="btnAddOtherIDS" runat="server" Text="Add Other IDS" /></div>
   <asp:Repeater ID="OtherIDSRepeater" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div>
+      <asp:Button runat="server" Text="Delete" OnClientClick="return false;" /> <%# DataBinder.Eval(Container.DataItem, "[1]") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Button ID="btnSave" runat="server" Text="Save" /></div>
   <div><asp:Button ID="btnCancel" runat="server" Text="Cancel" /></div>

@@ -342,7 +342,7 @@ Partial Public Class MasterNameEdit
     ''' the page. Init runs on every request, including postbacks, so each request gets its own
     ''' connection object.
     ''' </summary>
-    Private Sub Page_Init(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Page_Init(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Init
         ' Building the connection does not open it. Code that uses sqlConnection must open it
         ' before the first command and close it when done, or the pooled connection stays checked
         ' out until the object is collected.

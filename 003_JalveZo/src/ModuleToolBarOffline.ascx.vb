@@ -2,6 +2,7 @@ Imports Telerik.WebControls
 
 Partial Public Class ModuleToolBarOffline
     Inherits System.Web.UI.UserControl
+    Implements IPostBackEventHandler
 
 
     Public Event MenuSave()
@@ -30,6 +31,25 @@ Partial Public Class ModuleToolBarOffline
         Me.RadTabStrip1.Tabs(1).Visible = False
         Me.RadTabStrip1.Tabs(2).Visible = False
         Me.RadTabStrip1.Tabs(3).Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' The tabs call SaveModule(), DeleteModule() and PrintModule(): each posts back to this toolbar,
+    ''' which raises the matching menu event for the page.
+    ''' </summary>
+    Protected Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
+        Page.ClientScript.RegisterClientScriptBlock(GetType(ModuleToolBarOffline), "ModuleToolBar", _
+            "function SaveModule(){" & Page.ClientScript.GetPostBackEventReference(Me, "Save") & ";}" & _
+            "function DeleteModule(){if(confirm('Delete?')){" & Page.ClientScript.GetPostBackEventReference(Me, "Delete") & ";}}" & _
+            "function PrintModule(){" & Page.ClientScript.GetPostBackEventReference(Me, "Print") & ";}", True)
+    End Sub
+
+    Public Sub RaisePostBackEvent(ByVal eventArgument As String) Implements IPostBackEventHandler.RaisePostBackEvent
+        Select Case eventArgument
+            Case "Save" : RaiseEvent MenuSave()
+            Case "Delete" : RaiseEvent MenuDelete()
+            Case "Print" : RaiseEvent MenuPrint()
+        End Select
     End Sub
 
     Public Sub SetButtonVisibility(ByVal ButtonText As String, ByVal IsVisible As Boolean)

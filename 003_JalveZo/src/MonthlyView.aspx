@@ -6,12 +6,12 @@
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <div><asp:HiddenField ID="hdnGetSetCurrentDate" runat="server" /></div>
   <div><uc:ScheduleReportHeader ID="ctlReportHeader" runat="server" /></div>
-  <div><ComponentArt:TabStrip ID="Tabstrip1" runat="server"><Tabs></Tabs></ComponentArt:TabStrip></div>
+  <div><ComponentArt:TabStrip ID="Tabstrip1" runat="server" AutoPostBackOnSelect="true"><Tabs><ComponentArt:TabStripTab Text="Officers" /><ComponentArt:TabStripTab Text="Department" /><ComponentArt:TabStripTab Text="Overtime" /></Tabs></ComponentArt:TabStrip></div>
   <table><tr><td id="tdHeader" runat="server"></td></tr></table>
   <table><tr id="trMonthlyView" runat="server"><td></td></tr></table>
   <div><asp:Label ID="lblOfficerListLabel" runat="server" Text="Officer List Label" /> <zen:ZENMERELDropDown ID="ddlOfficer" runat="server" TableName="Officer" /></div>
   <div><rad:RadCalendar ID="RadCalendarOfficer" runat="server" /></div>
-  <div>Rdbtnlst Monthly <asp:RadioButtonList ID="rdbtnlstMonthly" runat="server" /></div>
+  <div>Rdbtnlst Monthly <asp:RadioButtonList ID="rdbtnlstMonthly" runat="server" RepeatDirection="Horizontal"><asp:ListItem Value="0" Selected="True">Schedule</asp:ListItem><asp:ListItem Value="1">Officer date type</asp:ListItem><asp:ListItem Value="2">Department date type</asp:ListItem><asp:ListItem Value="3">Clear officers</asp:ListItem><asp:ListItem Value="4">Overtime</asp:ListItem></asp:RadioButtonList></div>
   <div><asp:RadioButton ID="rdoQuickDate" runat="server" Text="Rdo Quick Date" /></div>
   <table><tr><td id="tdDefaultDate" runat="server"></td></tr></table>
   <div><asp:RadioButton ID="rdoCustomRange" runat="server" Text="Rdo Custom Range" /></div>
@@ -29,7 +29,7 @@
   <div>Clear Officers <zen:ZENMERELDropDown ID="ddlClearOfficers" runat="server" TableName="ClearOfficers" /></div>
   <table><tr id="trClearOfficers2" runat="server"><td></td></tr></table>
   <div><asp:Label ID="Label6" runat="server" /></div>
-  <div>Rdbtnlst Delete Shifts <asp:RadioButtonList ID="rdbtnlstDeleteShifts" runat="server" /></div>
+  <div>Rdbtnlst Delete Shifts <asp:RadioButtonList ID="rdbtnlstDeleteShifts" runat="server" RepeatDirection="Horizontal"><asp:ListItem Value="0" Selected="True">Delete all shifts</asp:ListItem><asp:ListItem Value="1">Delete future shifts</asp:ListItem></asp:RadioButtonList></div>
   <table><tr id="trClearOfficers3" runat="server"><td></td></tr></table>
   <div><asp:Button ID="btnClearOfficers" runat="server" Text="Clear Officers" /></div>
   <table><tr id="trOTMonthView" runat="server"><td></td></tr></table>

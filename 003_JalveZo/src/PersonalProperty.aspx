@@ -15,6 +15,8 @@
   <div><asp:Button ID="btnSave" runat="server" Text="Save" /></div>
   <div><asp:Button ID="btnCancel" runat="server" Text="Cancel" /></div>
   <div><asp:Button ID="btnPrint" runat="server" Text="Print" /></div>
-  <div><asp:GridView ID="gvPropertyList" runat="server" /></div>
+  <asp:GridView ID="gvPropertyList" runat="server" DataKeyNames="pk_RecordID">
+    <Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="btnEdit" runat="server" AlternateText="Edit" OnClick="btn_EditClick" /> <asp:ImageButton ID="btnDelete" runat="server" AlternateText="Delete" OnClick="btnDelete_Click" /></ItemTemplate></asp:TemplateField></Columns>
+  </asp:GridView>
 </asp:Content>
 

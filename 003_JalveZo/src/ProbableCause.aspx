@@ -3,7 +3,8 @@
 <%@ Register Assembly="RapidSpell.Web" Namespace="Com.Keyoti.RapidSpell" TagPrefix="RapidSpellWeb" %>
 <asp:Content ContentPlaceHolderID="ContentPlaceHolder1" runat="server">
   <div><asp:Panel ID="NarrativePanel" runat="server" /></div>
-  <div><asp:Label ID="lblTime" runat="server" Text="Time" /> <zen:ZENMERELTextBox ID="tbNarrativeField" runat="server" /></div>
+  <div><asp:Label ID="lblTime" runat="server" Text="Time" /></div>
+  <div>Narrative Field <zen:ZENMERELTextBox ID="tbNarrativeField" runat="server" /></div>
   <div><asp:Panel ID="NarrativeEditPanel" runat="server" /></div>
   <div><asp:Label ID="Label1" runat="server" /></div>
   <div>Narrative Edit Box <zen:ZENMERELTextBox ID="tbNarrativeEditBox" runat="server" /></div>

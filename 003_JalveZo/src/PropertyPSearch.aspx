@@ -6,7 +6,14 @@
 <form id="form1" runat="server">
   <div><asp:Label ID="lblTitle" runat="server" /></div>
   <div><asp:Panel ID="PagePanel" runat="server" /></div>
-  <div><asp:DataGrid ID="grdIntMatches" runat="server" /></div>
+  <asp:DataGrid ID="grdIntMatches" runat="server" AutoGenerateColumns="false" DataKeyField="pk_Property">
+    <Columns>
+      <asp:ButtonColumn Text="Select" CommandName="Select" />
+      <asp:BoundColumn DataField="ReferenceNumber" HeaderText="Reference" />
+      <asp:BoundColumn DataField="Description" HeaderText="Description" />
+      <asp:BoundColumn DataField="fk_PropertyCategory" HeaderText="Category" />
+    </Columns>
+  </asp:DataGrid>
   <div><asp:Label ID="lblExtError" runat="server" Text="Ext Error" /></div>
   <div><asp:Button ID="Button1" runat="server" Text="Button1" /></div>
 </form>

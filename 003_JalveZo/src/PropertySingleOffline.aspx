@@ -12,27 +12,32 @@
   <div><asp:Label ID="lblPropertyReferenceNumber" runat="server" Text="Property Reference Number" /> <zen:ZENMERELTextBox ID="tbPropertyReferenceNo" runat="server" /></div>
   <div><asp:Label ID="lblPropertyDescription" runat="server" Text="Property Description" /></div>
   <div><asp:Label ID="lblPropertyCategory" runat="server" Text="Property Category" /></div>
-  <div><asp:Label ID="lblUcrCode" runat="server" Text="Ucr Code" /> <zen:ZENMERELTextBox ID="tbPropertyDescription" runat="server" /></div>
+  <div><asp:Label ID="lblUcrCode" runat="server" Text="Ucr Code" /></div>
+  <div>Property Description <zen:ZENMERELTextBox ID="tbPropertyDescription" runat="server" /></div>
   <div>Property Category <zen:ZENMERELDropDownOffline ID="ddPropertyCategory" runat="server" TableName="PropertyCategory" /></div>
   <div>UCRCode <zen:ZENMERELDropDownOffline ID="ddUCRCode" runat="server" TableName="UCRCode" /></div>
   <div><asp:Label ID="lblPropertyDisposition" runat="server" Text="Property Disposition" /></div>
   <div><asp:Label ID="lblPropertyType" runat="server" Text="Property Type" /></div>
-  <div><asp:Label ID="lblSerialNumber" runat="server" Text="Serial Number" /> <zen:ZENMERELDropDownOffline ID="ddPropertyDisposition" runat="server" /></div>
+  <div><asp:Label ID="lblSerialNumber" runat="server" Text="Serial Number" /></div>
+  <div>Property Disposition <zen:ZENMERELDropDownOffline ID="ddPropertyDisposition" runat="server" /></div>
   <div>Property Type <zen:ZENMERELDropDownOffline ID="ddPropertyType" runat="server" TableName="PropertyType" /></div>
   <div>Serial Number <zen:ZENMERELTextBox ID="tbSerialNumber" runat="server" /></div>
   <div><asp:Label ID="lblBrand" runat="server" Text="Brand" /></div>
   <div><asp:Label ID="lblModel" runat="server" Text="Model" /></div>
-  <div><asp:Label ID="lblBarcodeNumber" runat="server" Text="Barcode Number" /> <zen:ZENMERELTextBox ID="tbBrand" runat="server" /></div>
+  <div><asp:Label ID="lblBarcodeNumber" runat="server" Text="Barcode Number" /></div>
+  <div>Brand <zen:ZENMERELTextBox ID="tbBrand" runat="server" /></div>
   <div>Model <zen:ZENMERELTextBox ID="tbModel" runat="server" /></div>
   <div>Barcode Number <zen:ZENMERELTextBox ID="tbBarcodeNumber" runat="server" /></div>
   <div><asp:Label ID="lblRecoveredValue" runat="server" Text="Recovered Value" /></div>
   <div><asp:Label ID="lblRecoveredDate" runat="server" Text="Recovered Date" /></div>
-  <div><asp:Label ID="lblTurnedInBy" runat="server" Text="Turned In By" /> <zen:ZENMERELTextBox ID="tbRecoveredValue" runat="server" /></div>
+  <div><asp:Label ID="lblTurnedInBy" runat="server" Text="Turned In By" /></div>
+  <div>Recovered Value <zen:ZENMERELTextBox ID="tbRecoveredValue" runat="server" /></div>
   <div>Recovered Date <zen:ZENMERELDatePicker ID="dpRecoveredDate" runat="server" /></div>
   <div>Recovered By <zen:ZENMERELDropDownOffline ID="ddRecoveredBy" runat="server" /></div>
   <div><asp:Label ID="lblApproximateSize" runat="server" Text="Approximate Size" /></div>
   <div><asp:Label ID="lblApproximateValue" runat="server" Text="Approximate Value" /></div>
-  <div><asp:Label ID="lblQuantity" runat="server" Text="Quantity" /> <zen:ZENMERELTextBox ID="tbApproximateSize" runat="server" /></div>
+  <div><asp:Label ID="lblQuantity" runat="server" Text="Quantity" /></div>
+  <div>Approximate Size <zen:ZENMERELTextBox ID="tbApproximateSize" runat="server" /></div>
   <div>Approximate Value <zen:ZENMERELTextBox ID="tbApproximateValue" runat="server" /></div>
   <div>Quantity <zen:ZENMERELTextBox ID="tbQuantity" runat="server" /></div>
   <div><asp:Label ID="lblTotal" runat="server" Text="Total" /></div>

@@ -10,7 +10,11 @@
   <div><asp:Label ID="Label2" runat="server" /></div>
   <div><asp:Panel ID="pnlSupplement" runat="server" /></div>
   <asp:GridView ID="gvSupplements" runat="server">
-    <Columns><asp:TemplateField><ItemTemplate><asp:Label ID="chk" runat="server" Text="Chk" /> <asp:HiddenField ID="hdnPkid" runat="server" /> <asp:HiddenField ID="hdnEaidToPrint" runat="server" /></ItemTemplate></asp:TemplateField></Columns>
+    <Columns>
+      <asp:TemplateField><ItemTemplate><input type="checkbox" id="chk" runat="server" /></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdnPkid" runat="server" Value='<%# Eval("pk_Entity") %>' /></ItemTemplate></asp:TemplateField>
+      <asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdnEaidToPrint" runat="server" Value='<%# Eval("pk_EntityAddress") %>' /></ItemTemplate></asp:TemplateField>
+    </Columns>
   </asp:GridView>
   <div><asp:CheckBox ID="chkAll" runat="server" Text="All" /></div>
   <div><asp:Button ID="btnPrint" runat="server" Text="Print" /></div>

@@ -9,8 +9,8 @@
   <div><rad:RadTreeView ID="RadTreeView2" runat="server" /></div>
   <div><asp:Button ID="btnAddIncidents" runat="server" Text="Add Incidents" /></div>
   <div><asp:Button ID="btnDeleteIncidents" runat="server" Text="Delete Incidents" /></div>
-  <asp:GridView ID="gvIncidents" runat="server">
-    <Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chkIncident" runat="server" Text="Incident" /></ItemTemplate></asp:TemplateField></Columns>
+  <asp:GridView ID="gvIncidents" runat="server" AutoGenerateColumns="false" DataKeyNames="pk_IncidentType">
+    <Columns><asp:TemplateField><ItemTemplate><asp:CheckBox ID="chkIncident" runat="server" /></ItemTemplate></asp:TemplateField><asp:BoundField DataField="IncidentType" HeaderText="Incident type" /></Columns>
   </asp:GridView>
   <div><asp:Label ID="lblNoteMessage" runat="server" Text="Note Message" /></div>
   <div><asp:Label ID="lblCondition" runat="server" Text="Condition" /></div>
@@ -25,7 +25,9 @@
   <div><asp:Button ID="btnSave" runat="server" /></div>
   <div><asp:Button ID="btnCancel" runat="server" Text="Cancel" /></div>
   <div><asp:Label ID="lblErrorMsg" runat="server" Text="Error Msg" /></div>
-  <div><asp:GridView ID="gvMailNotification" runat="server" /></div>
+  <asp:GridView ID="gvMailNotification" runat="server" DataKeyNames="pk_IncidentSetup">
+    <Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="btnEdit" runat="server" AlternateText="Edit" OnClick="btnEdit_Click" /> <asp:ImageButton ID="btnDelete" runat="server" AlternateText="Delete" OnClick="btnDelete_Click" /></ItemTemplate></asp:TemplateField></Columns>
+  </asp:GridView>
   <div><asp:HiddenField ID="hfRulePkID" runat="server" /></div>
 </form>
 </body>

@@ -9,7 +9,8 @@
   <div><asp:Label ID="lblRecordDate" runat="server" /></div>
   <div><asp:Label ID="lblShiftDesc" runat="server" /></div>
   <div>Shift Selection <asp:DropDownList ID="ddlShiftSelection" runat="server" /></div>
-  <div><asp:Label ID="lblShiftStartTime" runat="server" Text="Shift Start Time" /> <zen:ZENMERELDatePicker ID="dtShftSt" runat="server" /></div>
+  <div><asp:Label ID="lblShiftStartTime" runat="server" Text="Shift Start Time" /></div>
+  <div>Shft St <zen:ZENMERELDatePicker ID="dtShftSt" runat="server" /></div>
   <div><asp:Label ID="lblAtShftSt" runat="server" Text="At Shft St" /> <zen:ZENMERELNewTimePicker ID="tmShftSt" runat="server" /></div>
   <div><asp:Label ID="lblShiftEndTime" runat="server" Text="Shift End Time" /> <zen:ZENMERELDatePicker ID="dtShftEnd" runat="server" /></div>
   <div><asp:Label ID="lblAtShftEnd" runat="server" Text="At Shft End" /> <zen:ZENMERELNewTimePicker ID="tmShftEnd" runat="server" /></div>
@@ -18,7 +19,10 @@
   <div><asp:Label ID="lblNarrative" runat="server" Text="Narrative" /> <zen:ZENMERELTextBox ID="tbNarrative" runat="server" /></div>
   <div><asp:Label ID="lblAdditionalInfo" runat="server" Text="Additional Info" /></div>
   <asp:DataList ID="dlQuestions" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate>
+      <span runat="server"></span>
+      <asp:PlaceHolder runat="server" />
+    </ItemTemplate>
   </asp:DataList>
   <asp:Repeater ID="DailyEventRepeater" runat="server">
     <ItemTemplate><div></div></ItemTemplate>

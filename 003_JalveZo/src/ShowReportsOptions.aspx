@@ -8,7 +8,7 @@
 <form id="form1" runat="server">
   <div><asp:ValidationSummary ID="vsMaster" runat="server" /></div>
   <div><asp:Label ID="lblError" runat="server" /></div>
-  <div>Rdl Report Options <asp:RadioButtonList ID="rdlReportOptions" runat="server" /></div>
+  <div>Rdl Report Options <asp:RadioButtonList ID="rdlReportOptions" runat="server" RepeatDirection="Horizontal"><asp:ListItem Value="1" Selected="True">Option 1</asp:ListItem><asp:ListItem Value="2">Option 2</asp:ListItem><asp:ListItem Value="3">Option 3</asp:ListItem></asp:RadioButtonList></div>
   <table><tr id="trOfficer" runat="server"><td></td></tr></table>
   <div><asp:Label ID="lblOfficer" runat="server" Text="Officer" /> <zen:ZENMERELDropDown ID="ddOfficer" runat="server" /></div>
   <div>Lstbox Officer List <asp:ListBox ID="lstboxOfficerList" runat="server" /></div>

@@ -10,7 +10,9 @@
   <div><rad:RadAjaxTimer ID="ajtmRefresh" runat="server" /></div>
   <div><asp:Label ID="Label1" runat="server" /></div>
   <asp:DataList ID="DataList1" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate>
+      <asp:Label runat="server" />
+    </ItemTemplate>
   </asp:DataList>
 </form>
 </body>

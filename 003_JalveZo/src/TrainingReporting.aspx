@@ -10,7 +10,7 @@
   <div><asp:RadioButton ID="rdoCustomRange" runat="server" Text="Rdo Custom Range" /></div>
   <div>Date Range <zen:ZENMERELQuickDateRange ID="qdrDateRange" runat="server" /></div>
   <div><asp:Label ID="lblOfficer" runat="server" Text="Officer" /> <zen:ZENMERELDropDown ID="ddOfficerQuery" runat="server" TableName="OfficerQuery" /></div>
-  <div>Group Select <asp:RadioButtonList ID="rbl_GroupSelect" runat="server" /></div>
+  <div>Group Select <asp:RadioButtonList ID="rbl_GroupSelect" runat="server" AutoPostBack="true" RepeatDirection="Horizontal"><asp:ListItem Value="all" Selected="True">All my groups</asp:ListItem><asp:ListItem Value="select">Select a group</asp:ListItem></asp:RadioButtonList></div>
   <div><asp:Panel ID="pnl_Groups" runat="server" /></div>
   <div><asp:Label ID="lblGroup" runat="server" Text="Group" /> <zen:ZENMERELDropDown ID="ddGroups" runat="server" /></div>
   <div><asp:Label ID="lblReportDescription" runat="server" Text="Report Description" /> <zen:ZENMERELTextBox ID="tbReportDescription" runat="server" /></div>

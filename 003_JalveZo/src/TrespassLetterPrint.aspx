@@ -11,10 +11,12 @@
   <div><asp:Image ID="Image2" runat="server" /></div>
   <div><asp:Image ID="Image3" runat="server" /></div>
   <div><asp:Image ID="Image5" runat="server" /></div>
-  <div>Radio Button List1 <asp:RadioButtonList ID="RadioButtonList1" runat="server" /></div>
-  <div>Radio Button List2 <asp:RadioButtonList ID="RadioButtonList2" runat="server" /></div>
+  <div>Radio Button List1 <asp:RadioButtonList ID="RadioButtonList1" runat="server" RepeatDirection="Horizontal"><asp:ListItem Value="True" Selected="True">With letterhead</asp:ListItem><asp:ListItem Value="False">Without letterhead</asp:ListItem></asp:RadioButtonList></div>
+  <div>Radio Button List2 <asp:RadioButtonList ID="RadioButtonList2" runat="server" RepeatDirection="Horizontal"><asp:ListItem Value="0" Selected="True">All contacts</asp:ListItem><asp:ListItem Value="1">Selected contact</asp:ListItem><asp:ListItem Value="2">No contact</asp:ListItem></asp:RadioButtonList></div>
   <asp:DataList ID="DataList1" runat="server">
-    <ItemTemplate><div><zen:ZENMERELCheckbox ID="cbIncludeInLetter" runat="server" Text="Include In Letter" /></div></ItemTemplate>
+    <ItemTemplate>
+      <zen:ZENMERELCheckbox ID="cbIncludeInLetter" runat="server" />
+    </ItemTemplate>
   </asp:DataList>
   <div><asp:Button ID="btnPrint" runat="server" Text="Print" /></div>
   <div><asp:Image ID="Image4" runat="server" /></div>

@@ -17,7 +17,7 @@
   <div><asp:Image ID="Image2" runat="server" /></div>
   <div><uc:AutoTypeTextbox ID="attViolation" runat="server" /></div>
   <div><asp:Button ID="btnAddViolation" runat="server" Text="Add Violation" /></div>
-  <div><asp:RequiredFieldValidator ID="RFV1" runat="server" ControlToValidate="FIXME" ErrorMessage="Required" /></div>
+  <div><asp:RequiredFieldValidator ID="RFV1" runat="server" ControlToValidate="TextBox1" ErrorMessage="Required" /></div>
   <div>Text Box1 <asp:TextBox ID="TextBox1" runat="server" /></div>
   <asp:Repeater ID="ViolationRepeator" runat="server">
     <ItemTemplate><div></div></ItemTemplate>

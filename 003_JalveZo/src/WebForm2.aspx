@@ -3,7 +3,8 @@
 <%@ Register TagPrefix="uc" TagName="AutoTypeTextboxOffline" Src="~/AutoTypeTextboxOffline.ascx" %>
 <asp:Content ContentPlaceHolderID="ContentPlaceHolder1" runat="server">
   <div><input type="hidden" id="hdnXML" runat="server" /></div>
-  <div><asp:Label ID="lblStatus" runat="server" Text="Status" /> <zen:ZENMERELDropDownOffline ID="ddUserList" runat="server" /></div>
+  <div><asp:Label ID="lblStatus" runat="server" Text="Status" /></div>
+  <div>User List <zen:ZENMERELDropDownOffline ID="ddUserList" runat="server" /></div>
   <div>Date Date Of Citation <zen:ZENMERELDatePicker ID="dateDateOfCitation" runat="server" /></div>
   <div>Time Date Of Citation <zen:ZENMERELNewTimePicker ID="timeDateOfCitation" runat="server" /></div>
   <div>Citation Number <zen:ZENMERELTextBox ID="tbCitationNumber" runat="server" /></div>
@@ -13,7 +14,8 @@
   <div><uc:AutoTypeTextboxOffline ID="Location1" runat="server" /></div>
   <div><uc:AutoTypeTextboxOffline ID="attViolation" runat="server" /></div>
   <div><zen:ZENMERELCheckbox ID="cbIsWarning" runat="server" Text="Is Warning" /></div>
-  <div><asp:Label ID="citationmoneylbl" runat="server" Text="Citationmoneylbl" /> <zen:ZENMERELTextBox ID="tbPermit" runat="server" /></div>
+  <div><asp:Label ID="citationmoneylbl" runat="server" Text="Citationmoneylbl" /></div>
+  <div>Permit <zen:ZENMERELTextBox ID="tbPermit" runat="server" /></div>
   <table id="AddressTable" runat="server"><tr><td></td></tr></table>
   <table><tr><td id="AH1" runat="server"></td></tr></table>
   <table><tr><td id="AH2" runat="server"></td></tr></table>

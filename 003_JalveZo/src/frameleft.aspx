@@ -12,7 +12,7 @@
      <a href="LogOut.aspx" target="_top">Log out</a></p>
   <p><b>Modules</b><br />
      <a href="UserDailyEventBrowse.aspx" target="content">Daily events</a><br />
-     <a href="ShiftInformationGroup.aspx?groupid=<%= Session("groupid") %>" target="content">Shift narrative</a><br />
+     <a href="ShiftInformationGroup.aspx?groupid=<%= Session("groupid") %>&amp;windowed=false" target="content">Shift narrative</a><br />
      <a href="EntitySearchMain.aspx" target="content">Master name search</a><br />
      <a href="VehicleSearchMain2.aspx" target="content">Vehicle search</a><br />
      <a href="ProfilingSearch.aspx" target="content">Profiling search</a><br />

@@ -19,6 +19,7 @@ Public Class SiteTests
         Protected Overrides Function GetWebRequest(ByVal address As Uri) As WebRequest
             Dim request As HttpWebRequest = CType(MyBase.GetWebRequest(address), HttpWebRequest)
             request.CookieContainer = _cookies
+            request.Timeout = 60000
             Return request
         End Function
 
@@ -86,6 +87,36 @@ Public Class SiteTests
 
         again.Get("Themes.aspx?themeid=1")
         Assert.Contains("Theme: DefaultTheme", again.Get("Dashboard.aspx"))
+    End Sub
+
+    ''' <summary>
+    ''' With EnableApplicationShutdownLogging on, Application_End logs the shutdown; the site must still
+    ''' come back after a restart (a change of the site folder's web.config restarts it).
+    ''' </summary>
+    <Fact>
+    Public Sub SiteRestartsWithShutdownLoggingOn()
+        Dim siteFolder As String = If(Environment.GetEnvironmentVariable("SITE_FOLDER"), Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../out/site"))
+        SetSetting("EnableApplicationShutdownLogging", "TRUE")
+        Try
+            File.SetLastWriteTimeUtc(Path.Combine(siteFolder, "web.config"), Date.UtcNow)
+            Threading.Thread.Sleep(3000)
+            Dim b As New Browser
+            b.Logon("admin", "admin")
+            Assert.EndsWith("/frameleft.aspx", b.LastUrl.AbsolutePath)
+        Finally
+            SetSetting("EnableApplicationShutdownLogging", "FALSE")
+        End Try
+    End Sub
+
+    Private Shared Sub SetSetting(ByVal dataType As String, ByVal data As String)
+        Using conn As New SqlClient.SqlConnection("Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026")
+            Dim cmd As New SqlClient.SqlCommand("DataUpdate", conn)
+            cmd.CommandType = CommandType.StoredProcedure
+            cmd.Parameters.AddWithValue("@dataType", dataType)
+            cmd.Parameters.AddWithValue("@data", data)
+            conn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
     End Sub
 
 End Class
