@@ -282,7 +282,7 @@ CREATE TABLE TheftInfoReport (
 
 -- The sections a report type's menu lists (ReportMenuOffline through SubReportTypeList), in order;
 -- fk_SubReportType is db/001-admin.sql's SubReportType (1004 case report, 1017 activity report,
--- 1008 narrative, 1006 digital media).
+-- 1002 vehicles, 1033 external agencies, 1008 narrative, 1006 digital media).
 CREATE TABLE ReportTypeSection (
   fk_ReportType INT NOT NULL,
   fk_SubReportType INT NOT NULL,
@@ -290,10 +290,11 @@ CREATE TABLE ReportTypeSection (
   PRIMARY KEY (fk_ReportType, fk_SubReportType)
 );
 INSERT IGNORE INTO SubReportType (pk_SubReportType, SubReportType) VALUES
-  (1004, 'Case Report'), (1017, 'Activity Report'), (1008, 'Narrative'), (1006, 'Digital Media');
+  (1004, 'Case Report'), (1017, 'Activity Report'), (1002, 'Vehicles'), (1033, 'External Agencies'),
+  (1008, 'Narrative'), (1006, 'Digital Media');
 INSERT INTO ReportTypeSection (fk_ReportType, fk_SubReportType, SortOrder) VALUES
-  (103, 1004, 1), (103, 1008, 2), (103, 1006, 3),
-  (104, 1017, 1), (104, 1008, 2), (104, 1006, 3);
+  (103, 1004, 1), (103, 1002, 2), (103, 1033, 3), (103, 1008, 4), (103, 1006, 5),
+  (104, 1017, 1), (104, 1002, 2), (104, 1033, 3), (104, 1008, 4), (104, 1006, 5);
 
 -- A report's narratives (ReportSync's narrative sync); Version counts the updates.
 CREATE TABLE ReportNarrative (
@@ -340,6 +341,64 @@ CREATE TABLE IncidentTypeEmail (
   EmailAddress VARCHAR(200) NOT NULL,
   IsFinish BOOLEAN NOT NULL DEFAULT 1,
   PRIMARY KEY (fk_IncidentType, EmailAddress, IsFinish)
+);
+
+-- A citation's payment state (CitationPaid, CitationUnPaid, CitationCancel) and its violations
+-- (ReportViolationInsert); the citation's own fields are db/003-pages.sql's CitationReport.
+CREATE TABLE CitationPayment (
+  fk_Report CHAR(36) PRIMARY KEY,
+  IsPaid BOOLEAN NOT NULL DEFAULT 0,
+  IsCancelled BOOLEAN NOT NULL DEFAULT 0,
+  fk_User INT NULL,
+  RecordDate DATETIME(3) NOT NULL DEFAULT CURRENT_TIMESTAMP(3)
+);
+
+CREATE TABLE ReportViolation (
+  pk_ReportViolation INT AUTO_INCREMENT PRIMARY KEY,
+  fk_Report CHAR(36) NOT NULL,
+  fk_Violation INT NOT NULL,
+  FineAmount DECIMAL(19,4) NULL,
+  KEY ix_ReportViolation_Report (fk_Report)
+);
+
+-- Clery data of a case report: whether it was reviewed and its Clery incident (-1: marked
+-- reportable by hand), the incident's bias flags and location, its offenders and crimes.
+CREATE TABLE ReportClery (
+  fk_Report CHAR(36) PRIMARY KEY,
+  fk_CleryIncident INT NULL,
+  IsCleryReviewed BOOLEAN NOT NULL DEFAULT 0
+);
+
+CREATE TABLE CleryIncident (
+  pk_CleryIncident INT AUTO_INCREMENT PRIMARY KEY,
+  fk_Report CHAR(36) NOT NULL,
+  IsRaceRelated BOOLEAN NULL,
+  IsSexualOrientRelated BOOLEAN NULL,
+  IsGenderRelated BOOLEAN NULL,
+  IsEthnicityRelated BOOLEAN NULL,
+  IsReligionRelated BOOLEAN NULL,
+  IsDisabilityRelated BOOLEAN NULL,
+  IsStudentHousing BOOLEAN NULL,
+  LocationCode INT NULL,
+  IsOther BOOLEAN NULL
+);
+
+CREATE TABLE CleryIncidentOffender (
+  pk_CleryIncidentOffender INT AUTO_INCREMENT PRIMARY KEY,
+  fk_CleryIncident INT NOT NULL,
+  IsAlchArrest BOOLEAN NULL,
+  IsAlchRefer BOOLEAN NULL,
+  IsDrugArrest BOOLEAN NULL,
+  IsDrugRefer BOOLEAN NULL,
+  IsWeaponArrest BOOLEAN NULL,
+  IsWeaponRefer BOOLEAN NULL
+);
+
+CREATE TABLE CleryIncidentCrime (
+  pk_CleryIncidentCrime INT AUTO_INCREMENT PRIMARY KEY,
+  fk_CleryIncident INT NOT NULL,
+  CrimeCode INT NULL,
+  CrimeDesc VARCHAR(100) NULL
 );
 
 -- Whether report writers may change a new report's reference number (ZenmerelReportData).
@@ -1046,6 +1105,142 @@ BEGIN
     SELECT GROUP_CONCAT(DISTINCT e.EmailAddress SEPARATOR ';') AS EmailAddresses
       FROM ReportIncident i JOIN IncidentTypeEmail e ON e.fk_IncidentType = i.fk_IncidentType
      WHERE i.fk_Report = pk_Report AND e.IsFinish = IFNULL(GetFinish, 1);
+END$$
+
+-- Citations -----------------------------------------------------------------------------------------
+
+CREATE PROCEDURE CitationReportUpdate(IN fk_User INT, IN pk_Report CHAR(36), IN ActivityTime DATETIME, IN fk_Status INT,
+                                      IN fk_Location INT, IN StreetNumber VARCHAR(20), IN fk_Direction INT, IN street VARCHAR(50),
+                                      IN fk_StreetType INT, IN Apartment VARCHAR(20), IN ReferenceNumber VARCHAR(20),
+                                      IN fk_Statute INT, IN fk_disposition INT, IN DueDate DATETIME, IN IsWarning BOOLEAN,
+                                      IN FineAmount DECIMAL(19,4), IN PermitNumber VARCHAR(50), IN RecordDate DATETIME,
+                                      IN fk_TrafficStop CHAR(36))
+BEGIN
+    INSERT INTO CitationReport (fk_Report, ActivityTime, fk_Location, StreetNumber, fk_Direction, Street, fk_StreetType,
+                                Apartment, fk_Statute, fk_Disposition, DueDate, IsWarning, FineAmount, PermitNumber, fk_TrafficStop)
+    VALUES (pk_Report, ActivityTime, fk_Location, StreetNumber, fk_Direction, street, fk_StreetType,
+            Apartment, fk_Statute, fk_disposition, DueDate, IFNULL(IsWarning, 0), FineAmount, PermitNumber, fk_TrafficStop)
+    ON DUPLICATE KEY UPDATE ActivityTime = VALUES(ActivityTime), fk_Location = VALUES(fk_Location),
+        StreetNumber = VALUES(StreetNumber), fk_Direction = VALUES(fk_Direction), Street = VALUES(Street),
+        fk_StreetType = VALUES(fk_StreetType), Apartment = VALUES(Apartment), fk_Statute = VALUES(fk_Statute),
+        fk_Disposition = VALUES(fk_Disposition), DueDate = VALUES(DueDate), IsWarning = VALUES(IsWarning),
+        FineAmount = VALUES(FineAmount), PermitNumber = VALUES(PermitNumber), fk_TrafficStop = VALUES(fk_TrafficStop);
+    UPDATE Report r
+       SET r.fk_ReportStatus = IFNULL(fk_Status, r.fk_ReportStatus), r.RecordDate = IFNULL(RecordDate, r.RecordDate),
+           r.ReferenceNumber = IFNULL(ReferenceNumber, r.ReferenceNumber)
+     WHERE r.pk_Report = pk_Report;
+END$$
+
+CREATE PROCEDURE CitationPaid(IN fk_User INT, IN pk_Report CHAR(36))
+BEGIN
+    INSERT INTO CitationPayment (fk_Report, IsPaid, fk_User) VALUES (pk_Report, 1, fk_User)
+        ON DUPLICATE KEY UPDATE IsPaid = 1, fk_User = VALUES(fk_User), RecordDate = NOW(3);
+END$$
+
+CREATE PROCEDURE CitationUnPaid(IN fk_User INT, IN pk_Report CHAR(36))
+BEGIN
+    INSERT INTO CitationPayment (fk_Report, IsPaid, fk_User) VALUES (pk_Report, 0, fk_User)
+        ON DUPLICATE KEY UPDATE IsPaid = 0, fk_User = VALUES(fk_User), RecordDate = NOW(3);
+END$$
+
+CREATE PROCEDURE CitationCancel(IN fk_User INT, IN pk_Report CHAR(36))
+BEGIN
+    INSERT INTO CitationPayment (fk_Report, IsCancelled, fk_User) VALUES (pk_Report, 1, fk_User)
+        ON DUPLICATE KEY UPDATE IsCancelled = 1, fk_User = VALUES(fk_User), RecordDate = NOW(3);
+END$$
+
+CREATE PROCEDURE ReportViolationInsert(IN fk_User INT, IN fk_Report CHAR(36), IN fk_Violation INT, IN FineAmount DECIMAL(19,4))
+BEGIN
+    INSERT INTO ReportViolation (fk_Report, fk_Violation, FineAmount) VALUES (fk_Report, fk_Violation, FineAmount);
+END$$
+
+-- Clery ---------------------------------------------------------------------------------------------
+
+-- Five results: the report's Clery row (fk_CleryIncident, IsCleryReviewed) twice, as ReportMenuOffline
+-- reads the first and the Clery popup the second; the incident; its offenders; its crimes.
+CREATE PROCEDURE ReportCleryInfoGet(IN fk_User INT, IN fk_Report CHAR(36))
+BEGIN
+    DECLARE incident INT DEFAULT (SELECT c.fk_CleryIncident FROM ReportClery c WHERE c.fk_Report = fk_Report);
+    SELECT incident AS fk_CleryIncident, IFNULL((SELECT c.IsCleryReviewed FROM ReportClery c WHERE c.fk_Report = fk_Report), 0) AS IsCleryReviewed;
+    SELECT incident AS fk_CleryIncident, IFNULL((SELECT c.IsCleryReviewed FROM ReportClery c WHERE c.fk_Report = fk_Report), 0) AS IsCleryReviewed;
+    SELECT i.* FROM CleryIncident i WHERE i.pk_CleryIncident = incident;
+    SELECT o.* FROM CleryIncidentOffender o WHERE o.fk_CleryIncident = incident ORDER BY o.pk_CleryIncidentOffender;
+    SELECT k.pk_CleryIncidentCrime, k.CrimeCode, k.CrimeDesc, k.CrimeDesc AS CrimeCodeDesc
+      FROM CleryIncidentCrime k WHERE k.fk_CleryIncident = incident ORDER BY k.pk_CleryIncidentCrime;
+END$$
+
+-- Returns the new incident's id, which becomes the report's Clery incident.
+CREATE PROCEDURE ReportCleryIncidentInsert(IN fk_User INT, IN fk_Report CHAR(36), IN IsRaceRelated BOOLEAN, IN IsSexualOrientRelated BOOLEAN,
+                                           IN IsGenderRelated BOOLEAN, IN IsEthnicityRelated BOOLEAN, IN IsReligionRelated BOOLEAN,
+                                           IN IsDisabilityRelated BOOLEAN, IN IsStudentHousing BOOLEAN, IN LocationCode INT, IN IsOther BOOLEAN)
+BEGIN
+    INSERT INTO CleryIncident (fk_Report, IsRaceRelated, IsSexualOrientRelated, IsGenderRelated, IsEthnicityRelated, IsReligionRelated,
+                               IsDisabilityRelated, IsStudentHousing, LocationCode, IsOther)
+    VALUES (fk_Report, IsRaceRelated, IsSexualOrientRelated, IsGenderRelated, IsEthnicityRelated, IsReligionRelated,
+            IsDisabilityRelated, IsStudentHousing, LocationCode, IsOther);
+    INSERT INTO ReportClery (fk_Report, fk_CleryIncident) VALUES (fk_Report, LAST_INSERT_ID())
+        ON DUPLICATE KEY UPDATE fk_CleryIncident = VALUES(fk_CleryIncident);
+    SELECT CAST(LAST_INSERT_ID() AS INT) AS pk_CleryIncident;
+END$$
+
+CREATE PROCEDURE ReportCleryIncidentUpdate(IN fk_User INT, IN fk_Report CHAR(36), IN pk_CleryIncident INT, IN IsRaceRelated BOOLEAN,
+                                           IN IsSexualOrientRelated BOOLEAN, IN IsGenderRelated BOOLEAN, IN IsEthnicityRelated BOOLEAN,
+                                           IN IsReligionRelated BOOLEAN, IN IsDisabilityRelated BOOLEAN, IN IsStudentHousing BOOLEAN,
+                                           IN LocationCode INT, IN IsOther BOOLEAN)
+BEGIN
+    UPDATE CleryIncident i
+       SET i.IsRaceRelated = IsRaceRelated, i.IsSexualOrientRelated = IsSexualOrientRelated, i.IsGenderRelated = IsGenderRelated,
+           i.IsEthnicityRelated = IsEthnicityRelated, i.IsReligionRelated = IsReligionRelated,
+           i.IsDisabilityRelated = IsDisabilityRelated, i.IsStudentHousing = IsStudentHousing, i.LocationCode = LocationCode,
+           i.IsOther = IsOther
+     WHERE i.pk_CleryIncident = pk_CleryIncident;
+END$$
+
+CREATE PROCEDURE ReportCleryUpdate(IN fk_User INT, IN fk_Report CHAR(36), IN fk_CleryIncident INT, IN IsCleryReviewed BOOLEAN)
+BEGIN
+    INSERT INTO ReportClery (fk_Report, fk_CleryIncident, IsCleryReviewed) VALUES (fk_Report, fk_CleryIncident, IFNULL(IsCleryReviewed, 0))
+        ON DUPLICATE KEY UPDATE fk_CleryIncident = VALUES(fk_CleryIncident), IsCleryReviewed = VALUES(IsCleryReviewed);
+END$$
+
+CREATE PROCEDURE CleryIncidentOffenderInsert(IN fk_User INT, IN fk_CleryIncident INT, IN IsAlchArrest BOOLEAN, IN IsAlchRefer BOOLEAN,
+                                             IN IsDrugArrest BOOLEAN, IN IsDrugRefer BOOLEAN, IN IsWeaponArrest BOOLEAN, IN IsWeaponRefer BOOLEAN)
+BEGIN
+    INSERT INTO CleryIncidentOffender (fk_CleryIncident, IsAlchArrest, IsAlchRefer, IsDrugArrest, IsDrugRefer, IsWeaponArrest, IsWeaponRefer)
+    VALUES (fk_CleryIncident, IsAlchArrest, IsAlchRefer, IsDrugArrest, IsDrugRefer, IsWeaponArrest, IsWeaponRefer);
+END$$
+
+CREATE PROCEDURE CleryIncidentOffenderClear(IN fk_User INT, IN fk_CleryIncident INT)
+BEGIN
+    DELETE FROM CleryIncidentOffender WHERE CleryIncidentOffender.fk_CleryIncident = fk_CleryIncident;
+END$$
+
+CREATE PROCEDURE CleryIncidentCrimeInsert(IN fk_User INT, IN fk_CleryIncident INT, IN CrimeCode INT, IN CrimeDesc VARCHAR(100))
+BEGIN
+    INSERT INTO CleryIncidentCrime (fk_CleryIncident, CrimeCode, CrimeDesc) VALUES (fk_CleryIncident, CrimeCode, CrimeDesc);
+END$$
+
+CREATE PROCEDURE CleryIncidentCrimeClear(IN fk_User INT, IN fk_CleryIncident INT)
+BEGIN
+    DELETE FROM CleryIncidentCrime WHERE CleryIncidentCrime.fk_CleryIncident = fk_CleryIncident;
+END$$
+
+-- Vehicle and ReportAgency are db/002-dispatch.sql's.
+CREATE PROCEDURE ReportVehicleCount(IN fk_Report CHAR(36))
+BEGIN
+    SELECT CAST(COUNT(*) AS INT) FROM Vehicle v WHERE v.fk_Report = fk_Report;
+END$$
+
+-- Read by position: id, plate, plate state, VIN, make, style, color, plate expiration, model, year.
+CREATE PROCEDURE ReportVehicleList(IN fk_Report CHAR(36))
+BEGIN
+    SELECT v.pk_Vehicle, v.Plate, v.PlateState, v.VIN, v.fk_VehicleMake, v.fk_VehicleStyle, v.fk_VehicleColor,
+           v.PlateExpiration, v.Model, v.VehicleYear
+      FROM Vehicle v WHERE v.fk_Report = fk_Report ORDER BY v.pk_Vehicle;
+END$$
+
+CREATE PROCEDURE ReportAgencyCount(IN fk_Report CHAR(36))
+BEGIN
+    SELECT CAST(COUNT(*) AS INT) FROM ReportAgency a WHERE a.fk_Report = fk_Report;
 END$$
 
 -- Messages and digital media ------------------------------------------------------------------------

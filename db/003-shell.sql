@@ -246,3 +246,35 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- A group's customizations of the module and report forms' fields (the offline masters' CustomizeFields): which
+-- control is hidden or required and the caption it gets. Rows are per page (PageUrl) or, with IsAllPages, for
+-- every page of the module.
+CREATE TABLE FieldControl (
+  pk_FieldControl INT AUTO_INCREMENT PRIMARY KEY,
+  fk_Group INT NOT NULL,
+  fk_Module INT NULL,
+  PageUrl VARCHAR(500) NULL,
+  IsAllPages BOOLEAN NOT NULL DEFAULT 0,
+  FieldControlId VARCHAR(100) NOT NULL,
+  FieldControlLabelId VARCHAR(100) NULL,
+  FieldControlType INT NULL,
+  DisplayName VARCHAR(100) NULL,
+  CustomLabel VARCHAR(200) NULL,
+  IsVisible BOOLEAN NOT NULL DEFAULT 1,
+  IsRequired BOOLEAN NOT NULL DEFAULT 0,
+  IsServerControl BOOLEAN NOT NULL DEFAULT 1
+);
+
+DELIMITER //
+
+CREATE PROCEDURE GetControlsList(IN GroupId INT, IN PageUrl VARCHAR(500), IN ModuleId INT, IN IsAllPages BOOLEAN)
+BEGIN
+  SELECT f.FieldControlId, f.DisplayName, f.FieldControlType, f.IsVisible, f.IsRequired, f.FieldControlLabelId,
+         f.CustomLabel, f.IsServerControl
+    FROM FieldControl f
+   WHERE f.fk_Group = GroupId
+     AND (f.PageUrl = PageUrl OR (IFNULL(IsAllPages, 0) = 1 AND f.IsAllPages = 1 AND f.fk_Module = ModuleId));
+END //
+
+DELIMITER ;

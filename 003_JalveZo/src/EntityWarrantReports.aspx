@@ -8,7 +8,9 @@
   <div><asp:Label ID="lblSupplementsinReport" runat="server" /></div>
   <div id="supplementrepeaterdiv" runat="server"></div>
   <asp:Repeater ID="SupplementsRepeater" runat="server">
-    <ItemTemplate><div><asp:Label ID="td1" runat="server" Text="1" /> <asp:Label ID="td2" runat="server" Text="2" /> <asp:Label ID="td3" runat="server" Text="3" /> <asp:Label ID="td4" runat="server" Text="4" /> <asp:HyperLink ID="Hyperlink1" runat="server" Text="Hyperlink1" /> <asp:HyperLink ID="Hyperlink2" runat="server" Text="Hyperlink2" /></div></ItemTemplate>
+    <HeaderTemplate><table></HeaderTemplate>
+    <ItemTemplate><tr><td id="td1" runat="server"></td><td id="td2" runat="server"></td><td id="td3" runat="server"></td><td id="td4" runat="server"></td><td><asp:HyperLink ID="Hyperlink1" runat="server" Text="Hyperlink1" /> <asp:HyperLink ID="Hyperlink2" runat="server" Text="Hyperlink2" /></td></tr></ItemTemplate>
+    <FooterTemplate></table></FooterTemplate>
   </asp:Repeater>
   <div><asp:Button ID="btnClose" runat="server" Text="Close" /></div>
 </form>

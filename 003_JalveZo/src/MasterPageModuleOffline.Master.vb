@@ -1574,13 +1574,13 @@ Partial Public Class MasterPageModuleOffline
                             Dim AutoTypeFine As AutoTypeTextbox = CType(ContentPlaceHolder1.FindControl(F.ControlLabelId), AutoTypeTextbox)
                             AutoTypeFine.FineAmountLabel.Text = F.CustomLabel
                         Case "45"
-                            Dim TreeControl As ZENMERELTree = CType(ContentPlaceHolder1.FindControl(F.ControlLabelId), ZENMERELTree)
+                            Dim TreeControl As ZENMERELTreeOffline = CType(ContentPlaceHolder1.FindControl(F.ControlLabelId), ZENMERELTreeOffline)
                             TreeControl.QuickCodeLabel.Text = F.CustomLabel
                         Case "46"
-                            Dim TreeIncidentCode As ZENMERELTreeIncident = CType(ContentPlaceHolder1.FindControl(F.ControlLabelId), ZENMERELTreeIncident)
+                            Dim TreeIncidentCode As ZENMERELTreeIncidentOffline = CType(ContentPlaceHolder1.FindControl(F.ControlLabelId), ZENMERELTreeIncidentOffline)
                             TreeIncidentCode.QuickCodeLabel.Text = F.CustomLabel
                         Case "47"
-                            Dim TreeIncident As ZENMERELTreeIncident = CType(ContentPlaceHolder1.FindControl(F.ControlLabelId), ZENMERELTreeIncident)
+                            Dim TreeIncident As ZENMERELTreeIncidentOffline = CType(ContentPlaceHolder1.FindControl(F.ControlLabelId), ZENMERELTreeIncidentOffline)
                             TreeIncident.IncidentLabel.Text = F.CustomLabel
                     End Select
                 End If

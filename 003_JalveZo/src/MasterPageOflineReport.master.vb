@@ -697,15 +697,15 @@ afterIsCalled:
                             .FineAmountLabel.Text = ctrl.CustomLabel
                         End With
                     Case CInt(ControlType.ZENMERELTreeQuickCodeLabel)
-                        With CType(ContentPlaceHolder1.FindControl(ctrl.ControlLabelId), ZENMERELTree)
+                        With CType(ContentPlaceHolder1.FindControl(ctrl.ControlLabelId), ZENMERELTreeOffline)
                             .QuickCodeLabel.Text = ctrl.CustomLabel
                         End With
                     Case CInt(ControlType.ZENMERELTreeIncidentQuickCodeLabel)
-                        With CType(ContentPlaceHolder1.FindControl(ctrl.ControlLabelId), ZENMERELTreeIncident)
+                        With CType(ContentPlaceHolder1.FindControl(ctrl.ControlLabelId), ZENMERELTreeIncidentOffline)
                             .QuickCodeLabel.Text = ctrl.CustomLabel
                         End With
                     Case CInt(ControlType.ZENMERELTreeIncidentIncidentLabel)
-                        With CType(ContentPlaceHolder1.FindControl(ctrl.ControlLabelId), ZENMERELTreeIncident)
+                        With CType(ContentPlaceHolder1.FindControl(ctrl.ControlLabelId), ZENMERELTreeIncidentOffline)
                             .IncidentLabel.Text = ctrl.CustomLabel
                         End With
                 End Select

@@ -15,7 +15,7 @@
       <asp:BoundColumn DataField="OfficerName" HeaderText="Officer" SortExpression="OfficerName" />
       <asp:BoundColumn DataField="ActivityType" HeaderText="Activity" SortExpression="ActivityType" />
       <asp:BoundColumn DataField="Note" HeaderText="Note" SortExpression="Note" />
-      <asp:BoundColumn DataField="pk_DailyEvent" HeaderText="Event" />
+      <asp:BoundColumn DataField="pk_UserDailyEvent" HeaderText="Event" />
     </Columns>
   </asp:DataGrid>
 </asp:Content>

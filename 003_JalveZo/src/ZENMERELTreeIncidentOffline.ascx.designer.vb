@@ -98,4 +98,11 @@ Partial Public Class ZENMERELTreeIncidentOffline
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
     Protected WithEvents RadTreeView2 As Global.Telerik.WebControls.RadTreeView
+
+    '''<summary>
+    '''QuickCodeLabel and IncidentLabel controls: the captions of the quick-code box and of the incident, renamed by the
+    '''module masters' field settings.
+    '''</summary>
+    Public WithEvents QuickCodeLabel As Global.System.Web.UI.WebControls.Label
+    Public WithEvents IncidentLabel As Global.System.Web.UI.WebControls.Label
 End Class

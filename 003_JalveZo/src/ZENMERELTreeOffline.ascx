@@ -2,7 +2,7 @@
 <%@ Register Assembly="ComponentArt.Web.UI" Namespace="ComponentArt.Web.UI" TagPrefix="ca" %>
 <input type="hidden" id="hdnTreeXML" runat="server" />
 <asp:Label ID="lblHeader" runat="server" />
-<asp:TextBox ID="tbLocation" runat="server" />
+<asp:Label ID="QuickCodeLabel" runat="server" Text="Quick code" /> <asp:TextBox ID="tbLocation" runat="server" />
 <asp:TextBox ID="TextBox1" runat="server" style="display:none" />
 <asp:Label ID="lblLocation" runat="server" />
 <asp:ImageButton ID="ImageButton1" runat="server" AlternateText="..." />

@@ -102,4 +102,9 @@ Partial Public Class ZENMERELTreeOffline
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
     Protected WithEvents AdminNodeClientEdit As Global.ComponentArt.Web.UI.ClientTemplate
+
+    '''<summary>
+    '''QuickCodeLabel control: the caption of the quick-code box, renamed by the module masters' field settings.
+    '''</summary>
+    Public WithEvents QuickCodeLabel As Global.System.Web.UI.WebControls.Label
 End Class
