@@ -842,7 +842,8 @@ BEGIN
      ORDER BY l.LoginDate;
     SELECT l.LogoutDate AS RecordDate, u.`User` AS UserID
       FROM UserLogin l JOIN `User` u ON u.pk_User = l.fk_User
-     WHERE l.IsNoDispatch = 1 AND l.AuditMessage IS NOT NULL AND l.LogoutDate BETWEEN startDate AND endDate;
+     WHERE l.IsNoDispatch = 1 AND l.AuditMessage IS NOT NULL AND l.AuditMessage NOT LIKE '%Logout%'
+       AND l.LogoutDate BETWEEN startDate AND endDate;
 END$$
 
 DELIMITER ;

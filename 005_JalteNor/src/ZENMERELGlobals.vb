@@ -256,9 +256,10 @@ Public Module ZENMERELGlobals
     ''' Points the page's Style1 link at the skin of the session.
     ''' </summary>
     Public Sub LoadAppStyleSheet(ByVal page As Page)
-        Dim cssLink As System.Web.UI.HtmlControls.HtmlLink = CType(page.FindControl("Style1"), System.Web.UI.HtmlControls.HtmlLink)
+        ' Style1 is an HtmlLink in a server head, an HtmlGenericControl elsewhere: both keep href as an attribute.
+        Dim cssLink As System.Web.UI.HtmlControls.HtmlControl = TryCast(page.FindControl("Style1"), System.Web.UI.HtmlControls.HtmlControl)
         If Not cssLink Is Nothing Then
-            cssLink.Href = page.Request.ApplicationPath.TrimEnd("/"c) + "/Skins/" & HttpContext.Current.Session("skinname") & "/AppStyle.css"
+            cssLink.Attributes("href") = page.Request.ApplicationPath.TrimEnd("/"c) + "/Skins/" & HttpContext.Current.Session("skinname") & "/AppStyle.css"
         End If
     End Sub
 
