@@ -74,4 +74,31 @@ Public Class DispatchTests
         Assert.Equal(System.Drawing.Color.FromArgb(-14803416), pending.BackColor)
     End Sub
 
+    <Fact>
+    Public Sub Print_Shows_The_Active_Call_In_The_Report()
+        Log_On()
+        Group_Generic_Call_Data.Load_Data()   ' the master lists frmMain loads for the group
+        Dim location As String = "Print Hall " & Guid.NewGuid.ToString("N")
+        Dim newCall As New Security_Call With {.Group_ID = 200, .Location = location, .Priority = 2}
+        newCall.Save_Call()
+        GlobalSettings.Active_Call_ID = newCall.ID
+        ' As frmMain's Print button does: the window loads the active call and renders its report.
+        Dim report As New frmCallReportWindow
+        report.Show()
+        For i As Integer = 1 To 20
+            System.Windows.Forms.Application.DoEvents()
+        Next
+        Dim texts As New System.Text.StringBuilder
+        Dim pending As New Stack(Of System.Windows.Forms.Control)({report})
+        While pending.Count > 0
+            Dim c As System.Windows.Forms.Control = pending.Pop()
+            texts.AppendLine(c.Text)
+            For Each child As System.Windows.Forms.Control In c.Controls
+                pending.Push(child)
+            Next
+        End While
+        report.Close()
+        Assert.Contains(location, texts.ToString)
+    End Sub
+
 End Class
