@@ -236,7 +236,7 @@ Public Class ShowReportsOptions
         ddOfficer.DropDown.SelectedValue = -1
         ddOfficer.DataBind()
 
-        Dim sql As String = "SQL:Exec GetUsersByGroup " & ViewState("groupid")
+        Dim sql As String = "Exec GetUsersByGroup " & ViewState("groupid")
         Dim ds As DataSet = getDataSet(sql)
         lstboxOfficerList.DataSource = ds
         lstboxOfficerList.DataTextField = "firstname"

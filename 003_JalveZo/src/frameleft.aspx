@@ -36,8 +36,8 @@
      <a href="VersionPopUp.aspx" target="content">Version</a></p>
   <p><b>Administration</b><br />
      <a href="Admin/MiscellaneousConfigs.aspx" target="content">Configuration</a><br />
-     <a href="Admin/User.aspx" target="content">Users</a><br />
-     <a href="Admin/Group.aspx" target="content">Groups</a><br />
+     <a href="Admin/User.aspx?userid=-1" target="content">Users</a><br />
+     <a href="Admin/GroupChoose.aspx" target="content">Groups</a><br />
      <a href="Admin/NewGroup.aspx" target="content">New group</a><br />
      <a href="Admin/RoleSearch.aspx" target="content">Roles</a><br />
      <a href="Admin/TimeSettings.aspx" target="content">Time settings</a><br />
