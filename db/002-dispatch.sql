@@ -738,29 +738,6 @@ BEGIN
         ORDER BY s.StartShift;
 END$$
 
--- The call search (ctlCallSearch); the columns are the grid's.
-CREATE PROCEDURE Dispatch_V2_CallSearch(IN GroupList VARCHAR(1000), IN StartDate DATETIME, IN EndDate DATETIME,
-    IN CompletedOnly BOOLEAN, IN DispatchNumber VARCHAR(50))
-BEGIN
-    SELECT c.pk_DispatchCall AS Call_Key, c.fk_Group AS Group_Key, d.`User` AS Dispatcher,
-           c.CallDateTime AS RcvdTime, s.DispatchCallSource AS CallSource, c.DispatchNumber,
-           ti.SecurityCallType AS CallType, tf.SecurityCallType AS FinalCallType,
-           (SELECT u.`User` FROM DispatchedOfficer o JOIN `User` u ON u.pk_User = o.fk_User
-             WHERE o.fk_DispatchCall = c.pk_DispatchCall AND o.IsPrimary = 1 LIMIT 1) AS `Primary`,
-           c.fk_Report AS RptRef, c.Location, c.Priority, g.`Group`, c.CallCompletionTime
-        FROM DispatchCall c
-        JOIN `Group` g ON g.pk_Group = c.fk_Group
-        LEFT JOIN `User` d ON d.pk_User = c.fk_Dispatcher
-        LEFT JOIN DispatchCallSource s ON s.pk_DispatchCallSource = c.fk_CallSource
-        LEFT JOIN SecurityCallType ti ON ti.pk_SecurityCallType = c.fk_InitialCallType
-        LEFT JOIN SecurityCallType tf ON tf.pk_SecurityCallType = c.fk_FinalCallType
-        WHERE FIND_IN_SET(c.fk_Group, GroupList) AND c.IsDeleted = 0
-          AND (StartDate IS NULL OR c.CallDateTime >= StartDate) AND (EndDate IS NULL OR c.CallDateTime < EndDate)
-          AND (NOT CompletedOnly OR c.IsCompleted = 1)
-          AND (DispatchNumber IS NULL OR c.DispatchNumber = DispatchNumber)
-        ORDER BY c.CallDateTime DESC;
-END$$
-
 -- The scheduled events the alert timer checks.
 CREATE PROCEDURE Dispatch_V2_Scheduling_GetList()
 BEGIN

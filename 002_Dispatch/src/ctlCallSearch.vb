@@ -121,22 +121,105 @@ Partial Public Class ctlCallSearch
     Private _Criteria As clsReport_Search_Criteria
 
     ''' <summary>
-    ''' Fills the results grid with the calls of the selected groups that match the dates, completed
-    ''' flag and dispatch number on the form.
+    ''' Fills the results grid with the calls that match every criterion on the form (Set_Criteria).
     ''' </summary>
     Public Sub Search()
+        Set_Criteria()
+        Dim groups As String = GlobalSettings.Selected_Group_IDs()
+        If CInt(Report_Criteria.Group_ID) <> 0 Then groups = Report_Criteria.Group_ID.ToString
+        Dim startDate As Object = DBNull.Value
+        Dim endDate As Object = DBNull.Value
+        If Report_Criteria.QuickDate IsNot DBNull.Value Then
+            Dim range() As Date = Quick_Date_Range(CInt(Report_Criteria.QuickDate))
+            startDate = range(0)
+            endDate = range(1)
+        Else
+            If Report_Criteria.Start_Date <> "" Then startDate = CDate(Report_Criteria.Start_Date)
+            If Report_Criteria.End_Date <> "" Then endDate = CDate(Report_Criteria.End_Date)
+        End If
         Dim Parameters As New ArrayList
-        Parameters.Add(New Object() {"@GroupList", SqlDbType.VarChar, 1000, GlobalSettings.Selected_Group_IDs()})
-        Parameters.Add(New Object() {"@StartDate", SqlDbType.DateTime, 8, If(chkUseStartDate.Checked, CObj(dtpStartDate.Value.Date), DBNull.Value)})
-        Parameters.Add(New Object() {"@EndDate", SqlDbType.DateTime, 8, If(chkUseEndDate.Checked, CObj(dtpEndDate.Value.Date.AddDays(1)), DBNull.Value)})
-        Parameters.Add(New Object() {"@CompletedOnly", SqlDbType.Bit, 1, chkCompletedOnly.Checked})
-        Parameters.Add(New Object() {"@DispatchNumber", SqlDbType.VarChar, 50, If(cbDispatchNumber.Checked, CObj(tbDispatchNumber.Text), DBNull.Value)})
+        Parameters.Add(New Object() {"@GroupList", SqlDbType.VarChar, 1000, groups})
+        Parameters.Add(New Object() {"@StartDate", SqlDbType.DateTime, 8, startDate})
+        Parameters.Add(New Object() {"@EndDate", SqlDbType.DateTime, 8, endDate})
+        Parameters.Add(New Object() {"@CompletedOnly", SqlDbType.Bit, 1, Report_Criteria.Show_Only_CompletedCalls})
+        Parameters.Add(New Object() {"@DispatchNumber", SqlDbType.VarChar, 50, Report_Criteria.DispatchNumber})
+        Parameters.Add(New Object() {"@PriorityFrom", SqlDbType.Int, 4, Report_Criteria.Priority_From})
+        Parameters.Add(New Object() {"@PriorityTo", SqlDbType.Int, 4, Report_Criteria.Priority_To})
+        Parameters.Add(New Object() {"@OfficerID", SqlDbType.Int, 4, Report_Criteria.Officer_ID})
+        Parameters.Add(New Object() {"@DispatcherID", SqlDbType.Int, 4, Report_Criteria.Dispatcher_ID})
+        Parameters.Add(New Object() {"@CallSource", SqlDbType.Int, 4, Report_Criteria.Call_Source})
+        Parameters.Add(New Object() {"@CallTypes", SqlDbType.VarChar, 2000, Report_Criteria.Security_Call_Types})
+        Parameters.Add(New Object() {"@SearchBothIncidents", SqlDbType.Bit, 1, Report_Criteria.SearchBothIncidents})
+        Parameters.Add(New Object() {"@LocationIDs", SqlDbType.VarChar, 2000, Report_Criteria.Location_ID})
+        Parameters.Add(New Object() {"@ShowIssuedInError", SqlDbType.Bit, 1, Report_Criteria.ShowIssuedInError})
+        Parameters.Add(New Object() {"@IncludeQuickCalls", SqlDbType.Bit, 1, Report_Criteria.Include_Quick_Calls})
+        Parameters.Add(New Object() {"@OnlyQuickCalls", SqlDbType.Bit, 1, Report_Criteria.Only_Quick_Calls})
         Dim dt As DataTable = Data_Fetcher.Get_Data("Dispatch_V2_CallSearch", Parameters)
         dgvCallSearch.AutoGenerateColumns = False
         dgvCallSearch.DataSource = dt
         lblTotal.Text = dt.Rows.Count & " calls"
         lblNoRecords.Visible = (dt.Rows.Count = 0)
     End Sub
+
+    ''' <summary>
+    ''' Copies the form's criteria into Report_Criteria: DBNull.Value (QuickDate, the keys, the
+    ''' priorities) or "" where a criterion is not used, as Insert_Criteria writes them.
+    ''' </summary>
+    Private Sub Set_Criteria()
+        With Report_Criteria
+            .Group_ID = If(cbGroups.SelectedValue Is Nothing, 0, CInt(cbGroups.SelectedValue))
+            .QuickDate = If(chkQuickSearch.Checked AndAlso cboQuickSearch.SelectedIndex >= 0, CObj(cboQuickSearch.SelectedIndex), DBNull.Value)
+            .Start_Date = If(chkUseStartDate.Checked, dtpStartDate.Value.Date.Add(dtpStartTime.Value.TimeOfDay).ToString, "")
+            .End_Date = If(chkUseEndDate.Checked, dtpEndDate.Value.Date.Add(dtpEndTime.Value.TimeOfDay).ToString, "")
+            .Dispatcher_ID = If(rbDispatcher_Specific.Checked AndAlso cbDispatcher_List.SelectedValue IsNot Nothing, cbDispatcher_List.SelectedValue, DBNull.Value)
+            .Officer_ID = If(rbOfficer_Specific.Checked AndAlso cbOfficer_List.SelectedValue IsNot Nothing, cbOfficer_List.SelectedValue, DBNull.Value)
+            .Call_Source = If(rbCallSource_Specific.Checked AndAlso cbCallSource_List.SelectedValue IsNot Nothing, cbCallSource_List.SelectedValue, DBNull.Value)
+            .Priority_From = If(chkPriority.Checked AndAlso Val(tbPriority1.Text) > 0, CObj(CInt(Val(tbPriority1.Text))), DBNull.Value)
+            .Priority_To = If(chkPriority.Checked AndAlso Val(tbPriority2.Text) > 0, CObj(CInt(Val(tbPriority2.Text))), DBNull.Value)
+            .Show_Only_CompletedCalls = chkCompletedOnly.Checked
+            .ShowIssuedInError = cbIssuesInError.Checked
+            .DispatchNumber = If(cbDispatchNumber.Checked, tbDispatchNumber.Text.Trim, "")
+            .SearchBothIncidents = cbBothIncident.Checked
+            .Include_Quick_Calls = cbQuickCalls.Checked
+            .Only_Quick_Calls = cbQuickCalls.Checked AndAlso rbQuickOnly.Checked
+            .Show_SecurityCalls = True
+
+            _Incident_Multi_Values.Clear()
+            If rbIncident_Specific.Checked Then
+                For Each item As DataRowView In clbCallTypes.CheckedItems
+                    _Incident_Multi_Values.Add(item(0).ToString)
+                Next
+            End If
+            strIncidents = String.Join(",", _Incident_Multi_Values.ToArray)
+            .Security_Call_Types = strIncidents
+
+            _Tree_Multi_Values.Clear()
+            If rbLocation_Specific.Checked Then
+                For Each node As TreeNode In ctlLocation_Tree.tvContent.Nodes
+                    Tree_View_Loop(node)
+                Next
+            End If
+            strLocations = String.Join(",", _Tree_Multi_Values.ToArray)
+            .Location_ID = strLocations
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' The start and end of the quick date range at this index of cboQuickSearch.
+    ''' </summary>
+    Private Function Quick_Date_Range(ByVal index As Integer) As Date()
+        Dim today As Date = Date.Today
+        Select Case index
+            Case 0 : Return {Now.AddHours(-24), Now}
+            Case 1 : Return {Now.AddHours(-48), Now}
+            Case 2 : Return {today, today.AddDays(1).AddSeconds(-1)}
+            Case 3 : Return {today.AddDays(-1), today.AddSeconds(-1)}
+            Case 4 : Return {today.AddDays(-6), today.AddDays(1).AddSeconds(-1)}
+            Case 5 : Return {New Date(today.Year, today.Month, 1), today.AddDays(1).AddSeconds(-1)}
+            Case 6 : Return {New Date(today.Year, today.Month, 1).AddMonths(-1), New Date(today.Year, today.Month, 1).AddSeconds(-1)}
+            Case Else : Return {New Date(today.Year, 1, 1), today.AddDays(1).AddSeconds(-1)}
+        End Select
+    End Function
 
     Private Sub btnSaved_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSaved.Click
         Dim frm As New frmSavedSearches
@@ -649,6 +732,218 @@ Partial Public Class ctlCallSearch
                 Tree_View_Loop(SubNode)
             Next
         End If
+    End Sub
+
+#End Region
+
+#Region "Event Handling"
+
+    ''' <summary>
+    ''' Fills the groups, the group lists (Load_Lists), the quick date ranges and the location tree,
+    ''' and sets the criteria to their "any" state.
+    ''' </summary>
+    Private Sub ctlCallSearch_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        If DesignMode Then Exit Sub
+        Refresh_Theme()
+
+        Dim groups As DataTable = GlobalSettings.SelectedGroupList.Copy
+        groups.Rows.Add(New Object() {"0", "ALL GROUPS"})
+        cbGroups.DataSource = groups
+        cbGroups.ValueMember = "pk_Group"
+        cbGroups.DisplayMember = "Group"
+        cbGroups.SelectedValue = If(GlobalSettings.DispatchingToMultipleGroups, 0, GlobalSettings.ActiveGroup.ID)
+        Load_Lists()
+
+        cboQuickSearch.DropDownStyle = ComboBoxStyle.DropDownList
+        cboQuickSearch.Items.AddRange(New Object() {"Last 24 Hours", "Last 48 Hours", "Today", "Yesterday", "Last 7 Days", "This Month", "Last Month", "This Year"})
+        cboQuickSearch.SelectedIndex = 0
+
+        ' The location tree carries a clsLocationNode on each node, which Tree_View_Loop and
+        ' Load_Criteria read.
+        ctlLocation_Tree.Show_Check_Boxes = True
+        ctlLocation_Tree.Load_Agency_Location(0)
+        ctlLocation_Tree.tvContent.Nodes.Clear()
+        Load_Location_Nodes(ctlLocation_Tree.tvContent.Nodes, 0)
+
+        dtpStartTime.Format = DateTimePickerFormat.Time
+        dtpEndTime.Format = DateTimePickerFormat.Time
+        dtpStartTime.Value = Date.Today
+        dtpEndTime.Value = Date.Today.AddDays(1).AddSeconds(-1)
+        New_Search()
+    End Sub
+
+    ''' <summary>
+    ''' The call types, officers, dispatchers and call sources of the chosen group (all selected
+    ''' groups for ALL GROUPS).
+    ''' </summary>
+    Private Sub Load_Lists()
+        Dim groups As String = GlobalSettings.Selected_Group_IDs()
+        If cbGroups.SelectedValue IsNot Nothing AndAlso TypeOf cbGroups.SelectedValue IsNot DataRowView AndAlso CInt(cbGroups.SelectedValue) <> 0 Then groups = cbGroups.SelectedValue.ToString
+
+        Dim Parameters As New ArrayList
+        Parameters.Add(New Object() {"@fk_DispatcherGroup", SqlDbType.VarChar, 500, groups})
+        clbCallTypes.DataSource = Data_Fetcher.Get_Data("Dispatch_V2_SecurityCallTypeList", Parameters)
+        clbCallTypes.DisplayMember = "SecurityCallType"
+        clbCallTypes.ValueMember = "pk_SecurityCallType"
+
+        Parameters.Add(New Object() {"@CombineAbbreviation", SqlDbType.Bit, 1, False})
+        cbCallSource_List.DataSource = Data_Fetcher.Get_Data("Dispatch_V2_DispatchCallSourceList", Parameters)
+        cbCallSource_List.DisplayMember = "DispatchCallSource"
+        cbCallSource_List.ValueMember = "pk_DispatchCallSource"
+
+        Parameters.Clear()
+        Parameters.Add(New Object() {"@Groups", SqlDbType.VarChar, 500, groups})
+        Dim users As DataTable = Data_Fetcher.Get_Data("Dispatch_V2_Available_Officers", Parameters).DefaultView.ToTable(True, "fk_User", "BadgeNumber", "LastName")
+        users.Columns.Add("Name", GetType(String), "BadgeNumber + ' - ' + ISNULL(LastName, '')")
+        cbOfficer_List.DataSource = users
+        cbOfficer_List.DisplayMember = "Name"
+        cbOfficer_List.ValueMember = "fk_User"
+        cbDispatcher_List.DataSource = users.Copy
+        cbDispatcher_List.DisplayMember = "Name"
+        cbDispatcher_List.ValueMember = "fk_User"
+    End Sub
+
+    Private Sub Load_Location_Nodes(ByVal nodes As TreeNodeCollection, ByVal parentId As Integer)
+        If GlobalSettings.Master_Location_Table Is Nothing Then Exit Sub
+        For Each row As DataRow In GlobalSettings.Master_Location_Table.Rows
+            If If(row("ParentID") Is DBNull.Value, 0, CInt(row("ParentID"))) = parentId Then
+                Dim Loc_Node As New clsLocationNode
+                Loc_Node.Selected_Location_ID = CInt(row("pk_Location"))
+                Loc_Node.Selected_Location = row("Location").ToString
+                Loc_Node.Selected_Abbreviation = row("Abbreviation").ToString
+                Loc_Node.Selected_Location_Parent_ID = parentId
+                Dim node As New TreeNode(row("Location").ToString)
+                node.Tag = Loc_Node
+                nodes.Add(node)
+                Load_Location_Nodes(node.Nodes, Loc_Node.Selected_Location_ID)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Clears the results and puts every criterion back to "any".
+    ''' </summary>
+    Private Sub New_Search()
+        _Criteria = Nothing
+        chkQuickSearch.Checked = False
+        HideShow_Advanced(False)
+        rbDispatcher_Any.Checked = True
+        rbOfficer_Any.Checked = True
+        rbCallSource_Any.Checked = True
+        rbIncident_Any.Checked = True
+        rbLocation_Any.Checked = True
+        chkPriority.Checked = False
+        tbPriority1.Enabled = False
+        tbPriority2.Enabled = False
+        chkCompletedOnly.Checked = False
+        cbIssuesInError.Checked = False
+        cbDispatchNumber.Checked = False
+        tbDispatchNumber.Enabled = False
+        tbDispatchNumber.Text = ""
+        cbBothIncident.Checked = False
+        cbQuickCalls.Checked = False
+        rbIncludeQuick.Checked = True
+        rbIncludeQuick.Enabled = False
+        rbQuickOnly.Enabled = False
+        cbDispatcher_List.Enabled = False
+        cbOfficer_List.Enabled = False
+        cbCallSource_List.Enabled = False
+        clbCallTypes.Enabled = False
+        ctlLocation_Tree.Enabled = False
+        For i As Integer = 0 To clbCallTypes.Items.Count - 1
+            clbCallTypes.SetItemChecked(i, False)
+        Next
+        dgvCallSearch.DataSource = Nothing
+        lblTotal.Text = ""
+        lblNoRecords.Visible = False
+    End Sub
+
+    Private Sub btnSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSearch.Click
+        Search()
+    End Sub
+
+    Private Sub btnNewSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNewSearch.Click
+        New_Search()
+    End Sub
+
+    Private Sub btnClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.Click
+        If Me.FindForm IsNot Nothing Then Me.FindForm.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Opens the selected call in the main window (read only when reviewing).
+    ''' </summary>
+    Private Sub btnOpen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpen.Click, dgvCallSearch.DoubleClick
+        Dim selected As Boolean = dgvCallSearch.SelectedRows.Count > 0
+        Open_Call()
+        If selected AndAlso GroupSettings.Master_Form IsNot Nothing Then GroupSettings.Master_Form.Open_Call(GlobalSettings.Active_Call_ID)
+    End Sub
+
+    Private Sub dgvCallSearch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvCallSearch.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            e.Handled = True
+            btnOpen_Click(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnSelectAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelectAll.Click
+        rbIncident_Specific.Checked = True
+        For i As Integer = 0 To clbCallTypes.Items.Count - 1
+            clbCallTypes.SetItemChecked(i, True)
+        Next
+    End Sub
+
+    Private Sub cbGroups_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbGroups.SelectedIndexChanged
+        If cbGroups.SelectedValue Is Nothing OrElse TypeOf cbGroups.SelectedValue Is DataRowView Then Exit Sub
+        Load_Lists()
+    End Sub
+
+    Private Sub chkQuickSearch_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkQuickSearch.CheckedChanged
+        HideShow_Advanced(chkQuickSearch.Checked)
+    End Sub
+
+    Private Sub chkUseStartDate_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUseStartDate.CheckedChanged
+        dtpStartDate.Enabled = chkUseStartDate.Checked
+        dtpStartTime.Enabled = chkUseStartDate.Checked
+    End Sub
+
+    Private Sub chkUseEndDate_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUseEndDate.CheckedChanged
+        dtpEndDate.Enabled = chkUseEndDate.Checked
+        dtpEndTime.Enabled = chkUseEndDate.Checked
+    End Sub
+
+    Private Sub chkPriority_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkPriority.CheckedChanged
+        tbPriority1.Enabled = chkPriority.Checked
+        tbPriority2.Enabled = chkPriority.Checked
+    End Sub
+
+    Private Sub cbDispatchNumber_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbDispatchNumber.CheckedChanged
+        tbDispatchNumber.Enabled = cbDispatchNumber.Checked
+    End Sub
+
+    Private Sub cbQuickCalls_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbQuickCalls.CheckedChanged
+        rbIncludeQuick.Enabled = cbQuickCalls.Checked
+        rbQuickOnly.Enabled = cbQuickCalls.Checked
+    End Sub
+
+    Private Sub rbDispatcher_Specific_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbDispatcher_Specific.CheckedChanged
+        cbDispatcher_List.Enabled = rbDispatcher_Specific.Checked
+    End Sub
+
+    Private Sub rbOfficer_Specific_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbOfficer_Specific.CheckedChanged
+        cbOfficer_List.Enabled = rbOfficer_Specific.Checked
+    End Sub
+
+    Private Sub rbCallSource_Specific_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbCallSource_Specific.CheckedChanged
+        cbCallSource_List.Enabled = rbCallSource_Specific.Checked
+    End Sub
+
+    Private Sub rbIncident_Specific_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbIncident_Specific.CheckedChanged
+        clbCallTypes.Enabled = rbIncident_Specific.Checked
+    End Sub
+
+    Private Sub rbLocation_Specific_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbLocation_Specific.CheckedChanged
+        ctlLocation_Tree.Enabled = rbLocation_Specific.Checked
     End Sub
 
 #End Region
