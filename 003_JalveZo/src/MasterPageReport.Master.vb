@@ -3,6 +3,8 @@ Imports System.Data.SqlClient
 Imports System.Web.UI
 Imports System.Xml
 Imports JalteNor
+Imports Telerik.WebControls
+Imports Microsoft.Web.UI.WebControls
 
 Partial Class MasterPageReport
     Inherits System.Web.UI.MasterPage
@@ -12,10 +14,255 @@ Partial Class MasterPageReport
     ''' the connection string from application state before opening. Nested work uses a different
     ''' field: animal details on 2, cautions on 3, media on 4.
     ''' </summary>
-    Private Sqlconnection1 As SqlClient.SqlConnection
-    Private Sqlconnection2 As SqlClient.SqlConnection
-    Private Sqlconnection4 As SqlClient.SqlConnection
+    Private Sqlconnection1 As New SqlClient.SqlConnection
+    Private Sqlconnection2 As New SqlClient.SqlConnection
+    Private Sqlconnection4 As New SqlClient.SqlConnection
     Private LoggedInuser As JalteNor.ZENMERELPermissions
+
+#Region "Events"
+    Public Event ReportDelete As ReportDeleteEventHandler
+    Public Event ReportSave As ReportSaveEventHandler
+    Public Event ReportFinish As ReportFinishEventHandler
+    Public Event ReportClose As ReportCloseEventHandler
+    Public Event ReportMarkComplete As ReportMarkCompleteEventHandler
+    Public Event ReportMarkCancel As ReportMarkCancelEventHandler
+    Public Event NavigateSave As NavigateSaveEventHandler
+    Public Event SaveAndPrintTrespassInfo As SaveAndPrintTrespassInfoEventHandler
+    Public Event SideButtonSaveClick As SideButtonSaveClickEventHandler
+    Public Event SideButtonDeleteClick As SideButtonDeleteClickEventHandler
+    Public Event SideButtonReleaseProperty As SideButtonReleasePropertyEventHandler
+    Public Event SideButtonMarkPaid As SideButtonMarkPaidEventHandler
+    Public Event SideButtonMarkUnpaid As SideButtonMarkUnpaidEventHandler
+    Public Event SideButtonCancelTicket As SideButtonCancelTicketEventHandler
+#End Region
+
+#Region "Properties"
+    Public Property TitlePage() As String
+        Get
+            Return PageTitle.Text
+        End Get
+        Set(ByVal value As String)
+            PageTitle.Text = value
+        End Set
+    End Property
+
+    Public Property ReportNumber() As String
+        Get
+            Return lblReportNumber.Text
+        End Get
+        Set(ByVal value As String)
+            lblReportNumber.Text = value
+        End Set
+    End Property
+
+    Public Property ReportRecorder() As String
+        Get
+            Return lblRecorder.Text
+        End Get
+        Set(ByVal value As String)
+            lblRecorder.Text = value
+        End Set
+    End Property
+
+    Public Property ReportGroup() As String
+        Get
+            Return lblGroup.Text
+        End Get
+        Set(ByVal value As String)
+            lblGroup.Text = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Kept by the toolbar, which shows the buttons of that status.
+    ''' </summary>
+    Public Property ReportStatus() As Integer
+        Get
+            Return ReportToolBar1.ReportStatus
+        End Get
+        Set(ByVal value As Integer)
+            ReportToolBar1.ReportStatus = value
+            lblStatus.Text = value.ToString()
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' -1 means no group has been stored.
+    ''' </summary>
+    Public Property ReportGroupID() As Integer
+        Get
+            If (ViewState("groupid") Is Nothing) Then
+                Return -1
+            Else
+                Return CInt(ViewState("groupid"))
+            End If
+        End Get
+        Set(ByVal value As Integer)
+            ViewState("groupid") = value
+            ReportToolBar1.GroupID = value
+        End Set
+    End Property
+
+    Public Property ReportId() As String
+        Get
+            Return CStr(ViewState("reportid"))
+        End Get
+        Set(ByVal value As String)
+            ViewState("reportid") = value
+        End Set
+    End Property
+
+    Public Property ReportToolBar As JalveZo.ReportToolBarOffline
+        Get
+            Return ReportToolBar1
+        End Get
+        Set(ByVal value As JalveZo.ReportToolBarOffline)
+            ReportToolBar1 = value
+        End Set
+    End Property
+
+    Public Property ReportMenu As JalveZo.ReportMenuOffline
+        Get
+            Return ReportMenu1
+        End Get
+        Set(ByVal value As JalveZo.ReportMenuOffline)
+            ReportMenu1 = value
+        End Set
+    End Property
+
+    Public Property IsScreenReadOnly As Boolean
+        Get
+            If (ViewState("isreadonly") Is Nothing) Then
+                Return False
+            Else
+                Return CBool(ViewState("isreadonly"))
+            End If
+        End Get
+        Set(ByVal value As Boolean)
+            ViewState("isreadonly") = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' An empty value means the request path is used as the page key.
+    ''' </summary>
+    Public Property PageUrl() As String
+        Get
+            If (ViewState("PageUrl") Is Nothing) Then
+                Return ""
+            Else
+                Return CStr(ViewState("PageUrl"))
+            End If
+        End Get
+        Set(ByVal value As String)
+            ViewState("PageUrl") = value
+        End Set
+    End Property
+
+    Public Property HasOfflineSupport() As Boolean
+        Get
+            Return ViewState("hasofflinesupport") IsNot Nothing AndAlso CBool(ViewState("hasofflinesupport"))
+        End Get
+        Set(ByVal value As Boolean)
+            ViewState("hasofflinesupport") = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The three group settings are set by LoadGroupInfo.
+    ''' </summary>
+    Public Property HasGroupLocation() As Boolean
+        Get
+            Return ViewState("hasgrouplocation") IsNot Nothing AndAlso CBool(ViewState("hasgrouplocation"))
+        End Get
+        Set(ByVal value As Boolean)
+            ViewState("hasgrouplocation") = value
+        End Set
+    End Property
+
+    Public Property HasGroupIncidentType() As Boolean
+        Get
+            Return ViewState("hasgroupincidenttype") IsNot Nothing AndAlso CBool(ViewState("hasgroupincidenttype"))
+        End Get
+        Set(ByVal value As Boolean)
+            ViewState("hasgroupincidenttype") = value
+        End Set
+    End Property
+
+    Public Property HasGroupViolation() As Boolean
+        Get
+            Return ViewState("hasgroupviolation") IsNot Nothing AndAlso CBool(ViewState("hasgroupviolation"))
+        End Get
+        Set(ByVal value As Boolean)
+            ViewState("hasgroupviolation") = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The document the media loaders create their elements in; the caller's xmlDigitalMedia
+    ''' must belong to it.
+    ''' </summary>
+    Public Property LoadXmlDocument As New XmlDocument
+#End Region
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        If Me.Application("SQLConnectionString") Is Nothing Then
+            Me.Response.Redirect("~/Logon.aspx")
+        End If
+
+        If (Not (Me.Request.Params("reportid") Is Nothing)) Then
+            ReportId = Me.Request.Params("reportid")
+        End If
+
+        ReportToolBar1.RenderOfflineContent = False
+        ReportMenu1.RenderOfflineContent = False
+
+        If (ReportId <> "") Then
+            ReportToolBar1.ReportID = ReportId
+            ReportMenu1.ReportID = New Guid(ReportId)
+            Sqlconnection1.ConnectionString = Application.Item("SQLConnectionString")
+            LoadSupplementDataCount()
+        End If
+    End Sub
+
+    Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
+        labelSave.Visible = SideBtnSave.Visible
+        labelDelete.Visible = SideBtnDelete.Visible
+    End Sub
+
+    Private Sub SideBtnSave_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles SideBtnSave.Click
+        RaiseEvent SideButtonSaveClick()
+    End Sub
+
+    Private Sub SideBtnDelete_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles SideBtnDelete.Click
+        RaiseEvent SideButtonDeleteClick()
+    End Sub
+
+    Private Sub ReportMenu1_NavigateSave() Handles ReportMenu1.NavigateSave
+        RaiseEvent NavigateSave()
+    End Sub
+
+    Function GetScreenPermission() As Boolean
+        IsScreenReadOnly = ReportToolBar.IsScreenReadOnly
+        Return IsScreenReadOnly
+    End Function
+
+    ''' <summary>
+    ''' Returns the stored file as Base64, or Nothing when the document store returns no bytes.
+    ''' An empty groupId selects document group -1.
+    ''' </summary>
+    Public Function GetBase64FromFile(ByVal fileName As String, ByVal groupId As String) As String
+        Dim docGroup As Integer = -1
+        If (groupId <> "") Then
+            docGroup = Integer.Parse(groupId)
+        End If
+        Dim zip As Integer
+        Dim bufferBinary() As Byte = ZENMERELGlobals.getDocumentManagerObject(docGroup).GetEncryptedFiles(fileName, zip, False)
+        If (Not bufferBinary Is Nothing) Then
+            Return Convert.ToBase64String(bufferBinary)
+        End If
+        Return Nothing
+    End Function
 
 #Region "Clery Report"
     ''' <summary>
@@ -722,6 +969,359 @@ Partial Class MasterPageReport
 
         Return (xmlEntities.OuterXml)
     End Function
+
+    ''' <summary>
+    ''' Appends one Contact element for the entity to xmlEntities, holding its phones, addresses,
+    ''' other names, cautions, known associates, distinguishing features, other id numbers and the
+    ''' officer force used, each read by its loader.
+    ''' </summary>
+    Public Sub LoadEntitySingleXml(ByVal xmlDoc As XmlDocument, ByVal entityid As Object, ByVal xmlEntities As XmlElement, ByVal xmlDigitalMedia As XmlElement)
+        Dim xmlContact As XmlElement = xmlDoc.CreateElement("Contact")
+        Dim xmlPhones As XmlElement = xmlDoc.CreateElement("Phones")
+        Dim xmlAddresses As XmlElement = xmlDoc.CreateElement("Addresses")
+        Dim xmlNickNames As XmlElement = xmlDoc.CreateElement("NickNames")
+        Dim xmlCautions As XmlElement = xmlDoc.CreateElement("Cautions")
+        Dim xmlKnownAssociates As XmlElement = xmlDoc.CreateElement("KnownAssociates")
+        Dim xmlDistinguishingFeatures As XmlElement = xmlDoc.CreateElement("DistinguishingFeatures")
+        Dim xmlOtherIdNumbers As XmlElement = xmlDoc.CreateElement("OtherIdNumbers")
+        Dim xmlOfficerForceUsed As XmlElement = xmlDoc.CreateElement("OfficerForceUsed")
+
+        xmlContact.SetAttribute("Id", entityid.ToString())
+        LoadPhoneDataXml(xmlPhones, xmlDoc, entityid.ToString())
+        LoadAddressDataXml(xmlAddresses, xmlDoc, entityid.ToString())
+        LoadAliasDataXml(xmlNickNames, xmlDoc, entityid.ToString())
+        LoadCautionDataXml(xmlCautions, xmlDoc, entityid.ToString())
+        LoadAssociatesDataXml(xmlKnownAssociates, xmlDoc, entityid.ToString())
+        LoadFeaturesDataXml(xmlDistinguishingFeatures, xmlDoc, entityid.ToString())
+        LoadOtherIDSDataXml(xmlOtherIdNumbers, xmlDoc, entityid.ToString())
+        LoadOfficerForceXml(xmlOfficerForceUsed, xmlDoc, entityid.ToString())
+
+        xmlContact.AppendChild(xmlPhones)
+        xmlContact.AppendChild(xmlAddresses)
+        xmlContact.AppendChild(xmlNickNames)
+        xmlContact.AppendChild(xmlCautions)
+        xmlContact.AppendChild(xmlKnownAssociates)
+        xmlContact.AppendChild(xmlDistinguishingFeatures)
+        xmlContact.AppendChild(xmlOtherIdNumbers)
+        xmlContact.AppendChild(xmlOfficerForceUsed)
+        xmlEntities.AppendChild(xmlContact)
+    End Sub
+
+#End Region
+
+#Region " Delegate Declarations "
+
+
+    ' Event fired when the Delete button is clicked
+    Public Delegate Sub ReportDeleteEventHandler()
+
+    ' Event fired when the Save button is clicked
+    Public Delegate Sub ReportSaveEventHandler()
+
+
+    ''' <summary>
+    ''' Event fired when the Finish button is clicked
+    ''' </summary>
+    Public Delegate Sub ReportFinishEventHandler()
+
+    ' Event fired when the Close button is clicked
+    Public Delegate Sub ReportCloseEventHandler()
+
+    ''' <summary>
+    ''' Events fired when a report is marked complete or cancelled
+    ''' </summary>
+    Public Delegate Sub ReportMarkCompleteEventHandler()
+
+    Public Delegate Sub ReportMarkCancelEventHandler()
+
+    Public Delegate Sub NavigateSaveEventHandler()
+
+    Public Delegate Sub SaveAndPrintTrespassInfoEventHandler()
+
+    ''' <summary>
+    ''' Side button events. Like the other delegates, they pass no arguments, so handlers read any
+    ''' state they need from the page.
+    ''' </summary>
+    Public Delegate Sub SideButtonAddRelativeEventHandler()
+    Public Delegate Sub SideButtonCancelTicketEventHandler()
+    Public Delegate Sub SideButtonDeleteClickEventHandler()
+    Public Delegate Sub SideButtonEditEventHandler()
+    Public Delegate Sub SideButtonMarkPaidEventHandler()
+    Public Delegate Sub SideButtonMarkUnpaidEventHandler()
+    Public Delegate Sub SideButtonReleasePropertyEventHandler()
+    Public Delegate Sub SideButtonSaveClickEventHandler()
+
+#End Region
+
+
+    Protected WithEvents hykSupplementIn As System.Web.UI.WebControls.HyperLink
+
+#Region " Enumerations "
+    Sub LoadGroupInfo()
+        Dim objConn As New SqlConnection(CStr(Page.Application("SQLConnectionString")))
+        Dim objReader As SqlDataReader
+        Dim objCommandGet As New SqlCommand
+
+        objCommandGet = New SqlCommand
+        objCommandGet.CommandText = "dbo.[GroupInformationGet]"
+        objCommandGet.CommandType = CommandType.StoredProcedure
+        objCommandGet.Connection = objConn
+        objCommandGet.Parameters.Add(New SqlParameter("@fk_Group", SqlDbType.Int, 4))
+        objCommandGet.Parameters.Item(0).Value = ReportGroupID
+        objConn.Open()
+        ' CloseConnection ties the connection to the reader, so closing objReader at the end also
+        ' closes objConn, and no separate Close is needed.
+        objReader = objCommandGet.ExecuteReader(CommandBehavior.CloseConnection)
+
+
+        ' When no row comes back for the group, the three flags are not assigned and keep whatever
+        ' values they already held.
+        If objReader.Read() = True Then
+            ' Columns are read by position (1, 5 and 7), so a change in the column order of
+            ' GroupInformationGet changes which setting each flag reflects. A non-null column
+            ' means the group has that setting.
+            If objReader(1) IsNot DBNull.Value Then
+                HasGroupLocation = True
+            Else
+                HasGroupLocation = False
+            End If
+            If objReader(5) IsNot DBNull.Value Then
+                HasGroupIncidentType = True
+            Else
+                HasGroupIncidentType = False
+            End If
+            If objReader(7) IsNot DBNull.Value Then
+                HasGroupViolation = True
+            Else
+                HasGroupViolation = False
+            End If
+        End If
+        objReader.Close()
+    End Sub
+    Private Sub LoadSupplementDataCount()
+
+        Dim objCommand As New SqlCommand
+
+
+        objCommand.CommandText = "dbo.[ReportSupplementalToList]"
+        objCommand.CommandType = CommandType.StoredProcedure
+        objCommand.Connection = Sqlconnection1
+        objCommand.Parameters.Add(New SqlParameter("@pk_Report", SqlDbType.UniqueIdentifier, 16))
+        ' ReportId goes through its string form, so it must format as a valid GUID or the Guid
+        ' constructor throws before any query runs.
+        objCommand.Parameters.Item(0).Value = New Guid(ReportId.ToString)
+
+        Try
+            Sqlconnection1.Open()
+            objCommand.ExecuteNonQuery()
+
+
+            Dim dtStagingTable As DataTable
+            Dim sdaStagingAdapter As SqlDataAdapter
+
+            dtStagingTable = New DataTable("T")
+            ' The adapter reuses the same command and connection. Fill leaves an already open
+            ' connection open, so the Finally block is what closes it.
+            sdaStagingAdapter = New SqlDataAdapter(objCommand)
+            sdaStagingAdapter.Fill(dtStagingTable)
+            ' The count is the number of rows returned. For example, three rows give "Supplement
+            ' to (3) Reports", and no rows still show "(0)".
+            hykSupplementIn.Text = "Supplement to (" & dtStagingTable.Rows.Count & ") Reports"
+        Finally
+            ' The state check means a failed Open is not followed by a Close on a connection that
+            ' never opened.
+            If Sqlconnection1.State = ConnectionState.Open Then
+                Sqlconnection1.Close()
+            End If
+        End Try
+
+
+    End Sub
+    Private Function FormatText(ByVal strRecorder As String) As String
+        Dim strWorkString As Object = String.Empty
+        ' Keeps at most the first 16 characters. A 20-character string returns its first 16, and
+        ' shorter strings come back unchanged. A Nothing argument throws on Length.
+        If strRecorder.Length > 16 Then
+            strWorkString = strRecorder.Substring(0, 16).ToString()
+        Else
+            strWorkString = strRecorder
+        End If
+        Return CStr(strWorkString)
+    End Function
+
+#End Region
+
+#Region " Data Classes "
+
+    ''' <summary>
+    ''' Holds one field's settings for a process: its control, its label, and whether it is visible
+    ''' and required.
+    ''' </summary>
+    Private Class Field
+
+        Private _ControlName As String
+        Private _ControlId As String
+        Private _ControlType As String
+        Private _IsRequired As Boolean
+        Private _IsVisible As Boolean
+        Private _ControlLabelId As String
+        Private _CustomLabel As String
+
+        ''' <summary>
+        ''' The underlying field name from the database.
+        ''' </summary>
+        Public Property ControlName() As String
+            Get
+                Return _ControlName
+            End Get
+            Set(ByVal Value As String)
+                _ControlName = Value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' UniqueIdentifier of the database record
+        ''' that contains information about this field
+        ''' for the current process.
+        ''' </summary>
+        Public Property ControlId() As String
+            Get
+                Return _ControlId
+            End Get
+            Set(ByVal Value As String)
+                _ControlId = Value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The type of control.
+        ''' </summary>
+        Public Property ControlType() As String
+            Get
+                Return _ControlType
+            End Get
+            Set(ByVal Value As String)
+                _ControlType = Value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Is this field visible to the user.
+        ''' </summary>
+        Public Property IsVisible() As Boolean
+            Get
+                Return _IsVisible
+            End Get
+            Set(ByVal Value As Boolean)
+                _IsVisible = Value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Is this field required to successfully complete the process.
+        ''' </summary>
+        Public Property IsRequired() As Boolean
+            Get
+                Return _IsRequired
+            End Get
+            Set(ByVal Value As Boolean)
+                _IsRequired = Value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The UniqueIdentifier of the ControlLabelId
+        ''' for the current Field and Process.
+        ''' </summary>
+        Public Property ControlLabelId() As String
+            Get
+                Return _ControlLabelId
+            End Get
+            Set(ByVal value As String)
+                _ControlLabelId = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Currently active custom label for this field and process.
+        ''' </summary>
+        Public Property CustomLabel() As String
+            Get
+                Return _CustomLabel
+            End Get
+            Set(ByVal value As String)
+                _CustomLabel = value
+            End Set
+        End Property
+
+    End Class
+
+    ''' <summary>
+    ''' Every member has an explicit number, and the numbers are neither contiguous nor in order. A
+    ''' member's number must not change, so a new member takes an unused number rather than
+    ''' renumbering the others.
+    ''' </summary>
+    Public Enum ControlType
+        ZENMERELTextBox = 1
+        ZENMERELDropDown = 2
+        ZENMERELDropDownTree = 3
+        ZENMERELCheckBox = 4
+        ZENMERELDatePicker = 5
+        ZENMERELTimePicker = 6
+        ZENMERELDateTimePicker = 7
+        ZENMERELTree = 8
+        ZENMERELBanner = 9
+        ZENMERELNewTimePicker = 22
+        ZENMERELQuickDateRange = 23
+        ZENMERELAgency = 27
+        ZENMERELForce = 28
+        ZENMERELTreeIncident = 26
+        ZENMERELAutoTypeTextbox = 30
+        ZENMERELQuickDate = 32
+        ZENMERELAutoTypeTextBoxLocation = 33
+        ZENMERELAutoTypeTextBoxLocationButton = 36
+        ZENMERELAutoTypeTextBoxIncidentTypesButton = 37
+        ZENMERELAutoTypeTextBoxIncidentTypes = 35
+        ZENMERELAutoTypeTextBoxLocationLabel = 38
+        ZENMERELAutoTypeTextBoxIncidentTypesLabel = 39
+        ZENMERELForceButton = 40
+        ZENMERELAgencyButton = 41
+        ZENMERELAutotypetextboxButton = 42
+        ZENMERELAutotypetextboxLabel = 43
+        ZENMERELAutotypetextboxFineAmountLabel = 44
+        ZENMERELTreeQuickCodeLabel = 45
+        ZENMERELTreeIncidentQuickCodeLabel = 46
+        ZENMERELTreeIncidentIncidentLabel = 47
+        ZENMERELTreeLocation = 59
+        TextBox = 10
+        DropDown = 11
+        CheckBox = 12
+        RadioButton = 13
+        Label = 14
+        Button = 15
+        LinkButton = 16
+        CheckBoxList = 24
+        RadioList = 25
+        ListBox = 29
+        HyperLink = 34
+        ImageButton = 58
+        Panel = 60
+
+        HtmlTextBox = 17
+        HtmlDropDown = 18
+        HtmlCheckBox = 19
+        HtmlRadioButton = 20
+        HtmlButton = 21
+        HtmlFileInput = 31
+        SideButtonSave = 50
+        SideButtonDelete = 51
+        SideButtonRelease = 52
+        SideButtonPaid = 53
+        SideButtonUnPaid = 54
+        SideButtonCancelTicket = 55
+        SideButtonPrintTrespass = 56
+        TabStripTab = 57
+    End Enum
 
 #End Region
 

@@ -16,7 +16,7 @@ Imports Keyoti.RapidSpellWSEngine
 Partial Public Class MasterPageReport
     Inherits System.Web.UI.MasterPage
 
-    Private Sqlconnection3 As SqlConnection
+    Private Sqlconnection3 As New SqlConnection
 
 #Region "Xml Methods"
 
