@@ -11,19 +11,19 @@
   <p><a href="Dashboard.aspx" target="content">Dashboard</a><br />
      <a href="LogOut.aspx" target="_top">Log out</a></p>
   <p><b>Modules</b><br />
-     <a href="UserDailyEventBrowse.aspx" target="content">Daily events</a><br />
-     <a href="ShiftInformationGroup.aspx?groupid=<%= Session("groupid") %>&amp;windowed=false" target="content">Shift narrative</a><br />
+     <a href="Modules/EventShift/UserDailyEventBrowse.aspx" target="content">Daily events</a><br />
+     <a href="Modules/EventShift/ShiftInformationGroup.aspx?groupid=<%= Session("groupid") %>&amp;windowed=false" target="content">Shift narrative</a><br />
      <a href="EntitySearchMain.aspx" target="content">Master name search</a><br />
-     <a href="VehicleSearchMain2.aspx" target="content">Vehicle search</a><br />
-     <a href="ProfilingSearch.aspx" target="content">Profiling search</a><br />
-     <a href="EmergencyResponseSearch.aspx" target="content">Emergency response search</a><br />
-     <a href="InvestigationReports.aspx?groupid=<%= Session("groupid") %>" target="content">Investigations</a><br />
-     <a href="TrainingReporting.aspx?groupid=<%= Session("groupid") %>" target="content">Training</a><br />
-     <a href="ActiveTrespassPrintPrep.aspx" target="content">Active trespasses</a><br />
-     <a href="CleryReviewSearch.aspx" target="content">Clery review</a><br />
-     <a href="CleryReportsReviewList.aspx" target="content">Clery reports to review</a><br />
+     <a href="Reporting/VehicleSearchMain2.aspx" target="content">Vehicle search</a><br />
+     <a href="Modules/Profiling/ProfilingSearch.aspx" target="content">Profiling search</a><br />
+     <a href="Modules/EmergencyResponse/EmergencyResponseSearch.aspx" target="content">Emergency response search</a><br />
+     <a href="Modules/Investigation/InvestigationReports.aspx?groupid=<%= Session("groupid") %>" target="content">Investigations</a><br />
+     <a href="Reporting/TrainingReporting.aspx?groupid=<%= Session("groupid") %>" target="content">Training</a><br />
+     <a href="Reporting/ActiveTrespassPrintPrep.aspx" target="content">Active trespasses</a><br />
+     <a href="Modules/Clery/CleryReviewSearch.aspx" target="content">Clery review</a><br />
+     <a href="Modules/Clery/CleryReportsReviewList.aspx" target="content">Clery reports to review</a><br />
      <a href="CleryStats.aspx" target="content">Clery statistics</a><br />
-     <a href="OutsideCrimeAdded.aspx?groupid=<%= Session("groupid") %>" target="content">Outside crime</a><br />
+     <a href="Modules/Clery/OutsideCrimeAdded.aspx?groupid=<%= Session("groupid") %>" target="content">Outside crime</a><br />
      <a href="WeekSchedule.aspx?groupid=<%= Session("groupid") %>" target="content">Week schedule</a><br />
      <a href="MonthlyView.aspx?groupid=<%= Session("groupid") %>" target="content">Month schedule</a><br />
      <a href="ShowReportsOptions.aspx?groupid=<%= Session("groupid") %>" target="content">Reports</a><br />

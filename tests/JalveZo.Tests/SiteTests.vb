@@ -8,10 +8,10 @@ Imports System.Text.RegularExpressions
 ''' </summary>
 Public Class SiteTests
 
-    Private Shared ReadOnly SiteUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
+    Friend Shared ReadOnly SiteUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
 
     ''' <summary>A browser session: keeps the session cookie and tells where redirects ended.</summary>
-    Private Class Browser
+    Friend Class Browser
         Inherits WebClient
         Private ReadOnly _cookies As New CookieContainer
         Public LastUrl As Uri
@@ -46,6 +46,17 @@ Public Class SiteTests
             values.Add("tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture))
             values.Add("btnLogon", "Log on")
             Return Encoding.UTF8.GetString(UploadValues(SiteUrl & "logon.aspx", values))
+        End Function
+
+        ''' <summary>
+        ''' Posts back the form of <paramref name="html"/> (served at <paramref name="page"/>) with its hidden
+        ''' fields and the given values, as a click on a button (one of the values) does.
+        ''' </summary>
+        Public Function Post(ByVal page As String, ByVal html As String, ByVal values As Specialized.NameValueCollection) As String
+            For Each m As Match In Regex.Matches(html, "<input type=""hidden"" name=""([^""]*)"" id=""[^""]*"" value=""([^""]*)""")
+                If values(m.Groups(1).Value) Is Nothing Then values.Add(m.Groups(1).Value, WebUtility.HtmlDecode(m.Groups(2).Value))
+            Next
+            Return Encoding.UTF8.GetString(UploadValues(SiteUrl & page, values))
         End Function
     End Class
 
@@ -87,6 +98,26 @@ Public Class SiteTests
 
         again.Get("Themes.aspx?themeid=1")
         Assert.Contains("Theme: DefaultTheme", again.Get("Dashboard.aspx"))
+    End Sub
+
+    ''' <summary>
+    ''' The pages sit at the paths the code links (Modules/&lt;Module&gt;/, Reporting/), and a page's own relative
+    ''' link (OutsideCrimeAdded's No: ../../Dashboard.aspx) reaches its target.
+    ''' </summary>
+    <Fact>
+    Public Sub PagesOpenAtTheLinkedPathsAndRelativeLinksReachTheirTargets()
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        For Each page As String In New String() {"Modules/Clery/CleryReportsReviewList.aspx", "Modules/EventShift/ShiftInformationGroup.aspx?groupid=1",
+                                                  "Modules/EmergencyResponse/EmergencyResponseSearch.aspx", "Modules/Investigation/Investigation.aspx",
+                                                  "Reporting/ActiveTrespassPrintPrep.aspx", "Modules/EventShift/DailyEventSingleAdded.aspx?groupid=1"}
+            b.Get(page)
+            Assert.Equal("/" & page.Split("?"c)(0), b.LastUrl.AbsolutePath)
+        Next
+        Dim added As String = b.Get("Modules/Clery/OutsideCrimeAdded.aspx?groupid=1")
+        Dim no As String = Regex.Match(added, "name=""([^""]*btnNo)""").Groups(1).Value
+        b.Post("Modules/Clery/OutsideCrimeAdded.aspx?groupid=1", added, New Specialized.NameValueCollection From {{no, "No"}})
+        Assert.Equal("/Dashboard.aspx", b.LastUrl.AbsolutePath)
     End Sub
 
     ''' <summary>
