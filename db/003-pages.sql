@@ -615,33 +615,48 @@ DELIMITER //
 
 -- CleryReviewSearch: the case reports of the user's Clery groups (or of one of them) between two dates,
 -- those marked Clery reportable and/or those marked not reportable. IncidentType lists the report's
--- incident types, CleryOffense those of them that count for Clery. This schema keeps no outside crimes,
--- outside agencies, Clery locations, referrals or arrests: those columns come back empty or 0.
+-- incident types, CleryOffense those of them that count for Clery, CleryLocation the Clery incident's
+-- location type, the referrals and arrests its offenders' flags (db/003-offline.sql's Clery tables).
+-- This schema keeps no outside crimes or outside agencies: those columns come back empty.
 -- Second result set: the totals of the referral and arrest columns.
 DROP PROCEDURE IF EXISTS CleryReviewSearch //
 CREATE PROCEDURE CleryReviewSearch(IN fk_User INT, IN IsNonCleryReportableCases BOOLEAN, IN IsCleryReportableCases BOOLEAN,
     IN StartDate DATETIME, IN EndDate DATETIME, IN fk_Group INT)
 BEGIN
+  DROP TEMPORARY TABLE IF EXISTS tmpCleryReviewSearch;
+  CREATE TEMPORARY TABLE tmpCleryReviewSearch AS
   SELECT r.pk_Report, CAST(NULL AS INT) AS pk_outsidecrime, r.ReferenceNumber AS Reference,
          (SELECT GROUP_CONCAT(i.FullString ORDER BY i.FullString SEPARATOR ', ') FROM ReportIncident ri
             JOIN h_IncidentType i ON i.pk_IncidentType = ri.fk_IncidentType WHERE ri.fk_Report = r.pk_Report) AS IncidentType,
          l.FullString AS Location,
          TRIM(CONCAT_WS(' ', NULLIF(c.StreetNumber, ''), NULLIF(c.Street, ''), NULLIF(c.Apartment, ''))) AS SpecificLocation,
-         CAST(NULL AS CHAR(100)) AS OutSideAgency, CAST(NULL AS CHAR(100)) AS CleryLocation,
+         CAST(NULL AS CHAR(100)) AS OutSideAgency,
+         (SELECT ELT(ci.LocationCode, 'On Campus', 'Residence Halls', 'Off Campus', 'Adjacent To Campus') FROM ReportClery rc
+            JOIN CleryIncident ci ON ci.pk_CleryIncident = rc.fk_CleryIncident WHERE rc.fk_Report = r.pk_Report) AS CleryLocation,
          (SELECT GROUP_CONCAT(i.FullString ORDER BY i.FullString SEPARATOR ', ') FROM ReportIncident ri
             JOIN h_IncidentType i ON i.pk_IncidentType = ri.fk_IncidentType
            WHERE ri.fk_Report = r.pk_Report AND i.IsCleryReportable = 1) AS CleryOffense,
-         0 AS AlcoholReferrals, 0 AS DrugReferrals, 0 AS WeaponReferrals, 0 AS AlcoholArrests, 0 AS DrugArrests, 0 AS WeaponArrests
+         CAST(IFNULL(SUM(o.IsAlchRefer), 0) AS INT) AS AlcoholReferrals, CAST(IFNULL(SUM(o.IsDrugRefer), 0) AS INT) AS DrugReferrals,
+         CAST(IFNULL(SUM(o.IsWeaponRefer), 0) AS INT) AS WeaponReferrals, CAST(IFNULL(SUM(o.IsAlchArrest), 0) AS INT) AS AlcoholArrests,
+         CAST(IFNULL(SUM(o.IsDrugArrest), 0) AS INT) AS DrugArrests, CAST(IFNULL(SUM(o.IsWeaponArrest), 0) AS INT) AS WeaponArrests
     FROM Report r JOIN CaseReport c ON c.fk_Report = r.pk_Report
     LEFT JOIN h_Location l ON l.pk_Location = c.fk_Location
+    LEFT JOIN ReportClery rco ON rco.fk_Report = r.pk_Report
+    LEFT JOIN CleryIncidentOffender o ON o.fk_CleryIncident = rco.fk_CleryIncident
    WHERE r.fk_ReportType = 103 AND r.fk_ReportStatus <> 111 AND c.IsDeleted = 0
      AND ((IsCleryReportableCases = 1 AND c.IsCleryReportable = 1) OR (IsNonCleryReportableCases = 1 AND c.IsCleryReportable = 0))
      AND (StartDate IS NULL OR COALESCE(r.RecordDate, r.CreateDate) >= StartDate)
      AND (EndDate IS NULL OR COALESCE(r.RecordDate, r.CreateDate) < DATE_ADD(EndDate, INTERVAL 1 DAY))
      AND (IFNULL(fk_Group, 0) <= 0 OR r.fk_Group = fk_Group)
      AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm JOIN GroupMemberRole gmr ON gmr.fk_GroupMember = gm.pk_GroupMember
-                         WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0 AND gmr.fk_Role = 110);
-  SELECT 0 AS AlcoholReferrals, 0 AS AlcoholArrests, 0 AS drugReferrals, 0 AS DrugArrests, 0 AS weaponReferrals, 0 AS WeaponArrests;
+                         WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0 AND gmr.fk_Role = 110)
+   GROUP BY r.pk_Report;
+  SELECT * FROM tmpCleryReviewSearch;
+  SELECT CAST(IFNULL(SUM(t.AlcoholReferrals), 0) AS INT) AS AlcoholReferrals, CAST(IFNULL(SUM(t.AlcoholArrests), 0) AS INT) AS AlcoholArrests,
+         CAST(IFNULL(SUM(t.DrugReferrals), 0) AS INT) AS drugReferrals, CAST(IFNULL(SUM(t.DrugArrests), 0) AS INT) AS DrugArrests,
+         CAST(IFNULL(SUM(t.WeaponReferrals), 0) AS INT) AS weaponReferrals, CAST(IFNULL(SUM(t.WeaponArrests), 0) AS INT) AS WeaponArrests
+    FROM tmpCleryReviewSearch t;
+  DROP TEMPORARY TABLE tmpCleryReviewSearch;
 END //
 
 DELIMITER ;

@@ -78,13 +78,45 @@
   <div><asp:PlaceHolder ID="ph_HateCrime" runat="server" /></div>
   <div><asp:Panel ID="Panel_Validation" runat="server" /></div>
   <asp:DataList ID="dl_mainCleryValidate" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <HeaderTemplate>Reference, Date, Officer, Year, Offense, Location, Location Group, Housing</HeaderTemplate>
+    <ItemTemplate>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+    </ItemTemplate>
   </asp:DataList>
   <asp:DataList ID="dl_CleryArrestValidate" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <HeaderTemplate>Reference, Date, Officer, Arrest/Referral, Year, Violation, Location, Year, Location Group</HeaderTemplate>
+    <ItemTemplate>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+    </ItemTemplate>
   </asp:DataList>
   <asp:DataList ID="dl_HateCrimeValidate" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <HeaderTemplate>Bias, Reference, Date, Officer, Year, Offense, Location, Year, Location Group</HeaderTemplate>
+    <ItemTemplate>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+      <span runat="server"></span>
+    </ItemTemplate>
   </asp:DataList>
 </asp:Content>
 

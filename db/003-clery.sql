@@ -1,0 +1,182 @@
+-- 003_JalveZo: the Clery statistics (CleryStats.aspx): the three yearly counts and their validation
+-- lists. Counted from db/003-offline.sql's Clery tables (CleryIncident, CleryIncidentCrime,
+-- CleryIncidentOffender) of the case reports (Report, CaseReport) of the user's groups, for the end
+-- year and the two years before it (the incident's year: DateReported, else the report's date).
+-- The four location groups (1 on campus, 2 residence halls, 3 off campus, 4 adjacent to campus) are
+-- the trees of the four chosen locations (h_Location, db/00-core.sql); a group left unchosen takes the
+-- incident's Clery location type (1 on campus, student housing for residence halls, 3 off campus,
+-- 4 adjacent). Re-runnable: procedures dropped first.
+
+DELIMITER //
+
+-- Fills tmpCleryIncident: one row per incident and location group it falls in (no result set).
+DROP PROCEDURE IF EXISTS CleryIncidentsForYears //
+CREATE PROCEDURE CleryIncidentsForYears(IN fk_User INT, IN OnCampus_fk_Location INT, IN ResidenceHalls_fk_Location INT,
+    IN OffCampus_fk_Location INT, IN AdjacentToCampus_fk_Location INT, IN endYear INT)
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS tmpCleryLocation;
+  CREATE TEMPORARY TABLE tmpCleryLocation (pk_Location INT NOT NULL, Grp INT NOT NULL);
+  INSERT INTO tmpCleryLocation (pk_Location, Grp)
+    WITH RECURSIVE t (pk_Location, Grp) AS (
+      SELECT l.pk_Location, g.Grp FROM h_Location l
+        JOIN (SELECT OnCampus_fk_Location AS Root, 1 AS Grp UNION ALL SELECT ResidenceHalls_fk_Location, 2
+              UNION ALL SELECT OffCampus_fk_Location, 3 UNION ALL SELECT AdjacentToCampus_fk_Location, 4) g ON g.Root = l.pk_Location
+      UNION ALL
+      SELECT l.pk_Location, t.Grp FROM h_Location l JOIN t ON l.ParentID = t.pk_Location)
+    SELECT DISTINCT pk_Location, Grp FROM t;
+  DROP TEMPORARY TABLE IF EXISTS tmpCleryIncident;
+  CREATE TEMPORARY TABLE tmpCleryIncident (pk_CleryIncident INT NOT NULL, pk_Report CHAR(36) NOT NULL, Yr INT NOT NULL,
+    Grp INT NOT NULL, IncidentDate DATETIME(3) NULL, fk_Location INT NULL);
+  INSERT INTO tmpCleryIncident (pk_CleryIncident, pk_Report, Yr, Grp, IncidentDate, fk_Location)
+    SELECT i.pk_CleryIncident, r.pk_Report, YEAR(COALESCE(c.DateReported, r.RecordDate, r.CreateDate)), g.Grp,
+           COALESCE(c.DateReported, r.RecordDate, r.CreateDate), c.fk_Location
+      FROM CleryIncident i JOIN Report r ON r.pk_Report = i.fk_Report
+      JOIN ReportClery rc ON rc.fk_Report = r.pk_Report AND rc.fk_CleryIncident = i.pk_CleryIncident
+      LEFT JOIN CaseReport c ON c.fk_Report = r.pk_Report
+      JOIN (SELECT 1 AS Grp UNION ALL SELECT 2 UNION ALL SELECT 3 UNION ALL SELECT 4) g
+      LEFT JOIN tmpCleryLocation x ON x.pk_Location = c.fk_Location AND x.Grp = g.Grp
+     WHERE r.fk_ReportStatus <> 111 AND r.IsIssuedInError = 0
+       AND YEAR(COALESCE(c.DateReported, r.RecordDate, r.CreateDate)) BETWEEN endYear - 2 AND endYear
+       AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0)
+       AND CASE g.Grp
+             WHEN 1 THEN IF(OnCampus_fk_Location IS NULL, i.LocationCode = 1, x.pk_Location IS NOT NULL)
+             WHEN 2 THEN IF(ResidenceHalls_fk_Location IS NULL, i.LocationCode = 1 AND i.IsStudentHousing = 1, x.pk_Location IS NOT NULL)
+             WHEN 3 THEN IF(OffCampus_fk_Location IS NULL, i.LocationCode = 3, x.pk_Location IS NOT NULL)
+             ELSE IF(AdjacentToCampus_fk_Location IS NULL, i.LocationCode = 4, x.pk_Location IS NOT NULL)
+           END;
+  DROP TEMPORARY TABLE tmpCleryLocation;
+END //
+
+-- The offenses: name, then the counts of on campus, residence halls, off campus and adjacent, each
+-- for the three years (oldest first).
+DROP PROCEDURE IF EXISTS r_Clery_year //
+CREATE PROCEDURE r_Clery_year(IN fk_User INT, IN OnCampus_fk_Location INT, IN ResidenceHalls_fk_Location INT,
+    IN OffCampus_fk_Location INT, IN AdjacentToCampus_fk_Location INT, IN endYear INT)
+BEGIN
+  CALL CleryIncidentsForYears(fk_User, OnCampus_fk_Location, ResidenceHalls_fk_Location, OffCampus_fk_Location, AdjacentToCampus_fk_Location, endYear);
+  SELECT COALESCE(k.CrimeDesc, CAST(k.CrimeCode AS CHAR)) AS Offense,
+         SUM(t.Grp = 1 AND t.Yr = endYear - 2) AS OnCampus1, SUM(t.Grp = 1 AND t.Yr = endYear - 1) AS OnCampus2, SUM(t.Grp = 1 AND t.Yr = endYear) AS OnCampus3,
+         SUM(t.Grp = 2 AND t.Yr = endYear - 2) AS Residence1, SUM(t.Grp = 2 AND t.Yr = endYear - 1) AS Residence2, SUM(t.Grp = 2 AND t.Yr = endYear) AS Residence3,
+         SUM(t.Grp = 3 AND t.Yr = endYear - 2) AS OffCampus1, SUM(t.Grp = 3 AND t.Yr = endYear - 1) AS OffCampus2, SUM(t.Grp = 3 AND t.Yr = endYear) AS OffCampus3,
+         SUM(t.Grp = 4 AND t.Yr = endYear - 2) AS Adjacent1, SUM(t.Grp = 4 AND t.Yr = endYear - 1) AS Adjacent2, SUM(t.Grp = 4 AND t.Yr = endYear) AS Adjacent3
+    FROM tmpCleryIncident t JOIN CleryIncidentCrime k ON k.fk_CleryIncident = t.pk_CleryIncident
+   GROUP BY COALESCE(k.CrimeDesc, CAST(k.CrimeCode AS CHAR))
+   ORDER BY 1;
+  DROP TEMPORARY TABLE tmpCleryIncident;
+END //
+
+-- The arrests and referrals for liquor law, drug and weapon violations, counted per offender, in the
+-- columns of r_Clery_year.
+DROP PROCEDURE IF EXISTS r_CleryArrestStats_Year //
+CREATE PROCEDURE r_CleryArrestStats_Year(IN fk_User INT, IN OnCampus_fk_Location INT, IN ResidenceHalls_fk_Location INT,
+    IN OffCampus_fk_Location INT, IN AdjacentToCampus_fk_Location INT, IN endYear INT)
+BEGIN
+  CALL CleryIncidentsForYears(fk_User, OnCampus_fk_Location, ResidenceHalls_fk_Location, OffCampus_fk_Location, AdjacentToCampus_fk_Location, endYear);
+  SELECT a.Offense,
+         SUM(a.Grp = 1 AND a.Yr = endYear - 2) AS OnCampus1, SUM(a.Grp = 1 AND a.Yr = endYear - 1) AS OnCampus2, SUM(a.Grp = 1 AND a.Yr = endYear) AS OnCampus3,
+         SUM(a.Grp = 2 AND a.Yr = endYear - 2) AS Residence1, SUM(a.Grp = 2 AND a.Yr = endYear - 1) AS Residence2, SUM(a.Grp = 2 AND a.Yr = endYear) AS Residence3,
+         SUM(a.Grp = 3 AND a.Yr = endYear - 2) AS OffCampus1, SUM(a.Grp = 3 AND a.Yr = endYear - 1) AS OffCampus2, SUM(a.Grp = 3 AND a.Yr = endYear) AS OffCampus3,
+         SUM(a.Grp = 4 AND a.Yr = endYear - 2) AS Adjacent1, SUM(a.Grp = 4 AND a.Yr = endYear - 1) AS Adjacent2, SUM(a.Grp = 4 AND a.Yr = endYear) AS Adjacent3
+    FROM (SELECT n.Sort, n.Offense, t.Grp, t.Yr
+            FROM tmpCleryIncident t JOIN CleryIncidentOffender o ON o.fk_CleryIncident = t.pk_CleryIncident
+            JOIN (SELECT 1 AS Sort, 'Arrests: Liquor Law Violations' AS Offense UNION ALL SELECT 2, 'Arrests: Drug Abuse Violations'
+                  UNION ALL SELECT 3, 'Arrests: Illegal Weapons Possession' UNION ALL SELECT 4, 'Referrals: Liquor Law Violations'
+                  UNION ALL SELECT 5, 'Referrals: Drug Abuse Violations' UNION ALL SELECT 6, 'Referrals: Illegal Weapons Possession') n
+              ON CASE n.Sort WHEN 1 THEN o.IsAlchArrest WHEN 2 THEN o.IsDrugArrest WHEN 3 THEN o.IsWeaponArrest
+                             WHEN 4 THEN o.IsAlchRefer WHEN 5 THEN o.IsDrugRefer ELSE o.IsWeaponRefer END = 1) a
+   GROUP BY a.Sort, a.Offense
+   ORDER BY a.Sort;
+  DROP TEMPORARY TABLE tmpCleryIncident;
+END //
+
+-- The hate crimes: bias category (sorted, as CleryStats starts a table per category), offense, then
+-- the columns of r_Clery_year.
+DROP PROCEDURE IF EXISTS r_CleryHateCrimeStats_year //
+CREATE PROCEDURE r_CleryHateCrimeStats_year(IN fk_User INT, IN OnCampus_fk_Location INT, IN ResidenceHalls_fk_Location INT,
+    IN OffCampus_fk_Location INT, IN AdjacentToCampus_fk_Location INT, IN endYear INT)
+BEGIN
+  CALL CleryIncidentsForYears(fk_User, OnCampus_fk_Location, ResidenceHalls_fk_Location, OffCampus_fk_Location, AdjacentToCampus_fk_Location, endYear);
+  SELECT h.Bias, h.Offense,
+         SUM(h.Grp = 1 AND h.Yr = endYear - 2) AS OnCampus1, SUM(h.Grp = 1 AND h.Yr = endYear - 1) AS OnCampus2, SUM(h.Grp = 1 AND h.Yr = endYear) AS OnCampus3,
+         SUM(h.Grp = 2 AND h.Yr = endYear - 2) AS Residence1, SUM(h.Grp = 2 AND h.Yr = endYear - 1) AS Residence2, SUM(h.Grp = 2 AND h.Yr = endYear) AS Residence3,
+         SUM(h.Grp = 3 AND h.Yr = endYear - 2) AS OffCampus1, SUM(h.Grp = 3 AND h.Yr = endYear - 1) AS OffCampus2, SUM(h.Grp = 3 AND h.Yr = endYear) AS OffCampus3,
+         SUM(h.Grp = 4 AND h.Yr = endYear - 2) AS Adjacent1, SUM(h.Grp = 4 AND h.Yr = endYear - 1) AS Adjacent2, SUM(h.Grp = 4 AND h.Yr = endYear) AS Adjacent3
+    FROM (SELECT b.Bias, COALESCE(k.CrimeDesc, CAST(k.CrimeCode AS CHAR)) AS Offense, t.Grp, t.Yr
+            FROM tmpCleryIncident t JOIN CleryIncident i ON i.pk_CleryIncident = t.pk_CleryIncident
+            JOIN CleryIncidentCrime k ON k.fk_CleryIncident = t.pk_CleryIncident
+            JOIN (SELECT 'Disability' AS Bias UNION ALL SELECT 'Ethnicity' UNION ALL SELECT 'Gender' UNION ALL SELECT 'Race'
+                  UNION ALL SELECT 'Religion' UNION ALL SELECT 'Sexual Orientation') b
+              ON CASE b.Bias WHEN 'Disability' THEN i.IsDisabilityRelated WHEN 'Ethnicity' THEN i.IsEthnicityRelated
+                             WHEN 'Gender' THEN i.IsGenderRelated WHEN 'Race' THEN i.IsRaceRelated
+                             WHEN 'Religion' THEN i.IsReligionRelated ELSE i.IsSexualOrientRelated END = 1) h
+   GROUP BY h.Bias, h.Offense
+   ORDER BY h.Bias, h.Offense;
+  DROP TEMPORARY TABLE tmpCleryIncident;
+END //
+
+-- Validation: the incidents behind r_Clery_year, one row per offense and location group:
+-- pk_Report, location group, year, offense, location, residence hall, reference number, date, officer.
+DROP PROCEDURE IF EXISTS r_CleryValidation_year //
+CREATE PROCEDURE r_CleryValidation_year(IN fk_User INT, IN OnCampus_fk_Location INT, IN ResidenceHalls_fk_Location INT,
+    IN OffCampus_fk_Location INT, IN AdjacentToCampus_fk_Location INT, IN endYear INT)
+BEGIN
+  CALL CleryIncidentsForYears(fk_User, OnCampus_fk_Location, ResidenceHalls_fk_Location, OffCampus_fk_Location, AdjacentToCampus_fk_Location, endYear);
+  SELECT t.pk_Report, ELT(t.Grp, 'On Campus', 'Residence Halls', 'Off Campus', 'Adjacent To Campus') AS LocationGroup, t.Yr AS `Year`,
+         COALESCE(k.CrimeDesc, CAST(k.CrimeCode AS CHAR)) AS Offense, IFNULL(l.FullString, '') AS Location,
+         IF(i.IsStudentHousing = 1, 'Student Housing', '') AS StudentHousing, IFNULL(r.ReferenceNumber, '') AS ReferenceNumber,
+         DATE_FORMAT(t.IncidentDate, '%c/%e/%Y') AS IncidentDate, u.`User` AS Officer
+    FROM tmpCleryIncident t JOIN CleryIncidentCrime k ON k.fk_CleryIncident = t.pk_CleryIncident
+    JOIN CleryIncident i ON i.pk_CleryIncident = t.pk_CleryIncident
+    JOIN Report r ON r.pk_Report = t.pk_Report JOIN `User` u ON u.pk_User = r.fk_User
+    LEFT JOIN h_Location l ON l.pk_Location = t.fk_Location
+   ORDER BY t.Yr, t.Grp, 4, r.ReferenceNumber;
+  DROP TEMPORARY TABLE tmpCleryIncident;
+END //
+
+-- Validation of r_CleryArrestStats_Year: pk_Report, pk_CleryIncidentOffender, year, violation,
+-- location, location group, reference number, date, officer, arrest or referral.
+DROP PROCEDURE IF EXISTS r_CleryArrestStatsValidation_Year //
+CREATE PROCEDURE r_CleryArrestStatsValidation_Year(IN fk_User INT, IN OnCampus_fk_Location INT, IN ResidenceHalls_fk_Location INT,
+    IN OffCampus_fk_Location INT, IN AdjacentToCampus_fk_Location INT, IN endYear INT)
+BEGIN
+  CALL CleryIncidentsForYears(fk_User, OnCampus_fk_Location, ResidenceHalls_fk_Location, OffCampus_fk_Location, AdjacentToCampus_fk_Location, endYear);
+  SELECT t.pk_Report, o.pk_CleryIncidentOffender, t.Yr AS `Year`, n.Violation, IFNULL(l.FullString, '') AS Location,
+         ELT(t.Grp, 'On Campus', 'Residence Halls', 'Off Campus', 'Adjacent To Campus') AS LocationGroup,
+         IFNULL(r.ReferenceNumber, '') AS ReferenceNumber, DATE_FORMAT(t.IncidentDate, '%c/%e/%Y') AS IncidentDate,
+         u.`User` AS Officer, n.Action
+    FROM tmpCleryIncident t JOIN CleryIncidentOffender o ON o.fk_CleryIncident = t.pk_CleryIncident
+    JOIN (SELECT 1 AS Sort, 'Liquor Law Violations' AS Violation, 'Arrest' AS Action UNION ALL SELECT 2, 'Drug Abuse Violations', 'Arrest'
+          UNION ALL SELECT 3, 'Illegal Weapons Possession', 'Arrest' UNION ALL SELECT 4, 'Liquor Law Violations', 'Referral'
+          UNION ALL SELECT 5, 'Drug Abuse Violations', 'Referral' UNION ALL SELECT 6, 'Illegal Weapons Possession', 'Referral') n
+      ON CASE n.Sort WHEN 1 THEN o.IsAlchArrest WHEN 2 THEN o.IsDrugArrest WHEN 3 THEN o.IsWeaponArrest
+                     WHEN 4 THEN o.IsAlchRefer WHEN 5 THEN o.IsDrugRefer ELSE o.IsWeaponRefer END = 1
+    JOIN Report r ON r.pk_Report = t.pk_Report JOIN `User` u ON u.pk_User = r.fk_User
+    LEFT JOIN h_Location l ON l.pk_Location = t.fk_Location
+   ORDER BY t.Yr, t.Grp, n.Sort, r.ReferenceNumber;
+  DROP TEMPORARY TABLE tmpCleryIncident;
+END //
+
+-- Validation of r_CleryHateCrimeStats_year: pk_Report, pk_CleryIncident, year, offense, location,
+-- location group, reference number, bias, date, officer.
+DROP PROCEDURE IF EXISTS r_CleryHateCrimeStatsValidation_Year //
+CREATE PROCEDURE r_CleryHateCrimeStatsValidation_Year(IN fk_User INT, IN OnCampus_fk_Location INT, IN ResidenceHalls_fk_Location INT,
+    IN OffCampus_fk_Location INT, IN AdjacentToCampus_fk_Location INT, IN endYear INT)
+BEGIN
+  CALL CleryIncidentsForYears(fk_User, OnCampus_fk_Location, ResidenceHalls_fk_Location, OffCampus_fk_Location, AdjacentToCampus_fk_Location, endYear);
+  SELECT t.pk_Report, t.pk_CleryIncident, t.Yr AS `Year`, COALESCE(k.CrimeDesc, CAST(k.CrimeCode AS CHAR)) AS Offense,
+         IFNULL(l.FullString, '') AS Location, ELT(t.Grp, 'On Campus', 'Residence Halls', 'Off Campus', 'Adjacent To Campus') AS LocationGroup,
+         IFNULL(r.ReferenceNumber, '') AS ReferenceNumber, b.Bias, DATE_FORMAT(t.IncidentDate, '%c/%e/%Y') AS IncidentDate, u.`User` AS Officer
+    FROM tmpCleryIncident t JOIN CleryIncident i ON i.pk_CleryIncident = t.pk_CleryIncident
+    JOIN CleryIncidentCrime k ON k.fk_CleryIncident = t.pk_CleryIncident
+    JOIN (SELECT 'Disability' AS Bias UNION ALL SELECT 'Ethnicity' UNION ALL SELECT 'Gender' UNION ALL SELECT 'Race'
+          UNION ALL SELECT 'Religion' UNION ALL SELECT 'Sexual Orientation') b
+      ON CASE b.Bias WHEN 'Disability' THEN i.IsDisabilityRelated WHEN 'Ethnicity' THEN i.IsEthnicityRelated
+                     WHEN 'Gender' THEN i.IsGenderRelated WHEN 'Race' THEN i.IsRaceRelated
+                     WHEN 'Religion' THEN i.IsReligionRelated ELSE i.IsSexualOrientRelated END = 1
+    JOIN Report r ON r.pk_Report = t.pk_Report JOIN `User` u ON u.pk_User = r.fk_User
+    LEFT JOIN h_Location l ON l.pk_Location = t.fk_Location
+   ORDER BY t.Yr, t.Grp, b.Bias, r.ReferenceNumber;
+  DROP TEMPORARY TABLE tmpCleryIncident;
+END //
+
+DELIMITER ;
