@@ -61,6 +61,10 @@ CREATE TABLE HierarchicalTable (
     IsEditable BOOLEAN NOT NULL DEFAULT 1
 );
 INSERT INTO HierarchicalTable (TableName) VALUES ('Location'), ('Agency');
+-- Item 1 of each lookup tree is its hidden top node: the roots are its children (ParentID 1), as the
+-- tree controls, HierarchicalDictionaries' Add root and the dispatch program's trees take them.
+INSERT INTO h_Location (pk_Location, Location, ParentID) VALUES (1, 'Location', NULL);
+INSERT INTO h_Agency (pk_Agency, Agency, ParentID) VALUES (1, 'Agency', NULL);
 
 -- Tables of the other configuration pages: linked search servers, report sub-module names, ODBC
 -- queries, menu items, group property locations, location street addresses.
@@ -99,6 +103,11 @@ CREATE TABLE MenuItemConfig (
     CustomLabel VARCHAR(100) NULL,
     IsVisible BOOLEAN NOT NULL DEFAULT 1
 );
+-- The menu items of each module's pages.
+INSERT INTO MenuItemConfig (fk_FieldDefModule, MenuItem)
+SELECT m.pk_Module, i.MenuItem FROM Module m
+  CROSS JOIN (SELECT 1 AS n, 'New' AS MenuItem UNION ALL SELECT 2, 'List' UNION ALL SELECT 3, 'Search' UNION ALL SELECT 4, 'Print') i
+ WHERE m.pk_Module <> 1 ORDER BY m.pk_Module, i.n;
 
 CREATE TABLE h_PropertyLocation (
     pk_PropertyLocation INT AUTO_INCREMENT PRIMARY KEY,
@@ -109,6 +118,9 @@ CREATE TABLE h_PropertyLocation (
     IsInactive BOOLEAN NOT NULL DEFAULT 0
 );
 INSERT INTO HierarchicalTable (TableName) VALUES ('PropertyLocation');
+INSERT INTO h_PropertyLocation (pk_PropertyLocation, PropertyLocation, Abbreviation, FullString, ParentID) VALUES
+    (1, 'PropertyLocation', NULL, NULL, NULL), (2, 'Evidence Room', 'EVR', 'Evidence Room', 1),
+    (3, 'Property Locker A', 'PLA', 'Property Locker A', 1), (4, 'Property Locker B', 'PLB', 'Property Locker B', 1);
 
 CREATE TABLE GroupPropertyLocation (
     pk_GroupPropertyLocation INT AUTO_INCREMENT PRIMARY KEY,
@@ -489,7 +501,7 @@ CREATE PROCEDURE HierachicalTableItemList(IN fk_user INT, IN tablename VARCHAR(5
 BEGIN
     IF EXISTS (SELECT 1 FROM HierarchicalTable t WHERE t.TableName = tablename) THEN
         SET @s = CONCAT('SELECT pk_', tablename, ' AS ID, `', tablename, '` AS Name, Abbreviation, FullString, ParentID FROM h_',
-                        tablename, ' WHERE IsInactive = 0 ORDER BY pk_', tablename);
+                        tablename, ' WHERE IsInactive = 0 AND pk_', tablename, ' <> 1 ORDER BY pk_', tablename);
         PREPARE st FROM @s; EXECUTE st; DEALLOCATE PREPARE st;
     END IF;
 END$$
@@ -498,10 +510,10 @@ CREATE PROCEDURE HierarchicalTableItemInsert(IN fk_User INT, IN TableName VARCHA
                                              IN Item VARCHAR(200), IN Abbreviation VARCHAR(10))
 BEGIN
     IF EXISTS (SELECT 1 FROM HierarchicalTable t WHERE t.TableName = TableName) THEN
-        SET @parent = fk_ParentItem, @item = Item, @abbr = Abbreviation, @full = NULL;
-        SET @s = CONCAT('SELECT FullString INTO @full FROM h_', TableName, ' WHERE pk_', TableName, ' = ?');
+        SET @parent = fk_ParentItem, @item = Item, @abbr = Abbreviation, @full = NULL, @found = 0;
+        SET @s = CONCAT('SELECT COUNT(*), MAX(FullString) INTO @found, @full FROM h_', TableName, ' WHERE pk_', TableName, ' = ?');
         PREPARE st FROM @s; EXECUTE st USING @parent; DEALLOCATE PREPARE st;
-        SET @parent = IF(@full IS NULL, NULL, @parent);
+        SET @parent = IF(@found = 0, NULL, @parent);
         SET @full = IF(@full IS NULL, @item, CONCAT(@full, ' - ', @item));
         SET @s = CONCAT('INSERT INTO h_', TableName, ' (`', TableName, '`, Abbreviation, FullString, ParentID) VALUES (?, ?, ?, ?)');
         PREPARE st FROM @s; EXECUTE st USING @item, @abbr, @full, @parent; DEALLOCATE PREPARE st;
@@ -543,7 +555,7 @@ BEGIN
         SET @s = CONCAT('WITH RECURSIVE tr AS (',
             'SELECT pk_', @n, ' AS Id, `', @n, '` AS Name, IFNULL(Abbreviation, '''') AS Abbreviation, 1 AS Level, IsInactive, ',
             'CAST(CONCAT(`', @n, '`, ''#'', LPAD(pk_', @n, ', 10, ''0'')) AS CHAR(2000)) AS SortPath FROM ', t,
-            ' WHERE IF(? IS NULL, IFNULL(ParentID, 0) = 0, ParentID = ?) ',
+            ' WHERE IF(? IS NULL, IFNULL(ParentID, 0) IN (0, 1) AND pk_', @n, ' <> 1, ParentID = ?) ',
             'UNION ALL SELECT c.pk_', @n, ', c.`', @n, '`, IFNULL(c.Abbreviation, ''''), tr.Level + 1, c.IsInactive, ',
             'CONCAT(tr.SortPath, ''/'', c.`', @n, '`, ''#'', LPAD(c.pk_', @n, ', 10, ''0'')) FROM ', t, ' c JOIN tr ON c.ParentID = tr.Id AND c.pk_', @n, ' <> tr.Id) ',
             'SELECT Id, Name, Abbreviation, Level, IsInactive FROM tr ORDER BY SortPath');

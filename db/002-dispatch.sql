@@ -812,7 +812,7 @@ INSERT INTO DispatchedOfficer (fk_DispatchCall, fk_User, fk_Group, DispatchTime,
     (202, 202, 200, NOW() - INTERVAL 170 MINUTE, 0, 1, NOW());
 
 INSERT INTO h_Location (pk_Location, Location, Abbreviation, FullString, ParentID) VALUES
-    (200, 'Campus', 'CMP', 'Campus', NULL), (201, 'Library', 'LIB', 'Campus - Library', 200),
+    (200, 'Campus', 'CMP', 'Campus', 1), (201, 'Library', 'LIB', 'Campus - Library', 200),
     (202, 'Parking Lot B', 'PLB', 'Campus - Parking Lot B', 200), (203, 'Student Center', 'STC', 'Campus - Student Center', 200),
     (204, 'Science Hall', 'SCH', 'Campus - Science Hall', 200);
 INSERT INTO _Direction (Direction) VALUES ('N'), ('S'), ('E'), ('W'), ('NE'), ('NW'), ('SE'), ('SW');

@@ -199,4 +199,49 @@ Public Class AdminPagesTests
         Assert.Contains("admin", Regex.Match(b.Page, "BlueDot\.png"" alt=""([^""]*)""").Groups(1).Value)
     End Sub
 
+    <Fact>
+    Public Sub CompanyIsAddedListedAgainAndRemoved()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/CompanyListConfig.aspx")
+        b.Post("btnaddnewcompany", "Add new company")
+        Dim company As String = "c" & Tag()
+        b.Post("tbCompanyName$Textbox1", company, "tbCity$Textbox1", "Springfield", "btnAddCompany", "Add company")
+        ' The list's item template holds the name label and the Remove button that ItemDataBound reads by position.
+        Dim remove As String = Regex.Match(b.Open("Admin/CompanyListConfig.aspx"), ">" & company & "</span>\s*<input type=""submit"" name=""([^""]+)"" value=""Remove""").Groups(1).Value
+        Assert.NotEqual("", remove)
+        Assert.DoesNotContain(">" & company & "<", b.Post(remove, "Remove"))
+    End Sub
+
+    <Fact>
+    Public Sub GroupGetsPropertyLocationAndLosesItAgain()
+        Dim b As New Browser
+        b.Logon()
+        Dim id As String = NewGroup(b, "g" & Tag())
+        b.Open("Admin/Group.aspx?groupid=" & id)
+        b.Click("Group modules")
+        b.Click("Add Property")
+        b.Open("Admin/GroupPropertyLocationConfig.aspx")
+        b.Post("ddGroupType$Item", id, "__EVENTTARGET", "ddGroupType$Item")
+        b.Post("ddGroupType$Item", id, "ddPropertyLocations$Item", "2", "btnAddGo", "Add location")
+        Dim remove As String = Regex.Match(b.Page, ">Evidence Room</span>\s*<input type=""submit"" name=""([^""]+)"" value=""Remove""").Groups(1).Value
+        Assert.NotEqual("", remove)
+        Assert.Contains("No locations on record", b.Post("ddGroupType$Item", id, remove, "Remove"))
+    End Sub
+
+    <Fact>
+    Public Sub MenuItemIsRenamedAndSaved()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/MenuItemsConfig.aspx")
+        b.Post("ddlModule$Item", "102", "__EVENTTARGET", "ddlModule$Item")
+        Dim edit As String = Regex.Match(b.Page, "name=""(dlMenuItems\$ctl\d+\$)btnEdit""").Groups(1).Value
+        b.Post(edit & "btnEdit", "Edit")
+        Dim label As String = "m" & Tag()
+        b.Post(edit & "tbCustomName$Textbox1", label, edit & "btnUpdateName", "Update")
+        b.Post("btnUpdate", "Save")
+        b.Open("Admin/MenuItemsConfig.aspx")
+        Assert.Contains(">" & label & "<", b.Post("ddlModule$Item", "102", "__EVENTTARGET", "ddlModule$Item"))
+    End Sub
+
 End Class
