@@ -31,6 +31,40 @@ CREATE TABLE IF NOT EXISTS DispatchReportCriteria (
     OnlyQuickCalls TINYINT NULL
 );
 
+-- The columns and lookups ExportCSV's statements read that db/002-dispatch.sql's tables lack: the
+-- calling person under the export's names, an officer line's inactive flag, a vehicle's insurance,
+-- a contact's description and an agency representative's title and badge.
+ALTER TABLE DispatchCall ADD COLUMN IF NOT EXISTS FirstName VARCHAR(50) AS (ReportingFirstName) VIRTUAL,
+    ADD COLUMN IF NOT EXISTS MiddleName VARCHAR(50) AS (ReportingMiddleName) VIRTUAL,
+    ADD COLUMN IF NOT EXISTS LastName VARCHAR(50) AS (ReportingLastName) VIRTUAL,
+    ADD COLUMN IF NOT EXISTS PhoneNumber VARCHAR(30) AS (ReportingPhone) VIRTUAL,
+    ADD COLUMN IF NOT EXISTS CallerLocation VARCHAR(255) NULL;
+ALTER TABLE DispatchedOfficer ADD COLUMN IF NOT EXISTS IsInactive BOOLEAN NOT NULL DEFAULT 0;
+ALTER TABLE Vehicle ADD COLUMN IF NOT EXISTS InsuranceCompany VARCHAR(100) NULL,
+    ADD COLUMN IF NOT EXISTS InsurancePolicyNumber VARCHAR(50) NULL,
+    ADD COLUMN IF NOT EXISTS ExpiryDate DATETIME NULL;
+ALTER TABLE Entity ADD COLUMN IF NOT EXISTS DriversLicenseNumber VARCHAR(30) NULL,
+    ADD COLUMN IF NOT EXISTS DriversLicenseState VARCHAR(20) NULL,
+    ADD COLUMN IF NOT EXISTS Height VARCHAR(10) NULL,
+    ADD COLUMN IF NOT EXISTS Weight VARCHAR(10) NULL,
+    ADD COLUMN IF NOT EXISTS fk_Gender INT NULL,
+    ADD COLUMN IF NOT EXISTS fk_HairColor INT NULL,
+    ADD COLUMN IF NOT EXISTS fk_Race INT NULL,
+    ADD COLUMN IF NOT EXISTS fk_EyeColor INT NULL,
+    ADD COLUMN IF NOT EXISTS Business VARCHAR(100) AS (BusinessName) VIRTUAL,
+    ADD COLUMN IF NOT EXISTS Title VARCHAR(50) NULL,
+    ADD COLUMN IF NOT EXISTS BadgeNumber VARCHAR(30) NULL,
+    ADD COLUMN IF NOT EXISTS fk_Agency INT NULL;
+CREATE TABLE IF NOT EXISTS _PlateType (pk_PlateType INT AUTO_INCREMENT PRIMARY KEY, PlateType VARCHAR(50) NOT NULL);
+CREATE TABLE IF NOT EXISTS _VehicleStyle (pk_VehicleStyle INT AUTO_INCREMENT PRIMARY KEY, VehicleStyle VARCHAR(50) NOT NULL);
+CREATE TABLE IF NOT EXISTS _VehicleMake (pk_VehicleMake INT AUTO_INCREMENT PRIMARY KEY, VehicleMake VARCHAR(50) NOT NULL);
+CREATE TABLE IF NOT EXISTS _VehicleColor (pk_VehicleColor INT AUTO_INCREMENT PRIMARY KEY, VehicleColor VARCHAR(50) NOT NULL);
+CREATE TABLE IF NOT EXISTS _ContactType (pk_ContactType INT AUTO_INCREMENT PRIMARY KEY, ContactType VARCHAR(50) NOT NULL);
+CREATE TABLE IF NOT EXISTS _Gender (pk_Gender INT AUTO_INCREMENT PRIMARY KEY, Gender VARCHAR(50) NOT NULL);
+CREATE TABLE IF NOT EXISTS _HairColor (pk_HairColor INT AUTO_INCREMENT PRIMARY KEY, HairColor VARCHAR(50) NOT NULL);
+CREATE TABLE IF NOT EXISTS _Race (pk_Race INT AUTO_INCREMENT PRIMARY KEY, Race VARCHAR(50) NOT NULL);
+CREATE TABLE IF NOT EXISTS _EyeColor (pk_EyeColor INT AUTO_INCREMENT PRIMARY KEY, EyeColor VARCHAR(50) NOT NULL);
+
 DELIMITER $$
 
 -- The call search (ctlCallSearch.Search). Each criterion left NULL does not filter. The columns come
@@ -105,6 +139,14 @@ DROP PROCEDURE IF EXISTS Dispatch_V2_ReportCriteriaDelete$$
 CREATE PROCEDURE Dispatch_V2_ReportCriteriaDelete(IN pk_DispatchReportCriteria INT)
 BEGIN
     DELETE FROM DispatchReportCriteria WHERE DispatchReportCriteria.pk_DispatchReportCriteria = pk_DispatchReportCriteria;
+END$$
+
+-- The location report (frmLocationReportWindow): the active locations with their place in the tree.
+DROP PROCEDURE IF EXISTS Dispatch_V2_LocationReport$$
+CREATE PROCEDURE Dispatch_V2_LocationReport()
+BEGIN
+    SELECT l.pk_Location, l.Location, l.FullString, l.Abbreviation, l.ParentID
+        FROM h_Location l WHERE l.IsInactive = 0 ORDER BY l.FullString;
 END$$
 
 DELIMITER ;

@@ -293,6 +293,25 @@ Partial Public Class ctlCallSearch
         btnSaved_Click(Me, Nothing)
     End Sub
 
+    ''' <summary>
+    ''' Runs the report chosen in frmReportSelect for the group (0 for all): "24" and "48" the
+    ''' summary of the last 24 or 48 hours, "Saved" that of a saved search; "Custom" leaves the
+    ''' criteria to the dispatcher, who prints with Print Report.
+    ''' </summary>
+    Public Sub Run_Report(ByVal Report_Type As String, ByVal Group_ID As Integer)
+        cbGroups.SelectedValue = Group_ID
+        Select Case Report_Type
+            Case "24", "48"
+                chkQuickSearch.Checked = True
+                cboQuickSearch.SelectedIndex = If(Report_Type = "24", 0, 1)
+                Search()
+                Print_Report(True)
+            Case "Saved"
+                Saved_Searches()
+                If _Criteria IsNot Nothing Then Print_Report(True)
+        End Select
+    End Sub
+
     Public Sub Load_Criteria(ByVal Criteria As clsReport_Search_Criteria)
 
         _Criteria = Criteria
@@ -944,6 +963,122 @@ Partial Public Class ctlCallSearch
 
     Private Sub rbLocation_Specific_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbLocation_Specific.CheckedChanged
         ctlLocation_Tree.Enabled = rbLocation_Specific.Checked
+    End Sub
+
+#End Region
+
+#Region "Reports and Export"
+
+    ''' <summary>
+    ''' Asks the report's properties, offers to keep the search (Save_Search) and shows the summary
+    ''' report of the results.
+    ''' </summary>
+    Private Sub btnPrintReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrintReport.Click
+        Dim properties As New frmReportProperties
+        If properties.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Save_Search()
+        Print_Report(properties.Detail)
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the form's criteria under the name and note given in frmSaveSearch (nothing on Cancel).
+    ''' </summary>
+    Public Sub Save_Search()
+        Dim frm As New frmSaveSearch
+        If frm.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Set_Criteria()
+        Report_Criteria.Name = frm.Search_Name
+        Report_Criteria.Note = frm.Search_Note
+        Report_Criteria.Creator = GlobalSettings.UserName
+        Report_Criteria.Insert_Criteria()
+    End Sub
+
+    ''' <summary>
+    ''' The summary report (frmSummaryDataReportWindow) of the results: the number of calls, then
+    ''' the calls of each call type and, with detail, of each location and primary officer; for a
+    ''' search of chosen locations also the location report (frmLocationReportWindow).
+    ''' </summary>
+    Public Sub Print_Report(ByVal detail As Boolean)
+        Dim dt As DataTable = TryCast(dgvCallSearch.DataSource, DataTable)
+        If dt Is Nothing Then Exit Sub
+        Dim summary As New DataTable
+        summary.Columns.Add("Description")
+        summary.Columns.Add("Total")
+        summary.Rows.Add("Total Calls", dt.Rows.Count)
+        Dim columns As New List(Of String)({"CallType"})
+        If detail Then columns.AddRange({"Location", "Primary"})
+        For Each column As String In columns
+            For Each value As DataRow In dt.DefaultView.ToTable(True, column).Rows
+                Dim key As String = value(0).ToString
+                Dim count As Integer = dt.Select(If(value(0) Is DBNull.Value, "[" & column & "] IS NULL", "[" & column & "] = '" & key.Replace("'", "''") & "'")).Length
+                summary.Rows.Add(dgvCallSearch.Columns(column).HeaderText & ": " & If(key = "", "(none)", key), count)
+            Next
+        Next
+        Dim report As New frmSummaryDataReportWindow
+        report.Active_Data = summary
+        report.Show()
+        If rbLocation_Specific.Checked Then
+            Dim locations As New frmLocationReportWindow
+            locations.Show()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The call average report: for each call of the results, the average, shortest and longest
+    ''' minutes from the call to its officers' dispatch, en route, arrival and completion times
+    ''' (dsAverage.dtCallData), shown in the report viewer.
+    ''' </summary>
+    Private Sub btnCallAverageReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCallAverageReport.Click
+        Dim dt As DataTable = TryCast(dgvCallSearch.DataSource, DataTable)
+        If dt Is Nothing Then Exit Sub
+        Dim ds As New dsAverage
+        For Each r As DataRow In dt.Rows
+            ds.Dispatch_V2_Dispatched_Officers.Clear()
+            Dim Parameters As New ArrayList
+            Parameters.Add(New Object() {"@pk_DispatchCall", SqlDbType.Int, 4, r("pk_DispatchCall")})
+            Parameters.Add(New Object() {"@pk_Group", SqlDbType.Int, 4, r("Group_Key")})
+            ds.Dispatch_V2_Dispatched_Officers.Merge(Data_Fetcher.Get_Data("Dispatch_V2_Dispatched_Officers", Parameters), True, MissingSchemaAction.Ignore)
+            Dim callTime As Date = CDate(r("RcvdTime"))
+            Dim values As New List(Of String)({r("pk_DispatchCall").ToString, r("CallType").ToString, r("Location").ToString, callTime.ToString})
+            Dim times As New List(Of List(Of Double))
+            For Each column As String In {"DispatchTime", "EnRouteTime", "ArrivalTime", "CompletedTime"}
+                Dim minutes As New List(Of Double)
+                For Each o As DataRow In ds.Dispatch_V2_Dispatched_Officers.Rows
+                    If o(column) IsNot DBNull.Value Then minutes.Add(CDate(o(column)).Subtract(callTime).TotalMinutes)
+                Next
+                times.Add(minutes)
+            Next
+            For Each pick As Func(Of List(Of Double), Double) In New Func(Of List(Of Double), Double)() {Function(m) m.Average, Function(m) m.Min, Function(m) m.Max}
+                For Each minutes As List(Of Double) In times
+                    values.Add(If(minutes.Count = 0, "", pick(minutes).ToString("0.0")))
+                Next
+            Next
+            ds.dtCallData.Rows.Add(values.ToArray)
+        Next
+        Dim viewer As New Microsoft.Reporting.WinForms.ReportViewer With {.Dock = DockStyle.Fill, .Name = "ReportViewer1"}
+        viewer.LocalReport.DataSources.Add(New Microsoft.Reporting.WinForms.ReportDataSource("dsAverage_dtCallData", ds.dtCallData))
+        Dim window As New Form With {.Text = "Call Average Report", .Size = New Size(900, 600)}
+        window.Controls.Add(viewer)
+        window.Show()
+        viewer.RefreshReport()
+    End Sub
+
+    ''' <summary>
+    ''' Writes the results to the CSV files of ExportCSV (the calls and their officers, vehicles,
+    ''' agencies and contacts), for Excel or as plain CSV, where the dispatcher saves them.
+    ''' </summary>
+    Private Sub btnExport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExport.Click
+        Dim dt As DataTable = TryCast(dgvCallSearch.DataSource, DataTable)
+        If dt Is Nothing Then Exit Sub
+        Dim selection As New frmExportSelection
+        If selection.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim dialog As New SaveFileDialog
+        dialog.Filter = If(selection.Export_Type = 0, "Excel CSV files (*.csv)|*.csv", "CSV files (*.csv)|*.csv")
+        dialog.DefaultExt = "csv"
+        dialog.FileName = "CallSearch.csv"
+        If dialog.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim export As New ExportCSV
+        export.Create_Export_File_CSV(dialog.FileName, dt)
     End Sub
 
 #End Region

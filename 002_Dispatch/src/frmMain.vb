@@ -476,16 +476,25 @@ Partial Public Class frmMain
 #End Region
 
 #Region "Menus and Tool Bar"
-    Private Sub Search_Calls(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Search.Click, SearchToolStripMenuItem.Click
-        Dim search As New ctlCallSearch With {.Name = "Search"}
-        Show_Host("Search Calls", New Control() {search})
+    ''' <summary>
+    ''' The call search; from Review, the supervisor's review of calls (opened read only).
+    ''' </summary>
+    Private Sub Search_Calls(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Search.Click, SearchToolStripMenuItem.Click, ToolStripButton_Review.Click
+        Dim search As New ctlCallSearch With {.Name = "Search", .Reviewing = sender Is ToolStripButton_Review}
+        Show_Host(If(search.Reviewing, "Review Calls", "Search Calls"), New Control() {search})
         search.Search()
     End Sub
 
+    ''' <summary>
+    ''' The report chosen in frmReportSelect (24 or 48 hours, custom, saved) on the call search.
+    ''' </summary>
     Private Sub Reports(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Reports.Click
         Dim selectReport As New frmReportSelect
         selectReport.Group_ID = GlobalSettings.ActiveGroup.ID
-        If selectReport.ShowDialog() = DialogResult.OK Then Search_Calls(sender, e)
+        If selectReport.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim search As New ctlCallSearch With {.Name = "Search"}
+        Show_Host("Reports", New Control() {search})
+        search.Run_Report(selectReport.Report_Type, selectReport.Group_ID)
     End Sub
 
     Private Sub Shift_Report(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Shift.Click, ShiftSetupToolStripMenuItem1.Click

@@ -5,6 +5,13 @@ Imports Dispatch
 ' window's Reports, Settings and menu items, through their own handlers, against the database of
 ' scripts/start-db.sh (the seeded dispatcher and calls of db/002-dispatch.sql).
 Public Class CallSearchTests
+    Implements IDisposable
+
+    ' The group lists Log_On loads are the program's shared state: they go again after each test.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Group_Generic_Call_Data.Group_Generic_Call_DataSet.Tables.Clear()
+        GlobalSettings.Issued_In_Error.Clear()
+    End Sub
 
     Private Shared Sub Log_On()
         Dim logon As New frmLogon
@@ -12,6 +19,7 @@ Public Class CallSearchTests
         Assert.True(logon.Select_Groups({0}))
         GlobalSettings.Get_Location_Master()
         Group_Generic_Call_Data.Group_Generic_Call_DataSet.Tables.Clear()
+        GlobalSettings.Issued_In_Error.Clear()
         Group_Generic_Call_Data.Load_Data()
         ' The stock themes next to the runner, where the program looks for them (as DispatchTests).
         Dim themes As String = IO.Path.Combine(Application.StartupPath, "Settings", "Themes")
@@ -32,6 +40,11 @@ Public Class CallSearchTests
         Return CType(parent.Controls.Find(name, True)(0), T)
     End Function
 
+    ' A menu item or tool bar button of the main window (its Friend fields).
+    Private Shared Function Item(Of T)(ByVal main As frmMain, ByVal name As String) As T
+        Return CType(GetType(frmMain).GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public).GetValue(main), T)
+    End Function
+
     ' The search as the main window shows it: in a window of its own.
     Private Shared Function Open_Search() As ctlCallSearch
         Dim search As New ctlCallSearch With {.Dock = DockStyle.Fill}
@@ -47,8 +60,8 @@ Public Class CallSearchTests
         Return CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("DispatchNumber").ToString).ToList
     End Function
 
-    ' Runs act while a modal dialog of type TForm is handled by handle (then closed if still open).
-    Public Shared Sub With_Dialog(Of TForm As Form)(ByVal handle As Action(Of TForm), ByVal act As Action)
+    ' The next dialog of type TForm that opens is handled by handle (as the dispatcher would).
+    Public Shared Sub Answer(Of TForm As Form)(ByVal handle As Action(Of TForm))
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
@@ -60,8 +73,40 @@ Public Class CallSearchTests
                                    Next
                                End Sub
         timer.Start()
-        act()
-        timer.Stop()
+    End Sub
+
+    ' The text an open window of type TForm shows (its report viewer's text); the window is closed.
+    Public Shared Function Window_Text(Of TForm As Form)() As String
+        Pump()
+        Dim window As Form = Application.OpenForms.Cast(Of Form).Last(Function(f) TypeOf f Is TForm)
+        Dim texts As New System.Text.StringBuilder
+        Dim pending As New Stack(Of Control)({window})
+        While pending.Count > 0
+            Dim c As Control = pending.Pop()
+            texts.AppendLine(c.Text)
+            For Each child As Control In c.Controls
+                pending.Push(child)
+            Next
+        End While
+        window.Close()
+        Return texts.ToString
+    End Function
+
+    ' Answers the next file dialog (Mono's "Save As" window) with this file name.
+    Private Shared Sub Save_As(ByVal path As String)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.Visible AndAlso f.Text = "Save As" Then
+                                           timer.Stop()
+                                           Dim controls As List(Of Control) = f.Controls.Cast(Of Control).ToList
+                                           controls.OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".csv")).Text = path
+                                           controls.OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
     End Sub
 
     <Fact>
@@ -105,6 +150,105 @@ Public Class CallSearchTests
         Assert.Equal("26-00003", main.childCall.ActiveCall.Dispatch_Number)
         main.Close_Current_Call()
         search.FindForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Export_Writes_The_Results_To_Csv()
+        Log_On()
+        Dim search As ctlCallSearch = Open_Search()
+        Find(Of CheckBox)(search, "cbDispatchNumber").Checked = True
+        Find(Of TextBox)(search, "tbDispatchNumber").Text = "26-00001"
+        Find(Of Button)(search, "btnSearch").PerformClick()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "export" & Guid.NewGuid.ToString("N") & ".csv")
+        Answer(Of frmExportSelection)(Sub(f)
+                                          Find(Of CheckBox)(f, "cbCSV").Checked = True
+                                          Save_As(path)
+                                          Find(Of Button)(f, "btnOK").PerformClick()
+                                      End Sub)
+        Find(Of Button)(search, "btnExport").PerformClick()
+        Dim calls() As String = IO.File.ReadAllLines(path.Replace(".csv", "_Calls.csv"))
+        Assert.Equal(2, calls.Length)
+        Assert.StartsWith("200,Library,North entrance,officer1,dispatcher,,Alarm,", calls(1))
+        Assert.Contains(",26-00001,Alarm sounding,1 - High,1,", calls(1))
+        Assert.Contains("200,OFFICER1,Unit 1,Oscar,Officer,", IO.File.ReadAllText(path.Replace(".csv", "_Officers.csv")))
+        search.FindForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub A_Saved_Search_Opens_Again_And_Is_Deleted()
+        Log_On()
+        Dim search As ctlCallSearch = Open_Search()
+        Find(Of CheckBox)(search, "cbDispatchNumber").Checked = True
+        Find(Of TextBox)(search, "tbDispatchNumber").Text = "26-00002"
+        Find(Of Button)(search, "btnSearch").PerformClick()
+        ' Print Report asks the report's properties, then offers to keep the search under a name.
+        Dim name As String = "NUMBER " & Guid.NewGuid.ToString("N")
+        Answer(Of frmReportProperties)(Sub(f) Find(Of Button)(f, "btnOK").PerformClick())
+        Answer(Of frmSaveSearch)(Sub(f)
+                                     Find(Of TextBox)(f, "tbTitle").Text = name
+                                     Find(Of Button)(f, "btnSave").PerformClick()
+                                 End Sub)
+        Find(Of Button)(search, "btnPrintReport").PerformClick()
+        Assert.Contains("Total Calls", Window_Text(Of frmSummaryDataReportWindow)())
+
+        Find(Of Button)(search, "btnNewSearch").PerformClick()
+        Assert.False(Find(Of CheckBox)(search, "cbDispatchNumber").Checked)
+        Dim pick As Action(Of frmSavedSearches, String) = Sub(f, button)
+                                                              Dim grid As DataGridView = Find(Of DataGridView)(f, "dgvSavedSearches")
+                                                              grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("Name").Value.ToString = name).Selected = True
+                                                              Find(Of Button)(f, button).PerformClick()
+                                                          End Sub
+        Answer(Of frmSavedSearches)(Sub(f) pick(f, "btnLoad"))
+        Find(Of Button)(search, "btnSaved").PerformClick()
+        Assert.True(Find(Of CheckBox)(search, "cbDispatchNumber").Checked)
+        Assert.Equal({"26-00002"}, Numbers(search))
+
+        Dim left As Integer = -1
+        Answer(Of frmSavedSearches)(Sub(f)
+                                        pick(f, "btnDelete")
+                                        left = Find(Of DataGridView)(f, "dgvSavedSearches").Rows.Cast(Of DataGridViewRow).Count(Function(r) r.Cells("Name").Value.ToString = name)
+                                        Find(Of Button)(f, "btnCancel").PerformClick()
+                                    End Sub)
+        Find(Of Button)(search, "btnSaved").PerformClick()
+        Assert.Equal(0, left)
+        search.FindForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Reports_24_Hours_Average_And_Location()
+        Log_On()
+        Dim recent As New Security_Call With {.Group_ID = 200, .Location = "Report Hall " & Guid.NewGuid.ToString("N"), .Priority = 2}
+        recent.Save_Call()
+        ' The main window's Reports: the 24-hour report is the summary of the last day's calls.
+        Dim main As New frmMain
+        GroupSettings.Master_Form = main
+        Answer(Of frmReportSelect)(Sub(f) Find(Of Button)(f, "btnOK").PerformClick())
+        Item(Of ToolStripItem)(main, "ToolStripButton_Reports").PerformClick()
+        Dim summary As String = Window_Text(Of frmSummaryDataReportWindow)()
+        Assert.Contains("Location: " & recent.Location, summary)
+        Assert.DoesNotContain("Old Hall", summary)
+
+        ' The call average report of call 26-00001: officer 1 was dispatched 5 minutes after the call.
+        Dim search As ctlCallSearch = Open_Search()
+        Find(Of CheckBox)(search, "cbDispatchNumber").Checked = True
+        Find(Of TextBox)(search, "tbDispatchNumber").Text = "26-00001"
+        Find(Of Button)(search, "btnSearch").PerformClick()
+        Find(Of Button)(search, "btnCallAverageReport").PerformClick()
+        Dim average As String = Window_Text(Of Form)()
+        Assert.Matches("200 \| Alarm \| Library \| [^|]* \| 5\.0 \|", average)
+
+        ' A search of chosen locations also prints the location report.
+        Find(Of RadioButton)(search, "rbLocation_Specific").Checked = True
+        CType(Find(Of ctlTree)(search, "ctlLocation_Tree").Controls(0), TreeView).Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Library").Checked = True
+        Find(Of CheckBox)(search, "cbDispatchNumber").Checked = False
+        Find(Of Button)(search, "btnSearch").PerformClick()
+        Assert.Contains("26-00001", Numbers(search))
+        Assert.DoesNotContain("26-00002", Numbers(search))
+        search.Print_Report(True)
+        Assert.Contains("Campus - Science Hall", Window_Text(Of frmLocationReportWindow)())
+        Assert.Contains("Location: Library", Window_Text(Of frmSummaryDataReportWindow)())
+        search.FindForm.Close()
+        main.Dispose()
     End Sub
 
 End Class
