@@ -1,11 +1,57 @@
--- 003_JalveZo: the Clery statistics (CleryStats.aspx): the three yearly counts and their validation
--- lists. Counted from db/003-offline.sql's Clery tables (CleryIncident, CleryIncidentCrime,
--- CleryIncidentOffender) of the case reports (Report, CaseReport) of the user's groups, for the end
--- year and the two years before it (the incident's year: DateReported, else the report's date).
--- The four location groups (1 on campus, 2 residence halls, 3 off campus, 4 adjacent to campus) are
--- the trees of the four chosen locations (h_Location, db/00-core.sql); a group left unchosen takes the
--- incident's Clery location type (1 on campus, student housing for residence halls, 3 off campus,
--- 4 adjacent). Re-runnable: procedures dropped first.
+-- 003_JalveZo: the Clery statistics (CleryStats.aspx), investigations (Investigation.aspx, its reports
+-- and the module menu's counts), emergency responses and the Workplace Violence report's print.
+-- Tables here are this file's own; Report, CaseReport and the Clery tables are db/003-offline.sql's,
+-- [User], `Group`, GroupMember and h_Location db/00-core.sql's. Re-runnable: tables IF NOT EXISTS,
+-- procedures dropped first.
+--
+-- Clery statistics: the three yearly counts and their validation lists, counted from the Clery tables
+-- (CleryIncident, CleryIncidentCrime, CleryIncidentOffender) of the case reports of the user's groups,
+-- for the end year and the two years before it (the incident's year: DateReported, else the report's
+-- date). The four location groups (1 on campus, 2 residence halls, 3 off campus, 4 adjacent to campus)
+-- are the trees of the four chosen locations; a group left unchosen takes the incident's Clery location
+-- type (1 on campus, student housing for residence halls, 3 off campus, 4 adjacent).
+
+-- An investigation (Investigation.aspx?InvestigationID=): InvestigationStatus 1 in progress, 2 completed,
+-- 3 for review (InvestigationCount's @Number); its investigators (one lead), cases and events.
+CREATE TABLE IF NOT EXISTS Investigation (
+  pk_Investigation INT AUTO_INCREMENT PRIMARY KEY,
+  fk_User INT NOT NULL,
+  fk_Group INT NULL,
+  InvestigationStatus INT NOT NULL DEFAULT 1,
+  CreateDate DATETIME(3) NOT NULL DEFAULT CURRENT_TIMESTAMP(3)
+);
+
+CREATE TABLE IF NOT EXISTS InvestigationInvestigator (
+  fk_Investigation INT NOT NULL,
+  fk_User INT NOT NULL,
+  IsLead BOOLEAN NOT NULL DEFAULT 0,
+  PRIMARY KEY (fk_Investigation, fk_User)
+);
+
+CREATE TABLE IF NOT EXISTS InvestigationReport (
+  fk_Investigation INT NOT NULL,
+  fk_Report CHAR(36) NOT NULL,
+  PRIMARY KEY (fk_Investigation, fk_Report)
+);
+
+-- The kinds of investigation event (Investigation.aspx's ddEvent, TableName "Event").
+CREATE TABLE IF NOT EXISTS `Event` (
+  pk_Event INT AUTO_INCREMENT PRIMARY KEY,
+  `Event` VARCHAR(100) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT IGNORE INTO `Event` (pk_Event, `Event`) VALUES (1, 'Interview'), (2, 'Surveillance'), (3, 'Evidence Collection'), (4, 'Report Writing');
+
+CREATE TABLE IF NOT EXISTS InvestigationEvent (
+  pk_InvestigationEvent INT AUTO_INCREMENT PRIMARY KEY,
+  fk_Investigation INT NOT NULL,
+  fk_User INT NOT NULL,
+  fk_Event INT NULL,
+  EventStart DATETIME(3) NULL,
+  EventEnd DATETIME(3) NULL,
+  Notes TEXT NULL,
+  KEY ix_InvestigationEvent_Investigation (fk_Investigation)
+);
 
 DELIMITER //
 
@@ -177,6 +223,162 @@ BEGIN
     LEFT JOIN h_Location l ON l.pk_Location = t.fk_Location
    ORDER BY t.Yr, t.Grp, b.Bias, r.ReferenceNumber;
   DROP TEMPORARY TABLE tmpCleryIncident;
+END //
+
+-- Investigations --------------------------------------------------------------------------------------
+
+-- The module menu: the user's investigations (made by or assigned to the user) in status @Number.
+DROP PROCEDURE IF EXISTS InvestigationCount //
+CREATE PROCEDURE InvestigationCount(IN fk_User INT, IN `Number` INT)
+BEGIN
+  SELECT CAST(COUNT(*) AS INT) FROM Investigation i
+   WHERE i.InvestigationStatus = `Number`
+     AND (i.fk_User = fk_User OR EXISTS (SELECT 1 FROM InvestigationInvestigator v WHERE v.fk_Investigation = i.pk_Investigation AND v.fk_User = fk_User));
+END //
+
+-- The module menu's permit list: the parking permits (report type 156) of the user's groups.
+DROP PROCEDURE IF EXISTS ParkingPermitCount //
+CREATE PROCEDURE ParkingPermitCount(IN fk_User INT)
+BEGIN
+  SELECT CAST(COUNT(*) AS INT) FROM Report r
+   WHERE r.fk_ReportType = 156 AND r.fk_ReportStatus <> 111
+     AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0);
+END //
+
+-- A new investigation of the user, who is its lead investigator; returns its id.
+DROP PROCEDURE IF EXISTS InvestigationInsert //
+CREATE PROCEDURE InvestigationInsert(IN fk_User INT, IN fk_Group INT)
+BEGIN
+  INSERT INTO Investigation (fk_User, fk_Group) VALUES (fk_User, NULLIF(fk_Group, 0));
+  INSERT INTO InvestigationInvestigator (fk_Investigation, fk_User, IsLead) VALUES (LAST_INSERT_ID(), fk_User, 1);
+  SELECT CAST(LAST_INSERT_ID() AS INT) AS pk_Investigation;
+END //
+
+DROP PROCEDURE IF EXISTS InvestigationInvestigatorList //
+CREATE PROCEDURE InvestigationInvestigatorList(IN pk_Investigation INT)
+BEGIN
+  SELECT v.fk_User, u.`User` AS UserName, v.IsLead
+    FROM InvestigationInvestigator v JOIN `User` u ON u.pk_User = v.fk_User
+   WHERE v.fk_Investigation = pk_Investigation ORDER BY u.`User`;
+END //
+
+DROP PROCEDURE IF EXISTS InvestigationInvestigatorInsert //
+CREATE PROCEDURE InvestigationInvestigatorInsert(IN pk_Investigation INT, IN fk_User INT)
+BEGIN
+  INSERT IGNORE INTO InvestigationInvestigator (fk_Investigation, fk_User) VALUES (pk_Investigation, fk_User);
+END //
+
+DROP PROCEDURE IF EXISTS InvestigationInvestigatorDelete //
+CREATE PROCEDURE InvestigationInvestigatorDelete(IN pk_Investigation INT, IN fk_User INT)
+BEGIN
+  DELETE FROM InvestigationInvestigator WHERE fk_Investigation = pk_Investigation AND InvestigationInvestigator.fk_User = fk_User;
+END //
+
+-- Makes one investigator the lead.
+DROP PROCEDURE IF EXISTS InvestigationLeadSet //
+CREATE PROCEDURE InvestigationLeadSet(IN pk_Investigation INT, IN fk_User INT)
+BEGIN
+  UPDATE InvestigationInvestigator v SET v.IsLead = (v.fk_User = fk_User) WHERE v.fk_Investigation = pk_Investigation;
+END //
+
+-- The investigation's cases.
+DROP PROCEDURE IF EXISTS InvestigationReportList //
+CREATE PROCEDURE InvestigationReportList(IN pk_Investigation INT)
+BEGIN
+  SELECT r.pk_Report, r.ReferenceNumber, t.ReportType, COALESCE(r.RecordDate, r.CreateDate) AS RecordDate
+    FROM InvestigationReport ir JOIN Report r ON r.pk_Report = ir.fk_Report
+    LEFT JOIN ReportType t ON t.pk_ReportType = r.fk_ReportType
+   WHERE ir.fk_Investigation = pk_Investigation ORDER BY r.ReferenceNumber;
+END //
+
+DROP PROCEDURE IF EXISTS InvestigationReportInsert //
+CREATE PROCEDURE InvestigationReportInsert(IN pk_Investigation INT, IN fk_Report CHAR(36))
+BEGIN
+  INSERT IGNORE INTO InvestigationReport (fk_Investigation, fk_Report) VALUES (pk_Investigation, fk_Report);
+END //
+
+DROP PROCEDURE IF EXISTS InvestigationReportDelete //
+CREATE PROCEDURE InvestigationReportDelete(IN pk_Investigation INT, IN fk_Report CHAR(36))
+BEGIN
+  DELETE FROM InvestigationReport WHERE fk_Investigation = pk_Investigation AND InvestigationReport.fk_Report = fk_Report;
+END //
+
+-- btnSearch: the reports of the user's groups whose reference number holds the text; then the
+-- investigations that already hold one of them.
+DROP PROCEDURE IF EXISTS InvestigationCaseSearch //
+CREATE PROCEDURE InvestigationCaseSearch(IN fk_User INT, IN SearchString VARCHAR(50))
+BEGIN
+  SELECT r.pk_Report, r.ReferenceNumber, t.ReportType, COALESCE(r.RecordDate, r.CreateDate) AS RecordDate
+    FROM Report r LEFT JOIN ReportType t ON t.pk_ReportType = r.fk_ReportType
+   WHERE r.fk_ReportStatus <> 111 AND r.ReferenceNumber LIKE CONCAT('%', IFNULL(SearchString, ''), '%')
+     AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0)
+   ORDER BY r.ReferenceNumber LIMIT 100;
+  SELECT DISTINCT ir.fk_Investigation AS pk_Investigation, r.ReferenceNumber
+    FROM InvestigationReport ir JOIN Report r ON r.pk_Report = ir.fk_Report
+   WHERE r.ReferenceNumber LIKE CONCAT('%', IFNULL(SearchString, ''), '%')
+   ORDER BY ir.fk_Investigation;
+END //
+
+-- The investigation's events with the minutes each took.
+DROP PROCEDURE IF EXISTS InvestigationEventList //
+CREATE PROCEDURE InvestigationEventList(IN fk_Investigation INT)
+BEGIN
+  SELECT e.pk_InvestigationEvent, k.`Event`, e.EventStart, e.EventEnd,
+         CAST(IFNULL(TIMESTAMPDIFF(MINUTE, e.EventStart, e.EventEnd), 0) AS INT) AS Minutes, u.`User` AS UserName, e.Notes
+    FROM InvestigationEvent e LEFT JOIN `Event` k ON k.pk_Event = e.fk_Event JOIN `User` u ON u.pk_User = e.fk_User
+   WHERE e.fk_Investigation = fk_Investigation ORDER BY e.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS InvestigationEventInsert //
+CREATE PROCEDURE InvestigationEventInsert(IN fk_User INT, IN fk_Investigation INT, IN fk_Event INT, IN EventStart DATETIME,
+    IN EventEnd DATETIME, IN Notes TEXT)
+BEGIN
+  INSERT INTO InvestigationEvent (fk_Investigation, fk_User, fk_Event, EventStart, EventEnd, Notes)
+  VALUES (fk_Investigation, fk_User, NULLIF(fk_Event, -1), EventStart, EventEnd, Notes);
+END //
+
+DROP PROCEDURE IF EXISTS InvestigationEventDelete //
+CREATE PROCEDURE InvestigationEventDelete(IN pk_InvestigationEvent INT)
+BEGIN
+  DELETE FROM InvestigationEvent WHERE InvestigationEvent.pk_InvestigationEvent = pk_InvestigationEvent;
+END //
+
+-- BtnSearchUser: the active users whose name holds the text.
+DROP PROCEDURE IF EXISTS InvestigationUserSearch //
+CREATE PROCEDURE InvestigationUserSearch(IN SearchString VARCHAR(50))
+BEGIN
+  SELECT u.pk_User, u.`User` AS UserName FROM `User` u
+   WHERE u.IsInactive = 0 AND u.`User` LIKE CONCAT('%', IFNULL(SearchString, ''), '%') ORDER BY u.`User`;
+END //
+
+-- ViewReport.aspx's investigation reports (Investigation_ByOfficer, Investigation_ByType): the
+-- investigations of an officer (-1: all) and group (empty: all), in progress and/or completed.
+DROP PROCEDURE IF EXISTS Investigation_ByOfficer //
+CREATE PROCEDURE Investigation_ByOfficer(IN officerid INT, IN groupid INT, IN includeCompleted BOOLEAN, IN includeInProgress BOOLEAN)
+BEGIN
+  SELECT u.`User` AS Officer, i.pk_Investigation, IF(v.IsLead, 'Lead', '') AS Role,
+         ELT(i.InvestigationStatus, 'In Progress', 'Completed', 'For Review') AS Status, i.CreateDate,
+         (SELECT COUNT(*) FROM InvestigationReport ir WHERE ir.fk_Investigation = i.pk_Investigation) AS Cases,
+         (SELECT CAST(IFNULL(SUM(TIMESTAMPDIFF(MINUTE, e.EventStart, e.EventEnd)), 0) AS INT) FROM InvestigationEvent e
+           WHERE e.fk_Investigation = i.pk_Investigation AND e.fk_User = v.fk_User) AS Minutes
+    FROM Investigation i JOIN InvestigationInvestigator v ON v.fk_Investigation = i.pk_Investigation
+    JOIN `User` u ON u.pk_User = v.fk_User
+   WHERE (IFNULL(officerid, -1) = -1 OR v.fk_User = officerid) AND (IFNULL(groupid, 0) = 0 OR i.fk_Group = groupid)
+     AND ((includeCompleted = 1 AND i.InvestigationStatus = 2) OR (includeInProgress = 1 AND i.InvestigationStatus <> 2))
+   ORDER BY u.`User`, i.pk_Investigation;
+END //
+
+-- The events of those investigations by event type: how many and how long.
+DROP PROCEDURE IF EXISTS Investigation_ByType //
+CREATE PROCEDURE Investigation_ByType(IN officerid INT, IN groupid INT, IN includeCompleted BOOLEAN, IN includeInProgress BOOLEAN)
+BEGIN
+  SELECT IFNULL(k.`Event`, '') AS EventType, COUNT(DISTINCT i.pk_Investigation) AS Investigations, COUNT(e.pk_InvestigationEvent) AS Events,
+         CAST(IFNULL(SUM(TIMESTAMPDIFF(MINUTE, e.EventStart, e.EventEnd)), 0) AS INT) AS Minutes
+    FROM Investigation i JOIN InvestigationEvent e ON e.fk_Investigation = i.pk_Investigation
+    LEFT JOIN `Event` k ON k.pk_Event = e.fk_Event
+   WHERE (IFNULL(officerid, -1) = -1 OR e.fk_User = officerid) AND (IFNULL(groupid, 0) = 0 OR i.fk_Group = groupid)
+     AND ((includeCompleted = 1 AND i.InvestigationStatus = 2) OR (includeInProgress = 1 AND i.InvestigationStatus <> 2))
+   GROUP BY k.`Event` ORDER BY 1;
 END //
 
 DELIMITER ;

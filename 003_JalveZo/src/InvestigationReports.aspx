@@ -3,9 +3,9 @@
 <asp:Content ContentPlaceHolderID="ContentMain" runat="server">
   <div><asp:Label ID="lblSelectReport" runat="server" Text="Select Report" /></div>
   <div><asp:CheckBox ID="chkGroupIndependent" runat="server" Text="Group Independent" /></div>
-  <div>Rdbtn Reports <asp:RadioButtonList ID="rdbtnReports" runat="server" RepeatDirection="Horizontal"><asp:ListItem Value="all" Selected="True">All open investigations</asp:ListItem><asp:ListItem Value="officer">By officer</asp:ListItem></asp:RadioButtonList></div>
+  <div>Rdbtn Reports <asp:RadioButtonList ID="rdbtnReports" runat="server" RepeatDirection="Horizontal"><asp:ListItem Value="open" Selected="True">All open investigations</asp:ListItem><asp:ListItem Value="type">Investigation types</asp:ListItem><asp:ListItem Value="officer">Officer caseload</asp:ListItem></asp:RadioButtonList></div>
   <table><tr id="trOfficer" runat="server"><td></td></tr></table>
-  <div>Officer <zen:ZENMERELDropDown ID="ddOfficer" runat="server" TableName="Officer" /></div>
+  <div>Officer <zen:ZENMERELDropDown ID="ddOfficer" runat="server" /></div>
   <div><asp:Button ID="btnGetReport" runat="server" Text="Get Report" /></div>
 </asp:Content>
 

@@ -575,7 +575,13 @@ Partial Public Class MasterPageModuleOffline
         ApplySkinning()
         LoadModuleList()
         Menu1.Items.Clear()
+        MenuSetupDashboard(LoggedInUser)
+        MenuSetupReporting(LoggedInUser)
         MenuSetupModule(LoggedInUser)
+        MenuSetupSearch(LoggedInUser)
+        MenuSetupMyInformation(LoggedInUser)
+        MenuSetupSupervisor(LoggedInUser)
+        MenuSetupLogout(LoggedInUser)
     End Sub
 
     Private Sub ApplySkinning()
@@ -622,6 +628,16 @@ Partial Public Class MasterPageModuleOffline
         PMI.LookId = "modules"
 
         SetupDailyEvents(LoggedInUser, PMI)
+        SetupClery(LoggedInUser, PMI)
+        SetupKeyTracking(LoggedInUser, PMI)
+        SetupTraining(LoggedInUser, PMI)
+        SetupVisitorTracking(LoggedInUser, PMI)
+        SetupWorkPlaceViolence(LoggedInUser, PMI)
+        SetupEmergencyResponse(LoggedInUser, PMI)
+        SetupPropertyManager(LoggedInUser, PMI)
+        SetupInvestigation(LoggedInUser, PMI)
+        SetupTrafficStop(LoggedInUser, PMI)
+        SetupParkingPermit(LoggedInUser, PMI)
         If PMI.Items.Count > 0 Then Menu1.Items.Add(PMI)
     End Sub
 

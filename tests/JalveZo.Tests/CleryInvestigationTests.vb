@@ -126,4 +126,86 @@ Public Class CleryInvestigationTests
         Assert.DoesNotMatch("lblTotalAlchArrest"">0<", page)
     End Sub
 
+    ''' <summary>The link of a grid row's LinkButton: the target its __doPostBack names.</summary>
+    Private Shared Function PostBackTarget(ByVal page As String, ByVal controlId As String) As String
+        Dim m As Match = Regex.Match(page, "__doPostBack\((?:'|&#39;)([^'&]*" & controlId & ")(?:'|&#39;)")
+        Assert.True(m.Success, controlId & " not found")
+        Return m.Groups(1).Value
+    End Function
+
+    <Fact>
+    Public Sub InvestigationTakesAnInvestigatorAnEventAndACaseAndPrintsTheEvent()
+        Dim reference As String = MakeCleryReport("Theft", New Date(2024, 4, 30))
+        Dim notes As String = "Interviewed witness " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim b As New Browser
+        b.Logon()
+        b.Get("Investigation.aspx?InvestigationID=")
+        Dim id As String = Regex.Match(b.LastUrl.Query, "InvestigationID=(\d+)").Groups(1).Value
+        Dim url As String = "Investigation.aspx?InvestigationID=" & id
+        Assert.Contains(">admin (Lead)<", b.LastPage)
+
+        Dim page As String = b.Post(url, "lbAvailInvestigators", "201", "RblLead", "1", "BtnToInvestigation", "Add")
+        Assert.Contains(">officer1 (Lead)<", page)
+        Assert.Contains(">admin<", page)
+
+        b.Post(url, "btnAddEvents", "Add Events")
+        page = b.Post(url, "dtEST$DateTextBox", "5/1/2024", "tmEST$TimeBox", "09:00", "dtEET$DateTextBox", "5/1/2024", "tmEET$TimeBox", "10:30",
+                      "ddEvent$Item", "1", "txtNotes$Textbox1", notes, "btnOkEvents", "Ok")
+        Assert.Matches("<td>Interview</td>.*<td>90</td><td>admin</td><td>" & notes & "</td>", page)
+        Assert.Contains("1 h 30 min", page)
+
+        page = b.Post(url, "tbSearchReport$Textbox1", reference, "btnSearch", "Search")
+        page = b.Post(url, "__EVENTTARGET", PostBackTarget(page, "lnkAddCase"))
+        Assert.Contains("The report was added to the investigation.", page)
+        Assert.Matches(">" & reference & "</a>", page)
+
+        page = b.Post(url, "btnPrintEvent", "Print Event")
+        Dim printUrl As String = Regex.Match(page, "ViewReport\.aspx\?rpt=InvestigationEvents&investigationid=" & id).Value
+        Assert.NotEqual("", printUrl)
+        Dim pdf As String = b.Get(printUrl)
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains(notes, pdf)
+        Assert.Equal(CLng(1), CLng(Sql("SELECT COUNT(*) FROM InvestigationReport WHERE fk_Investigation = @p0", CInt(id))))
+    End Sub
+
+    <Fact>
+    Public Sub InvestigationReportsRunTheThreeReports()
+        Dim reference As String = MakeCleryReport("Theft", New Date(2024, 4, 30))
+        Dim b As New Browser
+        b.Logon()
+        b.Get("Investigation.aspx?InvestigationID=")
+        Dim url As String = "Investigation.aspx" & b.LastUrl.Query
+        b.Post(url, "lbAvailInvestigators", "202", "RblLead", "0", "BtnToInvestigation", "Add")
+        b.Post(url, "dtEST$DateTextBox", "5/2/2024", "tmEST$TimeBox", "13:00", "dtEET$DateTextBox", "5/2/2024", "tmEET$TimeBox", "13:45",
+               "ddEvent$Item", "2", "txtNotes$Textbox1", "Watched lot", "btnOkEvents", "Ok")
+
+        b.Get("InvestigationReports.aspx?groupid=200")
+        Assert.Contains(">officer2</option>", b.LastPage)
+        For Each choice As String In New String() {"open", "type", "officer"}
+            b.Get("InvestigationReports.aspx?groupid=0")
+            Dim page As String = b.Post("InvestigationReports.aspx?groupid=0", "ctl00$ContentMain$rdbtnReports", choice,
+                                        "ctl00$ContentMain$ddOfficer$Item", "202", "ctl00$ContentMain$btnGetReport", "Get Report")
+            Dim m As Match = Regex.Match(page, "ViewReport\.aspx\?([^']*)'")
+            Assert.True(m.Success, choice)
+            Dim pdf As String = b.Get("ViewReport.aspx?" & m.Groups(1).Value)
+            Assert.StartsWith("%PDF", pdf)
+            Select Case choice
+                Case "type"
+                    Assert.Contains("Investigation_ByType", pdf)
+                    Assert.Contains("Surveillance", pdf)
+                Case Else
+                    Assert.Contains("Investigation_ByOfficer", pdf)
+                    Assert.Contains("officer2", pdf)
+            End Select
+        Next
+    End Sub
+
+    ''' <summary>The offline module master builds all its menus (module counts included) on every page.</summary>
+    <Fact>
+    Public Sub OfflineModuleMasterBuildsItsMenus()
+        Dim b As New Browser
+        b.Logon()
+        Assert.Contains("Successfully Added Daily Event", b.Get("DailyEventSingleAddedOffline.aspx"))
+    End Sub
+
 End Class
