@@ -278,3 +278,36 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- The program's version, as VersionPopUp reads it (DataGet 'RunningReleaseVersion').
+UPDATE SystemData SET Data = '1.0.0.0' WHERE DataType = 'RunningReleaseVersion';
+
+-- The violation tree (ZENMERELTree / TreeOffline with TableName Violation, 001's AddEditNode with its fine
+-- amount and description): an h_ table like db/00-core.sql's.
+CREATE TABLE h_Violation (
+  pk_Violation INT AUTO_INCREMENT PRIMARY KEY,
+  Violation VARCHAR(200) NOT NULL,
+  Abbreviation VARCHAR(10) NULL,
+  FullString VARCHAR(1000) NULL,
+  ParentID INT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0,
+  FineAmount DECIMAL(19,4) NULL,
+  Description VARCHAR(200) NULL,
+  KEY ix_h_Violation_ParentID (ParentID)
+);
+
+DELIMITER //
+
+-- PasswordChange.aspx: the new password's hash code replaces the old one's (as 001's User page stores it), and
+-- the user no longer has to change it at logon. Returns 1 when the old password was right, else 0.
+CREATE PROCEDURE UserPasswordChange(IN fk_User INT, IN OldPassword INT, IN NewPassword INT)
+BEGIN
+  SET @changed = (SELECT COUNT(*) FROM `User` u WHERE u.pk_User = fk_User AND u.Password = OldPassword);
+  IF @changed > 0 THEN
+    UPDATE `User` u SET u.Password = NewPassword WHERE u.pk_User = fk_User;
+    DELETE FROM PasswordChangeAlert WHERE PasswordChangeAlert.fk_User = fk_User;
+  END IF;
+  SELECT @changed AS Changed;
+END //
+
+DELIMITER ;

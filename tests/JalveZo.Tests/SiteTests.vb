@@ -121,6 +121,60 @@ Public Class SiteTests
     End Sub
 
     ''' <summary>
+    ''' A user who must change the password is sent to PasswordChangeContainer; PasswordChange.aspx refuses a wrong
+    ''' old password, stores the new one, and the user logs on with it.
+    ''' </summary>
+    <Fact>
+    Public Sub PasswordChangeStoresTheNewPasswordForTheNextLogon()
+        Dim name As String = "pw" & Date.Now.Ticks Mod 100000000
+        Dim userId As Object = Sql("INSERT INTO `User` (`User`, Password) VALUES (@name, @hash); SELECT LAST_INSERT_ID();", "@name", name, "@hash", "old-pass".GetHashCode)
+        Sql("INSERT INTO PasswordChangeAlert (fk_User) VALUES (@id)", "@id", userId)
+
+        Dim b As New Browser
+        b.Logon(name, "old-pass")
+        Assert.EndsWith("/PasswordChangeContainer.aspx", b.LastUrl.AbsolutePath)
+        Dim form As String = b.Get("PasswordChange.aspx")
+        Dim wrong As String = b.Post("PasswordChange.aspx", form, New Specialized.NameValueCollection From {
+            {"tbOldPassword", "not-it"}, {"tbNewPassword", "new-pass"}, {"tbConfirmPassword", "new-pass"}, {"btnSave", "Change Password"}})
+        Assert.Contains("The old password is not correct.", wrong)
+        Assert.Contains("Your password is changed.", b.Post("PasswordChange.aspx", form, New Specialized.NameValueCollection From {
+            {"tbOldPassword", "old-pass"}, {"tbNewPassword", "new-pass"}, {"tbConfirmPassword", "new-pass"}, {"btnSave", "Change Password"}}))
+
+        Dim again As New Browser
+        again.Logon(name, "new-pass")
+        Assert.EndsWith("/frameleft.aspx", again.LastUrl.AbsolutePath)
+    End Sub
+
+    <Fact>
+    Public Sub VersionPopUpShowsTheRunningVersion()
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Assert.Contains("Your version is 1.0.0.0.", b.Get("VersionPopUp.aspx"))
+    End Sub
+
+    <Fact>
+    Public Sub ViolationTreeListsTheViolations()
+        Dim name As String = "Loitering " & Date.Now.Ticks Mod 100000000
+        Dim parent As Object = Sql("INSERT INTO h_Violation (Violation, Abbreviation) VALUES ('Conduct', 'CO'); SELECT LAST_INSERT_ID();")
+        Sql("INSERT INTO h_Violation (Violation, Abbreviation, ParentID, FineAmount) VALUES (@name, 'LO', @parent, 40)", "@name", name, "@parent", parent)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Assert.Contains(name, b.Get("TreeOffline.aspx?tablename=Violation"))
+    End Sub
+
+    ''' <summary>Runs SQL on the site's database (through the SQL Server stand-in); returns the first value.</summary>
+    Friend Shared Function Sql(ByVal text As String, ByVal ParamArray nameValues() As Object) As Object
+        Using conn As New SqlClient.SqlConnection("Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026")
+            Dim cmd As New SqlClient.SqlCommand(text, conn)
+            For i As Integer = 0 To nameValues.Length - 1 Step 2
+                cmd.Parameters.AddWithValue(CStr(nameValues(i)), nameValues(i + 1))
+            Next
+            conn.Open()
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    ''' <summary>
     ''' With EnableApplicationShutdownLogging on, Application_End logs the shutdown; the site must still
     ''' come back after a restart (a change of the site folder's web.config restarts it).
     ''' </summary>
