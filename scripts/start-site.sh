@@ -40,7 +40,7 @@ copy_markup() {  # $1 = source folder, $2 = destination folder
   (cd "$1" && find . \( -path ./bin -o -path ./obj \) -prune -o -type f \
      \( -iname '*.aspx' -o -iname '*.ascx' -o -iname '*.master' -o -iname '*.asmx' -o -iname '*.ashx' \
         -o -iname 'Global.asax' -o -iname 'web.config' -o -path './App_Themes/*' -o -iname '*.js' -o -iname '*.css' \
-        -o -iname '*.png' -o -iname '*.gif' -o -iname '*.jpg' \) -print) |
+        -o -iname '*.png' -o -iname '*.gif' -o -iname '*.htm' -o -iname '*.jpg' \) -print) |
   while read -r f; do mkdir -p "$2/$(dirname "$f")"; cp "$1/$f" "$2/$f"; done
 }
 copy_markup 003_JalveZo/src "$site"

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Opens a media file that DigitalMedia stored: the group's document store gives back the file
-''' it keeps encrypted as &lt;filename&gt;.jpg, and it is sent with the content type it was stored with.
+''' it keeps encrypted as &lt;filename&gt;.jpg, and its bytes (the store's file length of them) are sent with
+''' the content type it was stored with.
 ''' </summary>
 Public Class DigitalImageFiler
     Inherits System.Web.UI.Page
@@ -20,7 +21,7 @@ Public Class DigitalImageFiler
         Else
             Response.ContentType = Request.Params("contentType")
             Response.AddHeader("Content-Disposition", "inline; filename=" & Request.Params("filename") & "." & Request.Params("fileExtension"))
-            Response.BinaryWrite(data)
+            Response.OutputStream.Write(data, 0, fileLength)
         End If
         Response.End()
     End Sub

@@ -40,6 +40,8 @@ Public Class GroupRoles
         GetGroupName()
         Getmodules()
         GetModulesInGroup()
+        ' The group menu's links carry this group.
+        CType(Me.FindControl("GroupMenu1"), GroupMenu).GroupID = Me.ViewState("group")
 
     End Sub
 

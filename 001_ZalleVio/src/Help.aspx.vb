@@ -52,6 +52,7 @@ Public Class Help
         ' falls back to the welcome help page.
         If thehelpfile = "" Then thehelpfile = "WelcomeScreenHelp.htm"
         If thehelpfile <> String.Empty Then
+            Response.Redirect(thehelpfile)
         Else
             Response.Write("The help associated with this item is no longer available")
         End If

@@ -65,12 +65,12 @@ Public Class Logout
         Me.SqlConnection1.Close()
 
         ' Ending the session and the forms ticket together means the next request starts over at
-        ' Logon.aspx.
+        ' the site's Logon.aspx.
         Me.Session.Abandon()
         'Added for Forms Authentication and Authorization -------
         System.Web.Security.FormsAuthentication.SignOut()
         'End of Authentication and Authorization Code ----------
-        Me.Response.Write("<script>window.open('Logon.aspx','_parent');</script>")
+        Me.Response.Write("<script>window.open('" & ResolveUrl("~/Logon.aspx") & "','_parent');</script>")
 
     End Sub
 

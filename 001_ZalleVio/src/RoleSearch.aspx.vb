@@ -144,7 +144,7 @@ Public Class RoleSearch
             Case "itemUser"
                 ' CommandArgument carries the id set in the repeater item, and Redirect ends this
                 ' response.
-                Response.Redirect("EditUserWizard.aspx?SID=-3&userid=" & e.CommandArgument)
+                Response.Redirect("User.aspx?userid=" & e.CommandArgument)
             Case "itemGroup"
                 Response.Redirect("EditGroupWizard.aspx?SID=-3&groupid=" & e.CommandArgument)
         End Select

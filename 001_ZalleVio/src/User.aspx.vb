@@ -341,6 +341,6 @@ Public Class User
     End Sub
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnAddUser.Click
-        Response.Redirect("NewUserWizard.aspx")
+        Response.Redirect("User.aspx?userid=0")
     End Sub
 End Class

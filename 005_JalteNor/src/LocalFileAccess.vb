@@ -52,10 +52,9 @@ Public Class LocalFileAccess
             Dim FS As New FileStream(strFolderPath & "/" & filename, FileMode.Open, FileAccess.Read)
             Dim CS As New CryptoStream(FS, DE, CryptoStreamMode.Read)
 
-            filelength = FS.Length
-
             Dim tmp(FS.Length) As Byte
-            CS.Read(tmp, 0, tmp.Length)
+            ' The file's length is what decrypts; the buffer is longer by the cipher's padding.
+            filelength = CS.Read(tmp, 0, tmp.Length)
             FS.Close()
             CS.Close()
 
@@ -67,10 +66,8 @@ Public Class LocalFileAccess
                 Dim FS As New FileStream(strFolderPath & "/" & filename, FileMode.Open, FileAccess.Read)
                 Dim CS As New CryptoStream(FS, DE, CryptoStreamMode.Read)
 
-                filelength = FS.Length
-
                 Dim tmp(FS.Length) As Byte
-                CS.Read(tmp, 0, tmp.Length)
+                filelength = CS.Read(tmp, 0, tmp.Length)
                 FS.Close()
                 CS.Close()
 

@@ -182,10 +182,10 @@ Public Class AdminPagesTests
         Dim page As String = Encoding.UTF8.GetString(b.UploadData(b.Url, Encoding.UTF8.GetBytes(body.ToString())))
         Assert.Contains("Title " & item, page)
         Dim link As String = WebUtility.HtmlDecode(Regex.Match(page, "href=""(DigitalImageFiler\.aspx[^""]+)""").Groups(1).Value)
-        ' The store encrypts with the key it decrypts with, so the bytes come back as they went in.
+        ' The store encrypts with the key it decrypts with, so the bytes come back as they went in, no more.
         Dim stored() As Byte = b.DownloadData(SiteUrl & "Admin/" & link)
         Assert.Equal("text/plain", b.ResponseHeaders(HttpResponseHeader.ContentType).Split(";"c)(0))
-        Assert.Equal(content, stored.Take(content.Length).ToArray())
+        Assert.Equal(content, stored)
     End Sub
 
     <Fact>
@@ -197,6 +197,8 @@ Public Class AdminPagesTests
         b.Post("dtDateRange$dtDateRange_QuickDateTimeRange_start", today, "dtDateRange$dtDateRange_QuickDateTimeRange_end", today, "btnCreateReport", "Create report")
         Assert.Contains("<div class=""verticaltext"">Licenses</div>", b.Page)
         Assert.Contains("admin", Regex.Match(b.Page, "BlueDot\.png"" alt=""([^""]*)""").Groups(1).Value)
+        b.DownloadData(SiteUrl & "Admin/Images/BlueDot.png")
+        Assert.Equal("image/png", b.ResponseHeaders(HttpResponseHeader.ContentType))
     End Sub
 
     <Fact>
@@ -242,6 +244,49 @@ Public Class AdminPagesTests
         b.Post("btnUpdate", "Save")
         b.Open("Admin/MenuItemsConfig.aspx")
         Assert.Contains(">" & label & "<", b.Post("ddlModule$Item", "102", "__EVENTTARGET", "ddlModule$Item"))
+    End Sub
+
+    <Fact>
+    Public Sub LocationTreeListsPicksAndTheAddressIsSaved()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/LocationAddressConfig.aspx")
+        ' The roots are the children of the hidden top node 1; a branch opens through the tree's expand postback.
+        Assert.Contains("ddtLocation_GetClientSideNodeTextAndValue({Text:&#39;Campus&#39;,Value:&#39;200&#39;", b.Page)
+        Assert.Contains("function ddtLocation_GetClientSideNodeTextAndValue(node)", b.Page)
+        Assert.Contains("Value:&#39;201&#39;", b.Post("__EVENTTARGET", "ddtLocation$RadTreeView1", "__EVENTARGUMENT", "expand:1"))
+        ' Picking a node (as its client function does) and a quick code both set the location.
+        Assert.Contains(">Campus - Library<", b.Post("__EVENTTARGET", "ddtLocation$Radajaxpanel3", "__EVENTARGUMENT", "201"))
+        Assert.Contains(">Campus - Parking Lot B<", b.Post("__EVENTTARGET", "ddtLocation$Radajaxpanel3", "__EVENTARGUMENT", "<*|QC|*>PLB"))
+        Assert.Contains("Address Information For Campus - Parking Lot B", b.Post("btnGo", "Go"))
+        Dim city As String = "c" & Tag()
+        b.Post("tbCity$Textbox1", city, "ddDirection$Item", Regex.Match(b.Page, "<option value=""(\d+)"">N<").Groups(1).Value, "btnUpdate", "Save")
+        Assert.Contains("value=""" & city & """", b.Post("btnGo", "Go"))
+        Assert.Matches("<option value=""\d+"" selected=""selected"">N<", b.Page)
+    End Sub
+
+    <Fact>
+    Public Sub LogoutGoesToTheSiteLogonPageAndHelpShowsItsPage()
+        Dim b As New Browser
+        b.Logon()
+        Assert.Contains("<h3>Administration</h3>", b.Open("Admin/Help.aspx"))
+        Dim target As String = Regex.Match(b.Open("Admin/Logout.aspx"), "window\.open\('([^']+)'").Groups(1).Value
+        Assert.Contains("name=""tbUserName""", b.DownloadString(New Uri(New Uri(SiteUrl & "Admin/Logout.aspx"), target)))
+    End Sub
+
+    <Fact>
+    Public Sub GroupRolesMenuAndUserLinksLeadToTheirPages()
+        Dim b As New Browser
+        b.Logon()
+        Dim id As String = NewGroup(b, "g" & Tag())
+        Assert.Contains("GroupMemberassignment.aspx?groupid=" & id & "'", b.Open("Admin/GroupRoles.aspx?groupid=" & id))
+        ' A user found by role and the new-user button both open the user page.
+        b.Open("Admin/RoleSearch.aspx")
+        Assert.Contains("value=""admin""", b.Click("admin"))
+        Assert.EndsWith("User.aspx?userid=1", b.Url)
+        b.Open("Admin/User.aspx?userid=-1")
+        b.Post("BtnAddUser", Regex.Match(b.Page, "name=""BtnAddUser"" value=""([^""]*)""").Groups(1).Value)
+        Assert.EndsWith("User.aspx?userid=0", b.Url)
     End Sub
 
 End Class
