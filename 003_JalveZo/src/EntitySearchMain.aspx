@@ -15,7 +15,7 @@
     <div><asp:Label ID="lblSearchMessage" runat="server" Text="Search results" /></div>
     <div><asp:Label ID="lblsearchresults" runat="server" /></div>
     <asp:Repeater ID="SearchResultRepeater" runat="server">
-      <ItemTemplate><div><%# DataBinder.Eval(Container.DataItem, "[0]") %> <%# DataBinder.Eval(Container.DataItem, "[1]") %> <%# DataBinder.Eval(Container.DataItem, "[2]") %> <%# DataBinder.Eval(Container.DataItem, "[3]") %></div></ItemTemplate>
+      <ItemTemplate><div><a href='MasterNameEdit.aspx?entityid=<%# Eval("pk_Entity") %>'><%# Eval("LastName") %>, <%# Eval("FirstName") %> <%# Eval("MiddleName") %></a> <%# Eval("DateOfBirth", "{0:d}") %> <%# Eval("Address") %></div></ItemTemplate>
     </asp:Repeater>
   </asp:Panel>
   </asp:Panel>

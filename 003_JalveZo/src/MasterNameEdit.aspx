@@ -53,7 +53,10 @@
   <div><asp:Label ID="lblAddressMessage" runat="server" Text="Address Message" /></div>
   <div id="AddressDiv" runat="server"></div>
   <asp:DataList ID="rptAddressList" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><%# Eval("AddressType") %> <%# Eval("Address") %>
+      <asp:Label ID="lblCaution" runat="server" Text='<%# Eval("Caution") %>' />
+      <asp:Button ID="btnEditAddress" runat="server" Text="Edit" CommandName="Edit" CommandArgument='<%# Eval("pk_EntityAddress") %>' />
+      <asp:Button ID="btnDeleteAddress" runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityAddress") %>' /></div></ItemTemplate>
   </asp:DataList>
   <div><asp:Label ID="lblPhones" runat="server" Text="Phones" /></div>
   <div><rad:RadAjaxPanel ID="RadAjaxPanel2" runat="server" /></div>
@@ -67,7 +70,8 @@
   <div>Phone Type <zen:ZENMERELDropDown ID="ddlPhoneType" runat="server" TableName="PhoneType" /></div>
   <div><asp:Button ID="btnAddPhone" runat="server" Text="Add Phone" /></div>
   <asp:Repeater ID="PhoneRepeater" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div>
+      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityPhone") %>' /> <%# Eval("PhoneType") %> <%# Eval("PhoneNumber") %> <%# Eval("Extension") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Label ID="lblEmail" runat="server" Text="Email" /> <zen:ZENMERELTextBox ID="txtEmail" runat="server" /></div>
   <div><asp:Label ID="lblDescription1" runat="server" Text="Description1" /></div>
@@ -107,7 +111,7 @@
   <div><asp:Button ID="btnAddFeature" runat="server" Text="Add Feature" /></div>
   <asp:Repeater ID="FeatureRepeater" runat="server">
     <ItemTemplate><div>
-      <asp:Button runat="server" Text="Delete" OnClientClick="return false;" /> <%# DataBinder.Eval(Container.DataItem, "[1]") %></div></ItemTemplate>
+      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityDistinguishingFeatures") %>' /> <%# Eval("DistinguishingFeature") %> <%# Eval("Description") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Panel ID="AssociatesPanel" runat="server" /></div>
   <div><asp:Panel ID="AssociateInputPanel" runat="server" /></div>
@@ -116,7 +120,7 @@
   <div><asp:Button ID="btnAddAssociate" runat="server" Text="Add Associate" /></div>
   <asp:Repeater ID="AssociateRepeater" runat="server">
     <ItemTemplate><div>
-      <asp:Button runat="server" Text="Delete" OnClientClick="return false;" /> <%# DataBinder.Eval(Container.DataItem, "[1]") %></div></ItemTemplate>
+      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityKnownAssociate") %>' /> <%# Eval("KnownAssociateType") %> <%# Eval("Associate") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Panel ID="CautionsPanel" runat="server" /></div>
   <div><asp:Panel ID="CautionsInputPanel" runat="server" /></div>
@@ -126,7 +130,7 @@
   <div><asp:Button ID="btnAddCaution" runat="server" Text="Add Caution" /></div>
   <asp:Repeater ID="CautionRepeater" runat="server">
     <ItemTemplate><div>
-      <asp:Button runat="server" Text="Delete" OnClientClick="return false;" /> <%# DataBinder.Eval(Container.DataItem, "[1]") %></div></ItemTemplate>
+      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityUseCaution") %>' /> <%# Eval("CautionType") %> <%# Eval("Note") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Panel ID="AliasPanel" runat="server" /></div>
   <div><asp:Panel ID="AliasInputPanel" runat="server" /></div>
@@ -135,7 +139,7 @@
   <div><asp:Button ID="btnAddAlias" runat="server" Text="Add Alias" /></div>
   <asp:Repeater ID="AliasRepeater" runat="server">
     <ItemTemplate><div>
-      <asp:Button runat="server" Text="Delete" OnClientClick="return false;" /> <%# DataBinder.Eval(Container.DataItem, "[1]") %></div></ItemTemplate>
+      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityOtherNames") %>' /> <%# Eval("OtherNameType") %> <%# Eval("Name") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Panel ID="PanelOtherIDS" runat="server" /></div>
   <div><asp:Panel ID="OtherIDSInputPanel" runat="server" /></div>
@@ -144,7 +148,7 @@
   <div><asp:Button ID="btnAddOtherIDS" runat="server" Text="Add Other IDS" /></div>
   <asp:Repeater ID="OtherIDSRepeater" runat="server">
     <ItemTemplate><div>
-      <asp:Button runat="server" Text="Delete" OnClientClick="return false;" /> <%# DataBinder.Eval(Container.DataItem, "[1]") %></div></ItemTemplate>
+      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityOtherID") %>' /> <%# Eval("IDNumberType") %> <%# Eval("Number") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Button ID="btnSave" runat="server" Text="Save" /></div>
   <div><asp:Button ID="btnCancel" runat="server" Text="Cancel" /></div>

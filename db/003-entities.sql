@@ -1,0 +1,384 @@
+-- 003_JalveZo: people and vehicles (MasterNameEdit, EntitySearchMain, EntitySingle, the master name and
+-- vehicle searches and prints, warrants, probable cause, personal property). A master name is an Entity row
+-- (db/002-dispatch.sql's table) without a report; a report's contact is one with fk_Report. This file adds the
+-- person columns Entity lacks, the entity's lists (phones, addresses, other names, associates, features,
+-- other ids, cautions), their lookups and procedures. Re-runnable: tables IF NOT EXISTS, procedures dropped first.
+
+ALTER TABLE Entity MODIFY fk_Report CHAR(36) NULL;
+ALTER TABLE Entity
+  ADD COLUMN IF NOT EXISTS AgencyFirstName VARCHAR(50) NULL,
+  ADD COLUMN IF NOT EXISTS AgencyMiddleName VARCHAR(50) NULL,
+  ADD COLUMN IF NOT EXISTS AgencyLastName VARCHAR(50) NULL,
+  ADD COLUMN IF NOT EXISTS BusinessStreetNumber VARCHAR(20) NULL,
+  ADD COLUMN IF NOT EXISTS Businessfk_Direction INT NULL,
+  ADD COLUMN IF NOT EXISTS BusinessStreet VARCHAR(100) NULL,
+  ADD COLUMN IF NOT EXISTS Businessfk_StreetType INT NULL,
+  ADD COLUMN IF NOT EXISTS BusinessApartment VARCHAR(50) NULL,
+  ADD COLUMN IF NOT EXISTS BusinessCity VARCHAR(50) NULL,
+  ADD COLUMN IF NOT EXISTS BusinessState VARCHAR(20) NULL,
+  ADD COLUMN IF NOT EXISTS BusinessZIP VARCHAR(20) NULL,
+  ADD COLUMN IF NOT EXISTS fk_Gender INT NULL,
+  ADD COLUMN IF NOT EXISTS fk_Race INT NULL,
+  ADD COLUMN IF NOT EXISTS fk_HairColor INT NULL,
+  ADD COLUMN IF NOT EXISTS fk_EyeColor INT NULL,
+  ADD COLUMN IF NOT EXISTS Height INT NULL,
+  ADD COLUMN IF NOT EXISTS Weight DECIMAL(10,2) NULL,
+  ADD COLUMN IF NOT EXISTS DriversLicenseNumber VARCHAR(50) NULL,
+  ADD COLUMN IF NOT EXISTS DriversLicenseState VARCHAR(50) NULL,
+  ADD COLUMN IF NOT EXISTS Title VARCHAR(50) NULL,
+  ADD COLUMN IF NOT EXISTS BadgeNumber VARCHAR(50) NULL,
+  ADD COLUMN IF NOT EXISTS fk_Agency INT NULL,
+  ADD COLUMN IF NOT EXISTS ProxyID CHAR(36) NULL,
+  ADD COLUMN IF NOT EXISTS fk_OffenderForce INT NULL,
+  ADD COLUMN IF NOT EXISTS IsInjured BOOLEAN NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS IsArrested BOOLEAN NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS IsForceUsed BOOLEAN NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS IsTrespasser BOOLEAN NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS IsRestrained BOOLEAN NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS SSNumber VARCHAR(40) NULL,
+  ADD COLUMN IF NOT EXISTS ForceComments VARCHAR(500) NULL,
+  ADD COLUMN IF NOT EXISTS Notes VARCHAR(2000) NULL,
+  ADD COLUMN IF NOT EXISTS BusinessNumber VARCHAR(50) NULL,
+  ADD COLUMN IF NOT EXISTS Email VARCHAR(150) NULL,
+  ADD COLUMN IF NOT EXISTS IsDeleted BOOLEAN NOT NULL DEFAULT 0;
+
+-- The drop-downs of the person pages (ZENMERELDropDown TableName -> DropDownListGet: pk_<Name>, <Name>).
+CREATE TABLE IF NOT EXISTS Gender (pk_Gender INT AUTO_INCREMENT PRIMARY KEY, Gender VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS Race (pk_Race INT AUTO_INCREMENT PRIMARY KEY, Race VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS Haircolor (pk_Haircolor INT AUTO_INCREMENT PRIMARY KEY, Haircolor VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS EyeColor (pk_EyeColor INT AUTO_INCREMENT PRIMARY KEY, EyeColor VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS PhoneType (pk_PhoneType INT AUTO_INCREMENT PRIMARY KEY, PhoneType VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS AddressType (pk_AddressType INT AUTO_INCREMENT PRIMARY KEY, AddressType VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS StreetDirection (pk_StreetDirection INT AUTO_INCREMENT PRIMARY KEY, StreetDirection VARCHAR(20) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS StreetType (pk_StreetType INT AUTO_INCREMENT PRIMARY KEY, StreetType VARCHAR(20) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS DistinguishingFeature (pk_DistinguishingFeature INT AUTO_INCREMENT PRIMARY KEY, DistinguishingFeature VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS AssociateType (pk_AssociateType INT AUTO_INCREMENT PRIMARY KEY, AssociateType VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS CautionType (pk_CautionType INT AUTO_INCREMENT PRIMARY KEY, CautionType VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS AliasType (pk_AliasType INT AUTO_INCREMENT PRIMARY KEY, AliasType VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS OtherIDSType (pk_OtherIDSType INT AUTO_INCREMENT PRIMARY KEY, OtherIDSType VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO Gender (pk_Gender, Gender) VALUES (1, 'Male'), (2, 'Female'), (3, 'Unknown');
+INSERT IGNORE INTO Race (pk_Race, Race) VALUES (1, 'White'), (2, 'Black'), (3, 'Asian'), (4, 'Hispanic'), (5, 'Other');
+INSERT IGNORE INTO Haircolor (pk_Haircolor, Haircolor) VALUES (1, 'Black'), (2, 'Brown'), (3, 'Blond'), (4, 'Red'), (5, 'Gray');
+INSERT IGNORE INTO EyeColor (pk_EyeColor, EyeColor) VALUES (1, 'Brown'), (2, 'Blue'), (3, 'Green'), (4, 'Hazel');
+INSERT IGNORE INTO PhoneType (pk_PhoneType, PhoneType) VALUES (1, 'Home'), (2, 'Work'), (3, 'Cell');
+INSERT IGNORE INTO AddressType (pk_AddressType, AddressType) VALUES (1, 'Home'), (2, 'Work'), (3, 'Mailing');
+INSERT IGNORE INTO StreetDirection (pk_StreetDirection, StreetDirection) VALUES (1, 'N'), (2, 'S'), (3, 'E'), (4, 'W');
+INSERT IGNORE INTO StreetType (pk_StreetType, StreetType) VALUES (1, 'St'), (2, 'Ave'), (3, 'Rd'), (4, 'Blvd');
+INSERT IGNORE INTO DistinguishingFeature (pk_DistinguishingFeature, DistinguishingFeature) VALUES (1, 'Scar'), (2, 'Tattoo'), (3, 'Birthmark');
+INSERT IGNORE INTO AssociateType (pk_AssociateType, AssociateType) VALUES (1, 'Relative'), (2, 'Friend'), (3, 'Accomplice');
+INSERT IGNORE INTO CautionType (pk_CautionType, CautionType) VALUES (1, 'Armed'), (2, 'Violent'), (3, 'Medical');
+INSERT IGNORE INTO AliasType (pk_AliasType, AliasType) VALUES (1, 'Alias'), (2, 'Nickname'), (3, 'Maiden name');
+INSERT IGNORE INTO OtherIDSType (pk_OtherIDSType, OtherIDSType) VALUES (1, 'Student ID'), (2, 'Passport'), (3, 'Employee ID');
+
+-- An entity's lists. EntityAddress rows are the person's addresses (the business address of a business too).
+CREATE TABLE IF NOT EXISTS EntityPhone (
+  pk_EntityPhone INT AUTO_INCREMENT PRIMARY KEY, fk_Entity INT NOT NULL, fk_PhoneType INT NULL,
+  PhoneNumber VARCHAR(20) NULL, Extension VARCHAR(10) NULL, KEY ix_EntityPhone_Entity (fk_Entity));
+CREATE TABLE IF NOT EXISTS EntityAddress (
+  pk_EntityAddress INT AUTO_INCREMENT PRIMARY KEY, fk_Entity INT NOT NULL, StreetNumber VARCHAR(50) NULL,
+  StreetName VARCHAR(200) NULL, fk_StreetType INT NULL, fk_Direction INT NULL, Apartment VARCHAR(50) NULL,
+  City VARCHAR(50) NULL, State VARCHAR(10) NULL, Zip VARCHAR(20) NULL, fk_AddressType INT NULL,
+  Caution VARCHAR(200) NULL, PrintOnReport BOOLEAN NOT NULL DEFAULT 0, KEY ix_EntityAddress_Entity (fk_Entity));
+CREATE TABLE IF NOT EXISTS EntityOtherNames (
+  pk_EntityOtherNames INT AUTO_INCREMENT PRIMARY KEY, fk_Entity INT NOT NULL, fk_OtherNameType INT NULL,
+  Name VARCHAR(50) NULL, KEY ix_EntityOtherNames_Entity (fk_Entity));
+CREATE TABLE IF NOT EXISTS EntityKnownAssociate (
+  pk_EntityKnownAssociate INT AUTO_INCREMENT PRIMARY KEY, fk_Entity INT NOT NULL, fk_KnownAssociateType INT NULL,
+  Associate VARCHAR(200) NULL, KEY ix_EntityKnownAssociate_Entity (fk_Entity));
+CREATE TABLE IF NOT EXISTS EntityDistinguishingFeatures (
+  pk_EntityDistinguishingFeatures INT AUTO_INCREMENT PRIMARY KEY, fk_Entity INT NOT NULL, fk_DistinguishingFeature INT NULL,
+  Description VARCHAR(200) NULL, KEY ix_EntityDistinguishingFeatures_Entity (fk_Entity));
+CREATE TABLE IF NOT EXISTS EntityOtherID (
+  pk_EntityOtherID INT AUTO_INCREMENT PRIMARY KEY, fk_Entity INT NOT NULL, fk_IDNumberType INT NULL,
+  Number VARCHAR(50) NULL, KEY ix_EntityOtherID_Entity (fk_Entity));
+CREATE TABLE IF NOT EXISTS EntityUseCaution (
+  pk_EntityUseCaution INT AUTO_INCREMENT PRIMARY KEY, fk_Entity INT NOT NULL, fk_CautionType INT NULL,
+  Note VARCHAR(200) NULL, KEY ix_EntityUseCaution_Entity (fk_Entity));
+
+DELIMITER //
+
+-- Saves a contact (fk_Report set) or a master name (fk_Report NULL); returns the new pk_Entity.
+-- DateOfBirth comes as text in M/d/yyyy form.
+DROP PROCEDURE IF EXISTS EntityInsert //
+CREATE PROCEDURE EntityInsert(IN fk_User INT, IN fk_Report CHAR(36), IN fk_ContactType INT, IN fk_EntityType INT,
+    IN FirstName VARCHAR(50), IN MiddleName VARCHAR(50), IN LastName VARCHAR(50), IN DateOfBirth VARCHAR(50),
+    IN AgencyFirstName VARCHAR(50), IN AgencyMiddleName VARCHAR(50), IN AgencyLastName VARCHAR(50),
+    IN StreetNumber VARCHAR(20), IN fk_Direction INT, IN Street VARCHAR(200), IN fk_StreetType INT, IN Apartment VARCHAR(50),
+    IN City VARCHAR(50), IN State VARCHAR(5), IN ZIP VARCHAR(20),
+    IN BusinessStreetNumber VARCHAR(20), IN Businessfk_Direction INT, IN BusinessStreet VARCHAR(50), IN Businessfk_StreetType INT,
+    IN BusinessApartment VARCHAR(50), IN BusinessCity VARCHAR(50), IN BusinessState VARCHAR(5), IN BusinessZIP VARCHAR(20),
+    IN fk_Gender INT, IN fk_Race INT, IN fk_HairColor INT, IN fk_EyeColor INT, IN Height INT, IN Weight DECIMAL(10,2),
+    IN DriversLicenseNumber VARCHAR(50), IN DriversLicenseState VARCHAR(50), IN Business VARCHAR(50), IN Title VARCHAR(50),
+    IN BadgeNumber VARCHAR(50), IN fk_Agency INT, IN ProxyID CHAR(36), IN fk_OffenderForce INT, IN IsInjured BOOLEAN,
+    IN IsArrested BOOLEAN, IN IsForceUsed BOOLEAN, IN IsTrespasser BOOLEAN, IN IsRestrained BOOLEAN, IN SSNumber VARCHAR(40),
+    IN ForceComments VARCHAR(500), IN Notes VARCHAR(2000), IN RecordDate DATETIME, IN BusinessNumber VARCHAR(50),
+    IN EncryptionKey VARCHAR(50), IN Email VARCHAR(150))
+BEGIN
+  INSERT INTO Entity (fk_Report, fk_EntityType, fk_ContactType, FirstName, MiddleName, LastName, BusinessName, DateOfBirth,
+      StreetNumber, fk_Direction, Street, fk_StreetType, Apartment, City, State, Zip, RecordDate,
+      AgencyFirstName, AgencyMiddleName, AgencyLastName, BusinessStreetNumber, Businessfk_Direction, BusinessStreet,
+      Businessfk_StreetType, BusinessApartment, BusinessCity, BusinessState, BusinessZIP, fk_Gender, fk_Race, fk_HairColor,
+      fk_EyeColor, Height, Weight, DriversLicenseNumber, DriversLicenseState, Title, BadgeNumber, fk_Agency, ProxyID,
+      fk_OffenderForce, IsInjured, IsArrested, IsForceUsed, IsTrespasser, IsRestrained, SSNumber, ForceComments, Notes,
+      BusinessNumber, Email)
+    VALUES (fk_Report, IFNULL(fk_EntityType, 100), fk_ContactType, FirstName, MiddleName, LastName, NULLIF(Business, ''),
+      STR_TO_DATE(NULLIF(DateOfBirth, ''), '%c/%e/%Y'),
+      StreetNumber, fk_Direction, Street, fk_StreetType, Apartment, City, State, ZIP, IFNULL(RecordDate, NOW()),
+      AgencyFirstName, AgencyMiddleName, AgencyLastName, BusinessStreetNumber, Businessfk_Direction, BusinessStreet,
+      Businessfk_StreetType, BusinessApartment, BusinessCity, BusinessState, BusinessZIP, fk_Gender, fk_Race, fk_HairColor,
+      fk_EyeColor, Height, Weight, DriversLicenseNumber, DriversLicenseState, Title, BadgeNumber, fk_Agency, ProxyID,
+      fk_OffenderForce, IFNULL(IsInjured, 0), IFNULL(IsArrested, 0), IFNULL(IsForceUsed, 0), IFNULL(IsTrespasser, 0),
+      IFNULL(IsRestrained, 0), SSNumber, ForceComments, Notes, BusinessNumber, Email);
+  SELECT LAST_INSERT_ID() AS pk_Entity;
+END //
+
+-- Updates a contact or master name (the parameters of EntityInsert, by pk_entity; DateOfBirth as M/d/yyyy text).
+DROP PROCEDURE IF EXISTS EntityUpdate //
+CREATE PROCEDURE EntityUpdate(IN fk_User INT, IN pk_entity INT, IN fk_ContactType INT, IN pk_EntityType INT,
+    IN FirstName VARCHAR(50), IN MiddleName VARCHAR(50), IN LastName VARCHAR(50), IN DateOfBirth VARCHAR(50),
+    IN StreetNumber VARCHAR(20), IN fk_Direction INT, IN Street VARCHAR(50), IN fk_StreetType INT, IN Apartment VARCHAR(50),
+    IN City VARCHAR(50), IN State VARCHAR(5), IN ZIP VARCHAR(20),
+    IN BusinessStreetNumber VARCHAR(20), IN Businessfk_Direction INT, IN BusinessStreet VARCHAR(50), IN Businessfk_StreetType INT,
+    IN BusinessApartment VARCHAR(50), IN BusinessCity VARCHAR(50), IN BusinessState VARCHAR(5), IN BusinessZIP VARCHAR(20),
+    IN fk_Gender INT, IN fk_Race INT, IN fk_HairColor INT, IN fk_EyeColor INT, IN Height INT, IN Weight DECIMAL(10,2),
+    IN DriversLicenseNumber VARCHAR(50), IN DriversLicenseState VARCHAR(50), IN Business VARCHAR(50), IN Title VARCHAR(50),
+    IN AgencyFirstName VARCHAR(50), IN AgencyMiddleName VARCHAR(50), IN AgencyLastName VARCHAR(50), IN BadgeNumber VARCHAR(50),
+    IN fk_Agency INT, IN fk_OffenderForce INT, IN timeArrived DATETIME, IN TimeDeparted DATETIME, IN ArrivalNote VARCHAR(500),
+    IN IsInjured BOOLEAN, IN IsArrested BOOLEAN, IN IsForceUsed BOOLEAN, IN IsTrespasser BOOLEAN, IN IsRestrained BOOLEAN,
+    IN SSNumber VARCHAR(40), IN ForceComments VARCHAR(500), IN EncryptionKey VARCHAR(50), IN Notes VARCHAR(2000),
+    IN BusinessNumber VARCHAR(50), IN Email VARCHAR(150))
+BEGIN
+  UPDATE Entity e SET e.fk_ContactType = fk_ContactType, e.fk_EntityType = IFNULL(pk_EntityType, e.fk_EntityType),
+      e.FirstName = FirstName, e.MiddleName = MiddleName, e.LastName = LastName,
+      e.DateOfBirth = STR_TO_DATE(NULLIF(DateOfBirth, ''), '%c/%e/%Y'), e.BusinessName = NULLIF(Business, ''),
+      e.StreetNumber = StreetNumber, e.fk_Direction = fk_Direction, e.Street = Street, e.fk_StreetType = fk_StreetType,
+      e.Apartment = Apartment, e.City = City, e.State = State, e.Zip = ZIP,
+      e.BusinessStreetNumber = BusinessStreetNumber, e.Businessfk_Direction = Businessfk_Direction, e.BusinessStreet = BusinessStreet,
+      e.Businessfk_StreetType = Businessfk_StreetType, e.BusinessApartment = BusinessApartment, e.BusinessCity = BusinessCity,
+      e.BusinessState = BusinessState, e.BusinessZIP = BusinessZIP, e.fk_Gender = fk_Gender, e.fk_Race = fk_Race,
+      e.fk_HairColor = fk_HairColor, e.fk_EyeColor = fk_EyeColor, e.Height = Height, e.Weight = Weight,
+      e.DriversLicenseNumber = DriversLicenseNumber, e.DriversLicenseState = DriversLicenseState, e.Title = Title,
+      e.AgencyFirstName = AgencyFirstName, e.AgencyMiddleName = AgencyMiddleName, e.AgencyLastName = AgencyLastName,
+      e.BadgeNumber = BadgeNumber, e.fk_Agency = fk_Agency, e.fk_OffenderForce = fk_OffenderForce,
+      e.IsInjured = IFNULL(IsInjured, e.IsInjured), e.IsArrested = IFNULL(IsArrested, e.IsArrested),
+      e.IsForceUsed = IFNULL(IsForceUsed, e.IsForceUsed), e.IsTrespasser = IFNULL(IsTrespasser, e.IsTrespasser),
+      e.IsRestrained = IFNULL(IsRestrained, e.IsRestrained), e.SSNumber = SSNumber, e.ForceComments = ForceComments,
+      e.Notes = IFNULL(Notes, e.Notes), e.BusinessNumber = IFNULL(BusinessNumber, e.BusinessNumber), e.Email = IFNULL(Email, e.Email)
+   WHERE e.pk_Entity = pk_entity;
+END //
+
+-- One entity's row (MasterNameEdit), with its age in years.
+DROP PROCEDURE IF EXISTS EntityGet //
+CREATE PROCEDURE EntityGet(IN fk_User INT, IN pk_Entity INT)
+BEGIN
+  SELECT e.*, TIMESTAMPDIFF(YEAR, e.DateOfBirth, CURDATE()) AS Age FROM Entity e WHERE e.pk_Entity = pk_Entity;
+END //
+
+DROP PROCEDURE IF EXISTS EntityDelete //
+CREATE PROCEDURE EntityDelete(IN fk_User INT, IN pk_Entity INT)
+BEGIN
+  DELETE FROM EntityPhone WHERE fk_Entity = pk_Entity;
+  DELETE FROM EntityAddress WHERE fk_Entity = pk_Entity;
+  DELETE FROM EntityOtherNames WHERE fk_Entity = pk_Entity;
+  DELETE FROM EntityKnownAssociate WHERE fk_Entity = pk_Entity;
+  DELETE FROM EntityDistinguishingFeatures WHERE fk_Entity = pk_Entity;
+  DELETE FROM EntityOtherID WHERE fk_Entity = pk_Entity;
+  DELETE FROM EntityUseCaution WHERE fk_Entity = pk_Entity;
+  DELETE FROM Entity WHERE Entity.pk_Entity = pk_Entity;
+END //
+
+-- EntitySearchMain: the people whose names start with the given parts (and born on the given day).
+DROP PROCEDURE IF EXISTS MasterNameSearch //
+CREATE PROCEDURE MasterNameSearch(IN fk_User INT, IN FirstName VARCHAR(50), IN MiddleName VARCHAR(50), IN LastName VARCHAR(50),
+    IN DateOfBirth DATETIME)
+BEGIN
+  SELECT e.pk_Entity, e.LastName, e.FirstName, e.MiddleName, e.DateOfBirth,
+         COALESCE(NULLIF(TRIM(CONCAT_WS(' ', NULLIF(e.StreetNumber, ''), NULLIF(e.Street, ''), NULLIF(e.City, ''))), ''),
+                  (SELECT TRIM(CONCAT_WS(' ', NULLIF(a.StreetNumber, ''), NULLIF(a.StreetName, ''), NULLIF(a.City, '')))
+                     FROM EntityAddress a WHERE a.fk_Entity = e.pk_Entity ORDER BY a.pk_EntityAddress LIMIT 1)) AS Address, e.fk_Report
+    FROM Entity e
+   WHERE IFNULL(e.fk_EntityType, 100) = 100 AND e.IsDeleted = 0
+     AND (IFNULL(FirstName, '') = '' OR e.FirstName LIKE CONCAT(FirstName, '%'))
+     AND (IFNULL(MiddleName, '') = '' OR e.MiddleName LIKE CONCAT(MiddleName, '%'))
+     AND (IFNULL(LastName, '') = '' OR e.LastName LIKE CONCAT(LastName, '%'))
+     AND (DateOfBirth IS NULL OR DATE(e.DateOfBirth) = DATE(DateOfBirth))
+   ORDER BY e.LastName, e.FirstName, e.pk_Entity;
+END //
+
+-- Phones
+DROP PROCEDURE IF EXISTS EntityPhoneList //
+CREATE PROCEDURE EntityPhoneList(IN fk_User INT, IN fk_Entity INT)
+BEGIN
+  SELECT p.pk_EntityPhone, p.PhoneNumber, p.Extension, IFNULL(t.PhoneType, '') AS PhoneType, p.fk_PhoneType
+    FROM EntityPhone p LEFT JOIN PhoneType t ON t.pk_PhoneType = p.fk_PhoneType
+   WHERE p.fk_Entity = fk_Entity ORDER BY p.pk_EntityPhone;
+END //
+
+DROP PROCEDURE IF EXISTS EntityPhoneInsert //
+CREATE PROCEDURE EntityPhoneInsert(IN fk_User INT, IN fk_Entity INT, IN fk_PhoneType INT, IN PhoneNumber VARCHAR(20), IN Extension VARCHAR(10))
+BEGIN
+  INSERT INTO EntityPhone (fk_Entity, fk_PhoneType, PhoneNumber, Extension) VALUES (fk_Entity, fk_PhoneType, PhoneNumber, Extension);
+  SELECT LAST_INSERT_ID() AS pk_EntityPhone;
+END //
+
+DROP PROCEDURE IF EXISTS EntityPhoneDelete //
+CREATE PROCEDURE EntityPhoneDelete(IN fk_User INT, IN pk_EntityPhone INT)
+BEGIN
+  DELETE FROM EntityPhone WHERE EntityPhone.pk_EntityPhone = pk_EntityPhone;
+END //
+
+-- Addresses. GetEntityAddress gives the address's own id in the column fk_Entity (its callers read it there and
+-- hand it to EntityAddressDelete's @pk_EntityAddress). InsertEntityAddress returns -1 for an address the entity has.
+DROP PROCEDURE IF EXISTS GetEntityAddress //
+CREATE PROCEDURE GetEntityAddress(IN fk_Entity INT)
+BEGIN
+  SELECT a.pk_EntityAddress AS fk_Entity, a.pk_EntityAddress, a.StreetNumber, a.StreetName, a.fk_StreetType,
+         st.StreetType, a.fk_Direction, d.StreetDirection AS Direction, a.Apartment, a.City, a.State, a.Zip,
+         a.fk_AddressType, at.AddressType, a.Caution, a.PrintOnReport,
+         TRIM(CONCAT_WS(' ', NULLIF(a.StreetNumber, ''), d.StreetDirection, NULLIF(a.StreetName, ''), st.StreetType,
+              NULLIF(a.Apartment, ''), NULLIF(a.City, ''), NULLIF(a.State, ''), NULLIF(a.Zip, ''))) AS Address
+    FROM EntityAddress a
+    LEFT JOIN StreetType st ON st.pk_StreetType = a.fk_StreetType
+    LEFT JOIN StreetDirection d ON d.pk_StreetDirection = a.fk_Direction
+    LEFT JOIN AddressType at ON at.pk_AddressType = a.fk_AddressType
+   WHERE a.fk_Entity = fk_Entity ORDER BY a.pk_EntityAddress;
+END //
+
+DROP PROCEDURE IF EXISTS InsertEntityAddress //
+CREATE PROCEDURE InsertEntityAddress(IN fk_Entity INT, IN fk_User INT, IN StreetNumber VARCHAR(50), IN StreetName VARCHAR(200),
+    IN StreetType INT, IN Direction INT, IN Apartment VARCHAR(50), IN City VARCHAR(50), IN State VARCHAR(10), IN Zip VARCHAR(20),
+    IN fk_AddressType INT, IN Caution VARCHAR(200), IN PrintOnReport BOOLEAN)
+BEGIN
+  IF EXISTS (SELECT 1 FROM EntityAddress a WHERE a.fk_Entity = fk_Entity
+       AND IFNULL(a.StreetNumber, '') = IFNULL(StreetNumber, '') AND IFNULL(a.StreetName, '') = IFNULL(StreetName, '')
+       AND IFNULL(a.fk_StreetType, -1) = IFNULL(StreetType, -1) AND IFNULL(a.fk_Direction, -1) = IFNULL(Direction, -1)
+       AND IFNULL(a.Apartment, '') = IFNULL(Apartment, '') AND IFNULL(a.City, '') = IFNULL(City, '')
+       AND IFNULL(a.State, '') = IFNULL(State, '') AND IFNULL(a.Zip, '') = IFNULL(Zip, '')
+       AND IFNULL(a.fk_AddressType, -1) = IFNULL(fk_AddressType, -1)) THEN
+    SELECT -1 AS pk_EntityAddress;
+  ELSE
+    INSERT INTO EntityAddress (fk_Entity, StreetNumber, StreetName, fk_StreetType, fk_Direction, Apartment, City, State, Zip,
+        fk_AddressType, Caution, PrintOnReport)
+      VALUES (fk_Entity, StreetNumber, StreetName, StreetType, Direction, Apartment, City, State, Zip, fk_AddressType, Caution,
+        IFNULL(PrintOnReport, 0));
+    SELECT LAST_INSERT_ID() AS pk_EntityAddress;
+  END IF;
+END //
+
+DROP PROCEDURE IF EXISTS EntityAddressDelete //
+CREATE PROCEDURE EntityAddressDelete(IN pk_EntityAddress INT)
+BEGIN
+  DELETE FROM EntityAddress WHERE EntityAddress.pk_EntityAddress = pk_EntityAddress;
+END //
+
+-- Other names (aliases), known associates, distinguishing features, other ids, cautions. isMaster is taken by
+-- the lists as their callers send it; an entity's rows are the same either way.
+DROP PROCEDURE IF EXISTS EntityOtherNamesList //
+CREATE PROCEDURE EntityOtherNamesList(IN fk_User INT, IN fk_Entity INT, IN isMaster BOOLEAN)
+BEGIN
+  SELECT o.pk_EntityOtherNames, o.Name, IFNULL(t.AliasType, '') AS OtherNameType, o.fk_OtherNameType
+    FROM EntityOtherNames o LEFT JOIN AliasType t ON t.pk_AliasType = o.fk_OtherNameType
+   WHERE o.fk_Entity = fk_Entity ORDER BY o.pk_EntityOtherNames;
+END //
+
+DROP PROCEDURE IF EXISTS EntityOtherNamesInsert //
+CREATE PROCEDURE EntityOtherNamesInsert(IN fk_user INT, IN fk_Entity INT, IN fk_OtherNameType INT, IN Name VARCHAR(50))
+BEGIN
+  INSERT INTO EntityOtherNames (fk_Entity, fk_OtherNameType, Name) VALUES (fk_Entity, fk_OtherNameType, Name);
+  SELECT LAST_INSERT_ID() AS pk_EntityOtherNames;
+END //
+
+DROP PROCEDURE IF EXISTS EntityOtherNamesDelete //
+CREATE PROCEDURE EntityOtherNamesDelete(IN fk_User INT, IN pk_EntityOtherNames INT)
+BEGIN
+  DELETE FROM EntityOtherNames WHERE EntityOtherNames.pk_EntityOtherNames = pk_EntityOtherNames;
+END //
+
+DROP PROCEDURE IF EXISTS EntityKnownAssociateList //
+CREATE PROCEDURE EntityKnownAssociateList(IN fk_User INT, IN fk_Entity INT, IN isMaster BOOLEAN)
+BEGIN
+  SELECT k.pk_EntityKnownAssociate, k.Associate, IFNULL(t.AssociateType, '') AS KnownAssociateType, k.fk_KnownAssociateType
+    FROM EntityKnownAssociate k LEFT JOIN AssociateType t ON t.pk_AssociateType = k.fk_KnownAssociateType
+   WHERE k.fk_Entity = fk_Entity ORDER BY k.pk_EntityKnownAssociate;
+END //
+
+DROP PROCEDURE IF EXISTS EntityKnownAssociateInsert //
+CREATE PROCEDURE EntityKnownAssociateInsert(IN fk_User INT, IN fk_Entity INT, IN fk_KnownAssociateType INT, IN Associate VARCHAR(200))
+BEGIN
+  INSERT INTO EntityKnownAssociate (fk_Entity, fk_KnownAssociateType, Associate) VALUES (fk_Entity, fk_KnownAssociateType, Associate);
+  SELECT LAST_INSERT_ID() AS pk_EntityKnownAssociate;
+END //
+
+DROP PROCEDURE IF EXISTS EntityKnownAssociateDelete //
+CREATE PROCEDURE EntityKnownAssociateDelete(IN fk_User INT, IN pk_EntityKnownAssociate INT)
+BEGIN
+  DELETE FROM EntityKnownAssociate WHERE EntityKnownAssociate.pk_EntityKnownAssociate = pk_EntityKnownAssociate;
+END //
+
+DROP PROCEDURE IF EXISTS EntityDistinguishingFeaturesList //
+CREATE PROCEDURE EntityDistinguishingFeaturesList(IN fk_User INT, IN fk_Entity INT, IN isMaster BOOLEAN)
+BEGIN
+  SELECT f.pk_EntityDistinguishingFeatures, f.Description, IFNULL(t.DistinguishingFeature, '') AS DistinguishingFeature,
+         f.fk_DistinguishingFeature
+    FROM EntityDistinguishingFeatures f LEFT JOIN DistinguishingFeature t ON t.pk_DistinguishingFeature = f.fk_DistinguishingFeature
+   WHERE f.fk_Entity = fk_Entity ORDER BY f.pk_EntityDistinguishingFeatures;
+END //
+
+DROP PROCEDURE IF EXISTS EntityDistinguishingFeaturesInsert //
+CREATE PROCEDURE EntityDistinguishingFeaturesInsert(IN fk_User INT, IN fk_Entity INT, IN fk_DistinguishingFeature INT, IN Description VARCHAR(200))
+BEGIN
+  INSERT INTO EntityDistinguishingFeatures (fk_Entity, fk_DistinguishingFeature, Description)
+    VALUES (fk_Entity, fk_DistinguishingFeature, Description);
+  SELECT LAST_INSERT_ID() AS pk_EntityDistinguishingFeatures;
+END //
+
+DROP PROCEDURE IF EXISTS EntityDistinguishingFeaturesDelete //
+CREATE PROCEDURE EntityDistinguishingFeaturesDelete(IN fk_User INT, IN pk_EntityDistinguishingFeatures INT)
+BEGIN
+  DELETE FROM EntityDistinguishingFeatures
+   WHERE EntityDistinguishingFeatures.pk_EntityDistinguishingFeatures = pk_EntityDistinguishingFeatures;
+END //
+
+DROP PROCEDURE IF EXISTS EntityOtherIDList //
+CREATE PROCEDURE EntityOtherIDList(IN fk_User INT, IN fk_Entity INT, IN isMaster BOOLEAN)
+BEGIN
+  SELECT o.pk_EntityOtherID, o.Number, IFNULL(t.OtherIDSType, '') AS IDNumberType, o.fk_IDNumberType
+    FROM EntityOtherID o LEFT JOIN OtherIDSType t ON t.pk_OtherIDSType = o.fk_IDNumberType
+   WHERE o.fk_Entity = fk_Entity ORDER BY o.pk_EntityOtherID;
+END //
+
+DROP PROCEDURE IF EXISTS EntityOtherIDInsert //
+CREATE PROCEDURE EntityOtherIDInsert(IN fk_user INT, IN fk_Entity INT, IN fk_IDNumberType INT, IN Number VARCHAR(50))
+BEGIN
+  INSERT INTO EntityOtherID (fk_Entity, fk_IDNumberType, Number) VALUES (fk_Entity, fk_IDNumberType, Number);
+  SELECT LAST_INSERT_ID() AS pk_EntityOtherID;
+END //
+
+DROP PROCEDURE IF EXISTS EntityOtherIDDelete //
+CREATE PROCEDURE EntityOtherIDDelete(IN fk_User INT, IN pk_EntityOtherID INT)
+BEGIN
+  DELETE FROM EntityOtherID WHERE EntityOtherID.pk_EntityOtherID = pk_EntityOtherID;
+END //
+
+DROP PROCEDURE IF EXISTS EntityCautionList //
+CREATE PROCEDURE EntityCautionList(IN fk_User INT, IN fk_Entity INT, IN isMaster BOOLEAN)
+BEGIN
+  SELECT c.pk_EntityUseCaution, c.Note, IFNULL(t.CautionType, '') AS CautionType, c.fk_CautionType
+    FROM EntityUseCaution c LEFT JOIN CautionType t ON t.pk_CautionType = c.fk_CautionType
+   WHERE c.fk_Entity = fk_Entity ORDER BY c.pk_EntityUseCaution;
+END //
+
+DROP PROCEDURE IF EXISTS EntityCautionInsert //
+CREATE PROCEDURE EntityCautionInsert(IN fk_User INT, IN fk_Entity INT, IN fk_CautionType INT, IN Note VARCHAR(200))
+BEGIN
+  INSERT INTO EntityUseCaution (fk_Entity, fk_CautionType, Note) VALUES (fk_Entity, fk_CautionType, Note);
+  SELECT LAST_INSERT_ID() AS pk_EntityUseCaution;
+END //
+
+DROP PROCEDURE IF EXISTS EntityCautionDelete //
+CREATE PROCEDURE EntityCautionDelete(IN fk_User INT, IN pk_EntityUseCaution INT)
+BEGIN
+  DELETE FROM EntityUseCaution WHERE EntityUseCaution.pk_EntityUseCaution = pk_EntityUseCaution;
+END //
+
+DELIMITER ;

@@ -1,0 +1,84 @@
+Imports System.Net
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' People and vehicles through the running site (SITE_URL, default http://127.0.0.1:8080/), logged on as admin:
+''' MasterNameEdit adds a person with its lists, EntitySearchMain finds it, the prints show it.
+''' </summary>
+Public Class EntityTests
+
+    Private Shared ReadOnly SiteUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
+
+    ''' <summary>A browser session: keeps the cookie; Post sends a page's hidden fields back with the given fields.</summary>
+    Private Class Browser
+        Inherits WebClient
+        Private ReadOnly _cookies As New CookieContainer
+
+        Protected Overrides Function GetWebRequest(ByVal address As Uri) As WebRequest
+            Dim request As HttpWebRequest = CType(MyBase.GetWebRequest(address), HttpWebRequest)
+            request.CookieContainer = _cookies
+            request.Timeout = 120000
+            Return request
+        End Function
+
+        Public Function [Get](ByVal page As String) As String
+            Return DownloadString(SiteUrl & page)
+        End Function
+
+        Public Function Post(ByVal page As String, ByVal form As String, ByVal ParamArray fields() As String) As String
+            Dim values As New Specialized.NameValueCollection
+            For Each m As Match In Regex.Matches(form, "<input type=""hidden"" name=""([^""]+)"" id=""[^""]*"" value=""([^""]*)""")
+                values.Add(m.Groups(1).Value, WebUtility.HtmlDecode(m.Groups(2).Value))
+            Next
+            For i As Integer = 0 To fields.Length - 1 Step 2
+                values.Set(fields(i), fields(i + 1))
+            Next
+            Return Encoding.UTF8.GetString(UploadValues(SiteUrl & page, values))
+        End Function
+
+        Public Sub Logon()
+            Post("logon.aspx", [Get]("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
+                 "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        End Sub
+    End Class
+
+    ''' <summary>Adds a person with an alias, a phone, an address with a caution and a caution; returns its entity id.</summary>
+    Private Shared Function AddPerson(ByVal b As Browser, ByVal lastName As String) As String
+        Dim person() As String = {"tbFirstName$Textbox1", "Ann", "tbLastName$Textbox1", lastName, "dateDOB$DateTextBox", "3/7/1990"}
+        Dim page As String = b.Get("MasterNameEdit.aspx")
+        page = b.Post("MasterNameEdit.aspx", page, person.Concat({"btnSave", "Save"}).ToArray())
+        Assert.Contains("The master name has been saved.", page)
+        page = b.Post("MasterNameEdit.aspx", page, person.Concat({"ddlAliasType$Item", "1", "tbAliasName$Textbox1", "Annie " & lastName, "btnAddAlias", "Add Alias"}).ToArray())
+        page = b.Post("MasterNameEdit.aspx", page, person.Concat({"ddlPhoneType$Item", "3", "tbPhoneNumber$Textbox1", "555-0142", "btnAddPhone", "Add Phone"}).ToArray())
+        page = b.Post("MasterNameEdit.aspx", page, person.Concat({"tbStreetNumber$Textbox1", "12", "tbStreetName$Textbox1", "Elm", "tbCity$Textbox1", "Springfield",
+                                                                  "ddlAddressType$Item", "1", "chkHasCaution", "on", "tbAddressCaution$Textbox1", "Loose dog", "btnAddAddress", "Add Address"}).ToArray())
+        page = b.Post("MasterNameEdit.aspx", page, person.Concat({"ddlCautionType$Item", "1", "tbCaution$Textbox1", "Carries a knife", "btnAddCaution", "Add Caution"}).ToArray())
+
+        Dim search As String = b.Get("EntitySearchMain.aspx")
+        search = b.Post("EntitySearchMain.aspx", search, "ctl00$ContentMain$tbLastName$Textbox1", lastName, "ctl00$ContentMain$btnSearch", "Search")
+        Dim link As Match = Regex.Match(search, "MasterNameEdit.aspx\?entityid=(\d+)'>" & lastName & ", Ann")
+        Assert.True(link.Success, "EntitySearchMain did not find " & lastName)
+        Return link.Groups(1).Value
+    End Function
+
+    <Fact>
+    Public Sub MasterNameEditAddsAPersonThatTheSearchFindsAndOpens()
+        Dim b As New Browser
+        b.Logon()
+        Dim lastName As String = "Zyx" & Date.Now.Ticks Mod 1000000
+        Dim id As String = AddPerson(b, lastName)
+
+        Dim person As String = b.Get("MasterNameEdit.aspx?entityid=" & id)
+        Assert.Contains("value=""" & lastName & """", person)
+        Assert.Contains("value=""03/07/1990""", person)
+        For Each shown As String In {"Annie " & lastName, "555-0142", "Elm", "Springfield", "Loose dog", "Carries a knife"}
+            Assert.Contains(shown, person)
+        Next
+
+        ' A row's Delete button removes it.
+        Dim button As Match = Regex.Match(person, "name=""(CautionRepeater[^""]+)"" value=""Delete""")
+        person = b.Post("MasterNameEdit.aspx?entityid=" & id, person, button.Groups(1).Value, "Delete")
+        Assert.DoesNotContain("Carries a knife", b.Get("MasterNameEdit.aspx?entityid=" & id))
+    End Sub
+
+End Class
