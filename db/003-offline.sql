@@ -401,6 +401,21 @@ CREATE TABLE CleryIncidentCrime (
   CrimeDesc VARCHAR(100) NULL
 );
 
+-- The dispositions a report type offers (dispositionlist: the disposition drop-downs of the case,
+-- activity and citation reports and of property items).
+CREATE TABLE Disposition (
+  pk_Disposition INT AUTO_INCREMENT PRIMARY KEY,
+  Disposition VARCHAR(50) NOT NULL,
+  fk_ReportType INT NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0,
+  KEY ix_Disposition_ReportType (fk_ReportType)
+);
+INSERT INTO Disposition (Disposition, fk_ReportType) VALUES
+  ('Open', 103), ('Closed', 103), ('Referred', 103), ('Unfounded', 103),
+  ('Completed', 104), ('Referred', 104),
+  ('Issued', 111), ('Warning', 111), ('Voided', 111),
+  ('Held', 135), ('Returned to owner', 135), ('Released', 135), ('Destroyed', 135);
+
 -- Whether report writers may change a new report's reference number (ZenmerelReportData).
 INSERT INTO SystemData (DataType, Data) VALUES ('ReportReferenceEditable', 'FALSE');
 
@@ -426,6 +441,13 @@ BEGIN
 END$$
 
 -- Report rows ---------------------------------------------------------------------------------------
+
+-- The disposition drop-downs ("SQL:Exec dispositionlist <report type>"): value and text.
+CREATE PROCEDURE dispositionlist(IN fk_ReportType INT)
+BEGIN
+    SELECT d.pk_Disposition AS Value, d.Disposition AS Text FROM Disposition d
+     WHERE d.fk_ReportType = fk_ReportType AND d.IsInactive = 0 ORDER BY d.Disposition;
+END$$
 
 CREATE PROCEDURE ReportNew(IN fk_User INT, IN pk_Report CHAR(36), IN fk_ReportType INT, IN fk_Group INT,
                            IN ReferenceNumber VARCHAR(50))

@@ -421,7 +421,7 @@ Public Class ActivityReportMainOffline
         End Try
 
     End Sub
-    Private Sub MPR_NavigateSave() Handles MPR.NavigateSave
+    Private Sub MPR_NavigateSave() Handles MPR.NavigateSave, MPR.ReportSave, MPR.SideButtonSaveClick
         Me.ReportSave()
     End Sub
     ''' <summary>

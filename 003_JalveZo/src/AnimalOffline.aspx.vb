@@ -195,6 +195,9 @@ Partial Class AnimalOffline
         hdnXML.Value = root.OuterXml
 
     End Sub
+    Private Sub MPR_SideButtonSaveClick() Handles MPR.SideButtonSaveClick, MPR.ReportSave
+        SaveXML()
+    End Sub
     ''' <summary>
     ''' There is no duplicate check, so calling this twice with the same Id adds two Caution
     ''' elements.

@@ -41,6 +41,10 @@ Partial Public Class CleryEntryOffline
         MPR.ReportToolBar.ButtonVisibility(ReportToolBarOffline.ToolBarButton.Save, True)
     End Sub
 
+    Private Sub MPR_ReportSave() Handles MPR.ReportSave, MPR.SideButtonSaveClick
+        InsertCleryIncident()
+    End Sub
+
     ''' <summary>
     ''' Saves the location and hate-crime bias flags for the current report as a new Clery incident.
     ''' </summary>

@@ -432,6 +432,17 @@ Public Partial Class MasterPageReportOffline
 
     End Sub
 
+    ''' <summary>
+    ''' The toolbar's Save tab and the side Save button hand the save on to the content page.
+    ''' </summary>
+    Private Sub ReportToolBar1_MenuSave() Handles ReportToolBar1.MenuSave
+        RaiseEvent ReportSave()
+    End Sub
+
+    Private Sub SideBtnSave_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles SideBtnSave.Click
+        RaiseEvent SideButtonSaveClick()
+    End Sub
+
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
         ' ImageUrl and CssClass persist in view state, so they are set only on the first request.
         ' Image2 stands in for the save button when that button is hidden.

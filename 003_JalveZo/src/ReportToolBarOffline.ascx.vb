@@ -11,6 +11,9 @@ Imports JalteNor
 
 Partial Public Class ReportToolBarOffline
     Inherits System.Web.UI.UserControl
+    Implements IPostBackEventHandler
+
+    Public Event MenuSave()
 
     ''' <summary>
     ''' Positions of the tabs in RadTabStrip1 as the Setup methods below show and hide them:
@@ -235,6 +238,10 @@ Partial Public Class ReportToolBarOffline
     End Sub
 
     Protected Sub Page_PreRender(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.PreRender
+        ' OnSelected (the tabs' OnClientTabSelecting) posts the chosen tab's text back to this toolbar.
+        Page.ClientScript.RegisterClientScriptBlock(GetType(ReportToolBarOffline), "ReportToolBar", _
+            "function OnSelected(tab){var t=(tab.innerText||tab.textContent).replace(/^\s+|\s+$/g,'');if(t=='Save'){" & _
+            Page.ClientScript.GetPostBackEventReference(Me, "Save") & ";return false;}}", True)
         SetupButtons()
         If ReportType = 156 Then 'treatitnow
             RadTabStrip1.Tabs(3).Visible = False
@@ -257,6 +264,10 @@ Partial Public Class ReportToolBarOffline
         lnk.Attributes.Add("href", "~/Skins/" & System.Web.HttpContext.Current.Session("skinname") & "/ReportToolBar/ReportToolBar.css")
         Dim lnk2 As HtmlGenericControl = Me.FindControl("Link2")
         lnk2.Attributes.Add("href", "~/Skins/" & System.Web.HttpContext.Current.Session("skinname") & "/ReportToolBar/Styles.css")
+    End Sub
+
+    Public Sub RaisePostBackEvent(ByVal eventArgument As String) Implements IPostBackEventHandler.RaisePostBackEvent
+        If eventArgument = "Save" Then RaiseEvent MenuSave()
     End Sub
 
     Public Sub ButtonVisibility(ByVal Index As Integer, ByVal IsVisible As Boolean)

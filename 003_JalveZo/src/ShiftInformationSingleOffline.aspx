@@ -11,9 +11,9 @@
   <div>Shift Selection <asp:DropDownList ID="ddlShiftSelection" runat="server" /></div>
   <div><asp:Label ID="lblShiftStartTime" runat="server" Text="Shift Start Time" /></div>
   <div>Shft St <zen:ZENMERELDatePicker ID="dtShftSt" runat="server" /></div>
-  <div><asp:Label ID="lblAtShftSt" runat="server" Text="At Shft St" /> <zen:ZENMERELNewTimePicker ID="tmShftSt" runat="server" /></div>
+  <div><asp:Label ID="lblAtShftSt" runat="server" Text="At Shft St" /> <zen:ZENMERELNewTimePicker ID="tmShftSt" runat="server" xDateTextBoxControlID="dtShftSt" /></div>
   <div><asp:Label ID="lblShiftEndTime" runat="server" Text="Shift End Time" /> <zen:ZENMERELDatePicker ID="dtShftEnd" runat="server" /></div>
-  <div><asp:Label ID="lblAtShftEnd" runat="server" Text="At Shft End" /> <zen:ZENMERELNewTimePicker ID="tmShftEnd" runat="server" /></div>
+  <div><asp:Label ID="lblAtShftEnd" runat="server" Text="At Shft End" /> <zen:ZENMERELNewTimePicker ID="tmShftEnd" runat="server" xDateTextBoxControlID="dtShftEnd" /></div>
   <div><asp:Label ID="lblStartingMiles" runat="server" Text="Starting Miles" /> <zen:ZENMERELTextBox ID="tbStartingMiles" runat="server" /></div>
   <div><asp:Label ID="lblEndingMiles" runat="server" Text="Ending Miles" /> <zen:ZENMERELTextBox ID="tbEndingMiles" runat="server" /></div>
   <div><asp:Label ID="lblNarrative" runat="server" Text="Narrative" /> <zen:ZENMERELTextBox ID="tbNarrative" runat="server" /></div>

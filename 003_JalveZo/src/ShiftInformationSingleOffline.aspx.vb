@@ -369,6 +369,17 @@ Partial Class ShiftInformationSingleOffline
     ''' Empty time pickers and blank mileage boxes leave the parameter Value unset. ADO.NET does not
     ''' send a null-valued parameter, so the procedure's default applies.
     ''' </summary>
+    ''' <summary>
+    ''' The toolbar's Save: a shift without an id yet is inserted, an existing one updated.
+    ''' </summary>
+    Private Sub ModuleToolBar1_MenuSave() Handles ModuleToolBar1.MenuSave
+        If Me.ViewState("fkShift") Is Nothing Then
+            InsertShiftInfo()
+        Else
+            UpdateShiftInfo()
+        End If
+    End Sub
+
     Private Sub InsertShiftInfo()
 
         Dim insertShiftInfoCmd As New SqlClient.SqlCommand

@@ -1,0 +1,132 @@
+Imports System.Net
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' The offline report and module screens through the running site (SITE_URL, default
+''' http://127.0.0.1:8080/), logged on as admin: each save is posted the way its button posts it
+''' and the saved data is looked up where the page keeps it.
+''' </summary>
+Public Class OfflineTests
+
+    Private Shared ReadOnly SiteUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
+    Private Const Db As String = "Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026"
+    Private Const C As String = "ctl00$ContentPlaceHolder1$"
+
+    ''' <summary>A browser session that keeps its cookie, its last page and where it ended.</summary>
+    Private Class Browser
+        Inherits WebClient
+        Private ReadOnly _cookies As New CookieContainer
+        Public LastUrl As Uri
+        Public Page As String
+
+        Protected Overrides Function GetWebRequest(ByVal address As Uri) As WebRequest
+            Dim request As HttpWebRequest = CType(MyBase.GetWebRequest(address), HttpWebRequest)
+            request.CookieContainer = _cookies
+            request.Timeout = 120000
+            Return request
+        End Function
+
+        Protected Overrides Function GetWebResponse(ByVal request As WebRequest) As WebResponse
+            Dim response As WebResponse = MyBase.GetWebResponse(request)
+            LastUrl = response.ResponseUri
+            Return response
+        End Function
+
+        Public Function Open(ByVal page As String) As String
+            Me.Page = DownloadString(SiteUrl & page)
+            Return Me.Page
+        End Function
+
+        ''' <summary>The last page's form fields as the browser would send them, changed by fields.</summary>
+        Public Function Post(ByVal ParamArray fields() As String) As String
+            Dim values As New Specialized.NameValueCollection
+            For Each m As Match In Regex.Matches(Page, "<input\s((?:[^>""]|""[^""]*"")*)>")
+                Dim name As Match = Regex.Match(m.Groups(1).Value, "name=""([^""]*)""")
+                Dim type As Match = Regex.Match(m.Groups(1).Value, "type=""([^""]*)""")
+                Dim value As Match = Regex.Match(m.Groups(1).Value, "value=""([^""]*)""")
+                If name.Success AndAlso Not (type.Success AndAlso "submit button image checkbox radio".Contains(type.Groups(1).Value)) Then
+                    values(WebUtility.HtmlDecode(name.Groups(1).Value)) = If(value.Success, WebUtility.HtmlDecode(value.Groups(1).Value), "")
+                End If
+            Next
+            For i As Integer = 0 To fields.Length - 2 Step 2
+                values(fields(i)) = fields(i + 1)
+            Next
+            Page = Encoding.UTF8.GetString(UploadValues(LastUrl, values))
+            Return Page
+        End Function
+
+        Public Shared Function LoggedOn() As Browser
+            Dim b As New Browser
+            b.Open("logon.aspx")
+            b.Post("tbUserName", "admin", "tbPassword", "admin", "btnLogon", "Log on",
+                   "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture))
+            Return b
+        End Function
+
+        ''' <summary>A new activity report as its page creates it; returns the report id.</summary>
+        Public Function NewActivityReport() As String
+            Open("ActivityReportMainOffline.aspx?groupid=1")
+            Return Regex.Match(LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
+        End Function
+    End Class
+
+    Private Shared Function Scalar(ByVal sql As String, ByVal ParamArray args() As Object) As Object
+        Using conn As New SqlClient.SqlConnection(Db)
+            Dim cmd As New SqlClient.SqlCommand(sql, conn)
+            For i As Integer = 0 To args.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, args(i))
+            Next
+            conn.Open()
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    Private Shared Sub AssertNoError(ByVal page As String)
+        Assert.DoesNotContain("An error occurred", page)
+    End Sub
+
+    ''' <summary>The toolbar's Save stores the activity report; the hidden XML posts without a validation error.</summary>
+    <Fact>
+    Public Sub ActivityReportToolbarSaveStoresTheReport()
+        Dim b As Browser = Browser.LoggedOn()
+        Dim reportId As String = b.NewActivityReport()
+        Assert.Contains("Completed", b.Page)   ' dispositionlist 104
+        Dim street As String = "Elm " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save", C & "tbStreetName$Textbox1", street))
+        Assert.Equal(street, Scalar("SELECT Street FROM ActivityReport WHERE fk_Report = @p0", reportId))
+    End Sub
+
+    ''' <summary>The side Save of the Clery entry stores the report's Clery incident.</summary>
+    <Fact>
+    Public Sub CleryEntrySideSaveStoresTheIncident()
+        Dim b As Browser = Browser.LoggedOn()
+        Dim reportId As String = b.NewActivityReport()
+        b.Open("CleryEntryOffline.aspx?reportid=" & reportId)
+        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "cbRace", "on"))
+        Assert.True(CBool(Scalar("SELECT IsRaceRelated FROM CleryIncident WHERE fk_Report = @p0", reportId)))
+    End Sub
+
+    ''' <summary>The side Save of the animal screen writes what was entered into the page's XML.</summary>
+    <Fact>
+    Public Sub AnimalSideSaveWritesTheAnimalXml()
+        Dim b As Browser = Browser.LoggedOn()
+        Dim reportId As String = b.NewActivityReport()
+        b.Open("AnimalOffline.aspx?entityid=0&reporttype=104&reportid=" & reportId)
+        Dim page As String = b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "txtAnimalName$Textbox1", "Rex", C & "txtTag$Textbox1", "T-77")
+        AssertNoError(page)
+        Assert.Contains("&lt;Name>Rex&lt;/Name>&lt;Tag>T-77&lt;/Tag>", page)
+    End Sub
+
+    ''' <summary>The module toolbar's Save inserts the single shift.</summary>
+    <Fact>
+    Public Sub SingleShiftToolbarSaveInsertsTheShift()
+        Dim b As Browser = Browser.LoggedOn()
+        b.Open("ShiftInformationSingleOffline.aspx?id=new&groupid=1")
+        Dim narrative As String = "Shift " & Guid.NewGuid().ToString("N")
+        AssertNoError(b.Post("__EVENTTARGET", C & "ModuleToolBar1", "__EVENTARGUMENT", "Save", C & "tbNarrative$Textbox1", narrative,
+                             C & "dtShftSt$DateTextBox", "12/14/2026", C & "tmShftSt$TimeBox", "08:00",
+                             C & "dtShftEnd$DateTextBox", "12/14/2026", C & "tmShftEnd$TimeBox", "16:00"))
+        Assert.Equal(New Date(2026, 12, 14, 16, 0, 0), CDate(Scalar("SELECT ShiftEnd FROM UserShiftInformation WHERE Narrative = @p0", narrative)))
+    End Sub
+
+End Class
