@@ -8,10 +8,10 @@ Imports System.Text.RegularExpressions
 ''' </summary>
 Public Class SiteTests
 
-    Private Shared ReadOnly SiteUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
+    Friend Shared ReadOnly SiteUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
 
     ''' <summary>A browser session: keeps the session cookie and tells where redirects ended.</summary>
-    Private Class Browser
+    Friend Class Browser
         Inherits WebClient
         Private ReadOnly _cookies As New CookieContainer
         Public LastUrl As Uri
@@ -46,6 +46,17 @@ Public Class SiteTests
             values.Add("tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture))
             values.Add("btnLogon", "Log on")
             Return Encoding.UTF8.GetString(UploadValues(SiteUrl & "logon.aspx", values))
+        End Function
+
+        ''' <summary>
+        ''' Posts back the form of <paramref name="html"/> (served at <paramref name="page"/>) with its hidden
+        ''' fields and the given values, as a click on a button (one of the values) does.
+        ''' </summary>
+        Public Function Post(ByVal page As String, ByVal html As String, ByVal values As Specialized.NameValueCollection) As String
+            For Each m As Match In Regex.Matches(html, "<input type=""hidden"" name=""([^""]*)"" id=""[^""]*"" value=""([^""]*)""")
+                If values(m.Groups(1).Value) Is Nothing Then values.Add(m.Groups(1).Value, WebUtility.HtmlDecode(m.Groups(2).Value))
+            Next
+            Return Encoding.UTF8.GetString(UploadValues(SiteUrl & page, values))
         End Function
     End Class
 
@@ -88,6 +99,80 @@ Public Class SiteTests
         again.Get("Themes.aspx?themeid=1")
         Assert.Contains("Theme: DefaultTheme", again.Get("Dashboard.aspx"))
     End Sub
+
+    ''' <summary>
+    ''' The pages sit at the paths the code links (Modules/&lt;Module&gt;/, Reporting/), and a page's own relative
+    ''' link (OutsideCrimeAdded's No: ../../Dashboard.aspx) reaches its target.
+    ''' </summary>
+    <Fact>
+    Public Sub PagesOpenAtTheLinkedPathsAndRelativeLinksReachTheirTargets()
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        For Each page As String In New String() {"Modules/Clery/CleryReportsReviewList.aspx", "Modules/EventShift/ShiftInformationGroup.aspx?groupid=1",
+                                                  "Modules/EmergencyResponse/EmergencyResponseSearch.aspx", "Modules/Investigation/Investigation.aspx",
+                                                  "Reporting/ActiveTrespassPrintPrep.aspx", "Modules/EventShift/DailyEventSingleAdded.aspx?groupid=1"}
+            b.Get(page)
+            Assert.Equal("/" & page.Split("?"c)(0), b.LastUrl.AbsolutePath)
+        Next
+        Dim added As String = b.Get("Modules/Clery/OutsideCrimeAdded.aspx?groupid=1")
+        Dim no As String = Regex.Match(added, "name=""([^""]*btnNo)""").Groups(1).Value
+        b.Post("Modules/Clery/OutsideCrimeAdded.aspx?groupid=1", added, New Specialized.NameValueCollection From {{no, "No"}})
+        Assert.Equal("/Dashboard.aspx", b.LastUrl.AbsolutePath)
+    End Sub
+
+    ''' <summary>
+    ''' A user who must change the password is sent to PasswordChangeContainer; PasswordChange.aspx refuses a wrong
+    ''' old password, stores the new one, and the user logs on with it.
+    ''' </summary>
+    <Fact>
+    Public Sub PasswordChangeStoresTheNewPasswordForTheNextLogon()
+        Dim name As String = "pw" & Date.Now.Ticks Mod 100000000
+        Dim userId As Object = Sql("INSERT INTO `User` (`User`, Password) VALUES (@name, @hash); SELECT LAST_INSERT_ID();", "@name", name, "@hash", "old-pass".GetHashCode)
+        Sql("INSERT INTO PasswordChangeAlert (fk_User) VALUES (@id)", "@id", userId)
+
+        Dim b As New Browser
+        b.Logon(name, "old-pass")
+        Assert.EndsWith("/PasswordChangeContainer.aspx", b.LastUrl.AbsolutePath)
+        Dim form As String = b.Get("PasswordChange.aspx")
+        Dim wrong As String = b.Post("PasswordChange.aspx", form, New Specialized.NameValueCollection From {
+            {"tbOldPassword", "not-it"}, {"tbNewPassword", "new-pass"}, {"tbConfirmPassword", "new-pass"}, {"btnSave", "Change Password"}})
+        Assert.Contains("The old password is not correct.", wrong)
+        Assert.Contains("Your password is changed.", b.Post("PasswordChange.aspx", form, New Specialized.NameValueCollection From {
+            {"tbOldPassword", "old-pass"}, {"tbNewPassword", "new-pass"}, {"tbConfirmPassword", "new-pass"}, {"btnSave", "Change Password"}}))
+
+        Dim again As New Browser
+        again.Logon(name, "new-pass")
+        Assert.EndsWith("/frameleft.aspx", again.LastUrl.AbsolutePath)
+    End Sub
+
+    <Fact>
+    Public Sub VersionPopUpShowsTheRunningVersion()
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Assert.Contains("Your version is 1.0.0.0.", b.Get("VersionPopUp.aspx"))
+    End Sub
+
+    <Fact>
+    Public Sub ViolationTreeListsTheViolations()
+        Dim name As String = "Loitering " & Date.Now.Ticks Mod 100000000
+        Dim parent As Object = Sql("INSERT INTO h_Violation (Violation, Abbreviation) VALUES ('Conduct', 'CO'); SELECT LAST_INSERT_ID();")
+        Sql("INSERT INTO h_Violation (Violation, Abbreviation, ParentID, FineAmount) VALUES (@name, 'LO', @parent, 40)", "@name", name, "@parent", parent)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Assert.Contains(name, b.Get("TreeOffline.aspx?tablename=Violation"))
+    End Sub
+
+    ''' <summary>Runs SQL on the site's database (through the SQL Server stand-in); returns the first value.</summary>
+    Friend Shared Function Sql(ByVal text As String, ByVal ParamArray nameValues() As Object) As Object
+        Using conn As New SqlClient.SqlConnection("Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026")
+            Dim cmd As New SqlClient.SqlCommand(text, conn)
+            For i As Integer = 0 To nameValues.Length - 1 Step 2
+                cmd.Parameters.AddWithValue(CStr(nameValues(i)), nameValues(i + 1))
+            Next
+            conn.Open()
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
 
     ''' <summary>
     ''' With EnableApplicationShutdownLogging on, Application_End logs the shutdown; the site must still
