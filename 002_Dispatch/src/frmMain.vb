@@ -504,7 +504,7 @@ Partial Public Class frmMain
 
     Private Sub Settings(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Settings.Click, UserSettingsToolStripMenuItem.Click
         Dim frm As New frmUserSettings
-        frm.ShowDialog()
+        If frm.ShowDialog() = DialogResult.OK Then UserSettings.Save_User_Settings()
         Refresh_Theme()
     End Sub
 

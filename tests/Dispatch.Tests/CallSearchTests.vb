@@ -60,12 +60,13 @@ Public Class CallSearchTests
         Return CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("DispatchNumber").ToString).ToList
     End Function
 
-    ' The next dialog of type TForm that opens is handled by handle (as the dispatcher would).
-    Public Shared Sub Answer(Of TForm As Form)(ByVal handle As Action(Of TForm))
+    ' The next dialog of type TForm (with this title) that opens is handled by handle (as the
+    ' dispatcher would).
+    Public Shared Sub Answer(Of TForm As Form)(ByVal handle As Action(Of TForm), Optional ByVal title As String = Nothing)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
-                                       If TypeOf f Is TForm AndAlso f.Visible Then
+                                       If TypeOf f Is TForm AndAlso f.Visible AndAlso (title Is Nothing OrElse f.Text = title) Then
                                            timer.Stop()
                                            handle(CType(f, TForm))
                                            Exit For
@@ -73,6 +74,21 @@ Public Class CallSearchTests
                                    Next
                                End Sub
         timer.Start()
+    End Sub
+
+    ' Clicks the button showing this text in a window (Mono's common dialogs name none).
+    Public Shared Sub Click(ByVal window As Control, ByVal text As String)
+        Dim pending As New Stack(Of Control)({window})
+        While pending.Count > 0
+            Dim c As Control = pending.Pop()
+            If TypeOf c Is Button AndAlso c.Text = text Then
+                CType(c, Button).PerformClick()
+                Exit Sub
+            End If
+            For Each child As Control In c.Controls
+                pending.Push(child)
+            Next
+        End While
     End Sub
 
     ' The text an open window of type TForm shows (its report viewer's text); the window is closed.
@@ -249,6 +265,31 @@ Public Class CallSearchTests
         Assert.Contains("Location: Library", Window_Text(Of frmSummaryDataReportWindow)())
         search.FindForm.Close()
         main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub User_Settings_Are_Kept_After_A_Restart()
+        Log_On()
+        IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "Settings", "Users"))
+        Dim main As New frmMain
+        Dim size As String = If(UserSettings.Font_Size_Notes = 14, "16", "14")
+        Dim colour As Drawing.Color = Drawing.Color.FromArgb(255, 12, 34, Now.Second)
+        Answer(Of frmUserSettings)(Sub(f)
+                                       Find(Of ComboBox)(f, "cbFontSize").SelectedItem = size
+                                       CType(GetType(frmUserSettings).GetProperty("ColorDialog", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), ColorDialog).Color = colour
+                                       Answer(Of Form)(Sub(d) Click(d, "OK"), "Color")
+                                       Find(Of Button)(f, "btnCallBack").PerformClick()
+                                       Find(Of Button)(f, "btnOK").PerformClick()
+                                   End Sub)
+        Item(Of ToolStripItem)(main, "UserSettingsToolStripMenuItem").PerformClick()
+        Assert.Equal(colour.ToArgb, main.BackColor.ToArgb)
+        main.Dispose()
+
+        ' A restart loads the user's file again.
+        UserSettings.Initilize_Theme("Night")
+        UserSettings.Load_User_Settings()
+        Assert.Equal(CInt(size), UserSettings.Font_Size_Notes)
+        Assert.Equal(colour.ToArgb, UserSettings.Call_Background_Color.ToArgb)
     End Sub
 
 End Class
