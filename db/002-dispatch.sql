@@ -738,14 +738,6 @@ BEGIN
         ORDER BY s.StartShift;
 END$$
 
--- The scheduled events the alert timer checks.
-CREATE PROCEDURE Dispatch_V2_Scheduling_GetList()
-BEGIN
-    SELECT e.pk_DispatchScheduledEvent, e.fk_Group, e.CallDateTime, e.PreAlert, e.Recurring, e.RecurType,
-           e.fk_CallSource, e.fk_CallType, e.Priority, e.fk_Location, e.Note
-        FROM DispatchScheduledEvent e ORDER BY e.CallDateTime;
-END$$
-
 DELIMITER ;
 
 -- First data -------------------------------------------------------------------------------------

@@ -65,6 +65,18 @@ CREATE TABLE IF NOT EXISTS _HairColor (pk_HairColor INT AUTO_INCREMENT PRIMARY K
 CREATE TABLE IF NOT EXISTS _Race (pk_Race INT AUTO_INCREMENT PRIMARY KEY, Race VARCHAR(50) NOT NULL);
 CREATE TABLE IF NOT EXISTS _EyeColor (pk_EyeColor INT AUTO_INCREMENT PRIMARY KEY, EyeColor VARCHAR(50) NOT NULL);
 
+-- Scheduled events (clsScheduledEvent): DispatchScheduledEvent is db/002-dispatch.sql's; the event's
+-- specific location, its active flag and the day it was made are kept here.
+ALTER TABLE DispatchScheduledEvent ADD COLUMN IF NOT EXISTS SpecificLocation VARCHAR(250) NULL,
+    ADD COLUMN IF NOT EXISTS IsActive BOOLEAN NOT NULL DEFAULT 1,
+    ADD COLUMN IF NOT EXISTS DateCreated DATETIME NULL;
+
+-- The event types of the miscellaneous events (frmEventType).
+CREATE TABLE IF NOT EXISTS DispatchMiscEventType (
+    Event_Id INT AUTO_INCREMENT PRIMARY KEY,
+    Event_Type VARCHAR(100) NOT NULL
+);
+
 DELIMITER $$
 
 -- The call search (ctlCallSearch.Search). Each criterion left NULL does not filter. The columns come
@@ -147,6 +159,105 @@ CREATE PROCEDURE Dispatch_V2_LocationReport()
 BEGIN
     SELECT l.pk_Location, l.Location, l.FullString, l.Abbreviation, l.ParentID
         FROM h_Location l WHERE l.IsInactive = 0 ORDER BY l.FullString;
+END$$
+
+-- Scheduled events (clsScheduledEvent, ctlScheduledEvents): the list the alert timer checks (key as
+-- pk_Schedule), one event, save, update, delete, and moving a recurring event to its next time.
+DROP PROCEDURE IF EXISTS Dispatch_V2_Scheduling_GetList$$
+CREATE PROCEDURE Dispatch_V2_Scheduling_GetList()
+BEGIN
+    SELECT e.pk_DispatchScheduledEvent AS pk_Schedule, e.fk_Group, g.`Group`, e.CallDateTime, e.PreAlert, e.Recurring,
+           e.RecurType, t.SecurityCallType AS CallType, l.Location, e.SpecificLocation, e.Note
+        FROM DispatchScheduledEvent e
+        LEFT JOIN `Group` g ON g.pk_Group = e.fk_Group
+        LEFT JOIN SecurityCallType t ON t.pk_SecurityCallType = e.fk_CallType
+        LEFT JOIN h_Location l ON l.pk_Location = e.fk_Location
+        WHERE e.IsActive = 1 ORDER BY e.CallDateTime;
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_V2_Scheduling_GetEvent$$
+CREATE PROCEDURE Dispatch_V2_Scheduling_GetEvent(IN ID INT)
+BEGIN
+    SELECT e.pk_DispatchScheduledEvent AS pk_Schedule, e.CallDateTime, COALESCE(e.fk_CallSource, 0) AS CallSource,
+           COALESCE(e.fk_CallType, 0) AS CallType, COALESCE(e.Priority, 0) AS Priority, COALESCE(e.fk_Location, 0) AS Location,
+           COALESCE(e.SpecificLocation, '') AS SpecificLocation, e.fk_Group AS ActiveGroup, COALESCE(e.Note, '') AS Notes,
+           e.Recurring, COALESCE(e.RecurType, -1) AS RecurType, e.PreAlert, e.DateCreated
+        FROM DispatchScheduledEvent e WHERE e.pk_DispatchScheduledEvent = ID;
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_V2_Scheduling_SaveEvent$$
+CREATE PROCEDURE Dispatch_V2_Scheduling_SaveEvent(IN Recurring BOOLEAN, IN RecurType INT, IN IsActive BOOLEAN, IN Alert INT,
+    IN CallDateTime DATETIME, IN CallSource INT, IN CallType INT, IN Priority INT, IN Location INT,
+    IN SpecificLocation VARCHAR(250), IN ActiveGroup INT, IN Notes VARCHAR(4000), IN Today DATETIME)
+BEGIN
+    INSERT INTO DispatchScheduledEvent (fk_Group, CallDateTime, PreAlert, Recurring, RecurType, fk_CallSource, fk_CallType,
+        Priority, fk_Location, SpecificLocation, Note, IsActive, DateCreated)
+    VALUES (ActiveGroup, CallDateTime, Alert, Recurring, RecurType, NULLIF(CallSource, 0), NULLIF(CallType, 0),
+        NULLIF(Priority, 0), NULLIF(Location, 0), SpecificLocation, Notes, COALESCE(IsActive, 1), Today);
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_V2_Scheduling_UpdateEvent$$
+CREATE PROCEDURE Dispatch_V2_Scheduling_UpdateEvent(IN Recurring BOOLEAN, IN RecurType INT, IN IsActive BOOLEAN, IN Alert INT,
+    IN CallDateTime DATETIME, IN CallSource INT, IN CallType INT, IN Priority INT, IN Location INT,
+    IN SpecificLocation VARCHAR(250), IN ActiveGroup INT, IN Notes VARCHAR(4000), IN ID INT)
+BEGIN
+    UPDATE DispatchScheduledEvent e SET e.fk_Group = ActiveGroup, e.CallDateTime = CallDateTime, e.PreAlert = Alert,
+        e.Recurring = Recurring, e.RecurType = RecurType, e.fk_CallSource = NULLIF(CallSource, 0),
+        e.fk_CallType = NULLIF(CallType, 0), e.Priority = NULLIF(Priority, 0), e.fk_Location = NULLIF(Location, 0),
+        e.SpecificLocation = SpecificLocation, e.Note = Notes, e.IsActive = COALESCE(IsActive, 1)
+        WHERE e.pk_DispatchScheduledEvent = ID;
+END$$
+
+-- Deleting clears the active flag: Check_For_Event deletes a due event before it reads it again
+-- (Open_Event) to raise its call.
+DROP PROCEDURE IF EXISTS Dispatch_V2_Scheduling_DeleteEvent$$
+CREATE PROCEDURE Dispatch_V2_Scheduling_DeleteEvent(IN ID INT)
+BEGIN
+    UPDATE DispatchScheduledEvent e SET e.IsActive = 0 WHERE e.pk_DispatchScheduledEvent = ID;
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_V2_Scheduling_ResetEvent$$
+CREATE PROCEDURE Dispatch_V2_Scheduling_ResetEvent(IN ID INT, IN `Date` DATETIME)
+BEGIN
+    UPDATE DispatchScheduledEvent e SET e.CallDateTime = `Date` WHERE e.pk_DispatchScheduledEvent = ID;
+END$$
+
+-- The pending call a due scheduled event raises, made as Dispatch_V2_SecurityCall_Save makes a call.
+DROP PROCEDURE IF EXISTS Dispatch_V2_SecurityCall_Insert_From_Scheduled_Event$$
+CREATE PROCEDURE Dispatch_V2_SecurityCall_Insert_From_Scheduled_Event(IN fk_User INT, IN fk_DispatcherGroup INT,
+    IN CallTime DATETIME, IN Priority INT, IN CallType INT, IN Location INT, IN CallSource INT,
+    IN Note VARCHAR(4000), IN SpecificLocation VARCHAR(250))
+BEGIN
+    DECLARE v_location VARCHAR(255);
+    SELECT l.Location INTO v_location FROM h_Location l WHERE l.pk_Location = Location;
+    CALL Dispatch_V2_SecurityCall_Save(0, fk_DispatcherGroup, fk_User, CallTime, NULLIF(CallSource, 0), NULLIF(Priority, 0),
+        NULLIF(CallType, 0), NULL, v_location, SpecificLocation, NULL, NULL, NULL, NULL, Note, NULL);
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_V2_Get_CallType_From_ID$$
+CREATE PROCEDURE Dispatch_V2_Get_CallType_From_ID(IN ID INT)
+BEGIN
+    SELECT COALESCE((SELECT t.SecurityCallType FROM SecurityCallType t WHERE t.pk_SecurityCallType = ID), '') AS SecurityCallType;
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_V2_Get_Location_From_ID$$
+CREATE PROCEDURE Dispatch_V2_Get_Location_From_ID(IN ID INT)
+BEGIN
+    SELECT COALESCE((SELECT l.Location FROM h_Location l WHERE l.pk_Location = ID), '') AS Location;
+END$$
+
+-- The miscellaneous call log (frmMiscCallLogReportWindow): the quick (status) calls of the groups in
+-- the period, with the caller, the event (call type) and the note.
+DROP PROCEDURE IF EXISTS Dispatch_V2_MiscCallLog$$
+CREATE PROCEDURE Dispatch_V2_MiscCallLog(IN GroupList VARCHAR(1000), IN FromDate DATETIME, IN ToDate DATETIME)
+BEGIN
+    SELECT CONCAT_WS(' ', c.ReportingFirstName, c.ReportingLastName) AS Caller, c.CallDateTime AS CallTime,
+           CONCAT_WS(' - ', c.Location, c.SpecificLocation) AS Location, t.SecurityCallType AS `Event`, c.Notes AS Note
+        FROM DispatchCall c
+        LEFT JOIN SecurityCallType t ON t.pk_SecurityCallType = COALESCE(c.fk_FinalCallType, c.fk_InitialCallType)
+        WHERE FIND_IN_SET(c.fk_Group, GroupList) AND c.IsDeleted = 0 AND c.IsQuickCall = 1
+          AND c.CallDateTime >= FromDate AND c.CallDateTime <= ToDate
+        ORDER BY c.CallDateTime;
 END$$
 
 DELIMITER ;

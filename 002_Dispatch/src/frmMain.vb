@@ -538,6 +538,31 @@ Partial Public Class frmMain
         Show_Host("Dispatch Employees", New Control() {employees})
     End Sub
 
+    Private Sub ScheduleEventsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ScheduleEventsToolStripMenuItem.Click
+        Show_Host("Scheduled Events", New Control() {New ctlScheduledEvents With {.Name = "Scheduled Events"}})
+    End Sub
+
+    ''' <summary>
+    ''' The miscellaneous (quick) calls of the selected groups from the time chosen in frmCalendar
+    ''' until now.
+    ''' </summary>
+    Private Sub MiscellaneousCallLogToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MiscellaneousCallLogToolStripMenuItem.Click
+        Dim calendar As New frmCalendar With {.Master_Time = Date.Today}
+        If calendar.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim report As New frmMiscCallLogReportWindow With {.From_Date = calendar.Master_Time, .To_Date = Now}
+        Dim Parameters As New ArrayList
+        Parameters.Add(New Object() {"@GroupList", SqlDbType.VarChar, 1000, GlobalSettings.Selected_Group_IDs()})
+        Parameters.Add(New Object() {"@FromDate", SqlDbType.DateTime, 8, report.From_Date})
+        Parameters.Add(New Object() {"@ToDate", SqlDbType.DateTime, 8, report.To_Date})
+        report.Active_Data = Data_Fetcher.Get_Data("Dispatch_V2_MiscCallLog", Parameters)
+        report.Show()
+    End Sub
+
+    Private Sub SendTextMessageToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SendTextMessageToolStripMenuItem.Click
+        Dim texting As New frmTexting
+        texting.Show(Me)
+    End Sub
+
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AboutToolStripMenuItem.Click
         MessageBox.Show(My.Application.Info.Title & Environment.NewLine & "Version " & My.Application.Info.Version.ToString, "About", MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub

@@ -76,6 +76,18 @@ Public Class CallSearchTests
         timer.Start()
     End Sub
 
+    ' Clicks OK in every message box with this title until the returned timer is stopped.
+    Public Shared Function Answer_All(ByVal title As String) As Timer
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                       If f.Visible AndAlso f.Text = title Then Click(f, "OK")
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
     ' Clicks the button showing this text in a window (Mono's common dialogs name none).
     Public Shared Sub Click(ByVal window As Control, ByVal text As String)
         Dim pending As New Stack(Of Control)({window})
@@ -290,6 +302,58 @@ Public Class CallSearchTests
         UserSettings.Load_User_Settings()
         Assert.Equal(CInt(size), UserSettings.Font_Size_Notes)
         Assert.Equal(colour.ToArgb, UserSettings.Call_Background_Color.ToArgb)
+    End Sub
+
+    <Fact>
+    Public Sub A_Scheduled_Event_Becomes_A_Pending_Call()
+        Log_On()
+        Dim main As New frmMain
+        GroupSettings.Master_Form = main
+        Item(Of ToolStripItem)(main, "ScheduleEventsToolStripMenuItem").PerformClick()
+        Pump()
+        Dim editor As ctlScheduledEvents = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Text = "Scheduled Events").Controls.Find("Scheduled Events", True).OfType(Of ctlScheduledEvents).First
+        Dim note As String = "Lock the gym " & Guid.NewGuid.ToString("N")
+        Dim due As Date = Now.AddMinutes(2)
+        Answer(Of frmCalendar)(Sub(f)
+                                   Find(Of DateTimePicker)(f, "dtpDate").Value = due.Date
+                                   Find(Of DateTimePicker)(f, "dtpTime").Value = due
+                                   Find(Of Button)(f, "btnDone").PerformClick()
+                               End Sub)
+        Find(Of Button)(editor, "btnTime").PerformClick()
+        Find(Of ComboBox)(editor, "cbCallType").SelectedValue = 1
+        Find(Of ComboBox)(editor, "cbLocation").SelectedValue = 201
+        Find(Of ComboBox)(editor, "cbPreAlert").SelectedIndex = 1
+        Find(Of TextBox)(editor, "tbNotes").Text = note
+        Find(Of Button)(editor, "btnSave").PerformClick()
+        Dim events As DataTable = CType(Find(Of DataGridView)(editor, "dgvEvents").DataSource, DataTable)
+        Assert.Contains(events.Rows.Cast(Of DataRow), Function(r) r("Note").ToString = note AndAlso r("Location").ToString = "Library")
+
+        ' The main window's alert timer finds the event due within its five minutes' warning.
+        Dim alerts As Timer = Answer_All("Event Alert")
+        GetType(frmMain).GetMethod("tmrAlert_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {Nothing, EventArgs.Empty})
+        alerts.Stop()
+        Dim raised As DataTable = Data_Fetcher.Get_Data("Dispatch_V2_Master_SQL_Engine_Select", New ArrayList From {New Object() {"@strSQL", SqlDbType.Text, Integer.MaxValue, "SELECT pk_DispatchCall, Location, fk_InitialCallType, IsCompleted FROM DispatchCall WHERE Notes = '" & note & "'"}})
+        Assert.Equal(1, raised.Rows.Count)
+        Assert.Equal("Library", raised.Rows(0)("Location").ToString)
+        Assert.Equal(1, CInt(raised.Rows(0)("fk_InitialCallType")))
+        Assert.DoesNotContain(Data_Fetcher.Get_Data("Dispatch_V2_Scheduling_GetList", New ArrayList).Rows.Cast(Of DataRow), Function(r) r("Note").ToString = note)
+        editor.FindForm.Close()
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub The_Misc_Call_Log_Shows_The_Quick_Calls()
+        Log_On()
+        Dim main As New frmMain
+        Answer(Of frmCalendar)(Sub(f)
+                                   Find(Of DateTimePicker)(f, "dtpDate").Value = Date.Today.AddDays(-30)
+                                   Find(Of Button)(f, "btnDone").PerformClick()
+                               End Sub)
+        Item(Of ToolStripItem)(main, "MiscellaneousCallLogToolStripMenuItem").PerformClick()
+        Dim log As String = Window_Text(Of frmMiscCallLogReportWindow)()
+        Assert.Matches("Science Hall \| Building Check", log)
+        Assert.DoesNotContain("Library", log)
+        main.Dispose()
     End Sub
 
 End Class
