@@ -606,6 +606,33 @@ BEGIN
     END IF;
 END$$
 
+-- The group pickers of WebTreePage/Tree.aspx: a lookup tree as ID, ParentID, Item, Abbreviation, IsInactive,
+-- FineAmount, FullString; ParentNode none or 1 gives every item under the hidden top node, another key
+-- the tree under that item (the item itself as its root). Inactive rows only when IsInactive is set.
+CREATE PROCEDURE HierarchicalTABLEListLoad(IN TableName VARCHAR(50), IN ParentNode INT, IN IsInactive INT)
+BEGIN
+    IF EXISTS (SELECT 1 FROM information_schema.TABLES i WHERE i.TABLE_SCHEMA = DATABASE() AND i.TABLE_NAME = CONCAT('h_', TableName)) THEN
+        SET @root = IF(IFNULL(ParentNode, 1) = 1, NULL, ParentNode), @inactive = IFNULL(IsInactive, 0);
+        SET @s = CONCAT('WITH RECURSIVE tr AS (SELECT h.*, IF(? IS NULL, h.ParentID, NULL) AS TreeParent FROM h_', TableName, ' h ',
+                        'WHERE IF(? IS NULL, IFNULL(h.ParentID, 0) IN (0, 1) AND h.pk_', TableName, ' <> 1, h.pk_', TableName, ' = ?) ',
+                        'UNION ALL SELECT c.*, c.ParentID FROM h_', TableName, ' c JOIN tr ON c.ParentID = tr.pk_', TableName,
+                        ' AND c.pk_', TableName, ' <> tr.pk_', TableName, ') ',
+                        'SELECT pk_', TableName, ' AS ID, TreeParent AS ParentID, `', TableName, '` AS Item, Abbreviation, IsInactive, ',
+                        'NULL AS FineAmount, FullString FROM tr WHERE IsInactive = 0 OR ? = 1 ORDER BY `', TableName, '`');
+        PREPARE st FROM @s; EXECUTE st USING @root, @root, @root, @inactive; DEALLOCATE PREPARE st;
+    END IF;
+END$$
+
+CREATE PROCEDURE GroupLocationUpdate(IN fk_Group INT, IN fk_Location INT)
+BEGIN
+    UPDATE `Group` g SET g.fk_ParentLocation = fk_Location WHERE g.pk_Group = fk_Group;
+END$$
+
+CREATE PROCEDURE GroupIncidentTypeUpdate(IN fk_Group INT, IN fk_IncidentType INT)
+BEGIN
+    UPDATE `Group` g SET g.fk_ParentIncidentType = fk_IncidentType WHERE g.pk_Group = fk_Group;
+END$$
+
 -- Review levels of a group and the reviewers of each level (ReviewConfiguration, EditGroupWizard).
 
 CREATE PROCEDURE ReviewGroupLevelCount(IN fk_Group INT)

@@ -16,6 +16,8 @@
     <asp:Repeater ID="Repeater" runat="server">
       <ItemTemplate><asp:LinkButton ID="lnkStep" runat="server" CausesValidation="false" CommandName="step" CommandArgument='<%# Container.DataItem %>' Text='<%# Container.DataItem %>' /> </ItemTemplate>
     </asp:Repeater>
+    <a href="#" onclick="window.open('WebTreePage/Tree.aspx?tablename=location&amp;' + location.search.substring(1), 'tree', 'width=450,height=350'); return false;">Group location</a>
+    <a href="#" onclick="window.open('WebTreePage/Tree.aspx?tablename=IncidentType&amp;' + location.search.substring(1), 'tree', 'width=450,height=350'); return false;">Group incident types</a>
   </asp:Panel>
   <asp:Label ID="lblOprMessage" runat="server" ForeColor="Green" />
   <zv:ZENMERELMessageBox ID="mbAdd1" runat="server" Visible="false" WindowTitle="Add members" />

@@ -289,4 +289,15 @@ Public Class AdminPagesTests
         Assert.EndsWith("User.aspx?userid=0", b.Url)
     End Sub
 
+    <Fact>
+    Public Sub GroupLocationIsPickedInTheTreeDialog()
+        Dim b As New Browser
+        b.Logon()
+        Dim id As String = NewGroup(b, "g" & Tag())
+        Assert.Contains("WebTreePage/Tree.aspx?tablename=location&amp;", b.Open("Admin/EditGroupWizard.aspx?groupid=" & id))
+        Dim click As String = Regex.Match(b.Open("Admin/WebTreePage/Tree.aspx?tablename=location&groupid=" & id), "__doPostBack\(&#39;RadTreeView1&#39;,&#39;(click:[\d_]+)&#39;\);return false;"">Library<").Groups(1).Value
+        Assert.Contains("CloseDialog('201')", b.Post("__EVENTTARGET", "RadTreeView1", "__EVENTARGUMENT", click))
+        Assert.Matches("<option[^>]*selected=""selected""[^>]*value=""201""|<option value=""201"" selected=""selected""", b.Open("Admin/Group.aspx?groupid=" & id))
+    End Sub
+
 End Class
