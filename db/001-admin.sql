@@ -95,6 +95,9 @@ CREATE TABLE OdbcQueryType (
     Password VARCHAR(100) NOT NULL DEFAULT '',
     IsActive BOOLEAN NOT NULL DEFAULT 0
 );
+-- The query the dispatch program's contact lookup (ctlODBCContact) runs against an outside data source.
+INSERT INTO OdbcQueryType (pk_OdbcQueryType, OdbcQueryType, Notes) VALUES
+    (100, 'Contacts', 'The dispatch program looks up contacts in this data source.');
 
 CREATE TABLE MenuItemConfig (
     pk_MenuItemConfig INT AUTO_INCREMENT PRIMARY KEY,
@@ -753,6 +756,19 @@ CREATE PROCEDURE OdbcQueryUpdate(IN fk_User INT, IN fk_OdbcQueryType INT, IN DSN
 BEGIN
     UPDATE OdbcQueryType q SET q.DSN = DSN, q.UserName = UserName, q.Password = Password, q.IsActive = IFNULL(IsActive, 0)
      WHERE q.pk_OdbcQueryType = fk_OdbcQueryType;
+END$$
+
+-- The files DataExport's exporter writes, in threes of result sets: the file's path (in ExportPath), its
+-- header line, its rows.
+CREATE PROCEDURE ExportData(IN UserName VARCHAR(50), IN Password VARCHAR(50), IN ExportPath VARCHAR(255))
+BEGIN
+    SELECT CONCAT(IFNULL(ExportPath, '.'), '/Users.txt') AS FilePath;
+    SELECT 'UserID,UserName,FirstName,LastName,' AS Header;
+    SELECT u.pk_User, u.`User`, IFNULL(p.FirstName, ''), IFNULL(p.LastName, '')
+      FROM `User` u LEFT JOIN Person p ON p.pk_Person = u.fk_Person ORDER BY u.pk_User;
+    SELECT CONCAT(IFNULL(ExportPath, '.'), '/Groups.txt') AS FilePath;
+    SELECT 'GroupID,Group,' AS Header;
+    SELECT g.pk_Group, g.`Group` FROM `Group` g ORDER BY g.pk_Group;
 END$$
 
 -- Menu items per module (MenuItemsConfig).

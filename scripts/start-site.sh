@@ -24,7 +24,7 @@ if [ "${1:-}" = "stop" ]; then stop; exit 0; fi
 need=""
 for p in curl mono-runtime mono-fastcgi-server4 nginx-light libmono-system-web4.0-cil libmono-system-web-services4.0-cil \
          libmono-system-data4.0-cil libmono-system-drawing4.0-cil libmono-system-xml-linq4.0-cil \
-         libmono-system-web-extensions4.0-cil mariadb-server; do
+         libmono-system-web-extensions4.0-cil mariadb-server unixodbc odbc-mariadb; do
   dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
 done
 if [ -n "$need" ]; then
@@ -47,13 +47,15 @@ copy_markup 003_JalveZo/src "$site"
 copy_markup 001_ZalleVio/src "$site/Admin"
 cp 001_ZalleVio/src/bin/Debug/*.dll "$site/bin/"; cp 003_JalveZo/src/bin/Debug/*.dll "$site/bin/"
 mkdir -p "$site/Data/Thumbnail" "$site/TempReports"
+# DataExport's Export button starts ZenmerelDataExporter.exe from the site's folder: its stand-in goes there.
+dotnet build stubs/ZenmerelDataExporter/ZenmerelDataExporter.vbproj -nodeReuse:false -clp:ErrorsOnly -v:quiet >/dev/null && cp stubs/ZenmerelDataExporter/bin/Debug/ZenmerelDataExporter.exe* "$site/"
 
 [ -x scripts/start-db.sh ] && { scripts/start-db.sh || { echo "start-db.sh failed"; exit 1; }; }
 
 # Mono compiles the Language="vb" pages with vbnc: ours (scripts/vbnc) comes first on PATH.
 # Its compiled pages go under out/run/tmp.
 mkdir -p "$run/tmp"
-export PATH="$root/scripts:$PATH" MONO_IOMAP=all
+export PATH="$root/scripts:$PATH" MONO_IOMAP=all ODBCINI="$root/scripts/odbc.ini"
 TMPDIR="$run/tmp" setsid fastcgi-mono-server4 /applications=/:"$site" /socket=tcp:127.0.0.1:$fcgi /printlog=True \
   >"$run/fcgi.log" 2>&1 < /dev/null &
 echo $! > "$run/fcgi.pid"

@@ -7,10 +7,10 @@
 <body>
 <form id="Form1" runat="server">
   <div id="PeteDate" runat="server"></div>
-  <asp:Label ID="WelcomeLabel" runat="server" />
-  <jn:ZENMERELDatePicker ID="dpStartDate" runat="server" />
-  <jn:ZENMERELDatePicker ID="dpEndDate" runat="server" />
-  <asp:Button ID="btnExport" runat="server" />
+  <h3><asp:Label ID="WelcomeLabel" runat="server" Text="Data export" /></h3>
+  From <jn:ZENMERELDatePicker ID="dpStartDate" runat="server" />
+  to <jn:ZENMERELDatePicker ID="dpEndDate" runat="server" />
+  <asp:Button ID="btnExport" runat="server" Text="Export" />
   <zv:WebFormTemplate ID="WebFormTemplate1" runat="server" />
 </form>
 </body>

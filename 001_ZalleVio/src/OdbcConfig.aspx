@@ -5,19 +5,19 @@
 <head runat="server"><title>OdbcConfig</title></head>
 <body>
 <form id="Form1" runat="server">
-  <asp:Label ID="lblResults" runat="server" />
-  <asp:Button ID="btnCancel" runat="server" />
-  <asp:Button ID="btnUpdate" runat="server" />
-  <asp:Button ID="btnTestConnection" runat="server" />
-  <jn:ZENMERELTextBox ID="tbPassword" runat="server" />
-  <jn:ZENMERELTextBox ID="tbUserName" runat="server" />
-  <jn:ZENMERELTextBox ID="tbDSN" runat="server" />
-  <jn:ZENMERELCheckbox ID="cbIsActive" runat="server" />
-  <asp:Label ID="lblNotes" runat="server" />
-  <asp:Panel ID="pnlQueryConfig" runat="server" />
-  <asp:Button ID="btnViewQuery" runat="server" />
-  
-  <jn:ZENMERELDropDown ID="ddQueryTypes" runat="server" />
+  Query <jn:ZENMERELDropDown ID="ddQueryTypes" runat="server" />
+  <asp:Button ID="btnViewQuery" runat="server" Text="View" />
+  <asp:Panel ID="pnlQueryConfig" runat="server" Visible="false">
+    <p><asp:Label ID="lblNotes" runat="server" /></p>
+    Data source (DSN) <jn:ZENMERELTextBox ID="tbDSN" runat="server" />
+    User <jn:ZENMERELTextBox ID="tbUserName" runat="server" />
+    Password <jn:ZENMERELTextBox ID="tbPassword" runat="server" />
+    <jn:ZENMERELCheckbox ID="cbIsActive" runat="server" Text="Active" />
+    <asp:Button ID="btnTestConnection" runat="server" Text="Test connection" />
+    <asp:Button ID="btnUpdate" runat="server" Text="Save" />
+    <asp:Button ID="btnCancel" runat="server" Text="Cancel" />
+    <asp:Label ID="lblResults" runat="server" />
+  </asp:Panel>
 </form>
 </body>
 </html>

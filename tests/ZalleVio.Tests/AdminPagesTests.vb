@@ -300,4 +300,39 @@ Public Class AdminPagesTests
         Assert.Matches("<option[^>]*selected=""selected""[^>]*value=""201""|<option value=""201"" selected=""selected""", b.Open("Admin/Group.aspx?groupid=" & id))
     End Sub
 
+    <Fact>
+    Public Sub DataExportWritesTheUsersFile()
+        Dim b As New Browser
+        b.Logon()
+        Dim name As String = "u" & Tag()
+        NewUser(b, name)
+        b.Open("Admin/DataExport.aspx")
+        b.Post("btnExport", "Export")
+        ' The exporter runs on its own; its files land in the site's Export folder.
+        Dim users As String = ""
+        For i As Integer = 1 To 40
+            Try
+                users = b.DownloadString(SiteUrl & "Export/Users.txt")
+            Catch ex As WebException
+            End Try
+            If users.Contains("," & name & ",Jane," & name & ",") Then Exit For
+            Threading.Thread.Sleep(250)
+        Next
+        Assert.Contains("," & name & ",Jane," & name & ",", users)
+    End Sub
+
+    <Fact>
+    Public Sub OdbcQueryConnectsThroughItsDataSourceAndIsSaved()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/OdbcConfig.aspx")
+        Assert.Contains("The dispatch program looks up contacts", b.Post("ddQueryTypes$Item", "100", "btnViewQuery", "View"))
+        ' The data source "zenmerel" of scripts/odbc.ini is this machine's MariaDB, through unixODBC.
+        Dim fields() As String = {"tbDSN$Textbox1", "zenmerel", "tbUserName$Textbox1", "zenmerel_user", "tbPassword$Textbox1", "zenmerel"}
+        Assert.Contains("Successfully made connection.", b.Post(fields.Concat({"btnTestConnection", "Test connection"}).ToArray()))
+        b.Post(fields.Concat({"btnUpdate", "Save"}).ToArray())
+        b.Open("Admin/OdbcConfig.aspx")
+        Assert.Contains("value=""zenmerel_user""", b.Post("ddQueryTypes$Item", "100", "btnViewQuery", "View"))
+    End Sub
+
 End Class
