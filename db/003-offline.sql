@@ -1282,3 +1282,395 @@ BEGIN
 END$$
 
 DELIMITER ;
+
+-- ReportSync's sync of offline report items ----------------------------------------------------------
+-- Tables of the items an offline report brings: animals (and their cautions), property items, a
+-- contact's arrest, injury, trespass and restraining-order details and the force officers used on
+-- it. Vehicle is db/002-dispatch.sql's table; the offline vehicle screen's tow, damage and
+-- insurance fields are added to it here.
+
+ALTER TABLE Vehicle
+  ADD COLUMN IF NOT EXISTS IsVehicleTowed BOOLEAN NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS TowAddress VARCHAR(200) NULL,
+  ADD COLUMN IF NOT EXISTS TowTruckCompany VARCHAR(100) NULL,
+  ADD COLUMN IF NOT EXISTS TowTruckPlate VARCHAR(20) NULL,
+  ADD COLUMN IF NOT EXISTS TowTruckDriver VARCHAR(100) NULL,
+  ADD COLUMN IF NOT EXISTS TowNote VARCHAR(2000) NULL,
+  ADD COLUMN IF NOT EXISTS IsDamaged BOOLEAN NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS Damage VARCHAR(2000) NULL,
+  ADD COLUMN IF NOT EXISTS InsuranceCompany VARCHAR(100) NULL,
+  ADD COLUMN IF NOT EXISTS InsurancePolicyNumber VARCHAR(50) NULL,
+  ADD COLUMN IF NOT EXISTS InsuranceExpirationDate DATETIME NULL,
+  ADD COLUMN IF NOT EXISTS IsDeleted BOOLEAN NOT NULL DEFAULT 0;
+
+CREATE TABLE Animal (
+  pk_Animal INT AUTO_INCREMENT PRIMARY KEY,
+  fk_Report CHAR(36) NOT NULL,
+  fk_User INT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0,
+  fk_AnimalType INT NULL,
+  fk_AnimalBreed INT NULL,
+  fk_Sex INT NULL,
+  Altered INT NULL,
+  Name VARCHAR(50) NULL,
+  Tag VARCHAR(50) NULL,
+  Tattoo VARCHAR(50) NULL,
+  HasChipProvider INT NULL,
+  ChipProviderName VARCHAR(50) NULL,
+  ChipNumber VARCHAR(50) NULL,
+  fk_HairLength INT NULL,
+  fk_AnimalHairColor INT NULL,
+  Offence INT NULL,
+  TicketNumber VARCHAR(50) NULL,
+  TicketOffense VARCHAR(200) NULL,
+  TicketDateTime DATETIME NULL,
+  fk_Owner INT NULL,
+  KEY ix_Animal_Report (fk_Report)
+);
+
+CREATE TABLE AnimalUseCaution (
+  pk_AnimalUseCaution INT AUTO_INCREMENT PRIMARY KEY,
+  fk_Animal INT NOT NULL,
+  fk_User INT NULL,
+  Note VARCHAR(500) NULL
+);
+
+CREATE TABLE Property (
+  pk_Property INT AUTO_INCREMENT PRIMARY KEY,
+  fk_Report CHAR(36) NOT NULL,
+  fk_User INT NULL,
+  fk_PropertyCategory INT NULL,
+  Description VARCHAR(500) NULL,
+  Brand VARCHAR(50) NULL,
+  Model VARCHAR(50) NULL,
+  UPC VARCHAR(50) NULL,
+  SerialNumber VARCHAR(50) NULL,
+  Size VARCHAR(50) NULL,
+  Value DECIMAL(12,2) NULL,
+  Quantity INT NULL,
+  Note VARCHAR(2000) NULL,
+  fk_Disposition INT NULL,
+  fk_PropertyType INT NULL,
+  fk_Entity INT NULL,
+  IsPropertyOnHand BOOLEAN NOT NULL DEFAULT 0,
+  fk_PropertyLocation INT NULL,
+  fk_UCRPropertyCode INT NULL,
+  IsDamaged BOOLEAN NOT NULL DEFAULT 0,
+  Damage VARCHAR(2000) NULL,
+  RecoveredBy INT NULL,
+  RecoveredValue DECIMAL(12,2) NULL,
+  RecoveredDate DATETIME NULL,
+  ReferenceNo VARCHAR(50) NULL,
+  RecordDate DATETIME NULL,
+  IsDeleted BOOLEAN NOT NULL DEFAULT 0,
+  KEY ix_Property_Report (fk_Report)
+);
+
+CREATE TABLE EntityArrest (
+  fk_Entity INT PRIMARY KEY,
+  ArrestReason VARCHAR(500) NULL,
+  ArrestResisted BOOLEAN NULL,
+  ArrestHandcuffsUsed BOOLEAN NULL,
+  ArrestTime DATETIME NULL
+);
+
+CREATE TABLE EntityInjury (
+  fk_Entity INT PRIMARY KEY,
+  IsWearingGlasses BOOLEAN NULL, IsCarryingPackages BOOLEAN NULL, NumberOfPackages INT NULL,
+  ShoeType VARCHAR(50) NULL, HeelType VARCHAR(50) NULL, fk_InjuryType INT NULL, WasFamilyFriendNotified BOOLEAN NULL,
+  HasSlurredSpeech BOOLEAN NULL, HasStaggeredGait BOOLEAN NULL, HasOdorOfAlcohol BOOLEAN NULL, HasBloodshotEyes BOOLEAN NULL,
+  fk_PhysicalDevice INT NULL, WasMedicalOffered BOOLEAN NULL, WasPhysicianReferred BOOLEAN NULL,
+  NoReferralReason VARCHAR(500) NULL, IsWearingContacts BOOLEAN NULL, HeelHeight VARCHAR(50) NULL,
+  WasTakenToHospital BOOLEAN NULL, fk_Hospital INT NULL, TransportTime DATETIME NULL, fk_TransportingAgency INT NULL,
+  TransportingUnitNumber VARCHAR(50) NULL, SpouseOrCompanionName VARCHAR(100) NULL, InjuryDescription VARCHAR(2000) NULL,
+  WasMedicalRefused BOOLEAN NULL, fk_InjuryStatus INT NULL
+);
+
+CREATE TABLE EntityTrespass (
+  fk_Entity INT PRIMARY KEY,
+  fk_Report CHAR(36) NULL,
+  ExpirationDate DATETIME NULL,
+  BarredFrom VARCHAR(500) NULL,
+  PoliceRefNum VARCHAR(50) NULL,
+  PoliceOfficer VARCHAR(100) NULL,
+  Reason INT NULL,
+  Conditions VARCHAR(2000) NULL
+);
+
+CREATE TABLE EntityRestrain (
+  fk_Entity INT PRIMARY KEY,
+  HasRestrainingOrder BOOLEAN NULL,
+  IssuingCourt VARCHAR(100) NULL,
+  OrderNumber VARCHAR(50) NULL,
+  ExpirationDate DATETIME NULL,
+  Conditions VARCHAR(2000) NULL,
+  fk_Victim INT NULL
+);
+
+CREATE TABLE EntityOffenderForceUsedByOfficer (
+  pk_EntityOffenderForceUsedByOfficer INT AUTO_INCREMENT PRIMARY KEY,
+  fk_Entity INT NOT NULL,
+  fk_Force INT NULL,
+  fk_User INT NULL
+);
+
+-- The people section (1000) in the case and activity reports' menus.
+INSERT IGNORE INTO SubReportType (pk_SubReportType, SubReportType) VALUES (1000, 'People'), (1001, 'Property');
+INSERT IGNORE INTO ReportTypeSection (fk_ReportType, fk_SubReportType, SortOrder) VALUES
+  (103, 1000, 6), (103, 1001, 7), (104, 1000, 6), (104, 1001, 7);
+
+DELIMITER $$
+
+-- Vehicles: the new id comes back in @pk_Vehicle; PlateExpiration is the plate's expiration year.
+CREATE PROCEDURE VehicleInsert(IN fk_User INT, IN fk_Report CHAR(36), IN fk_PlateType INT, IN Plate VARCHAR(20),
+    IN PlateState VARCHAR(20), IN PlateExpiration INT, IN VIN VARCHAR(30), IN VehicleYear INT, IN fk_VehicleStyle INT,
+    IN fk_VehicleMake INT, IN fk_VehicleColor INT, IN Model VARCHAR(50), IN IsVehicleTowed BOOLEAN, IN Note VARCHAR(8000),
+    IN Address VARCHAR(200), IN towTruckCompany VARCHAR(100), IN TowTruckPlate VARCHAR(20), IN TowTruckDriver VARCHAR(100),
+    IN towNote VARCHAR(2000), OUT pk_Vehicle INT, IN fk_Entity INT, IN RecordDate DATETIME, IN Ins_Comp VARCHAR(100),
+    IN Ins_Pol_Num VARCHAR(50), IN ExpirationDate DATETIME)
+BEGIN
+    INSERT INTO Vehicle (fk_Report, fk_Entity, Plate, PlateState, PlateExpiration, fk_PlateType, VIN, VehicleYear,
+                         fk_VehicleMake, Model, fk_VehicleStyle, fk_VehicleColor, Note, RecordDate, IsVehicleTowed, TowAddress,
+                         TowTruckCompany, TowTruckPlate, TowTruckDriver, TowNote, InsuranceCompany, InsurancePolicyNumber,
+                         InsuranceExpirationDate)
+    VALUES (fk_Report, fk_Entity, Plate, PlateState, IF(PlateExpiration IS NULL, NULL, MAKEDATE(PlateExpiration, 1)),
+            fk_PlateType, VIN, VehicleYear, fk_VehicleMake, Model, fk_VehicleStyle, fk_VehicleColor, Note,
+            IFNULL(RecordDate, NOW()), IFNULL(IsVehicleTowed, 0), Address, towTruckCompany, TowTruckPlate, TowTruckDriver,
+            towNote, Ins_Comp, Ins_Pol_Num, ExpirationDate);
+    SET pk_Vehicle = LAST_INSERT_ID();
+END$$
+
+CREATE PROCEDURE VehicleUpdate(IN pk_Vehicle INT, IN fk_PlateType INT, IN Plate VARCHAR(20), IN PlateState VARCHAR(20),
+    IN VIN VARCHAR(30), IN PlateExpiration INT, IN VehicleYear INT, IN fk_VehicleStyle INT, IN fk_VehicleMake INT,
+    IN fk_VehicleColor INT, IN Model VARCHAR(50), IN IsVehicleTowed BOOLEAN, IN Note VARCHAR(8000), IN Address VARCHAR(200),
+    IN towTruckCompany VARCHAR(100), IN TowTruckPlate VARCHAR(20), IN TowTruckDriver VARCHAR(100), IN towNote VARCHAR(2000),
+    IN fk_User INT, IN fk_Entity INT, IN IsDamaged BOOLEAN, IN Damage VARCHAR(2000), IN Ins_Comp VARCHAR(100),
+    IN Ins_Pol_Num VARCHAR(50), IN ExpirationDate DATETIME)
+BEGIN
+    UPDATE Vehicle v SET v.fk_PlateType = fk_PlateType, v.Plate = Plate, v.PlateState = PlateState, v.VIN = VIN,
+           v.PlateExpiration = IF(PlateExpiration IS NULL, NULL, MAKEDATE(PlateExpiration, 1)), v.VehicleYear = VehicleYear,
+           v.fk_VehicleStyle = fk_VehicleStyle, v.fk_VehicleMake = fk_VehicleMake, v.fk_VehicleColor = fk_VehicleColor,
+           v.Model = Model, v.IsVehicleTowed = IFNULL(IsVehicleTowed, 0), v.Note = Note, v.TowAddress = Address,
+           v.TowTruckCompany = towTruckCompany, v.TowTruckPlate = TowTruckPlate, v.TowTruckDriver = TowTruckDriver,
+           v.TowNote = towNote, v.fk_Entity = fk_Entity, v.IsDamaged = IFNULL(IsDamaged, 0), v.Damage = Damage,
+           v.InsuranceCompany = Ins_Comp, v.InsurancePolicyNumber = Ins_Pol_Num, v.InsuranceExpirationDate = ExpirationDate
+     WHERE v.pk_Vehicle = pk_Vehicle;
+END$$
+
+CREATE PROCEDURE VehicleDelete(IN fk_User INT, IN pk_Vehicle INT)
+BEGIN
+    DELETE FROM Vehicle WHERE Vehicle.pk_Vehicle = pk_Vehicle;
+END$$
+
+-- Animals: AnimalInsert returns the new id.
+CREATE PROCEDURE AnimalInsert(IN Recorder INT, IN IsInactive BOOLEAN, IN ReportId CHAR(36), IN AnimalType INT,
+    IN AnimalBreed INT, IN Sex INT, IN Altered INT, IN Name VARCHAR(50), IN Tag VARCHAR(50), IN Tattoo VARCHAR(50),
+    IN HasChipProvidor INT, IN ChipProvidorName VARCHAR(50), IN ChipNumber VARCHAR(50), IN HairLength INT,
+    IN AnimalHairColor INT, IN Offence INT, IN TicketNumber VARCHAR(50), IN TicketOffense VARCHAR(200),
+    IN TicketDateTime DATETIME, IN Owner INT)
+BEGIN
+    INSERT INTO Animal (fk_Report, fk_User, IsInactive, fk_AnimalType, fk_AnimalBreed, fk_Sex, Altered, Name, Tag, Tattoo,
+                        HasChipProvider, ChipProviderName, ChipNumber, fk_HairLength, fk_AnimalHairColor, Offence,
+                        TicketNumber, TicketOffense, TicketDateTime, fk_Owner)
+    VALUES (ReportId, Recorder, IFNULL(IsInactive, 0), AnimalType, AnimalBreed, Sex, Altered, Name, Tag, Tattoo,
+            HasChipProvidor, ChipProvidorName, ChipNumber, HairLength, AnimalHairColor, Offence, TicketNumber,
+            TicketOffense, TicketDateTime, Owner);
+    SELECT LAST_INSERT_ID() AS pk_Animal;
+END$$
+
+CREATE PROCEDURE AnimalUpdate(IN Recorder INT, IN IsInactive BOOLEAN, IN ReportId CHAR(36), IN AnimalType INT,
+    IN AnimalBreed INT, IN Sex INT, IN Altered INT, IN Name VARCHAR(50), IN Tag VARCHAR(50), IN Tattoo VARCHAR(50),
+    IN HasChipProvidor INT, IN ChipProvidorName VARCHAR(50), IN ChipNumber VARCHAR(50), IN HairLength INT,
+    IN AnimalHairColor INT, IN Offence INT, IN TicketNumber VARCHAR(50), IN TicketOffense VARCHAR(200),
+    IN TicketDateTime DATETIME, IN Owner INT, IN AnimalId INT)
+BEGIN
+    UPDATE Animal a SET a.fk_User = Recorder, a.IsInactive = IFNULL(IsInactive, 0), a.fk_AnimalType = AnimalType,
+           a.fk_AnimalBreed = AnimalBreed, a.fk_Sex = Sex, a.Altered = Altered, a.Name = Name, a.Tag = Tag, a.Tattoo = Tattoo,
+           a.HasChipProvider = HasChipProvidor, a.ChipProviderName = ChipProvidorName, a.ChipNumber = ChipNumber,
+           a.fk_HairLength = HairLength, a.fk_AnimalHairColor = AnimalHairColor, a.Offence = Offence,
+           a.TicketNumber = TicketNumber, a.TicketOffense = TicketOffense, a.TicketDateTime = TicketDateTime, a.fk_Owner = Owner
+     WHERE a.pk_Animal = AnimalId;
+END$$
+
+CREATE PROCEDURE AnimalDelete(IN fk_User INT, IN pk_Animal INT)
+BEGIN
+    DELETE FROM AnimalUseCaution WHERE fk_Animal = pk_Animal;
+    DELETE FROM Animal WHERE Animal.pk_Animal = pk_Animal;
+END$$
+
+CREATE PROCEDURE AnimalCautionInsert(IN Recorder INT, IN AnimalId INT, IN Note VARCHAR(500))
+BEGIN
+    INSERT INTO AnimalUseCaution (fk_Animal, fk_User, Note) VALUES (AnimalId, Recorder, Note);
+    SELECT LAST_INSERT_ID() AS pk_AnimalUseCaution;
+END$$
+
+CREATE PROCEDURE AnimalCautionDelete(IN AnimalUseCautionId INT)
+BEGIN
+    DELETE FROM AnimalUseCaution WHERE pk_AnimalUseCaution = AnimalUseCautionId;
+END$$
+
+-- Property items: PropertyInsert returns the new id.
+CREATE PROCEDURE PropertyInsert(IN fk_User INT, IN fk_Report CHAR(36), IN fk_PropertyCategory INT, IN Description VARCHAR(500),
+    IN Brand VARCHAR(50), IN Model VARCHAR(50), IN UPC VARCHAR(50), IN SerialNumber VARCHAR(50), IN Size VARCHAR(50),
+    IN Value DECIMAL(12,2), IN Quantity INT, IN Note VARCHAR(2000), IN fk_Disposition INT, IN fk_PropertyType INT,
+    IN fk_entity INT, IN IsPropertyOnHand BOOLEAN, IN fk_PropertyLocation INT, IN fk_UCRPropertyCode INT,
+    IN RecordDate DATETIME, IN RecoveredBy INT, IN RecoveredValue DECIMAL(12,2), IN RecoveredDate DATETIME,
+    IN ReferenceNo VARCHAR(50))
+BEGIN
+    INSERT INTO Property (fk_Report, fk_User, fk_PropertyCategory, Description, Brand, Model, UPC, SerialNumber, Size, Value,
+                          Quantity, Note, fk_Disposition, fk_PropertyType, fk_Entity, IsPropertyOnHand, fk_PropertyLocation,
+                          fk_UCRPropertyCode, RecordDate, RecoveredBy, RecoveredValue, RecoveredDate, ReferenceNo)
+    VALUES (fk_Report, fk_User, fk_PropertyCategory, Description, Brand, Model, UPC, SerialNumber, Size, Value, Quantity, Note,
+            fk_Disposition, fk_PropertyType, fk_entity, IFNULL(IsPropertyOnHand, 0), fk_PropertyLocation, fk_UCRPropertyCode,
+            IFNULL(RecordDate, NOW()), RecoveredBy, RecoveredValue, RecoveredDate, ReferenceNo);
+    SELECT LAST_INSERT_ID() AS pk_Property;
+END$$
+
+CREATE PROCEDURE PropertyUpdate(IN fk_User INT, IN pk_Property INT, IN fk_PropertyCategory INT, IN Description VARCHAR(500),
+    IN Brand VARCHAR(50), IN Model VARCHAR(50), IN UPC VARCHAR(50), IN SerialNumber VARCHAR(50), IN Size VARCHAR(50),
+    IN Value DECIMAL(12,2), IN Quantity INT, IN Note VARCHAR(2000), IN fk_Disposition INT, IN fk_PropertyType INT,
+    IN fk_entity INT, IN IsPropertyOnHand BOOLEAN, IN fk_PropertyLocation INT, IN fk_UCRPropertyCode INT,
+    IN IsDamaged BOOLEAN, IN Damage VARCHAR(2000), IN RecoveredBy INT, IN RecoveredValue DECIMAL(12,2),
+    IN RecoveredDate DATETIME, IN ReferenceNo VARCHAR(50))
+BEGIN
+    UPDATE Property p SET p.fk_PropertyCategory = fk_PropertyCategory, p.Description = Description, p.Brand = Brand,
+           p.Model = Model, p.UPC = UPC, p.SerialNumber = SerialNumber, p.Size = Size, p.Value = Value, p.Quantity = Quantity,
+           p.Note = Note, p.fk_Disposition = fk_Disposition, p.fk_PropertyType = fk_PropertyType, p.fk_Entity = fk_entity,
+           p.IsPropertyOnHand = IFNULL(IsPropertyOnHand, 0), p.fk_PropertyLocation = fk_PropertyLocation,
+           p.fk_UCRPropertyCode = fk_UCRPropertyCode, p.IsDamaged = IFNULL(IsDamaged, 0), p.Damage = Damage,
+           p.RecoveredBy = RecoveredBy, p.RecoveredValue = RecoveredValue, p.RecoveredDate = RecoveredDate,
+           p.ReferenceNo = ReferenceNo
+     WHERE p.pk_Property = pk_Property;
+END$$
+
+CREATE PROCEDURE PropertyDelete(IN fk_User INT, IN pk_Property INT)
+BEGIN
+    DELETE FROM Property WHERE Property.pk_Property = pk_Property;
+END$$
+
+-- External agencies on a report: reportagencyinsert returns the new id.
+CREATE PROCEDURE reportagencyinsert(IN fk_user INT, IN fk_Report CHAR(36), IN fk_Agency INT, IN SpecificInfo VARCHAR(500),
+    IN CaseNumber VARCHAR(50), IN Note VARCHAR(8000), IN ContactId VARCHAR(50), IN ContactName VARCHAR(100),
+    IN ContactTime DATETIME, IN ArrivalTime DATETIME, IN ClearedTime DATETIME)
+BEGIN
+    INSERT INTO ReportAgency (fk_Report, fk_Agency, ContactName, ContactId, CaseNumber, ContactTime, ArrivalTime, ClearedTime,
+                              SpecificInfo, Note)
+    VALUES (fk_Report, fk_Agency, ContactName, ContactId, CaseNumber, ContactTime, ArrivalTime, ClearedTime, SpecificInfo, Note);
+    SELECT LAST_INSERT_ID() AS pk_ReportAgency;
+END$$
+
+CREATE PROCEDURE ReportAgencyUpdate(IN pk_ReportAgency INT, IN fk_User INT, IN fk_Agency INT, IN SpecificInfo VARCHAR(500),
+    IN CaseNumber VARCHAR(50), IN Note VARCHAR(8000), IN ContactId VARCHAR(50), IN ContactName VARCHAR(100),
+    IN ContactTime DATETIME, IN ArrivalTime DATETIME, IN ClearedTime DATETIME)
+BEGIN
+    UPDATE ReportAgency a SET a.fk_Agency = fk_Agency, a.SpecificInfo = SpecificInfo, a.CaseNumber = CaseNumber, a.Note = Note,
+           a.ContactId = ContactId, a.ContactName = ContactName, a.ContactTime = ContactTime, a.ArrivalTime = ArrivalTime,
+           a.ClearedTime = ClearedTime
+     WHERE a.pk_ReportAgency = pk_ReportAgency;
+END$$
+
+CREATE PROCEDURE ReportAgencyDelete(IN fk_user INT, IN fk_reportagency INT)
+BEGIN
+    DELETE FROM ReportAgency WHERE pk_ReportAgency = fk_reportagency;
+END$$
+
+-- A contact's arrest, injury, trespass and restraining-order details (one row per contact).
+CREATE PROCEDURE EntityAdditionalInfoUpdate(IN fk_User INT, IN pk_Entity INT, IN IsInjured BOOLEAN)
+BEGIN
+    UPDATE Entity e SET e.IsInjured = IFNULL(IsInjured, 0) WHERE e.pk_Entity = pk_Entity;
+END$$
+
+CREATE PROCEDURE EntityArrestUpdate(IN fk_User INT, IN fk_Entity INT, IN ArrestReason VARCHAR(500), IN ArrestResisted BOOLEAN,
+    IN ArrestHandcuffsUsed BOOLEAN, IN ArrestTime DATETIME, IN Arrested BOOLEAN)
+BEGIN
+    UPDATE Entity e SET e.IsArrested = IFNULL(Arrested, 0) WHERE e.pk_Entity = fk_Entity;
+    REPLACE INTO EntityArrest (fk_Entity, ArrestReason, ArrestResisted, ArrestHandcuffsUsed, ArrestTime)
+    VALUES (fk_Entity, ArrestReason, ArrestResisted, ArrestHandcuffsUsed, ArrestTime);
+END$$
+
+CREATE PROCEDURE EntityInjuryUpdate(IN fk_User INT, IN fk_Entity INT, IN IsWearingGlasses BOOLEAN, IN IsCarryingPackages BOOLEAN,
+    IN NumberOfPackages INT, IN ShoeType VARCHAR(50), IN HeelType VARCHAR(50), IN fk_InjuryType INT,
+    IN WasFamilyFriendNotified BOOLEAN, IN HasSlurredSpeech BOOLEAN, IN HasStaggeredGait BOOLEAN, IN HasOdorOfAlcohol BOOLEAN,
+    IN HasBloodshotEyes BOOLEAN, IN fk_PhysicalDevice INT, IN WasMedicalOffered BOOLEAN, IN WasPhysicianReferred BOOLEAN,
+    IN NoReferralReason VARCHAR(500), IN IsWearingContacts BOOLEAN, IN HeelHeight VARCHAR(50), IN WasTakenToHospital BOOLEAN,
+    IN fk_Hospital INT, IN TransportTime DATETIME, IN fk_TransportingAgency INT, IN TransportingUnitNumber VARCHAR(50),
+    IN SpouseOrCompanionName VARCHAR(100), IN InjuryDescription VARCHAR(2000), IN WasMedicalRefused BOOLEAN,
+    IN fk_InjuryStatus INT)
+BEGIN
+    REPLACE INTO EntityInjury (fk_Entity, IsWearingGlasses, IsCarryingPackages, NumberOfPackages, ShoeType, HeelType,
+        fk_InjuryType, WasFamilyFriendNotified, HasSlurredSpeech, HasStaggeredGait, HasOdorOfAlcohol, HasBloodshotEyes,
+        fk_PhysicalDevice, WasMedicalOffered, WasPhysicianReferred, NoReferralReason, IsWearingContacts, HeelHeight,
+        WasTakenToHospital, fk_Hospital, TransportTime, fk_TransportingAgency, TransportingUnitNumber, SpouseOrCompanionName,
+        InjuryDescription, WasMedicalRefused, fk_InjuryStatus)
+    VALUES (fk_Entity, IsWearingGlasses, IsCarryingPackages, NumberOfPackages, ShoeType, HeelType, fk_InjuryType,
+        WasFamilyFriendNotified, HasSlurredSpeech, HasStaggeredGait, HasOdorOfAlcohol, HasBloodshotEyes, fk_PhysicalDevice,
+        WasMedicalOffered, WasPhysicianReferred, NoReferralReason, IsWearingContacts, HeelHeight, WasTakenToHospital,
+        fk_Hospital, TransportTime, fk_TransportingAgency, TransportingUnitNumber, SpouseOrCompanionName, InjuryDescription,
+        WasMedicalRefused, fk_InjuryStatus);
+END$$
+
+CREATE PROCEDURE EntityTrespassUpdate(IN fk_User INT, IN fk_Entity INT, IN ExpirationDate DATETIME, IN BarredFrom VARCHAR(500),
+    IN PoliceRefNum VARCHAR(50), IN PoliceOfficer VARCHAR(100), IN Reason INT, IN Conditions VARCHAR(2000),
+    IN fk_Report CHAR(36))
+BEGIN
+    REPLACE INTO EntityTrespass (fk_Entity, fk_Report, ExpirationDate, BarredFrom, PoliceRefNum, PoliceOfficer, Reason, Conditions)
+    VALUES (fk_Entity, fk_Report, ExpirationDate, BarredFrom, PoliceRefNum, PoliceOfficer, Reason, Conditions);
+END$$
+
+CREATE PROCEDURE EntityRestrainUpdate(IN fk_User INT, IN fk_Entity INT, IN HasRestrainingOrder BOOLEAN,
+    IN IssuingCourt VARCHAR(100), IN OrderNumber VARCHAR(50), IN ExpirationDate DATETIME, IN Conditions VARCHAR(2000),
+    IN fk_Victim INT)
+BEGIN
+    REPLACE INTO EntityRestrain (fk_Entity, HasRestrainingOrder, IssuingCourt, OrderNumber, ExpirationDate, Conditions, fk_Victim)
+    VALUES (fk_Entity, HasRestrainingOrder, IssuingCourt, OrderNumber, ExpirationDate, Conditions, fk_Victim);
+END$$
+
+CREATE PROCEDURE EntityOfficerForceInsert(IN fk_User INT, IN fk_Entity INT, IN fk_Force INT)
+BEGIN
+    INSERT INTO EntityOffenderForceUsedByOfficer (fk_Entity, fk_Force, fk_User) VALUES (fk_Entity, fk_Force, fk_User);
+    SELECT LAST_INSERT_ID() AS pk_EntityOffenderForceUsedByOfficer;
+END$$
+
+CREATE PROCEDURE EntityOfficerForceDelete(IN fk_User INT, IN pk_EntityOffenderForceUsedByOfficer INT)
+BEGIN
+    DELETE FROM EntityOffenderForceUsedByOfficer
+     WHERE EntityOffenderForceUsedByOfficer.pk_EntityOffenderForceUsedByOfficer = pk_EntityOffenderForceUsedByOfficer;
+END$$
+
+-- The report menu's people, animals and property (ReportMenuOffline): counts, and lists read by
+-- position (people: id, contact type, entity type, name, address, date of birth; animals: id, name,
+-- tag; property: id, description).
+CREATE PROCEDURE ReportEntityCount(IN fk_Report CHAR(36))
+BEGIN
+    SELECT CAST(COUNT(*) AS INT) FROM Entity e WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0;
+END$$
+
+CREATE PROCEDURE ReportEntityList(IN fk_Report CHAR(36))
+BEGIN
+    SELECT e.pk_Entity, e.fk_ContactType, IFNULL(e.fk_EntityType, 100) AS fk_EntityType,
+           IFNULL(e.BusinessName, CONCAT_WS(', ', e.LastName, e.FirstName)) AS Name,
+           CONCAT_WS(' ', e.StreetNumber, e.Street) AS Address, DATE_FORMAT(e.DateOfBirth, '%c/%e/%Y') AS DateOfBirth
+      FROM Entity e WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0 ORDER BY e.pk_Entity;
+END$$
+
+CREATE PROCEDURE ReportAnimalCount(IN fk_Report CHAR(36))
+BEGIN
+    SELECT CAST(COUNT(*) AS INT) FROM Animal a WHERE a.fk_Report = fk_Report;
+END$$
+
+CREATE PROCEDURE ReportAnimalList(IN fk_Report CHAR(36))
+BEGIN
+    SELECT a.pk_Animal, a.Name, a.Tag FROM Animal a WHERE a.fk_Report = fk_Report ORDER BY a.pk_Animal;
+END$$
+
+CREATE PROCEDURE ReportPropertyCount(IN fk_Report CHAR(36))
+BEGIN
+    SELECT CAST(COUNT(*) AS INT) FROM Property p WHERE p.fk_Report = fk_Report AND p.IsDeleted = 0;
+END$$
+
+CREATE PROCEDURE ReportPropertyList(IN fk_Report CHAR(36))
+BEGIN
+    SELECT p.pk_Property, p.Description FROM Property p WHERE p.fk_Report = fk_Report AND p.IsDeleted = 0 ORDER BY p.pk_Property;
+END$$
+
+DELIMITER ;
