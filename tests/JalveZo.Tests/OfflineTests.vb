@@ -11,6 +11,8 @@ Public Class OfflineTests
     Private Shared ReadOnly SiteUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
     Private Const Db As String = "Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026"
     Private Const C As String = "ctl00$ContentPlaceHolder1$"
+    ''' <summary>The site's appSettings NetworkPath, where the offline client leaves its report files.</summary>
+    Private Shared ReadOnly NetworkPath As String = If(Environment.GetEnvironmentVariable("OFFLINE_NETWORK_PATH"), "/tmp/zenmerel-offline/")
 
     ''' <summary>A browser session that keeps its cookie, its last page and where it ended.</summary>
     Private Class Browser
@@ -127,6 +129,33 @@ Public Class OfflineTests
                              C & "dtShftSt$DateTextBox", "12/14/2026", C & "tmShftSt$TimeBox", "08:00",
                              C & "dtShftEnd$DateTextBox", "12/14/2026", C & "tmShftEnd$TimeBox", "16:00"))
         Assert.Equal(New Date(2026, 12, 14, 16, 0, 0), CDate(Scalar("SELECT ShiftEnd FROM UserShiftInformation WHERE Narrative = @p0", narrative)))
+    End Sub
+
+    ''' <summary>
+    ''' ReportSync's Submit reads the offline case report file named in hdnFilesToDeleteList from
+    ''' NetworkPath and writes the report, its contact and its vehicle; the person search finds the contact.
+    ''' </summary>
+    <Fact>
+    Public Sub ReportSyncSubmitBringsAnOfflineCaseReportIn()
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim lastName As String = "Offline" & tag
+        Dim xml As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OfflineCaseReport.xml")) _
+            .Replace("{SYNOPSIS}", "Bike taken " & tag).Replace("{LASTNAME}", lastName).Replace("{PLATE}", "P" & tag)
+        Directory.CreateDirectory(NetworkPath)
+        File.WriteAllText(Path.Combine(NetworkPath, "case" & tag & ".xml"), xml)
+
+        Dim b As Browser = Browser.LoggedOn()
+        b.Open("ReportSync.aspx")
+        AssertNoError(b.Post("hdnFilesToDeleteList", "case" & tag & ".xml", "Button1", "Submit"))
+
+        Dim reportId As Object = Scalar("SELECT fk_Report FROM CaseReport WHERE Synopsis = @p0", "Bike taken " & tag)
+        Assert.NotNull(reportId)
+        Assert.Equal(103, CInt(Scalar("SELECT fk_ReportType FROM Report WHERE pk_Report = @p0", reportId)))
+        Assert.Equal("Civic", Scalar("SELECT Model FROM Vehicle WHERE fk_Report = @p0 AND Plate = @p1", reportId, "P" & tag))
+        Assert.Equal(reportId, Scalar("SELECT fk_Report FROM Entity WHERE LastName = @p0", lastName))
+
+        b.Open("EntitySearchMain.aspx")
+        Assert.Contains(lastName & ", Ada", b.Post("ctl00$ContentMain$tbLastName$Textbox1", lastName, "ctl00$ContentMain$btnSearch", "Search"))
     End Sub
 
 End Class
