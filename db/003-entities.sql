@@ -70,6 +70,18 @@ INSERT IGNORE INTO CautionType (pk_CautionType, CautionType) VALUES (1, 'Armed')
 INSERT IGNORE INTO AliasType (pk_AliasType, AliasType) VALUES (1, 'Alias'), (2, 'Nickname'), (3, 'Maiden name');
 INSERT IGNORE INTO OtherIDSType (pk_OtherIDSType, OtherIDSType) VALUES (1, 'Student ID'), (2, 'Passport'), (3, 'Employee ID');
 
+-- The vehicle drop-downs (VehicleSearchMain2) and a contact's type (EntitySingle).
+CREATE TABLE IF NOT EXISTS PlateType (pk_PlateType INT AUTO_INCREMENT PRIMARY KEY, PlateType VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS VehicleMake (pk_VehicleMake INT AUTO_INCREMENT PRIMARY KEY, VehicleMake VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS VehicleColor (pk_VehicleColor INT AUTO_INCREMENT PRIMARY KEY, VehicleColor VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS VehicleStyle (pk_VehicleStyle INT AUTO_INCREMENT PRIMARY KEY, VehicleStyle VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS ContactType (pk_ContactType INT AUTO_INCREMENT PRIMARY KEY, ContactType VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO PlateType (pk_PlateType, PlateType) VALUES (1, 'Passenger'), (2, 'Commercial'), (3, 'Motorcycle');
+INSERT IGNORE INTO VehicleMake (pk_VehicleMake, VehicleMake) VALUES (1, 'Ford'), (2, 'Toyota'), (3, 'Honda'), (4, 'Chevrolet');
+INSERT IGNORE INTO VehicleColor (pk_VehicleColor, VehicleColor) VALUES (1, 'Black'), (2, 'White'), (3, 'Red'), (4, 'Blue'), (5, 'Silver');
+INSERT IGNORE INTO VehicleStyle (pk_VehicleStyle, VehicleStyle) VALUES (1, 'Sedan'), (2, 'SUV'), (3, 'Pickup'), (4, 'Van');
+INSERT IGNORE INTO ContactType (pk_ContactType, ContactType) VALUES (1, 'Victim'), (2, 'Witness'), (3, 'Suspect'), (4, 'Complainant'), (5, 'Trespasser');
+
 -- An entity's lists. EntityAddress rows are the person's addresses (the business address of a business too).
 CREATE TABLE IF NOT EXISTS EntityPhone (
   pk_EntityPhone INT AUTO_INCREMENT PRIMARY KEY, fk_Entity INT NOT NULL, fk_PhoneType INT NULL,
@@ -379,6 +391,115 @@ DROP PROCEDURE IF EXISTS EntityCautionDelete //
 CREATE PROCEDURE EntityCautionDelete(IN fk_User INT, IN pk_EntityUseCaution INT)
 BEGIN
   DELETE FROM EntityUseCaution WHERE EntityUseCaution.pk_EntityUseCaution = pk_EntityUseCaution;
+END //
+
+-- VehicleSearch.aspx?platenumber=: the vehicles whose plate starts with the text; the key first.
+DROP PROCEDURE IF EXISTS MasterVehicleQuickSearch //
+CREATE PROCEDURE MasterVehicleQuickSearch(IN fk_User INT, IN SearchString VARCHAR(20))
+BEGIN
+  SELECT v.pk_Vehicle, v.Plate, pt.PlateType, vm.VehicleMake, v.Model, v.PlateState AS Platestate
+    FROM Vehicle v
+    LEFT JOIN PlateType pt ON pt.pk_PlateType = v.fk_PlateType
+    LEFT JOIN VehicleMake vm ON vm.pk_VehicleMake = v.fk_VehicleMake
+   WHERE SearchString IS NOT NULL AND v.Plate LIKE CONCAT(SearchString, '%')
+   ORDER BY v.Plate, v.pk_Vehicle
+   LIMIT 100;
+END //
+
+-- The rap sheet (EntityRapSheetDataDriver, read by position): one entity (pk_entity) and the other
+-- rows of the same person (same first and last name and date of birth), in 15 result sets: main info,
+-- involved reports, their incidents, addresses, features, other ids, aliases, phones, associates,
+-- cautions, descriptions, digital media, vehicles, contact history, address history.
+DROP PROCEDURE IF EXISTS r_ContactSuperReport //
+CREATE PROCEDURE r_ContactSuperReport(IN fk_User INT, IN pk_entity INT, IN IsMasterID INT, IN sessionID VARCHAR(36),
+    IN firstname VARCHAR(50), IN Middlename VARCHAR(50), IN lastname VARCHAR(50), IN DateOfBirth VARCHAR(50))
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS rap_Entity;
+  CREATE TEMPORARY TABLE rap_Entity (pk_Entity INT PRIMARY KEY);
+  INSERT INTO rap_Entity SELECT o.pk_Entity FROM Entity e JOIN Entity o
+      ON o.pk_Entity = e.pk_Entity OR (o.IsDeleted = 0 AND o.LastName = e.LastName AND o.FirstName = e.FirstName
+         AND o.DateOfBirth <=> e.DateOfBirth)
+   WHERE e.pk_Entity = IFNULL(pk_entity, IsMasterID);
+
+  SELECT e.FirstName, e.MiddleName, e.LastName,
+         TRIM(CONCAT_WS(' ', NULLIF(e.StreetNumber, ''), NULLIF(e.Street, ''), NULLIF(e.Apartment, ''))) AS StreetAddress,
+         e.City, e.State, e.Zip, DATE_FORMAT(e.DateOfBirth, '%m/%d/%Y') AS DateOfBirth,
+         CAST(TIMESTAMPDIFF(YEAR, e.DateOfBirth, CURDATE()) AS CHAR) AS Age, e.DriversLicenseNumber, e.DriversLicenseState,
+         CAST(e.Height AS CHAR) AS height, CAST(e.Weight AS CHAR) AS weight, g.Gender, r.Race, h.Haircolor AS HairColor,
+         ey.EyeColor, e.SSNumber, e.BusinessName AS Business,
+         CASE IFNULL(e.fk_EntityType, 100) WHEN 100 THEN 'Person' WHEN 101 THEN 'Business' ELSE 'Agency Representative' END AS EntityType
+    FROM Entity e LEFT JOIN Gender g ON g.pk_Gender = e.fk_Gender LEFT JOIN Race r ON r.pk_Race = e.fk_Race
+    LEFT JOIN Haircolor h ON h.pk_Haircolor = e.fk_HairColor LEFT JOIN EyeColor ey ON ey.pk_EyeColor = e.fk_EyeColor
+   WHERE e.pk_Entity = IFNULL(pk_entity, IsMasterID);
+
+  SELECT rp.pk_Report, ct.ContactType AS contactType, rt.ReportType, DATE_FORMAT(COALESCE(rp.RecordDate, rp.CreateDate), '%m/%d/%Y') AS `Date`
+    FROM rap_Entity x JOIN Entity e ON e.pk_Entity = x.pk_Entity JOIN Report rp ON rp.pk_Report = e.fk_Report
+    LEFT JOIN ReportType rt ON rt.pk_ReportType = rp.fk_ReportType LEFT JOIN ContactType ct ON ct.pk_ContactType = e.fk_ContactType
+   ORDER BY COALESCE(rp.RecordDate, rp.CreateDate) DESC;
+
+  SELECT ri.fk_Report, it.FullString AS fullstring
+    FROM rap_Entity x JOIN Entity e ON e.pk_Entity = x.pk_Entity JOIN ReportIncident ri ON ri.fk_Report = e.fk_Report
+    JOIN h_IncidentType it ON it.pk_IncidentType = ri.fk_IncidentType;
+
+  SELECT e.RecordDate, TRIM(CONCAT_WS(' ', NULLIF(a.StreetNumber, ''), NULLIF(a.StreetName, ''), NULLIF(a.Apartment, ''),
+         NULLIF(a.City, ''), NULLIF(a.State, ''), NULLIF(a.Zip, ''))) AS Address
+    FROM rap_Entity x JOIN Entity e ON e.pk_Entity = x.pk_Entity JOIN EntityAddress a ON a.fk_Entity = e.pk_Entity;
+
+  SELECT e.RecordDate, t.DistinguishingFeature, f.Description
+    FROM rap_Entity x JOIN Entity e ON e.pk_Entity = x.pk_Entity JOIN EntityDistinguishingFeatures f ON f.fk_Entity = e.pk_Entity
+    LEFT JOIN DistinguishingFeature t ON t.pk_DistinguishingFeature = f.fk_DistinguishingFeature;
+
+  SELECT e.RecordDate, t.OtherIDSType AS IDNumberType, o.Number
+    FROM rap_Entity x JOIN Entity e ON e.pk_Entity = x.pk_Entity JOIN EntityOtherID o ON o.fk_Entity = e.pk_Entity
+    LEFT JOIN OtherIDSType t ON t.pk_OtherIDSType = o.fk_IDNumberType;
+
+  SELECT e.RecordDate, t.AliasType AS otherNameType, o.Name
+    FROM rap_Entity x JOIN Entity e ON e.pk_Entity = x.pk_Entity JOIN EntityOtherNames o ON o.fk_Entity = e.pk_Entity
+    LEFT JOIN AliasType t ON t.pk_AliasType = o.fk_OtherNameType;
+
+  SELECT e.RecordDate, t.PhoneType, p.PhoneNumber
+    FROM rap_Entity x JOIN Entity e ON e.pk_Entity = x.pk_Entity JOIN EntityPhone p ON p.fk_Entity = e.pk_Entity
+    LEFT JOIN PhoneType t ON t.pk_PhoneType = p.fk_PhoneType;
+
+  SELECT e.RecordDate, t.AssociateType AS KnownAssociateType, k.Associate
+    FROM rap_Entity x JOIN Entity e ON e.pk_Entity = x.pk_Entity JOIN EntityKnownAssociate k ON k.fk_Entity = e.pk_Entity
+    LEFT JOIN AssociateType t ON t.pk_AssociateType = k.fk_KnownAssociateType;
+
+  SELECT e.RecordDate, t.CautionType, c.Note
+    FROM rap_Entity x JOIN Entity e ON e.pk_Entity = x.pk_Entity JOIN EntityUseCaution c ON c.fk_Entity = e.pk_Entity
+    LEFT JOIN CautionType t ON t.pk_CautionType = c.fk_CautionType;
+
+  SELECT e.RecordDate, g.Gender, r.Race, h.Haircolor AS HairColor, ey.EyeColor, CAST(e.Height AS CHAR) AS Height, CAST(e.Weight AS CHAR) AS Weight
+    FROM rap_Entity x JOIN Entity e ON e.pk_Entity = x.pk_Entity
+    LEFT JOIN Gender g ON g.pk_Gender = e.fk_Gender LEFT JOIN Race r ON r.pk_Race = e.fk_Race
+    LEFT JOIN Haircolor h ON h.pk_Haircolor = e.fk_HairColor LEFT JOIN EyeColor ey ON ey.pk_EyeColor = e.fk_EyeColor;
+
+  SELECT NULL AS PhotoFile, NULL AS contentType, NULL AS Description, NULL AS formerFileName, NULL AS extension, NULL AS title,
+         NULL AS recordDate FROM DUAL WHERE FALSE;
+
+  SELECT v.pk_Vehicle, v.RecordDate, v.VehicleYear, vc.VehicleColor, vm.VehicleMake, v.Model, vs.VehicleStyle, v.Plate, v.PlateState, pt.PlateType
+    FROM rap_Entity x JOIN Vehicle v ON v.fk_Entity = x.pk_Entity
+    LEFT JOIN VehicleColor vc ON vc.pk_VehicleColor = v.fk_VehicleColor LEFT JOIN VehicleMake vm ON vm.pk_VehicleMake = v.fk_VehicleMake
+    LEFT JOIN VehicleStyle vs ON vs.pk_VehicleStyle = v.fk_VehicleStyle LEFT JOIN PlateType pt ON pt.pk_PlateType = v.fk_PlateType;
+
+  SELECT rp.pk_Report, COALESCE(rp.RecordDate, rp.CreateDate) AS ReportDate, rp.ReferenceNumber, ct.ContactType, rt.ReportType,
+         REPLACE(rt.ReportType, ' ', '') AS ReportUrlName, e.IsTrespasser, rp.fk_ReportType, NULL AS IncidentTypes, NULL AS Location,
+         CAST(rp.fk_User AS CHAR) AS OfficerId
+    FROM rap_Entity x JOIN Entity e ON e.pk_Entity = x.pk_Entity JOIN Report rp ON rp.pk_Report = e.fk_Report
+    LEFT JOIN ReportType rt ON rt.pk_ReportType = rp.fk_ReportType LEFT JOIN ContactType ct ON ct.pk_ContactType = e.fk_ContactType
+   ORDER BY ReportDate DESC;
+
+  SELECT e.RecordDate, TRIM(CONCAT_WS(' ', NULLIF(a.StreetNumber, ''), NULLIF(a.StreetName, ''), NULLIF(a.Apartment, ''))) AS StreetAddress,
+         a.City, a.State, a.Zip
+    FROM rap_Entity x JOIN Entity e ON e.pk_Entity = x.pk_Entity JOIN EntityAddress a ON a.fk_Entity = e.pk_Entity;
+  DROP TEMPORARY TABLE IF EXISTS rap_Entity;
+END //
+
+-- The rap sheet of a master name: the same result sets as r_ContactSuperReport.
+DROP PROCEDURE IF EXISTS r_EntitySuperReport //
+CREATE PROCEDURE r_EntitySuperReport(IN fk_MasterName INT, IN fk_User INT, IN sessionID VARCHAR(36))
+BEGIN
+  CALL r_ContactSuperReport(fk_User, fk_MasterName, fk_MasterName, sessionID, NULL, NULL, NULL, NULL);
 END //
 
 DELIMITER ;

@@ -9,7 +9,8 @@
   <div id="supplementrepeaterdiv" runat="server"></div>
   <asp:Repeater ID="SupplementsRepeater" runat="server">
     <HeaderTemplate><table></HeaderTemplate>
-    <ItemTemplate><tr><td id="td1" runat="server"></td><td id="td2" runat="server"></td><td id="td3" runat="server"></td><td id="td4" runat="server"></td><td><asp:HyperLink ID="Hyperlink1" runat="server" Text="Hyperlink1" /> <asp:HyperLink ID="Hyperlink2" runat="server" Text="Hyperlink2" /></td></tr></ItemTemplate>
+    <ItemTemplate><tr><td id="td1" runat="server"></td><td id="td3" runat="server"></td><td><asp:HyperLink ID="Hyperlink2" runat="server" /></td></tr></ItemTemplate>
+    <AlternatingItemTemplate><tr><td id="td2" runat="server"></td><td id="td4" runat="server"></td><td><asp:HyperLink ID="Hyperlink1" runat="server" /></td></tr></AlternatingItemTemplate>
     <FooterTemplate></table></FooterTemplate>
   </asp:Repeater>
   <div><asp:Button ID="btnClose" runat="server" Text="Close" /></div>

@@ -7,7 +7,7 @@
 <form id="form1" runat="server">
   <div><zen:ZENMERELBanner ID="ZENMERELBanner1" runat="server" /></div>
   <asp:DataList ID="dlSearchResults" runat="server">
-    <ItemTemplate><div><asp:HyperLink ID="hlName" runat="server" Text="Name" /></div></ItemTemplate>
+    <ItemTemplate><div><asp:HyperLink ID="hlName" runat="server" NavigateUrl='<%# "MasterNameEdit.aspx?entityid=" & Eval("pk_Entity") %>' Text='<%# Eval("FullName") %>' /> <%# Eval("DateOfBirth", "{0:d}") %> <%# Eval("Address") %> <%# Eval("City") %></div></ItemTemplate>
   </asp:DataList>
 </form>
 </body>

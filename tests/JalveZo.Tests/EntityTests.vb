@@ -81,4 +81,35 @@ Public Class EntityTests
         Assert.DoesNotContain("Carries a knife", b.Get("MasterNameEdit.aspx?entityid=" & id))
     End Sub
 
+    <Fact>
+    Public Sub MasterNameListAndRapSheetPrintThePerson()
+        Dim b As New Browser
+        b.Logon()
+        Dim lastName As String = "Pqr" & Date.Now.Ticks Mod 1000000
+        Dim id As String = AddPerson(b, lastName)
+
+        Assert.Contains("MasterNameEdit.aspx?entityid=" & id & """>Ann " & lastName & "</a>", b.Get("MasterNamePrint.aspx?l=" & lastName))
+
+        Dim form As String = b.Get("EntityRapSheetPrint.aspx?mid=" & id & "&entityId=" & id)
+        Dim sheet As String = b.Post("EntityRapSheetPrint.aspx?mid=" & id & "&entityId=" & id, form, "RadioButtonList1", "pdf", "btnPrint", "Print")
+        Assert.Contains("Ann | " & lastName & " | 03/07/1990", sheet)
+        Assert.Contains("12 Elm Springfield", sheet)
+    End Sub
+
+    <Fact>
+    Public Sub VehicleSearchFindsAVehicleByItsPlate()
+        Dim plate As String = "T" & Date.Now.Ticks Mod 100000
+        Using conn As New SqlClient.SqlConnection("Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026")
+            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Vehicle (fk_Report, Plate, PlateState, fk_PlateType, fk_VehicleMake, Model, RecordDate) " &
+                                                "VALUES (NEWID(), @plate, 'NY', 1, 2, 'Corolla', GETDATE())", conn)
+            cmd.Parameters.AddWithValue("@plate", plate)
+            conn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+        Dim b As New Browser
+        b.Logon()
+        Dim page As String = b.Get("VehicleSearch.aspx?platenumber=" & plate.Substring(0, 4))
+        Assert.Matches("<td>" & plate & "</td><td>Passenger</td><td>Toyota</td><td>Corolla</td><td>NY</td>", page)
+    End Sub
+
 End Class
