@@ -1,4 +1,4 @@
-Imports System.Data.Sql
+﻿Imports System.Data.Sql
 Imports System.Data.SqlClient
 Imports System.Data.Common
 Imports System.Security.Permissions
@@ -1605,6 +1605,779 @@ Partial Public Class CaseReportMain
 
 #End Region
 
+
+
+#Region " Page events "
+
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' Master must be a MasterPageReport. MPR is used right after this line.
+        MPR = Master
+        MPR.PageUrl = "/Reporting/CaseReportMain.aspx"
+        _sqlConn = New SqlConnection(CType(Application("SQLConnectionString"), String))
+
+        If Not IsPostBack Then
+            ViewState.Add("groupid", Request.Params("groupid"))
+            ' A missing reportid starts a new report, which then opens in a fresh request with its id.
+            If Request.Params("reportid") = String.Empty Then
+                CreateNewCaseReport()
+                Response.Redirect("CaseReportMain.aspx?reportid=" & ViewState("reportid").ToString() & "&reporttype=103&groupid=" & ViewState("groupid"))
+            End If
+            ViewState.Add("reportid", New Guid(Request.Params("reportid")))
+            LoadExistingCaseReport()
+            MPR.ReportGroupID = CInt(ViewState("groupid"))
+            MPR.LoadGroupInfo()
+
+            ddUserList.TableName = "SQL:Exec VisibleUsersListByGroup " & Session("userguid") & ", " & ViewState("groupid")
+            ddUserList.DataBind()
+            ddManagerOnDuty.TableName = "SQL:Exec GroupSupervisorList " & Session("userguid") & ", @fk_Group=" & ViewState("groupid")
+            ddManagerOnDuty.DataBind()
+
+            LoadAlarmReport()
+            LoadDamageReport()
+            LoadFireReport()
+            LoadInjuryReport()
+            LoadTheftReport()
+            loadIncidentRepeaterData()
+            loadInjuredPersonsData()
+            loadOfficerWitnessRepeaterData()
+            loadhatecrimerepeater()
+        End If
+        MPR.GetScreenPermission()
+    End Sub
+
+    ''' <summary>
+    ''' Saves the report and each of its sections.
+    ''' </summary>
+    Private Sub MPR_SideButtonSaveClick() Handles MPR.SideButtonSaveClick
+        UpdateCaseReport()
+        CreateNewAlarmReport()
+        CreateNewDamageReport()
+        CreateNewFireReport()
+        CreateNewInjuryReport()
+        CreateNewTheftReport()
+        If MPR.HasOfflineSupport Then
+            SaveXML()
+        End If
+    End Sub
+
+    Private Sub MPR_NavigateSave() Handles MPR.NavigateSave
+        MPR_SideButtonSaveClick()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the fire panel of the selected tab: the tabs and the panels are in the same order.
+    ''' </summary>
+    Private Sub TabStrip2_ItemSelected(ByVal sender As Object, ByVal e As ComponentArt.Web.UI.TabStripTabEventArgs) Handles TabStrip2.ItemSelected
+        pnlFireMain.Visible = (e.Tab Is MainFireReport)
+        pnlFireAutomation.Visible = (e.Tab Is BuildingAutomationInformation)
+        pnlFireAction.Visible = (e.Tab Is ActionTaken)
+    End Sub
+
+    Private Sub CreateNewCaseReport()
+        Dim strReportNumber As String
+        Dim objConnection As New SqlConnection
+        Dim objCommand As New SqlCommand
+        Dim objParameter As SqlParameter
+
+        objConnection.ConnectionString = CType(Application("SQLConnectionString"), String)
+
+        With objCommand
+            .CommandText = "dbo.[ReportNew]"
+            .CommandType = CommandType.StoredProcedure
+            .Connection = objConnection
+
+            objParameter = New SqlParameter("@RETURN_VALUE", SqlDbType.Int, 4, ParameterDirection.ReturnValue, False, CType(0, Byte), CType(0, Byte), "", DataRowVersion.Current, Nothing)
+            .Parameters.Add(objParameter)
+
+            objParameter = New SqlParameter("@fk_User", SqlDbType.Int, 4)
+            .Parameters.Add(objParameter)
+
+            objParameter = New SqlParameter("@pk_Report", SqlDbType.UniqueIdentifier, 16)
+            .Parameters.Add(objParameter)
+
+            objParameter = New SqlParameter("@fk_ReportType", SqlDbType.Int, 4)
+            .Parameters.Add(objParameter)
+
+            objParameter = New SqlParameter("@fk_Group", SqlDbType.Int, 4)
+            .Parameters.Add(objParameter)
+
+            objParameter = New SqlParameter("@ReferenceNumber", SqlDbType.VarChar, 50)
+            .Parameters.Add(objParameter)
+
+            .Parameters(1).Value = Session("userguid")
+
+            .Parameters(2).Value = CType(Guid.NewGuid(), Guid)
+            ' The new key goes into ViewState before the insert runs; the redirect reads it.
+            Me.ViewState.Add("reportid", .Parameters(2).Value)
+
+            .Parameters(3).Value = 103
+            .Parameters(4).Value = Me.ViewState("groupid")
+            ' The reference number is generated before the insert. It is then passed to ReportNew,
+            ' so the stored row and the number shown in tbCaseNumber start out the same.
+            strReportNumber = ZenmerelReportData.GetNewReportReferenceNumber(CType(Request.Params("groupid"), Integer), objConnection, CType(GetClientDate().ToString, Date))
+            .Parameters(5).Value = strReportNumber
+
+            'Added for display purposes,
+            'later when saved the default reference number will be strReportNumber
+            'if tbCaseNumber is modified
+            tbCaseNumber.Text = strReportNumber
+
+            Try
+                objConnection.Open()
+                .ExecuteNonQuery()
+
+                'get the TrackingNumber
+                .CommandText = "dbo.[ReportTrackingNumberGet]"
+                ' The same command object is reused for a second procedure that takes only
+                ' @fk_Report. The old parameters must be cleared first, or they would be sent
+                ' along with it.
+                .Parameters.Clear()
+                objParameter = New SqlParameter("@fk_Report", SqlDbType.UniqueIdentifier, 16)
+                .Parameters.Add(objParameter)
+                .Parameters(0).Value = Me.ViewState("reportid")
+                ' The tracking number is fetched only when no reference number exists. This
+                ' matches the load path, which shows ReferenceNumber when present and falls back
+                ' to TrackingNumber.
+                If tbCaseNumber.Text.Length = 0 Then
+                    MPR.ReportNumber = CType(.ExecuteScalar(), String)
+                Else
+                    MPR.ReportNumber = tbCaseNumber.Text
+                End If
+                objConnection.Close()
+            Finally
+                If objConnection.State = ConnectionState.Open Then objConnection.Close()
+            End Try
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Fills the page from one CaseReportGet row for the report in ViewState("reportid"). If no row
+    ''' is returned, no field is touched and neither groupid nor InvestigationID is stored.
+    ''' </summary>
+    Private Sub LoadExistingCaseReport()
+        Dim objCommand As New SqlCommand
+        Dim objDataReader As SqlDataReader = Nothing
+        Dim objParameter As SqlParameter
+        Dim strURL As String
+
+        With objCommand
+            .CommandText = "dbo.[CaseReportGet]"
+            .CommandType = CommandType.StoredProcedure
+            .Connection = Me._sqlConn
+
+            objParameter = New SqlParameter("@fk_User", SqlDbType.Int, 4)
+            .Parameters.Add(objParameter)
+
+            objParameter = New SqlParameter("@pk_Report", SqlDbType.UniqueIdentifier, 16)
+            .Parameters.Add(objParameter)
+
+            With .Parameters
+                .Item(0).Value = Session("userguid")
+                .Item(1).Value = New Guid(Me.ViewState("reportid").ToString)
+            End With
+            Try
+                Me._sqlConn.Open()
+                objDataReader = .ExecuteReader
+
+                If objDataReader.Read() Then
+                    If objDataReader("DateReported") IsNot DBNull.Value Then 'tmID As TimePackage
+                        tmID.xDateTime = CType(objDataReader("DateReported"), Date)
+                    End If
+                    If objDataReader("OccurredBefore") IsNot DBNull.Value Then 'tmIOE As TimePackage
+                        tmIOE.xDateTime = CType(objDataReader("OccurredBefore"), Date)
+                    End If
+                    If objDataReader("OccurredAfter") IsNot DBNull.Value Then 'tmIOB As TimePackage
+                        tmIOB.xDateTime = CType(objDataReader("OccurredAfter"), Date)
+                    End If
+
+                    If objDataReader("StreetNumber") IsNot DBNull.Value Then 'tName As TextBox
+                        Me.tbStreetNumber.Text = CType(objDataReader("StreetNumber"), String)
+                    End If
+                    If objDataReader("fk_Direction") IsNot DBNull.Value Then 'ddName As ZENMERELDropDown
+                        Me.ddStreetDirection.SelectedValue = CType(objDataReader("fk_Direction"), Integer)
+                    End If
+
+                    If objDataReader("Street") IsNot DBNull.Value Then 'tName As TextBox
+                        Me.tbStreetName.Text = CType(objDataReader("Street"), String)
+                    End If
+                    If objDataReader("fk_StreetType") IsNot DBNull.Value Then 'ddName As ZENMERELDropDown
+                        Me.ddStreetType.SelectedValue = CType(objDataReader("fk_StreetType"), Integer)
+                    End If
+                    If objDataReader("Apartment") IsNot DBNull.Value Then 'tName As TextBox
+                        Me.tbAptSuite.Text = CType(objDataReader("Apartment"), String)
+                    End If
+
+                    ' This column is read without a DBNull check, so the row must always carry a
+                    ' disposition. A null here raises InvalidCastException.
+                    Me.ddDisposition.SelectedValue = CType(objDataReader("fk_Disposition"), Integer)
+
+                    If objDataReader("IsDomesticViolence") IsNot DBNull.Value Then 'cbName As CheckBox
+                        Me.cbDomesticViolence.Checked = CType(objDataReader("IsDomesticViolence"), Boolean)
+                    End If
+
+                    If objDataReader("IsJuvenileRelated") IsNot DBNull.Value Then 'cbName As CheckBox
+                        Me.cbIsJuvenileRelated.Checked = CType(objDataReader("IsJuvenileRelated"), Boolean)
+                    End If
+
+                    If objDataReader("IsConfidential") IsNot DBNull.Value Then 'cbName As CheckBox
+                        Me.cbIsConfidential.Checked = CType(objDataReader("IsConfidential"), Boolean)
+                    End If
+
+                    If objDataReader("ReferenceNumber") IsNot DBNull.Value Then
+                        Me.tbCaseNumber.Text = CType(objDataReader("ReferenceNumber"), String)
+                        MPR.ReportNumber = CType(objDataReader("ReferenceNumber"), String)
+                    Else
+                        ' Reports without a reference number fall back to the tracking number for
+                        ' display. Here tbCaseNumber is left as it was.
+                        MPR.ReportNumber = CType(objDataReader("TrackingNumber"), String)
+                    End If
+
+                    If objDataReader("IsHateCrime") IsNot DBNull.Value Then
+                        Me.cbHateCrimeRelated.Checked = CType(objDataReader("IsHateCrime"), Boolean)
+                        ' The panel is only ever shown here, never hidden. A report that is not a
+                        ' hate crime keeps whatever visibility the panel already has.
+                        If CType(objDataReader("IsHateCrime"), Boolean) Then Me.HateCrimeRepeater.Visible = True
+                    End If
+                    If objDataReader("fk_UcrIncidentCode") Is DBNull.Value Then
+                        ' -1 is the drop-down value for "nothing chosen". A null foreign key must
+                        ' be shown as -1, not left at the previous selection.
+                        Me.ddUCRRelatedCode.SelectedValue = -1
+                    Else
+                        Me.ddUCRRelatedCode.SelectedValue = CType(objDataReader("fk_UcrIncidentCode"), Integer)
+                    End If
+                    If objDataReader("fk_UcrExceptionalClearCode") Is DBNull.Value Then
+                        Me.ddExceptionallyClearedType.SelectedValue = -1
+                    Else
+                        Me.ddExceptionallyClearedType.SelectedValue = CType(objDataReader("fk_UcrExceptionalClearCode"), Integer)
+                    End If
+                    If objDataReader("fk_UcrDispositionCode") Is DBNull.Value Then
+                        Me.ddUCRDisposition.SelectedValue = -1
+                    Else
+                        Me.ddUCRDisposition.SelectedValue = CType(objDataReader("fk_UcrDispositionCode"), Integer)
+                    End If
+
+                    ' The synopsis is also read without a DBNull check. A null synopsis raises
+                    ' InvalidCastException.
+                    Me.tbReportSynopsis.Text = CType(objDataReader("Synopsis"), String)
+
+                    If objDataReader("IsAlarmRelated") IsNot DBNull.Value Then
+                        Me.cbAlarm.Checked = CType(objDataReader("IsAlarmRelated"), Boolean)
+                    End If
+                    If objDataReader("IsDamageRelated") IsNot DBNull.Value Then
+                        Me.cbDamage.Checked = CType(objDataReader("IsDamageRelated"), Boolean)
+                    End If
+                    If objDataReader("IsFireRelated") IsNot DBNull.Value Then
+                        Me.cbFire.Checked = CType(objDataReader("IsFireRelated"), Boolean)
+                    End If
+                    If objDataReader("IsInjuryRelated") IsNot DBNull.Value Then
+                        Me.cbInjury.Checked = CType(objDataReader("IsInjuryRelated"), Boolean)
+                    End If
+                    If objDataReader("IsTheftRelated") IsNot DBNull.Value Then
+                        Me.cbTheft.Checked = CType(objDataReader("IsTheftRelated"), Boolean)
+                    End If
+
+                    If objDataReader("fk_SupervisorOnDuty") Is DBNull.Value Then
+                        Me.ddManagerOnDuty.SelectedValue = -1
+                    Else
+                        Me.ddManagerOnDuty.SelectedValue = CType(objDataReader("fk_SupervisorOnDuty"), Integer)
+                    End If
+
+                    If objDataReader("IsSupervisorNotified") Is DBNull.Value Then
+                        Me.ddManagerNotified.SelectedValue = -1
+                    Else
+                        ' This is the reverse of GetBooleanValue. A bit column becomes drop-down
+                        ' value 1 or 0, and a null becomes -1 (nothing chosen).
+                        Me.ddManagerNotified.SelectedValue = CType(IIf(CType(objDataReader("IsSupervisorNotified"), Boolean), 1, 0), Integer)
+                    End If
+
+                    'Use to rebuild the hyperlink for the invesigation
+                    If Not MPR.IsScreenReadOnly Then
+                        strURL = "&i=y"
+                    End If
+
+                    ' Kept for HasBeenReviewedForInvestigation, which passes it straight to the
+                    ' procedure. It may be DBNull when the report has no investigation.
+                    Me.ViewState.Add("InvestigationID", objDataReader("fk_Investigation"))
+
+                    ' Stored so controlsreadonly can look up the group's case-number edit rule. It
+                    ' is only set when a row was found.
+                    Me.ViewState.Add("groupid", objDataReader("fk_Group"))
+                    objDataReader.Close()
+                End If
+
+            Finally
+                ' The reader is closed before the connection, and only if it is still open. On the
+                ' normal path it was already closed above.
+                If Not objDataReader Is Nothing Then
+                    If Not objDataReader.IsClosed Then
+                        objDataReader.Close()
+                    End If
+                End If
+                If Me._sqlConn.State = ConnectionState.Open Then
+                    Me._sqlConn.Close()
+                End If
+            End Try
+        End With
+    End Sub
+
+    Private Sub UpdateCaseReport()
+        Dim UpdateCommand As New SqlClient.SqlCommand
+
+        UpdateCommand.CommandText = "dbo.[CaseReportUpdate]"
+
+        UpdateCommand.CommandType = CommandType.StoredProcedure
+        UpdateCommand.Connection = _sqlConn
+
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_User", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@pk_Report", SqlDbType.UniqueIdentifier, 16))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@TimeReported", SqlDbType.DateTime))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@OccurredAfterTime", SqlDbType.DateTime))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@OccurredBeforeTime", SqlDbType.DateTime))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_disposition", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_Status", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_Location", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@StreetNumber", SqlDbType.VarChar, 20))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_Direction", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@street", SqlDbType.VarChar, 50))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_StreetType", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@Apartment", SqlDbType.VarChar, 20))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@IsDomesticViolence", SqlDbType.Bit))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@IsConfidential", SqlDbType.Bit))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@IsJuvenile", SqlDbType.Bit))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@ReferenceNumber", SqlDbType.VarChar, 20))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_UcrDispositionCode", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_UcrExceptionalClearCode", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_UcrIncidentCode", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@Synopsis", SqlDbType.VarChar, 500))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@IsAlarmRelated", SqlDbType.Bit))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@IsDamageRelated", SqlDbType.Bit))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@IsFireRelated", SqlDbType.Bit))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@IsInjuryRelated", SqlDbType.Bit))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@IsTheftRelated", SqlDbType.Bit))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_SupervisorOnDuty", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@IsSupervisorNotified", SqlDbType.Bit))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@IsHateCrime", SqlDbType.Bit))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@RecordDate", SqlDbType.DateTime, 8))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@Recorder", SqlDbType.Int, 4))
+
+        ' A parameter whose Value is never set stays Nothing, and SqlClient then leaves it out of
+        ' the call, so the procedure's own default applies. Every "<> -1" and empty-text check
+        ' below relies on this to skip a field.
+        With UpdateCommand.Parameters
+            ' -1 is the no-selection value for every drop-down on this page. With that value the
+            ' parameter keeps no value.
+            If ddUserList.SelectedValue <> -1 Then
+                .Item("@Recorder").Value = CInt(ddUserList.DropDown.SelectedValue)
+            End If
+            .Item("@RecordDate").Value = ZENMERELGlobals.GetClientDate
+            ' Parameters from here on are set by position, so each index must match the order of
+            ' the Add calls above: 0 is @fk_User, 1 is @pk_Report, and so on up to 28 for
+            ' @IsHateCrime. Inserting or reordering an Add call shifts every later index.
+            .Item(0).Value = Session("userguid")
+            .Item(1).Value = ViewState("reportid")
+
+            If tmID.xIsEmpty = False Then
+                .Item(2).Value = tmID.xDateTime
+            End If
+
+            ' For InTime of Occurance.
+            If tmIOB.xIsEmpty = False Then
+                .Item(3).Value = tmIOB.xDateTime
+            End If
+
+            ' For End Time of Occurance.
+            If tmIOE.xIsEmpty = False Then
+                .Item(4).Value = tmIOE.xDateTime
+            End If
+
+            ' For Disposition.
+            If ddDisposition.SelectedValue <> -1 Then
+                .Item(5).Value = ddDisposition.SelectedValue
+            End If
+
+            ' Status 100 is sent as 102. The change is made on MPR itself, so the master page sees
+            ' 102 for the rest of the request.
+            If MPR.ReportStatus = 100 Then MPR.ReportStatus = 102
+            ' For ReportStatus
+            .Item(6).Value = MPR.ReportStatus
+
+            ' Items 8 and 9 are @StreetNumber and @fk_Direction. They start as DBNull, so a blank
+            ' street number or no direction sends an explicit NULL. The other optional fields are
+            ' simply left out of the call instead.
+            .Item(8).Value = DBNull.Value
+            .Item(9).Value = DBNull.Value
+
+            If tbStreetName.Text.Length > 0 Then .Item("@street").Value = tbStreetName.Text
+
+            If tbStreetNumber.Text <> String.Empty Then
+                .Item("@StreetNumber").Value = tbStreetNumber.Text
+            End If
+
+            ' For Street Direction.
+            If ddStreetDirection.SelectedValue <> -1 Then
+                .Item("@fk_Direction").Value = ddStreetDirection.SelectedValue
+            End If
+
+            ' For Street Type.
+            If ddStreetType.SelectedValue <> -1 Then
+                .Item("@fk_StreetType").Value = ddStreetType.SelectedValue
+            End If
+
+            If tbAptSuite.Text <> "" Then
+                .Item("@Apartment").Value = tbAptSuite.Text
+            End If
+
+            .Item(13).Value = cbDomesticViolence.Checked
+
+            ' Is Confidential.
+            .Item(14).Value = cbIsConfidential.Checked
+
+            ' Is Juvenile Related.
+            .Item(15).Value = cbIsJuvenileRelated.Checked
+
+            ' Always sent, so an empty box stores an empty string rather than keeping the old
+            ' number. The label is only refreshed for a non-empty number.
+            .Item(16).Value = tbCaseNumber.Text
+
+            If tbCaseNumber.Text.Length > 0 Then
+                MPR.ReportNumber = tbCaseNumber.Text
+            End If
+
+            ' For UCR Disposition.
+            If ddUCRDisposition.SelectedValue <> -1 Then
+                .Item(17).Value = ddUCRDisposition.SelectedValue
+            End If
+
+            ' For Exceptionally Cleared Type.
+            If ddExceptionallyClearedType.SelectedValue <> -1 Then
+                .Item(18).Value = ddExceptionallyClearedType.SelectedValue
+            End If
+
+            ' For UCR Related Code.
+            If ddUCRRelatedCode.SelectedValue <> -1 Then
+                .Item(19).Value = ddUCRRelatedCode.SelectedValue
+            End If
+
+            If tbReportSynopsis.Text.Length > 0 Then
+                .Item(20).Value = tbReportSynopsis.Text
+            End If
+
+            ' For Alarm Related.
+            .Item(21).Value = cbAlarm.Checked
+
+            ' For Damage Related.
+            .Item(22).Value = cbDamage.Checked
+
+            ' For Is Fire Related.
+            .Item(23).Value = cbFire.Checked
+
+            ' For Injury Related.
+            .Item(24).Value = cbInjury.Checked
+
+            ' For Theft Related.
+            .Item(25).Value = cbTheft.Checked
+
+            ' For Manger on Duty.
+            If ddManagerOnDuty.SelectedValue <> -1 Then
+                .Item(26).Value = ddManagerOnDuty.SelectedValue
+            End If
+
+            ' For Manager Notified.
+            If ddManagerNotified.SelectedValue <> -1 Then
+                .Item(27).Value = ddManagerNotified.SelectedValue
+            End If
+
+            ' For Is Hate Crime Related.
+            .Item(28).Value = cbHateCrimeRelated.Checked
+        End With
+
+        ' If ExecuteNonQuery throws, the Finally block still closes the connection and the
+        ' exception goes on to the caller.
+        Try
+            _sqlConn.Open()
+            UpdateCommand.ExecuteNonQuery()
+            _sqlConn.Close()
+        Finally
+            If _sqlConn.State = ConnectionState.Open Then
+                _sqlConn.Close()
+            End If
+        End Try
+
+        ' This runs only if the update succeeded, since an exception from ExecuteNonQuery leaves
+        ' this Sub before reaching this line. The shared connection is already closed at this
+        ' point.
+        Call OfficerWitnessInsert()
+    End Sub
+
+
+    Private Sub CreateNewAlarmReport()
+        ' CREATE THE INSERT COMMAND OBJECT
+        Dim UpdateCommand As New SqlClient.SqlCommand
+
+        UpdateCommand.CommandText = "dbo.[AlarmInfoReportUpdate]"
+
+        UpdateCommand.CommandType = CommandType.StoredProcedure
+        UpdateCommand.Connection = _sqlConn
+
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_User", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_Report", SqlDbType.UniqueIdentifier, 16))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@AlarmTrigger", SqlDbType.VarChar, 200))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@AlarmLocation", SqlDbType.VarChar, 200))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_AlarmType", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_AlarmStarter", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_Keyholder", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@KeyholderArrivalTime", SqlDbType.SmallDateTime))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@KeyholderLeftTime", SqlDbType.SmallDateTime))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@OfficerArrivalTime", SqlDbType.SmallDateTime))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_KeyholderIdType", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@KeyholderId", SqlDbType.VarChar, 100))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@FalseAlarm", SqlDbType.Bit, 1))
+
+        With UpdateCommand.Parameters
+            .Item(0).Value = Session("userguid")
+            ' Throws if the view state holds no report id, or text that is not a GUID. The save
+            ' then stops before the connection is opened.
+            .Item(1).Value = New Guid(ViewState("reportid").ToString)
+
+            ' Both texts are sent even when empty, so clearing a box stores an empty string.
+            .Item(2).Value = tbAlarmTrigger.Text
+            .Item(3).Value = tbLocationofAlarm.Text
+            .Item("@FalseAlarm").Value = cbFalseAlarm.Checked
+
+            If ddAlarmType.SelectedValue <> -1 Then
+                .Item(4).Value = ddAlarmType.SelectedValue
+            End If
+
+            If ddAlarmStartedBy.SelectedValue <> -1 Then
+                .Item(5).Value = ddAlarmStartedBy.SelectedValue
+            End If
+
+            If ddKeyholder.SelectedValue <> -1 Then
+                .Item(6).Value = ddKeyholder.SelectedValue
+            End If
+
+            ' SmallDateTime covers 1900-01-01 through 2079-06-06 and rounds to the minute. Seconds
+            ' from a picker are not kept, and a date outside that range makes the call fail.
+            If tmKeyAr.xIsEmpty = False Then
+                .Item(7).Value = tmKeyAr.xDateTime
+            End If
+
+            If tmKeyDep.xIsEmpty = False Then
+                .Item(8).Value = tmKeyDep.xDateTime
+            End If
+
+            If tmOffAr.xIsEmpty = False Then
+                .Item(9).Value = tmOffAr.xDateTime
+            End If
+
+            If ddKeyHoldersIDType.SelectedValue <> -1 Then
+                .Item(10).Value = ddKeyHoldersIDType.SelectedValue
+            End If
+
+            .Item(11).Value = tbIDNumber.Text
+        End With
+
+        Try
+            _sqlConn.Open()
+            UpdateCommand.ExecuteNonQuery()
+            _sqlConn.Close()
+        Finally
+            If _sqlConn.State = ConnectionState.Open Then
+                _sqlConn.Close()
+            End If
+        End Try
+    End Sub
+
+    Private Sub LoadAlarmReport()
+        ' CREATE THE COMMAND AND SET ITS PROPERTIES
+        Dim Command As New SqlClient.SqlCommand
+        Command.CommandText = "dbo.[AlarmInfoReportGet]"
+
+        Command.CommandType = CommandType.StoredProcedure
+        Command.Connection = _sqlConn
+
+        ' ADD THE PARAMETERS
+        Command.Parameters.Add(New SqlClient.SqlParameter("@fk_User", SqlDbType.Int, 4))
+        Command.Parameters.Add(New SqlClient.SqlParameter("@fk_Report", SqlDbType.UniqueIdentifier, 16))
+
+        ' ASSIGN VALUES TO PARAMETERS
+        With Command.Parameters
+            .Item(0).Value = Session("userguid")
+            .Item(1).Value = New Guid(ViewState("reportid").ToString)
+        End With
+
+        ' DECLARE AND EXECUTE THE READER
+        Dim reader As SqlClient.SqlDataReader
+        Try
+            _sqlConn.Open()
+            reader = Command.ExecuteReader()
+
+            ' Only the first row is used. If the procedure returns no row, the form keeps whatever
+            ' it already shows.
+            If reader.Read() Then
+                ' Only the three times are checked for DBNull. These other columns must come back
+                ' non-null, since DBNull cannot be converted to String, Boolean or a drop-down
+                ' value.
+                tbAlarmTrigger.Text = reader("AlarmTrigger")
+                tbLocationofAlarm.Text = reader("AlarmLocation")
+                ddAlarmType.SelectedValue = reader("fk_AlarmType")
+                ddAlarmStartedBy.SelectedValue = reader("fk_AlarmStarter")
+                ddKeyholder.SelectedValue = reader("fk_Keyholder")
+                cbFalseAlarm.Checked = reader("FalseAlarm")
+
+                If reader("OfficerArrivalTime") IsNot DBNull.Value Then
+                    tmOffAr.xDateTime = reader("OfficerArrivalTime")
+                End If
+
+                If reader("KeyholderArrivalTime") IsNot DBNull.Value Then
+                    tmKeyAr.xDateTime = reader("KeyholderArrivalTime")
+                End If
+
+                If reader("KeyholderLeftTime") IsNot DBNull.Value Then
+                    tmKeyDep.xDateTime = reader("KeyholderLeftTime")
+                End If
+
+                ddKeyHoldersIDType.SelectedValue = reader("fk_KeyholderIdType")
+                tbIDNumber.Text = reader("KeyholderId")
+            End If
+
+            reader.Close()
+        Finally
+            ' reader is still Nothing if Open or ExecuteReader threw, hence this check before
+            ' closing it.
+            If Not reader Is Nothing Then
+                If Not reader.IsClosed Then
+                    reader.Close()
+                End If
+            End If
+
+            If _sqlConn.State = ConnectionState.Open Then
+                _sqlConn.Close()
+            End If
+        End Try
+    End Sub
+
+    Private Sub CreateNewDamageReport()
+        ' CREATE THE INSERT COMMAND OBJECT
+        Dim UpdateCommand As New SqlClient.SqlCommand
+
+        UpdateCommand.CommandText = "dbo.[DamageInfoReportUpdate]"
+
+        UpdateCommand.CommandType = CommandType.StoredProcedure
+        UpdateCommand.Connection = _sqlConn
+
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_User", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_Report", SqlDbType.UniqueIdentifier, 16))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@DamageLocation", SqlDbType.VarChar, 100))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@DamagedItems", SqlDbType.VarChar, 100))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@EstDamageAmount", SqlDbType.Money, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@SourceOfDamage", SqlDbType.VarChar, 100))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_PersonResponsible", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@WasDamageOnPurpose", SqlDbType.Bit))
+
+        With UpdateCommand.Parameters
+            .Item(0).Value = Session("userguid")
+            .Item(1).Value = New Guid(ViewState("reportid").ToString)
+
+            If tbDamageLocation.Text.Length > 0 Then .Item(2).Value = tbDamageLocation.Text
+
+            If tbWhatwasDamaged.Text.Length > 0 Then .Item(3).Value = tbWhatwasDamaged.Text
+
+            ' An empty box leaves the amount unset and the label unchanged. Non-numeric text shows
+            ' the message and also leaves the amount unset, but the rest of the damage record is
+            ' still saved.
+            If tbEstDamage.Text <> "" Then
+                If IsNumeric(tbEstDamage.Text) Then
+                    .Item(4).Value = CType(tbEstDamage.Text, Decimal)
+                    moneylbl.Text = ""
+                Else
+                    moneylbl.Text = "Invalid Characters"
+                End If
+            End If
+
+            If tbCauseofDamage.Text.Length > 0 Then .Item(5).Value = tbCauseofDamage.Text
+
+            If ddPersonCausingDamage.SelectedValue <> -1 Then
+                .Item(6).Value = ddPersonCausingDamage.SelectedValue
+            End If
+
+            ' The drop-down holds 1 or 0, which the Bit parameter takes as true or false, while -1
+            ' sends nothing. LoadDamageReport maps the stored value back the same way.
+            If ddDamageonPurpose.SelectedValue <> -1 Then
+                .Item(7).Value = ddDamageonPurpose.SelectedValue
+            End If
+        End With
+
+        Try
+            _sqlConn.Open()
+            UpdateCommand.ExecuteNonQuery()
+            _sqlConn.Close()
+        Finally
+            If _sqlConn.State = ConnectionState.Open Then
+                _sqlConn.Close()
+            End If
+        End Try
+    End Sub
+
+    Private Sub LoadDamageReport()
+        Dim EstDamage As Object = Format(tbEstDamage.Text, "Currency")
+        ' CREATE THE COMMAND AND SET ITS PROPERTIES
+        Dim Command As New SqlClient.SqlCommand
+        Command.CommandText = "dbo.[DamageInfoReportGet]"
+        Command.CommandType = CommandType.StoredProcedure
+        Command.Connection = _sqlConn
+
+        Command.Parameters.Add(New SqlClient.SqlParameter("@fk_User", SqlDbType.Int, 4))
+        Command.Parameters.Add(New SqlClient.SqlParameter("@fk_Report", SqlDbType.UniqueIdentifier, 16))
+
+        Command.Parameters(0).Value = Session("userguid")
+        Command.Parameters(1).Value = New Guid(ViewState("reportid").ToString)
+
+        ' DECLARE AND EXECUTE THE READER
+        Dim reader As SqlClient.SqlDataReader
+        Try
+            _sqlConn.Open()
+            reader = Command.ExecuteReader()
+
+            If reader.Read Then
+                Dim tempamt As Object = reader("EstDamageAmount")
+                ' As in LoadAlarmReport, these text and key columns must be non-null. Only the
+                ' amount and the purpose flag are checked for DBNull.
+                tbDamageLocation.Text = reader("DamageLocation")
+                tbWhatwasDamaged.Text = reader("DamagedItems")
+                If reader("EstDamageAmount") IsNot DBNull.Value Then
+                    ' Formatted with the current culture, so 1250 shows as "$1,250.00" under
+                    ' en-US. The box then holds this formatted text, and the next save passes it
+                    ' through the IsNumeric check in CreateNewDamageReport.
+                    tbEstDamage.Text = Format(tempamt, "Currency")
+                Else
+                    tbEstDamage.Text = ""
+                End If
+                tbCauseofDamage.Text = reader("SourceOfDamage")
+                ddPersonCausingDamage.SelectedValue = reader("fk_PersonResponsible")
+
+                ' A NULL flag maps to -1, so the drop-down shows no selection instead of 0.
+                If reader("WasDamageOnPurpose") Is DBNull.Value Then
+                    ddDamageonPurpose.SelectedValue = -1
+                Else
+                    ddDamageonPurpose.SelectedValue = IIf(reader("WasDamageOnPurpose"), 1, 0)
+                End If
+            End If
+
+            reader.Close()
+        Finally
+            If Not reader Is Nothing Then
+                If Not reader.IsClosed Then
+                    reader.Close()
+                End If
+            End If
+
+            If _sqlConn.State = ConnectionState.Open Then
+                _sqlConn.Close()
+            End If
+        End Try
+    End Sub
+#End Region
 
 #Region "private variables"
 
