@@ -1,7 +1,22 @@
 -- 003_JalveZo: the case report (CaseReportMain, CaseReport, DispatchCallReportMain, ReportContactPrint,
 -- RunReport and its print UberReport, the review popups). The report rows and the case report tables
 -- are db/003-offline.sql's; Vehicle and ReportAgency db/002-dispatch.sql's; DigitalMedia, Reviewer and
--- SubReportType db/001-admin.sql's.
+-- SubReportType db/001-admin.sql's; Entity db/002-dispatch.sql's and EntityAddress db/003-entities.sql's.
+Re-runnable: tables IF NOT EXISTS, procedures dropped first.
+
+-- The reports a report is a supplement to (SupplementToReports, the master's "Supplement to" link).
+CREATE TABLE IF NOT EXISTS ReportSupplement (
+  fk_Report CHAR(36) NOT NULL,
+  fk_SupplementTo CHAR(36) NOT NULL,
+  PRIMARY KEY (fk_Report, fk_SupplementTo)
+);
+
+-- The persons injured in a case report's injury section.
+CREATE TABLE IF NOT EXISTS ReportInjuredPerson (
+  fk_Report CHAR(36) NOT NULL,
+  fk_Entity INT NOT NULL,
+  PRIMARY KEY (fk_Report, fk_Entity)
+);
 
 DELIMITER $$
 
@@ -9,6 +24,7 @@ DELIMITER $$
 -- report row, its sections, the rows of its type's main section, vehicles, external agencies,
 -- narratives (with those of the supplements listed in SupplementIDs, comma separated), digital
 -- media and the reviewers of its group at its review level.
+DROP PROCEDURE IF EXISTS UberReportGet$$
 CREATE PROCEDURE UberReportGet(IN fk_User INT, IN pk_Report CHAR(36), IN SupplementIDs VARCHAR(4000))
 BEGIN
     DECLARE t INT;
@@ -41,6 +57,109 @@ BEGIN
       JOIN Reviewer w ON w.fk_Group = r.fk_Group AND w.ReviewLevel = v.ReviewLevel
       JOIN `User` u ON u.pk_User = w.fk_User
      WHERE v.fk_Report = pk_Report;
+END$$
+
+-- The case report's lists: the group's users (recorder) and supervisors (on duty), value then name.
+DROP PROCEDURE IF EXISTS VisibleUsersListByGroup$$
+CREATE PROCEDURE VisibleUsersListByGroup(IN fk_User INT, IN fk_Group INT)
+BEGIN
+    SELECT u.pk_User, TRIM(CONCAT(IFNULL(p.LastName, u.`User`), IF(p.FirstName IS NULL, '', CONCAT(', ', p.FirstName)))) AS Name
+      FROM GroupMember m
+      JOIN `User` u ON u.pk_User = m.fk_Member
+      LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+     WHERE m.fk_Group = fk_Group AND m.IsGroup = 0 AND u.IsInactive = 0
+     ORDER BY Name;
+END$$
+
+DROP PROCEDURE IF EXISTS GroupSupervisorList$$
+CREATE PROCEDURE GroupSupervisorList(IN fk_User INT, IN fk_Group INT)
+BEGIN
+    SELECT DISTINCT u.pk_User, TRIM(CONCAT(IFNULL(p.LastName, u.`User`), IF(p.FirstName IS NULL, '', CONCAT(', ', p.FirstName)))) AS Name
+      FROM GroupMember m
+      JOIN GroupMemberRole r ON r.fk_GroupMember = m.pk_GroupMember AND r.fk_Role = 104
+      JOIN `User` u ON u.pk_User = m.fk_Member
+      LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+     WHERE m.fk_Group = fk_Group AND m.IsGroup = 0 AND u.IsInactive = 0
+     ORDER BY Name;
+END$$
+
+-- A case report's incident types, costs, hate crime types, witnessing officers and injured persons.
+DROP PROCEDURE IF EXISTS ReportIncidentList$$
+CREATE PROCEDURE ReportIncidentList(IN fk_Report CHAR(36))
+BEGIN
+    SELECT i.fk_IncidentType, i.IsAttempted FROM ReportIncident i WHERE i.fk_Report = fk_Report;
+END$$
+
+DROP PROCEDURE IF EXISTS ReportIncidentCostList$$
+CREATE PROCEDURE ReportIncidentCostList(IN fk_Report CHAR(36))
+BEGIN
+    SELECT c.pk_IncidentCost, c.fk_IncidentCostItem, CAST(c.fk_IncidentCostItem AS CHAR) AS IncidentCostItem, c.ItemCost AS Cost
+      FROM IncidentCost c WHERE c.fk_Report = fk_Report ORDER BY c.pk_IncidentCost;
+END$$
+
+DROP PROCEDURE IF EXISTS ReportHateCrimeList$$
+CREATE PROCEDURE ReportHateCrimeList(IN fk_Report CHAR(36))
+BEGIN
+    SELECT h.fk_HateCrimeType FROM ReportHateCrime h WHERE h.fk_Report = fk_Report;
+END$$
+
+DROP PROCEDURE IF EXISTS ReportTheftObserverList$$
+CREATE PROCEDURE ReportTheftObserverList(IN fk_Report CHAR(36))
+BEGIN
+    SELECT o.fk_Officer, u.`User` FROM ReportTheftObserver o LEFT JOIN `User` u ON u.pk_User = o.fk_Officer WHERE o.fk_Report = fk_Report;
+END$$
+
+DROP PROCEDURE IF EXISTS ReportInjuredPersonsList$$
+CREATE PROCEDURE ReportInjuredPersonsList(IN fk_User INT, IN fk_Report CHAR(36))
+BEGIN
+    SELECT e.pk_Entity, e.FirstName, e.LastName
+      FROM ReportInjuredPerson i JOIN Entity e ON e.pk_Entity = i.fk_Entity WHERE i.fk_Report = fk_Report;
+END$$
+
+-- The reports this report is a supplement to.
+DROP PROCEDURE IF EXISTS ReportSupplementalToList$$
+CREATE PROCEDURE ReportSupplementalToList(IN pk_Report CHAR(36))
+BEGIN
+    SELECT r.pk_Report, r.ReferenceNumber, rt.ReportType
+      FROM ReportSupplement s
+      JOIN Report r ON r.pk_Report = s.fk_SupplementTo
+      LEFT JOIN ReportType rt ON rt.pk_ReportType = r.fk_ReportType
+     WHERE s.fk_Report = pk_Report;
+END$$
+
+-- UnauthorizedReportAccess: name, group, type, reference number, status, by position.
+DROP PROCEDURE IF EXISTS ReportSummary$$
+CREATE PROCEDURE ReportSummary(IN fk_User INT, IN fk_Report CHAR(36))
+BEGIN
+    SELECT u.`User` AS ReportName, g.`Group` AS GroupName, rt.ReportType, r.ReferenceNumber, CAST(r.fk_ReportStatus AS CHAR) AS Status
+      FROM Report r
+      LEFT JOIN `User` u ON u.pk_User = r.fk_User
+      LEFT JOIN `Group` g ON g.pk_Group = r.fk_Group
+      LEFT JOIN ReportType rt ON rt.pk_ReportType = r.fk_ReportType
+     WHERE r.pk_Report = fk_Report;
+END$$
+
+-- DispatchCallReportMain: by position the report id, the created date, the group, the location, the
+-- tracking (dispatch) number, the status, the creator and the time the call was reported.
+DROP PROCEDURE IF EXISTS DispatchCallReportGet$$
+CREATE PROCEDURE DispatchCallReportGet(IN fk_User INT, IN pk_Report CHAR(36))
+BEGIN
+    SELECT c.fk_Report, IFNULL(r.CreateDate, c.RecordDate) AS CreateDate, c.fk_Group, NULL AS fk_Location,
+           IFNULL(c.DispatchNumber, r.ReferenceNumber) AS TrackingNumber, IFNULL(r.fk_ReportStatus, 102) AS fk_ReportStatus,
+           IFNULL(u.`User`, '') AS Recorder, c.CallDateTime
+      FROM DispatchCall c
+      LEFT JOIN Report r ON r.pk_Report = c.fk_Report
+      LEFT JOIN `User` u ON u.pk_User = IFNULL(r.fk_User, c.fk_Dispatcher)
+     WHERE c.fk_Report = pk_Report;
+END$$
+
+-- ReportContactPrint: the report's contacts with their first address.
+DROP PROCEDURE IF EXISTS GetReportContacts$$
+CREATE PROCEDURE GetReportContacts(IN reportId CHAR(36))
+BEGIN
+    SELECT e.pk_Entity, (SELECT MIN(a.pk_EntityAddress) FROM EntityAddress a WHERE a.fk_Entity = e.pk_Entity) AS pk_EntityAddress,
+           e.FirstName, e.LastName, e.BusinessName
+      FROM Entity e WHERE e.fk_Report = reportId ORDER BY e.pk_Entity;
 END$$
 
 DELIMITER ;
