@@ -2,7 +2,7 @@
 -- RunReport and its print UberReport, the review popups). The report rows and the case report tables
 -- are db/003-offline.sql's; Vehicle and ReportAgency db/002-dispatch.sql's; DigitalMedia, Reviewer and
 -- SubReportType db/001-admin.sql's; Entity db/002-dispatch.sql's and EntityAddress db/003-entities.sql's.
-Re-runnable: tables IF NOT EXISTS, procedures dropped first.
+-- Re-runnable: tables IF NOT EXISTS, procedures dropped first.
 
 -- The reports a report is a supplement to (SupplementToReports, the master's "Supplement to" link).
 CREATE TABLE IF NOT EXISTS ReportSupplement (
