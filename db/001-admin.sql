@@ -199,7 +199,10 @@ END$$
 
 CREATE PROCEDURE GroupInformationGet(IN fk_Group INT, IN fk_User INT)
 BEGIN
-    SELECT g.`Group`, g.fk_ParentLocation, g.fk_Image, g.Description FROM `Group` g WHERE g.pk_Group = fk_Group;
+    -- The report masters read columns 1, 5 and 7 (the group's location, incident type and violation trees).
+    SELECT g.`Group`, g.fk_ParentLocation, g.fk_Image, g.Description, g.pk_Group, g.fk_ParentIncidentType, g.fk_ParentGroup,
+           g.fk_ParentViolation
+      FROM `Group` g WHERE g.pk_Group = fk_Group;
 END$$
 
 CREATE PROCEDURE GroupNameGet(IN fk_Group INT)

@@ -4,6 +4,9 @@
 -- SubReportType db/001-admin.sql's; Entity db/002-dispatch.sql's and EntityAddress db/003-entities.sql's.
 -- Re-runnable: tables IF NOT EXISTS, procedures dropped first.
 
+-- The root of the group's violation tree (GroupInformationGet's column 7, MasterPageReport.HasGroupViolation).
+ALTER TABLE `Group` ADD COLUMN IF NOT EXISTS fk_ParentViolation INT NULL;
+
 -- The reports a report is a supplement to (SupplementToReports, the master's "Supplement to" link).
 CREATE TABLE IF NOT EXISTS ReportSupplement (
   fk_Report CHAR(36) NOT NULL,

@@ -1648,7 +1648,7 @@ Partial Public Class CaseReportMain
     ''' <summary>
     ''' Saves the report and each of its sections.
     ''' </summary>
-    Private Sub MPR_SideButtonSaveClick() Handles MPR.SideButtonSaveClick
+    Private Sub MPR_SideButtonSaveClick() Handles MPR.SideButtonSaveClick, MPR.ReportSave
         UpdateCaseReport()
         CreateNewAlarmReport()
         CreateNewDamageReport()

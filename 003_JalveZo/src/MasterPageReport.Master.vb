@@ -238,6 +238,10 @@ Partial Class MasterPageReport
         RaiseEvent SideButtonDeleteClick()
     End Sub
 
+    Private Sub ReportToolBar1_MenuSave() Handles ReportToolBar1.MenuSave
+        RaiseEvent ReportSave()
+    End Sub
+
     Private Sub ReportMenu1_NavigateSave() Handles ReportMenu1.NavigateSave
         RaiseEvent NavigateSave()
     End Sub
