@@ -756,7 +756,14 @@ END$$
 
 CREATE PROCEDURE AlarmInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
 BEGIN
-    SELECT x.* FROM AlarmInfoReport x WHERE x.fk_Report = fk_Report;
+    -- Unset text reads as empty and an unset choice as -1 ("none"), as the pages load them.
+    SELECT x.fk_Report, IFNULL(x.AlarmTrigger, '') AS AlarmTrigger,
+           IFNULL(x.AlarmLocation, '') AS AlarmLocation, IFNULL(x.fk_AlarmType, -1) AS fk_AlarmType,
+           IFNULL(x.fk_AlarmStarter, -1) AS fk_AlarmStarter, IFNULL(x.fk_Keyholder, -1) AS fk_Keyholder,
+           x.KeyholderArrivalTime, x.KeyholderLeftTime, x.OfficerArrivalTime,
+           IFNULL(x.fk_KeyholderIdType, -1) AS fk_KeyholderIdType, IFNULL(x.KeyholderId, '') AS KeyholderId,
+           x.FalseAlarm
+      FROM AlarmInfoReport x WHERE x.fk_Report = fk_Report;
 END$$
 
 CREATE PROCEDURE AlarmInfoReportUpdate(IN fk_User INT,
@@ -791,7 +798,12 @@ END$$
 
 CREATE PROCEDURE DamageInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
 BEGIN
-    SELECT x.* FROM DamageInfoReport x WHERE x.fk_Report = fk_Report;
+    -- Unset text reads as empty and an unset choice as -1 ("none"), as the pages load them.
+    SELECT x.fk_Report, IFNULL(x.DamageLocation, '') AS DamageLocation,
+           IFNULL(x.DamagedItems, '') AS DamagedItems, x.EstDamageAmount,
+           IFNULL(x.SourceOfDamage, '') AS SourceOfDamage,
+           IFNULL(x.fk_PersonResponsible, -1) AS fk_PersonResponsible, x.WasDamageOnPurpose
+      FROM DamageInfoReport x WHERE x.fk_Report = fk_Report;
 END$$
 
 CREATE PROCEDURE DamageInfoReportUpdate(IN fk_User INT,
@@ -816,7 +828,22 @@ END$$
 
 CREATE PROCEDURE FireInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
 BEGIN
-    SELECT x.* FROM FireInfoReport x WHERE x.fk_Report = fk_Report;
+    -- Unset text reads as empty and an unset choice as -1 ("none"), as the pages load them.
+    SELECT x.fk_Report, IFNULL(x.IgnitionLocation, '') AS IgnitionLocation,
+           IFNULL(x.IgnitionSource, '') AS IgnitionSource, IFNULL(x.fk_StructureType, -1) AS fk_StructureType,
+           x.TimeFireControlled, x.TimeFireDeptArrived, x.TimeAllClear, x.EstDamageAmount,
+           x.WasFireOutOnArrival, IFNULL(x.DamagedPropertyDesc, '') AS DamagedPropertyDesc,
+           IFNULL(x.fk_PersonStartedFire, -1) AS fk_PersonStartedFire, x.IsArsonSuspected,
+           IFNULL(x.fk_AlarmNature, -1) AS fk_AlarmNature, IFNULL(x.fk_AlarmMethod, -1) AS fk_AlarmMethod,
+           IFNULL(x.fk_PersonReported, -1) AS fk_PersonReported, IFNULL(x.AlarmPoint, '') AS AlarmPoint,
+           x.WasFireDeptNotified, x.WasSecurityDeptNotified, x.WasMaintenanceNotified, x.WasAnyoneInjured,
+           IFNULL(x.DamagedItems, '') AS DamagedItems, x.ItemRepairRequestNeeded, x.ItemRepairSubmitDate,
+           IFNULL(x.SmokeSource, '') AS SmokeSource, IFNULL(x.FireExtinguishedBy, '') AS FireExtinguishedBy,
+           x.WasFireExtUsed, IFNULL(x.fk_FireExtType, -1) AS fk_FireExtType, x.WasFireExtCorrectType,
+           x.WasFireExtReplaced, IFNULL(x.FireExtLocation, '') AS FireExtLocation, x.WasFirePreventable,
+           IFNULL(x.HowWasFirePreventable, '') AS HowWasFirePreventable, x.IsOnCampus, x.RequiresTreatment,
+           x.WereDeathsRelatedToFire, x.NoOfDeaths
+      FROM FireInfoReport x WHERE x.fk_Report = fk_Report;
 END$$
 
 CREATE PROCEDURE FireInfoReportUpdate(IN fk_User INT,
@@ -899,7 +926,19 @@ END$$
 
 CREATE PROCEDURE InjuryInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
 BEGIN
-    SELECT x.* FROM InjuryInfoReport x WHERE x.fk_Report = fk_Report;
+    -- Unset text reads as empty and an unset choice as -1 ("none"), as the pages load them.
+    SELECT x.fk_Report, IFNULL(x.fk_SurfaceType, -1) AS fk_SurfaceType,
+           IFNULL(x.SurfaceCondition, '') AS SurfaceCondition, IFNULL(x.ForeignMaterial, '') AS ForeignMaterial,
+           IFNULL(x.fk_Lighting, -1) AS fk_Lighting, IFNULL(x.fk_Weather, -1) AS fk_Weather, x.Temperature,
+           IFNULL(x.ContributingFactors, '') AS ContributingFactors,
+           IFNULL(x.fk_FirstAidOfficer, -1) AS fk_FirstAidOfficer,
+           IFNULL(x.fk_SceneOfficer, -1) AS fk_SceneOfficer, x.WasWellLit, x.WasOffenderInvolved,
+           IFNULL(x.fk_Offender, -1) AS fk_Offender, IFNULL(x.SurfaceDamage, '') AS SurfaceDamage,
+           IFNULL(x.LocationOfInjury, '') AS LocationOfInjury,
+           IFNULL(x.WellLitExplanation, '') AS WellLitExplanation, IFNULL(x.FirstAidGiven, '') AS FirstAidGiven,
+           IFNULL(x.SceneNotExaminedExplain, '') AS SceneNotExaminedExplain, x.OfficerDispatchedDate,
+           x.OfficerArrivedDate, IFNULL(x.OtherOfficers, '') AS OtherOfficers
+      FROM InjuryInfoReport x WHERE x.fk_Report = fk_Report;
 END$$
 
 CREATE PROCEDURE InjuryInfoReportUpdate(IN fk_User INT,
@@ -952,7 +991,15 @@ END$$
 
 CREATE PROCEDURE TheftInfoReportGet(IN fk_User INT, IN fk_Report CHAR(36))
 BEGIN
-    SELECT x.* FROM TheftInfoReport x WHERE x.fk_Report = fk_Report;
+    -- Unset text reads as empty and an unset choice as -1 ("none"), as the pages load them.
+    SELECT x.fk_Report, IFNULL(x.fk_ApprehendedBy, -1) AS fk_ApprehendedBy, x.TimeSubjectEnteredOffice,
+           x.TimeSubjectLeftOffice, x.MoneyOnPerson, IFNULL(x.fk_Subject, -1) AS fk_Subject,
+           IFNULL(x.PoliceCaseNumber, '') AS PoliceCaseNumber,
+           IFNULL(x.StolenItemDescription, '') AS StolenItemDescription, x.StolenItemValue,
+           IFNULL(x.LocationOfConcealment, '') AS LocationOfConcealment, x.TimeOfConcealment,
+           IFNULL(x.LocationOfApprehension, '') AS LocationOfApprehension, x.TimeOfApprehension,
+           IFNULL(x.LocationFirstObserved, '') AS LocationFirstObserved, x.TimeFirstObserved, x.IsRetailTheft
+      FROM TheftInfoReport x WHERE x.fk_Report = fk_Report;
 END$$
 
 CREATE PROCEDURE TheftInfoReportUpdate(IN fk_User INT,
