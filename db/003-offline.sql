@@ -842,7 +842,9 @@ BEGIN
            x.WasFireExtUsed, IFNULL(x.fk_FireExtType, -1) AS fk_FireExtType, x.WasFireExtCorrectType,
            x.WasFireExtReplaced, IFNULL(x.FireExtLocation, '') AS FireExtLocation, x.WasFirePreventable,
            IFNULL(x.HowWasFirePreventable, '') AS HowWasFirePreventable, x.IsOnCampus, x.RequiresTreatment,
-           x.WereDeathsRelatedToFire, x.NoOfDeaths
+           x.WereDeathsRelatedToFire, x.NoOfDeaths,
+           x.IsOnCampus AS IsOnCampusStudentHousing, x.RequiresTreatment AS NumbersRequiringTreatment,
+           x.WereDeathsRelatedToFire AS WereAnyDeaths, x.NoOfDeaths AS NumberOfDeaths
       FROM FireInfoReport x WHERE x.fk_Report = fk_Report;
 END$$
 
