@@ -376,7 +376,7 @@ END$$
 
 CREATE PROCEDURE Dispatch_V2_AreaBeatSectorList(IN fk_DispatcherGroup INT)
 BEGIN
-    SELECT a.pk_AreaBeatSector, a.AreaBeatSector, a.Abbreviation FROM AreaBeatSector a
+    SELECT a.pk_AreaBeatSector, a.AreaBeatSector, a.fk_Group, a.Abbreviation FROM AreaBeatSector a
         WHERE a.fk_Group = fk_DispatcherGroup ORDER BY a.AreaBeatSector;
 END$$
 
@@ -520,34 +520,52 @@ BEGIN
         ORDER BY c.CallDateTime DESC;
 END$$
 
--- The officers panel: every member of the groups with a dispatch role, with the dispatch state.
-CREATE PROCEDURE Dispatch_V2_Available_Officers(IN `Groups` VARCHAR(500))
-BEGIN
+-- A computed bit: SQL Server hands a bit to the program as a Boolean; the stand-in does so for a
+-- BOOLEAN (signed TINYINT) column, which a computed flag becomes through this function.
+CREATE FUNCTION AsBit(v INT) RETURNS BOOLEAN DETERMINISTIC
+    RETURN v <> 0$$
+
+-- Every member of the dispatch groups with the dispatch state, the area, the activity and the call
+-- (the officers panel, the officer menu).
+CREATE VIEW DispatchOfficerState AS
     SELECT u.pk_User AS fk_User, p.LastName, p.FirstName, u.`User` AS BadgeNumber, u.AKA,
-           NULL AS AreaBeatSector, gm.fk_Group, g.`Group`, NULL AS fk_Department, NULL AS Department,
+           a.AreaBeatSector, gm.fk_Group, g.`Group`, NULL AS fk_Department, NULL AS Department,
            du.fk_AreaBeatSector, du.Note, u.`User` AS UserID,
-           COALESCE(du.AvailableForDispatch, 1) AS AvailableForDispatch, COALESCE(du.IsOnDuty, 0) AS IsOnDuty,
-           du.fk_DispatchOfficerActivity, NULL AS Activity,
+           COALESCE(du.AvailableForDispatch, 1) AS AvailableForDispatch, AsBit(COALESCE(du.IsOnDuty, 0)) AS IsOnDuty,
+           du.fk_DispatchOfficerActivity, act.DispatchOfficerActivity AS Activity,
            (SELECT o.fk_DispatchCall FROM DispatchedOfficer o JOIN DispatchCall c ON c.pk_DispatchCall = o.fk_DispatchCall
              WHERE o.fk_User = u.pk_User AND o.IsActivelyDispatched = 1 AND c.IsCompleted = 0 AND c.IsDeleted = 0
              ORDER BY o.pk_DispatchedOfficer DESC LIMIT 1) AS fk_DispatchCall,
-           EXISTS (SELECT 1 FROM DispatchedOfficer o JOIN DispatchCall c ON c.pk_DispatchCall = o.fk_DispatchCall
-             WHERE o.fk_User = u.pk_User AND o.IsActivelyDispatched = 1 AND c.IsCompleted = 0 AND c.IsDeleted = 0) AS IsActivelyDispatched,
-           NULL AS SecurityCallType, NULL AS NotificationType, CAST(0 AS INT) AS AutoNotify
+           AsBit(EXISTS (SELECT 1 FROM DispatchedOfficer o JOIN DispatchCall c ON c.pk_DispatchCall = o.fk_DispatchCall
+             WHERE o.fk_User = u.pk_User AND o.IsActivelyDispatched = 1 AND c.IsCompleted = 0 AND c.IsDeleted = 0)) AS IsActivelyDispatched,
+           (SELECT t.SecurityCallType FROM DispatchedOfficer o JOIN DispatchCall c ON c.pk_DispatchCall = o.fk_DispatchCall
+             JOIN SecurityCallType t ON t.pk_SecurityCallType = COALESCE(c.fk_FinalCallType, c.fk_InitialCallType)
+             WHERE o.fk_User = u.pk_User AND o.IsActivelyDispatched = 1 AND c.IsCompleted = 0 AND c.IsDeleted = 0
+             ORDER BY o.pk_DispatchedOfficer DESC LIMIT 1) AS SecurityCallType,
+           mu.NotificationType, COALESCE(mu.AutoNotify, 0) AS AutoNotify
         FROM GroupMember gm
         JOIN `Group` g ON g.pk_Group = gm.fk_Group
         JOIN `User` u ON u.pk_User = gm.fk_Member AND u.IsInactive = 0
         LEFT JOIN Person p ON p.pk_Person = u.fk_Person
         LEFT JOIN DispatchUser du ON du.fk_User = u.pk_User AND du.fk_Group = gm.fk_Group
-        WHERE gm.IsGroup = 0 AND FIND_IN_SET(gm.fk_Group, `Groups`)
-        ORDER BY p.LastName, p.FirstName;
+        LEFT JOIN AreaBeatSector a ON a.pk_AreaBeatSector = du.fk_AreaBeatSector
+        LEFT JOIN DispatchOfficerActivity act ON act.pk_DispatchOfficerActivity = du.fk_DispatchOfficerActivity
+        LEFT JOIN DispatchMobileUser mu ON mu.fk_User = u.pk_User
+        WHERE gm.IsGroup = 0$$
+
+-- The officers panel: every member of the groups with the dispatch state.
+CREATE PROCEDURE Dispatch_V2_Available_Officers(IN `Groups` VARCHAR(500))
+BEGIN
+    SELECT s.* FROM DispatchOfficerState s WHERE FIND_IN_SET(s.fk_Group, `Groups`)
+        ORDER BY s.LastName, s.FirstName;
 END$$
 
 -- The open calls an officer is actively dispatched to, in the groups.
 CREATE PROCEDURE Dispatch_V2_OfficerCallList(IN OfficerID INT, IN `Groups` VARCHAR(500))
 BEGIN
-    SELECT o.pk_DispatchedOfficer, o.fk_DispatchCall, c.DispatchNumber, o.fk_Group
+    SELECT o.pk_DispatchedOfficer, c.pk_DispatchCall, o.fk_DispatchCall, c.DispatchNumber, o.fk_Group, g.`Group`
         FROM DispatchedOfficer o JOIN DispatchCall c ON c.pk_DispatchCall = o.fk_DispatchCall
+        JOIN `Group` g ON g.pk_Group = o.fk_Group
         WHERE o.fk_User = OfficerID AND o.IsActivelyDispatched = 1 AND c.IsCompleted = 0 AND c.IsDeleted = 0
           AND FIND_IN_SET(o.fk_Group, `Groups`);
 END$$

@@ -444,7 +444,7 @@ Public Class frmOfficers
                     dgvOfficers.DataSource = BindSource
                 End If
             End If
-            dgvOfficers.Columns("fk_user").Visible = False
+            dgvOfficers.Columns("fk_User").Visible = False
         End If
     End Sub
 

@@ -17,8 +17,8 @@
 '   before the call, for procedures that run SQL text handed to them (PREPARE ... EXECUTE).
 '   In a procedure body a bare name that is also a parameter means the parameter: qualify columns.
 ' - UNIQUEIDENTIFIER is CHAR(36) in MariaDB (or UUID); such columns come back as UNIQUEIDENTIFIER,
-'   so they hold GUIDs or NULL, never ''. BIT is BOOLEAN/TINYINT(1); other types map by their .NET
-'   type (see TdsType.ForColumn).
+'   so they hold GUIDs or NULL, never ''. BIT is BOOLEAN (a signed TINYINT) and comes back as bit, also
+'   a computed one (db's AsBit()); other types map by their .NET type (see TdsType.ForColumn). In SQL text, = 'True' / = 'False' become = 1 / = 0, as SQL Server takes them.
 ' - SQL text (batches, sp_executesql) runs with sql_mode MSSQL and NO_BACKSLASH_ESCAPES, so [names]
 '   and "names" work and 'C:\x' stays as written.
 '   @Name parameters of sp_executesql become MariaDB user variables set from the typed values.

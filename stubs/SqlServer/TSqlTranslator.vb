@@ -253,6 +253,10 @@ Public Class TSqlTranslator
                 _t.RemoveRange(i, 3)
                 Continue While
             End If
+            ' SQL Server takes the strings 'True' and 'False' given to a bit as 1 and 0.
+            If t.Kind = Kind.Str AndAlso At(i - 1).Is("=") AndAlso (t.Text.Equals("'True'", StringComparison.OrdinalIgnoreCase) OrElse t.Text.Equals("'False'", StringComparison.OrdinalIgnoreCase)) Then
+                t.Text = If(t.Text.Length = 6, "1", "0")
+            End If
             If t.Kind = Kind.Var Then
                 If t.Is("@@IDENTITY") Then t.Text = "LAST_INSERT_ID()"
                 If t.Is("@@ROWCOUNT") Then t.Text = "ROW_COUNT()"

@@ -329,8 +329,9 @@ Public Class TdsType
 
     ''' <summary>The TDS type for a result column of the given .NET type (as MySqlConnector reads it).</summary>
     Public Shared Function ForColumn(ByVal t As System.Type, ByVal dataTypeName As String, ByVal size As Integer, ByVal precision As Integer, ByVal scale As Integer) As TdsType
-        If t Is GetType(Boolean) Then Return Make(BitN, 1)
-        If t Is GetType(Byte) OrElse t Is GetType(SByte) Then Return Make(IntN, 1)
+        ' SQL Server's tinyint is unsigned, so a signed TINYINT can only be the db's BOOLEAN (a bit).
+        If t Is GetType(Boolean) OrElse t Is GetType(SByte) Then Return Make(BitN, 1)
+        If t Is GetType(Byte) Then Return Make(IntN, 1)
         If t Is GetType(Short) Then Return Make(IntN, 2)
         If t Is GetType(UShort) OrElse t Is GetType(Integer) Then Return Make(IntN, 4)
         If t Is GetType(UInteger) OrElse t Is GetType(Long) OrElse t Is GetType(ULong) Then Return Make(IntN, 8)

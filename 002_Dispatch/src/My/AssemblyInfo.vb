@@ -6,3 +6,5 @@ Imports System.Reflection
 <Assembly: AssemblyProduct("Dispatch")>
 <Assembly: AssemblyVersion("1.0.0.0")>
 <Assembly: AssemblyFileVersion("1.0.0.0")>
+' The tests drive the forms through their Friend controls.
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("Dispatch.Tests")>

@@ -1,0 +1,178 @@
+Imports Dispatch
+Imports System.Windows.Forms
+
+' Drives the dispatch program from its start (frmMain, its logon) through the officers panel, the
+' officer menu and the call window, against the database of scripts/start-db.sh; each test makes
+' its own officer or call.
+Public Class CallWindowTests
+
+#Region "Helpers"
+    Private Shared Sub Pump()
+        For i As Integer = 1 To 10
+            Application.DoEvents()
+        Next
+    End Sub
+
+    ''' <summary>Runs act on the first open form of type T as soon as it shows (a modal dialog).</summary>
+    Private Shared Sub When_Shown(Of T As Form)(ByVal act As Action(Of T))
+        Dim timer As New Timer With {.Interval = 50}
+        Dim started As Date = Now
+        AddHandler timer.Tick, Sub()
+                                   Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                   If f Is Nothing OrElse Not f.Visible Then
+                                       If (Now - started).TotalSeconds > 20 Then timer.Stop()
+                                       Return
+                                   End If
+                                   timer.Stop()
+                                   act(f)
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>The main window, started as the program starts it: its logon is answered as a dispatcher would.</summary>
+    Private Shared Function Start_Main() As frmMain
+        When_Shown(Of frmLogon)(Sub(logon)
+                                    logon.tbUserName.Text = "dispatcher"
+                                    logon.tbPassword.Text = "dispatch"
+                                    logon.btnOK.PerformClick()
+                                    logon.clbGroups.SetItemChecked(0, True)
+                                    logon.btnOK.PerformClick()
+                                End Sub)
+        Dim dog As New Timer With {.Interval = 4000}
+        AddHandler dog.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                     If TypeOf f Is frmMain OrElse Not f.TopLevel Then Continue For
+                                     Dim texts As String = f.GetType.Name & ": " & f.Text
+                                     For Each c As Control In f.Controls
+                                         texts &= " | " & c.Text
+                                     Next
+                                     Console.WriteLine("DOG " & texts)
+                                     f.Close()
+                                 Next
+                             End Sub
+        dog.Start()
+        GlobalSettings.Issued_In_Error.Clear()   ' kept by an earlier main window of this process
+        Dim main As New frmMain
+        main.Show()
+        Pump()
+        Assert.NotNull(main.childOfficers)
+        Return main
+    End Function
+
+    Private Shared Sub Raise(ByVal target As Object, ByVal method As String, ByVal args As EventArgs)
+        target.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {args})
+        Pump()
+    End Sub
+
+    Private Shared Function Sql(ByVal text As String) As DataTable
+        Dim al As New ArrayList
+        al.Add(New Object() {"@strSQL", SqlDbType.Text, Integer.MaxValue, text})
+        Return Data_Fetcher.Get_Data("Dispatch_V2_Master_SQL_Engine_Select", al)
+    End Function
+
+    ''' <summary>A new officer of Campus Security (200), on or off duty; returns the user key.</summary>
+    Private Shared Function New_Officer(ByVal onDuty As Boolean) As Integer
+        Dim name As String = "t" & Guid.NewGuid.ToString("N").Substring(0, 10)
+        Sql("INSERT INTO [User] ([User], AKA) VALUES ('" & name & "', 'Unit " & name & "')")
+        Dim id As Integer = CInt(Sql("SELECT pk_User FROM [User] WHERE [User] = '" & name & "'").Rows(0)(0))
+        Sql("INSERT INTO GroupMember (fk_Group, fk_Member, IsGroup) VALUES (200, " & id & ", 0)")
+        Sql("INSERT INTO DispatchUser (fk_User, fk_Group, IsOnDuty, AvailableForDispatch) VALUES (" & id & ", 200, " & If(onDuty, 1, 0) & ", 1)")
+        Return id
+    End Function
+
+    ''' <summary>Selects the officer's row in the officers panel and returns its index.</summary>
+    Private Shared Function Select_Officer(ByVal main As frmMain, ByVal officer As Integer) As Integer
+        main.Force_Master_Lists_Refresh()
+        main.childOfficers.ckShowNotOnDuty.Checked = True
+        Pump()
+        Dim grid As DataGridView = main.childOfficers.dgvOfficers
+        For Each row As DataGridViewRow In grid.Rows
+            If CInt(row.Cells("fk_User").Value) = officer Then
+                grid.ClearSelection()
+                row.Selected = True
+                Return row.Index
+            End If
+        Next
+        Throw New Xunit.Sdk.XunitException("officer " & officer & " is not in the officers panel")
+    End Function
+#End Region
+
+    <Fact>
+    Public Sub An_Officer_Is_Dispatched_And_His_Times_Are_Recorded()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim officer As Integer = New_Officer(True)
+            main.ToolStripButton_New.PerformClick()
+            main.childCall.tbLocation2.Text = "Dispatch Hall " & officer
+            main.ToolStripButton_Save.PerformClick()
+            Dim callId As Integer = GlobalSettings.Active_Call_ID
+            Assert.True(callId > 0)
+
+            ' A double click on the on-duty officer dispatches him to the open call, which goes Active.
+            Dim index As Integer = Select_Officer(main, officer)
+            Raise(main.childOfficers.dgvOfficers, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, index))
+            Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM DispatchedOfficer WHERE IsActivelyDispatched = 1 AND fk_User = " & officer & " AND fk_DispatchCall = " & callId).Rows(0)(0)))
+            Assert.Contains(CType(main.childActiveSecurityCalls.Controls(0), DataGridView).Rows.Cast(Of DataGridViewRow)(), Function(r) CInt(r.Cells("pk_DispatchCall").Value) = callId)
+            Assert.Equal(1, main.childCall.Dispatched_Officers.dgvDispatchedOfficers.RowCount)
+
+            ' The officer menu holds a line of times for the call: en route, arrived, cleared.
+            Dim menu As New frmContextMenu With {.Officer = New clsOfficer}
+            menu.Officer.Load_Officer(officer, 200)
+            Assert.True(menu.Officer.Is_On_Duty)
+            Assert.Equal(callId, menu.Officer.Officer_Active_Call)
+            menu.Show()
+            Pump()
+            Dim line As ctlCallMenu = menu.Controls.OfType(Of ctlCallMenu)().Single()
+            Raise(line.lblEnRoute, "OnClick", EventArgs.Empty)
+            Raise(line.lblArrived, "OnClick", EventArgs.Empty)
+            Dim times As DataRow = Sql("SELECT * FROM DispatchedOfficer WHERE fk_User = " & officer).Rows(0)
+            Assert.False(IsDBNull(times("EnRouteTime")))
+            Assert.False(IsDBNull(times("ArrivalTime")))
+            Assert.True(IsDBNull(times("CompletedTime")))
+            Raise(line.lblCompleted, "OnClick", EventArgs.Empty)
+            menu.Close()
+            times = Sql("SELECT * FROM DispatchedOfficer WHERE fk_User = " & officer).Rows(0)
+            Assert.False(IsDBNull(times("CompletedTime")))
+            Assert.Equal(False, times("IsActivelyDispatched"))
+        Finally
+            main.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub The_Officer_Menu_Puts_An_Officer_Off_And_On_Duty_And_Sets_His_Area()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim officer As Integer = New_Officer(True)
+            Sql("INSERT INTO DispatchShift (fk_Officer, fk_Group, StartShift) VALUES (" & officer & ", 200, NOW())")
+            For Each expected As Boolean In {False, True}
+                Dim index As Integer = Select_Officer(main, officer)
+                When_Shown(Of frmContextMenu)(Sub(m) m.btnDuty.PerformClick())
+                Raise(main.childOfficers.dgvOfficers, "OnCellMouseClick", New DataGridViewCellMouseEventArgs(1, index, 1, 1, New MouseEventArgs(MouseButtons.Right, 1, 1, 1, 0)))
+                Assert.Equal(expected, Sql("SELECT IsOnDuty FROM DispatchUser WHERE fk_User = " & officer).Rows(0)(0))
+            Next
+            ' Off duty closed the shift, on duty opened a new one.
+            Dim shifts As DataTable = Sql("SELECT EndShift FROM DispatchShift WHERE fk_Officer = " & officer & " ORDER BY pk_DispatchShift")
+            Assert.Equal(2, shifts.Rows.Count)
+            Assert.False(IsDBNull(shifts.Rows(0)(0)))
+            Assert.True(IsDBNull(shifts.Rows(1)(0)))
+
+            ' Area: the menu's Area button opens the officer's area window.
+            Dim area As Integer = CInt(Sql("SELECT pk_AreaBeatSector FROM AreaBeatSector WHERE AreaBeatSector = 'SOUTH CAMPUS'").Rows(0)(0))
+            Dim row As Integer = Select_Officer(main, officer)
+            When_Shown(Of frmContextMenu)(Sub(m)
+                                              When_Shown(Of frmOfficerArea)(Sub(a)
+                                                                                a.cbAreas.SelectedValue = area
+                                                                                a.btnOk.PerformClick()
+                                                                            End Sub)
+                                              m.btnArea.PerformClick()
+                                          End Sub)
+            Raise(main.childOfficers.dgvOfficers, "OnCellMouseClick", New DataGridViewCellMouseEventArgs(1, row, 1, 1, New MouseEventArgs(MouseButtons.Right, 1, 1, 1, 0)))
+            Select_Officer(main, officer)
+            Assert.Equal("SOUTH CAMPUS", main.childOfficers.dgvOfficers.SelectedRows(0).Cells("AreaBeatSector").Value)
+        Finally
+            main.Close()
+        End Try
+    End Sub
+
+End Class
