@@ -114,8 +114,8 @@ Public Class CleryInvestigationTests
         Dim outside As String = MakeCleryReport("Robbery", New Date(2021, 6, 10))
         Dim b As New Browser
         b.Logon()
-        b.Get("CleryReviewSearch.aspx")
-        Dim page As String = b.Post("CleryReviewSearch.aspx", "ctl00$ContentMain$cbClery", "on",
+        b.Get("Modules/Clery/CleryReviewSearch.aspx")
+        Dim page As String = b.Post("Modules/Clery/CleryReviewSearch.aspx", "ctl00$ContentMain$cbClery", "on",
                                     "ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_start", "3/1/2021",
                                     "ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_end", "3/31/2021",
                                     "ctl00$ContentMain$btnSearch", "Search")
@@ -139,9 +139,9 @@ Public Class CleryInvestigationTests
         Dim notes As String = "Interviewed witness " & Guid.NewGuid().ToString("N").Substring(0, 6)
         Dim b As New Browser
         b.Logon()
-        b.Get("Investigation.aspx?InvestigationID=")
+        b.Get("Modules/Investigation/Investigation.aspx?InvestigationID=")
         Dim id As String = Regex.Match(b.LastUrl.Query, "InvestigationID=(\d+)").Groups(1).Value
-        Dim url As String = "Investigation.aspx?InvestigationID=" & id
+        Dim url As String = "Modules/Investigation/Investigation.aspx?InvestigationID=" & id
         Assert.Contains(">admin (Lead)<", b.LastPage)
 
         Dim page As String = b.Post(url, "lbAvailInvestigators", "201", "RblLead", "1", "BtnToInvestigation", "Add")
@@ -173,17 +173,17 @@ Public Class CleryInvestigationTests
         Dim reference As String = MakeCleryReport("Theft", New Date(2024, 4, 30))
         Dim b As New Browser
         b.Logon()
-        b.Get("Investigation.aspx?InvestigationID=")
-        Dim url As String = "Investigation.aspx" & b.LastUrl.Query
+        b.Get("Modules/Investigation/Investigation.aspx?InvestigationID=")
+        Dim url As String = "Modules/Investigation/Investigation.aspx" & b.LastUrl.Query
         b.Post(url, "lbAvailInvestigators", "202", "RblLead", "0", "BtnToInvestigation", "Add")
         b.Post(url, "dtEST$DateTextBox", "5/2/2024", "tmEST$TimeBox", "13:00", "dtEET$DateTextBox", "5/2/2024", "tmEET$TimeBox", "13:45",
                "ddEvent$Item", "2", "txtNotes$Textbox1", "Watched lot", "btnOkEvents", "Ok")
 
-        b.Get("InvestigationReports.aspx?groupid=200")
+        b.Get("Modules/Investigation/InvestigationReports.aspx?groupid=200")
         Assert.Contains(">officer2</option>", b.LastPage)
         For Each choice As String In New String() {"open", "type", "officer"}
-            b.Get("InvestigationReports.aspx?groupid=0")
-            Dim page As String = b.Post("InvestigationReports.aspx?groupid=0", "ctl00$ContentMain$rdbtnReports", choice,
+            b.Get("Modules/Investigation/InvestigationReports.aspx?groupid=0")
+            Dim page As String = b.Post("Modules/Investigation/InvestigationReports.aspx?groupid=0", "ctl00$ContentMain$rdbtnReports", choice,
                                         "ctl00$ContentMain$ddOfficer$Item", "202", "ctl00$ContentMain$btnGetReport", "Get Report")
             Dim m As Match = Regex.Match(page, "ViewReport\.aspx\?([^']*)'")
             Assert.True(m.Success, choice)
