@@ -1,0 +1,254 @@
+Imports System.Windows.Forms
+Imports Dispatch
+
+' Drives the call search window (ctlCallSearch) and the jobs reached from it and from the main
+' window's Reports, Settings and menu items, through their own handlers, against the database of
+' scripts/start-db.sh (the seeded dispatcher and calls of db/002-dispatch.sql).
+Public Class CallSearchTests
+    Implements IDisposable
+
+    ' The group lists Log_On loads are the program's shared state: they go again after each test.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Group_Generic_Call_Data.Group_Generic_Call_DataSet.Tables.Clear()
+        GlobalSettings.Issued_In_Error.Clear()
+    End Sub
+
+    Private Shared Sub Log_On()
+        Dim logon As New frmLogon
+        Assert.True(logon.Logon("dispatcher", "dispatch"))
+        Assert.True(logon.Select_Groups({0}))
+        GlobalSettings.Get_Location_Master()
+        Group_Generic_Call_Data.Group_Generic_Call_DataSet.Tables.Clear()
+        GlobalSettings.Issued_In_Error.Clear()
+        Group_Generic_Call_Data.Load_Data()
+        ' The stock themes next to the runner, where the program looks for them (as DispatchTests).
+        Dim themes As String = IO.Path.Combine(Application.StartupPath, "Settings", "Themes")
+        IO.Directory.CreateDirectory(themes)
+        For Each file As String In IO.Directory.GetFiles(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(UserSettings).Assembly.Location), "Settings", "Themes"))
+            IO.File.Copy(file, IO.Path.Combine(themes, IO.Path.GetFileName(file)), True)
+        Next
+        UserSettings.Initilize_Theme("Default")
+    End Sub
+
+    Private Shared Sub Pump()
+        For i As Integer = 1 To 20
+            Application.DoEvents()
+        Next
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+        Return CType(parent.Controls.Find(name, True)(0), T)
+    End Function
+
+    ' A menu item or tool bar button of the main window (its Friend fields).
+    Private Shared Function Item(Of T)(ByVal main As frmMain, ByVal name As String) As T
+        Return CType(GetType(frmMain).GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public).GetValue(main), T)
+    End Function
+
+    ' The search as the main window shows it: in a window of its own.
+    Private Shared Function Open_Search() As ctlCallSearch
+        Dim search As New ctlCallSearch With {.Dock = DockStyle.Fill}
+        Dim host As New Form
+        host.Controls.Add(search)
+        host.Show()
+        Pump()
+        Return search
+    End Function
+
+    Private Shared Function Numbers(ByVal search As ctlCallSearch) As List(Of String)
+        Dim grid As DataGridView = Find(Of DataGridView)(search, "dgvCallSearch")
+        Return CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("DispatchNumber").ToString).ToList
+    End Function
+
+    ' The next dialog of type TForm that opens is handled by handle (as the dispatcher would).
+    Public Shared Sub Answer(Of TForm As Form)(ByVal handle As Action(Of TForm))
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If TypeOf f Is TForm AndAlso f.Visible Then
+                                           timer.Stop()
+                                           handle(CType(f, TForm))
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ' The text an open window of type TForm shows (its report viewer's text); the window is closed.
+    Public Shared Function Window_Text(Of TForm As Form)() As String
+        Pump()
+        Dim window As Form = Application.OpenForms.Cast(Of Form).Last(Function(f) TypeOf f Is TForm)
+        Dim texts As New System.Text.StringBuilder
+        Dim pending As New Stack(Of Control)({window})
+        While pending.Count > 0
+            Dim c As Control = pending.Pop()
+            texts.AppendLine(c.Text)
+            For Each child As Control In c.Controls
+                pending.Push(child)
+            Next
+        End While
+        window.Close()
+        Return texts.ToString
+    End Function
+
+    ' Answers the next file dialog (Mono's "Save As" window) with this file name.
+    Private Shared Sub Save_As(ByVal path As String)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.Visible AndAlso f.Text = "Save As" Then
+                                           timer.Stop()
+                                           Dim controls As List(Of Control) = f.Controls.Cast(Of Control).ToList
+                                           controls.OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".csv")).Text = path
+                                           controls.OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+    End Sub
+
+    <Fact>
+    Public Sub Search_By_Number_Dates_And_Officer_And_Open_A_Call()
+        Log_On()
+        Dim old As New Security_Call With {.Group_ID = 200, .Location = "Old Hall", .Priority = 3, .Creation_Time = New Date(2020, 3, 4, 10, 0, 0)}
+        old.Save_Call()
+        Dim search As ctlCallSearch = Open_Search()
+        Dim btnSearch As Button = Find(Of Button)(search, "btnSearch")
+
+        Find(Of CheckBox)(search, "cbDispatchNumber").Checked = True
+        Find(Of TextBox)(search, "tbDispatchNumber").Text = "26-00002"
+        btnSearch.PerformClick()
+        Assert.Equal({"26-00002"}, Numbers(search))
+
+        Find(Of Button)(search, "btnNewSearch").PerformClick()
+        Find(Of CheckBox)(search, "chkUseStartDate").Checked = True
+        Find(Of CheckBox)(search, "chkUseEndDate").Checked = True
+        Find(Of DateTimePicker)(search, "dtpStartDate").Value = New Date(2020, 3, 4)
+        Find(Of DateTimePicker)(search, "dtpEndDate").Value = New Date(2020, 3, 4)
+        btnSearch.PerformClick()
+        Assert.Contains(old.Dispatch_Number, Numbers(search))
+        Assert.DoesNotContain("26-00002", Numbers(search))
+
+        Find(Of Button)(search, "btnNewSearch").PerformClick()
+        Find(Of RadioButton)(search, "rbOfficer_Specific").Checked = True
+        Find(Of ComboBox)(search, "cbOfficer_List").SelectedValue = 202
+        btnSearch.PerformClick()
+        Assert.Contains("26-00003", Numbers(search))
+        Assert.DoesNotContain("26-00001", Numbers(search))
+
+        ' Opening the found (completed) call shows it in the main window's call pane.
+        Dim main As New frmMain
+        GroupSettings.Master_Form = main
+        Dim grid As DataGridView = Find(Of DataGridView)(search, "dgvCallSearch")
+        grid.Rows(Numbers(search).IndexOf("26-00003")).Selected = True
+        Find(Of Button)(search, "btnOpen").PerformClick()
+        Assert.Equal(202, GlobalSettings.Active_Call_ID)
+        Assert.True(GlobalSettings.Completed_Call)
+        Assert.NotNull(main.childCall)
+        Assert.Equal("26-00003", main.childCall.ActiveCall.Dispatch_Number)
+        main.Close_Current_Call()
+        search.FindForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Export_Writes_The_Results_To_Csv()
+        Log_On()
+        Dim search As ctlCallSearch = Open_Search()
+        Find(Of CheckBox)(search, "cbDispatchNumber").Checked = True
+        Find(Of TextBox)(search, "tbDispatchNumber").Text = "26-00001"
+        Find(Of Button)(search, "btnSearch").PerformClick()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "export" & Guid.NewGuid.ToString("N") & ".csv")
+        Answer(Of frmExportSelection)(Sub(f)
+                                          Find(Of CheckBox)(f, "cbCSV").Checked = True
+                                          Save_As(path)
+                                          Find(Of Button)(f, "btnOK").PerformClick()
+                                      End Sub)
+        Find(Of Button)(search, "btnExport").PerformClick()
+        Dim calls() As String = IO.File.ReadAllLines(path.Replace(".csv", "_Calls.csv"))
+        Assert.Equal(2, calls.Length)
+        Assert.StartsWith("200,Library,North entrance,officer1,dispatcher,,Alarm,", calls(1))
+        Assert.Contains(",26-00001,Alarm sounding,1 - High,1,", calls(1))
+        Assert.Contains("200,OFFICER1,Unit 1,Oscar,Officer,", IO.File.ReadAllText(path.Replace(".csv", "_Officers.csv")))
+        search.FindForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub A_Saved_Search_Opens_Again_And_Is_Deleted()
+        Log_On()
+        Dim search As ctlCallSearch = Open_Search()
+        Find(Of CheckBox)(search, "cbDispatchNumber").Checked = True
+        Find(Of TextBox)(search, "tbDispatchNumber").Text = "26-00002"
+        Find(Of Button)(search, "btnSearch").PerformClick()
+        ' Print Report asks the report's properties, then offers to keep the search under a name.
+        Dim name As String = "NUMBER " & Guid.NewGuid.ToString("N")
+        Answer(Of frmReportProperties)(Sub(f) Find(Of Button)(f, "btnOK").PerformClick())
+        Answer(Of frmSaveSearch)(Sub(f)
+                                     Find(Of TextBox)(f, "tbTitle").Text = name
+                                     Find(Of Button)(f, "btnSave").PerformClick()
+                                 End Sub)
+        Find(Of Button)(search, "btnPrintReport").PerformClick()
+        Assert.Contains("Total Calls", Window_Text(Of frmSummaryDataReportWindow)())
+
+        Find(Of Button)(search, "btnNewSearch").PerformClick()
+        Assert.False(Find(Of CheckBox)(search, "cbDispatchNumber").Checked)
+        Dim pick As Action(Of frmSavedSearches, String) = Sub(f, button)
+                                                              Dim grid As DataGridView = Find(Of DataGridView)(f, "dgvSavedSearches")
+                                                              grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("Name").Value.ToString = name).Selected = True
+                                                              Find(Of Button)(f, button).PerformClick()
+                                                          End Sub
+        Answer(Of frmSavedSearches)(Sub(f) pick(f, "btnLoad"))
+        Find(Of Button)(search, "btnSaved").PerformClick()
+        Assert.True(Find(Of CheckBox)(search, "cbDispatchNumber").Checked)
+        Assert.Equal({"26-00002"}, Numbers(search))
+
+        Dim left As Integer = -1
+        Answer(Of frmSavedSearches)(Sub(f)
+                                        pick(f, "btnDelete")
+                                        left = Find(Of DataGridView)(f, "dgvSavedSearches").Rows.Cast(Of DataGridViewRow).Count(Function(r) r.Cells("Name").Value.ToString = name)
+                                        Find(Of Button)(f, "btnCancel").PerformClick()
+                                    End Sub)
+        Find(Of Button)(search, "btnSaved").PerformClick()
+        Assert.Equal(0, left)
+        search.FindForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Reports_24_Hours_Average_And_Location()
+        Log_On()
+        Dim recent As New Security_Call With {.Group_ID = 200, .Location = "Report Hall " & Guid.NewGuid.ToString("N"), .Priority = 2}
+        recent.Save_Call()
+        ' The main window's Reports: the 24-hour report is the summary of the last day's calls.
+        Dim main As New frmMain
+        GroupSettings.Master_Form = main
+        Answer(Of frmReportSelect)(Sub(f) Find(Of Button)(f, "btnOK").PerformClick())
+        Item(Of ToolStripItem)(main, "ToolStripButton_Reports").PerformClick()
+        Dim summary As String = Window_Text(Of frmSummaryDataReportWindow)()
+        Assert.Contains("Location: " & recent.Location, summary)
+        Assert.DoesNotContain("Old Hall", summary)
+
+        ' The call average report of call 26-00001: officer 1 was dispatched 5 minutes after the call.
+        Dim search As ctlCallSearch = Open_Search()
+        Find(Of CheckBox)(search, "cbDispatchNumber").Checked = True
+        Find(Of TextBox)(search, "tbDispatchNumber").Text = "26-00001"
+        Find(Of Button)(search, "btnSearch").PerformClick()
+        Find(Of Button)(search, "btnCallAverageReport").PerformClick()
+        Dim average As String = Window_Text(Of Form)()
+        Assert.Matches("200 \| Alarm \| Library \| [^|]* \| 5\.0 \|", average)
+
+        ' A search of chosen locations also prints the location report.
+        Find(Of RadioButton)(search, "rbLocation_Specific").Checked = True
+        CType(Find(Of ctlTree)(search, "ctlLocation_Tree").Controls(0), TreeView).Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Library").Checked = True
+        Find(Of CheckBox)(search, "cbDispatchNumber").Checked = False
+        Find(Of Button)(search, "btnSearch").PerformClick()
+        Assert.Contains("26-00001", Numbers(search))
+        Assert.DoesNotContain("26-00002", Numbers(search))
+        search.Print_Report(True)
+        Assert.Contains("Campus - Science Hall", Window_Text(Of frmLocationReportWindow)())
+        Assert.Contains("Location: Library", Window_Text(Of frmSummaryDataReportWindow)())
+        search.FindForm.Close()
+        main.Dispose()
+    End Sub
+
+End Class

@@ -1,0 +1,211 @@
+Imports System.Net
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' Drives the running site (scripts/start-site.sh; SITE_URL, default http://127.0.0.1:8080/) as a
+''' browser posts: the Clery statistics and review search, investigations, emergency responses and
+''' the module menus. Logged on as admin / admin; the Clery data is made here through the SQL login.
+''' </summary>
+Public Class CleryInvestigationTests
+
+    Private Shared ReadOnly SiteUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
+    Private Const SqlLogin As String = "Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026"
+
+    ''' <summary>A browser session: keeps the cookies and the last page, whose form the next post sends.</summary>
+    Friend Class Browser
+        Inherits WebClient
+        Private ReadOnly _cookies As New CookieContainer
+        Public LastUrl As Uri
+        Public LastPage As String
+
+        Protected Overrides Function GetWebRequest(ByVal address As Uri) As WebRequest
+            Dim request As HttpWebRequest = CType(MyBase.GetWebRequest(address), HttpWebRequest)
+            request.CookieContainer = _cookies
+            request.Timeout = 60000
+            Return request
+        End Function
+
+        Protected Overrides Function GetWebResponse(ByVal request As WebRequest) As WebResponse
+            Dim response As WebResponse = MyBase.GetWebResponse(request)
+            LastUrl = response.ResponseUri
+            Return response
+        End Function
+
+        Public Function [Get](ByVal page As String) As String
+            LastPage = DownloadString(SiteUrl & page)
+            Return LastPage
+        End Function
+
+        ''' <summary>Posts the last page's form back with its hidden fields, the given fields and the
+        ''' button (a field name ending in $...) that was pressed.</summary>
+        Public Function Post(ByVal page As String, ByVal ParamArray fields() As String) As String
+            Dim values As New Specialized.NameValueCollection
+            For Each m As Match In Regex.Matches(LastPage, "<input [^>]*type=""hidden""[^>]*>")
+                Dim name As Match = Regex.Match(m.Value, " name=""([^""]*)""")
+                Dim value As Match = Regex.Match(m.Value, " value=""([^""]*)""")
+                If name.Success Then values(name.Groups(1).Value) = If(value.Success, WebUtility.HtmlDecode(value.Groups(1).Value), "")
+            Next
+            For i As Integer = 0 To fields.Length - 2 Step 2
+                values(fields(i)) = fields(i + 1)
+            Next
+            Headers(HttpRequestHeader.ContentType) = "application/x-www-form-urlencoded"
+            LastPage = Encoding.UTF8.GetString(UploadValues(SiteUrl & page, values))
+            Return LastPage
+        End Function
+
+        Public Sub Logon()
+            [Get]("logon.aspx")
+            Post("logon.aspx", "tbUserName", "admin", "tbPassword", "admin",
+                 "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        End Sub
+    End Class
+
+    Friend Shared Function Sql(ByVal text As String, ByVal ParamArray args() As Object) As Object
+        Using conn As New SqlClient.SqlConnection(SqlLogin)
+            Dim cmd As New SqlClient.SqlCommand(text, conn)
+            For i As Integer = 0 To args.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, args(i))
+            Next
+            conn.Open()
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    ''' <summary>A completed case report of Administration (admin holds its Clery role) in the Library with a Clery incident: one
+    ''' crime (race related, on campus) and one offender arrested for liquor and referred for drugs.</summary>
+    Private Shared Function MakeCleryReport(ByVal crime As String, ByVal reported As Date) As String
+        Dim id As String = Guid.NewGuid().ToString()
+        Dim reference As String = "CL-" & id.Substring(0, 8)
+        Sql("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, fk_ReportStatus, RecordDate) VALUES (@p0, 1, 103, 1, @p1, 110, @p2)", id, reference, reported)
+        Sql("INSERT INTO CaseReport (fk_Report, DateReported, fk_Location, IsCleryReportable) VALUES (@p0, @p1, 201, 1)", id, reported)
+        Sql("INSERT INTO CleryIncident (fk_Report, IsRaceRelated, LocationCode) VALUES (@p0, 1, 1)", id)
+        Dim incident As Object = Sql("SELECT pk_CleryIncident FROM CleryIncident WHERE fk_Report = @p0", id)
+        Sql("INSERT INTO ReportClery (fk_Report, fk_CleryIncident) VALUES (@p0, @p1)", id, incident)
+        Sql("INSERT INTO CleryIncidentCrime (fk_CleryIncident, CrimeCode, CrimeDesc) VALUES (@p0, 1, @p1)", incident, crime)
+        Sql("INSERT INTO CleryIncidentOffender (fk_CleryIncident, IsAlchArrest, IsDrugRefer) VALUES (@p0, 1, 1)", incident)
+        Return reference
+    End Function
+
+    <Fact>
+    Public Sub CleryStatsCountsTheYearsIncidentsAndValidationListsThem()
+        Dim crime As String = "Burglary " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim reference As String = MakeCleryReport(crime, New Date(2023, 5, 2))
+        Dim b As New Browser
+        b.Logon()
+        b.Get("CleryStats.aspx")
+        Dim page As String = b.Post("CleryStats.aspx", "ctl00$ContentMain$tb_EndYear$Textbox1", "2024",
+                                    "ctl00$ContentMain$dd_OnCampus$Item", "200", "ctl00$ContentMain$btnPrint", "Print")
+        ' On campus: 2022, 2023, 2024 -> 0, 1, 0; the Library is not in the other (unchosen) groups' location type.
+        Assert.Matches(crime & "</span>\s*<span>0</span>\s*<span>1</span>\s*<span>0</span>", page)
+        Assert.Matches("Arrests: Liquor Law Violations</span>\s*<span>\d+</span>\s*<span>[1-9]\d*</span>", page)
+        Assert.Contains("Hate Crime : Race", page)
+
+        b.Get("CleryStats.aspx")
+        page = b.Post("CleryStats.aspx", "ctl00$ContentMain$tb_EndYear$Textbox1", "2024",
+                      "ctl00$ContentMain$dd_OnCampus$Item", "200", "ctl00$ContentMain$btnValidate", "Validate")
+        Assert.Matches(reference & "</span>\s*<span>5/2/2023</span>\s*<span>admin</span>\s*<span>2023</span>\s*<span>" & crime, page)
+        Assert.Matches(reference & "</span>\s*<span>5/2/2023</span>\s*<span>admin</span>\s*<span>Arrest</span>", page)
+        Assert.Matches("Race</span>\s*<span>" & reference, page)
+    End Sub
+
+    <Fact>
+    Public Sub CleryReviewSearchCountsArrestsAndReferralsInItsDates()
+        Dim inside As String = MakeCleryReport("Robbery", New Date(2021, 3, 10))
+        Dim outside As String = MakeCleryReport("Robbery", New Date(2021, 6, 10))
+        Dim b As New Browser
+        b.Logon()
+        b.Get("Modules/Clery/CleryReviewSearch.aspx")
+        Dim page As String = b.Post("Modules/Clery/CleryReviewSearch.aspx", "ctl00$ContentMain$cbClery", "on",
+                                    "ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_start", "3/1/2021",
+                                    "ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_end", "3/31/2021",
+                                    "ctl00$ContentMain$btnSearch", "Search")
+        Assert.Contains(inside, page)
+        Assert.DoesNotContain(outside, page)
+        Assert.Matches(inside & "</a></td><td>[^<]*</td><td>[^<]*</td><td>[^<]*</td><td>[^<]*</td><td>On Campus</td><td>[^<]*</td><td>0</td><td>1</td><td>0</td><td>1</td><td>0</td><td>0</td>", page)
+        Assert.Contains("CaseReportMain.aspx?reportid=", page)
+        Assert.DoesNotMatch("lblTotalAlchArrest"">0<", page)
+    End Sub
+
+    ''' <summary>The link of a grid row's LinkButton: the target its __doPostBack names.</summary>
+    Private Shared Function PostBackTarget(ByVal page As String, ByVal controlId As String) As String
+        Dim m As Match = Regex.Match(page, "__doPostBack\((?:'|&#39;)([^'&]*" & controlId & ")(?:'|&#39;)")
+        Assert.True(m.Success, controlId & " not found")
+        Return m.Groups(1).Value
+    End Function
+
+    <Fact>
+    Public Sub InvestigationTakesAnInvestigatorAnEventAndACaseAndPrintsTheEvent()
+        Dim reference As String = MakeCleryReport("Theft", New Date(2024, 4, 30))
+        Dim notes As String = "Interviewed witness " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim b As New Browser
+        b.Logon()
+        b.Get("Modules/Investigation/Investigation.aspx?InvestigationID=")
+        Dim id As String = Regex.Match(b.LastUrl.Query, "InvestigationID=(\d+)").Groups(1).Value
+        Dim url As String = "Modules/Investigation/Investigation.aspx?InvestigationID=" & id
+        Assert.Contains(">admin (Lead)<", b.LastPage)
+
+        Dim page As String = b.Post(url, "lbAvailInvestigators", "201", "RblLead", "1", "BtnToInvestigation", "Add")
+        Assert.Contains(">officer1 (Lead)<", page)
+        Assert.Contains(">admin<", page)
+
+        b.Post(url, "btnAddEvents", "Add Events")
+        page = b.Post(url, "dtEST$DateTextBox", "5/1/2024", "tmEST$TimeBox", "09:00", "dtEET$DateTextBox", "5/1/2024", "tmEET$TimeBox", "10:30",
+                      "ddEvent$Item", "1", "txtNotes$Textbox1", notes, "btnOkEvents", "Ok")
+        Assert.Matches("<td>Interview</td>.*<td>90</td><td>admin</td><td>" & notes & "</td>", page)
+        Assert.Contains("1 h 30 min", page)
+
+        page = b.Post(url, "tbSearchReport$Textbox1", reference, "btnSearch", "Search")
+        page = b.Post(url, "__EVENTTARGET", PostBackTarget(page, "lnkAddCase"))
+        Assert.Contains("The report was added to the investigation.", page)
+        Assert.Matches(">" & reference & "</a>", page)
+
+        page = b.Post(url, "btnPrintEvent", "Print Event")
+        Dim printUrl As String = Regex.Match(page, "ViewReport\.aspx\?rpt=InvestigationEvents&investigationid=" & id).Value
+        Assert.NotEqual("", printUrl)
+        Dim pdf As String = b.Get(printUrl)
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains(notes, pdf)
+        Assert.Equal(CLng(1), CLng(Sql("SELECT COUNT(*) FROM InvestigationReport WHERE fk_Investigation = @p0", CInt(id))))
+    End Sub
+
+    <Fact>
+    Public Sub InvestigationReportsRunTheThreeReports()
+        Dim reference As String = MakeCleryReport("Theft", New Date(2024, 4, 30))
+        Dim b As New Browser
+        b.Logon()
+        b.Get("Modules/Investigation/Investigation.aspx?InvestigationID=")
+        Dim url As String = "Modules/Investigation/Investigation.aspx" & b.LastUrl.Query
+        b.Post(url, "lbAvailInvestigators", "202", "RblLead", "0", "BtnToInvestigation", "Add")
+        b.Post(url, "dtEST$DateTextBox", "5/2/2024", "tmEST$TimeBox", "13:00", "dtEET$DateTextBox", "5/2/2024", "tmEET$TimeBox", "13:45",
+               "ddEvent$Item", "2", "txtNotes$Textbox1", "Watched lot", "btnOkEvents", "Ok")
+
+        b.Get("Modules/Investigation/InvestigationReports.aspx?groupid=200")
+        Assert.Contains(">officer2</option>", b.LastPage)
+        For Each choice As String In New String() {"open", "type", "officer"}
+            b.Get("Modules/Investigation/InvestigationReports.aspx?groupid=0")
+            Dim page As String = b.Post("Modules/Investigation/InvestigationReports.aspx?groupid=0", "ctl00$ContentMain$rdbtnReports", choice,
+                                        "ctl00$ContentMain$ddOfficer$Item", "202", "ctl00$ContentMain$btnGetReport", "Get Report")
+            Dim m As Match = Regex.Match(page, "ViewReport\.aspx\?([^']*)'")
+            Assert.True(m.Success, choice)
+            Dim pdf As String = b.Get("ViewReport.aspx?" & m.Groups(1).Value)
+            Assert.StartsWith("%PDF", pdf)
+            Select Case choice
+                Case "type"
+                    Assert.Contains("Investigation_ByType", pdf)
+                    Assert.Contains("Surveillance", pdf)
+                Case Else
+                    Assert.Contains("Investigation_ByOfficer", pdf)
+                    Assert.Contains("officer2", pdf)
+            End Select
+        Next
+    End Sub
+
+    ''' <summary>The offline module master builds all its menus (module counts included) on every page.</summary>
+    <Fact>
+    Public Sub OfflineModuleMasterBuildsItsMenus()
+        Dim b As New Browser
+        b.Logon()
+        Assert.Contains("Successfully Added Daily Event", b.Get("DailyEventSingleAddedOffline.aspx"))
+    End Sub
+
+End Class
