@@ -77,6 +77,9 @@ CREATE TABLE IF NOT EXISTS DispatchMiscEventType (
     Event_Type VARCHAR(100) NOT NULL
 );
 
+-- The report type a call type requires when a report is made from the call (frmCreateReport).
+ALTER TABLE SecurityCallType ADD COLUMN IF NOT EXISTS fk_RequiredReportType INT NULL;
+
 DELIMITER $$
 
 -- The call search (ctlCallSearch.Search). Each criterion left NULL does not filter. The columns come
@@ -260,4 +263,48 @@ BEGIN
         ORDER BY c.CallDateTime;
 END$$
 
+-- Making a report from a call (frmCreateReport): the report types the group writes (its report
+-- modules, by name), every report type, a call type's required report type, and the next reference
+-- number, counted in ReportReferenceCounter (db/003-offline.sql) as the site's ReportReferenceNumberNew
+-- counts it: {0} the date, {1} the number, e.g. 2026-00042.
+DROP PROCEDURE IF EXISTS Dispatch_V2_GroupReportsGet$$
+CREATE PROCEDURE Dispatch_V2_GroupReportsGet(IN fk_Group INT)
+BEGIN
+    SELECT rt.pk_ReportType AS fk_Report, rt.ReportType
+        FROM ReportType rt
+        JOIN Module m ON m.Module = rt.ReportType
+        JOIN GroupModule gm ON gm.fk_Module = m.pk_Module
+        WHERE gm.fk_Group = fk_Group;
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_V2_ReportTypeList$$
+CREATE PROCEDURE Dispatch_V2_ReportTypeList()
+BEGIN
+    SELECT rt.pk_ReportType, rt.ReportType AS ReportName FROM ReportType rt ORDER BY rt.ReportType;
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_V2_SecurityCallTypeGetSimple$$
+CREATE PROCEDURE Dispatch_V2_SecurityCallTypeGetSimple(IN pk_SecurityCallType INT)
+BEGIN
+    SELECT t.pk_SecurityCallType, t.SecurityCallType, t.Abbreviation, t.fk_RequiredReportType
+        FROM SecurityCallType t WHERE t.pk_SecurityCallType = pk_SecurityCallType;
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_V2_NewReportReferenceNumberGet$$
+CREATE PROCEDURE Dispatch_V2_NewReportReferenceNumberGet(IN fk_group INT, IN fk_ReportTypeID INT)
+BEGIN
+    DECLARE y INT DEFAULT YEAR(NOW());
+    INSERT INTO ReportReferenceCounter (fk_Group, ReferenceYear, LastNumber) VALUES (fk_group, y, 1)
+        ON DUPLICATE KEY UPDATE LastNumber = LastNumber + 1;
+    SELECT c.LastNumber AS NextNumberInSequence, '{0:yyyy}-{1:D5}' AS NumberFormat, '' AS PrefixText,
+           CAST(1 AS INT) AS IsAutomaticNumbering
+        FROM ReportReferenceCounter c WHERE c.fk_Group = fk_group AND c.ReferenceYear = y;
+END$$
+
 DELIMITER ;
+
+-- First data: Campus Security writes case and activity reports.
+INSERT INTO GroupModule (fk_Group, fk_Module)
+    SELECT 200, m.pk_Module FROM Module m
+    WHERE m.Module IN ('Case Report', 'Activity Report')
+      AND NOT EXISTS (SELECT 1 FROM GroupModule gm WHERE gm.fk_Group = 200 AND gm.fk_Module = m.pk_Module);
