@@ -96,7 +96,7 @@ BEGIN
            (SELECT u.`User` FROM DispatchedOfficer o JOIN `User` u ON u.pk_User = o.fk_User
              WHERE o.fk_DispatchCall = c.pk_DispatchCall AND o.IsPrimary = 1 LIMIT 1) AS `Primary`,
            d.`User` AS Dispatcher, tf.SecurityCallType AS FinalCallType, ti.SecurityCallType AS CallType,
-           c.fk_Report AS RptRef, c.CallDateTime AS RcvdTime, c.CallCompletionTime,
+           (SELECT r.ReferenceNumber FROM Report r WHERE r.pk_Report = c.fk_Report) AS RptRef, c.CallDateTime AS RcvdTime, c.CallCompletionTime,
            c.fk_Group AS Group_Key, c.DispatchNumber, c.IsCompleted, c.fk_CallSource, c.Notes, c.IsQuickCall,
            c.fk_InitialCallType, c.fk_FinalCallType, p.Priority AS PriorityLevel, c.Priority, c.ConfidentialNotes,
            c.fk_Dispatcher,
@@ -297,7 +297,7 @@ BEGIN
     INSERT INTO ReportReferenceCounter (fk_Group, ReferenceYear, LastNumber) VALUES (fk_group, y, 1)
         ON DUPLICATE KEY UPDATE LastNumber = LastNumber + 1;
     SELECT c.LastNumber AS NextNumberInSequence, '{0:yyyy}-{1:D5}' AS NumberFormat, '' AS PrefixText,
-           CAST(1 AS INT) AS IsAutomaticNumbering
+           AsBit(1) AS IsAutomaticNumbering
         FROM ReportReferenceCounter c WHERE c.fk_Group = fk_group AND c.ReferenceYear = y;
 END$$
 

@@ -777,12 +777,11 @@ Partial Public Class ctlCallSearch
         cboQuickSearch.Items.AddRange(New Object() {"Last 24 Hours", "Last 48 Hours", "Today", "Yesterday", "Last 7 Days", "This Month", "Last Month", "This Year"})
         cboQuickSearch.SelectedIndex = 0
 
-        ' The location tree carries a clsLocationNode on each node, which Tree_View_Loop and
-        ' Load_Criteria read.
+        ' The location tree (loaded by ctlTree) carries a clsLocationNode on each node, which
+        ' Tree_View_Loop and Load_Criteria read.
         ctlLocation_Tree.Show_Check_Boxes = True
         ctlLocation_Tree.Load_Agency_Location(0)
-        ctlLocation_Tree.tvContent.Nodes.Clear()
-        Load_Location_Nodes(ctlLocation_Tree.tvContent.Nodes, 0)
+        Tag_Location_Nodes(ctlLocation_Tree.tvContent.Nodes, 0)
 
         dtpStartTime.Format = DateTimePickerFormat.Time
         dtpEndTime.Format = DateTimePickerFormat.Time
@@ -822,20 +821,14 @@ Partial Public Class ctlCallSearch
         cbDispatcher_List.ValueMember = "fk_User"
     End Sub
 
-    Private Sub Load_Location_Nodes(ByVal nodes As TreeNodeCollection, ByVal parentId As Integer)
-        If GlobalSettings.Master_Location_Table Is Nothing Then Exit Sub
-        For Each row As DataRow In GlobalSettings.Master_Location_Table.Rows
-            If If(row("ParentID") Is DBNull.Value, 0, CInt(row("ParentID"))) = parentId Then
-                Dim Loc_Node As New clsLocationNode
-                Loc_Node.Selected_Location_ID = CInt(row("pk_Location"))
-                Loc_Node.Selected_Location = row("Location").ToString
-                Loc_Node.Selected_Abbreviation = row("Abbreviation").ToString
-                Loc_Node.Selected_Location_Parent_ID = parentId
-                Dim node As New TreeNode(row("Location").ToString)
-                node.Tag = Loc_Node
-                nodes.Add(node)
-                Load_Location_Nodes(node.Nodes, Loc_Node.Selected_Location_ID)
-            End If
+    Private Sub Tag_Location_Nodes(ByVal nodes As TreeNodeCollection, ByVal parentId As Integer)
+        For Each node As TreeNode In nodes
+            Dim Loc_Node As New clsLocationNode
+            Loc_Node.Selected_Location_ID = CInt(node.Tag)
+            Loc_Node.Selected_Location = node.Text
+            Loc_Node.Selected_Location_Parent_ID = parentId
+            node.Tag = Loc_Node
+            Tag_Location_Nodes(node.Nodes, Loc_Node.Selected_Location_ID)
         Next
     End Sub
 

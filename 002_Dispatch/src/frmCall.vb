@@ -327,6 +327,34 @@ Partial Public Class frmCall
     Private Sub chkNotAvailable_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkNotAvailable.CheckedChanged
         _Available_For_Dispatch = If(chkNotAvailable.Checked, 0, 1)
     End Sub
+
+    ''' <summary>
+    ''' Clicking the report reference makes the call's report (frmCreateReport): the chosen officer,
+    ''' report type and new reference number become the call's report (ReportNew, keyed by the call's
+    ''' report key), whose number is shown; a call whose report exists shows its number.
+    ''' </summary>
+    Private Sub lblReportReference_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblReportReference.Click
+        If Active_Call.ID = 0 Then Exit Sub
+        Dim params As New ArrayList
+        params.Add(New Object() {"@fk_Report", SqlDbType.UniqueIdentifier, 16, Active_Call.Report_ID})
+        Dim existing As DataTable = Data_Fetcher.Get_Data("ReportTrackingNumberGet", params)
+        If existing.Rows.Count > 0 Then
+            lblReportReference.Text = existing.Rows(0)("ReferenceNumber").ToString
+            Exit Sub
+        End If
+        Dim create As New frmCreateReport
+        create.Officer_List.Load_Dispatched_Officer_List(Active_Call.ID)
+        create.Report_CallType = If(Active_Call.Final_Call_Type_ID <> 0, Active_Call.Final_Call_Type_ID, Active_Call.Initial_Call_Type_ID)
+        If create.ShowDialog() <> DialogResult.OK Then Exit Sub
+        params.Clear()
+        params.Add(New Object() {"@fk_User", SqlDbType.Int, 4, create.Report_Officer})
+        params.Add(New Object() {"@pk_Report", SqlDbType.UniqueIdentifier, 16, Active_Call.Report_ID})
+        params.Add(New Object() {"@fk_ReportType", SqlDbType.Int, 4, create.Report_Type})
+        params.Add(New Object() {"@fk_Group", SqlDbType.Int, 4, Active_Call.Group_ID})
+        params.Add(New Object() {"@ReferenceNumber", SqlDbType.VarChar, 50, create.Reference_Number})
+        Data_Fetcher.Execute("ReportNew", params)
+        lblReportReference.Text = create.Reference_Number
+    End Sub
 #End Region
 
 

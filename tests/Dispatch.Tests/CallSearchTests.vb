@@ -267,7 +267,8 @@ Public Class CallSearchTests
 
         ' A search of chosen locations also prints the location report.
         Find(Of RadioButton)(search, "rbLocation_Specific").Checked = True
-        CType(Find(Of ctlTree)(search, "ctlLocation_Tree").Controls(0), TreeView).Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Library").Checked = True
+        Dim tree As TreeView = CType(Find(Of ctlTree)(search, "ctlLocation_Tree").Controls(0), TreeView)
+        tree.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Campus").Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Library").Checked = True
         Find(Of CheckBox)(search, "cbDispatchNumber").Checked = False
         Find(Of Button)(search, "btnSearch").PerformClick()
         Assert.Contains("26-00001", Numbers(search))
@@ -353,6 +354,29 @@ Public Class CallSearchTests
         Dim log As String = Window_Text(Of frmMiscCallLogReportWindow)()
         Assert.Matches("Science Hall \| Building Check", log)
         Assert.DoesNotContain("Library", log)
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub A_Report_Number_Is_Made_From_The_Call()
+        Log_On()
+        Dim theft As New Security_Call With {.Group_ID = 200, .Location = "Report Lot " & Guid.NewGuid.ToString("N"), .Priority = 2, .Initial_Call_Type_ID = 3}
+        theft.Save_Call()
+        Data_Fetcher.Execute("Dispatch_V2_Master_SQL_Engine_Select", New ArrayList From {New Object() {"@strSQL", SqlDbType.Text, Integer.MaxValue, "INSERT INTO DispatchedOfficer (fk_DispatchCall, fk_User, fk_Group, DispatchTime, IsPrimary) VALUES (" & theft.ID & ", 202, 200, NOW(), 1)"}})
+        Dim main As New frmMain
+        GroupSettings.Master_Form = main
+        main.Open_Call(theft.ID)
+        Dim reference As Label = Find(Of Label)(main.childCall, "lblReportReference")
+        Answer(Of frmCreateReport)(Sub(f)
+                                       Find(Of ComboBox)(f, "cbReport").SelectedValue = 103
+                                       Find(Of Button)(f, "btnOK").PerformClick()
+                                   End Sub)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(reference, {EventArgs.Empty})
+        Assert.Matches("^" & Now.Year & "-\d{5}$", reference.Text)
+        Dim report As DataTable = Data_Fetcher.Get_Data("ReportGroupAndStatusGet", New ArrayList From {New Object() {"@pk_Report", SqlDbType.UniqueIdentifier, 16, theft.Report_ID}})
+        Assert.Equal(202, CInt(report.Rows(0)("fk_User")))
+        Assert.Equal(103, CInt(report.Rows(0)("fk_ReportType")))
+        main.Close_Current_Call()
         main.Dispose()
     End Sub
 
