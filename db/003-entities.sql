@@ -40,7 +40,13 @@ ALTER TABLE Entity
   ADD COLUMN IF NOT EXISTS Notes VARCHAR(2000) NULL,
   ADD COLUMN IF NOT EXISTS BusinessNumber VARCHAR(50) NULL,
   ADD COLUMN IF NOT EXISTS Email VARCHAR(150) NULL,
-  ADD COLUMN IF NOT EXISTS IsDeleted BOOLEAN NOT NULL DEFAULT 0;
+  ADD COLUMN IF NOT EXISTS IsDeleted BOOLEAN NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS TrespassExpirationDate DATETIME NULL,
+  ADD COLUMN IF NOT EXISTS BarredFrom VARCHAR(200) NULL,
+  ADD COLUMN IF NOT EXISTS PoliceRefNum VARCHAR(50) NULL,
+  ADD COLUMN IF NOT EXISTS PoliceOfficer VARCHAR(100) NULL,
+  ADD COLUMN IF NOT EXISTS TrespassReason VARCHAR(500) NULL,
+  ADD COLUMN IF NOT EXISTS TrespassConditions VARCHAR(2000) NULL;
 
 -- The drop-downs of the person pages (ZENMERELDropDown TableName -> DropDownListGet: pk_<Name>, <Name>).
 CREATE TABLE IF NOT EXISTS Gender (pk_Gender INT AUTO_INCREMENT PRIMARY KEY, Gender VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
@@ -500,6 +506,63 @@ DROP PROCEDURE IF EXISTS r_EntitySuperReport //
 CREATE PROCEDURE r_EntitySuperReport(IN fk_MasterName INT, IN fk_User INT, IN sessionID VARCHAR(36))
 BEGIN
   CALL r_ContactSuperReport(fk_User, fk_MasterName, fk_MasterName, sessionID, NULL, NULL, NULL, NULL);
+END //
+
+-- A report's contacts (ReportMenuOffline, MasterPageReport, TrespassLetterPrint), read by position: id, report,
+-- entity type, name, the line under it (date of birth or address), contact type.
+DROP PROCEDURE IF EXISTS ReportEntityList //
+CREATE PROCEDURE ReportEntityList(IN fk_Report CHAR(36))
+BEGIN
+  SELECT e.pk_Entity AS pk_entity, e.fk_Report, IFNULL(e.fk_EntityType, 100) AS fk_EntityType,
+         COALESCE(NULLIF(e.BusinessName, ''), TRIM(CONCAT_WS(', ', NULLIF(e.LastName, ''), NULLIF(TRIM(CONCAT_WS(' ', NULLIF(e.FirstName, ''), NULLIF(e.MiddleName, ''))), '')))) AS Name,
+         TRIM(CONCAT_WS(' ', COALESCE(NULLIF(e.BusinessName, ''), TRIM(CONCAT_WS(', ', NULLIF(e.LastName, ''), NULLIF(e.FirstName, '')))),
+              DATE_FORMAT(e.DateOfBirth, '%m/%d/%Y'))) AS Description,
+         IFNULL(ct.ContactType, '') AS ContactType
+    FROM Entity e LEFT JOIN ContactType ct ON ct.pk_ContactType = e.fk_ContactType
+   WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0
+   ORDER BY e.pk_Entity;
+END //
+
+-- A contact's trespass details (EntitySingle's trespass tab, ReportSync).
+DROP PROCEDURE IF EXISTS EntityTrespassUpdate //
+CREATE PROCEDURE EntityTrespassUpdate(IN fk_User INT, IN fk_Entity INT, IN ExpirationDate DATETIME, IN BarredFrom VARCHAR(200),
+    IN PoliceRefNum VARCHAR(50), IN PoliceOfficer VARCHAR(100), IN Reason VARCHAR(500), IN Conditions VARCHAR(2000), IN fk_Report CHAR(36))
+BEGIN
+  UPDATE Entity e SET e.IsTrespasser = 1, e.TrespassExpirationDate = ExpirationDate, e.BarredFrom = BarredFrom,
+         e.PoliceRefNum = PoliceRefNum, e.PoliceOfficer = PoliceOfficer, e.TrespassReason = Reason, e.TrespassConditions = Conditions
+   WHERE e.pk_Entity = fk_Entity;
+END //
+
+-- The trespass letters and barring notices (TrespassLetter, TrespassBarring): one row per contact id of the
+-- comma-separated EntityList on the report.
+DROP PROCEDURE IF EXISTS TrespassLetterGet //
+CREATE PROCEDURE TrespassLetterGet(IN fk_User INT, IN fk_Report CHAR(36), IN EntityList VARCHAR(4000))
+BEGIN
+  SELECT e.pk_Entity, TRIM(CONCAT_WS(' ', NULLIF(e.FirstName, ''), NULLIF(e.MiddleName, ''), NULLIF(e.LastName, ''))) AS FullName,
+         COALESCE(NULLIF(TRIM(CONCAT_WS(' ', NULLIF(e.StreetNumber, ''), NULLIF(e.Street, ''), NULLIF(e.Apartment, ''), NULLIF(e.City, ''),
+                  NULLIF(e.State, ''), NULLIF(e.Zip, ''))), ''),
+                  (SELECT TRIM(CONCAT_WS(' ', NULLIF(a.StreetNumber, ''), NULLIF(a.StreetName, ''), NULLIF(a.Apartment, ''), NULLIF(a.City, ''),
+                          NULLIF(a.State, ''), NULLIF(a.Zip, '')))
+                     FROM EntityAddress a WHERE a.fk_Entity = e.pk_Entity ORDER BY a.pk_EntityAddress LIMIT 1)) AS Address,
+         e.BarredFrom, DATE_FORMAT(e.TrespassExpirationDate, '%m/%d/%Y') AS ExpirationDate, e.TrespassReason AS Reason,
+         r.ReferenceNumber, COALESCE(r.RecordDate, r.CreateDate) AS ReportDate
+    FROM Entity e LEFT JOIN Report r ON r.pk_Report = e.fk_Report
+   WHERE e.fk_Report = fk_Report AND FIND_IN_SET(e.pk_Entity, REPLACE(IFNULL(EntityList, ''), ' ', '')) > 0
+   ORDER BY e.pk_Entity;
+END //
+
+-- PrintReport's active trespasser report (ActiveTrespassPrintPrep): the group's contacts marked as trespassers
+-- whose trespass has not expired.
+DROP PROCEDURE IF EXISTS GroupActiveTrespasserList //
+CREATE PROCEDURE GroupActiveTrespasserList(IN fk_User INT, IN fk_Group INT)
+BEGIN
+  SELECT TRIM(CONCAT_WS(', ', NULLIF(e.LastName, ''), NULLIF(TRIM(CONCAT_WS(' ', NULLIF(e.FirstName, ''), NULLIF(e.MiddleName, ''))), ''))) AS Name,
+         DATE_FORMAT(e.DateOfBirth, '%m/%d/%Y') AS `Date of Birth`, e.BarredFrom AS `Barred From`,
+         DATE_FORMAT(e.TrespassExpirationDate, '%m/%d/%Y') AS Expires, r.ReferenceNumber AS Report
+    FROM Entity e JOIN Report r ON r.pk_Report = e.fk_Report
+   WHERE r.fk_Group = fk_Group AND e.IsTrespasser = 1 AND e.IsDeleted = 0 AND r.fk_ReportStatus <> 111
+     AND (e.TrespassExpirationDate IS NULL OR e.TrespassExpirationDate >= CURDATE())
+   ORDER BY e.LastName, e.FirstName;
 END //
 
 DELIMITER ;

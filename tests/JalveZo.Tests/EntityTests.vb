@@ -112,4 +112,49 @@ Public Class EntityTests
         Assert.Matches("<td>" & plate & "</td><td>Passenger</td><td>Toyota</td><td>Corolla</td><td>NY</td>", page)
     End Sub
 
+    Private Const ConnectionString As String = "Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026"
+
+    ''' <summary>Runs a stored procedure with the given name/value pairs; returns its first value.</summary>
+    Private Shared Function Exec(ByVal procedure As String, ByVal ParamArray nameValues() As Object) As Object
+        Using conn As New SqlClient.SqlConnection(ConnectionString)
+            Dim cmd As New SqlClient.SqlCommand(procedure, conn)
+            cmd.CommandType = CommandType.StoredProcedure
+            For i As Integer = 0 To nameValues.Length - 1 Step 2
+                cmd.Parameters.AddWithValue(CStr(nameValues(i)), nameValues(i + 1))
+            Next
+            conn.Open()
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub TrespassLetterAndActiveTrespassReportPrintTheTrespasser()
+        ' A trespass report (type 109) of the admin's group with one trespasser on it.
+        Dim reportId As Guid = Guid.NewGuid()
+        Dim lastName As String = "Trz" & Date.Now.Ticks Mod 1000000
+        Using conn As New SqlClient.SqlConnection(ConnectionString)
+            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@id, 1, 109, 1, 'T-77')", conn)
+            cmd.Parameters.AddWithValue("@id", reportId)
+            conn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+        Dim entityId As Object = Exec("EntityInsert", "@fk_User", 1, "@fk_Report", reportId, "@fk_EntityType", 100, "@FirstName", "Bob", "@LastName", lastName,
+                                      "@StreetNumber", "5", "@Street", "Main St", "@City", "Town")
+        Exec("EntityTrespassUpdate", "@fk_User", 1, "@fk_Entity", entityId, "@ExpirationDate", Date.Today.AddYears(2), "@BarredFrom", "Library",
+             "@Reason", "Disorderly", "@fk_Report", reportId)
+
+        Dim b As New Browser
+        b.Logon()
+        Dim page As String = b.Get("TrespassLetterPrint.aspx?reportid=" & reportId.ToString())
+        Dim box As Match = Regex.Match(page, "name=""(DataList1[^""]+cbIncludeInLetter)""")
+        Dim letter As String = b.Post("TrespassLetterPrint.aspx?reportid=" & reportId.ToString(), page, box.Groups(1).Value, "on", "btnPrint", "Print")
+        Assert.Contains("Trespass Warning | Bob " & lastName & " | 5 Main St Town | ", letter)
+        Assert.Contains("| Library | " & Date.Today.AddYears(2).ToString("MM/dd/yyyy") & " | Disorderly | T-77", letter)
+
+        Dim prep As String = b.Get("Reporting/ActiveTrespassPrintPrep.aspx")
+        prep = b.Post("Reporting/ActiveTrespassPrintPrep.aspx", prep, "ctl00$ContentMain$ddGroups$Item", "1", "ctl00$ContentMain$btnReport", "Report")
+        Dim printUrl As Match = Regex.Match(prep, "window.open\('../(PrintReport.aspx\?reportid=[^']+)'")
+        Assert.Matches("<td>" & lastName & ", Bob</td><td>[^<]*</td><td>Library</td>", b.Get(printUrl.Groups(1).Value))
+    End Sub
+
 End Class
