@@ -22,7 +22,7 @@ Public Class TimeOfDayTextBox
     End Property
 
     ' The date of the linked DateTextBox (when it has one) plus the time in Text.
-    ' Setting it writes only the time of day to Text.
+    ' Setting it writes the time of day to Text and the date to the linked DateTextBox.
     Public Property xDateTime() As DateTime
         Get
             Dim time As DateTime
@@ -38,6 +38,10 @@ Public Class TimeOfDayTextBox
         End Get
         Set(ByVal value As DateTime)
             Text = value.ToString(CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern, CultureInfo.CurrentCulture)
+            If xDateTextBoxControlID <> String.Empty AndAlso Not Page Is Nothing Then
+                Dim tb As DateTextBox = GetDateTextBox()
+                If Not tb Is Nothing Then tb.xDate = value.Date
+            End If
         End Set
     End Property
 
