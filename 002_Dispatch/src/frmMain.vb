@@ -476,16 +476,25 @@ Partial Public Class frmMain
 #End Region
 
 #Region "Menus and Tool Bar"
-    Private Sub Search_Calls(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Search.Click, SearchToolStripMenuItem.Click
-        Dim search As New ctlCallSearch With {.Name = "Search"}
-        Show_Host("Search Calls", New Control() {search})
+    ''' <summary>
+    ''' The call search; from Review, the supervisor's review of calls (opened read only).
+    ''' </summary>
+    Private Sub Search_Calls(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Search.Click, SearchToolStripMenuItem.Click, ToolStripButton_Review.Click
+        Dim search As New ctlCallSearch With {.Name = "Search", .Reviewing = sender Is ToolStripButton_Review}
+        Show_Host(If(search.Reviewing, "Review Calls", "Search Calls"), New Control() {search})
         search.Search()
     End Sub
 
+    ''' <summary>
+    ''' The report chosen in frmReportSelect (24 or 48 hours, custom, saved) on the call search.
+    ''' </summary>
     Private Sub Reports(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Reports.Click
         Dim selectReport As New frmReportSelect
         selectReport.Group_ID = GlobalSettings.ActiveGroup.ID
-        If selectReport.ShowDialog() = DialogResult.OK Then Search_Calls(sender, e)
+        If selectReport.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim search As New ctlCallSearch With {.Name = "Search"}
+        Show_Host("Reports", New Control() {search})
+        search.Run_Report(selectReport.Report_Type, selectReport.Group_ID)
     End Sub
 
     Private Sub Shift_Report(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Shift.Click, ShiftSetupToolStripMenuItem1.Click
@@ -495,7 +504,7 @@ Partial Public Class frmMain
 
     Private Sub Settings(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Settings.Click, UserSettingsToolStripMenuItem.Click
         Dim frm As New frmUserSettings
-        frm.ShowDialog()
+        If frm.ShowDialog() = DialogResult.OK Then UserSettings.Save_User_Settings()
         Refresh_Theme()
     End Sub
 
@@ -527,6 +536,31 @@ Partial Public Class frmMain
         Dim employees As New DataGridView With {.ReadOnly = True, .AllowUserToAddRows = False, .Name = "Employees"}
         employees.DataSource = New clsEmployeeCollection().Search_Employees("")
         Show_Host("Dispatch Employees", New Control() {employees})
+    End Sub
+
+    Private Sub ScheduleEventsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ScheduleEventsToolStripMenuItem.Click
+        Show_Host("Scheduled Events", New Control() {New ctlScheduledEvents With {.Name = "Scheduled Events"}})
+    End Sub
+
+    ''' <summary>
+    ''' The miscellaneous (quick) calls of the selected groups from the time chosen in frmCalendar
+    ''' until now.
+    ''' </summary>
+    Private Sub MiscellaneousCallLogToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MiscellaneousCallLogToolStripMenuItem.Click
+        Dim calendar As New frmCalendar With {.Master_Time = Date.Today}
+        If calendar.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim report As New frmMiscCallLogReportWindow With {.From_Date = calendar.Master_Time, .To_Date = Now}
+        Dim Parameters As New ArrayList
+        Parameters.Add(New Object() {"@GroupList", SqlDbType.VarChar, 1000, GlobalSettings.Selected_Group_IDs()})
+        Parameters.Add(New Object() {"@FromDate", SqlDbType.DateTime, 8, report.From_Date})
+        Parameters.Add(New Object() {"@ToDate", SqlDbType.DateTime, 8, report.To_Date})
+        report.Active_Data = Data_Fetcher.Get_Data("Dispatch_V2_MiscCallLog", Parameters)
+        report.Show()
+    End Sub
+
+    Private Sub SendTextMessageToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SendTextMessageToolStripMenuItem.Click
+        Dim texting As New frmTexting
+        texting.Show(Me)
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AboutToolStripMenuItem.Click
