@@ -301,6 +301,21 @@ BEGIN
         FROM ReportReferenceCounter c WHERE c.fk_Group = fk_group AND c.ReferenceYear = y;
 END$$
 
+-- The officers a text can go to (frmTexting): the group's members with a mobile address
+-- (DispatchMobileUser, db/002-calls.sql), shown by badge and name, sent to MobileNumber@Gateway.
+DROP PROCEDURE IF EXISTS Dispatch_Mobile_DispatchedOfficer_GetAll$$
+CREATE PROCEDURE Dispatch_Mobile_DispatchedOfficer_GetAll(IN Group_Id INT)
+BEGIN
+    SELECT m.fk_User, CONCAT(u.`User`, ' - ', CONCAT_WS(', ', p.LastName, p.FirstName)) AS Texting_Display,
+           CONCAT(m.MobileNumber, '@', m.Gateway) AS Texting_Address
+        FROM DispatchMobileUser m
+        JOIN `User` u ON u.pk_User = m.fk_User
+        JOIN GroupMember gm ON gm.fk_Member = u.pk_User AND gm.IsGroup = 0
+        LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+        WHERE gm.fk_Group = Group_Id AND m.MobileNumber IS NOT NULL AND m.Gateway IS NOT NULL
+        ORDER BY u.`User`;
+END$$
+
 DELIMITER ;
 
 -- First data: Campus Security writes case and activity reports.

@@ -380,4 +380,53 @@ Public Class CallSearchTests
         main.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub A_Text_Goes_To_The_Officers_Mobile_Through_The_Mail_Relay()
+        Log_On()
+        Data_Fetcher.Execute("Dispatch_V2_Master_SQL_Engine_Select", New ArrayList From {New Object() {"@strSQL", SqlDbType.Text, Integer.MaxValue, "INSERT IGNORE INTO DispatchMobileUser (fk_User, MobileNumber, Carrier, Gateway) VALUES (1, '5550100', 'Test', 'sms.localhost')"}})
+        ' The mail relay of the mobile settings is 127.0.0.1: a small SMTP listener there takes the text.
+        Dim received As New System.Text.StringBuilder
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 25)
+        listener.Start()
+        Dim server As New Threading.Thread(Sub()
+                                               Using client As Net.Sockets.TcpClient = listener.AcceptTcpClient(), stream As IO.Stream = client.GetStream()
+                                                   Dim reader As New IO.StreamReader(stream)
+                                                   Dim writer As New IO.StreamWriter(stream) With {.AutoFlush = True, .NewLine = vbCrLf}
+                                                   writer.WriteLine("220 localhost")
+                                                   Dim inData As Boolean = False
+                                                   Do
+                                                       Dim line As String = reader.ReadLine()
+                                                       If line Is Nothing Then Exit Do
+                                                       SyncLock received
+                                                           received.AppendLine(line)
+                                                       End SyncLock
+                                                       If inData Then
+                                                           If line = "." Then inData = False : writer.WriteLine("250 OK")
+                                                       ElseIf line.StartsWith("DATA") Then
+                                                           inData = True : writer.WriteLine("354 Go on")
+                                                       ElseIf line.StartsWith("QUIT") Then
+                                                           writer.WriteLine("221 Bye") : Exit Do
+                                                       Else
+                                                           writer.WriteLine("250 OK")
+                                                       End If
+                                                   Loop
+                                               End Using
+                                           End Sub) With {.IsBackground = True}
+        server.Start()
+        Dim main As New frmMain
+        Item(Of ToolStripItem)(main, "SendTextMessageToolStripMenuItem").PerformClick()
+        Pump()
+        Dim texting As frmTexting = Application.OpenForms.OfType(Of frmTexting).Last
+        Dim message As String = "Meet at the library " & Guid.NewGuid.ToString("N")
+        Find(Of ComboBox)(texting, "cbOfficerList").SelectedValue = "5550100@sms.localhost"
+        Find(Of TextBox)(texting, "tbMessage").Text = message
+        Find(Of Button)(texting, "btnSend").PerformClick()
+        server.Join(5000)
+        listener.Stop()
+        texting.Close()
+        main.Dispose()
+        Assert.Contains("RCPT TO:<5550100@sms.localhost>", received.ToString)
+        Assert.Contains(message, received.ToString)
+    End Sub
+
 End Class
