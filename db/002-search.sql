@@ -316,6 +316,26 @@ BEGIN
         ORDER BY u.`User`;
 END$$
 
+-- Quick keys: the actions a key can run (KeyboardShortcutActionCollection), and one key's action
+-- written into the group's F1..F12 (KeyboardShortcut: keys 100 to 111 are F1 to F12).
+DROP PROCEDURE IF EXISTS Dispatch_DispatchShortcutActionList$$
+CREATE PROCEDURE Dispatch_DispatchShortcutActionList()
+BEGIN
+    SELECT a.pk_DispatchShortcutAction, a.DispatchShortcutAction, a.Description FROM DispatchShortcutAction a
+        ORDER BY a.pk_DispatchShortcutAction;
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_DispatcherGroupShortcutUpdate$$
+CREATE PROCEDURE Dispatch_DispatcherGroupShortcutUpdate(IN fk_User INT, IN fk_DispatcherGroup INT, IN fk_DispatchShortcut INT,
+    IN fk_DispatchShortcutAction INT)
+BEGIN
+    SET @s = CONCAT('UPDATE DispatcherGroup SET F', fk_DispatchShortcut - 99, ' = ? WHERE pk_DispatcherGroup = ?');
+    SET @a = COALESCE(fk_DispatchShortcutAction, 0), @g = fk_DispatcherGroup;
+    IF fk_DispatchShortcut BETWEEN 100 AND 111 THEN
+        PREPARE st FROM @s; EXECUTE st USING @a, @g; DEALLOCATE PREPARE st;
+    END IF;
+END$$
+
 DELIMITER ;
 
 -- First data: Campus Security writes case and activity reports.

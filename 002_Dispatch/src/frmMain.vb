@@ -563,6 +563,27 @@ Partial Public Class frmMain
         texting.Show(Me)
     End Sub
 
+    ''' <summary>
+    ''' F1 to F12 run the action the group's quick keys give them (GroupSettings.F1..F12, the
+    ''' actions of KeyboardShortcutActionCollection).
+    ''' </summary>
+    Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
+        If e.KeyCode < Keys.F1 OrElse e.KeyCode > Keys.F12 Then Exit Sub
+        Dim quickKeys() As Integer = {GroupSettings.F1, GroupSettings.F2, GroupSettings.F3, GroupSettings.F4, GroupSettings.F5, GroupSettings.F6, GroupSettings.F7, GroupSettings.F8, GroupSettings.F9, GroupSettings.F10, GroupSettings.F11, GroupSettings.F12}
+        Dim actions As New KeyboardShortcutActionCollection
+        actions.Fetch()
+        Dim action As KeyboardShortcutAction = actions(quickKeys(CInt(e.KeyCode) - CInt(Keys.F1)))
+        If action Is Nothing Then Exit Sub
+        e.Handled = True
+        Select Case action.ActionType
+            Case ShortcutAction.AddSecurityCall : New_Call(Me, e)
+            Case ShortcutAction.SaveCall : Save_Call(Me, e)
+            Case ShortcutAction.CloseCall : Close_Call(Me, e)
+            Case ShortcutAction.CompleteCall : Complete_Call(Me, e)
+            Case ShortcutAction.SearchCalls : Search_Calls(Me, e)
+        End Select
+    End Sub
+
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AboutToolStripMenuItem.Click
         MessageBox.Show(My.Application.Info.Title & Environment.NewLine & "Version " & My.Application.Info.Version.ToString, "About", MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub

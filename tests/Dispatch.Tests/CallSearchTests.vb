@@ -429,4 +429,36 @@ Public Class CallSearchTests
         Assert.Contains(message, received.ToString)
     End Sub
 
+    <Fact>
+    Public Sub A_Saved_Quick_Key_Runs_Its_Action()
+        Log_On()
+        Dim main As New frmMain
+        Item(Of ToolStripItem)(main, "GroupSettingsToolStripMenuItem").PerformClick()
+        Pump()
+        Dim settings As Form = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Text = "Group Settings")
+        Dim tabs As TabControl = settings.Controls.OfType(Of TabControl).First
+        tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(p) p.Text = "Quick Keys")
+        Pump()
+        ' F2 is set to "Search calls" in the Quick Keys grid and kept when the tab is left.
+        Dim quickKeys As Control = tabs.SelectedTab.Controls(0)
+        Dim grid As DataGridView = Find(Of DataGridView)(quickKeys, "dgvQuickKeys")
+        grid.Rows(1).Cells("DispatchShortcutAction").Value = 6
+        GetType(DataGridView).GetMethod("OnCellEndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(1, 1)})
+        GetType(Control).GetMethod("OnValidated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(quickKeys, {EventArgs.Empty})
+        settings.Close()
+        GroupSettings.F2 = 0
+        GroupSettings.Load_Data()
+        Assert.Equal(6, GroupSettings.F2)
+
+        Dim before As Integer = Application.OpenForms.Cast(Of Form).Count(Function(f) f.Text = "Search Calls")
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {New KeyEventArgs(Keys.F2)})
+        Pump()
+        Dim searches As List(Of Form) = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Text = "Search Calls").ToList
+        Assert.Equal(before + 1, searches.Count)
+        searches.Last.Close()
+        GroupSettings.F2 = 0
+        GroupSettings.Save_Data()
+        main.Dispose()
+    End Sub
+
 End Class
