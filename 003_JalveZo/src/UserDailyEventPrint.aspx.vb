@@ -22,7 +22,7 @@ Public Class UserDailyEventPrint
         ' Drops the previously generated report so the viewer cannot show an earlier run.
         WebViewer1.ClearCachedReport()
 
-        Dim DailyEventLog As New DailyEventLog
+        Dim DailyEventLog As New DailyEventLog2
 
         With DailyEventLog
             If rbl_dateselection.SelectedValue = "today" Then

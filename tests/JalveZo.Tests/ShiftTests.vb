@@ -41,4 +41,38 @@ Public Class ShiftTests
         Assert.Contains("value=""15:45""", again)
     End Sub
 
+    ''' <summary>
+    ''' UserDailyEventBrowse lists the user's daily events of its date range (the next 90 days at first) and no others:
+    ''' the quick date range's StartDate/EndDate follow the logon's DateFormatOverride.
+    ''' </summary>
+    <Fact>
+    Public Sub DailyEventBrowseListsOnlyTheEventsInTheDateRange()
+        Dim mark As String = "Patrol " & Date.Now.Ticks
+        For Each days As Integer In New Integer() {10, 200}
+            SiteTests.Sql("INSERT INTO UserDailyEvent (fk_User, fk_Officer, fk_Group, EventStart, Note) VALUES (1, 1, 1, @start, @note)",
+                          "@start", Date.Today.AddDays(days).AddHours(9), "@note", mark & " +" & days)
+        Next
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = b.Get("Modules/EventShift/UserDailyEventBrowse.aspx")
+        Assert.Contains(mark & " +10", page)
+        Assert.DoesNotContain(mark & " +200", page)
+    End Sub
+
+    ''' <summary>UserDailyEventPrint (the browse page's Print) prints the user's daily events of the chosen dates.</summary>
+    <Fact>
+    Public Sub DailyEventPrintShowsTheEventsOfTheChosenDates()
+        Dim mark As String = "Escort " & Date.Now.Ticks
+        SiteTests.Sql("INSERT INTO UserDailyEvent (fk_User, fk_Officer, fk_Group, EventStart, Note) VALUES (1, 1, 1, '2024-05-10 08:30', @note)", "@note", mark & " in May")
+        SiteTests.Sql("INSERT INTO UserDailyEvent (fk_User, fk_Officer, fk_Group, EventStart, Note) VALUES (1, 1, 1, '2024-06-20 08:30', @note)", "@note", mark & " in June")
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Assert.Contains("href=""UserDailyEventPrint.aspx""", b.Get("Modules/EventShift/UserDailyEventBrowse.aspx"))
+        Dim page As String = "Modules/EventShift/UserDailyEventPrint.aspx"
+        Dim printed As String = b.Post(page, b.Get(page), Values("rbl_dateselection", "range", "dtp_Fromdate$DateBox", "5/1/2024", "dtp_ToDate$DateBox", "5/31/2024",
+                                                                 "rbl_GroupSelect", "all", "RadioButtonList1", "html", "btnPrint", "Print"))
+        Assert.Contains(mark & " in May", printed)
+        Assert.DoesNotContain(mark & " in June", printed)
+    End Sub
+
 End Class

@@ -6,7 +6,7 @@
       <asp:ListItem Value="Subordinates">My subordinates</asp:ListItem>
     </asp:RadioButtonList></div>
   <div>Date Selection <zen:ZENMERELQuickDateRange ID="qdDateSelection" runat="server" /></div>
-  <div><asp:Button ID="btnBrowse" runat="server" Text="Browse" /></div>
+  <div><asp:Button ID="btnBrowse" runat="server" Text="Browse" /> <a href="UserDailyEventPrint.aspx">Print</a></div>
   <div><asp:Label ID="lblStatusMessage" runat="server" Text="No daily events found." /></div>
   <asp:DataGrid ID="grdDailyEvents" runat="server" AutoGenerateColumns="false" AllowSorting="true" AllowPaging="true" PageSize="25">
     <Columns>
