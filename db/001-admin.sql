@@ -66,6 +66,11 @@ INSERT INTO HierarchicalTable (TableName) VALUES ('Location'), ('Agency');
 INSERT INTO h_Location (pk_Location, Location, ParentID) VALUES (1, 'Location', NULL);
 INSERT INTO h_Agency (pk_Agency, Agency, ParentID) VALUES (1, 'Agency', NULL);
 
+-- The mail server of this machine (EditGroupWizard's test e-mail and the sites' mail).
+UPDATE SystemData SET Data = '127.0.0.1' WHERE DataType = 'MailServer';
+UPDATE SystemData SET Data = '2525' WHERE DataType = 'MailPort';
+UPDATE SystemData SET Data = 'zenmerel@localhost' WHERE DataType = 'MailFrom';
+
 -- Tables of the other configuration pages: linked search servers, report sub-module names, ODBC
 -- queries, menu items, group property locations, location street addresses.
 CREATE TABLE DatabaseServer (

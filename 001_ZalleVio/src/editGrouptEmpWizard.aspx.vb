@@ -360,6 +360,7 @@ Partial Class EditGroupWizard
             BindMembers()
             BindModules()
             LoadLevels()
+            LoadFileConfiguration()
         End If
     End Sub
 
@@ -474,6 +475,20 @@ Partial Class EditGroupWizard
             names.Add(CType(item.FindControl("tbLevel"), JalteNor.ZENMERELTextBox).Text)
         Next
         ViewState("LevelNameArray") = names
+    End Sub
+
+    ''' <summary>Shows the group's saved file setup (or the default one) in the file inputs.</summary>
+    Private Sub LoadFileConfiguration()
+        Dim table As DataTable = GetTable("GroupFileConfigurationGet", "@fk_Group", ViewState("group"))
+        If table.Rows.Count = 0 Then Exit Sub
+        FileConfiguration.SelectedValue = CStr(table.Rows(0)("FileAccessType"))
+        Dim doc As New System.Xml.XmlDocument
+        doc.LoadXml(CStr(table.Rows(0)("FileConfiguration")))
+        Dim boxes As Object(,) = {{"Path", tbpath}, {"UNCPath", tbUncPath}, {"UserName", tbUsername}, {"Password", tbPassword}, {"Domain", tbDomain}, {"URL", tbUrl}, {"FTP", tbFtp}}
+        For i As Integer = 0 To boxes.GetUpperBound(0)
+            Dim node As System.Xml.XmlNode = doc.DocumentElement.SelectSingleNode(CStr(boxes(i, 0)))
+            If node IsNot Nothing Then CType(boxes(i, 1), ZENMERELTextBox).Text = node.InnerText
+        Next
     End Sub
 
     Private Function FileConfigurationXml() As System.Xml.XmlElement

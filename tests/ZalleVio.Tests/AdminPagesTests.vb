@@ -335,4 +335,53 @@ Public Class AdminPagesTests
         Assert.Contains("value=""zenmerel_user""", b.Post("ddQueryTypes$Item", "100", "btnViewQuery", "View"))
     End Sub
 
+    <Fact>
+    Public Sub GroupWizardShowsItsSavedFileSetupAndSendsTheTestMail()
+        Dim b As New Browser
+        b.Logon()
+        Dim name As String = "g" & Tag()
+        Dim id As String = NewGroup(b, name)
+        b.Open("Admin/EditGroupWizard.aspx?groupid=" & id)
+        Dim folder As String = "Data" & Tag()
+        b.Post("chkFileConfig", "on", "FileConfiguration", "0", "tbpath$Textbox1", folder, "BtnUpdate", "Update")
+        Assert.Contains("value=""" & folder & """", b.Open("Admin/EditGroupWizard.aspx?groupid=" & id))
+        ' The seeded mail server is this machine (127.0.0.1:2525): a small SMTP listener takes the message.
+        Dim listener As New Sockets.TcpListener(IPAddress.Loopback, 2525)
+        listener.Start()
+        Dim received As String = ""
+        Dim server As New Threading.Thread(
+            Sub()
+                Using client As Sockets.TcpClient = listener.AcceptTcpClient(), stream As Sockets.NetworkStream = client.GetStream()
+                    Dim reader As New IO.StreamReader(stream), writer As New IO.StreamWriter(stream) With {.AutoFlush = True, .NewLine = vbCrLf}
+                    writer.WriteLine("220 localhost")
+                    Dim line As String = reader.ReadLine()
+                    While line IsNot Nothing
+                        If line.ToUpper().StartsWith("DATA") Then
+                            writer.WriteLine("354 go on")
+                            line = reader.ReadLine()
+                            While line <> "."
+                                received &= line & vbLf
+                                line = reader.ReadLine()
+                            End While
+                            writer.WriteLine("250 queued")
+                        ElseIf line.ToUpper().StartsWith("QUIT") Then
+                            writer.WriteLine("221 bye")
+                            Exit While
+                        Else
+                            writer.WriteLine("250 ok")
+                        End If
+                        line = reader.ReadLine()
+                    End While
+                End Using
+            End Sub)
+        server.Start()
+        Try
+            Assert.Contains("The test e-mail has been sent.", b.Post("txtEmailIds$Textbox1", "officer@localhost", "btnTestEmailSetup", "Send test e-mail"))
+            server.Join(5000)
+        Finally
+            listener.Stop()
+        End Try
+        Assert.Contains("The e-mail setup of " & name & " works.", received)
+    End Sub
+
 End Class
