@@ -91,6 +91,13 @@ Public Class [Global]
     End Sub
 
     Public Sub Application_Error(ByVal sender As Object, ByVal e As EventArgs)
+        ' The administration pages (Admin/) show their errors on their own error page, which reads the error itself.
+        If Request.AppRelativeCurrentExecutionFilePath.StartsWith("~/Admin/", StringComparison.OrdinalIgnoreCase) Then
+            Response.Clear()
+            Server.Execute("~/Admin/ZENMERELAppError.aspx")
+            Server.ClearError()
+            Return
+        End If
         Dim errorInfo = New Hashtable()
 
         ' The error is copied into the session before ClearError, so ShowError.aspx can still read

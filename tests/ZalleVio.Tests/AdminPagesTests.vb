@@ -384,4 +384,15 @@ Public Class AdminPagesTests
         Assert.Contains("The e-mail setup of " & name & " works.", received)
     End Sub
 
+    <Fact>
+    Public Sub AdminErrorShowsTheErrorPageWhichSendsItsReport()
+        Dim b As New Browser
+        b.Logon()
+        ' GroupRoles needs a group: without one its load fails, and the administration error page shows why.
+        Assert.Contains("URL: /Admin/GroupRoles.aspx", b.Open("Admin/GroupRoles.aspx"))
+        Assert.Contains("action=""ZENMERELAppError.aspx""", b.Page)
+        b.Url = SiteUrl & "Admin/ZENMERELAppError.aspx"
+        Assert.Contains("Thank you. The error report has been sent.", b.Post("TextBox1", "Opened the group modules", "Button1", "Send error report"))
+    End Sub
+
 End Class
