@@ -60,12 +60,13 @@ Public Class CallSearchTests
         Return CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("DispatchNumber").ToString).ToList
     End Function
 
-    ' The next dialog of type TForm that opens is handled by handle (as the dispatcher would).
-    Public Shared Sub Answer(Of TForm As Form)(ByVal handle As Action(Of TForm))
+    ' The next dialog of type TForm (with this title) that opens is handled by handle (as the
+    ' dispatcher would).
+    Public Shared Sub Answer(Of TForm As Form)(ByVal handle As Action(Of TForm), Optional ByVal title As String = Nothing)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
-                                       If TypeOf f Is TForm AndAlso f.Visible Then
+                                       If TypeOf f Is TForm AndAlso f.Visible AndAlso (title Is Nothing OrElse f.Text = title) Then
                                            timer.Stop()
                                            handle(CType(f, TForm))
                                            Exit For
@@ -73,6 +74,33 @@ Public Class CallSearchTests
                                    Next
                                End Sub
         timer.Start()
+    End Sub
+
+    ' Clicks OK in every message box with this title until the returned timer is stopped.
+    Public Shared Function Answer_All(ByVal title As String) As Timer
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                       If f.Visible AndAlso f.Text = title Then Click(f, "OK")
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    ' Clicks the button showing this text in a window (Mono's common dialogs name none).
+    Public Shared Sub Click(ByVal window As Control, ByVal text As String)
+        Dim pending As New Stack(Of Control)({window})
+        While pending.Count > 0
+            Dim c As Control = pending.Pop()
+            If TypeOf c Is Button AndAlso c.Text = text Then
+                CType(c, Button).PerformClick()
+                Exit Sub
+            End If
+            For Each child As Control In c.Controls
+                pending.Push(child)
+            Next
+        End While
     End Sub
 
     ' The text an open window of type TForm shows (its report viewer's text); the window is closed.
@@ -239,7 +267,8 @@ Public Class CallSearchTests
 
         ' A search of chosen locations also prints the location report.
         Find(Of RadioButton)(search, "rbLocation_Specific").Checked = True
-        CType(Find(Of ctlTree)(search, "ctlLocation_Tree").Controls(0), TreeView).Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Library").Checked = True
+        Dim tree As TreeView = CType(Find(Of ctlTree)(search, "ctlLocation_Tree").Controls(0), TreeView)
+        tree.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Campus").Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Library").Checked = True
         Find(Of CheckBox)(search, "cbDispatchNumber").Checked = False
         Find(Of Button)(search, "btnSearch").PerformClick()
         Assert.Contains("26-00001", Numbers(search))
@@ -248,6 +277,106 @@ Public Class CallSearchTests
         Assert.Contains("Campus - Science Hall", Window_Text(Of frmLocationReportWindow)())
         Assert.Contains("Location: Library", Window_Text(Of frmSummaryDataReportWindow)())
         search.FindForm.Close()
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub User_Settings_Are_Kept_After_A_Restart()
+        Log_On()
+        IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "Settings", "Users"))
+        Dim main As New frmMain
+        Dim size As String = If(UserSettings.Font_Size_Notes = 14, "16", "14")
+        Dim colour As Drawing.Color = Drawing.Color.FromArgb(255, 12, 34, Now.Second)
+        Answer(Of frmUserSettings)(Sub(f)
+                                       Find(Of ComboBox)(f, "cbFontSize").SelectedItem = size
+                                       CType(GetType(frmUserSettings).GetProperty("ColorDialog", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), ColorDialog).Color = colour
+                                       Answer(Of Form)(Sub(d) Click(d, "OK"), "Color")
+                                       Find(Of Button)(f, "btnCallBack").PerformClick()
+                                       Find(Of Button)(f, "btnOK").PerformClick()
+                                   End Sub)
+        Item(Of ToolStripItem)(main, "UserSettingsToolStripMenuItem").PerformClick()
+        Assert.Equal(colour.ToArgb, main.BackColor.ToArgb)
+        main.Dispose()
+
+        ' A restart loads the user's file again.
+        UserSettings.Initilize_Theme("Night")
+        UserSettings.Load_User_Settings()
+        Assert.Equal(CInt(size), UserSettings.Font_Size_Notes)
+        Assert.Equal(colour.ToArgb, UserSettings.Call_Background_Color.ToArgb)
+    End Sub
+
+    <Fact>
+    Public Sub A_Scheduled_Event_Becomes_A_Pending_Call()
+        Log_On()
+        Dim main As New frmMain
+        GroupSettings.Master_Form = main
+        Item(Of ToolStripItem)(main, "ScheduleEventsToolStripMenuItem").PerformClick()
+        Pump()
+        Dim editor As ctlScheduledEvents = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Text = "Scheduled Events").Controls.Find("Scheduled Events", True).OfType(Of ctlScheduledEvents).First
+        Dim note As String = "Lock the gym " & Guid.NewGuid.ToString("N")
+        Dim due As Date = Now.AddMinutes(2)
+        Answer(Of frmCalendar)(Sub(f)
+                                   Find(Of DateTimePicker)(f, "dtpDate").Value = due.Date
+                                   Find(Of DateTimePicker)(f, "dtpTime").Value = due
+                                   Find(Of Button)(f, "btnDone").PerformClick()
+                               End Sub)
+        Find(Of Button)(editor, "btnTime").PerformClick()
+        Find(Of ComboBox)(editor, "cbCallType").SelectedValue = 1
+        Find(Of ComboBox)(editor, "cbLocation").SelectedValue = 201
+        Find(Of ComboBox)(editor, "cbPreAlert").SelectedIndex = 1
+        Find(Of TextBox)(editor, "tbNotes").Text = note
+        Find(Of Button)(editor, "btnSave").PerformClick()
+        Dim events As DataTable = CType(Find(Of DataGridView)(editor, "dgvEvents").DataSource, DataTable)
+        Assert.Contains(events.Rows.Cast(Of DataRow), Function(r) r("Note").ToString = note AndAlso r("Location").ToString = "Library")
+
+        ' The main window's alert timer finds the event due within its five minutes' warning.
+        Dim alerts As Timer = Answer_All("Event Alert")
+        GetType(frmMain).GetMethod("tmrAlert_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {Nothing, EventArgs.Empty})
+        alerts.Stop()
+        Dim raised As DataTable = Data_Fetcher.Get_Data("Dispatch_V2_Master_SQL_Engine_Select", New ArrayList From {New Object() {"@strSQL", SqlDbType.Text, Integer.MaxValue, "SELECT pk_DispatchCall, Location, fk_InitialCallType, IsCompleted FROM DispatchCall WHERE Notes = '" & note & "'"}})
+        Assert.Equal(1, raised.Rows.Count)
+        Assert.Equal("Library", raised.Rows(0)("Location").ToString)
+        Assert.Equal(1, CInt(raised.Rows(0)("fk_InitialCallType")))
+        Assert.DoesNotContain(Data_Fetcher.Get_Data("Dispatch_V2_Scheduling_GetList", New ArrayList).Rows.Cast(Of DataRow), Function(r) r("Note").ToString = note)
+        editor.FindForm.Close()
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub The_Misc_Call_Log_Shows_The_Quick_Calls()
+        Log_On()
+        Dim main As New frmMain
+        Answer(Of frmCalendar)(Sub(f)
+                                   Find(Of DateTimePicker)(f, "dtpDate").Value = Date.Today.AddDays(-30)
+                                   Find(Of Button)(f, "btnDone").PerformClick()
+                               End Sub)
+        Item(Of ToolStripItem)(main, "MiscellaneousCallLogToolStripMenuItem").PerformClick()
+        Dim log As String = Window_Text(Of frmMiscCallLogReportWindow)()
+        Assert.Matches("Science Hall \| Building Check", log)
+        Assert.DoesNotContain("Library", log)
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub A_Report_Number_Is_Made_From_The_Call()
+        Log_On()
+        Dim theft As New Security_Call With {.Group_ID = 200, .Location = "Report Lot " & Guid.NewGuid.ToString("N"), .Priority = 2, .Initial_Call_Type_ID = 3}
+        theft.Save_Call()
+        Data_Fetcher.Execute("Dispatch_V2_Master_SQL_Engine_Select", New ArrayList From {New Object() {"@strSQL", SqlDbType.Text, Integer.MaxValue, "INSERT INTO DispatchedOfficer (fk_DispatchCall, fk_User, fk_Group, DispatchTime, IsPrimary) VALUES (" & theft.ID & ", 202, 200, NOW(), 1)"}})
+        Dim main As New frmMain
+        GroupSettings.Master_Form = main
+        main.Open_Call(theft.ID)
+        Dim reference As Label = Find(Of Label)(main.childCall, "lblReportReference")
+        Answer(Of frmCreateReport)(Sub(f)
+                                       Find(Of ComboBox)(f, "cbReport").SelectedValue = 103
+                                       Find(Of Button)(f, "btnOK").PerformClick()
+                                   End Sub)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(reference, {EventArgs.Empty})
+        Assert.Matches("^" & Now.Year & "-\d{5}$", reference.Text)
+        Dim report As DataTable = Data_Fetcher.Get_Data("ReportGroupAndStatusGet", New ArrayList From {New Object() {"@pk_Report", SqlDbType.UniqueIdentifier, 16, theft.Report_ID}})
+        Assert.Equal(202, CInt(report.Rows(0)("fk_User")))
+        Assert.Equal(103, CInt(report.Rows(0)("fk_ReportType")))
+        main.Close_Current_Call()
         main.Dispose()
     End Sub
 
