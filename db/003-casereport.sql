@@ -24,7 +24,8 @@ CREATE TABLE IF NOT EXISTS ReportInjuredPerson (
 DELIMITER $$
 
 -- The print of a report (ZenmerelReportData, for UberReport): its result sets in this order: the
--- report row, its sections, the rows of its type's main section, vehicles, external agencies,
+-- report row, its sections, the rows of its type's main section (for a case report with its alarm, damage,
+-- fire, injury and theft sections where they are ticked), vehicles, external agencies,
 -- narratives (with those of the supplements listed in SupplementIDs, comma separated), digital
 -- media and the reviewers of its group at its review level.
 DROP PROCEDURE IF EXISTS UberReportGet$$
@@ -45,8 +46,16 @@ BEGIN
           FROM ActivityReport a WHERE a.fk_Report = pk_Report;
     ELSE
         SELECT c.DateReported, c.OccurredAfter, c.OccurredBefore, c.StreetNumber, c.Street, c.Apartment,
-               c.IsConfidential, c.IsJuvenileRelated, c.IsDomesticViolence, c.IsHateCrime, c.Synopsis
-          FROM CaseReport c WHERE c.fk_Report = pk_Report;
+               c.IsConfidential, c.IsJuvenileRelated, c.IsDomesticViolence, c.IsHateCrime, c.Synopsis,
+               a.AlarmLocation, a.AlarmTrigger, d.DamageLocation, d.DamagedItems, f.IgnitionLocation, f.IgnitionSource,
+               j.SurfaceCondition, t.PoliceCaseNumber, t.StolenItemDescription
+          FROM CaseReport c
+          LEFT JOIN AlarmInfoReport a ON c.IsAlarmRelated AND a.fk_Report = c.fk_Report
+          LEFT JOIN DamageInfoReport d ON c.IsDamageRelated AND d.fk_Report = c.fk_Report
+          LEFT JOIN FireInfoReport f ON c.IsFireRelated AND f.fk_Report = c.fk_Report
+          LEFT JOIN InjuryInfoReport j ON c.IsInjuryRelated AND j.fk_Report = c.fk_Report
+          LEFT JOIN TheftInfoReport t ON c.IsTheftRelated AND t.fk_Report = c.fk_Report
+         WHERE c.fk_Report = pk_Report;
     END IF;
     SELECT v.Plate, v.PlateState, v.VIN, v.VehicleYear, v.Model, v.Note FROM Vehicle v WHERE v.fk_Report = pk_Report ORDER BY v.pk_Vehicle;
     SELECT a.ContactName, a.CaseNumber, a.ContactTime, a.SpecificInfo, a.Note FROM ReportAgency a WHERE a.fk_Report = pk_Report ORDER BY a.pk_ReportAgency;

@@ -222,6 +222,7 @@ Partial Class MasterPageReport
             ReportMenu1.ReportID = New Guid(ReportId)
             Sqlconnection1.ConnectionString = Application.Item("SQLConnectionString")
             LoadSupplementDataCount()
+            hykSupplementIn.NavigateUrl = "~/Reporting/SupplementToReports.aspx?reportid=" & ReportId
         End If
     End Sub
 
