@@ -9,11 +9,14 @@
   <div><asp:Image ID="Image5" runat="server" /></div>
   <div><asp:Label ID="Label2" runat="server" /></div>
   <div><asp:Panel ID="pnlSupplement" runat="server" /></div>
-  <asp:GridView ID="gvSupplements" runat="server">
+  <asp:GridView ID="gvSupplements" runat="server" AutoGenerateColumns="false">
     <Columns>
       <asp:TemplateField><ItemTemplate><input type="checkbox" id="chk" runat="server" /></ItemTemplate></asp:TemplateField>
       <asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdnPkid" runat="server" Value='<%# Eval("pk_Entity") %>' /></ItemTemplate></asp:TemplateField>
       <asp:TemplateField><ItemTemplate><asp:HiddenField ID="hdnEaidToPrint" runat="server" Value='<%# Eval("pk_EntityAddress") %>' /></ItemTemplate></asp:TemplateField>
+      <asp:BoundField DataField="FirstName" HeaderText="First name" />
+      <asp:BoundField DataField="LastName" HeaderText="Last name" />
+      <asp:BoundField DataField="BusinessName" HeaderText="Business" />
     </Columns>
   </asp:GridView>
   <div><asp:CheckBox ID="chkAll" runat="server" Text="All" /></div>

@@ -1,0 +1,164 @@
+Imports System.Net
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' The case report through the running site (SITE_URL, default http://127.0.0.1:8080/), logged on
+''' as admin: a new report from the link the module master builds, its save and reload, its print
+''' through RunReport, the dispatch call report, the report's contacts print and the review popup.
+''' </summary>
+Public Class CaseReportTests
+
+    Private Shared ReadOnly SiteUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
+    Private Const Db As String = "Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026"
+    Private Const C As String = "ctl00$ContentPlaceHolder1$"
+    Private Const PrintOptions As String = "&IsShowPhoto=false&IsHideJuvenile=false&PrintAddress=true&IsPrintSupplement=false" &
+        "&IsContacts=false&IsProperty=false&IsVehicles=false&IsNarrative=false&IsJuvenile=true&IsFullNarrative=false" &
+        "&IsPrintReviewers=true&PrintSSN=false&SupplementIDs="
+
+    ''' <summary>A browser session that keeps its cookie, its last page and where it ended.</summary>
+    Private Class Browser
+        Inherits WebClient
+        Private ReadOnly _cookies As New CookieContainer
+        Public LastUrl As Uri
+        Public Page As String
+
+        Protected Overrides Function GetWebRequest(ByVal address As Uri) As WebRequest
+            Dim request As HttpWebRequest = CType(MyBase.GetWebRequest(address), HttpWebRequest)
+            request.CookieContainer = _cookies
+            request.Timeout = 120000
+            Return request
+        End Function
+
+        Protected Overrides Function GetWebResponse(ByVal request As WebRequest) As WebResponse
+            Dim response As WebResponse = MyBase.GetWebResponse(request)
+            LastUrl = response.ResponseUri
+            Return response
+        End Function
+
+        Public Function Open(ByVal page As String) As String
+            Me.Page = DownloadString(SiteUrl & page)
+            Return Me.Page
+        End Function
+
+        ''' <summary>The last page's fields (inputs and the selected options) as the browser sends them, changed by fields.</summary>
+        Public Function Post(ByVal ParamArray fields() As String) As String
+            Dim values As New Specialized.NameValueCollection
+            For Each m As Match In Regex.Matches(Page, "<input\s((?:[^>""]|""[^""]*"")*)>")
+                Dim name As Match = Regex.Match(m.Groups(1).Value, "name=""([^""]*)""")
+                Dim type As Match = Regex.Match(m.Groups(1).Value, "type=""([^""]*)""")
+                Dim value As Match = Regex.Match(m.Groups(1).Value, "value=""([^""]*)""")
+                If name.Success AndAlso Not (type.Success AndAlso "submit button image checkbox radio".Contains(type.Groups(1).Value)) Then
+                    values(WebUtility.HtmlDecode(name.Groups(1).Value)) = If(value.Success, WebUtility.HtmlDecode(value.Groups(1).Value), "")
+                End If
+            Next
+            For Each m As Match In Regex.Matches(Page, "<select[^>]*name=""([^""]*)""[^>]*>(.*?)</select>", RegexOptions.Singleline)
+                Dim opt As Match = Regex.Match(m.Groups(2).Value, "<option[^>]*selected[^>]*value=""([^""]*)""|<option[^>]*value=""([^""]*)""[^>]*selected")
+                If Not opt.Success Then opt = Regex.Match(m.Groups(2).Value, "<option[^>]*value=""([^""]*)""")
+                If opt.Success Then values(WebUtility.HtmlDecode(m.Groups(1).Value)) = WebUtility.HtmlDecode(opt.Groups(1).Value & opt.Groups(2).Value)
+            Next
+            For i As Integer = 0 To fields.Length - 2 Step 2
+                values(fields(i)) = fields(i + 1)
+            Next
+            Page = Encoding.UTF8.GetString(UploadValues(LastUrl, values))
+            Return Page
+        End Function
+
+        Public Shared Function LoggedOn() As Browser
+            Dim b As New Browser
+            b.Open("logon.aspx")
+            b.Post("tbUserName", "admin", "tbPassword", "admin", "btnLogon", "Log on",
+                   "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture))
+            Return b
+        End Function
+    End Class
+
+    Private Shared Function Scalar(ByVal sql As String, ByVal ParamArray args() As Object) As Object
+        Using conn As New SqlClient.SqlConnection(Db)
+            Dim cmd As New SqlClient.SqlCommand(sql, conn)
+            For i As Integer = 0 To args.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, args(i))
+            Next
+            conn.Open()
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    Private Shared Sub AssertNoError(ByVal b As Browser)
+        Assert.DoesNotContain("ShowError", b.LastUrl.AbsolutePath)
+        Assert.DoesNotContain("An error occurred", b.Page)
+    End Sub
+
+    ''' <summary>A new case report from the module link, its synopsis and fire section saved with the
+    ''' side Save; returns the report id.</summary>
+    Private Shared Function SavedCaseReport(ByVal b As Browser, ByVal synopsis As String) As String
+        b.Open("Reporting/CaseReportMain.aspx?refreshp=y&groupid=1")
+        Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
+        Assert.NotEqual("", reportId)
+        b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "tbReportSynopsis$Textbox1", synopsis,
+               C & "tbStreetName$Textbox1", "Elm", C & "cbFire", "on", C & "tbIgnitionLocation$Textbox1", "Boiler room")
+        AssertNoError(b)
+        Return reportId
+    End Function
+
+    ''' <summary>A case report started from the link is created, saved and shows its values when opened again.</summary>
+    <Fact>
+    Public Sub NewCaseReportSavesAndOpensWithItsValues()
+        Dim b As Browser = Browser.LoggedOn()
+        Dim synopsis As String = "Window broken " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim reportId As String = SavedCaseReport(b, synopsis)
+        Assert.Equal(synopsis, Scalar("SELECT Synopsis FROM CaseReport WHERE fk_Report = @p0", reportId))
+
+        b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
+        AssertNoError(b)
+        Assert.Contains(synopsis, b.Page)
+        Assert.Contains("Boiler room", b.Page)
+        Assert.Contains(CStr(Scalar("SELECT ReferenceNumber FROM Report WHERE pk_Report = @p0", reportId)), b.Page)
+    End Sub
+
+    ''' <summary>RunReport prints the case report through UberReport: the PDF lists its sections and the data entered.</summary>
+    <Fact>
+    Public Sub RunReportPdfListsTheSectionsAndTheData()
+        Dim b As Browser = Browser.LoggedOn()
+        Dim synopsis As String = "Door forced " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim reportId As String = SavedCaseReport(b, synopsis)
+
+        b.Open("RunReport.aspx?reportid=" & reportId & "&format=pdf" & PrintOptions)
+        AssertNoError(b)
+        Dim data As String = Regex.Match(b.Page, "data:application/pdf;base64,([A-Za-z0-9+/=]+)").Groups(1).Value
+        Dim pdf As String = Text.Encoding.GetEncoding(28591).GetString(Convert.FromBase64String(data))
+        Assert.StartsWith("%PDF", pdf)
+        For Each expected As String In {"Case Report", "Vehicles", "Narrative", synopsis, "Boiler room", "Elm"}
+            Assert.Contains(expected, pdf)
+        Next
+    End Sub
+
+    ''' <summary>A dispatched call's report opens with its dispatch number; its contacts print lists the call's contacts.</summary>
+    <Fact>
+    Public Sub DispatchCallReportAndItsContactsPrintOpen()
+        Dim callId As Object = Scalar("CALL Dispatch_V2_SecurityCall_Save(0, 1, 1, NOW(), NULL, 1, NULL, NULL, 'Gym', NULL, 'Ann', NULL, 'Lee', NULL, 'noise', NULL)")
+        Dim reportId As String = CStr(Scalar("SELECT fk_Report FROM DispatchCall WHERE pk_DispatchCall = @p0", callId))
+        Scalar("CALL ReportNew(1, @p0, 149, 1, NULL)", reportId)
+        Dim lastName As String = "Zeller" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Scalar("INSERT INTO Entity (fk_Report, FirstName, LastName) VALUES (@p0, 'Ann', @p1)", reportId, lastName)
+        Dim b As Browser = Browser.LoggedOn()
+
+        b.Open("DispatchCallReportMain.aspx?reportid=" & reportId & "&groupid=1")
+        AssertNoError(b)
+        Assert.Contains(CStr(Scalar("SELECT DispatchNumber FROM DispatchCall WHERE pk_DispatchCall = @p0", callId)), b.Page)
+
+        b.Open("Reporting/ReportContactPrint.aspx?reportid=" & reportId)
+        AssertNoError(b)
+        Assert.Contains(lastName, b.Page)
+    End Sub
+
+    ''' <summary>The review level popup returns to CloseMe, which closes the window.</summary>
+    <Fact>
+    Public Sub ReviewLevelChangedReturnsToCloseMe()
+        Dim b As Browser = Browser.LoggedOn()
+        b.Open("Reporting/ReviewLevelChanged.aspx")
+        b.Post("Button1", "Button1")
+        Assert.Equal("/CloseMe.aspx", b.LastUrl.AbsolutePath)
+        Assert.Contains("window.close()", b.Page)
+    End Sub
+
+End Class
