@@ -565,4 +565,26 @@ BEGIN
    ORDER BY e.LastName, e.FirstName;
 END //
 
+-- ProfilingSearch: profiling reports (type 176) whose number or contacts' names contain the search text, from the
+-- last DaysBack days (all when NULL); Records is the page's " TOP n" (or " " for all). ProfileNumber lists the
+-- report's contacts.
+DROP PROCEDURE IF EXISTS ProfilingSearch //
+CREATE PROCEDURE ProfilingSearch(IN fk_User INT, IN SearchString VARCHAR(500), IN DaysBack INT, IN Records VARCHAR(50))
+BEGIN
+  DECLARE v_limit INT DEFAULT IFNULL(NULLIF(CAST(IFNULL(REGEXP_SUBSTR(Records, '[0-9]+'), '0') AS INT), 0), 1000000);
+  SELECT r.pk_Report AS ReportId, r.ReferenceNumber AS TrackingNumber,
+         (SELECT GROUP_CONCAT(TRIM(CONCAT_WS(' ', NULLIF(e.FirstName, ''), NULLIF(e.LastName, ''))) ORDER BY e.pk_Entity SEPARATOR ', ')
+            FROM Entity e WHERE e.fk_Report = r.pk_Report AND e.IsDeleted = 0) AS ProfileNumber,
+         COALESCE(r.RecordDate, r.CreateDate) AS RecordDate,
+         COALESCE(NULLIF(CONCAT_WS(' ', p.FirstName, p.LastName), ''), u.`User`) AS ReportedBy
+    FROM Report r LEFT JOIN `User` u ON u.pk_User = r.fk_User LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+   WHERE r.fk_ReportType = 176 AND r.fk_ReportStatus <> 111
+     AND (DaysBack IS NULL OR COALESCE(r.RecordDate, r.CreateDate) >= NOW() - INTERVAL DaysBack DAY)
+     AND (IFNULL(SearchString, '') = '' OR r.ReferenceNumber LIKE CONCAT('%', SearchString, '%')
+          OR EXISTS (SELECT 1 FROM Entity e WHERE e.fk_Report = r.pk_Report AND e.IsDeleted = 0
+                     AND CONCAT_WS(' ', e.FirstName, e.MiddleName, e.LastName) LIKE CONCAT('%', SearchString, '%')))
+   ORDER BY RecordDate DESC
+   LIMIT v_limit;
+END //
+
 DELIMITER ;

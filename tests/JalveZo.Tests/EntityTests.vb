@@ -157,4 +157,25 @@ Public Class EntityTests
         Assert.Matches("<td>" & lastName & ", Bob</td><td>[^<]*</td><td>Library</td>", b.Get(printUrl.Groups(1).Value))
     End Sub
 
+    <Fact>
+    Public Sub ProfilingSearchFindsAProfilingReportByItsContact()
+        Dim reportId As Guid = Guid.NewGuid()
+        Dim lastName As String = "Prf" & Date.Now.Ticks Mod 1000000
+        Using conn As New SqlClient.SqlConnection(ConnectionString)
+            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@id, 1, 176, 1, 'PRF-9')", conn)
+            cmd.Parameters.AddWithValue("@id", reportId)
+            conn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+        Exec("EntityInsert", "@fk_User", 1, "@fk_Report", reportId, "@fk_EntityType", 100, "@FirstName", "Pam", "@LastName", lastName)
+
+        Dim b As New Browser
+        b.Logon()
+        Dim page As String = b.Get("Modules/Profiling/ProfilingSearch.aspx")
+        page = b.Post("Modules/Profiling/ProfilingSearch.aspx", page, "ctl00$ContentMain$tbSearch$Textbox1", lastName, "ctl00$ContentMain$RadioButtonList1", "30",
+                      "ctl00$ContentMain$ddRecords", "50", "ctl00$ContentMain$btnSearch", "Search")
+        Assert.Contains("ProfilingMain.aspx?reportid=" & reportId.ToString() & "&amp;refreshp=no""><span>PRF-9</span></a>", page)
+        Assert.Contains("<span>Pam " & lastName & "</span>", page)
+    End Sub
+
 End Class
