@@ -336,6 +336,34 @@ BEGIN
     END IF;
 END$$
 
+-- The ODBC tab of the group settings (ctlODBCContact): whether contacts are looked up in the ODBC
+-- source of OdbcQueryType 100 (db/001-admin.sql), "TRUE" or "FALSE", and the source's table, kept as
+-- SystemData settings; no row until the dispatcher first sets it.
+DROP PROCEDURE IF EXISTS Dispatch_V2_ODBC$$
+CREATE PROCEDURE Dispatch_V2_ODBC()
+BEGIN
+    SELECT s.Data FROM SystemData s WHERE s.DataType = 'DispatchContactOdbc';
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_V2_ODBC_Update$$
+CREATE PROCEDURE Dispatch_V2_ODBC_Update(IN Val VARCHAR(10))
+BEGIN
+    INSERT INTO SystemData (DataType, Data) VALUES ('DispatchContactOdbc', Val) ON DUPLICATE KEY UPDATE Data = Val;
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_V2_ODBC_SourceInfo$$
+CREATE PROCEDURE Dispatch_V2_ODBC_SourceInfo()
+BEGIN
+    SELECT 'Default' AS DataSource, s.Data AS SourceTable FROM SystemData s WHERE s.DataType = 'DispatchContactOdbcTable';
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_V2_ODBC_SaveSourceInfo$$
+CREATE PROCEDURE Dispatch_V2_ODBC_SaveSourceInfo(IN SourceTable VARCHAR(50))
+BEGIN
+    INSERT INTO SystemData (DataType, Data) VALUES ('DispatchContactOdbcTable', SourceTable)
+        ON DUPLICATE KEY UPDATE Data = SourceTable;
+END$$
+
 DELIMITER ;
 
 -- First data: Campus Security writes case and activity reports.

@@ -461,4 +461,50 @@ Public Class CallSearchTests
         main.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub The_Odbc_Tab_Keeps_The_Contact_Source()
+        Log_On()
+        Data_Fetcher.Execute("OdbcQueryUpdate", New ArrayList From {New Object() {"@fk_User", SqlDbType.Int, 4, 200}, New Object() {"@fk_OdbcQueryType", SqlDbType.Int, 4, 100},
+                             New Object() {"@DSN", SqlDbType.VarChar, 100, "ContactsDSN"}, New Object() {"@UserName", SqlDbType.VarChar, 100, "reader"},
+                             New Object() {"@Password", SqlDbType.VarChar, 100, "secret"}, New Object() {"@IsActive", SqlDbType.Bit, 1, True}})
+        Dim main As New frmMain
+        Dim open_Odbc As Func(Of Control) = Function()
+                                                 Item(Of ToolStripItem)(main, "GroupSettingsToolStripMenuItem").PerformClick()
+                                                 Pump()
+                                                 Dim tabs As TabControl = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Text = "Group Settings").Controls.OfType(Of TabControl).First
+                                                 tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(p) p.Text = "ODBC")
+                                                 Pump()
+                                                 Return tabs.SelectedTab.Controls(0)
+                                             End Function
+        Dim odbc As Control = open_Odbc()
+        Dim table As String = "Contacts" & Now.Second
+        Find(Of CheckBox)(odbc, "ckEnableContactODBC").Checked = True
+        Find(Of Button)(odbc, "btnSetup").PerformClick()
+        Find(Of TextBox)(odbc, "tbTable").Text = table
+        Find(Of Button)(odbc, "btnSave").PerformClick()
+        odbc.FindForm.Close()
+
+        odbc = open_Odbc()
+        Assert.True(Find(Of CheckBox)(odbc, "ckEnableContactODBC").Checked)
+        Assert.Equal(table, Find(Of TextBox)(odbc, "tbTable").Text)
+        Assert.Equal("ContactsDSN", Find(Of TextBox)(odbc, "tbDSN").Text)
+        Assert.False(Find(Of TextBox)(odbc, "tbTable").Enabled)
+        Find(Of CheckBox)(odbc, "ckEnableContactODBC").Checked = False
+        odbc.FindForm.Close()
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Dispatch_Employees_Lists_The_Groups_Members()
+        Log_On()
+        Dim main As New frmMain
+        Item(Of ToolStripItem)(main, "ManageDispatchEmployeesToolStripMenuItem").PerformClick()
+        Pump()
+        Dim window As Form = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Text = "Dispatch Employees")
+        Dim employees As DataTable = CType(Find(Of DataGridView)(window, "Employees").DataSource, DataTable)
+        Assert.Contains(employees.Rows.Cast(Of DataRow), Function(r) r("Badge").ToString = "officer1" AndAlso r("LastName").ToString = "Officer")
+        window.Close()
+        main.Dispose()
+    End Sub
+
 End Class
