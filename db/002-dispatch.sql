@@ -194,6 +194,18 @@ CREATE TABLE Entity (
     City VARCHAR(50) NULL,
     State VARCHAR(20) NULL,
     Zip VARCHAR(20) NULL,
+    fk_Gender INT NULL,
+    fk_Race INT NULL,
+    fk_HairColor INT NULL,
+    fk_EyeColor INT NULL,
+    Height VARCHAR(10) NULL,
+    Weight VARCHAR(10) NULL,
+    DriversLicenseNumber VARCHAR(50) NULL,
+    DriversLicenseState VARCHAR(50) NULL,
+    fk_MasterName INT NULL,
+    fk_Agency INT NULL,
+    BadgeNumber VARCHAR(50) NULL,
+    Title VARCHAR(50) NULL,
     RecordDate DATETIME NOT NULL DEFAULT CURRENT_TIMESTAMP
 );
 
@@ -644,7 +656,7 @@ CREATE PROCEDURE Dispatch_V2_SecurityCall_Save(IN pk_DispatchCall INT, IN fk_Gro
     IN CallDateTime DATETIME, IN fk_CallSource INT, IN Priority INT, IN fk_InitialCallType INT,
     IN fk_FinalCallType INT, IN Location VARCHAR(255), IN SpecificLocation VARCHAR(255),
     IN ReportingFirstName VARCHAR(50), IN ReportingMiddleName VARCHAR(50), IN ReportingLastName VARCHAR(50),
-    IN ReportingPhone VARCHAR(30), IN Notes LONGTEXT, IN ConfidentialNotes LONGTEXT)
+    IN ReportingPhone VARCHAR(30), IN Notes LONGTEXT, IN ConfidentialNotes LONGTEXT, IN IsQuickCall BOOLEAN)
 BEGIN
     DECLARE v_number INT;
     IF COALESCE(pk_DispatchCall, 0) = 0 THEN
@@ -653,10 +665,10 @@ BEGIN
         SELECT d.LastDispatchNumber INTO v_number FROM DispatcherGroup d WHERE d.pk_DispatcherGroup = fk_Group;
         INSERT INTO DispatchCall (fk_Group, fk_Report, DispatchNumber, CallDateTime, fk_CallSource, Priority,
             fk_InitialCallType, fk_FinalCallType, Location, SpecificLocation, ReportingFirstName, ReportingMiddleName,
-            ReportingLastName, ReportingPhone, Notes, ConfidentialNotes, fk_CurrentEditor, fk_Dispatcher)
+            ReportingLastName, ReportingPhone, Notes, ConfidentialNotes, IsQuickCall, fk_CurrentEditor, fk_Dispatcher)
         VALUES (fk_Group, UUID(), CONCAT(DATE_FORMAT(CallDateTime, '%y'), '-', LPAD(v_number, 5, '0')), CallDateTime,
             fk_CallSource, Priority, fk_InitialCallType, fk_FinalCallType, Location, SpecificLocation, ReportingFirstName,
-            ReportingMiddleName, ReportingLastName, ReportingPhone, Notes, ConfidentialNotes, fk_User, fk_User);
+            ReportingMiddleName, ReportingLastName, ReportingPhone, Notes, ConfidentialNotes, COALESCE(IsQuickCall, 0), fk_User, fk_User);
         SELECT LAST_INSERT_ID() AS pk_DispatchCall;
     ELSE
         UPDATE DispatchCall c SET c.fk_Group = fk_Group, c.CallDateTime = CallDateTime, c.fk_CallSource = fk_CallSource,
@@ -716,9 +728,10 @@ END$$
 
 CREATE PROCEDURE Dispatch_V2_ReportEntityList(IN fk_Report CHAR(36))
 BEGIN
-    SELECT e.pk_Entity, COALESCE(e.BusinessName, CONCAT_WS(' ', e.FirstName, e.MiddleName, e.LastName)) AS Name,
+    SELECT e.pk_Entity, COALESCE(e.BusinessName, CONCAT_WS(' ', NULLIF(e.FirstName, ''), NULLIF(e.MiddleName, ''), NULLIF(e.LastName, ''))) AS Name,
            e.DateOfBirth, CONCAT_WS(' ', e.StreetNumber, d.Direction, e.Street, t.StreetType, e.Apartment) AS Address,
-           e.City, e.State, e.Zip
+           e.City, e.State, e.Zip,
+           CASE e.fk_EntityType WHEN 101 THEN 'BUSINESS' WHEN 102 THEN 'AGENCY REPRESENTATIVE' ELSE 'PERSON' END AS EntityType
         FROM Entity e
         LEFT JOIN _Direction d ON d.pk_Direction = e.fk_Direction
         LEFT JOIN _StreetType t ON t.pk_StreetType = e.fk_StreetType

@@ -25,6 +25,7 @@ Public Class Security_Call
     Public Property Confidential_Notes As String
     Public Property Is_Pending As Boolean
     Public Property Is_Completed As Boolean
+    Public Property Is_Quick_Call As Boolean
     Public Property Mobile_Notification As Integer
 #End Region
 
@@ -58,6 +59,7 @@ Public Class Security_Call
         Confidential_Notes = r("ConfidentialNotes").ToString
         Is_Pending = r("IsPending")
         Is_Completed = r("IsCompleted")
+        Is_Quick_Call = r("IsQuickCall")
     End Sub
 
     ''' <summary>
@@ -81,6 +83,7 @@ Public Class Security_Call
         qr.Add(New Object() {"@ReportingPhone", SqlDbType.VarChar, 30, Reporting_Phone})
         qr.Add(New Object() {"@Notes", SqlDbType.Text, Integer.MaxValue, Notes})
         qr.Add(New Object() {"@ConfidentialNotes", SqlDbType.Text, Integer.MaxValue, Confidential_Notes})
+        qr.Add(New Object() {"@IsQuickCall", SqlDbType.Bit, 1, Is_Quick_Call})
         ID = CInt(Data_Fetcher.Execute("Dispatch_V2_SecurityCall_Save", qr))
         ' Reloaded for what the database gives a new call: its dispatch number and report key.
         Load_Call(ID)

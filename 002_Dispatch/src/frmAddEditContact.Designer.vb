@@ -267,7 +267,7 @@ Partial Class frmAddEditContact
         Me.pnlLayout.AutoScroll = True
         Me.pnlLayout.Name = "pnlLayout"
         Layout_Helper.Place(Me.pnlLayout, Me.tbBusinessName, "tbBusinessName", New System.Drawing.Size(160, 21))
-        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.tpBusinessContact, "tpBusinessContact", "tp Business Contact")
+        Layout_Helper.Add_Page(Me.TabControl2, Me.tpBusinessContact, "tpBusinessContact", "tp Business Contact")
         Layout_Helper.Place(Me.pnlLayout, Me.btnBPhoneRemove, "btnBPhoneRemove", "BPhone Remove")
         Layout_Helper.Place(Me.pnlLayout, Me.btnBPhoneAdd, "btnBPhoneAdd", "BPhone Add")
         Layout_Helper.Place(Me.pnlLayout, Me.ctlBPhoneType, "ctlBPhoneType")
@@ -275,7 +275,7 @@ Partial Class frmAddEditContact
         Layout_Helper.Place(Me.pnlLayout, Me.tbBExt, "tbBExt", New System.Drawing.Size(160, 21))
         Layout_Helper.Place(Me.pnlLayout, Me.Label34, "Label34", "Label34")
         Layout_Helper.Place(Me.pnlLayout, Me.tbBPhone, "tbBPhone", New System.Drawing.Size(160, 21))
-        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.TabPage1, "TabPage1", "Tab Page1")
+        Layout_Helper.Add_Page(Me.TabControl2, Me.TabPage1, "TabPage1", "Tab Page1")
         Me.DataGridView1.AllowUserToAddRows = False
         Layout_Helper.Place(Me.pnlLayout, Me.DataGridView1, "DataGridView1", New System.Drawing.Size(640, 220))
         Layout_Helper.Place(Me.pnlLayout, Me.Button1, "Button1", "Button1")
@@ -285,7 +285,7 @@ Partial Class frmAddEditContact
         Layout_Helper.Place(Me.pnlLayout, Me.TextBox7, "TextBox7", New System.Drawing.Size(160, 21))
         Layout_Helper.Place(Me.pnlLayout, Me.Label31, "Label31", "Label31")
         Layout_Helper.Place(Me.pnlLayout, Me.TextBox8, "TextBox8", New System.Drawing.Size(160, 21))
-        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.TabPage2, "TabPage2", "Tab Page2")
+        Layout_Helper.Add_Page(Me.TabControl2, Me.TabPage2, "TabPage2", "Tab Page2")
         Me.DataGridView2.AllowUserToAddRows = False
         Layout_Helper.Place(Me.pnlLayout, Me.DataGridView2, "DataGridView2", New System.Drawing.Size(640, 220))
         Layout_Helper.Place(Me.pnlLayout, Me.Button3, "Button3", "Button3")
@@ -364,8 +364,8 @@ Partial Class frmAddEditContact
         Layout_Helper.Place(Me.pnlLayout, Me.tbCity, "tbCity", New System.Drawing.Size(160, 21))
         Layout_Helper.Place(Me.pnlLayout, Me.tbZip, "tbZip", New System.Drawing.Size(160, 21))
         Layout_Helper.Place(Me.pnlLayout, Me.tbState, "tbState", New System.Drawing.Size(160, 21))
-        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.tpPhoneNumbers, "tpPhoneNumbers", "tp Phone Numbers")
-        Layout_Helper.Add_Page(Me.TabControl_Entity, Me.tpOtherIDs, "tpOtherIDs", "tp Other IDs")
+        Layout_Helper.Add_Page(Me.TabControl1, Me.tpPhoneNumbers, "tpPhoneNumbers", "tp Phone Numbers")
+        Layout_Helper.Add_Page(Me.TabControl1, Me.tpOtherIDs, "tpOtherIDs", "tp Other IDs")
         Layout_Helper.Place(Me.pnlLayout, Me.ctlPhoneType, "ctlPhoneType")
         Layout_Helper.Place(Me.pnlLayout, Me.Label19, "Label19", "Label19")
         Layout_Helper.Place(Me.pnlLayout, Me.tbPhoneExt, "tbPhoneExt", New System.Drawing.Size(160, 21))

@@ -330,6 +330,7 @@ Partial Public Class frmAddEditContact
 
                     Load_Tab_Data()
             End Select
+            Load_Contact()
         End If
         ' The no-records label and its timer are reset at the end of Load, so nothing done during
         ' loading leaves them showing or running.
@@ -680,7 +681,7 @@ Partial Public Class frmAddEditContact
 
 
     Private Sub labelContactHeight_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles labelContactHeight.KeyDown
-        If (e.KeyCode.ToString = "Return") Then
+        If (e.KeyCode = Keys.Return) Then
             labelContactHeight.ReadOnly = True
             labelContactHeight.BackColor = UserSettings.Call_Background_Color
             labelContactHeight.ForeColor = UserSettings.Call_Font_Color
@@ -699,7 +700,7 @@ Partial Public Class frmAddEditContact
         labelContactWeight.ForeColor = Color.Black
     End Sub
     Private Sub labelContactWeight_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles labelContactWeight.KeyDown
-        If (e.KeyCode.ToString = "Return") Then
+        If (e.KeyCode = Keys.Return) Then
             labelContactWeight.ReadOnly = True
             labelContactWeight.BackColor = UserSettings.Call_Background_Color
             labelContactWeight.ForeColor = UserSettings.Call_Font_Color
@@ -718,7 +719,7 @@ Partial Public Class frmAddEditContact
         labelContactState.ForeColor = Color.Black
     End Sub
     Private Sub labelContactState_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles labelContactState.KeyDown
-        If (e.KeyCode.ToString = "Return") Then
+        If (e.KeyCode = Keys.Return) Then
             labelContactState.ReadOnly = True
             labelContactState.BackColor = UserSettings.Call_Background_Color
             labelContactState.ForeColor = UserSettings.Call_Font_Color
@@ -737,7 +738,7 @@ Partial Public Class frmAddEditContact
         labelContactZip.ForeColor = Color.Black
     End Sub
     Private Sub labelContactZip_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles labelContactZip.KeyDown
-        If (e.KeyCode.ToString = "Return") Then
+        If (e.KeyCode = Keys.Return) Then
             labelContactZip.ReadOnly = True
             labelContactZip.BackColor = UserSettings.Call_Background_Color
             labelContactZip.ForeColor = UserSettings.Call_Font_Color
@@ -762,4 +763,150 @@ Partial Public Class frmAddEditContact
             If LR("Label") = label Then LR("CustomValue") = val
         Next
     End Sub
+#Region "Save"
+    ''' <summary>
+    ''' Fills the shown tab from the stored contact when editing.
+    ''' </summary>
+    Private Sub Load_Contact()
+        Select Case _Entity_Type
+            Case "PERSON"
+                Entity.Load_Entity(_Entity_ID)
+                tbFirstName.Text = Entity.First_Name
+                tbMiddleName.Text = Entity.Middle_Name
+                tbLastName.Text = Entity.Last_Name
+                tbDOB.Text = If(Entity.Date_Of_Birth = "", "", CDate(Entity.Date_Of_Birth).ToString("MM/dd/yyyy"))
+                tbLicenseNumber.Text = Entity.Drivers_License
+                tbLicState.Text = Entity.License_State
+                tbHeight.Text = Entity.Personal_Height
+                tbWeight.Text = Entity.Personal_Weight
+                tbStreetNumber.Text = Entity.Street_Number
+                tbStreet.Text = Entity.Street
+                tbAptNumber.Text = Entity.AptSuite
+                tbCity.Text = Entity.City
+                tbState.Text = Entity.State
+                tbZip.Text = Entity.Zip
+            Case "BUSINESS"
+                Business.Load_Entity(_Entity_ID)
+                tbBusinessName.Text = Business.Business
+                tbBusinessStreetNumber.Text = Business.Street_Number
+                tbBusinessStreet.Text = Business.Street
+                tbBusinessApartment.Text = Business.AptSuite
+                tbBusinessCity.Text = Business.City
+                tbBusinessState.Text = Business.State
+                tbBusinessZip.Text = Business.Zip
+            Case "AGENCY REPRESENTATIVE"
+                Agency.Load_Entity(_Entity_ID)
+                tbRepFirstName.Text = Agency.First_Name
+                tbRepMiddleName.Text = Agency.Middle_Name
+                tbRepLastName.Text = Agency.Last_Name
+                tbRepBadge.Text = Agency.Badge_Number
+                tbRepTitle.Text = Agency.Title
+                If Agency.Agency_ID IsNot DBNull.Value Then ctlRepAgency.Load_Agency_Location(CInt(Agency.Agency_ID))
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Saves the contact of the shown tab (a person, a business or an agency representative) on the
+    ''' active call's report, new or edited.
+    ''' </summary>
+    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        If TabControl_Entity.SelectedTab Is TabPage_Person Then
+            With Entity
+                .First_Name = tbFirstName.Text
+                .Middle_Name = tbMiddleName.Text
+                .Last_Name = tbLastName.Text
+                .Date_Of_Birth = If(tbDOB.MaskCompleted AndAlso IsDate(tbDOB.Text), tbDOB.Text, "")
+                .Drivers_License = tbLicenseNumber.Text
+                .License_State = tbLicState.Text
+                .Personal_Height = tbHeight.Text
+                .Personal_Weight = tbWeight.Text
+                .Gender = ctlGender.Selected_Value
+                .Race = ctlRace.Selected_Value
+                .Hair_Color = ctlHairColor.Selected_Value
+                .Eye_Color = ctlEyeColor.Selected_Value
+                .Street_Number = tbStreetNumber.Text
+                .Street_Direction = cbDirection.SelectedValue
+                .Street = tbStreet.Text
+                .Street_Type = cbStreetType.SelectedValue
+                .AptSuite = tbAptNumber.Text
+                .City = tbCity.Text
+                .State = tbState.Text
+                .Zip = tbZip.Text
+                .Master_ID = _Master_ID
+                If _Editing_Current_Contact Then
+                    .Entity_ID = _Entity_ID
+                    .Update_Entity()
+                Else
+                    .Save_New_Entity()
+                End If
+            End With
+        ElseIf TabControl_Entity.SelectedTab Is TabPage_Business Then
+            With Business
+                .Business = tbBusinessName.Text
+                .Street_Number = tbBusinessStreetNumber.Text
+                .Street_Direction = cbBusinessStreetDirection.SelectedValue
+                .Street = tbBusinessStreet.Text
+                .Street_Type = cbBusinessStreetType.SelectedValue
+                .AptSuite = tbBusinessApartment.Text
+                .City = tbBusinessCity.Text
+                .State = tbBusinessState.Text
+                .Zip = tbBusinessZip.Text
+                .Master_ID = _Master_ID
+                If _Editing_Current_Contact Then
+                    .Update_Entity(_Entity_ID)
+                Else
+                    .Entity_ID = .Save_New_Entity()
+                End If
+            End With
+        Else
+            With Agency
+                .Agency_ID = If(ctlRepAgency.Selected_Agency_ID > 0, CObj(ctlRepAgency.Selected_Agency_ID), DBNull.Value)
+                .First_Name = tbRepFirstName.Text
+                .Middle_Name = tbRepMiddleName.Text
+                .Last_Name = tbRepLastName.Text
+                .Badge_Number = tbRepBadge.Text
+                .Title = tbRepTitle.Text
+                If _Editing_Current_Contact Then
+                    .Entity_ID = _Entity_ID
+                    .Update_Entity()
+                Else
+                    .Save_New_Entity()
+                End If
+            End With
+        End If
+        Me.DialogResult = DialogResult.OK
+    End Sub
+
+    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        Me.DialogResult = DialogResult.Cancel
+    End Sub
+
+    Private Sub TabControl_Entity_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl_Entity.SelectedIndexChanged
+        If Not _First_Load Then Load_Tab_Data()
+    End Sub
+
+    Private Sub ctlRepAgency_EnterKeyDownChangeFocus() Handles ctlRepAgency.EnterKeyDownChangeFocus
+        tbRepBadge.Focus()
+    End Sub
+
+    Private Sub labelContactHeight_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles labelContactHeight.DoubleClick
+        labelContactHeight.ReadOnly = False
+        labelContactHeight.BackColor = Color.LawnGreen
+        labelContactHeight.ForeColor = Color.Black
+    End Sub
+    Private Sub labelContactDLState_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles labelContactDLState.DoubleClick
+        labelContactDLState.ReadOnly = False
+        labelContactDLState.BackColor = Color.LawnGreen
+        labelContactDLState.ForeColor = Color.Black
+    End Sub
+    Private Sub labelContactDLState_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles labelContactDLState.KeyDown
+        If (e.KeyCode = Keys.Return) Then labelContactDLState_LostFocus(sender, e)
+    End Sub
+    Private Sub labelContactDLState_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles labelContactDLState.LostFocus
+        labelContactDLState.ReadOnly = True
+        labelContactDLState.BackColor = UserSettings.Call_Background_Color
+        labelContactDLState.ForeColor = UserSettings.Call_Font_Color
+        Update_Label("labelContactDLState", labelContactDLState.Text)
+    End Sub
+#End Region
 End Class

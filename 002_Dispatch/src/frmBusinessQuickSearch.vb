@@ -45,8 +45,8 @@ Public Class frmBusinessQuickSearch
     End Sub
 
     Private Sub dgvSearchResults_KeyDown(sender As Object, e As KeyEventArgs) Handles dgvSearchResults.KeyDown
-        ' Enter is matched by its key name.
-        If e.KeyCode.ToString = "Return" Then
+        ' Enter is Keys.Return.
+        If e.KeyCode = Keys.Return Then
             Me._Selected_Business = CInt(Me.dgvSearchResults.SelectedRows(0).Cells("pk_MasterName").Value)
             Me.DialogResult = Windows.Forms.DialogResult.OK
         End If

@@ -256,11 +256,13 @@ Partial Public Class frmCall
         _Call_Category = "Security"
         Dim group As Integer = GlobalSettings.ActiveGroup.ID
         Active_Call.Group_ID = group
-        If callId <> 0 Then Active_Call.Load_Call(callId)
+        If callId <> 0 Then Active_Call.Load_Call(callId) Else GlobalSettings.Call_Locked = False
+        Dim callTypes As String = group & If(Active_Call.Is_Quick_Call, ":QuickCallType", ":CallType")
+        If Active_Call.Is_Quick_Call Then _Call_Category = "Quick"
         GlobalSettings.Active_Report_ID = Active_Call.Report_ID
         Bind_List(cbCallSource, group & ":CallSource", "DispatchCallSource", "pk_DispatchCallSource")
-        Bind_List(cbInitialCallType, group & ":CallType", "Combined", "pk_SecurityCallType")
-        Bind_List(cbFinalCallType, group & ":CallType", "Combined", "pk_SecurityCallType")
+        Bind_List(cbInitialCallType, callTypes, "Combined", "pk_SecurityCallType")
+        Bind_List(cbFinalCallType, callTypes, "Combined", "pk_SecurityCallType")
         Bind_List(cbPriority, group & ":Priority", "Priority", "pk_SecurityCallPriority")
         cbGroups.DataSource = GlobalSettings.SelectedGroupList
         cbGroups.DisplayMember = "Group"
@@ -284,11 +286,45 @@ Partial Public Class frmCall
         End With
         lblReadOnly.Visible = GlobalSettings.Call_Locked
         If GlobalSettings.Call_Locked Then lblReadOnly.Text = "Read only: " & GlobalSettings.Active_Editor_Name
+        GlobalSettings.Read_Only = GlobalSettings.Call_Locked
+        For Each field As Control In New Control() {cbCallSource, cbInitialCallType, cbFinalCallType, cbPriority, cbGroups, dtpDateTime, tbLocation2, tbSpecificLocation, tbFirstName, tbMiddleName, tbLastName, tbPhone, rtbNotes, rtbConfidentialNotes}
+            field.Enabled = Not GlobalSettings.Call_Locked
+        Next
         Tab_Page_Dispatched_Officers.Controls.Add(Dispatched_Officers)
         Dispatched_Officers.Dock = DockStyle.Fill
         If callId <> 0 Then Dispatched_Officers.Load_Data(callId)
+        For Each part As KeyValuePair(Of TabPage, Control) In New Dictionary(Of TabPage, Control) From {
+                {Tab_Page_Call_Info, Call_Information}, {Tab_Page_Incident_Contacts, Incident_Contacts},
+                {Tab_Page_External_Agency_Contacts, External_Agency_Contacts}, {Tab_Page_Vehicles, Vehicles}}
+            part.Key.Controls.Add(part.Value)
+            part.Value.Dock = DockStyle.Fill
+        Next
+        pnlNotes.Controls.Add(Advanced_Notes)
+        Advanced_Notes.Dock = DockStyle.Fill
+        Load_Parts()
         Apply_Theme(Me)
         _Loading_Call = False
+    End Sub
+
+    ''' <summary>
+    ''' Fills the call's tabs and notes from the stored call (after loading and after saving).
+    ''' </summary>
+    Private Sub Load_Parts()
+        Call_Information.Load_Data(Active_Call.ID)
+        Incident_Contacts.Load_Data()
+        External_Agency_Contacts.Load_Data()
+        Vehicles.Load_Data()
+        Advanced_Notes.Load_Data(Active_Call.ID)
+    End Sub
+
+    ''' <summary>
+    ''' Makes the new call a quick call: it is saved as one and takes the group's quick call types.
+    ''' </summary>
+    Public Sub Set_Quick_Call()
+        Active_Call.Is_Quick_Call = True
+        _Call_Category = "Quick"
+        Bind_List(cbInitialCallType, Active_Call.Group_ID & ":QuickCallType", "Combined", "pk_SecurityCallType")
+        Bind_List(cbFinalCallType, Active_Call.Group_ID & ":QuickCallType", "Combined", "pk_SecurityCallType")
     End Sub
 
     Private Sub Bind_List(ByVal list As ComboBox, ByVal table As String, ByVal display As String, ByVal value As String)
@@ -303,6 +339,7 @@ Partial Public Class frmCall
     ''' Writes the fields into the call and stores it.
     ''' </summary>
     Public Sub Save_Call()
+        If GlobalSettings.Call_Locked Then Exit Sub
         With Active_Call
             .Group_ID = If(cbGroups.SelectedValue Is Nothing, GlobalSettings.ActiveGroup.ID, CInt(cbGroups.SelectedValue))
             .Call_Source = If(cbCallSource.SelectedValue Is Nothing, 0, CInt(cbCallSource.SelectedValue))
@@ -322,6 +359,7 @@ Partial Public Class frmCall
             .Save_Call()
         End With
         GlobalSettings.Active_Report_ID = Active_Call.Report_ID
+        Load_Parts()
     End Sub
 
     Private Sub chkNotAvailable_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkNotAvailable.CheckedChanged
@@ -329,22 +367,63 @@ Partial Public Class frmCall
     End Sub
 #End Region
 
+#Region " Window "
+    ''' <summary>
+    ''' The field captions come from DispatchLabelTitles (MasterLabelData): a caption's custom text,
+    ''' else its default. They read as labels until double-clicked.
+    ''' </summary>
+    Private Sub frmCall_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        If Not Group_Generic_Call_DataSet.Tables.Contains("MasterLabelData") Then Exit Sub
+        For Each row As DataRow In Group_Generic_Call_DataSet.Tables("MasterLabelData").Rows
+            Dim caption() As Control = Me.Controls.Find(row("Label").ToString, True)
+            If caption.Length = 0 OrElse TypeOf caption(0) IsNot TextBox Then Continue For
+            caption(0).Text = If(row("CustomValue") Is DBNull.Value, row("DefaultValue"), row("CustomValue")).ToString
+            CType(caption(0), TextBox).ReadOnly = True
+        Next
+    End Sub
 
-	Private Sub labelReportingLocation_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    ''' <summary>
+    ''' The call's tabs take the window's width.
+    ''' </summary>
+    Private Sub frmCall_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+        If Tab_Control_Call Is Nothing Then Exit Sub
+        Tab_Control_Call.Width = Math.Max(320, Me.ClientSize.Width - 30)
+    End Sub
+
+    ''' <summary>
+    ''' Puts the time and the dispatcher at the caret of the notes.
+    ''' </summary>
+    Private Sub Insert_Timestamp(ByVal notes As TextBox)
+        notes.SelectedText = UserSettings.Format_DateTime(Now.ToString) & " " & GlobalSettings.UserName & ": "
+        notes.Focus()
+    End Sub
+
+    Private Sub btnNotes_Timestamp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNotes_Timestamp.Click
+        Insert_Timestamp(rtbNotes)
+    End Sub
+
+    Private Sub btnConfNotes_Timestamp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnConfNotes_Timestamp.Click
+        Insert_Timestamp(rtbConfidentialNotes)
+    End Sub
+#End Region
+
+
+
+	Private Sub labelReportingLocation_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles labelReportingLocation.LostFocus
 		labelReportingLocation.ReadOnly = True
 		labelReportingLocation.BackColor = UserSettings.Call_Background_Color
 		labelReportingLocation.ForeColor = UserSettings.Call_Font_Color
 		Update_Label("labelReportingLocation", labelReportingLocation.Text)
 	End Sub
 
-	Private Sub labelLocation_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub labelLocation_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles labelLocation.DoubleClick
 		labelLocation.ReadOnly = False
 		labelLocation.BackColor = Color.LawnGreen
 		labelLocation.ForeColor = Color.Black
 	End Sub
 
-	Private Sub labelLocation_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-		If e.KeyCode.ToString = "Return" Then
+	Private Sub labelLocation_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles labelLocation.KeyDown
+		If e.KeyCode = Keys.Return Then
 			labelLocation.ReadOnly = True
 			labelLocation.BackColor = UserSettings.Call_Background_Color
 			labelLocation.ForeColor = UserSettings.Call_Font_Color
@@ -352,7 +431,7 @@ Partial Public Class frmCall
 		End If
 	End Sub
 
-	Private Sub labelLocation_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub labelLocation_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles labelLocation.LostFocus
 		labelLocation.ReadOnly = True
 		labelLocation.BackColor = UserSettings.Call_Background_Color
 		labelLocation.ForeColor = UserSettings.Call_Font_Color

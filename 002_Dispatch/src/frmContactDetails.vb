@@ -160,6 +160,41 @@ Partial Public Class frmContactDetails
         InitializeComponent()
     End Sub
 
+    ''' <summary>
+    ''' The contact of the call's report shown (pk_Entity).
+    ''' </summary>
+    Public Property Entity_ID As Integer
+
+    ''' <summary>
+    ''' Shows the person's details and phone numbers.
+    ''' </summary>
+    Private Sub frmContactDetails_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        _First_Load = True
+        Dim Entity As New clsEntityContact
+        Entity.Load_Entity(Entity_ID)
+        _Person_Loaded = True
+        tbFirstName.Text = Entity.First_Name
+        tbMiddleName.Text = Entity.Middle_Name
+        tbLastName.Text = Entity.Last_Name
+        tbDOB.Text = Entity.Date_Of_Birth
+        tbLicenseNumber.Text = Entity.Drivers_License
+        tbLicState.Text = Entity.License_State
+        tbHeight.Text = Entity.Personal_Height
+        tbWeight.Text = Entity.Personal_Weight
+        tbStreetNumber.Text = Entity.Street_Number
+        tbStreet.Text = Entity.Street
+        tbAptNumber.Text = Entity.AptSuite
+        tbCity.Text = Entity.City
+        tbState.Text = Entity.State
+        tbZip.Text = Entity.Zip
+        dgvPhoneNumbers.DataSource = Entity.Entity_Phone_Information
+        _First_Load = False
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        Me.DialogResult = DialogResult.OK
+    End Sub
+
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

@@ -430,6 +430,11 @@ Partial Public Class frmMain
         Open_Call(0)
     End Sub
 
+    Private Sub Quick_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Quick.Click, QuickCallToolStripMenuItem.Click
+        Open_Call(0)
+        childCall.Set_Quick_Call()
+    End Sub
+
     Private Sub Save_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Save.Click, SaveCallToolStripMenuItem.Click
         If Not Call_Open() Then Exit Sub
         lblSaving.Visible = True

@@ -29,6 +29,34 @@ Public Class CallWindowTests
         timer.Start()
     End Sub
 
+    ''' <summary>
+    ''' Closes a dialog still open at two ticks in a row (a message box a failing step shows), so
+    ''' a test fails instead of waiting; what it closed is written out.
+    ''' </summary>
+    Private Shared _Watchdog As Timer
+    Private Shared ReadOnly _Seen As New HashSet(Of Form)
+
+    Private Shared Sub Start_Watchdog()
+        If _Watchdog IsNot Nothing Then
+            _Watchdog.Start()
+            Return
+        End If
+        _Watchdog = New Timer With {.Interval = 3000}
+        AddHandler _Watchdog.Tick, Sub()
+                                       Dim open As List(Of Form) = Application.OpenForms.Cast(Of Form).Where(Function(f) f.TopLevel AndAlso TypeOf f IsNot frmMain).ToList()
+                                       For Each f As Form In open
+                                           If _Seen.Contains(f) Then
+                                               Console.WriteLine("closed " & f.GetType.Name & ": " & String.Join(" | ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                               f.Close()
+                                           End If
+                                       Next
+                                       _Seen.Clear()
+                                       _Seen.UnionWith(open)
+                                   End Sub
+        _Watchdog.Start()
+        AddHandler Application.ThreadException, Sub(sender, e) Console.WriteLine("unhandled: " & e.Exception.ToString)
+    End Sub
+
     ''' <summary>The main window, started as the program starts it: its logon is answered as a dispatcher would.</summary>
     Private Shared Function Start_Main() As frmMain
         When_Shown(Of frmLogon)(Sub(logon)
@@ -38,19 +66,7 @@ Public Class CallWindowTests
                                     logon.clbGroups.SetItemChecked(0, True)
                                     logon.btnOK.PerformClick()
                                 End Sub)
-        Dim dog As New Timer With {.Interval = 4000}
-        AddHandler dog.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                     If TypeOf f Is frmMain OrElse Not f.TopLevel Then Continue For
-                                     Dim texts As String = f.GetType.Name & ": " & f.Text
-                                     For Each c As Control In f.Controls
-                                         texts &= " | " & c.Text
-                                     Next
-                                     Console.WriteLine("DOG " & texts)
-                                     f.Close()
-                                 Next
-                             End Sub
-        dog.Start()
+        Start_Watchdog()
         GlobalSettings.Issued_In_Error.Clear()   ' kept by an earlier main window of this process
         Dim main As New frmMain
         main.Show()
@@ -58,6 +74,15 @@ Public Class CallWindowTests
         Assert.NotNull(main.childOfficers)
         Return main
     End Function
+
+    ''' <summary>Closes the main window and empties what it loaded for the whole program.</summary>
+    Private Shared Sub Close_Main(ByVal main As frmMain)
+        main.Close()
+        _Watchdog.Stop()
+        _Seen.Clear()
+        Group_Generic_Call_Data.Group_Generic_Call_DataSet.Tables.Clear()
+        GlobalSettings.Issued_In_Error.Clear()
+    End Sub
 
     Private Shared Sub Raise(ByVal target As Object, ByVal method As String, ByVal args As EventArgs)
         target.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {args})
@@ -135,7 +160,7 @@ Public Class CallWindowTests
             Assert.False(IsDBNull(times("CompletedTime")))
             Assert.Equal(False, times("IsActivelyDispatched"))
         Finally
-            main.Close()
+            Close_Main(main)
         End Try
     End Sub
 
@@ -171,7 +196,153 @@ Public Class CallWindowTests
             Select_Officer(main, officer)
             Assert.Equal("SOUTH CAMPUS", main.childOfficers.dgvOfficers.SelectedRows(0).Cells("AreaBeatSector").Value)
         Finally
-            main.Close()
+            Close_Main(main)
+        End Try
+    End Sub
+
+    ''' <summary>A new call of the main window, saved with this location; returns its key.</summary>
+    Private Shared Function New_Call(ByVal main As frmMain, ByVal location As String) As Integer
+        main.ToolStripButton_New.PerformClick()
+        main.childCall.tbLocation2.Text = location
+        main.ToolStripButton_Save.PerformClick()
+        Return GlobalSettings.Active_Call_ID
+    End Function
+
+    ''' <summary>The part the call window placed on this tab (or panel), the tab brought to the front.</summary>
+    Private Shared Function Part_Of(Of T As Control)(ByVal page As Control) As T
+        If TypeOf page Is TabPage Then CType(page.Parent, TabControl).SelectedTab = CType(page, TabPage)
+        Pump()
+        Return page.Controls.OfType(Of T)().Single()
+    End Function
+
+    Private Shared Function Rows_Of(ByVal grid As DataGridView) As DataRowCollection
+        Return CType(grid.DataSource, DataTable).Rows
+    End Function
+
+    <Fact>
+    Public Sub The_Call_Window_Keeps_Its_Contacts_Vehicles_Agencies_And_Notes()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim location As String = "Contact Hall " & Guid.NewGuid.ToString("N")
+            Dim callId As Integer = New_Call(main, location)
+            Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+
+            ' A person, a business and an agency representative, each through the contact window.
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.tbFirstName.Text = "Pat"
+                                                 f.tbLastName.Text = "Witness"
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.TabControl_Entity.SelectedTab = f.TabPage_Business
+                                                 f.tbBusinessName.Text = "Corner Store"
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.TabControl_Entity.SelectedTab = f.TabPage_Agency
+                                                 f.tbRepLastName.Text = "Liaison"
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            Dim names As String = String.Join("|", Rows_Of(contacts.dgvContacts).Cast(Of DataRow).Select(Function(r) r("Name").ToString & "/" & r("EntityType").ToString))
+            Assert.Equal("Pat Witness/PERSON|Corner Store/BUSINESS|Liaison/AGENCY REPRESENTATIVE", names)
+
+            ' The person's details.
+            contacts.dgvContacts.Rows(0).Selected = True
+            Dim shownName As String = ""
+            When_Shown(Of frmContactDetails)(Sub(f)
+                                                 shownName = f.tbFirstName.Text & " " & f.tbLastName.Text
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnDetails.PerformClick()
+            Assert.Equal("Pat Witness", shownName)
+
+            ' A vehicle, an outside agency and a note.
+            Dim vehicles As ctlVehicles = Part_Of(Of ctlVehicles)(main.childCall.Tab_Page_Vehicles)
+            vehicles.tbPlate.Text = "ABC123"
+            vehicles.tbModel.Text = "Sedan"
+            vehicles.btnAdd.PerformClick()
+            Dim agencies As ctlExternalAgencyContactList = Part_Of(Of ctlExternalAgencyContactList)(main.childCall.Tab_Page_External_Agency_Contacts)
+            When_Shown(Of frmAddEditAgencyContact)(Sub(f)
+                                                       f.CtlTreeExternalAgency.Load_Agency_Location(1)
+                                                       f.tbAgentName.Text = "Sgt. Outside"
+                                                       f.btnOK.PerformClick()
+                                                   End Sub)
+            agencies.btnAdd.PerformClick()
+            Dim notes As ctlAdvancedNotes = Part_Of(Of ctlAdvancedNotes)(main.childCall.pnlNotes)
+            notes.tbNote.Text = "Suspect left northbound"
+            notes.btnAdd.PerformClick()
+
+            ' Closed and opened again, the call shows all of them.
+            main.ToolStripButton_Close.PerformClick()
+            main.Open_Call(callId)
+            Pump()
+            Assert.Equal(3, Rows_Of(Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts).dgvContacts).Count)
+            Assert.Equal("ABC123", Rows_Of(Part_Of(Of ctlVehicles)(main.childCall.Tab_Page_Vehicles).dgvVehicles)(0)("Plate"))
+            Assert.Equal("Sgt. Outside", Rows_Of(Part_Of(Of ctlExternalAgencyContactList)(main.childCall.Tab_Page_External_Agency_Contacts).dgvAgencies)(0)("ContactName"))
+            Assert.Equal("Suspect left northbound", Part_Of(Of ctlAdvancedNotes)(main.childCall.pnlNotes).pnlNotes.Controls.OfType(Of ctlNote).Single().Note)
+            Assert.Contains(location, Part_Of(Of ctlCallInformation)(main.childCall.Tab_Page_Call_Info).tbInformation.Text)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_Quick_Call_Is_Listed_Under_Quick_Calls()
+        Dim main As frmMain = Start_Main()
+        Try
+            main.ToolStripButton_Quick.PerformClick()
+            Assert.Equal("Quick", main.childCall.Call_Category)
+            main.childCall.tbLocation2.Text = "Quick Hall " & Guid.NewGuid.ToString("N")
+            main.ToolStripButton_Save.PerformClick()
+            Dim callId As Integer = GlobalSettings.Active_Call_ID
+            Assert.Contains(CType(main.childQuick.Controls(0), DataGridView).Rows.Cast(Of DataGridViewRow)(), Function(r) CInt(r.Cells("pk_DispatchCall").Value) = callId)
+            Assert.DoesNotContain(CType(main.childActiveSecurityCalls.Controls(0), DataGridView).Rows.Cast(Of DataGridViewRow)(), Function(r) CInt(r.Cells("pk_DispatchCall").Value) = callId)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_Renamed_Caption_Shows_In_The_Next_Call_Window()
+        Dim main As frmMain = Start_Main()
+        Try
+            main.ToolStripButton_New.PerformClick()
+            Dim caption As TextBox = main.childCall.labelLocation
+            Assert.Equal("Location", caption.Text)
+            Raise(caption, "OnDoubleClick", EventArgs.Empty)
+            Assert.False(caption.ReadOnly)
+            caption.Text = "Building"
+            Raise(caption, "OnKeyDown", New KeyEventArgs(Keys.Return))
+            Assert.True(caption.ReadOnly)
+            main.ToolStripButton_Close.PerformClick()
+            main.ToolStripButton_New.PerformClick()
+            Assert.Equal("Building", main.childCall.labelLocation.Text)
+        Finally
+            Sql("UPDATE DispatchLabelTitles SET CustomValue = NULL WHERE Label = 'labelLocation'")
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_Call_Locked_By_Another_User_Opens_Read_Only()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim location As String = "Locked Hall " & Guid.NewGuid.ToString("N")
+            Dim callId As Integer = New_Call(main, location)
+            main.ToolStripButton_Close.PerformClick()
+            Sql("UPDATE DispatchCall SET fk_CurrentEditor = 1 WHERE pk_DispatchCall = " & callId)
+            main.Open_Call(callId)
+            Assert.True(main.childCall.lblReadOnly.Visible)
+            Assert.Equal("Read only: admin", main.childCall.lblReadOnly.Text)
+            Assert.False(main.childCall.tbLocation2.Enabled)
+            main.childCall.tbLocation2.Text = "Changed"
+            main.ToolStripButton_Save.PerformClick()
+            Assert.Equal(location, Sql("SELECT Location FROM DispatchCall WHERE pk_DispatchCall = " & callId).Rows(0)(0))
+        Finally
+            Close_Main(main)
         End Try
     End Sub
 
