@@ -66,6 +66,11 @@ INSERT INTO HierarchicalTable (TableName) VALUES ('Location'), ('Agency');
 INSERT INTO h_Location (pk_Location, Location, ParentID) VALUES (1, 'Location', NULL);
 INSERT INTO h_Agency (pk_Agency, Agency, ParentID) VALUES (1, 'Agency', NULL);
 
+-- The mail server of this machine (EditGroupWizard's test e-mail and the sites' mail).
+UPDATE SystemData SET Data = '127.0.0.1' WHERE DataType = 'MailServer';
+UPDATE SystemData SET Data = '2525' WHERE DataType = 'MailPort';
+UPDATE SystemData SET Data = 'zenmerel@localhost' WHERE DataType = 'MailFrom';
+
 -- Tables of the other configuration pages: linked search servers, report sub-module names, ODBC
 -- queries, menu items, group property locations, location street addresses.
 CREATE TABLE DatabaseServer (
@@ -95,6 +100,9 @@ CREATE TABLE OdbcQueryType (
     Password VARCHAR(100) NOT NULL DEFAULT '',
     IsActive BOOLEAN NOT NULL DEFAULT 0
 );
+-- The query the dispatch program's contact lookup (ctlODBCContact) runs against an outside data source.
+INSERT INTO OdbcQueryType (pk_OdbcQueryType, OdbcQueryType, Notes) VALUES
+    (100, 'Contacts', 'The dispatch program looks up contacts in this data source.');
 
 CREATE TABLE MenuItemConfig (
     pk_MenuItemConfig INT AUTO_INCREMENT PRIMARY KEY,
@@ -199,7 +207,10 @@ END$$
 
 CREATE PROCEDURE GroupInformationGet(IN fk_Group INT, IN fk_User INT)
 BEGIN
-    SELECT g.`Group`, g.fk_ParentLocation, g.fk_Image, g.Description FROM `Group` g WHERE g.pk_Group = fk_Group;
+    -- The report masters read columns 1, 5 and 7 (the group's location, incident type and violation trees).
+    SELECT g.`Group`, g.fk_ParentLocation, g.fk_Image, g.Description, g.pk_Group, g.fk_ParentIncidentType, g.fk_ParentGroup,
+           g.fk_ParentViolation
+      FROM `Group` g WHERE g.pk_Group = fk_Group;
 END$$
 
 CREATE PROCEDURE GroupNameGet(IN fk_Group INT)
@@ -606,6 +617,33 @@ BEGIN
     END IF;
 END$$
 
+-- The group pickers of WebTreePage/Tree.aspx: a lookup tree as ID, ParentID, Item, Abbreviation, IsInactive,
+-- FineAmount, FullString; ParentNode none or 1 gives every item under the hidden top node, another key
+-- the tree under that item (the item itself as its root). Inactive rows only when IsInactive is set.
+CREATE PROCEDURE HierarchicalTABLEListLoad(IN TableName VARCHAR(50), IN ParentNode INT, IN IsInactive INT)
+BEGIN
+    IF EXISTS (SELECT 1 FROM information_schema.TABLES i WHERE i.TABLE_SCHEMA = DATABASE() AND i.TABLE_NAME = CONCAT('h_', TableName)) THEN
+        SET @root = IF(IFNULL(ParentNode, 1) = 1, NULL, ParentNode), @inactive = IFNULL(IsInactive, 0);
+        SET @s = CONCAT('WITH RECURSIVE tr AS (SELECT h.*, IF(? IS NULL, h.ParentID, NULL) AS TreeParent FROM h_', TableName, ' h ',
+                        'WHERE IF(? IS NULL, IFNULL(h.ParentID, 0) IN (0, 1) AND h.pk_', TableName, ' <> 1, h.pk_', TableName, ' = ?) ',
+                        'UNION ALL SELECT c.*, c.ParentID FROM h_', TableName, ' c JOIN tr ON c.ParentID = tr.pk_', TableName,
+                        ' AND c.pk_', TableName, ' <> tr.pk_', TableName, ') ',
+                        'SELECT pk_', TableName, ' AS ID, TreeParent AS ParentID, `', TableName, '` AS Item, Abbreviation, IsInactive, ',
+                        'NULL AS FineAmount, FullString FROM tr WHERE IsInactive = 0 OR ? = 1 ORDER BY `', TableName, '`');
+        PREPARE st FROM @s; EXECUTE st USING @root, @root, @root, @inactive; DEALLOCATE PREPARE st;
+    END IF;
+END$$
+
+CREATE PROCEDURE GroupLocationUpdate(IN fk_Group INT, IN fk_Location INT)
+BEGIN
+    UPDATE `Group` g SET g.fk_ParentLocation = fk_Location WHERE g.pk_Group = fk_Group;
+END$$
+
+CREATE PROCEDURE GroupIncidentTypeUpdate(IN fk_Group INT, IN fk_IncidentType INT)
+BEGIN
+    UPDATE `Group` g SET g.fk_ParentIncidentType = fk_IncidentType WHERE g.pk_Group = fk_Group;
+END$$
+
 -- Review levels of a group and the reviewers of each level (ReviewConfiguration, EditGroupWizard).
 
 CREATE PROCEDURE ReviewGroupLevelCount(IN fk_Group INT)
@@ -726,6 +764,19 @@ CREATE PROCEDURE OdbcQueryUpdate(IN fk_User INT, IN fk_OdbcQueryType INT, IN DSN
 BEGIN
     UPDATE OdbcQueryType q SET q.DSN = DSN, q.UserName = UserName, q.Password = Password, q.IsActive = IFNULL(IsActive, 0)
      WHERE q.pk_OdbcQueryType = fk_OdbcQueryType;
+END$$
+
+-- The files DataExport's exporter writes, in threes of result sets: the file's path (in ExportPath), its
+-- header line, its rows.
+CREATE PROCEDURE ExportData(IN UserName VARCHAR(50), IN Password VARCHAR(50), IN ExportPath VARCHAR(255))
+BEGIN
+    SELECT CONCAT(IFNULL(ExportPath, '.'), '/Users.txt') AS FilePath;
+    SELECT 'UserID,UserName,FirstName,LastName,' AS Header;
+    SELECT u.pk_User, u.`User`, IFNULL(p.FirstName, ''), IFNULL(p.LastName, '')
+      FROM `User` u LEFT JOIN Person p ON p.pk_Person = u.fk_Person ORDER BY u.pk_User;
+    SELECT CONCAT(IFNULL(ExportPath, '.'), '/Groups.txt') AS FilePath;
+    SELECT 'GroupID,Group,' AS Header;
+    SELECT g.pk_Group, g.`Group` FROM `Group` g ORDER BY g.pk_Group;
 END$$
 
 -- Menu items per module (MenuItemsConfig).
