@@ -1,6 +1,7 @@
 -- 002_Dispatch: the call window's jobs (dispatching officers, their times, duty and area, the
 -- mobile notices, the call's contacts, agencies, vehicles and notes), MariaDB dialect. The call and
--- officer tables are db/002-dispatch.sql's (loaded after this file; procedures find them when run).
+-- officer tables are db/002-dispatch.sql's, a contact's phones and other numbers (EntityPhone,
+-- EntityOtherID) db/003-entities.sql's (loaded after this file; procedures find them when run).
 -- Procedure parameters are the T-SQL names without '@'; columns that share a parameter's name are
 -- qualified.
 
@@ -47,23 +48,14 @@ CREATE TABLE DispatchMobileClient (
     SpecificLocation VARCHAR(255) NULL
 );
 
--- A contact's phone numbers and other numbers (the contact window's lists).
-CREATE TABLE EntityPhone (
-    pk_EntityPhone INT AUTO_INCREMENT PRIMARY KEY,
-    fk_Entity INT NOT NULL,
-    fk_PhoneType INT NULL,
-    PhoneNumber VARCHAR(20) NULL,
-    Extension VARCHAR(20) NULL
-);
-
-CREATE TABLE EntityOtherID (
-    pk_EntityOtherID INT AUTO_INCREMENT PRIMARY KEY,
-    fk_Entity INT NOT NULL,
-    fk_IDNumberType INT NULL,
-    Number VARCHAR(20) NULL
-);
 
 DELIMITER $$
+
+-- A quick call is kept as one (frmMain's Quick).
+CREATE PROCEDURE Dispatch_V2_SecurityCall_SetQuick(IN pk_DispatchCall INT, IN IsQuickCall BOOLEAN)
+BEGIN
+    UPDATE DispatchCall c SET c.IsQuickCall = COALESCE(IsQuickCall, 0) WHERE c.pk_DispatchCall = pk_DispatchCall;
+END$$
 
 -- Officers ---------------------------------------------------------------------------------------
 

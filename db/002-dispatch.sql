@@ -656,7 +656,7 @@ CREATE PROCEDURE Dispatch_V2_SecurityCall_Save(IN pk_DispatchCall INT, IN fk_Gro
     IN CallDateTime DATETIME, IN fk_CallSource INT, IN Priority INT, IN fk_InitialCallType INT,
     IN fk_FinalCallType INT, IN Location VARCHAR(255), IN SpecificLocation VARCHAR(255),
     IN ReportingFirstName VARCHAR(50), IN ReportingMiddleName VARCHAR(50), IN ReportingLastName VARCHAR(50),
-    IN ReportingPhone VARCHAR(30), IN Notes LONGTEXT, IN ConfidentialNotes LONGTEXT, IN IsQuickCall BOOLEAN)
+    IN ReportingPhone VARCHAR(30), IN Notes LONGTEXT, IN ConfidentialNotes LONGTEXT)
 BEGIN
     DECLARE v_number INT;
     IF COALESCE(pk_DispatchCall, 0) = 0 THEN
@@ -665,10 +665,10 @@ BEGIN
         SELECT d.LastDispatchNumber INTO v_number FROM DispatcherGroup d WHERE d.pk_DispatcherGroup = fk_Group;
         INSERT INTO DispatchCall (fk_Group, fk_Report, DispatchNumber, CallDateTime, fk_CallSource, Priority,
             fk_InitialCallType, fk_FinalCallType, Location, SpecificLocation, ReportingFirstName, ReportingMiddleName,
-            ReportingLastName, ReportingPhone, Notes, ConfidentialNotes, IsQuickCall, fk_CurrentEditor, fk_Dispatcher)
+            ReportingLastName, ReportingPhone, Notes, ConfidentialNotes, fk_CurrentEditor, fk_Dispatcher)
         VALUES (fk_Group, UUID(), CONCAT(DATE_FORMAT(CallDateTime, '%y'), '-', LPAD(v_number, 5, '0')), CallDateTime,
             fk_CallSource, Priority, fk_InitialCallType, fk_FinalCallType, Location, SpecificLocation, ReportingFirstName,
-            ReportingMiddleName, ReportingLastName, ReportingPhone, Notes, ConfidentialNotes, COALESCE(IsQuickCall, 0), fk_User, fk_User);
+            ReportingMiddleName, ReportingLastName, ReportingPhone, Notes, ConfidentialNotes, fk_User, fk_User);
         SELECT LAST_INSERT_ID() AS pk_DispatchCall;
     ELSE
         UPDATE DispatchCall c SET c.fk_Group = fk_Group, c.CallDateTime = CallDateTime, c.fk_CallSource = fk_CallSource,

@@ -83,8 +83,13 @@ Public Class Security_Call
         qr.Add(New Object() {"@ReportingPhone", SqlDbType.VarChar, 30, Reporting_Phone})
         qr.Add(New Object() {"@Notes", SqlDbType.Text, Integer.MaxValue, Notes})
         qr.Add(New Object() {"@ConfidentialNotes", SqlDbType.Text, Integer.MaxValue, Confidential_Notes})
-        qr.Add(New Object() {"@IsQuickCall", SqlDbType.Bit, 1, Is_Quick_Call})
         ID = CInt(Data_Fetcher.Execute("Dispatch_V2_SecurityCall_Save", qr))
+        If Is_Quick_Call Then
+            qr.Clear()
+            qr.Add(New Object() {"@pk_DispatchCall", SqlDbType.Int, 4, ID})
+            qr.Add(New Object() {"@IsQuickCall", SqlDbType.Bit, 1, True})
+            Data_Fetcher.Execute("Dispatch_V2_SecurityCall_SetQuick", qr)
+        End If
         ' Reloaded for what the database gives a new call: its dispatch number and report key.
         Load_Call(ID)
     End Sub
