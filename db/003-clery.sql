@@ -53,6 +53,60 @@ CREATE TABLE IF NOT EXISTS InvestigationEvent (
   KEY ix_InvestigationEvent_Investigation (fk_Investigation)
 );
 
+
+-- An emergency response (Reporting/EmergencyResponseMain.aspx): a report of type 160 whose reference
+-- number is its tracking number, with its synopsis, notes and response level, and the agencies
+-- notified of it (EmergencyNotificationType_Activity's fields).
+CREATE TABLE IF NOT EXISTS ResponseLevel (
+  pk_ResponseLevel INT AUTO_INCREMENT PRIMARY KEY,
+  ResponseLevel VARCHAR(100) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT IGNORE INTO ResponseLevel (pk_ResponseLevel, ResponseLevel) VALUES (1, 'Level 1 - Minor'), (2, 'Level 2 - Serious'), (3, 'Level 3 - Major');
+
+CREATE TABLE IF NOT EXISTS EmergencyNotificationType (
+  pk_EmergencyNotificationType INT AUTO_INCREMENT PRIMARY KEY,
+  EmergencyNotificationType VARCHAR(100) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT IGNORE INTO EmergencyNotificationType (pk_EmergencyNotificationType, EmergencyNotificationType)
+  VALUES (1, 'Phone'), (2, 'E-mail'), (3, 'Radio'), (4, 'In Person');
+
+CREATE TABLE IF NOT EXISTS EmergencyResponse (
+  fk_Report CHAR(36) PRIMARY KEY,
+  EmergencySynopsis TEXT NULL,
+  Notes TEXT NULL,
+  fk_ResponseLevel INT NULL
+);
+
+CREATE TABLE IF NOT EXISTS EmergencyNotification (
+  pk_EmergencyNotification INT AUTO_INCREMENT PRIMARY KEY,
+  fk_Report CHAR(36) NOT NULL,
+  DepartmentName VARCHAR(100) NULL,
+  Phone VARCHAR(50) NULL,
+  ContactInfo VARCHAR(200) NULL,
+  Email VARCHAR(200) NULL,
+  ContactName VARCHAR(100) NULL,
+  IsAgencyCanTransport BOOLEAN NOT NULL DEFAULT 0,
+  fk_EmergencyNotificationType INT NULL,
+  fk_LocationSentTo INT NULL,
+  NotifiedDate DATETIME(3) NULL,
+  RespondedDate DATETIME(3) NULL,
+  ArrivedDate DATETIME(3) NULL,
+  DepartedDate DATETIME(3) NULL,
+  KEY ix_EmergencyNotification_Report (fk_Report)
+);
+
+-- A workplace violence report (type 159) as WPV_Report prints it (Search_Data_WPV's fields).
+CREATE TABLE IF NOT EXISTS WPVReport (
+  fk_Report CHAR(36) PRIMARY KEY,
+  DateOccured DATETIME(3) NULL,
+  EventType VARCHAR(100) NULL,
+  Disposition VARCHAR(100) NULL,
+  fk_Location INT NULL,
+  Synopsis TEXT NULL
+);
+
 DELIMITER //
 
 -- Fills tmpCleryIncident: one row per incident and location group it falls in (no result set).
@@ -225,6 +279,14 @@ BEGIN
   DROP TEMPORARY TABLE tmpCleryIncident;
 END //
 
+-- CleryReviewSearch's print (Clery_Review.rpt): the cases of the search, with its parameters.
+DROP PROCEDURE IF EXISTS Clery_Review //
+CREATE PROCEDURE Clery_Review(IN fk_User INT, IN IsNonCleryReportableCases BOOLEAN, IN IsCleryReportableCases BOOLEAN,
+    IN StartDate DATETIME, IN EndDate DATETIME, IN fk_Group INT)
+BEGIN
+  CALL CleryReviewSearch(fk_User, IsNonCleryReportableCases, IsCleryReportableCases, StartDate, EndDate, fk_Group);
+END //
+
 -- Investigations --------------------------------------------------------------------------------------
 
 -- The module menu: the user's investigations (made by or assigned to the user) in status @Number.
@@ -379,6 +441,118 @@ BEGIN
    WHERE (IFNULL(officerid, -1) = -1 OR e.fk_User = officerid) AND (IFNULL(groupid, 0) = 0 OR i.fk_Group = groupid)
      AND ((includeCompleted = 1 AND i.InvestigationStatus = 2) OR (includeInProgress = 1 AND i.InvestigationStatus <> 2))
    GROUP BY k.`Event` ORDER BY 1;
+END //
+
+-- Emergency responses --------------------------------------------------------------------------------
+
+-- A new emergency response of the group: its report row (with a new reference number) and its row here.
+DROP PROCEDURE IF EXISTS EmergencyResponseInsert //
+CREATE PROCEDURE EmergencyResponseInsert(IN fk_User INT, IN fk_Group INT)
+BEGIN
+  DECLARE id CHAR(36) DEFAULT UUID();
+  DECLARE y INT DEFAULT YEAR(NOW());
+  INSERT INTO ReportReferenceCounter (fk_Group, ReferenceYear, LastNumber) VALUES (fk_Group, y, 1)
+      ON DUPLICATE KEY UPDATE LastNumber = LastNumber + 1;
+  INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, RecordDate)
+  SELECT id, fk_User, 160, fk_Group, CONCAT('ER', y, '-', LPAD(c.LastNumber, 5, '0')), NOW()
+    FROM ReportReferenceCounter c WHERE c.fk_Group = fk_Group AND c.ReferenceYear = y;
+  INSERT INTO EmergencyResponse (fk_Report) VALUES (id);
+  SELECT id AS pk_Report;
+END //
+
+DROP PROCEDURE IF EXISTS EmergencyResponseGet //
+CREATE PROCEDURE EmergencyResponseGet(IN fk_Report CHAR(36))
+BEGIN
+  SELECT r.ReferenceNumber, e.EmergencySynopsis, e.Notes, e.fk_ResponseLevel
+    FROM Report r JOIN EmergencyResponse e ON e.fk_Report = r.pk_Report WHERE r.pk_Report = fk_Report;
+END //
+
+DROP PROCEDURE IF EXISTS EmergencyResponseUpdate //
+CREATE PROCEDURE EmergencyResponseUpdate(IN fk_Report CHAR(36), IN EmergencySynopsis TEXT, IN Notes TEXT, IN fk_ResponseLevel INT)
+BEGIN
+  UPDATE EmergencyResponse e SET e.EmergencySynopsis = EmergencySynopsis, e.Notes = Notes, e.fk_ResponseLevel = NULLIF(fk_ResponseLevel, -1)
+   WHERE e.fk_Report = fk_Report;
+END //
+
+DROP PROCEDURE IF EXISTS EmergencyNotificationList //
+CREATE PROCEDURE EmergencyNotificationList(IN fk_Report CHAR(36))
+BEGIN
+  SELECT n.pk_EmergencyNotification, CONCAT_WS(' - ', n.DepartmentName, NULLIF(n.ContactName, '')) AS Notification
+    FROM EmergencyNotification n WHERE n.fk_Report = fk_Report ORDER BY n.pk_EmergencyNotification;
+END //
+
+DROP PROCEDURE IF EXISTS EmergencyNotificationInsert //
+CREATE PROCEDURE EmergencyNotificationInsert(IN fk_Report CHAR(36), IN DepartmentName VARCHAR(100), IN Phone VARCHAR(50),
+    IN ContactInfo VARCHAR(200), IN Email VARCHAR(200), IN ContactName VARCHAR(100), IN IsAgencyCanTransport BOOLEAN,
+    IN fk_EmergencyNotificationType INT, IN fk_LocationSentTo INT, IN NotifiedDate DATETIME, IN RespondedDate DATETIME,
+    IN ArrivedDate DATETIME, IN DepartedDate DATETIME)
+BEGIN
+  INSERT INTO EmergencyNotification (fk_Report, DepartmentName, Phone, ContactInfo, Email, ContactName, IsAgencyCanTransport,
+      fk_EmergencyNotificationType, fk_LocationSentTo, NotifiedDate, RespondedDate, ArrivedDate, DepartedDate)
+  VALUES (fk_Report, DepartmentName, Phone, ContactInfo, Email, ContactName, IFNULL(IsAgencyCanTransport, 0),
+      NULLIF(fk_EmergencyNotificationType, -1), NULLIF(fk_LocationSentTo, -1), NotifiedDate, RespondedDate, ArrivedDate, DepartedDate);
+END //
+
+DROP PROCEDURE IF EXISTS EmergencyNotificationDelete //
+CREATE PROCEDURE EmergencyNotificationDelete(IN pk_EmergencyNotification INT)
+BEGIN
+  DELETE FROM EmergencyNotification WHERE EmergencyNotification.pk_EmergencyNotification = pk_EmergencyNotification;
+END //
+
+-- EmergencyResponseSearch: the emergency responses of the user's groups whose tracking number,
+-- response level, synopsis, notes or notified agencies hold the text, received in the last @DaysBack
+-- days (NULL: any), newest first, at most the number in @Records (" TOP n"; blank: all).
+DROP PROCEDURE IF EXISTS EmergencyResponseSearch //
+CREATE PROCEDURE EmergencyResponseSearch(IN fk_User INT, IN SearchString VARCHAR(500), IN DaysBack INT, IN Records VARCHAR(50))
+BEGIN
+  DECLARE n INT DEFAULT IF(TRIM(IFNULL(Records, '')) LIKE 'TOP %', CAST(TRIM(SUBSTRING(TRIM(Records), 4)) AS INT), 2147483647);
+  SELECT r.pk_Report AS ReportId, r.ReferenceNumber AS TrackingNumber, l.ResponseLevel AS EmergencyType,
+         COALESCE(r.RecordDate, r.CreateDate) AS RecievedAt,
+         (SELECT GROUP_CONCAT(DISTINCT h.FullString SEPARATOR ', ') FROM EmergencyNotification x
+            JOIN h_Location h ON h.pk_Location = x.fk_LocationSentTo WHERE x.fk_Report = r.pk_Report) AS Location,
+         u.`User` AS ReportedBy, COALESCE(NULLIF(CONCAT_WS(', ', p.LastName, p.FirstName), ''), u.`User`) AS PrimaryOfficer,
+         e.EmergencySynopsis, g.`Group` AS NotificationGroup
+    FROM Report r JOIN EmergencyResponse e ON e.fk_Report = r.pk_Report
+    LEFT JOIN ResponseLevel l ON l.pk_ResponseLevel = e.fk_ResponseLevel
+    JOIN `User` u ON u.pk_User = r.fk_User LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+    JOIN `Group` g ON g.pk_Group = r.fk_Group
+   WHERE r.fk_ReportType = 160 AND r.fk_ReportStatus <> 111
+     AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0)
+     AND (DaysBack IS NULL OR COALESCE(r.RecordDate, r.CreateDate) >= DATE_SUB(NOW(), INTERVAL DaysBack DAY))
+     AND (IFNULL(SearchString, '') = ''
+          OR CONCAT_WS(' ', r.ReferenceNumber, l.ResponseLevel, e.EmergencySynopsis, e.Notes) LIKE CONCAT('%', SearchString, '%')
+          OR EXISTS (SELECT 1 FROM EmergencyNotification x WHERE x.fk_Report = r.pk_Report
+                      AND CONCAT_WS(' ', x.DepartmentName, x.ContactName) LIKE CONCAT('%', SearchString, '%')))
+   ORDER BY COALESCE(r.RecordDate, r.CreateDate) DESC
+   LIMIT n;
+END //
+
+-- PrintCrystalReport's EmergencyResponse.rpt: the response and one row per notification. The page
+-- sends the report id in quotes.
+DROP PROCEDURE IF EXISTS EmergencyResponse //
+CREATE PROCEDURE EmergencyResponse(IN fk_ReportId VARCHAR(50))
+BEGIN
+  SELECT r.ReferenceNumber AS TrackingNumber, l.ResponseLevel, e.EmergencySynopsis, e.Notes, n.DepartmentName,
+         h.FullString AS LocationSentTo, n.ContactName, n.Phone, n.Email, t.EmergencyNotificationType,
+         n.NotifiedDate, n.RespondedDate, n.ArrivedDate, n.DepartedDate
+    FROM Report r JOIN EmergencyResponse e ON e.fk_Report = r.pk_Report
+    LEFT JOIN ResponseLevel l ON l.pk_ResponseLevel = e.fk_ResponseLevel
+    LEFT JOIN EmergencyNotification n ON n.fk_Report = r.pk_Report
+    LEFT JOIN h_Location h ON h.pk_Location = n.fk_LocationSentTo
+    LEFT JOIN EmergencyNotificationType t ON t.pk_EmergencyNotificationType = n.fk_EmergencyNotificationType
+   WHERE r.pk_Report = TRIM(BOTH '\'' FROM fk_ReportId)
+   ORDER BY n.pk_EmergencyNotification;
+END //
+
+-- PrintCrystalReport's WPV_Report.rpt: the workplace violence report (its id in quotes).
+DROP PROCEDURE IF EXISTS WPV_Report //
+CREATE PROCEDURE WPV_Report(IN pk_WPVReportId VARCHAR(50))
+BEGIN
+  SELECT r.ReferenceNumber AS TrackingNumber, h.FullString AS Location, w.DateOccured, w.EventType, w.Disposition,
+         w.Synopsis, u.`User` AS ReportedBy
+    FROM Report r JOIN WPVReport w ON w.fk_Report = r.pk_Report
+    LEFT JOIN h_Location h ON h.pk_Location = w.fk_Location JOIN `User` u ON u.pk_User = r.fk_User
+   WHERE r.pk_Report = TRIM(BOTH '\'' FROM pk_WPVReportId);
 END //
 
 DELIMITER ;

@@ -124,6 +124,16 @@ Public Class CleryInvestigationTests
         Assert.Matches(inside & "</a></td><td>[^<]*</td><td>[^<]*</td><td>[^<]*</td><td>[^<]*</td><td>On Campus</td><td>[^<]*</td><td>0</td><td>1</td><td>0</td><td>1</td><td>0</td><td>0</td>", page)
         Assert.Contains("CaseReportMain.aspx?reportid=", page)
         Assert.DoesNotMatch("lblTotalAlchArrest"">0<", page)
+
+        page = b.Post("Modules/Clery/CleryReviewSearch.aspx", "ctl00$ContentMain$cbClery", "on",
+                      "ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_start", "3/1/2021",
+                      "ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_end", "3/31/2021",
+                      "ctl00$ContentMain$btnPrint", "Print")
+        Assert.Contains("Reporting/CrystalreportViewer.aspx", page)
+        Dim pdf As String = b.Get("Reporting/CrystalreportViewer.aspx")
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains(inside, pdf)
+        Assert.DoesNotContain(outside, pdf)
     End Sub
 
     ''' <summary>The link of a grid row's LinkButton: the target its __doPostBack names.</summary>
@@ -206,6 +216,97 @@ Public Class CleryInvestigationTests
         Dim b As New Browser
         b.Logon()
         Assert.Contains("Successfully Added Daily Event", b.Get("DailyEventSingleAddedOffline.aspx"))
+    End Sub
+
+    ''' <summary>Sets a SystemData setting (as the configuration page does) and gives back the old value.</summary>
+    Private Shared Function SetSetting(ByVal dataType As String, ByVal data As String) As String
+        Dim old As String = CStr(Sql("SELECT Data FROM SystemData WHERE DataType = @p0", dataType))
+        Sql("UPDATE SystemData SET Data = @p1 WHERE DataType = @p0", dataType, data)
+        Return old
+    End Function
+
+    ''' <summary>A tiny SMTP server on 127.0.0.1 that takes one message and keeps what was sent.</summary>
+    Private Shared Function ReceiveOneMail(ByVal listener As Net.Sockets.TcpListener) As Threading.Tasks.Task(Of String)
+        Return Threading.Tasks.Task.Run(Function()
+            Using client As Net.Sockets.TcpClient = listener.AcceptTcpClient(), stream As Net.Sockets.NetworkStream = client.GetStream(),
+                  reader As New StreamReader(stream), writer As New StreamWriter(stream)
+                writer.AutoFlush = True
+                writer.Write("220 test" & vbCrLf)
+                Dim received As New Text.StringBuilder, inData As Boolean = False
+                Do
+                    Dim line As String = reader.ReadLine()
+                    If line Is Nothing Then Exit Do
+                    received.AppendLine(line)
+                    If inData Then
+                        If line = "." Then inData = False : writer.Write("250 ok" & vbCrLf)
+                    ElseIf line.StartsWith("DATA", StringComparison.OrdinalIgnoreCase) Then
+                        inData = True : writer.Write("354 go on" & vbCrLf)
+                    ElseIf line.StartsWith("QUIT", StringComparison.OrdinalIgnoreCase) Then
+                        writer.Write("221 bye" & vbCrLf) : Exit Do
+                    Else
+                        writer.Write("250 ok" & vbCrLf)
+                    End If
+                Loop
+                Return received.ToString()
+            End Using
+        End Function)
+    End Function
+
+    <Fact>
+    Public Sub EmergencyResponseIsRecordedNotifiedMailedFoundAndPrinted()
+        Dim synopsis As String = "Gas leak " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim b As New Browser
+        b.Logon()
+        b.Get("Reporting/EmergencyResponseMain.aspx?refreshp=y&groupid=1")
+        Dim id As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-f-]+)").Groups(1).Value
+        Dim url As String = "Reporting/EmergencyResponseMain.aspx" & b.LastUrl.Query
+        Dim page As String = b.Post(url, "ctl00$ContentMain$txtEmergencySynopsis$Textbox1", synopsis, "ctl00$ContentMain$ddlResponseLevel$Item", "2",
+                                    "ctl00$ContentMain$txtDepartment$Textbox1", "Fire Dept", "ctl00$ContentMain$txtContactName$Textbox1", "Capt. Smith",
+                                    "ctl00$ContentMain$txtEmail$Textbox1", "chief@example.org", "ctl00$ContentMain$ddlNotificationMethod$Item", "1",
+                                    "ctl00$ContentMain$dtDateNotified$DateTextBox", "6/1/2024", "ctl00$ContentMain$dtTimeNotified$TimeBox", "08:15",
+                                    "ctl00$ContentMain$btnSaveNotification", "Save Notification")
+        Assert.Contains(">Fire Dept - Capt. Smith</option>", page)
+
+        Dim listener As New Net.Sockets.TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim oldServer As String = SetSetting("MailServer", "127.0.0.1")
+        Dim oldPort As String = SetSetting("MailPort", CStr(CType(listener.LocalEndpoint, IPEndPoint).Port))
+        Dim oldFrom As String = SetSetting("MailFrom", "dispatch@example.org")
+        Try
+            Dim mail As Threading.Tasks.Task(Of String) = ReceiveOneMail(listener)
+            page = b.Post(url, "ctl00$ContentMain$btnSendMail", "Send Mail")
+            Assert.Contains("The notification was mailed to chief@example.org.", page)
+            Assert.True(mail.Wait(20000))
+            Assert.Contains("RCPT TO: <chief@example.org>", mail.Result)
+            Assert.Contains("Synopsis: " & synopsis, mail.Result)
+        Finally
+            SetSetting("MailServer", oldServer)
+            SetSetting("MailPort", oldPort)
+            SetSetting("MailFrom", oldFrom)
+            listener.Stop()
+        End Try
+
+        b.Get("Modules/EmergencyResponse/EmergencyResponseSearch.aspx")
+        page = b.Post("Modules/EmergencyResponse/EmergencyResponseSearch.aspx", "ctl00$ContentMain$tbSearch$Textbox1", synopsis,
+                      "ctl00$ContentMain$RadioButtonList1", "7", "ctl00$ContentMain$ddRecords", "50", "ctl00$ContentMain$btnSearch", "Search")
+        Assert.Contains("EmergencyResponseMain.aspx?reportid=" & id, page)
+        Assert.Contains("<span>Level 2 - Serious</span>", page)
+        Assert.Contains(synopsis, page)
+        page = b.Post("Modules/EmergencyResponse/EmergencyResponseSearch.aspx", "ctl00$ContentMain$btnPrint", "Print")
+        Assert.Contains("Reporting/CrystalreportViewer.aspx", page)
+        Assert.Contains(synopsis, b.Get("Reporting/CrystalreportViewer.aspx"))
+
+        Dim pdf As String = b.Get("PrintCrystalReport.aspx?Rpt=EmergencyResponse&ReportId=" & id)
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("Fire Dept", pdf)
+        Assert.Contains(synopsis, pdf)
+
+        Dim wpv As String = Guid.NewGuid().ToString()
+        Sql("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 159, 1, 'WPV-1')", wpv)
+        Sql("INSERT INTO WPVReport (fk_Report, EventType, Disposition, fk_Location) VALUES (@p0, 'Verbal threat', 'Referred', 201)", wpv)
+        pdf = b.Get("PrintCrystalReport.aspx?Rpt=WPV&ReportId=" & wpv)
+        Assert.Contains("Verbal threat", pdf)
+        Assert.Contains("Campus - Library", pdf)
     End Sub
 
 End Class
