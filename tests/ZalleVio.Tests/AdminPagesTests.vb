@@ -289,4 +289,110 @@ Public Class AdminPagesTests
         Assert.EndsWith("User.aspx?userid=0", b.Url)
     End Sub
 
+    <Fact>
+    Public Sub GroupLocationIsPickedInTheTreeDialog()
+        Dim b As New Browser
+        b.Logon()
+        Dim id As String = NewGroup(b, "g" & Tag())
+        Assert.Contains("WebTreePage/Tree.aspx?tablename=location&amp;", b.Open("Admin/EditGroupWizard.aspx?groupid=" & id))
+        Dim click As String = Regex.Match(b.Open("Admin/WebTreePage/Tree.aspx?tablename=location&groupid=" & id), "__doPostBack\(&#39;RadTreeView1&#39;,&#39;(click:[\d_]+)&#39;\);return false;"">Library<").Groups(1).Value
+        Assert.Contains("CloseDialog('201')", b.Post("__EVENTTARGET", "RadTreeView1", "__EVENTARGUMENT", click))
+        Assert.Matches("<option[^>]*selected=""selected""[^>]*value=""201""|<option value=""201"" selected=""selected""", b.Open("Admin/Group.aspx?groupid=" & id))
+    End Sub
+
+    <Fact>
+    Public Sub DataExportWritesTheUsersFile()
+        Dim b As New Browser
+        b.Logon()
+        Dim name As String = "u" & Tag()
+        NewUser(b, name)
+        b.Open("Admin/DataExport.aspx")
+        b.Post("btnExport", "Export")
+        ' The exporter runs on its own; its files land in the site's Export folder.
+        Dim users As String = ""
+        For i As Integer = 1 To 40
+            Try
+                users = b.DownloadString(SiteUrl & "Export/Users.txt")
+            Catch ex As WebException
+            End Try
+            If users.Contains("," & name & ",Jane," & name & ",") Then Exit For
+            Threading.Thread.Sleep(250)
+        Next
+        Assert.Contains("," & name & ",Jane," & name & ",", users)
+    End Sub
+
+    <Fact>
+    Public Sub OdbcQueryConnectsThroughItsDataSourceAndIsSaved()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/OdbcConfig.aspx")
+        Assert.Contains("The dispatch program looks up contacts", b.Post("ddQueryTypes$Item", "100", "btnViewQuery", "View"))
+        ' The data source "zenmerel" of scripts/odbc.ini is this machine's MariaDB, through unixODBC.
+        Dim fields() As String = {"tbDSN$Textbox1", "zenmerel", "tbUserName$Textbox1", "zenmerel_user", "tbPassword$Textbox1", "zenmerel"}
+        Assert.Contains("Successfully made connection.", b.Post(fields.Concat({"btnTestConnection", "Test connection"}).ToArray()))
+        b.Post(fields.Concat({"btnUpdate", "Save"}).ToArray())
+        b.Open("Admin/OdbcConfig.aspx")
+        Assert.Contains("value=""zenmerel_user""", b.Post("ddQueryTypes$Item", "100", "btnViewQuery", "View"))
+    End Sub
+
+    <Fact>
+    Public Sub GroupWizardShowsItsSavedFileSetupAndSendsTheTestMail()
+        Dim b As New Browser
+        b.Logon()
+        Dim name As String = "g" & Tag()
+        Dim id As String = NewGroup(b, name)
+        b.Open("Admin/EditGroupWizard.aspx?groupid=" & id)
+        Dim folder As String = "Data" & Tag()
+        b.Post("chkFileConfig", "on", "FileConfiguration", "0", "tbpath$Textbox1", folder, "BtnUpdate", "Update")
+        Assert.Contains("value=""" & folder & """", b.Open("Admin/EditGroupWizard.aspx?groupid=" & id))
+        ' The seeded mail server is this machine (127.0.0.1:2525): a small SMTP listener takes the message.
+        Dim listener As New Sockets.TcpListener(IPAddress.Loopback, 2525)
+        listener.Start()
+        Dim received As String = ""
+        Dim server As New Threading.Thread(
+            Sub()
+                Using client As Sockets.TcpClient = listener.AcceptTcpClient(), stream As Sockets.NetworkStream = client.GetStream()
+                    Dim reader As New IO.StreamReader(stream), writer As New IO.StreamWriter(stream) With {.AutoFlush = True, .NewLine = vbCrLf}
+                    writer.WriteLine("220 localhost")
+                    Dim line As String = reader.ReadLine()
+                    While line IsNot Nothing
+                        If line.ToUpper().StartsWith("DATA") Then
+                            writer.WriteLine("354 go on")
+                            line = reader.ReadLine()
+                            While line <> "."
+                                received &= line & vbLf
+                                line = reader.ReadLine()
+                            End While
+                            writer.WriteLine("250 queued")
+                        ElseIf line.ToUpper().StartsWith("QUIT") Then
+                            writer.WriteLine("221 bye")
+                            Exit While
+                        Else
+                            writer.WriteLine("250 ok")
+                        End If
+                        line = reader.ReadLine()
+                    End While
+                End Using
+            End Sub)
+        server.Start()
+        Try
+            Assert.Contains("The test e-mail has been sent.", b.Post("txtEmailIds$Textbox1", "officer@localhost", "btnTestEmailSetup", "Send test e-mail"))
+            server.Join(5000)
+        Finally
+            listener.Stop()
+        End Try
+        Assert.Contains("The e-mail setup of " & name & " works.", received)
+    End Sub
+
+    <Fact>
+    Public Sub AdminErrorShowsTheErrorPageWhichSendsItsReport()
+        Dim b As New Browser
+        b.Logon()
+        ' GroupRoles needs a group: without one its load fails, and the administration error page shows why.
+        Assert.Contains("URL: /Admin/GroupRoles.aspx", b.Open("Admin/GroupRoles.aspx"))
+        Assert.Contains("action=""ZENMERELAppError.aspx""", b.Page)
+        b.Url = SiteUrl & "Admin/ZENMERELAppError.aspx"
+        Assert.Contains("Thank you. The error report has been sent.", b.Post("TextBox1", "Opened the group modules", "Button1", "Send error report"))
+    End Sub
+
 End Class

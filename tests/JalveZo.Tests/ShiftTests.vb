@@ -1,0 +1,78 @@
+Imports System.Text.RegularExpressions
+Imports Browser = JalveZo.Tests.SiteTests.Browser
+
+''' <summary>
+''' Drives the running site's shift, daily event and schedule pages as a browser does (see SiteTests).
+''' </summary>
+Public Class ShiftTests
+
+    Private Shared Function Values(ByVal ParamArray nameValues() As String) As Specialized.NameValueCollection
+        Dim v As New Specialized.NameValueCollection
+        For i As Integer = 0 To nameValues.Length - 1 Step 2
+            v.Add(nameValues(i), nameValues(i + 1))
+        Next
+        Return v
+    End Function
+
+    ''' <summary>
+    ''' The time pickers join their date boxes, so the group shift is saved with its start and end, and opens again
+    ''' with them; Check Spelling names the narrative's box.
+    ''' </summary>
+    <Fact>
+    Public Sub GroupShiftIsSavedWithItsTimesAndOpensAgain()
+        Dim narrative As String = "Quiet shift " & Date.Now.Ticks
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "Modules/EventShift/ShiftInformationGroup.aspx?windowed=0&groupid=1"
+        Dim form As String = b.Get(page)
+        Assert.Contains("RapidSpellWebLauncher_Open(&#39;/spell_checker.aspx&#39;, &#39;ctl00_ContentMain_tbNarrative_Textbox1&#39;)", form)
+        Assert.Contains("id=""ctl00_ContentMain_tbNarrative_Textbox1""", form)
+        Dim saved As String = b.Post(page, form, Values("__EVENTTARGET", "ctl00$ContentMain$ModuleToolBar1", "__EVENTARGUMENT", "Save",
+                                  "ctl00$ContentMain$dateShiftStartTime$DateTextBox", "3/14/2025", "ctl00$ContentMain$timeShiftStartTime$TimeBox", "7:15 AM",
+                                  "ctl00$ContentMain$dateShiftEndTime$DateTextBox", "3/14/2025", "ctl00$ContentMain$timeShiftEndTime$TimeBox", "3:45 PM",
+                                  "ctl00$ContentMain$tbNarrative$Textbox1", narrative))
+        Assert.True(String.Equals(b.LastUrl.AbsolutePath, "/Dashboard.aspx", StringComparison.OrdinalIgnoreCase), saved)
+        Dim id As Object = SiteTests.Sql("SELECT pk_GroupShiftInformation FROM GroupShiftInformation WHERE Narrative = @n", "@n", narrative)
+        Assert.Equal("2025-03-14 07:15 2025-03-14 15:45", SiteTests.Sql("SELECT CONCAT(DATE_FORMAT(ShiftStart, '%Y-%m-%d %H:%i'), ' ', DATE_FORMAT(ShiftEnd, '%Y-%m-%d %H:%i')) FROM GroupShiftInformation WHERE pk_GroupShiftInformation = @id", "@id", id))
+
+        Dim again As String = b.Get(page & "&id=" & id.ToString)
+        Assert.Contains(narrative, again)
+        Assert.Contains("value=""03/14/2025""", again)
+        Assert.Contains("value=""15:45""", again)
+    End Sub
+
+    ''' <summary>
+    ''' UserDailyEventBrowse lists the user's daily events of its date range (the next 90 days at first) and no others:
+    ''' the quick date range's StartDate/EndDate follow the logon's DateFormatOverride.
+    ''' </summary>
+    <Fact>
+    Public Sub DailyEventBrowseListsOnlyTheEventsInTheDateRange()
+        Dim mark As String = "Patrol " & Date.Now.Ticks
+        For Each days As Integer In New Integer() {10, 200}
+            SiteTests.Sql("INSERT INTO UserDailyEvent (fk_User, fk_Officer, fk_Group, EventStart, Note) VALUES (1, 1, 1, @start, @note)",
+                          "@start", Date.Today.AddDays(days).AddHours(9), "@note", mark & " +" & days)
+        Next
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = b.Get("Modules/EventShift/UserDailyEventBrowse.aspx")
+        Assert.Contains(mark & " +10", page)
+        Assert.DoesNotContain(mark & " +200", page)
+    End Sub
+
+    ''' <summary>UserDailyEventPrint (the browse page's Print) prints the user's daily events of the chosen dates.</summary>
+    <Fact>
+    Public Sub DailyEventPrintShowsTheEventsOfTheChosenDates()
+        Dim mark As String = "Escort " & Date.Now.Ticks
+        SiteTests.Sql("INSERT INTO UserDailyEvent (fk_User, fk_Officer, fk_Group, EventStart, Note) VALUES (1, 1, 1, '2024-05-10 08:30', @note)", "@note", mark & " in May")
+        SiteTests.Sql("INSERT INTO UserDailyEvent (fk_User, fk_Officer, fk_Group, EventStart, Note) VALUES (1, 1, 1, '2024-06-20 08:30', @note)", "@note", mark & " in June")
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Assert.Contains("href=""UserDailyEventPrint.aspx""", b.Get("Modules/EventShift/UserDailyEventBrowse.aspx"))
+        Dim page As String = "Modules/EventShift/UserDailyEventPrint.aspx"
+        Dim printed As String = b.Post(page, b.Get(page), Values("rbl_dateselection", "range", "dtp_Fromdate$DateBox", "5/1/2024", "dtp_ToDate$DateBox", "5/31/2024",
+                                                                 "rbl_GroupSelect", "all", "RadioButtonList1", "html", "btnPrint", "Print"))
+        Assert.Contains(mark & " in May", printed)
+        Assert.DoesNotContain(mark & " in June", printed)
+    End Sub
+
+End Class
