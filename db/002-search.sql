@@ -301,6 +301,41 @@ BEGIN
         FROM ReportReferenceCounter c WHERE c.fk_Group = fk_group AND c.ReferenceYear = y;
 END$$
 
+-- The officers a text can go to (frmTexting): the group's members with a mobile address
+-- (DispatchMobileUser, db/002-calls.sql), shown by badge and name, sent to MobileNumber@Gateway.
+DROP PROCEDURE IF EXISTS Dispatch_Mobile_DispatchedOfficer_GetAll$$
+CREATE PROCEDURE Dispatch_Mobile_DispatchedOfficer_GetAll(IN Group_Id INT)
+BEGIN
+    SELECT m.fk_User, CONCAT(u.`User`, ' - ', CONCAT_WS(', ', p.LastName, p.FirstName)) AS Texting_Display,
+           CONCAT(m.MobileNumber, '@', m.Gateway) AS Texting_Address
+        FROM DispatchMobileUser m
+        JOIN `User` u ON u.pk_User = m.fk_User
+        JOIN GroupMember gm ON gm.fk_Member = u.pk_User AND gm.IsGroup = 0
+        LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+        WHERE gm.fk_Group = Group_Id AND m.MobileNumber IS NOT NULL AND m.Gateway IS NOT NULL
+        ORDER BY u.`User`;
+END$$
+
+-- Quick keys: the actions a key can run (KeyboardShortcutActionCollection), and one key's action
+-- written into the group's F1..F12 (KeyboardShortcut: keys 100 to 111 are F1 to F12).
+DROP PROCEDURE IF EXISTS Dispatch_DispatchShortcutActionList$$
+CREATE PROCEDURE Dispatch_DispatchShortcutActionList()
+BEGIN
+    SELECT a.pk_DispatchShortcutAction, a.DispatchShortcutAction, a.Description FROM DispatchShortcutAction a
+        ORDER BY a.pk_DispatchShortcutAction;
+END$$
+
+DROP PROCEDURE IF EXISTS Dispatch_DispatcherGroupShortcutUpdate$$
+CREATE PROCEDURE Dispatch_DispatcherGroupShortcutUpdate(IN fk_User INT, IN fk_DispatcherGroup INT, IN fk_DispatchShortcut INT,
+    IN fk_DispatchShortcutAction INT)
+BEGIN
+    SET @s = CONCAT('UPDATE DispatcherGroup SET F', fk_DispatchShortcut - 99, ' = ? WHERE pk_DispatcherGroup = ?');
+    SET @a = COALESCE(fk_DispatchShortcutAction, 0), @g = fk_DispatcherGroup;
+    IF fk_DispatchShortcut BETWEEN 100 AND 111 THEN
+        PREPARE st FROM @s; EXECUTE st USING @a, @g; DEALLOCATE PREPARE st;
+    END IF;
+END$$
+
 DELIMITER ;
 
 -- First data: Campus Security writes case and activity reports.

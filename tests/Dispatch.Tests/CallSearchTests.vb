@@ -380,4 +380,85 @@ Public Class CallSearchTests
         main.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub A_Text_Goes_To_The_Officers_Mobile_Through_The_Mail_Relay()
+        Log_On()
+        Data_Fetcher.Execute("Dispatch_V2_Master_SQL_Engine_Select", New ArrayList From {New Object() {"@strSQL", SqlDbType.Text, Integer.MaxValue, "INSERT IGNORE INTO DispatchMobileUser (fk_User, MobileNumber, Carrier, Gateway) VALUES (1, '5550100', 'Test', 'sms.localhost')"}})
+        ' The mail relay of the mobile settings is 127.0.0.1: a small SMTP listener there takes the text.
+        Dim received As New System.Text.StringBuilder
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 25)
+        listener.Start()
+        Dim server As New Threading.Thread(Sub()
+                                               Using client As Net.Sockets.TcpClient = listener.AcceptTcpClient(), stream As IO.Stream = client.GetStream()
+                                                   Dim reader As New IO.StreamReader(stream)
+                                                   Dim writer As New IO.StreamWriter(stream) With {.AutoFlush = True, .NewLine = vbCrLf}
+                                                   writer.WriteLine("220 localhost")
+                                                   Dim inData As Boolean = False
+                                                   Do
+                                                       Dim line As String = reader.ReadLine()
+                                                       If line Is Nothing Then Exit Do
+                                                       SyncLock received
+                                                           received.AppendLine(line)
+                                                       End SyncLock
+                                                       If inData Then
+                                                           If line = "." Then inData = False : writer.WriteLine("250 OK")
+                                                       ElseIf line.StartsWith("DATA") Then
+                                                           inData = True : writer.WriteLine("354 Go on")
+                                                       ElseIf line.StartsWith("QUIT") Then
+                                                           writer.WriteLine("221 Bye") : Exit Do
+                                                       Else
+                                                           writer.WriteLine("250 OK")
+                                                       End If
+                                                   Loop
+                                               End Using
+                                           End Sub) With {.IsBackground = True}
+        server.Start()
+        Dim main As New frmMain
+        Item(Of ToolStripItem)(main, "SendTextMessageToolStripMenuItem").PerformClick()
+        Pump()
+        Dim texting As frmTexting = Application.OpenForms.OfType(Of frmTexting).Last
+        Dim message As String = "Meet at the library " & Guid.NewGuid.ToString("N")
+        Find(Of ComboBox)(texting, "cbOfficerList").SelectedValue = "5550100@sms.localhost"
+        Find(Of TextBox)(texting, "tbMessage").Text = message
+        Find(Of Button)(texting, "btnSend").PerformClick()
+        server.Join(5000)
+        listener.Stop()
+        texting.Close()
+        main.Dispose()
+        Assert.Contains("RCPT TO:<5550100@sms.localhost>", received.ToString)
+        Assert.Contains(message, received.ToString)
+    End Sub
+
+    <Fact>
+    Public Sub A_Saved_Quick_Key_Runs_Its_Action()
+        Log_On()
+        Dim main As New frmMain
+        Item(Of ToolStripItem)(main, "GroupSettingsToolStripMenuItem").PerformClick()
+        Pump()
+        Dim settings As Form = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Text = "Group Settings")
+        Dim tabs As TabControl = settings.Controls.OfType(Of TabControl).First
+        tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(p) p.Text = "Quick Keys")
+        Pump()
+        ' F2 is set to "Search calls" in the Quick Keys grid and kept when the tab is left.
+        Dim quickKeys As Control = tabs.SelectedTab.Controls(0)
+        Dim grid As DataGridView = Find(Of DataGridView)(quickKeys, "dgvQuickKeys")
+        grid.Rows(1).Cells("DispatchShortcutAction").Value = 6
+        GetType(DataGridView).GetMethod("OnCellEndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(1, 1)})
+        GetType(Control).GetMethod("OnValidated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(quickKeys, {EventArgs.Empty})
+        settings.Close()
+        GroupSettings.F2 = 0
+        GroupSettings.Load_Data()
+        Assert.Equal(6, GroupSettings.F2)
+
+        Dim before As Integer = Application.OpenForms.Cast(Of Form).Count(Function(f) f.Text = "Search Calls")
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {New KeyEventArgs(Keys.F2)})
+        Pump()
+        Dim searches As List(Of Form) = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Text = "Search Calls").ToList
+        Assert.Equal(before + 1, searches.Count)
+        searches.Last.Close()
+        GroupSettings.F2 = 0
+        GroupSettings.Save_Data()
+        main.Dispose()
+    End Sub
+
 End Class
