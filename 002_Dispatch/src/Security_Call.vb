@@ -25,6 +25,7 @@ Public Class Security_Call
     Public Property Confidential_Notes As String
     Public Property Is_Pending As Boolean
     Public Property Is_Completed As Boolean
+    Public Property Is_Quick_Call As Boolean
     Public Property Mobile_Notification As Integer
 #End Region
 
@@ -58,6 +59,7 @@ Public Class Security_Call
         Confidential_Notes = r("ConfidentialNotes").ToString
         Is_Pending = r("IsPending")
         Is_Completed = r("IsCompleted")
+        Is_Quick_Call = r("IsQuickCall")
     End Sub
 
     ''' <summary>
@@ -82,6 +84,12 @@ Public Class Security_Call
         qr.Add(New Object() {"@Notes", SqlDbType.Text, Integer.MaxValue, Notes})
         qr.Add(New Object() {"@ConfidentialNotes", SqlDbType.Text, Integer.MaxValue, Confidential_Notes})
         ID = CInt(Data_Fetcher.Execute("Dispatch_V2_SecurityCall_Save", qr))
+        If Is_Quick_Call Then
+            qr.Clear()
+            qr.Add(New Object() {"@pk_DispatchCall", SqlDbType.Int, 4, ID})
+            qr.Add(New Object() {"@IsQuickCall", SqlDbType.Bit, 1, True})
+            Data_Fetcher.Execute("Dispatch_V2_SecurityCall_SetQuick", qr)
+        End If
         ' Reloaded for what the database gives a new call: its dispatch number and report key.
         Load_Call(ID)
     End Sub
