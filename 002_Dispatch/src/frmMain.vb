@@ -502,8 +502,17 @@ Partial Public Class frmMain
         search.Run_Report(selectReport.Report_Type, selectReport.Group_ID)
     End Sub
 
-    Private Sub Shift_Report(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Shift.Click, ShiftSetupToolStripMenuItem1.Click
+    Private Sub Shift_Report(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Shift.Click
         Dim report As New frmShiftReportWindow
+        report.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Edit > Shift Report: the shift reporting window (the shifts of the period without the
+    ''' company heading).
+    ''' </summary>
+    Private Sub ShiftSetupToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ShiftSetupToolStripMenuItem1.Click
+        Dim report As New frmShiftReportingWindow
         report.Show()
     End Sub
 

@@ -507,4 +507,16 @@ Public Class CallSearchTests
         main.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub The_Shift_Reporting_Window_Lists_The_Shifts()
+        Log_On()
+        Dim main As New frmMain
+        Answer(Of frmShiftParameterSelection)(Sub(f) f.btnOK.PerformClick())
+        Item(Of ToolStripItem)(main, "ShiftSetupToolStripMenuItem1").PerformClick()
+        Dim shifts As String = Window_Text(Of frmShiftReportingWindow)()
+        Assert.Contains("Officer, Oscar", shifts)
+        Assert.Contains("Patrol, Olivia", shifts)
+        main.Dispose()
+    End Sub
+
 End Class
