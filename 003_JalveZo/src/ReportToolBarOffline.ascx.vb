@@ -241,7 +241,8 @@ Partial Public Class ReportToolBarOffline
         ' OnSelected (the tabs' OnClientTabSelecting) posts the chosen tab's text back to this toolbar.
         Page.ClientScript.RegisterClientScriptBlock(GetType(ReportToolBarOffline), "ReportToolBar", _
             "function OnSelected(tab){var t=(tab.innerText||tab.textContent).replace(/^\s+|\s+$/g,'');if(t=='Save'){" & _
-            Page.ClientScript.GetPostBackEventReference(Me, "Save") & ";return false;}}", True)
+            Page.ClientScript.GetPostBackEventReference(Me, "Save") & ";return false;}if(t=='Finish'){" & _
+            Page.ClientScript.GetPostBackEventReference(Me, "Finish") & ";return false;}}", True)
         SetupButtons()
         If ReportType = 156 Then 'treatitnow
             RadTabStrip1.Tabs(3).Visible = False
@@ -268,6 +269,29 @@ Partial Public Class ReportToolBarOffline
 
     Public Sub RaisePostBackEvent(ByVal eventArgument As String) Implements IPostBackEventHandler.RaisePostBackEvent
         If eventArgument = "Save" Then RaiseEvent MenuSave()
+        ' Finish saves the report first, then hands it on.
+        If eventArgument = "Finish" Then
+            RaiseEvent MenuSave()
+            FinishReport()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A report of a reviewed type goes to the review level after the writer's own (the first when
+    ''' the writer reviews on none) while there is one, and its reviewers are told; otherwise it is
+    ''' completed.
+    ''' </summary>
+    Private Sub FinishReport()
+        Dim currentlevel As Integer = GetReviewerLevel(CInt(Page.Session("userguid")), GroupID)
+        Dim reviewlevels As Integer = ReportGetReviewLevelCount(GroupID)
+        Me.ViewState("cansendmessage") = CanSendReviewMessages()
+        If IsReportReviewEnabled() AndAlso currentlevel < reviewlevels AndAlso (currentlevel = 0 OrElse Not IsReportOnLastReviewlevel()) Then
+            ReportPublish()
+            ReportInsertIntoReview(currentlevel + 1)
+            SendMessageToReviewers(currentlevel + 1)
+        Else
+            ReportMarkCompleted(ReportID)
+        End If
     End Sub
 
     Public Sub ButtonVisibility(ByVal Index As Integer, ByVal IsVisible As Boolean)
