@@ -151,6 +151,22 @@ Public Class CaseReportTests
         Assert.Contains(lastName, b.Page)
     End Sub
 
+    ''' <summary>With case reports reviewed and one review level in the group, the toolbar's Finish saves the
+    ''' report and sends it to the first level.</summary>
+    <Fact>
+    Public Sub FinishSendsTheReportToReview()
+        Scalar("INSERT INTO ReportTypeReview (fk_ReportType, IsReviewed) VALUES (103, 1) ON DUPLICATE KEY UPDATE IsReviewed = 1")
+        Scalar("INSERT IGNORE INTO ReviewGroupLevel (fk_Group, ReviewLevel, LevelName) VALUES (1, 1, 'Sergeant')")
+        Dim b As Browser = Browser.LoggedOn()
+        Dim reportId As String = SavedCaseReport(b, "Finished " & Guid.NewGuid().ToString("N").Substring(0, 8))
+
+        b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Finish", C & "tbStreetName$Textbox1", "Oak")
+        AssertNoError(b)
+        Assert.Equal(1, CInt(Scalar("SELECT ReviewLevel FROM ReviewReport WHERE fk_Report = @p0", reportId)))
+        Assert.Equal(112, CInt(Scalar("SELECT fk_ReportStatus FROM Report WHERE pk_Report = @p0", reportId)))
+        Assert.Equal("Oak", Scalar("SELECT Street FROM CaseReport WHERE fk_Report = @p0", reportId))
+    End Sub
+
     ''' <summary>The review level popup returns to CloseMe, which closes the window.</summary>
     <Fact>
     Public Sub ReviewLevelChangedReturnsToCloseMe()
