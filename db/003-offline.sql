@@ -1723,3 +1723,89 @@ BEGIN
 END$$
 
 DELIMITER ;
+
+-- The offline case report and property screens --------------------------------------------------------
+
+-- Whether a user has reviewed a case report of an investigation (CaseReportMainOffline's review
+-- button); the investigation is named by the id the page carries.
+CREATE TABLE InvestigationReportReview (
+  fk_User INT NOT NULL,
+  fk_Investigation CHAR(36) NOT NULL,
+  fk_Report CHAR(36) NOT NULL,
+  HasReviewed BOOLEAN NOT NULL DEFAULT 0,
+  PRIMARY KEY (fk_User, fk_Investigation, fk_Report)
+);
+
+DELIMITER $$
+
+CREATE PROCEDURE InvestigationReviewUpdate(IN fk_User INT, IN fk_Investigation CHAR(36), IN fk_Report CHAR(36), IN HasReviewed BOOLEAN)
+BEGIN
+    REPLACE INTO InvestigationReportReview (fk_User, fk_Investigation, fk_Report, HasReviewed)
+    VALUES (fk_User, fk_Investigation, fk_Report, IFNULL(HasReviewed, 0));
+END$$
+
+CREATE PROCEDURE InvestigationUserHasReviewed(IN fk_User INT, IN fk_Investigation CHAR(36), IN fk_Report CHAR(36))
+BEGIN
+    SELECT CAST(r.HasReviewed AS INT) AS HasReviewed FROM InvestigationReportReview r
+     WHERE r.fk_User = fk_User AND r.fk_Investigation = fk_Investigation AND r.fk_Report = fk_Report;
+END$$
+
+-- The report's contacts for the case report's person drop-downs (value, text); an empty contact
+-- type lists them all.
+CREATE PROCEDURE ReportContact(IN fk_Report CHAR(36), IN fk_ContactType VARCHAR(10))
+BEGIN
+    SELECT e.pk_Entity AS Value, IFNULL(e.BusinessName, CONCAT_WS(', ', e.LastName, e.FirstName)) AS Text
+      FROM Entity e
+     WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0
+       AND (IFNULL(fk_ContactType, '') = '' OR e.fk_ContactType = fk_ContactType)
+     ORDER BY Text;
+END$$
+
+-- The report's people not yet marked injured (the injury section's "who was injured").
+CREATE PROCEDURE ReportUnInjuredPersonsList(IN fk_User INT, IN fk_Report CHAR(36))
+BEGIN
+    SELECT e.pk_Entity AS Value, CONCAT_WS(', ', e.LastName, e.FirstName) AS Text
+      FROM Entity e
+     WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0 AND IFNULL(e.fk_EntityType, 100) = 100 AND e.IsInjured = 0
+     ORDER BY Text;
+END$$
+
+-- The property screen's owner and recovered-by drop-downs: the report's contacts.
+CREATE PROCEDURE reportentitydropdownlist(IN fk_Report CHAR(36))
+BEGIN
+    SELECT e.pk_Entity AS Value, IFNULL(e.BusinessName, CONCAT_WS(', ', e.LastName, e.FirstName)) AS Text
+      FROM Entity e WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0 ORDER BY Text;
+END$$
+
+-- The property storage locations of the report's group (GroupPropertyLocation, db/001-admin.sql).
+CREATE PROCEDURE PropertyLocationByReportList(IN fk_Report CHAR(36))
+BEGIN
+    SELECT l.pk_PropertyLocation AS Value, IFNULL(l.FullString, l.PropertyLocation) AS Text
+      FROM Report r
+      JOIN GroupPropertyLocation g ON g.fk_Group = r.fk_Group
+      JOIN h_PropertyLocation l ON l.pk_PropertyLocation = g.fk_PropertyLocation
+     WHERE r.pk_Report = fk_Report AND l.IsInactive = 0
+     ORDER BY Text;
+END$$
+
+-- PropertySingleOffline's owner name.
+CREATE PROCEDURE EnityInfo(IN pk_Entity INT)
+BEGIN
+    SELECT IFNULL(e.BusinessName, CONCAT_WS(', ', e.LastName, e.FirstName)) AS OwnerName,
+           IFNULL(e.BusinessName, CONCAT_WS(' ', e.FirstName, e.MiddleName, e.LastName)) AS FullName
+      FROM Entity e WHERE e.pk_Entity = pk_Entity;
+END$$
+
+-- Copies a person (a master name or another report's contact) into the report as its contact;
+-- returns the new id.
+CREATE PROCEDURE EntityClone(IN pk_Entity INT, IN fk_Report CHAR(36), IN Recorder INT)
+BEGIN
+    INSERT INTO Entity (fk_Report, fk_EntityType, fk_ContactType, FirstName, MiddleName, LastName, BusinessName, DateOfBirth,
+                        StreetNumber, fk_Direction, Street, fk_StreetType, Apartment, City, State, Zip, RecordDate)
+    SELECT fk_Report, e.fk_EntityType, e.fk_ContactType, e.FirstName, e.MiddleName, e.LastName, e.BusinessName, e.DateOfBirth,
+           e.StreetNumber, e.fk_Direction, e.Street, e.fk_StreetType, e.Apartment, e.City, e.State, e.Zip, NOW()
+      FROM Entity e WHERE e.pk_Entity = pk_Entity;
+    SELECT LAST_INSERT_ID() AS pk_Entity;
+END$$
+
+DELIMITER ;

@@ -87,6 +87,7 @@ Partial Class CaseReportMainOffline
     ''' ones.
     ''' </summary>
     Private Sub MPR_ReportSave()
+        UpdateCaseReport()
         CreateNewAlarmReport()
         CreateNewDamageReport()
         CreateNewFireReport()

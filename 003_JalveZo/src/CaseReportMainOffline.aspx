@@ -49,7 +49,7 @@
   <div><asp:Label ID="lblPersonCausingDamage" runat="server" Text="Person Causing Damage" /> <zen:ZENMERELDropDownOffline ID="ddPersonCausingDamage" runat="server" /></div>
   <div><asp:Label ID="lblDamageonPurpose" runat="server" Text="Damageon Purpose" /> <zen:ZENMERELDropDownOffline ID="ddDamageonPurpose" runat="server" TableName="DamageonPurpose" /></div>
   <div><asp:Panel ID="pnlFire" runat="server" /></div>
-  <div><ComponentArt:TabStrip ID="TabStrip2" runat="server"><Tabs><ComponentArt:TabStripTab ID="MainFireReport" Text="Main Fire Report" /><ComponentArt:TabStripTab ID="BuildingAutomationInformation" Text="Building Automation Information" /><ComponentArt:TabStripTab ID="ActionTaken" Text="Action Taken" /><ComponentArt:TabStripTab ID="InjuredPerson" Text="Injured Person" /><ComponentArt:TabStripTab ID="InjuryScene" Text="Injury Scene" /><ComponentArt:TabStripTab ID="TabStripTab1" Text="Tab Strip Tab1" /><ComponentArt:TabStripTab ID="Alarm" Text="Alarm" /><ComponentArt:TabStripTab ID="Damage" Text="Damage" /><ComponentArt:TabStripTab ID="Fire" Text="Fire" /><ComponentArt:TabStripTab ID="Injury" Text="Injury" /><ComponentArt:TabStripTab ID="Theft" Text="Theft" /></Tabs></ComponentArt:TabStrip></div>
+  <div><ComponentArt:TabStrip ID="TabStrip2" runat="server"><Tabs><ComponentArt:TabStripTab ID="MainFireReport" Text="Main Fire Report" /><ComponentArt:TabStripTab ID="BuildingAutomationInformation" Text="Building Automation Information" /><ComponentArt:TabStripTab ID="ActionTaken" Text="Action Taken" /></Tabs></ComponentArt:TabStrip></div>
   <div><asp:Panel ID="pnlFireMain" runat="server" /></div>
   <div><asp:Label ID="lblDeptArrived" runat="server" Text="Dept Arrived" /> <zen:ZENMERELDatePicker ID="dpDeptArrived" runat="server" /></div>
   <div><asp:Label ID="lblDeptArrivedat" runat="server" Text="Dept Arrivedat" /> <zen:ZENMERELNewTimePicker ID="tmFDArr" runat="server" /></div>
@@ -97,7 +97,7 @@
   <div id="DivFirePrevented" runat="server"></div>
   <div><asp:Label ID="lblHow" runat="server" Text="How" /> <zen:ZENMERELTextBox ID="tbHow" runat="server" /></div>
   <div><asp:Panel ID="pnlInjury" runat="server" /></div>
-  <div><ComponentArt:TabStrip ID="TabStrip3" runat="server"><Tabs><ComponentArt:TabStripTab Text="Report" /><ComponentArt:TabStripTab Text="Supplements" /></Tabs></ComponentArt:TabStrip></div>
+  <div><ComponentArt:TabStrip ID="TabStrip3" runat="server"><Tabs><ComponentArt:TabStripTab ID="InjuredPerson" Text="Injured Person" /><ComponentArt:TabStripTab ID="InjuryScene" Text="Injury Scene" /></Tabs></ComponentArt:TabStrip></div>
   <div><asp:Panel ID="pnlInjuredPerson" runat="server" /></div>
   <div><a id="hlnkAddNew" runat="server">Hlnk Add New</a></div>
   <div><asp:Label ID="lblWhoWasInjured" runat="server" Text="Who Was Injured" /> <zen:ZENMERELDropDownOffline ID="ddWhoWasInjured" runat="server" /></div>
@@ -156,7 +156,7 @@
   <div><asp:Label ID="lblCaseNumber1" runat="server" Text="Case Number1" /></div>
   <div><asp:Label ID="lblCaseNumber" runat="server" /></div>
   <div><asp:Label ID="Label6" runat="server" /></div>
-  <div><ComponentArt:TabStrip ID="TabStrip1" runat="server"><Tabs></Tabs></ComponentArt:TabStrip></div>
+  <div><ComponentArt:TabStrip ID="TabStrip1" runat="server"><Tabs><ComponentArt:TabStripTab ID="TabStripTab1" Text="Main" /><ComponentArt:TabStripTab ID="Alarm" Text="Alarm" /><ComponentArt:TabStripTab ID="Damage" Text="Damage" /><ComponentArt:TabStripTab ID="Fire" Text="Fire" /><ComponentArt:TabStripTab ID="Injury" Text="Injury" /><ComponentArt:TabStripTab ID="Theft" Text="Theft" /></Tabs></ComponentArt:TabStrip></div>
   <div><asp:Panel ID="pnlMain" runat="server" /></div>
   <div><asp:Label ID="lblCaseNumberPrefix" runat="server" Text="Case Number Prefix" /></div>
   <div><asp:Label ID="lblCaseNumber2" runat="server" Text="Case Number2" /> <zen:ZENMERELTextBox ID="tbCaseNumberPrefix" runat="server" /></div>

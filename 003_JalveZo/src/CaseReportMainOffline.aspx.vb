@@ -2001,7 +2001,7 @@ Partial Public Class CaseReportMainOffline
             End If
         End If
     End Sub
-    Private Sub MPR_NavigateSave() Handles MPR.NavigateSave
+    Private Sub MPR_NavigateSave() Handles MPR.NavigateSave, MPR.ReportSave, MPR.SideButtonSaveClick
         MPR_ReportSave()
     End Sub
 

@@ -98,6 +98,17 @@ Public Class OfflineTests
         Assert.Equal(street, Scalar("SELECT Street FROM ActivityReport WHERE fk_Report = @p0", reportId))
     End Sub
 
+    ''' <summary>The toolbar's Save of the offline case report stores its main fields and its sections.</summary>
+    <Fact>
+    Public Sub CaseReportToolbarSaveStoresTheReport()
+        Dim b As Browser = Browser.LoggedOn()
+        b.Open("CaseReportMainOffline.aspx?groupid=1")
+        Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
+        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save", C & "tbStreetName$Textbox1", "Oak " & reportId.Substring(0, 8)))
+        Assert.Equal("Oak " & reportId.Substring(0, 8), Scalar("SELECT Street FROM CaseReport WHERE fk_Report = @p0", reportId))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM AlarmInfoReport WHERE fk_Report = @p0", reportId)))
+    End Sub
+
     ''' <summary>The side Save of the Clery entry stores the report's Clery incident.</summary>
     <Fact>
     Public Sub CleryEntrySideSaveStoresTheIncident()
