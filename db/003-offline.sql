@@ -1335,7 +1335,7 @@ DELIMITER ;
 -- ReportSync's sync of offline report items ----------------------------------------------------------
 -- Tables of the items an offline report brings: animals (and their cautions), property items, a
 -- contact's arrest, injury, trespass and restraining-order details and the force officers used on
--- it. Vehicle is db/002-dispatch.sql's table; the offline vehicle screen's tow, damage and
+-- it (trespass details and the people list are db/003-entities.sql's). Vehicle is db/002-dispatch.sql's table; the offline vehicle screen's tow, damage and
 -- insurance fields are added to it here.
 
 ALTER TABLE Vehicle
@@ -1433,17 +1433,6 @@ CREATE TABLE EntityInjury (
   WasTakenToHospital BOOLEAN NULL, fk_Hospital INT NULL, TransportTime DATETIME NULL, fk_TransportingAgency INT NULL,
   TransportingUnitNumber VARCHAR(50) NULL, SpouseOrCompanionName VARCHAR(100) NULL, InjuryDescription VARCHAR(2000) NULL,
   WasMedicalRefused BOOLEAN NULL, fk_InjuryStatus INT NULL
-);
-
-CREATE TABLE EntityTrespass (
-  fk_Entity INT PRIMARY KEY,
-  fk_Report CHAR(36) NULL,
-  ExpirationDate DATETIME NULL,
-  BarredFrom VARCHAR(500) NULL,
-  PoliceRefNum VARCHAR(50) NULL,
-  PoliceOfficer VARCHAR(100) NULL,
-  Reason INT NULL,
-  Conditions VARCHAR(2000) NULL
 );
 
 CREATE TABLE EntityRestrain (
@@ -1623,7 +1612,7 @@ BEGIN
     DELETE FROM ReportAgency WHERE pk_ReportAgency = fk_reportagency;
 END$$
 
--- A contact's arrest, injury, trespass and restraining-order details (one row per contact).
+-- A contact's arrest, injury and restraining-order details (one row per contact; trespass is db/003-entities.sql's).
 CREATE PROCEDURE EntityAdditionalInfoUpdate(IN fk_User INT, IN pk_Entity INT, IN IsInjured BOOLEAN)
 BEGIN
     UPDATE Entity e SET e.IsInjured = IFNULL(IsInjured, 0) WHERE e.pk_Entity = pk_Entity;
@@ -1658,14 +1647,6 @@ BEGIN
         WasMedicalRefused, fk_InjuryStatus);
 END$$
 
-CREATE PROCEDURE EntityTrespassUpdate(IN fk_User INT, IN fk_Entity INT, IN ExpirationDate DATETIME, IN BarredFrom VARCHAR(500),
-    IN PoliceRefNum VARCHAR(50), IN PoliceOfficer VARCHAR(100), IN Reason INT, IN Conditions VARCHAR(2000),
-    IN fk_Report CHAR(36))
-BEGIN
-    REPLACE INTO EntityTrespass (fk_Entity, fk_Report, ExpirationDate, BarredFrom, PoliceRefNum, PoliceOfficer, Reason, Conditions)
-    VALUES (fk_Entity, fk_Report, ExpirationDate, BarredFrom, PoliceRefNum, PoliceOfficer, Reason, Conditions);
-END$$
-
 CREATE PROCEDURE EntityRestrainUpdate(IN fk_User INT, IN fk_Entity INT, IN HasRestrainingOrder BOOLEAN,
     IN IssuingCourt VARCHAR(100), IN OrderNumber VARCHAR(50), IN ExpirationDate DATETIME, IN Conditions VARCHAR(2000),
     IN fk_Victim INT)
@@ -1687,19 +1668,10 @@ BEGIN
 END$$
 
 -- The report menu's people, animals and property (ReportMenuOffline): counts, and lists read by
--- position (people: id, contact type, entity type, name, address, date of birth; animals: id, name,
--- tag; property: id, description).
+-- position (animals: id, name, tag; property: id, description).
 CREATE PROCEDURE ReportEntityCount(IN fk_Report CHAR(36))
 BEGIN
     SELECT CAST(COUNT(*) AS INT) FROM Entity e WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0;
-END$$
-
-CREATE PROCEDURE ReportEntityList(IN fk_Report CHAR(36))
-BEGIN
-    SELECT e.pk_Entity, e.fk_ContactType, IFNULL(e.fk_EntityType, 100) AS fk_EntityType,
-           IFNULL(e.BusinessName, CONCAT_WS(', ', e.LastName, e.FirstName)) AS Name,
-           CONCAT_WS(' ', e.StreetNumber, e.Street) AS Address, DATE_FORMAT(e.DateOfBirth, '%c/%e/%Y') AS DateOfBirth
-      FROM Entity e WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0 ORDER BY e.pk_Entity;
 END$$
 
 CREATE PROCEDURE ReportAnimalCount(IN fk_Report CHAR(36))
