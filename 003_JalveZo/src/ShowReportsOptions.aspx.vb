@@ -189,6 +189,21 @@ Public Class ShowReportsOptions
             End If
 
 
+            ' The run daily event log waits in the session for OpenReport's window (BlankReport).
+            Dim rpt As New DailyEventLog2
+            With rpt
+                .USERTOGET = userGUID
+                .STARTDATE = fromDate
+                .ENDDATE = toDate
+                .FK_USER = CInt(Session("userguid"))
+                .FK_Group = Me.GroupID
+                .CONNECTIONSTRING = CStr(Application("SQLConnectionString"))
+                .SESSIONID = Session.SessionID
+                .UserName = CStr(Session("UserFirstName")) & " " & CStr(Session("UserLastName"))
+            End With
+            rpt.Run()
+            Session("ShiftDailyEventLog") = rpt
+
             Page.ClientScript.RegisterStartupScript(GetType(String), _
                                 "OpenReportWindow", "<script language='javascript'>OpenReport('" & _
                                 userGUID & "','" & selectedMonthDate & "','" & fromDate & "','" & toDate & "'," & Me.GroupID.ToString & "," & rdlReportOptions.SelectedValue & ");</script>")

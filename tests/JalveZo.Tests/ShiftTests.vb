@@ -59,6 +59,47 @@ Public Class ShiftTests
         Assert.DoesNotContain(mark & " +200", page)
     End Sub
 
+    ''' <summary>Posts back a form whose fields may repeat (a multiple-choice list), with its hidden fields.</summary>
+    Private Shared Function PostPairs(ByVal b As Browser, ByVal page As String, ByVal html As String, ByVal ParamArray nameValues() As String) As String
+        Dim body As New Text.StringBuilder
+        For Each m As Match In Regex.Matches(html, "<input type=""hidden"" name=""([^""]*)"" id=""[^""]*"" value=""([^""]*)""")
+            body.Append(Net.WebUtility.UrlEncode(m.Groups(1).Value) & "=" & Net.WebUtility.UrlEncode(Net.WebUtility.HtmlDecode(m.Groups(2).Value)) & "&")
+        Next
+        For i As Integer = 0 To nameValues.Length - 1 Step 2
+            body.Append(Net.WebUtility.UrlEncode(nameValues(i)) & "=" & Net.WebUtility.UrlEncode(nameValues(i + 1)) & "&")
+        Next
+        b.Headers(Net.HttpRequestHeader.ContentType) = "application/x-www-form-urlencoded"
+        Return b.UploadString(SiteTests.SiteUrl & page, body.ToString())
+    End Function
+
+    ''' <summary>
+    ''' ShowReportsOptions' Print (several officers, the monthly report's dates) runs the daily event log for them and
+    ''' opens it through OpenReport; BlankReport serves that run report from the session.
+    ''' </summary>
+    <Fact>
+    Public Sub ShowReportsOptionsPrintsTheChosenOfficersDailyEventLog()
+        Dim mark As String = "Lockup " & Date.Now.Ticks
+        Dim officer As Object = SiteTests.Sql("INSERT INTO `User` (`User`, Password) VALUES (@name, 1); SELECT LAST_INSERT_ID();", "@name", "of" & Date.Now.Ticks Mod 100000000)
+        SiteTests.Sql("INSERT INTO GroupMember (fk_Group, fk_Member, IsGroup) VALUES (1, @id, 0)", "@id", officer)
+        For Each ev As String() In New String()() {New String() {"1", "2024-04-05 10:00", "admin April"}, New String() {officer.ToString, "2024-04-06 11:00", "officer April"},
+                                                   New String() {"1", "2024-05-05 10:00", "admin May"}}
+            SiteTests.Sql("INSERT INTO UserDailyEvent (fk_User, fk_Officer, fk_Group, EventStart, Note) VALUES (@u, @u, 1, @start, @note)",
+                          "@u", CInt(ev(0)), "@start", ev(1), "@note", mark & " " & ev(2))
+        Next
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "ShowReportsOptions.aspx?groupid=1"
+        Dim done As String = PostPairs(b, page, b.Get(page), "rdlReportOptions", "2", "lstboxOfficerList", "1", "lstboxOfficerList", officer.ToString,
+                                       "ddMonths", "4", "ddYears", "2024",
+                                       "qdDateRangeForMonthlyReport$qdDateRangeForMonthlyReport_QuickDateTimeRange_start", "4/1/2024",
+                                       "qdDateRangeForMonthlyReport$qdDateRangeForMonthlyReport_QuickDateTimeRange_end", "4/30/2024", "btnPrint", "Print")
+        Assert.Contains("OpenReport('1," & officer.ToString & "'", done)
+        Dim report As String = b.Get("BlankReport.aspx?fromPage=ShiftInformation.aspx")
+        Assert.Contains(mark & " admin April", report)
+        Assert.Contains(mark & " officer April", report)
+        Assert.DoesNotContain(mark & " admin May", report)
+    End Sub
+
     ''' <summary>UserDailyEventPrint (the browse page's Print) prints the user's daily events of the chosen dates.</summary>
     <Fact>
     Public Sub DailyEventPrintShowsTheEventsOfTheChosenDates()
