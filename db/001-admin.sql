@@ -779,6 +779,16 @@ BEGIN
     SELECT g.pk_Group, g.`Group` FROM `Group` g ORDER BY g.pk_Group;
 END$$
 
+-- The dispatch report that CrystalReportDispatch shows (its report file DispatchCallReport.rpt runs the
+-- procedure of its name): the calls the dispatch program's SQL text selects; the Show_ flags only say which
+-- sections the report shows.
+CREATE PROCEDURE DispatchCallReport(IN strSQL LONGTEXT, IN Show_Agencies VARCHAR(5), IN Show_Vehicles VARCHAR(5),
+                                    IN Show_Contacts VARCHAR(5), IN Show_Officers VARCHAR(5), IN Show_AdvancedNotes VARCHAR(5),
+                                    IN Show_Confidential VARCHAR(5), IN Show_Graphs VARCHAR(5)) COMMENT 'tsql:strSQL'
+BEGIN
+    CALL Dispatch_V2_Master_SQL_Engine_Select(strSQL);
+END$$
+
 -- Menu items per module (MenuItemsConfig).
 
 CREATE PROCEDURE GetModuleList(IN fk_Module INT)

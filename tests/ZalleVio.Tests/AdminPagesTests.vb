@@ -395,4 +395,23 @@ Public Class AdminPagesTests
         Assert.Contains("Thank you. The error report has been sent.", b.Post("TextBox1", "Opened the group modules", "Button1", "Send error report"))
     End Sub
 
+    <Fact>
+    Public Sub DispatchReportRunsTheQueryItWasHandedOnce()
+        Dim b As New Browser
+        b.Logon()
+        ' The dispatch program leaves the report's query in DispatchMasterSQLEngineSelect and opens the page with its ID.
+        Dim id As Guid = Guid.NewGuid()
+        Using connection As New SqlClient.SqlConnection("Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026")
+            connection.Open()
+            Dim insert As New SqlClient.SqlCommand("INSERT INTO DispatchMasterSQLEngineSelect (ID, SQLText, CrystalFileName, Officers_Show) VALUES (@ID, @SQLText, 'DispatchCallReport.rpt', 'True')", connection)
+            insert.Parameters.AddWithValue("@ID", id)
+            insert.Parameters.AddWithValue("@SQLText", "SELECT TOP 1 DispatchNumber FROM DispatchCall WHERE DispatchNumber = '26-00002'")
+            insert.ExecuteNonQuery()
+        End Using
+        Dim report As String = Encoding.ASCII.GetString(b.DownloadData(SiteUrl & "Admin/CrystalReportDispatch.aspx?ID=" & id.ToString()))
+        Assert.StartsWith("%PDF", report)
+        Assert.Contains("26-00002", report)
+        Assert.DoesNotContain("26-00002", Encoding.ASCII.GetString(b.DownloadData(SiteUrl & "Admin/CrystalReportDispatch.aspx?ID=" & id.ToString())))
+    End Sub
+
 End Class
