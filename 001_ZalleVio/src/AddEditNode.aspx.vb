@@ -45,13 +45,15 @@ Public Class AddEditNode
             hdnOptions.Visible = False
         End If
 
-        ' Get the node text and abbreviation:
+        ' Get the node text and abbreviation (once: a postback keeps what the user typed):
         If Request.Params("text") IsNot Nothing Then
-            tbNode.Text = Request.Params("text")
-            tbAbr.Text = Request.Params("abr")
-            tbValue.Text = Request.Params("value")
-            tbFineAmount.Text = Request.Params("fineamount")
-            tbDescription.Text = Request.Params("description")
+            If Not IsPostBack Then
+                tbNode.Text = Request.Params("text")
+                tbAbr.Text = Request.Params("abr")
+                tbValue.Text = Request.Params("value")
+                tbFineAmount.Text = Request.Params("fineamount")
+                tbDescription.Text = Request.Params("description")
+            End If
 
             ' The literal text "undefined" in fineamount or description is treated as no value.
             If tbFineAmount.Text = "undefined" Then
@@ -112,6 +114,7 @@ Public Class AddEditNode
     Private Sub btnFinish_Click(sender As Object, e As System.EventArgs) Handles btnFinish.Click
         If TreeAbbreviationExists() = False Then
             lblMsg.Text = ""
+            SaveNode()
             Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(0);</script>")
         Else
             ' An empty original abbreviation means a new node, so any match is a duplicate.
@@ -120,11 +123,13 @@ Public Class AddEditNode
             Else
                 ' An unchanged abbreviation matches the node's own entry and is accepted.
                 If Request("abr") = tbAbr.Text Then
-                    Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(0);</script>")
+                    SaveNode()
+            Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(0);</script>")
                 Else
                     If TreeAbbreviationExists() = False Then
                         lblMsg.Text = ""
-                        Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(0);</script>")
+                        SaveNode()
+            Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(0);</script>")
                     Else
                         lblMsg.Text = "This Abbreviation already exists. Please use another abbreviation."
                     End If
@@ -139,6 +144,7 @@ Public Class AddEditNode
         If TreeAbbreviationExists() = False Then
             lblMsg.Text = ""
             ' Argument 1 marks the add-another path; btnFinish passes 0.
+            SaveNode()
             Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(1);</script>")
         Else
             lblMsg.Text = "This Abbreviation already exists. Please use another abbreviation."
@@ -148,7 +154,8 @@ Public Class AddEditNode
                 lblMsg.Text = "This Abbreviation already exists. Please use another abbreviation."
 
             Else
-                Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(1);</script>")
+                SaveNode()
+            Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(1);</script>")
             End If
 
         End If
@@ -166,6 +173,36 @@ Public Class AddEditNode
         ' Add java code to description box to initiate uppercasing of the text and reject special characters:
         tbDescription.TextBox1.Attributes.Add("onkeypress", "ZENMERELTextBoxToUpper(event); BlockKeys(event);")
 
+    End Sub
+
+    ''' <summary>
+    ''' Saves the node in the tree of Session("treesetup_tablename"): the node of tbValue gets the new text and
+    ''' abbreviation; without a value a new node is added under the item of addroot (the tree's hidden top
+    ''' node 1 when none is given).
+    ''' </summary>
+    Private Sub SaveNode()
+        Dim myCmd As New SqlClient.SqlCommand
+        Dim myConnection As New SqlClient.SqlConnection(CStr(Application("SQLConnectionString")))
+
+        With myCmd
+            .Connection = myConnection
+            .CommandType = System.Data.CommandType.StoredProcedure
+            .Parameters.Add(New SqlClient.SqlParameter("@fk_User", SqlDbType.Int, 4)).Value = Session("userguid")
+            .Parameters.Add(New SqlClient.SqlParameter("@TableName", SqlDbType.VarChar, 50)).Value = Session("treesetup_tablename")
+            If tbValue.Text <> "" Then
+                .CommandText = "dbo.[HierarchicalTableItemUpdate]"
+                .Parameters.Add(New SqlClient.SqlParameter("@pk_Item", SqlDbType.Int, 4)).Value = CInt(tbValue.Text)
+            Else
+                .CommandText = "dbo.[HierarchicalTableItemInsert]"
+                .Parameters.Add(New SqlClient.SqlParameter("@fk_ParentItem", SqlDbType.Int, 4)).Value = If(IsNumeric(tbAddRoot.Text), CInt(tbAddRoot.Text), 1)
+            End If
+            .Parameters.Add(New SqlClient.SqlParameter("@Item", SqlDbType.VarChar, 200)).Value = tbNode.Text
+            .Parameters.Add(New SqlClient.SqlParameter("@Abbreviation", SqlDbType.VarChar, 10)).Value = If(tbAbr.Text = "", DBNull.Value, CObj(tbAbr.Text))
+        End With
+
+        myConnection.Open()
+        myCmd.ExecuteNonQuery()
+        myConnection.Close()
     End Sub
 
     Private Function TreeAbbreviationExists() As Boolean

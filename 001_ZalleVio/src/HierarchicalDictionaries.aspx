@@ -10,11 +10,13 @@
   <p>Dictionary: <jn:ZENMERELDropDown ID="ddTableSelect" runat="server" CausesPostBack="true" /></p>
   <p><asp:Label ID="lblCurrentTable" runat="server" /> <asp:Label ID="lblAvailableModules" runat="server" /></p>
   <asp:Button ID="btnAddRoot" runat="server" Text="Add root" />
+  <a href="#" onclick="window.open('AddEditNode.aspx?addroot=1&amp;value=', 'node', 'width=450,height=250'); return false;">Add root in a window</a>
   <asp:DataList ID="DataList1" runat="server">
     <ItemTemplate>
       <%# Eval("FullString") %> <%# Eval("Abbreviation") %>
       <asp:LinkButton ID="btnSelectItem" runat="server" CommandName="Select" Text="Change" />
       <asp:LinkButton ID="btnEditItem" runat="server" CommandName="Edit" Text="Add child" />
+      <a href="#" onclick='window.open(<%# HttpUtility.HtmlAttributeEncode(HttpUtility.JavaScriptStringEncode("AddEditNode.aspx?text=" & HttpUtility.UrlEncode(CStr(Eval("Name"))) & "&abr=" & HttpUtility.UrlEncode(Convert.ToString(Eval("Abbreviation"))) & "&value=" & CStr(Eval("ID")), True)) %>, "node", "width=450,height=250"); return false;'>Edit in a window</a>
     </ItemTemplate>
     <SelectedItemTemplate>
       <asp:Literal ID="LitItemIDSelected" runat="server" Text='<%# Eval("ID") %>' Visible="false" />

@@ -57,6 +57,8 @@ Public Class HierarchicalDictionaries
         ' StateBag.Add replaces any earlier table name. The edit index is reset so an open edit
         ' row does not carry over to the new dictionary.
         ViewState.Add("table", ddTableSelect.selectedText)
+        ' The tree item window (AddEditNode) works on this table.
+        Session("treesetup_tablename") = ddTableSelect.selectedText
         DataList1.EditItemIndex = -1
         lblCurrentTable.Text = "You are working on the " & ddTableSelect.selectedText & " dictionary"
         BindDataList()
@@ -350,6 +352,8 @@ Public Class HierarchicalDictionaries
         Me.EnsureChildControls()
 
         ViewState.Add("table", ddTableSelect.selectedText)
+        ' The tree item window (AddEditNode) works on this table.
+        Session("treesetup_tablename") = ddTableSelect.selectedText
         DataList1.EditItemIndex = -1
         lblCurrentTable.Text = "You are working on the " & ddTableSelect.selectedText & " dictionary"
         BindDataList()

@@ -414,4 +414,22 @@ Public Class AdminPagesTests
         Assert.DoesNotContain("26-00002", Encoding.ASCII.GetString(b.DownloadData(SiteUrl & "Admin/CrystalReportDispatch.aspx?ID=" & id.ToString())))
     End Sub
 
+    <Fact>
+    Public Sub TreeItemWindowAddsAndRenamesAnItem()
+        Dim b As New Browser
+        b.Logon()
+        Dim pickAgency As Func(Of String) = Function()
+                                                b.Open("Admin/HierarchicalDictionaries.aspx")
+                                                Return b.Post("ddTableSelect$Item", Regex.Match(b.Page, "<option value=""(\d+)"">Agency<").Groups(1).Value, "__EVENTTARGET", "ddTableSelect$Item")
+                                            End Function
+        pickAgency()
+        Dim name As String = "A" & Tag().ToUpper()
+        b.Open("Admin/AddEditNode.aspx?addroot=1&value=")
+        Assert.Contains("CloseDialogWindow(0)", b.Post("tbNode$Textbox1", name, "tbAbr$Textbox1", name.Substring(0, 6), "btnFinish", "Finish"))
+        Dim edit As String = Regex.Match(pickAgency(), "window\.open\(&quot;(AddEditNode\.aspx\?text=" & name & "&.*?)&quot;").Groups(1).Value
+        b.Open("Admin/" & WebUtility.HtmlDecode(edit))
+        Assert.Contains("CloseDialogWindow(0)", b.Post("tbNode$Textbox1", name & "B", "btnFinish", "Finish"))
+        Assert.Contains(name & "B " & name.Substring(0, 6), pickAgency())
+    End Sub
+
 End Class
