@@ -40,13 +40,7 @@ ALTER TABLE Entity
   ADD COLUMN IF NOT EXISTS Notes VARCHAR(2000) NULL,
   ADD COLUMN IF NOT EXISTS BusinessNumber VARCHAR(50) NULL,
   ADD COLUMN IF NOT EXISTS Email VARCHAR(150) NULL,
-  ADD COLUMN IF NOT EXISTS IsDeleted BOOLEAN NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS TrespassExpirationDate DATETIME NULL,
-  ADD COLUMN IF NOT EXISTS BarredFrom VARCHAR(200) NULL,
-  ADD COLUMN IF NOT EXISTS PoliceRefNum VARCHAR(50) NULL,
-  ADD COLUMN IF NOT EXISTS PoliceOfficer VARCHAR(100) NULL,
-  ADD COLUMN IF NOT EXISTS TrespassReason VARCHAR(500) NULL,
-  ADD COLUMN IF NOT EXISTS TrespassConditions VARCHAR(2000) NULL;
+  ADD COLUMN IF NOT EXISTS IsDeleted BOOLEAN NOT NULL DEFAULT 0;
 
 -- The drop-downs of the person pages (ZENMERELDropDown TableName -> DropDownListGet: pk_<Name>, <Name>).
 CREATE TABLE IF NOT EXISTS Gender (pk_Gender INT AUTO_INCREMENT PRIMARY KEY, Gender VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
@@ -508,33 +502,10 @@ BEGIN
   CALL r_ContactSuperReport(fk_User, fk_MasterName, fk_MasterName, sessionID, NULL, NULL, NULL, NULL);
 END //
 
--- A report's contacts (ReportMenuOffline, MasterPageReport, TrespassLetterPrint), read by position: id, report,
--- entity type, name, the line under it (date of birth or address), contact type.
-DROP PROCEDURE IF EXISTS ReportEntityList //
-CREATE PROCEDURE ReportEntityList(IN fk_Report CHAR(36))
-BEGIN
-  SELECT e.pk_Entity AS pk_entity, e.fk_Report, IFNULL(e.fk_EntityType, 100) AS fk_EntityType,
-         COALESCE(NULLIF(e.BusinessName, ''), TRIM(CONCAT_WS(', ', NULLIF(e.LastName, ''), NULLIF(TRIM(CONCAT_WS(' ', NULLIF(e.FirstName, ''), NULLIF(e.MiddleName, ''))), '')))) AS Name,
-         TRIM(CONCAT_WS(' ', COALESCE(NULLIF(e.BusinessName, ''), TRIM(CONCAT_WS(', ', NULLIF(e.LastName, ''), NULLIF(e.FirstName, '')))),
-              DATE_FORMAT(e.DateOfBirth, '%m/%d/%Y'))) AS Description,
-         IFNULL(ct.ContactType, '') AS ContactType
-    FROM Entity e LEFT JOIN ContactType ct ON ct.pk_ContactType = e.fk_ContactType
-   WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0
-   ORDER BY e.pk_Entity;
-END //
 
--- A contact's trespass details (EntitySingle's trespass tab, ReportSync).
-DROP PROCEDURE IF EXISTS EntityTrespassUpdate //
-CREATE PROCEDURE EntityTrespassUpdate(IN fk_User INT, IN fk_Entity INT, IN ExpirationDate DATETIME, IN BarredFrom VARCHAR(200),
-    IN PoliceRefNum VARCHAR(50), IN PoliceOfficer VARCHAR(100), IN Reason VARCHAR(500), IN Conditions VARCHAR(2000), IN fk_Report CHAR(36))
-BEGIN
-  UPDATE Entity e SET e.IsTrespasser = 1, e.TrespassExpirationDate = ExpirationDate, e.BarredFrom = BarredFrom,
-         e.PoliceRefNum = PoliceRefNum, e.PoliceOfficer = PoliceOfficer, e.TrespassReason = Reason, e.TrespassConditions = Conditions
-   WHERE e.pk_Entity = fk_Entity;
-END //
 
 -- The trespass letters and barring notices (TrespassLetter, TrespassBarring): one row per contact id of the
--- comma-separated EntityList on the report.
+-- comma-separated EntityList on the report, with its trespass details (EntityTrespass, db/003-offline.sql).
 DROP PROCEDURE IF EXISTS TrespassLetterGet //
 CREATE PROCEDURE TrespassLetterGet(IN fk_User INT, IN fk_Report CHAR(36), IN EntityList VARCHAR(4000))
 BEGIN
@@ -544,24 +515,25 @@ BEGIN
                   (SELECT TRIM(CONCAT_WS(' ', NULLIF(a.StreetNumber, ''), NULLIF(a.StreetName, ''), NULLIF(a.Apartment, ''), NULLIF(a.City, ''),
                           NULLIF(a.State, ''), NULLIF(a.Zip, '')))
                      FROM EntityAddress a WHERE a.fk_Entity = e.pk_Entity ORDER BY a.pk_EntityAddress LIMIT 1)) AS Address,
-         e.BarredFrom, DATE_FORMAT(e.TrespassExpirationDate, '%m/%d/%Y') AS ExpirationDate, e.TrespassReason AS Reason,
+         t.BarredFrom, DATE_FORMAT(t.ExpirationDate, '%m/%d/%Y') AS ExpirationDate, it.FullString AS Reason,
          r.ReferenceNumber, COALESCE(r.RecordDate, r.CreateDate) AS ReportDate
     FROM Entity e LEFT JOIN Report r ON r.pk_Report = e.fk_Report
+    LEFT JOIN EntityTrespass t ON t.fk_Entity = e.pk_Entity LEFT JOIN h_IncidentType it ON it.pk_IncidentType = t.Reason
    WHERE e.fk_Report = fk_Report AND FIND_IN_SET(e.pk_Entity, REPLACE(IFNULL(EntityList, ''), ' ', '')) > 0
    ORDER BY e.pk_Entity;
 END //
 
--- PrintReport's active trespasser report (ActiveTrespassPrintPrep): the group's contacts marked as trespassers
--- whose trespass has not expired.
+-- PrintReport's active trespasser report (ActiveTrespassPrintPrep): the group's contacts with trespass details
+-- (EntityTrespass) that have not expired.
 DROP PROCEDURE IF EXISTS GroupActiveTrespasserList //
 CREATE PROCEDURE GroupActiveTrespasserList(IN fk_User INT, IN fk_Group INT)
 BEGIN
   SELECT TRIM(CONCAT_WS(', ', NULLIF(e.LastName, ''), NULLIF(TRIM(CONCAT_WS(' ', NULLIF(e.FirstName, ''), NULLIF(e.MiddleName, ''))), ''))) AS Name,
-         DATE_FORMAT(e.DateOfBirth, '%m/%d/%Y') AS `Date of Birth`, e.BarredFrom AS `Barred From`,
-         DATE_FORMAT(e.TrespassExpirationDate, '%m/%d/%Y') AS Expires, r.ReferenceNumber AS Report
-    FROM Entity e JOIN Report r ON r.pk_Report = e.fk_Report
-   WHERE r.fk_Group = fk_Group AND e.IsTrespasser = 1 AND e.IsDeleted = 0 AND r.fk_ReportStatus <> 111
-     AND (e.TrespassExpirationDate IS NULL OR e.TrespassExpirationDate >= CURDATE())
+         DATE_FORMAT(e.DateOfBirth, '%m/%d/%Y') AS `Date of Birth`, t.BarredFrom AS `Barred From`,
+         DATE_FORMAT(t.ExpirationDate, '%m/%d/%Y') AS Expires, r.ReferenceNumber AS Report
+    FROM Entity e JOIN Report r ON r.pk_Report = e.fk_Report JOIN EntityTrespass t ON t.fk_Entity = e.pk_Entity
+   WHERE r.fk_Group = fk_Group AND e.IsDeleted = 0 AND r.fk_ReportStatus <> 111
+     AND (t.ExpirationDate IS NULL OR t.ExpirationDate >= CURDATE())
    ORDER BY e.LastName, e.FirstName;
 END //
 
@@ -585,6 +557,175 @@ BEGIN
                      AND CONCAT_WS(' ', e.FirstName, e.MiddleName, e.LastName) LIKE CONCAT('%', SearchString, '%')))
    ORDER BY RecordDate DESC
    LIMIT v_limit;
+END //
+
+DELIMITER ;
+
+-- Warrants, charges (violations), probable cause and personal property of a report's arrested contacts
+-- (Warrant, ProbableCause and PersonalProperty under MasterPageReport). fk_MasterName is the contact's pk_Entity.
+CREATE TABLE IF NOT EXISTS WarrantType (pk_WarrantType INT AUTO_INCREMENT PRIMARY KEY, WarrantType VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS Status (pk_Status INT AUTO_INCREMENT PRIMARY KEY, Status VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS ViolationType (pk_ViolationType INT AUTO_INCREMENT PRIMARY KEY, ViolationType VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS CourtName (pk_CourtName INT AUTO_INCREMENT PRIMARY KEY, CourtName VARCHAR(100) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO WarrantType (pk_WarrantType, WarrantType) VALUES (1, 'Arrest'), (2, 'Bench'), (3, 'Search');
+INSERT IGNORE INTO Status (pk_Status, Status) VALUES (1, 'Open'), (2, 'Served'), (3, 'Recalled');
+INSERT IGNORE INTO ViolationType (pk_ViolationType, ViolationType) VALUES (1, 'Felony'), (2, 'Misdemeanor'), (3, 'Infraction');
+INSERT IGNORE INTO CourtName (pk_CourtName, CourtName) VALUES (1, 'District Court'), (2, 'Municipal Court');
+
+CREATE TABLE IF NOT EXISTS Warrant (
+  pk_Warrant INT AUTO_INCREMENT PRIMARY KEY, WarrantNumber VARCHAR(50) NULL, fk_WarrantType INT NULL, fk_Status INT NULL,
+  fk_Court INT NULL, fk_ViolationType INT NULL, Counts INT NULL, CourtDateTime DATETIME NULL, IssuedDate DATETIME NULL,
+  ReceivedDate DATETIME NULL, DocketNumber VARCHAR(50) NULL, Processed DATETIME NULL, Agency VARCHAR(50) NULL,
+  Jurisdiction VARCHAR(50) NULL, Comments VARCHAR(500) NULL, ORI VARCHAR(50) NULL, ORN VARCHAR(50) NULL, OTN VARCHAR(50) NULL,
+  ArrestedBy VARCHAR(50) NULL, AssignedTo VARCHAR(50) NULL, Prosecutor VARCHAR(50) NULL, ProsPhoneNumber VARCHAR(50) NULL,
+  IsActive BOOLEAN NOT NULL DEFAULT 1, IsEntered BOOLEAN NOT NULL DEFAULT 0, fk_Officer INT NULL, CancelledDate DATETIME NULL,
+  Affidavit VARCHAR(50) NULL, fk_MasterName INT NULL, fk_ReportID CHAR(36) NULL, KEY ix_Warrant_MasterName (fk_MasterName));
+CREATE TABLE IF NOT EXISTS ArrestReportViolation (
+  pk_ArrestReportViolation INT AUTO_INCREMENT PRIMARY KEY, fk_Report CHAR(36) NOT NULL, fk_Violation INT NOT NULL,
+  FineAmount DECIMAL(19,4) NULL, fk_MasterName INT NULL, KEY ix_ArrestReportViolation_MasterName (fk_MasterName));
+CREATE TABLE IF NOT EXISTS ArrestProbableCause (fk_ReportID CHAR(36) PRIMARY KEY, ProbableCause TEXT NULL);
+CREATE TABLE IF NOT EXISTS ArrestPersonalProperty (
+  pk_RecordID INT AUTO_INCREMENT PRIMARY KEY, fk_ReportID CHAR(36) NOT NULL, fk_MasterName INT NULL, PropertyItem VARCHAR(50) NULL,
+  ItemColor VARCHAR(50) NULL, Description VARCHAR(200) NULL, ItemValue DOUBLE NULL, Quantity INT NULL, PropertyStored VARCHAR(200) NULL,
+  fk_EnteredBy INT NULL, RecordDate DATETIME NOT NULL DEFAULT CURRENT_TIMESTAMP, KEY ix_ArrestPersonalProperty_MasterName (fk_MasterName));
+
+DELIMITER //
+
+-- The report's contacts of one entity type as (value, text) for the Warrant and PersonalProperty contact lists.
+DROP PROCEDURE IF EXISTS EntityContact_get //
+CREATE PROCEDURE EntityContact_get(IN fk_Report CHAR(36), IN fk_EntityType INT)
+BEGIN
+  SELECT e.pk_Entity AS Value, TRIM(CONCAT_WS(', ', NULLIF(e.LastName, ''), NULLIF(TRIM(CONCAT_WS(' ', NULLIF(e.FirstName, ''), NULLIF(e.MiddleName, ''))), ''))) AS Text
+    FROM Entity e
+   WHERE e.fk_Report = fk_Report AND IFNULL(e.fk_EntityType, 100) = IFNULL(fk_EntityType, 100) AND e.IsDeleted = 0
+   ORDER BY e.LastName, e.FirstName;
+END //
+
+-- A contact's warrant, its columns in the order Warrant.LoadWarrant reads them.
+DROP PROCEDURE IF EXISTS Warrant_GetByContactID //
+CREATE PROCEDURE Warrant_GetByContactID(IN fk_MasterName INT)
+BEGIN
+  SELECT w.pk_Warrant, w.WarrantNumber, w.fk_WarrantType, w.fk_Status, w.fk_Court, w.fk_ViolationType, w.Counts, w.CourtDateTime,
+         w.IssuedDate, w.ReceivedDate, w.DocketNumber, w.Processed, w.Agency, w.Jurisdiction, w.Comments, w.ORI, w.ORN, w.OTN,
+         w.ArrestedBy, w.AssignedTo, w.Prosecutor, w.ProsPhoneNumber, w.IsActive, w.IsEntered, w.fk_Officer, w.CancelledDate, w.Affidavit
+    FROM Warrant w WHERE w.fk_MasterName = fk_MasterName ORDER BY w.pk_Warrant DESC LIMIT 1;
+END //
+
+-- Saves a warrant of a report's contact; the report is listed among the warrant's reports (WarrantReportsGet).
+DROP PROCEDURE IF EXISTS Warrant_Insert //
+CREATE PROCEDURE Warrant_Insert(IN WarrantNumber VARCHAR(50), IN fk_WarrantType INT, IN fk_Status INT, IN fk_Court INT,
+    IN fk_ViolationType INT, IN Counts INT, IN CourtDateTime DATETIME, IN IssuedDate DATETIME, IN ReceivedDate DATETIME,
+    IN DocketNumber VARCHAR(50), IN Processed DATETIME, IN Agency VARCHAR(50), IN Jurisdiction VARCHAR(50), IN Comments VARCHAR(500),
+    IN ORI VARCHAR(50), IN ORN VARCHAR(50), IN OTN VARCHAR(50), IN ArrestedBy VARCHAR(50), IN AssignedTo VARCHAR(50),
+    IN Prosecutor VARCHAR(50), IN ProsPhoneNumber VARCHAR(50), IN IsActive BOOLEAN, IN IsEntered BOOLEAN, IN fk_Officer INT,
+    IN CancelledDate DATETIME, IN Affidavit VARCHAR(50), IN fk_MasterName INT, IN fk_ReportID CHAR(36))
+BEGIN
+  INSERT INTO Warrant (WarrantNumber, fk_WarrantType, fk_Status, fk_Court, fk_ViolationType, Counts, CourtDateTime, IssuedDate,
+      ReceivedDate, DocketNumber, Processed, Agency, Jurisdiction, Comments, ORI, ORN, OTN, ArrestedBy, AssignedTo, Prosecutor,
+      ProsPhoneNumber, IsActive, IsEntered, fk_Officer, CancelledDate, Affidavit, fk_MasterName, fk_ReportID)
+    VALUES (WarrantNumber, fk_WarrantType, fk_Status, fk_Court, fk_ViolationType, Counts, CourtDateTime, IssuedDate,
+      ReceivedDate, DocketNumber, Processed, Agency, Jurisdiction, Comments, ORI, ORN, OTN, ArrestedBy, AssignedTo, Prosecutor,
+      ProsPhoneNumber, IFNULL(IsActive, 1), IFNULL(IsEntered, 0), fk_Officer, CancelledDate, Affidavit, fk_MasterName, fk_ReportID);
+  IF fk_ReportID IS NOT NULL THEN
+    INSERT IGNORE INTO WarrantReport (fk_Warrant, fk_Report) VALUES (LAST_INSERT_ID(), fk_ReportID);
+  END IF;
+END //
+
+DROP PROCEDURE IF EXISTS Warrant_Update //
+CREATE PROCEDURE Warrant_Update(IN pk_Warrant INT, IN WarrantNumber VARCHAR(50), IN fk_WarrantType INT, IN fk_Status INT, IN fk_Court INT,
+    IN fk_ViolationType INT, IN Counts INT, IN CourtDateTime DATETIME, IN IssuedDate DATETIME, IN ReceivedDate DATETIME,
+    IN DocketNumber VARCHAR(50), IN Processed DATETIME, IN Agency VARCHAR(50), IN Jurisdiction VARCHAR(50), IN Comments VARCHAR(500),
+    IN ORI VARCHAR(50), IN ORN VARCHAR(50), IN OTN VARCHAR(50), IN ArrestedBy VARCHAR(50), IN AssignedTo VARCHAR(50),
+    IN Prosecutor VARCHAR(50), IN ProsPhoneNumber VARCHAR(50), IN IsActive BOOLEAN, IN IsEntered BOOLEAN, IN fk_Officer INT,
+    IN CancelledDate DATETIME, IN Affidavit VARCHAR(50), IN fk_MasterName INT, IN fk_ReportID CHAR(36))
+BEGIN
+  UPDATE Warrant w SET w.WarrantNumber = WarrantNumber, w.fk_WarrantType = fk_WarrantType, w.fk_Status = fk_Status, w.fk_Court = fk_Court,
+         w.fk_ViolationType = fk_ViolationType, w.Counts = Counts, w.CourtDateTime = CourtDateTime, w.IssuedDate = IssuedDate,
+         w.ReceivedDate = ReceivedDate, w.DocketNumber = DocketNumber, w.Processed = Processed, w.Agency = Agency,
+         w.Jurisdiction = Jurisdiction, w.Comments = Comments, w.ORI = ORI, w.ORN = ORN, w.OTN = OTN, w.ArrestedBy = ArrestedBy,
+         w.AssignedTo = AssignedTo, w.Prosecutor = Prosecutor, w.ProsPhoneNumber = ProsPhoneNumber, w.IsActive = IFNULL(IsActive, 1),
+         w.IsEntered = IFNULL(IsEntered, 0), w.fk_Officer = fk_Officer, w.CancelledDate = CancelledDate, w.Affidavit = Affidavit,
+         w.fk_MasterName = fk_MasterName
+   WHERE w.pk_Warrant = pk_Warrant;
+  IF fk_ReportID IS NOT NULL THEN
+    INSERT IGNORE INTO WarrantReport (fk_Warrant, fk_Report) VALUES (pk_Warrant, fk_ReportID);
+  END IF;
+END //
+
+-- A contact's charges: the violations (Statute) added on its warrant. Returns the new id.
+DROP PROCEDURE IF EXISTS ArrestReportViolationInsert //
+CREATE PROCEDURE ArrestReportViolationInsert(IN fk_User INT, IN fk_Report CHAR(36), IN fk_Violation INT, IN FineAmount DECIMAL(19,4), IN fk_MasterName INT)
+BEGIN
+  INSERT INTO ArrestReportViolation (fk_Report, fk_Violation, FineAmount, fk_MasterName) VALUES (fk_Report, fk_Violation, FineAmount, fk_MasterName);
+  SELECT LAST_INSERT_ID() AS pk_ArrestReportViolation;
+END //
+
+DROP PROCEDURE IF EXISTS ArrestReportViolationList //
+CREATE PROCEDURE ArrestReportViolationList(IN fk_MasterName INT)
+BEGIN
+  SELECT v.pk_ArrestReportViolation, s.Statute, s.Description, v.FineAmount
+    FROM ArrestReportViolation v LEFT JOIN Statute s ON s.pk_Statute = v.fk_Violation
+   WHERE v.fk_MasterName = fk_MasterName ORDER BY v.pk_ArrestReportViolation;
+END //
+
+DROP PROCEDURE IF EXISTS ArrestReportViolationDelete //
+CREATE PROCEDURE ArrestReportViolationDelete(IN violationId INT)
+BEGIN
+  DELETE FROM ArrestReportViolation WHERE pk_ArrestReportViolation = violationId;
+END //
+
+-- A report's probable cause narrative.
+DROP PROCEDURE IF EXISTS ArrestProbableCause_GetByReportID //
+CREATE PROCEDURE ArrestProbableCause_GetByReportID(IN fk_ReportID CHAR(36))
+BEGIN
+  SELECT p.ProbableCause FROM ArrestProbableCause p WHERE p.fk_ReportID = fk_ReportID;
+END //
+
+DROP PROCEDURE IF EXISTS ArrestProbableCause_InsertUpdate //
+CREATE PROCEDURE ArrestProbableCause_InsertUpdate(IN fk_ReportID CHAR(36), IN txtProbableCause LONGTEXT)
+BEGIN
+  INSERT INTO ArrestProbableCause (fk_ReportID, ProbableCause) VALUES (fk_ReportID, txtProbableCause)
+    ON DUPLICATE KEY UPDATE ProbableCause = txtProbableCause;
+END //
+
+-- The personal property taken from a report's contact.
+DROP PROCEDURE IF EXISTS ArrestPersonalProperty_Insert //
+CREATE PROCEDURE ArrestPersonalProperty_Insert(IN fk_ReportID CHAR(36), IN fk_MasterName INT, IN PropertyItem VARCHAR(50), IN ItemColor VARCHAR(50),
+    IN Description VARCHAR(200), IN ItemValue DOUBLE, IN Quantity INT, IN PropertyStored VARCHAR(200), IN fk_EnteredBy INT)
+BEGIN
+  INSERT INTO ArrestPersonalProperty (fk_ReportID, fk_MasterName, PropertyItem, ItemColor, Description, ItemValue, Quantity, PropertyStored, fk_EnteredBy)
+    VALUES (fk_ReportID, fk_MasterName, PropertyItem, ItemColor, Description, ItemValue, Quantity, PropertyStored, fk_EnteredBy);
+  SELECT LAST_INSERT_ID() AS pk_RecordID;
+END //
+
+DROP PROCEDURE IF EXISTS ArrestPersonalProperty_Update //
+CREATE PROCEDURE ArrestPersonalProperty_Update(IN pk_RecordID INT, IN PropertyItem VARCHAR(50), IN ItemColor VARCHAR(50),
+    IN Description VARCHAR(200), IN ItemValue DOUBLE, IN Quantity INT, IN PropertyStored VARCHAR(200), IN fk_EnteredBy INT)
+BEGIN
+  UPDATE ArrestPersonalProperty p SET p.PropertyItem = PropertyItem, p.ItemColor = ItemColor, p.Description = Description,
+         p.ItemValue = ItemValue, p.Quantity = Quantity, p.PropertyStored = PropertyStored, p.fk_EnteredBy = fk_EnteredBy
+   WHERE p.pk_RecordID = pk_RecordID;
+END //
+
+-- One item, its columns in the order PersonalProperty.LoadData reads them.
+DROP PROCEDURE IF EXISTS ArrestPersonalProperty_Get //
+CREATE PROCEDURE ArrestPersonalProperty_Get(IN pk_RecordID INT)
+BEGIN
+  SELECT p.PropertyItem, p.ItemColor, p.Description, p.ItemValue, p.Quantity, p.PropertyStored, p.fk_EnteredBy
+    FROM ArrestPersonalProperty p WHERE p.pk_RecordID = pk_RecordID;
+END //
+
+DROP PROCEDURE IF EXISTS ArrestPersonalProperty_GetAllByContactID //
+CREATE PROCEDURE ArrestPersonalProperty_GetAllByContactID(IN fk_MasterName INT)
+BEGIN
+  SELECT p.pk_RecordID, p.PropertyItem, p.ItemColor, p.Description, p.ItemValue, p.Quantity, p.PropertyStored
+    FROM ArrestPersonalProperty p WHERE p.fk_MasterName = fk_MasterName ORDER BY p.pk_RecordID;
+END //
+
+DROP PROCEDURE IF EXISTS ArrestPersonalProperty_DeleteByID //
+CREATE PROCEDURE ArrestPersonalProperty_DeleteByID(IN pk_RecordID INT)
+BEGIN
+  DELETE FROM ArrestPersonalProperty WHERE ArrestPersonalProperty.pk_RecordID = pk_RecordID;
 END //
 
 DELIMITER ;

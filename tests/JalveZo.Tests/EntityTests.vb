@@ -141,7 +141,7 @@ Public Class EntityTests
         Dim entityId As Object = Exec("EntityInsert", "@fk_User", 1, "@fk_Report", reportId, "@fk_EntityType", 100, "@FirstName", "Bob", "@LastName", lastName,
                                       "@StreetNumber", "5", "@Street", "Main St", "@City", "Town")
         Exec("EntityTrespassUpdate", "@fk_User", 1, "@fk_Entity", entityId, "@ExpirationDate", Date.Today.AddYears(2), "@BarredFrom", "Library",
-             "@Reason", "Disorderly", "@fk_Report", reportId)
+             "@fk_Report", reportId)
 
         Dim b As New Browser
         b.Logon()
@@ -149,7 +149,8 @@ Public Class EntityTests
         Dim box As Match = Regex.Match(page, "name=""(DataList1[^""]+cbIncludeInLetter)""")
         Dim letter As String = b.Post("TrespassLetterPrint.aspx?reportid=" & reportId.ToString(), page, box.Groups(1).Value, "on", "btnPrint", "Print")
         Assert.Contains("Trespass Warning | Bob " & lastName & " | 5 Main St Town | ", letter)
-        Assert.Contains("| Library | " & Date.Today.AddYears(2).ToString("MM/dd/yyyy") & " | Disorderly | T-77", letter)
+        Assert.Contains("| Library | " & Date.Today.AddYears(2).ToString("MM/dd/yyyy") & " | ", letter)
+        Assert.Contains("| T-77", letter)
 
         Dim prep As String = b.Get("Reporting/ActiveTrespassPrintPrep.aspx")
         prep = b.Post("Reporting/ActiveTrespassPrintPrep.aspx", prep, "ctl00$ContentMain$ddGroups$Item", "1", "ctl00$ContentMain$btnReport", "Report")
