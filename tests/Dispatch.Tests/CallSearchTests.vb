@@ -380,4 +380,131 @@ Public Class CallSearchTests
         main.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub A_Text_Goes_To_The_Officers_Mobile_Through_The_Mail_Relay()
+        Log_On()
+        Data_Fetcher.Execute("Dispatch_V2_Master_SQL_Engine_Select", New ArrayList From {New Object() {"@strSQL", SqlDbType.Text, Integer.MaxValue, "INSERT IGNORE INTO DispatchMobileUser (fk_User, MobileNumber, Carrier, Gateway) VALUES (1, '5550100', 'Test', 'sms.localhost')"}})
+        ' The mail relay of the mobile settings is 127.0.0.1: a small SMTP listener there takes the text.
+        Dim received As New System.Text.StringBuilder
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 25)
+        listener.Start()
+        Dim server As New Threading.Thread(Sub()
+                                               Using client As Net.Sockets.TcpClient = listener.AcceptTcpClient(), stream As IO.Stream = client.GetStream()
+                                                   Dim reader As New IO.StreamReader(stream)
+                                                   Dim writer As New IO.StreamWriter(stream) With {.AutoFlush = True, .NewLine = vbCrLf}
+                                                   writer.WriteLine("220 localhost")
+                                                   Dim inData As Boolean = False
+                                                   Do
+                                                       Dim line As String = reader.ReadLine()
+                                                       If line Is Nothing Then Exit Do
+                                                       SyncLock received
+                                                           received.AppendLine(line)
+                                                       End SyncLock
+                                                       If inData Then
+                                                           If line = "." Then inData = False : writer.WriteLine("250 OK")
+                                                       ElseIf line.StartsWith("DATA") Then
+                                                           inData = True : writer.WriteLine("354 Go on")
+                                                       ElseIf line.StartsWith("QUIT") Then
+                                                           writer.WriteLine("221 Bye") : Exit Do
+                                                       Else
+                                                           writer.WriteLine("250 OK")
+                                                       End If
+                                                   Loop
+                                               End Using
+                                           End Sub) With {.IsBackground = True}
+        server.Start()
+        Dim main As New frmMain
+        Item(Of ToolStripItem)(main, "SendTextMessageToolStripMenuItem").PerformClick()
+        Pump()
+        Dim texting As frmTexting = Application.OpenForms.OfType(Of frmTexting).Last
+        Dim message As String = "Meet at the library " & Guid.NewGuid.ToString("N")
+        Find(Of ComboBox)(texting, "cbOfficerList").SelectedValue = "5550100@sms.localhost"
+        Find(Of TextBox)(texting, "tbMessage").Text = message
+        Find(Of Button)(texting, "btnSend").PerformClick()
+        server.Join(5000)
+        listener.Stop()
+        texting.Close()
+        main.Dispose()
+        Assert.Contains("RCPT TO:<5550100@sms.localhost>", received.ToString)
+        Assert.Contains(message, received.ToString)
+    End Sub
+
+    <Fact>
+    Public Sub A_Saved_Quick_Key_Runs_Its_Action()
+        Log_On()
+        Dim main As New frmMain
+        Item(Of ToolStripItem)(main, "GroupSettingsToolStripMenuItem").PerformClick()
+        Pump()
+        Dim settings As Form = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Text = "Group Settings")
+        Dim tabs As TabControl = settings.Controls.OfType(Of TabControl).First
+        tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(p) p.Text = "Quick Keys")
+        Pump()
+        ' F2 is set to "Search calls" in the Quick Keys grid and kept when the tab is left.
+        Dim quickKeys As Control = tabs.SelectedTab.Controls(0)
+        Dim grid As DataGridView = Find(Of DataGridView)(quickKeys, "dgvQuickKeys")
+        grid.Rows(1).Cells("DispatchShortcutAction").Value = 6
+        GetType(DataGridView).GetMethod("OnCellEndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(1, 1)})
+        GetType(Control).GetMethod("OnValidated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(quickKeys, {EventArgs.Empty})
+        settings.Close()
+        GroupSettings.F2 = 0
+        GroupSettings.Load_Data()
+        Assert.Equal(6, GroupSettings.F2)
+
+        Dim before As Integer = Application.OpenForms.Cast(Of Form).Count(Function(f) f.Text = "Search Calls")
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {New KeyEventArgs(Keys.F2)})
+        Pump()
+        Dim searches As List(Of Form) = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Text = "Search Calls").ToList
+        Assert.Equal(before + 1, searches.Count)
+        searches.Last.Close()
+        GroupSettings.F2 = 0
+        GroupSettings.Save_Data()
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub The_Odbc_Tab_Keeps_The_Contact_Source()
+        Log_On()
+        Data_Fetcher.Execute("OdbcQueryUpdate", New ArrayList From {New Object() {"@fk_User", SqlDbType.Int, 4, 200}, New Object() {"@fk_OdbcQueryType", SqlDbType.Int, 4, 100},
+                             New Object() {"@DSN", SqlDbType.VarChar, 100, "ContactsDSN"}, New Object() {"@UserName", SqlDbType.VarChar, 100, "reader"},
+                             New Object() {"@Password", SqlDbType.VarChar, 100, "secret"}, New Object() {"@IsActive", SqlDbType.Bit, 1, True}})
+        Dim main As New frmMain
+        Dim open_Odbc As Func(Of Control) = Function()
+                                                 Item(Of ToolStripItem)(main, "GroupSettingsToolStripMenuItem").PerformClick()
+                                                 Pump()
+                                                 Dim tabs As TabControl = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Text = "Group Settings").Controls.OfType(Of TabControl).First
+                                                 tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(p) p.Text = "ODBC")
+                                                 Pump()
+                                                 Return tabs.SelectedTab.Controls(0)
+                                             End Function
+        Dim odbc As Control = open_Odbc()
+        Dim table As String = "Contacts" & Now.Second
+        Find(Of CheckBox)(odbc, "ckEnableContactODBC").Checked = True
+        Find(Of Button)(odbc, "btnSetup").PerformClick()
+        Find(Of TextBox)(odbc, "tbTable").Text = table
+        Find(Of Button)(odbc, "btnSave").PerformClick()
+        odbc.FindForm.Close()
+
+        odbc = open_Odbc()
+        Assert.True(Find(Of CheckBox)(odbc, "ckEnableContactODBC").Checked)
+        Assert.Equal(table, Find(Of TextBox)(odbc, "tbTable").Text)
+        Assert.Equal("ContactsDSN", Find(Of TextBox)(odbc, "tbDSN").Text)
+        Assert.False(Find(Of TextBox)(odbc, "tbTable").Enabled)
+        Find(Of CheckBox)(odbc, "ckEnableContactODBC").Checked = False
+        odbc.FindForm.Close()
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Dispatch_Employees_Lists_The_Groups_Members()
+        Log_On()
+        Dim main As New frmMain
+        Item(Of ToolStripItem)(main, "ManageDispatchEmployeesToolStripMenuItem").PerformClick()
+        Pump()
+        Dim window As Form = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Text = "Dispatch Employees")
+        Dim employees As DataTable = CType(Find(Of DataGridView)(window, "Employees").DataSource, DataTable)
+        Assert.Contains(employees.Rows.Cast(Of DataRow), Function(r) r("Badge").ToString = "officer1" AndAlso r("LastName").ToString = "Officer")
+        window.Close()
+        main.Dispose()
+    End Sub
+
 End Class
