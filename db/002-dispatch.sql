@@ -194,6 +194,18 @@ CREATE TABLE Entity (
     City VARCHAR(50) NULL,
     State VARCHAR(20) NULL,
     Zip VARCHAR(20) NULL,
+    fk_Gender INT NULL,
+    fk_Race INT NULL,
+    fk_HairColor INT NULL,
+    fk_EyeColor INT NULL,
+    Height VARCHAR(10) NULL,
+    Weight VARCHAR(10) NULL,
+    DriversLicenseNumber VARCHAR(50) NULL,
+    DriversLicenseState VARCHAR(50) NULL,
+    fk_MasterName INT NULL,
+    fk_Agency INT NULL,
+    BadgeNumber VARCHAR(50) NULL,
+    Title VARCHAR(50) NULL,
     RecordDate DATETIME NOT NULL DEFAULT CURRENT_TIMESTAMP
 );
 
@@ -716,9 +728,10 @@ END$$
 
 CREATE PROCEDURE Dispatch_V2_ReportEntityList(IN fk_Report CHAR(36))
 BEGIN
-    SELECT e.pk_Entity, COALESCE(e.BusinessName, CONCAT_WS(' ', e.FirstName, e.MiddleName, e.LastName)) AS Name,
+    SELECT e.pk_Entity, COALESCE(e.BusinessName, CONCAT_WS(' ', NULLIF(e.FirstName, ''), NULLIF(e.MiddleName, ''), NULLIF(e.LastName, ''))) AS Name,
            e.DateOfBirth, CONCAT_WS(' ', e.StreetNumber, d.Direction, e.Street, t.StreetType, e.Apartment) AS Address,
-           e.City, e.State, e.Zip
+           e.City, e.State, e.Zip,
+           CASE e.fk_EntityType WHEN 101 THEN 'BUSINESS' WHEN 102 THEN 'AGENCY REPRESENTATIVE' ELSE 'PERSON' END AS EntityType
         FROM Entity e
         LEFT JOIN _Direction d ON d.pk_Direction = e.fk_Direction
         LEFT JOIN _StreetType t ON t.pk_StreetType = e.fk_StreetType

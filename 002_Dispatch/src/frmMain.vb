@@ -430,6 +430,11 @@ Partial Public Class frmMain
         Open_Call(0)
     End Sub
 
+    Private Sub Quick_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Quick.Click, QuickCallToolStripMenuItem.Click
+        Open_Call(0)
+        childCall.Set_Quick_Call()
+    End Sub
+
     Private Sub Save_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Save.Click, SaveCallToolStripMenuItem.Click
         If Not Call_Open() Then Exit Sub
         lblSaving.Visible = True
@@ -561,6 +566,27 @@ Partial Public Class frmMain
     Private Sub SendTextMessageToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SendTextMessageToolStripMenuItem.Click
         Dim texting As New frmTexting
         texting.Show(Me)
+    End Sub
+
+    ''' <summary>
+    ''' F1 to F12 run the action the group's quick keys give them (GroupSettings.F1..F12, the
+    ''' actions of KeyboardShortcutActionCollection).
+    ''' </summary>
+    Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
+        If e.KeyCode < Keys.F1 OrElse e.KeyCode > Keys.F12 Then Exit Sub
+        Dim quickKeys() As Integer = {GroupSettings.F1, GroupSettings.F2, GroupSettings.F3, GroupSettings.F4, GroupSettings.F5, GroupSettings.F6, GroupSettings.F7, GroupSettings.F8, GroupSettings.F9, GroupSettings.F10, GroupSettings.F11, GroupSettings.F12}
+        Dim actions As New KeyboardShortcutActionCollection
+        actions.Fetch()
+        Dim action As KeyboardShortcutAction = actions(quickKeys(CInt(e.KeyCode) - CInt(Keys.F1)))
+        If action Is Nothing Then Exit Sub
+        e.Handled = True
+        Select Case action.ActionType
+            Case ShortcutAction.AddSecurityCall : New_Call(Me, e)
+            Case ShortcutAction.SaveCall : Save_Call(Me, e)
+            Case ShortcutAction.CloseCall : Close_Call(Me, e)
+            Case ShortcutAction.CompleteCall : Complete_Call(Me, e)
+            Case ShortcutAction.SearchCalls : Search_Calls(Me, e)
+        End Select
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AboutToolStripMenuItem.Click
