@@ -395,4 +395,41 @@ Public Class AdminPagesTests
         Assert.Contains("Thank you. The error report has been sent.", b.Post("TextBox1", "Opened the group modules", "Button1", "Send error report"))
     End Sub
 
+    <Fact>
+    Public Sub DispatchReportRunsTheQueryItWasHandedOnce()
+        Dim b As New Browser
+        b.Logon()
+        ' The dispatch program leaves the report's query in DispatchMasterSQLEngineSelect and opens the page with its ID.
+        Dim id As Guid = Guid.NewGuid()
+        Using connection As New SqlClient.SqlConnection("Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026")
+            connection.Open()
+            Dim insert As New SqlClient.SqlCommand("INSERT INTO DispatchMasterSQLEngineSelect (ID, SQLText, CrystalFileName, Officers_Show) VALUES (@ID, @SQLText, 'DispatchCallReport.rpt', 'True')", connection)
+            insert.Parameters.AddWithValue("@ID", id)
+            insert.Parameters.AddWithValue("@SQLText", "SELECT TOP 1 DispatchNumber FROM DispatchCall WHERE DispatchNumber = '26-00002'")
+            insert.ExecuteNonQuery()
+        End Using
+        Dim report As String = Encoding.ASCII.GetString(b.DownloadData(SiteUrl & "Admin/CrystalReportDispatch.aspx?ID=" & id.ToString()))
+        Assert.StartsWith("%PDF", report)
+        Assert.Contains("26-00002", report)
+        Assert.DoesNotContain("26-00002", Encoding.ASCII.GetString(b.DownloadData(SiteUrl & "Admin/CrystalReportDispatch.aspx?ID=" & id.ToString())))
+    End Sub
+
+    <Fact>
+    Public Sub TreeItemWindowAddsAndRenamesAnItem()
+        Dim b As New Browser
+        b.Logon()
+        Dim pickAgency As Func(Of String) = Function()
+                                                b.Open("Admin/HierarchicalDictionaries.aspx")
+                                                Return b.Post("ddTableSelect$Item", Regex.Match(b.Page, "<option value=""(\d+)"">Agency<").Groups(1).Value, "__EVENTTARGET", "ddTableSelect$Item")
+                                            End Function
+        pickAgency()
+        Dim name As String = "A" & Tag().ToUpper()
+        b.Open("Admin/AddEditNode.aspx?addroot=1&value=")
+        Assert.Contains("CloseDialogWindow(0)", b.Post("tbNode$Textbox1", name, "tbAbr$Textbox1", name.Substring(0, 6), "btnFinish", "Finish"))
+        Dim edit As String = Regex.Match(pickAgency(), "window\.open\(&quot;(AddEditNode\.aspx\?text=" & name & "&.*?)&quot;").Groups(1).Value
+        b.Open("Admin/" & WebUtility.HtmlDecode(edit))
+        Assert.Contains("CloseDialogWindow(0)", b.Post("tbNode$Textbox1", name & "B", "btnFinish", "Finish"))
+        Assert.Contains(name & "B " & name.Substring(0, 6), pickAgency())
+    End Sub
+
 End Class
