@@ -1335,7 +1335,7 @@ DELIMITER ;
 -- ReportSync's sync of offline report items ----------------------------------------------------------
 -- Tables of the items an offline report brings: animals (and their cautions), property items, a
 -- contact's arrest, injury, trespass and restraining-order details and the force officers used on
--- it. Vehicle is db/002-dispatch.sql's table; the offline vehicle screen's tow, damage and
+-- it (trespass details and the people list are db/003-entities.sql's). Vehicle is db/002-dispatch.sql's table; the offline vehicle screen's tow, damage and
 -- insurance fields are added to it here.
 
 ALTER TABLE Vehicle
@@ -1433,17 +1433,6 @@ CREATE TABLE EntityInjury (
   WasTakenToHospital BOOLEAN NULL, fk_Hospital INT NULL, TransportTime DATETIME NULL, fk_TransportingAgency INT NULL,
   TransportingUnitNumber VARCHAR(50) NULL, SpouseOrCompanionName VARCHAR(100) NULL, InjuryDescription VARCHAR(2000) NULL,
   WasMedicalRefused BOOLEAN NULL, fk_InjuryStatus INT NULL
-);
-
-CREATE TABLE EntityTrespass (
-  fk_Entity INT PRIMARY KEY,
-  fk_Report CHAR(36) NULL,
-  ExpirationDate DATETIME NULL,
-  BarredFrom VARCHAR(500) NULL,
-  PoliceRefNum VARCHAR(50) NULL,
-  PoliceOfficer VARCHAR(100) NULL,
-  Reason INT NULL,
-  Conditions VARCHAR(2000) NULL
 );
 
 CREATE TABLE EntityRestrain (
@@ -1623,7 +1612,7 @@ BEGIN
     DELETE FROM ReportAgency WHERE pk_ReportAgency = fk_reportagency;
 END$$
 
--- A contact's arrest, injury, trespass and restraining-order details (one row per contact).
+-- A contact's arrest, injury and restraining-order details (one row per contact; trespass is db/003-entities.sql's).
 CREATE PROCEDURE EntityAdditionalInfoUpdate(IN fk_User INT, IN pk_Entity INT, IN IsInjured BOOLEAN)
 BEGIN
     UPDATE Entity e SET e.IsInjured = IFNULL(IsInjured, 0) WHERE e.pk_Entity = pk_Entity;
@@ -1658,14 +1647,6 @@ BEGIN
         WasMedicalRefused, fk_InjuryStatus);
 END$$
 
-CREATE PROCEDURE EntityTrespassUpdate(IN fk_User INT, IN fk_Entity INT, IN ExpirationDate DATETIME, IN BarredFrom VARCHAR(500),
-    IN PoliceRefNum VARCHAR(50), IN PoliceOfficer VARCHAR(100), IN Reason INT, IN Conditions VARCHAR(2000),
-    IN fk_Report CHAR(36))
-BEGIN
-    REPLACE INTO EntityTrespass (fk_Entity, fk_Report, ExpirationDate, BarredFrom, PoliceRefNum, PoliceOfficer, Reason, Conditions)
-    VALUES (fk_Entity, fk_Report, ExpirationDate, BarredFrom, PoliceRefNum, PoliceOfficer, Reason, Conditions);
-END$$
-
 CREATE PROCEDURE EntityRestrainUpdate(IN fk_User INT, IN fk_Entity INT, IN HasRestrainingOrder BOOLEAN,
     IN IssuingCourt VARCHAR(100), IN OrderNumber VARCHAR(50), IN ExpirationDate DATETIME, IN Conditions VARCHAR(2000),
     IN fk_Victim INT)
@@ -1687,19 +1668,10 @@ BEGIN
 END$$
 
 -- The report menu's people, animals and property (ReportMenuOffline): counts, and lists read by
--- position (people: id, contact type, entity type, name, address, date of birth; animals: id, name,
--- tag; property: id, description).
+-- position (animals: id, name, tag; property: id, description).
 CREATE PROCEDURE ReportEntityCount(IN fk_Report CHAR(36))
 BEGIN
     SELECT CAST(COUNT(*) AS INT) FROM Entity e WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0;
-END$$
-
-CREATE PROCEDURE ReportEntityList(IN fk_Report CHAR(36))
-BEGIN
-    SELECT e.pk_Entity, e.fk_ContactType, IFNULL(e.fk_EntityType, 100) AS fk_EntityType,
-           IFNULL(e.BusinessName, CONCAT_WS(', ', e.LastName, e.FirstName)) AS Name,
-           CONCAT_WS(' ', e.StreetNumber, e.Street) AS Address, DATE_FORMAT(e.DateOfBirth, '%c/%e/%Y') AS DateOfBirth
-      FROM Entity e WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0 ORDER BY e.pk_Entity;
 END$$
 
 CREATE PROCEDURE ReportAnimalCount(IN fk_Report CHAR(36))
@@ -1720,6 +1692,92 @@ END$$
 CREATE PROCEDURE ReportPropertyList(IN fk_Report CHAR(36))
 BEGIN
     SELECT p.pk_Property, p.Description FROM Property p WHERE p.fk_Report = fk_Report AND p.IsDeleted = 0 ORDER BY p.pk_Property;
+END$$
+
+DELIMITER ;
+
+-- The offline case report and property screens --------------------------------------------------------
+
+-- Whether a user has reviewed a case report of an investigation (CaseReportMainOffline's review
+-- button); the investigation is named by the id the page carries.
+CREATE TABLE InvestigationReportReview (
+  fk_User INT NOT NULL,
+  fk_Investigation CHAR(36) NOT NULL,
+  fk_Report CHAR(36) NOT NULL,
+  HasReviewed BOOLEAN NOT NULL DEFAULT 0,
+  PRIMARY KEY (fk_User, fk_Investigation, fk_Report)
+);
+
+DELIMITER $$
+
+CREATE PROCEDURE InvestigationReviewUpdate(IN fk_User INT, IN fk_Investigation CHAR(36), IN fk_Report CHAR(36), IN HasReviewed BOOLEAN)
+BEGIN
+    REPLACE INTO InvestigationReportReview (fk_User, fk_Investigation, fk_Report, HasReviewed)
+    VALUES (fk_User, fk_Investigation, fk_Report, IFNULL(HasReviewed, 0));
+END$$
+
+CREATE PROCEDURE InvestigationUserHasReviewed(IN fk_User INT, IN fk_Investigation CHAR(36), IN fk_Report CHAR(36))
+BEGIN
+    SELECT CAST(r.HasReviewed AS INT) AS HasReviewed FROM InvestigationReportReview r
+     WHERE r.fk_User = fk_User AND r.fk_Investigation = fk_Investigation AND r.fk_Report = fk_Report;
+END$$
+
+-- The report's contacts for the case report's person drop-downs (value, text); an empty contact
+-- type lists them all.
+CREATE PROCEDURE ReportContact(IN fk_Report CHAR(36), IN fk_ContactType VARCHAR(10))
+BEGIN
+    SELECT e.pk_Entity AS Value, IFNULL(e.BusinessName, CONCAT_WS(', ', e.LastName, e.FirstName)) AS Text
+      FROM Entity e
+     WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0
+       AND (IFNULL(fk_ContactType, '') = '' OR e.fk_ContactType = fk_ContactType)
+     ORDER BY Text;
+END$$
+
+-- The report's people not yet marked injured (the injury section's "who was injured").
+CREATE PROCEDURE ReportUnInjuredPersonsList(IN fk_User INT, IN fk_Report CHAR(36))
+BEGIN
+    SELECT e.pk_Entity AS Value, CONCAT_WS(', ', e.LastName, e.FirstName) AS Text
+      FROM Entity e
+     WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0 AND IFNULL(e.fk_EntityType, 100) = 100 AND e.IsInjured = 0
+     ORDER BY Text;
+END$$
+
+-- The property screen's owner and recovered-by drop-downs: the report's contacts.
+CREATE PROCEDURE reportentitydropdownlist(IN fk_Report CHAR(36))
+BEGIN
+    SELECT e.pk_Entity AS Value, IFNULL(e.BusinessName, CONCAT_WS(', ', e.LastName, e.FirstName)) AS Text
+      FROM Entity e WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0 ORDER BY Text;
+END$$
+
+-- The property storage locations of the report's group (GroupPropertyLocation, db/001-admin.sql).
+CREATE PROCEDURE PropertyLocationByReportList(IN fk_Report CHAR(36))
+BEGIN
+    SELECT l.pk_PropertyLocation AS Value, IFNULL(l.FullString, l.PropertyLocation) AS Text
+      FROM Report r
+      JOIN GroupPropertyLocation g ON g.fk_Group = r.fk_Group
+      JOIN h_PropertyLocation l ON l.pk_PropertyLocation = g.fk_PropertyLocation
+     WHERE r.pk_Report = fk_Report AND l.IsInactive = 0
+     ORDER BY Text;
+END$$
+
+-- PropertySingleOffline's owner name.
+CREATE PROCEDURE EnityInfo(IN pk_Entity INT)
+BEGIN
+    SELECT IFNULL(e.BusinessName, CONCAT_WS(', ', e.LastName, e.FirstName)) AS OwnerName,
+           IFNULL(e.BusinessName, CONCAT_WS(' ', e.FirstName, e.MiddleName, e.LastName)) AS FullName
+      FROM Entity e WHERE e.pk_Entity = pk_Entity;
+END$$
+
+-- Copies a person (a master name or another report's contact) into the report as its contact;
+-- returns the new id.
+CREATE PROCEDURE EntityClone(IN pk_Entity INT, IN fk_Report CHAR(36), IN Recorder INT)
+BEGIN
+    INSERT INTO Entity (fk_Report, fk_EntityType, fk_ContactType, FirstName, MiddleName, LastName, BusinessName, DateOfBirth,
+                        StreetNumber, fk_Direction, Street, fk_StreetType, Apartment, City, State, Zip, RecordDate)
+    SELECT fk_Report, e.fk_EntityType, e.fk_ContactType, e.FirstName, e.MiddleName, e.LastName, e.BusinessName, e.DateOfBirth,
+           e.StreetNumber, e.fk_Direction, e.Street, e.fk_StreetType, e.Apartment, e.City, e.State, e.Zip, NOW()
+      FROM Entity e WHERE e.pk_Entity = pk_Entity;
+    SELECT LAST_INSERT_ID() AS pk_Entity;
 END$$
 
 DELIMITER ;
