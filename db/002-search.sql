@@ -31,30 +31,22 @@ CREATE TABLE IF NOT EXISTS DispatchReportCriteria (
     OnlyQuickCalls TINYINT NULL
 );
 
--- The columns and lookups ExportCSV's statements read that db/002-dispatch.sql's tables lack: the
--- calling person under the export's names, an officer line's inactive flag, a vehicle's insurance,
--- a contact's description and an agency representative's title and badge.
+-- The columns and lookups ExportCSV's statements read that the other files' tables lack: the
+-- calling person under the export's names, an officer line's inactive flag, a vehicle's insurance
+-- expiry, a business contact's name (a contact's description and a vehicle's insurance company are
+-- db/003-entities.sql's and db/003-offline.sql's).
 ALTER TABLE DispatchCall ADD COLUMN IF NOT EXISTS FirstName VARCHAR(50) AS (ReportingFirstName) VIRTUAL,
     ADD COLUMN IF NOT EXISTS MiddleName VARCHAR(50) AS (ReportingMiddleName) VIRTUAL,
     ADD COLUMN IF NOT EXISTS LastName VARCHAR(50) AS (ReportingLastName) VIRTUAL,
     ADD COLUMN IF NOT EXISTS PhoneNumber VARCHAR(30) AS (ReportingPhone) VIRTUAL,
     ADD COLUMN IF NOT EXISTS CallerLocation VARCHAR(255) NULL;
 ALTER TABLE DispatchedOfficer ADD COLUMN IF NOT EXISTS IsInactive BOOLEAN NOT NULL DEFAULT 0;
-ALTER TABLE Vehicle ADD COLUMN IF NOT EXISTS InsuranceCompany VARCHAR(100) NULL,
-    ADD COLUMN IF NOT EXISTS InsurancePolicyNumber VARCHAR(50) NULL,
-    ADD COLUMN IF NOT EXISTS ExpiryDate DATETIME NULL;
-ALTER TABLE Entity ADD COLUMN IF NOT EXISTS DriversLicenseNumber VARCHAR(30) NULL,
-    ADD COLUMN IF NOT EXISTS DriversLicenseState VARCHAR(20) NULL,
-    ADD COLUMN IF NOT EXISTS Height VARCHAR(10) NULL,
-    ADD COLUMN IF NOT EXISTS Weight VARCHAR(10) NULL,
-    ADD COLUMN IF NOT EXISTS fk_Gender INT NULL,
-    ADD COLUMN IF NOT EXISTS fk_HairColor INT NULL,
-    ADD COLUMN IF NOT EXISTS fk_Race INT NULL,
-    ADD COLUMN IF NOT EXISTS fk_EyeColor INT NULL,
-    ADD COLUMN IF NOT EXISTS Business VARCHAR(100) AS (BusinessName) VIRTUAL,
-    ADD COLUMN IF NOT EXISTS Title VARCHAR(50) NULL,
-    ADD COLUMN IF NOT EXISTS BadgeNumber VARCHAR(30) NULL,
-    ADD COLUMN IF NOT EXISTS fk_Agency INT NULL;
+ALTER TABLE Vehicle ADD COLUMN IF NOT EXISTS ExpiryDate DATETIME NULL;
+ALTER TABLE Entity ADD COLUMN IF NOT EXISTS Business VARCHAR(100) AS (BusinessName) VIRTUAL;
+-- A group with advanced notes exports them from DispatchCallNotes: the notes of db/002-dispatch.sql's
+-- DispatchAdvancedNote, none of them inactive.
+CREATE OR REPLACE VIEW DispatchCallNotes AS
+    SELECT n.pk_Note, n.fk_DispatchCall, n.fk_User, n.Note, n.`TimeStamp`, n.`User`, 0 AS IsInactive FROM DispatchAdvancedNote n;
 CREATE TABLE IF NOT EXISTS _PlateType (pk_PlateType INT AUTO_INCREMENT PRIMARY KEY, PlateType VARCHAR(50) NOT NULL);
 CREATE TABLE IF NOT EXISTS _VehicleStyle (pk_VehicleStyle INT AUTO_INCREMENT PRIMARY KEY, VehicleStyle VARCHAR(50) NOT NULL);
 CREATE TABLE IF NOT EXISTS _VehicleMake (pk_VehicleMake INT AUTO_INCREMENT PRIMARY KEY, VehicleMake VARCHAR(50) NOT NULL);

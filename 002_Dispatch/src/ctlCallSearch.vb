@@ -720,10 +720,11 @@ Partial Public Class ctlCallSearch
             End If
 
             ' In review mode the opened call is removed from the results so it is not picked
-            ' twice. AcceptChanges turns the deletion into a real removal instead of leaving a row
-            ' marked Deleted in the table.
+            ' twice. Its table row is deleted (Mono's grid does not delete a bound row), and
+            ' AcceptChanges turns the deletion into a real removal instead of leaving a row marked
+            ' Deleted in the table.
             If GlobalSettings.Reviewing Then
-                dgvCallSearch.Rows.RemoveAt(dgvCallSearch.SelectedRows(0).Index)
+                dt.Rows(dgvCallSearch.SelectedRows(0).Index).Delete()
                 dt.AcceptChanges()
             End If
 
@@ -868,6 +869,13 @@ Partial Public Class ctlCallSearch
         dgvCallSearch.DataSource = Nothing
         lblTotal.Text = ""
         lblNoRecords.Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' Closing a review ends it: calls opened afterwards are no longer read only.
+    ''' </summary>
+    Private Sub ctlCallSearch_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If _Reviewing Then GlobalSettings.Reviewing = False
     End Sub
 
     Private Sub btnSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSearch.Click

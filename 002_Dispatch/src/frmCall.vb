@@ -286,9 +286,9 @@ Partial Public Class frmCall
         End With
         lblReadOnly.Visible = GlobalSettings.Call_Locked
         If GlobalSettings.Call_Locked Then lblReadOnly.Text = "Read only: " & GlobalSettings.Active_Editor_Name
-        GlobalSettings.Read_Only = GlobalSettings.Call_Locked
+        GlobalSettings.Read_Only = GlobalSettings.Call_Locked OrElse GlobalSettings.Reviewing
         For Each field As Control In New Control() {cbCallSource, cbInitialCallType, cbFinalCallType, cbPriority, cbGroups, dtpDateTime, tbLocation2, tbSpecificLocation, tbFirstName, tbMiddleName, tbLastName, tbPhone, rtbNotes, rtbConfidentialNotes}
-            field.Enabled = Not GlobalSettings.Call_Locked
+            field.Enabled = Not GlobalSettings.Read_Only
         Next
         Tab_Page_Dispatched_Officers.Controls.Add(Dispatched_Officers)
         Dispatched_Officers.Dock = DockStyle.Fill

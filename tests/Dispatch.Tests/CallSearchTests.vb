@@ -199,6 +199,25 @@ Public Class CallSearchTests
         Assert.StartsWith("200,Library,North entrance,officer1,dispatcher,,Alarm,", calls(1))
         Assert.Contains(",26-00001,Alarm sounding,1 - High,1,", calls(1))
         Assert.Contains("200,OFFICER1,Unit 1,Oscar,Officer,", IO.File.ReadAllText(path.Replace(".csv", "_Officers.csv")))
+
+        ' A group with advanced notes exports a call's timestamped notes in its note column.
+        Dim noted As New Security_Call With {.Group_ID = 200, .Location = "Export Hall", .Priority = 2}
+        noted.Save_Call()
+        Data_Fetcher.Execute("Dispatch_V2_Master_SQL_Engine_Select", New ArrayList From {New Object() {"@strSQL", SqlDbType.Text, Integer.MaxValue, "INSERT INTO DispatchAdvancedNote (fk_DispatchCall, fk_User, Note, [TimeStamp], [User]) VALUES (" & noted.ID & ", 200, 'Gate was open', NOW(), 'dispatcher')"}})
+        Find(Of TextBox)(search, "tbDispatchNumber").Text = noted.Dispatch_Number
+        Find(Of Button)(search, "btnSearch").PerformClick()
+        Answer(Of frmExportSelection)(Sub(f)
+                                          Find(Of CheckBox)(f, "cbExcel").Checked = True
+                                          Save_As(path)
+                                          Find(Of Button)(f, "btnOK").PerformClick()
+                                      End Sub)
+        GroupSettings.Use_Advanced_Notes = True
+        Try
+            Find(Of Button)(search, "btnExport").PerformClick()
+        Finally
+            GroupSettings.Use_Advanced_Notes = False
+        End Try
+        Assert.Contains("dispatcher: Gate was open", IO.File.ReadAllLines(path.Replace(".csv", "_Calls.csv"))(1))
         search.FindForm.Close()
     End Sub
 
@@ -517,6 +536,36 @@ Public Class CallSearchTests
         Assert.Contains("Officer, Oscar", shifts)
         Assert.Contains("Patrol, Olivia", shifts)
         main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Review_Opens_A_Call_Read_Only_And_Takes_It_From_The_List()
+        Log_On()
+        Dim main As New frmMain
+        GroupSettings.Master_Form = main
+        Item(Of ToolStripItem)(main, "ToolStripButton_Review").PerformClick()
+        Pump()
+        Dim window As Form = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Text = "Review Calls")
+        Dim search As ctlCallSearch = window.Controls.Find("Search", True).OfType(Of ctlCallSearch).First
+        Assert.True(search.Reviewing)
+        Try
+            Dim grid As DataGridView = Find(Of DataGridView)(search, "dgvCallSearch")
+            Dim count As Integer = grid.Rows.Count
+            grid.Rows(Numbers(search).IndexOf("26-00002")).Selected = True
+            Find(Of Button)(search, "btnOpen").PerformClick()
+            Assert.Equal("26-00002", main.childCall.ActiveCall.Dispatch_Number)
+            Assert.True(GlobalSettings.Read_Only)
+            Assert.Equal(count - 1, grid.Rows.Count)
+            Assert.DoesNotContain("26-00002", Numbers(search))
+            Assert.False(Find(Of TextBox)(main.childCall, "tbLocation2").Enabled)
+        Finally
+            main.Close_Current_Call()
+            GlobalSettings.Read_Only = False
+            window.Close()
+            window.Dispose()
+            main.Dispose()
+        End Try
+        Assert.False(GlobalSettings.Reviewing)
     End Sub
 
 End Class
