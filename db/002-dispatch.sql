@@ -554,7 +554,7 @@ CREATE VIEW DispatchOfficerState AS
              JOIN SecurityCallType t ON t.pk_SecurityCallType = COALESCE(c.fk_FinalCallType, c.fk_InitialCallType)
              WHERE o.fk_User = u.pk_User AND o.IsActivelyDispatched = 1 AND c.IsCompleted = 0 AND c.IsDeleted = 0
              ORDER BY o.pk_DispatchedOfficer DESC LIMIT 1) AS SecurityCallType,
-           mu.NotificationType, COALESCE(mu.AutoNotify, 0) AS AutoNotify
+           mu.NotificationType AS Notification_Type, COALESCE(mu.AutoNotify, 0) AS AutoNotify
         FROM GroupMember gm
         JOIN `Group` g ON g.pk_Group = gm.fk_Group
         JOIN `User` u ON u.pk_User = gm.fk_Member AND u.IsInactive = 0

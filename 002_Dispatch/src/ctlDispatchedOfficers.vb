@@ -13,6 +13,7 @@ Public Class ctlDispatchedOfficers
         dgvDispatchedOfficers.AllowUserToAddRows = False
         dgvDispatchedOfficers.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         Me.Controls.Add(dgvDispatchedOfficers)
+        frmTemplateForm.Add_Hide_Show_Menu(dgvDispatchedOfficers, Function() New frmHideShowOfficers)
     End Sub
 
     Public Sub Load_Data(ByVal callId As Integer)

@@ -6,6 +6,7 @@ Public Class frmActiveSecurityCalls
 
     Public Sub New()
         MyBase.New("Dispatch_V2_SecurityCall_ActiveList")
+        Add_Hide_Show_Menu(dgvCalls, Function() New frmHideShowActive)
     End Sub
 
     Public Sub Refresh_Theme()

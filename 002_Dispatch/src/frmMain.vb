@@ -265,6 +265,9 @@ Partial Public Class frmMain
         childOfficers.FormBorderStyle = FormBorderStyle.None
         childOfficers.Dock = DockStyle.Fill
         SplitContainer1.Panel2.Controls.Add(childOfficers)
+        _Available_Context_Menu = New ContextMenu
+        mnu_Available_HideShow = _Available_Context_Menu.MenuItems.Add("Hide/Show Columns")
+        childOfficers.dgvOfficers.ContextMenu = _Available_Context_Menu
         Load_Available_Officers()
         childOfficers.Show()
 
@@ -281,17 +284,14 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' The officers of the selected groups (Dispatch_V2_Available_Officers) in the officers list.
+    ''' The officers of the selected groups (Dispatch_V2_Available_Officers) in the officers list, which
+    ''' filters them by its group and duty choices.
     ''' </summary>
     Private Sub Load_Available_Officers()
         Dim Parameters As New ArrayList
         Parameters.Add(New Object() {"@Groups", SqlDbType.VarChar, 500, GlobalSettings.Selected_Group_IDs()})
         _Available_Officer_Table = Data_Fetcher.Get_Data("Dispatch_V2_Available_Officers", Parameters)
-        childOfficers.dgvOfficers.AutoGenerateColumns = False
-        Dim BindSource As New BindingSource
-        BindSource.DataSource = _Available_Officer_Table
-        If Not childOfficers.ckShowNotOnDuty.Checked Then BindSource.Filter = "IsOnDuty=1"
-        childOfficers.dgvOfficers.DataSource = BindSource
+        childOfficers.Master_Officer_Source_Table = _Available_Officer_Table
     End Sub
 
     Private Sub Refresh_Theme()
@@ -355,6 +355,10 @@ Partial Public Class frmMain
     Public Sub Officer_Time_Updated()
         Officer_Dispatched_To_Call(Me, Nothing)
         Load_Available_Officers()
+    End Sub
+
+    Private Sub mnu_Available_HideShow_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnu_Available_HideShow.Click
+        frmTemplateForm.Hide_Show_Columns(childOfficers.dgvOfficers, New frmHideShowAvailable)
     End Sub
 
     ''' <summary>

@@ -227,24 +227,24 @@ Public Class frmOfficers
         If Selected_GroupID <> -1 And Selected_GroupID <> 0 Then
             If Active_On_Duty_Status Then
                 Dim BindSource As New BindingSource
-                BindSource.DataSource = dgvOfficers.DataSource
+                BindSource.DataSource = _Master_Officer_Source_Table
                 BindSource.Filter = "fk_Group=" & Selected_GroupID
                 dgvOfficers.DataSource = BindSource
             Else
                 Dim BindSource As New BindingSource
-                BindSource.DataSource = dgvOfficers.DataSource
+                BindSource.DataSource = _Master_Officer_Source_Table
                 BindSource.Filter = "IsOnDuty=1 AND fk_Group=" & Selected_GroupID
                 dgvOfficers.DataSource = BindSource
             End If
         Else
             If Active_On_Duty_Status Then
                 Dim BindSource As New BindingSource
-                BindSource.DataSource = dgvOfficers.DataSource
+                BindSource.DataSource = _Master_Officer_Source_Table
                 BindSource.Filter = ""
                 dgvOfficers.DataSource = BindSource
             Else
                 Dim BindSource As New BindingSource
-                BindSource.DataSource = dgvOfficers.DataSource
+                BindSource.DataSource = _Master_Officer_Source_Table
                 BindSource.Filter = "IsOnDuty=1"
                 dgvOfficers.DataSource = BindSource
             End If
@@ -382,24 +382,24 @@ Public Class frmOfficers
         If _Group_Selection <> "-1" Then
             If ckShowNotOnDuty.Checked = True Then
                 Dim BindSource As New BindingSource
-                BindSource.DataSource = dgvOfficers.DataSource
+                BindSource.DataSource = _Master_Officer_Source_Table
                 BindSource.Filter = "fk_Group=" & _Group_Selection
                 dgvOfficers.DataSource = BindSource
             Else
                 Dim BindSource As New BindingSource
-                BindSource.DataSource = dgvOfficers.DataSource
+                BindSource.DataSource = _Master_Officer_Source_Table
                 BindSource.Filter = "IsOnDuty=1 AND fk_Group=" & _Group_Selection
                 dgvOfficers.DataSource = BindSource
             End If
         Else
             If ckShowNotOnDuty.Checked = True Then
                 Dim BindSource As New BindingSource
-                BindSource.DataSource = dgvOfficers.DataSource
+                BindSource.DataSource = _Master_Officer_Source_Table
                 BindSource.Filter = ""
                 dgvOfficers.DataSource = BindSource
             Else
                 Dim BindSource As New BindingSource
-                BindSource.DataSource = dgvOfficers.DataSource
+                BindSource.DataSource = _Master_Officer_Source_Table
                 BindSource.Filter = "IsOnDuty=1"
                 dgvOfficers.DataSource = BindSource
             End If
@@ -421,12 +421,12 @@ Public Class frmOfficers
                 dgvOfficers.Columns("Group").Visible = True
                 If ckShowNotOnDuty.Checked = True Then
                     Dim BindSource As New BindingSource
-                    BindSource.DataSource = dgvOfficers.DataSource
+                    BindSource.DataSource = _Master_Officer_Source_Table
                     BindSource.Filter = ""
                     dgvOfficers.DataSource = BindSource
                 Else
                     Dim BindSource As New BindingSource
-                    BindSource.DataSource = dgvOfficers.DataSource
+                    BindSource.DataSource = _Master_Officer_Source_Table
                     BindSource.Filter = "IsOnDuty=1"
                     dgvOfficers.DataSource = BindSource
                 End If
@@ -434,12 +434,12 @@ Public Class frmOfficers
                 dgvOfficers.Columns("Group").Visible = False
                 If ckShowNotOnDuty.Checked = True Then
                     Dim BindSource As New BindingSource
-                    BindSource.DataSource = dgvOfficers.DataSource
+                    BindSource.DataSource = _Master_Officer_Source_Table
                     BindSource.Filter = "fk_Group=" & cbGroups.SelectedValue
                     dgvOfficers.DataSource = BindSource
                 Else
                     Dim BindSource As New BindingSource
-                    BindSource.DataSource = dgvOfficers.DataSource
+                    BindSource.DataSource = _Master_Officer_Source_Table
                     BindSource.Filter = "IsOnDuty=1 AND fk_Group=" & cbGroups.SelectedValue
                     dgvOfficers.DataSource = BindSource
                 End If
@@ -636,7 +636,7 @@ Public Class frmOfficers
 
     'Quotes a text value for use inside a SQL string literal.
     Private Function Sql_Text(ByVal Value As Object) As String
-        Return CStr(Value & "").Replace("'", "''")
+        Return Convert.ToString(Value).Replace("'", "''")
     End Function
 
 

@@ -6,6 +6,7 @@ Public Class frmPendingSecurityCalls
 
     Public Sub New()
         MyBase.New("Dispatch_V2_SecurityCall_PendingList")
+        Add_Hide_Show_Menu(dgvCalls, Function() New frmHideShowPending)
     End Sub
 
     Public Sub Refresh_Theme()

@@ -17,6 +17,29 @@ Public Class frmTemplateForm
         frm.ForeColor = UserSettings.Call_Font_Color
     End Sub
 
+    ''' <summary>
+    ''' Opens a hide/show columns window (frmHideShow*) for the grid; on OK each column whose header
+    ''' is (or begins with) one of its items is shown when the item is checked, hidden when not.
+    ''' </summary>
+    Public Shared Sub Hide_Show_Columns(ByVal grid As DataGridView, ByVal dialog As Form)
+        If dialog.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim list As CheckedListBox = CType(dialog.Controls.Find("clbColumns", True)(0), CheckedListBox)
+        For i As Integer = 0 To list.Items.Count - 1
+            For Each column As DataGridViewColumn In grid.Columns
+                If column.HeaderText = list.Items(i).ToString OrElse column.HeaderText.StartsWith(list.Items(i).ToString & " ") Then column.Visible = list.GetItemChecked(i)
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A right click menu on the grid whose Hide/Show Columns opens the window that dialog makes.
+    ''' </summary>
+    Public Shared Sub Add_Hide_Show_Menu(ByVal grid As DataGridView, ByVal dialog As Func(Of Form))
+        Dim menu As New ContextMenuStrip
+        menu.Items.Add("Hide/Show Columns", Nothing, Sub(sender, e) Hide_Show_Columns(grid, dialog()))
+        grid.ContextMenuStrip = menu
+    End Sub
+
     Public Sub New(ByVal listProcedure As String)
         _List_Procedure = listProcedure
         dgvCalls = New System.Windows.Forms.DataGridView

@@ -346,4 +346,56 @@ Public Class CallWindowTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub The_Officers_Panel_Filters_By_Group_And_Duty_And_Hides_Columns()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim onDuty As Integer = New_Officer(True)
+            Dim offDuty As Integer = New_Officer(False)
+            main.Force_Master_Lists_Refresh()
+            Dim officers As frmOfficers = main.childOfficers
+            Dim shown As Func(Of List(Of Integer)) = Function() officers.dgvOfficers.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("fk_User").Value)).ToList()
+            officers.cbGroups.SelectedValue = 200
+            Pump()
+            Assert.Contains(onDuty, shown())
+            Assert.DoesNotContain(offDuty, shown())
+            officers.ckShowNotOnDuty.Checked = True
+            Pump()
+            Assert.Contains(offDuty, shown())
+            officers.ckShowNotOnDuty.Checked = False
+            Pump()
+            Assert.DoesNotContain(offDuty, shown())
+
+            ' The right click menu's Hide/Show Columns hides an unchecked column.
+            Assert.True(officers.dgvOfficers.Columns("LastName").Visible)
+            When_Shown(Of frmHideShowAvailable)(Sub(f)
+                                                    f.clbColumns.SetItemChecked(f.clbColumns.Items.IndexOf("Last Name"), False)
+                                                    f.btnDone.PerformClick()
+                                                End Sub)
+            officers.dgvOfficers.ContextMenu.MenuItems(0).PerformClick()
+            Assert.False(officers.dgvOfficers.Columns("LastName").Visible)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_Dispatch_Notifies_The_Officers_Mobile_Where_The_Group_Asks()
+        Sql("UPDATE DispatcherGroup SET SilentDispatch = 1 WHERE pk_DispatcherGroup = 200")
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim officer As Integer = New_Officer(True)
+            Sql("INSERT INTO DispatchMobileUser (fk_User, AutoNotify, NotificationType) VALUES (" & officer & ", 1, 2)")
+            Dim callId As Integer = New_Call(main, "Mobile Hall " & officer)
+            Dim index As Integer = Select_Officer(main, officer)
+            Raise(main.childOfficers.dgvOfficers, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, index))
+            Dim sent As DataTable = Sql("SELECT Call_Id, Location FROM DispatchMobileClient WHERE User_Id = " & officer)
+            Assert.Equal(callId, CInt(sent.Rows(0)("Call_Id")))
+            Assert.Equal("Mobile Hall " & officer, sent.Rows(0)("Location"))
+        Finally
+            Sql("UPDATE DispatcherGroup SET SilentDispatch = 0 WHERE pk_DispatcherGroup = 200")
+            Close_Main(main)
+        End Try
+    End Sub
+
 End Class
