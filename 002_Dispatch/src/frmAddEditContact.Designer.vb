@@ -375,6 +375,22 @@ Partial Class frmAddEditContact
         Layout_Helper.Place(Me.pnlLayout, Me.btnRemovePhone, "btnRemovePhone", "Remove Phone")
         Me.dgvPhoneNumbers.AllowUserToAddRows = False
         Layout_Helper.Place(Me.pnlLayout, Me.dgvPhoneNumbers, "dgvPhoneNumbers", New System.Drawing.Size(640, 220))
+        Me.dgvPhoneNumbers.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.PhoneNumber, Me.PhoneExtention, Me.PhoneType, Me.PhoneTypeID, Me.EntityPhoneID})
+        Me.PhoneNumber.Name = "PhoneNumber"
+        Me.PhoneNumber.DataPropertyName = "PhoneNumber"
+        Me.PhoneNumber.HeaderText = "Phone Number"
+        Me.PhoneExtention.Name = "PhoneExtention"
+        Me.PhoneExtention.DataPropertyName = "Extension"
+        Me.PhoneExtention.HeaderText = "Extension"
+        Me.PhoneType.Name = "PhoneType"
+        Me.PhoneType.DataPropertyName = "PhoneType"
+        Me.PhoneType.HeaderText = "Type"
+        Me.PhoneTypeID.Name = "PhoneTypeID"
+        Me.PhoneTypeID.DataPropertyName = "fk_PhoneType"
+        Me.PhoneTypeID.Visible = False
+        Me.EntityPhoneID.Name = "EntityPhoneID"
+        Me.EntityPhoneID.DataPropertyName = "pk_EntityPhone"
+        Me.EntityPhoneID.Visible = False
         Layout_Helper.Place(Me.pnlLayout, Me.btnOtherRemove, "btnOtherRemove", "Other Remove")
         Layout_Helper.Place(Me.pnlLayout, Me.btnOtherAdd, "btnOtherAdd", "Other Add")
         Layout_Helper.Place(Me.pnlLayout, Me.ctlOtherType, "ctlOtherType")
@@ -382,6 +398,19 @@ Partial Class frmAddEditContact
         Layout_Helper.Place(Me.pnlLayout, Me.tbOtherNumber, "tbOtherNumber", New System.Drawing.Size(160, 21))
         Me.dgvOther.AllowUserToAddRows = False
         Layout_Helper.Place(Me.pnlLayout, Me.dgvOther, "dgvOther", New System.Drawing.Size(640, 220))
+        Me.dgvOther.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.NumberType, Me.Number, Me.NumberTypeID, Me.EntityOtherID})
+        Me.NumberType.Name = "NumberType"
+        Me.NumberType.DataPropertyName = "IDNumberType"
+        Me.NumberType.HeaderText = "Type"
+        Me.Number.Name = "Number"
+        Me.Number.DataPropertyName = "Number"
+        Me.Number.HeaderText = "Number"
+        Me.NumberTypeID.Name = "NumberTypeID"
+        Me.NumberTypeID.DataPropertyName = "fk_IDNumberType"
+        Me.NumberTypeID.Visible = False
+        Me.EntityOtherID.Name = "EntityOtherID"
+        Me.EntityOtherID.DataPropertyName = "pk_EntityOtherID"
+        Me.EntityOtherID.Visible = False
         Layout_Helper.Place(Me.pnlLayout, Me.GroupBox1, "GroupBox1", "Group Box1", New System.Drawing.Size(220, 120))
         Layout_Helper.Place(Me.pnlLayout, Me.Label22, "Label22", "Label22")
         Layout_Helper.Place(Me.pnlLayout, Me.tbBusinessZip, "tbBusinessZip", New System.Drawing.Size(160, 21))

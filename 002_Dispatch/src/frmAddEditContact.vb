@@ -785,6 +785,7 @@ Partial Public Class frmAddEditContact
                 tbCity.Text = Entity.City
                 tbState.Text = Entity.State
                 tbZip.Text = Entity.Zip
+                Show_Numbers()
             Case "BUSINESS"
                 Business.Load_Entity(_Entity_ID)
                 tbBusinessName.Text = Business.Business
@@ -907,6 +908,80 @@ Partial Public Class frmAddEditContact
         labelContactDLState.BackColor = UserSettings.Call_Background_Color
         labelContactDLState.ForeColor = UserSettings.Call_Font_Color
         Update_Label("labelContactDLState", labelContactDLState.Text)
+    End Sub
+#End Region
+#Region "Phone and Other Numbers"
+    ''' <summary>
+    ''' A new contact keeps its numbers in Entity's tables until OK saves them with it; an edited
+    ''' contact's numbers are saved and removed at once.
+    ''' </summary>
+    Private Sub Show_Numbers()
+        If Entity.Entity_Phone_Information Is Nothing Then
+            Entity.Entity_Phone_Information = New DataTable
+            Entity.Entity_Phone_Information.Columns.Add("pk_EntityPhone", GetType(Integer))
+            Entity.Entity_Phone_Information.Columns.Add("fk_PhoneType", GetType(Integer))
+            Entity.Entity_Phone_Information.Columns.Add("PhoneNumber", GetType(String))
+            Entity.Entity_Phone_Information.Columns.Add("Extension", GetType(String))
+        End If
+        If Entity.Entity_Other_Information Is Nothing Then
+            Entity.Entity_Other_Information = New DataTable
+            Entity.Entity_Other_Information.Columns.Add("pk_EntityOtherID", GetType(Integer))
+            Entity.Entity_Other_Information.Columns.Add("fk_IDNumberType", GetType(Integer))
+            Entity.Entity_Other_Information.Columns.Add("Number", GetType(String))
+        End If
+        dgvPhoneNumbers.DataSource = Entity.Entity_Phone_Information
+        dgvOther.DataSource = Entity.Entity_Other_Information
+    End Sub
+
+    Private Sub btnPhoneAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPhoneAdd.Click
+        If tbPhone.Text.Trim = "" Then Exit Sub
+        Show_Numbers()
+        If _Editing_Current_Contact Then
+            Entity.Save_Entity_Phone_Data(ctlPhoneType.Selected_Value, tbPhone.Text, tbPhoneExt.Text, _Master_ID)
+            Entity.Entity_Phone_Information = Entity.Load_Entity_Phone_Information()
+        Else
+            Entity.Entity_Phone_Information.Rows.Add(DBNull.Value, ctlPhoneType.Selected_Value, tbPhone.Text, tbPhoneExt.Text)
+        End If
+        tbPhone.Clear()
+        tbPhoneExt.Clear()
+        Show_Numbers()
+    End Sub
+
+    Private Sub btnRemovePhone_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRemovePhone.Click
+        If dgvPhoneNumbers.CurrentRow Is Nothing Then Exit Sub
+        Dim row As DataRow = CType(dgvPhoneNumbers.CurrentRow.DataBoundItem, DataRowView).Row
+        If _Editing_Current_Contact Then
+            Entity.Delete_Entity_Phone_Data(CInt(row("pk_EntityPhone")), _Master_ID, row("PhoneNumber").ToString)
+            Entity.Entity_Phone_Information = Entity.Load_Entity_Phone_Information()
+        Else
+            row.Table.Rows.Remove(row)
+        End If
+        Show_Numbers()
+    End Sub
+
+    Private Sub btnOtherAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOtherAdd.Click
+        If tbOtherNumber.Text.Trim = "" Then Exit Sub
+        Show_Numbers()
+        If _Editing_Current_Contact Then
+            Entity.Save_Entity_Other_Data(ctlOtherType.Selected_Value, tbOtherNumber.Text)
+            Entity.Entity_Other_Information = Entity.Load_Entity_OtherID()
+        Else
+            Entity.Entity_Other_Information.Rows.Add(DBNull.Value, ctlOtherType.Selected_Value, tbOtherNumber.Text)
+        End If
+        tbOtherNumber.Clear()
+        Show_Numbers()
+    End Sub
+
+    Private Sub btnOtherRemove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOtherRemove.Click
+        If dgvOther.CurrentRow Is Nothing Then Exit Sub
+        Dim row As DataRow = CType(dgvOther.CurrentRow.DataBoundItem, DataRowView).Row
+        If _Editing_Current_Contact Then
+            Entity.Delete_Entity_Other_Data(CInt(row("pk_EntityOtherID")))
+            Entity.Entity_Other_Information = Entity.Load_Entity_OtherID()
+        Else
+            row.Table.Rows.Remove(row)
+        End If
+        Show_Numbers()
     End Sub
 #End Region
 End Class

@@ -231,6 +231,10 @@ Public Class CallWindowTests
             When_Shown(Of frmAddEditContact)(Sub(f)
                                                  f.tbFirstName.Text = "Pat"
                                                  f.tbLastName.Text = "Witness"
+                                                 f.tbPhone.Text = "555-0100"
+                                                 f.btnPhoneAdd.PerformClick()
+                                                 f.tbOtherNumber.Text = "S1234567"
+                                                 f.btnOtherAdd.PerformClick()
                                                  f.btnOK.PerformClick()
                                              End Sub)
             contacts.btnAdd.PerformClick()
@@ -258,6 +262,9 @@ Public Class CallWindowTests
                                              End Sub)
             contacts.btnDetails.PerformClick()
             Assert.Equal("Pat Witness", shownName)
+            Dim person As Integer = CInt(Rows_Of(contacts.dgvContacts)(0)("pk_Entity"))
+            Assert.Equal("555-0100", Sql("SELECT PhoneNumber FROM EntityPhone WHERE fk_Entity = " & person).Rows(0)(0))
+            Assert.Equal("S1234567", Sql("SELECT Number FROM EntityOtherID WHERE fk_Entity = " & person).Rows(0)(0))
 
             ' A vehicle, an outside agency and a note.
             Dim vehicles As ctlVehicles = Part_Of(Of ctlVehicles)(main.childCall.Tab_Page_Vehicles)
