@@ -290,6 +290,24 @@ BEGIN
     DELETE FROM EntityOtherID WHERE EntityOtherID.pk_EntityOtherID = pk_EntityOtherID;
 END$$
 
+-- The businesses recorded before (the master names of businesses): the business's first record
+-- stands for it (pk_MasterName), found by the beginning of its name (the contact window's quick search).
+CREATE PROCEDURE Dispatch_V3_Master_List_Business(IN Business VARCHAR(100))
+BEGIN
+    SELECT e.BusinessName AS Business, MIN(e.pk_Entity) AS pk_MasterName
+        FROM Entity e WHERE e.fk_EntityType = 101 AND e.BusinessName LIKE CONCAT(Business, '%')
+        GROUP BY e.BusinessName ORDER BY e.BusinessName;
+END$$
+
+-- A business master name: its address, its phone numbers.
+CREATE PROCEDURE Dispatch_V3_Master_Get_Business(IN pk_MasterName INT)
+BEGIN
+    SELECT e.BusinessName AS Business, e.StreetNumber, e.fk_Direction, e.Street AS StreetName, e.fk_StreetType,
+           e.Apartment, e.City, e.State, e.Zip
+        FROM Entity e WHERE e.pk_Entity = pk_MasterName;
+    CALL Dispatch_V3_Entity_Phone_List(pk_MasterName);
+END$$
+
 -- Outside agencies contacted on a call's report ---------------------------------------------------
 
 CREATE PROCEDURE Dispatch_V2_ReportAgencyGet(IN pk_ReportAgency INT)

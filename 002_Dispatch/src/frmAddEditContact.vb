@@ -984,4 +984,28 @@ Partial Public Class frmAddEditContact
         Show_Numbers()
     End Sub
 #End Region
+#Region "Business Quick Search"
+    ''' <summary>
+    ''' A business name that was recorded before offers its earlier records (frmBusinessQuickSearch);
+    ''' the chosen one fills the address.
+    ''' </summary>
+    Private Sub tbBusinessName_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbBusinessName.LostFocus
+        If _First_Load OrElse _Editing_Current_Contact OrElse tbBusinessName.Text.Trim = "" Then Exit Sub
+        Dim Parameters As New ArrayList
+        Parameters.Add(New Object() {"@Business", SqlDbType.VarChar, 100, tbBusinessName.Text.Trim})
+        Dim found As DataTable = Data_Fetcher.Get_Data("Dispatch_V3_Master_List_Business", Parameters)
+        If found.Rows.Count = 0 Then Exit Sub
+        Dim search As New frmBusinessQuickSearch With {.MasterData = found}
+        If search.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Business.Load_Entity_From_Master(search.Selected_Business)
+        _Master_ID = search.Selected_Business
+        tbBusinessName.Text = Business.Business
+        tbBusinessStreetNumber.Text = Business.Street_Number
+        tbBusinessStreet.Text = Business.Street
+        tbBusinessApartment.Text = Business.AptSuite
+        tbBusinessCity.Text = Business.City
+        tbBusinessState.Text = Business.State
+        tbBusinessZip.Text = Business.Zip
+    End Sub
+#End Region
 End Class

@@ -35,6 +35,13 @@ Public Class frmBusinessQuickSearch
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
+    ''' <summary>
+    ''' The first result starts selected, so OK takes it.
+    ''' </summary>
+    Private Sub frmBusinessQuickSearch_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        If Me.dgvSearchResults.Rows.Count > 0 Then Me.dgvSearchResults.Rows(0).Selected = True
+    End Sub
+
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub

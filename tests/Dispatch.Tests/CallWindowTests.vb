@@ -405,4 +405,37 @@ Public Class CallWindowTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub A_Business_Recorded_Before_Fills_The_Address_From_The_Quick_Search()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim name As String = "Bakery " & Guid.NewGuid.ToString("N").Substring(0, 8)
+            New_Call(main, "Bakery Hall")
+            Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.TabControl_Entity.SelectedTab = f.TabPage_Business
+                                                 f.tbBusinessName.Text = name
+                                                 f.tbBusinessCity.Text = "Springfield"
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            ' On another call, the name's first letters offer the bakery; OK takes its address.
+            New_Call(main, "Second Hall")
+            contacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.TabControl_Entity.SelectedTab = f.TabPage_Business
+                                                 f.tbBusinessName.Text = name.Substring(0, 10)
+                                                 When_Shown(Of frmBusinessQuickSearch)(Sub(q) q.btnOK.PerformClick())
+                                                 Raise(f.tbBusinessName, "OnLostFocus", EventArgs.Empty)
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            Dim row As DataRow = Rows_Of(contacts.dgvContacts)(0)
+            Assert.Equal(name, row("Name"))
+            Assert.Equal("Springfield", row("City"))
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
 End Class
