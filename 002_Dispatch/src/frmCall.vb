@@ -120,8 +120,8 @@ Partial Public Class frmCall
     Friend WithEvents labelSpecificLocation As System.Windows.Forms.TextBox
     Friend WithEvents labelLocation As System.Windows.Forms.TextBox
     Friend WithEvents ctlAddress As Global.Dispatch.ctlAddress
-    Friend WithEvents rtbNotes As System.Windows.Forms.TextBox
-    Friend WithEvents rtbConfidentialNotes As System.Windows.Forms.TextBox
+    Friend WithEvents rtbNotes As Keyoti.RapidSpell.AYTRichTextBox
+    Friend WithEvents rtbConfidentialNotes As Keyoti.RapidSpell.AYTRichTextBox
     Friend WithEvents chkNotAvailable As System.Windows.Forms.CheckBox
 
     Private lv As New ListView
@@ -299,6 +299,8 @@ Partial Public Class frmCall
             part.Key.Controls.Add(part.Value)
             part.Value.Dock = DockStyle.Fill
         Next
+        RapidSpellAsYouType_Notes.TextComponent = rtbNotes
+        RapidSpellAsYouType_ConfidentialNotes.TextComponent = rtbConfidentialNotes
         pnlNotes.Controls.Add(Advanced_Notes)
         Advanced_Notes.Dock = DockStyle.Fill
         Load_Parts()
@@ -421,7 +423,7 @@ Partial Public Class frmCall
     ''' <summary>
     ''' Puts the time and the dispatcher at the caret of the notes.
     ''' </summary>
-    Private Sub Insert_Timestamp(ByVal notes As TextBox)
+    Private Sub Insert_Timestamp(ByVal notes As TextBoxBase)
         notes.SelectedText = UserSettings.Format_DateTime(Now.ToString) & " " & GlobalSettings.UserName & ": "
         notes.Focus()
     End Sub

@@ -438,4 +438,25 @@ Public Class CallWindowTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub The_Notes_Are_Checked_As_Typed_And_Take_A_Timestamp()
+        Dim main As frmMain = Start_Main()
+        Try
+            main.ToolStripButton_New.PerformClick()
+            Dim notes As Keyoti.RapidSpell.AYTRichTextBox = main.childCall.rtbNotes
+            notes.Text = "Gate left qzxwv"
+            Pump()
+            notes.Select(10, 5)
+            Assert.True(notes.SelectionFont.Underline)
+            notes.Select(0, 4)
+            Assert.False(notes.SelectionFont.Underline)
+            notes.Select(notes.TextLength, 0)
+            main.childCall.btnNotes_Timestamp.PerformClick()
+            Assert.StartsWith("Gate left qzxwv", notes.Text)
+            Assert.EndsWith(" dispatcher: ", notes.Text)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
 End Class
