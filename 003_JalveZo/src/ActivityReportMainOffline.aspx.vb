@@ -31,7 +31,7 @@ Public Class ActivityReportMainOffline
                 ' run on the request that creates the report. The report id now travels in the
                 ' query string, so a browser refresh loads the existing record and does not insert
                 ' another one.
-                Response.Redirect("ActivityReportMainOffline.aspx?reportid=" & Me.ViewState("reportid").ToString() & "&reporttype=" & "104")
+                Response.Redirect("ActivityReportMainOffline.aspx?reportid=" & Me.ViewState("reportid").ToString() & "&reporttype=" & "104" & "&groupid=" & Request.Params("groupid"))
             Else
                 ' New Guid throws a FormatException when reportid is not a GUID.
                 Me.ViewState.Add("reportid", New Guid(Request.Params("reportid")))

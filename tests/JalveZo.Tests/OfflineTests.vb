@@ -39,8 +39,8 @@ Public Class OfflineTests
             Return Me.Page
         End Function
 
-        ''' <summary>The last page's form fields as the browser would send them, changed by fields.</summary>
-        Public Function Post(ByVal ParamArray fields() As String) As String
+        ''' <summary>The last page's form fields as the browser would send them.</summary>
+        Public Function Fields() As Specialized.NameValueCollection
             Dim values As New Specialized.NameValueCollection
             For Each m As Match In Regex.Matches(Page, "<input\s((?:[^>""]|""[^""]*"")*)>")
                 Dim name As Match = Regex.Match(m.Groups(1).Value, "name=""([^""]*)""")
@@ -50,11 +50,33 @@ Public Class OfflineTests
                     values(WebUtility.HtmlDecode(name.Groups(1).Value)) = If(value.Success, WebUtility.HtmlDecode(value.Groups(1).Value), "")
                 End If
             Next
+            Return values
+        End Function
+
+        ''' <summary>Posts the last page's form fields, changed by fields (name, value, ...).</summary>
+        Public Function Post(ByVal ParamArray fields() As String) As String
+            Dim values As Specialized.NameValueCollection = Me.Fields()
             For i As Integer = 0 To fields.Length - 2 Step 2
                 values(fields(i)) = fields(i + 1)
             Next
             Page = Encoding.UTF8.GetString(UploadValues(LastUrl, values))
             Return Page
+        End Function
+
+        ''' <summary>The page's hidden XML (hdnXML) as a document, for what the offline client adds before saving it.</summary>
+        Public Function PageXml() As Xml.XmlDocument
+            Dim doc As New Xml.XmlDocument
+            doc.LoadXml(Fields()(C & "hdnXML"))
+            Return doc
+        End Function
+
+        ''' <summary>Leaves a file in NetworkPath as the offline client does and submits it on ReportSync.</summary>
+        Public Function Sync(ByVal listField As String, ByVal xml As String) As String
+            Dim name As String = Guid.NewGuid().ToString("N") & ".xml"
+            Directory.CreateDirectory(NetworkPath)
+            File.WriteAllText(Path.Combine(NetworkPath, name), xml)
+            Open("ReportSync.aspx")
+            Return Post(listField, name, "Button1", "Submit")
         End Function
 
         Public Shared Function LoggedOn() As Browser
@@ -119,15 +141,27 @@ Public Class OfflineTests
         Assert.True(CBool(Scalar("SELECT IsRaceRelated FROM CleryIncident WHERE fk_Report = @p0", reportId)))
     End Sub
 
-    ''' <summary>The side Save of the animal screen writes what was entered into the page's XML.</summary>
+    ''' <summary>
+    ''' The side Save of the animal screen writes what was entered into the page's XML; that XML,
+    ''' in an activity report file, is brought into the database by ReportSync.
+    ''' </summary>
     <Fact>
-    Public Sub AnimalSideSaveWritesTheAnimalXml()
+    Public Sub AnimalSideSaveWritesTheXmlThatReportSyncStores()
         Dim b As Browser = Browser.LoggedOn()
-        Dim reportId As String = b.NewActivityReport()
-        b.Open("AnimalOffline.aspx?entityid=0&reporttype=104&reportid=" & reportId)
-        Dim page As String = b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "txtAnimalName$Textbox1", "Rex", C & "txtTag$Textbox1", "T-77")
-        AssertNoError(page)
-        Assert.Contains("&lt;Name>Rex&lt;/Name>&lt;Tag>T-77&lt;/Tag>", page)
+        b.NewActivityReport()
+        Dim report As Xml.XmlDocument = b.PageXml()
+        b.Open("AnimalOffline.aspx?entityid=0&reporttype=104&reportid=" & b.NewActivityReport())
+        Dim name As String = "Rex" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "txtAnimalName$Textbox1", name, C & "txtTag$Textbox1", "T-77"))
+        Dim animal As Xml.XmlDocument = b.PageXml()
+        Assert.Equal(name, animal.SelectSingleNode("/Animal/Name").InnerText)
+
+        ' What the offline client adds when it files the report: the record date and the new-item flag.
+        report.DocumentElement.SetAttribute("RecordDate", "12/14/2026 10:00:00")
+        animal.DocumentElement.SetAttribute("IsNewAnimal", "True")
+        AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & report.OuterXml & "<Contacts/><Animals>" & animal.OuterXml &
+                             "</Animals><Vehicles/><Properties/><ExternalAgencyInformations/></Report>"))
+        Assert.Equal("T-77", Scalar("SELECT Tag FROM Animal WHERE Name = @p0", name))
     End Sub
 
     ''' <summary>The module toolbar's Save inserts the single shift.</summary>
@@ -152,12 +186,9 @@ Public Class OfflineTests
         Dim lastName As String = "Offline" & tag
         Dim xml As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OfflineCaseReport.xml")) _
             .Replace("{SYNOPSIS}", "Bike taken " & tag).Replace("{LASTNAME}", lastName).Replace("{PLATE}", "P" & tag)
-        Directory.CreateDirectory(NetworkPath)
-        File.WriteAllText(Path.Combine(NetworkPath, "case" & tag & ".xml"), xml)
 
         Dim b As Browser = Browser.LoggedOn()
-        b.Open("ReportSync.aspx")
-        AssertNoError(b.Post("hdnFilesToDeleteList", "case" & tag & ".xml", "Button1", "Submit"))
+        AssertNoError(b.Sync("hdnFilesToDeleteList", xml))
 
         Dim reportId As Object = Scalar("SELECT fk_Report FROM CaseReport WHERE Synopsis = @p0", "Bike taken " & tag)
         Assert.NotNull(reportId)
@@ -167,6 +198,30 @@ Public Class OfflineTests
 
         b.Open("EntitySearchMain.aspx")
         Assert.Contains(lastName & ", Ada", b.Post("ctl00$ContentMain$tbLastName$Textbox1", lastName, "ctl00$ContentMain$btnSearch", "Search"))
+    End Sub
+
+    ''' <summary>The group shift screen's XML, filled in and filed by the offline client, is stored by ReportSync's module sync.</summary>
+    <Fact>
+    Public Sub GroupShiftXmlIsStoredByReportSync()
+        Dim b As Browser = Browser.LoggedOn()
+        b.Open("ShiftInformationGroupOffline.aspx?groupid=1")
+        Dim shift As Xml.XmlDocument = b.PageXml()
+        Dim narrative As String = "Group shift " & Guid.NewGuid().ToString("N")
+        shift.SelectSingleNode("//ShiftStart/Date").InnerText = "12/14/2026"
+        shift.SelectSingleNode("//ShiftStart/Time").InnerText = "08:00"
+        shift.SelectSingleNode("//Narrative").InnerText = narrative
+        AssertNoError(b.Sync("hdnModuleFilesToDeleteList", "<Module>" & shift.OuterXml & "</Module>"))
+        Assert.Equal(New Date(2026, 12, 14, 8, 0, 0), CDate(Scalar("SELECT ShiftStart FROM GroupShiftInformation WHERE Narrative = @p0", narrative)))
+    End Sub
+
+    ''' <summary>The citation screen (WebForm2, served as CitationReportMainOffline.aspx) creates its report and lists its dispositions.</summary>
+    <Fact>
+    Public Sub CitationScreenCreatesItsReport()
+        Dim b As Browser = Browser.LoggedOn()
+        AssertNoError(b.Open("CitationReportMainOffline.aspx?groupid=1"))
+        Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
+        Assert.Equal(111, CInt(Scalar("SELECT fk_ReportType FROM Report WHERE pk_Report = @p0", reportId)))
+        Assert.Contains(">Voided<", b.Page)   ' dispositionlist 111
     End Sub
 
 End Class
