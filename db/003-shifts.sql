@@ -54,3 +54,38 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- Schedule: the shifts of a group (start_tm/end_tm as the schedule reports read them); an officer's scheduled
+-- day (Sch_OfficerDailyInfo, db/003-pages.sql) names its shift.
+CREATE TABLE IF NOT EXISTS Sch_Shift (
+  pk_shift_id INT AUTO_INCREMENT PRIMARY KEY,
+  shift_name VARCHAR(50) NOT NULL,
+  start_tm TIME NULL,
+  end_tm TIME NULL,
+  fk_groupid INT NULL
+);
+ALTER TABLE Sch_OfficerDailyInfo ADD COLUMN IF NOT EXISTS fk_shift_id INT NULL;
+
+DELIMITER //
+
+-- WeekSchedule: the scheduled days (Sunday to Saturday) of the week of @Date: the user's own, or with IsSupervisor
+-- those of every officer of the group. ID and is_any_ot are the grid's keys; IsEditable: the row may be edited.
+DROP PROCEDURE IF EXISTS Sch_Schedule_GetWeeklyShifts //
+CREATE PROCEDURE Sch_Schedule_GetWeeklyShifts(IN officerId INT, IN `Date` DATETIME, IN groupid INT, IN IsSupervisor BOOLEAN)
+BEGIN
+  DECLARE weekStart DATE DEFAULT DATE_SUB(DATE(`Date`), INTERVAL DAYOFWEEK(`Date`) - 1 DAY);
+  SELECT d.pk_id AS ID, d.is_any_ot, (IFNULL(IsSupervisor, 0) = 1 OR d.fk_officer_id = officerId) AS IsEditable,
+         DAYNAME(d.`date`) AS `Day`, DATE_FORMAT(d.`date`, '%c/%e/%Y') AS `date`,
+         CONCAT(s.shift_name, ' ', TIME_FORMAT(s.start_tm, '%H:%i'), '-', TIME_FORMAT(s.end_tm, '%H:%i')) AS Shift,
+         COALESCE(NULLIF(CONCAT_WS(', ', p.LastName, p.FirstName), ''), u.`User`) AS Officer, t.day_type, d.notes
+    FROM Sch_OfficerDailyInfo d
+    LEFT JOIN Sch_Shift s ON s.pk_shift_id = d.fk_shift_id
+    LEFT JOIN Sch_DayType t ON t.pk_day_type = d.fk_day_type
+    LEFT JOIN `User` u ON u.pk_User = d.fk_officer_id LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+   WHERE d.`date` >= weekStart AND d.`date` < DATE_ADD(weekStart, INTERVAL 7 DAY)
+     AND (groupid IS NULL OR d.fk_groupid = groupid)
+     AND (IFNULL(IsSupervisor, 0) = 1 OR d.fk_officer_id = officerId)
+   ORDER BY d.`date`, s.start_tm, Officer;
+END //
+
+DELIMITER ;

@@ -100,6 +100,41 @@ Public Class ShiftTests
         Assert.DoesNotContain(mark & " admin May", report)
     End Sub
 
+    ''' <summary>
+    ''' WeekSchedule shows the shifts of the chosen week (its calendar's AjaxRequest); the notes window of a row
+    ''' (WeeklyViewNotesPopup) stores a note that the week then shows.
+    ''' </summary>
+    <Fact>
+    Public Sub WeekScheduleShowsTheWeeksShiftsAndTakesANote()
+        Dim shift As String = "Sw" & Date.Now.Ticks Mod 100000000
+        Dim shiftId As Object = SiteTests.Sql("INSERT INTO Sch_Shift (shift_name, start_tm, end_tm, fk_groupid) VALUES (@n, '06:00', '14:00', 1); SELECT LAST_INSERT_ID();", "@n", shift)
+        SiteTests.Sql("INSERT INTO Sch_OfficerDailyInfo (fk_officer_id, `date`, fk_groupid, fk_shift_id) VALUES (1, '2025-03-12', 1, @s)", "@s", shiftId)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "WeekSchedule.aspx?groupid=1"
+        Dim week As String = b.Post(page, b.Get(page), Values("__EVENTTARGET", "RadAjaxPanel1", "__EVENTARGUMENT", "week$$3/9/2025"))
+        Assert.Contains(shift & " 06:00-14:00", week)
+        Dim id As String = Regex.Match(week, shift & " 06:00-14:00.*?WeeklyViewNotesPopup\.aspx\?id=(\d+)", RegexOptions.Singleline).Groups(1).Value
+        Dim popup As String = "WeeklyViewNotesPopup.aspx?id=" & id
+        b.Post(popup, b.Get(popup), Values("txtAddNotes$Textbox1", "Relieve at gate " & shift, "btnOk", "Ok"))
+        Assert.Contains("Relieve at gate " & shift, b.Post(page, b.Get(page), Values("__EVENTTARGET", "RadAjaxPanel1", "__EVENTARGUMENT", "week$$3/12/2025")))
+    End Sub
+
+    ''' <summary>OTDetails shows an overtime event; Request writes the officer's request and (an approver's) day.</summary>
+    <Fact>
+    Public Sub OvertimeRequestIsWritten()
+        Dim name As String = "Game night " & Date.Now.Ticks
+        Dim ot As Object = SiteTests.Sql("INSERT INTO Sch_OTEvent (fk_groupid, OTEvent, StartTime, Endtime, NumberOfOfficers) VALUES (1, @n, '2025-03-15 18:00', '2025-03-15 23:00', 3); SELECT LAST_INSERT_ID();", "@n", name)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "Modules/Scheduling/OTDetails.aspx?OTEventID=" & ot.ToString & "&SELECTEDDATE=3/15/2025&groupid=1"
+        Dim details As String = b.Get(page)
+        Assert.Contains(name, details)
+        b.Post(page, details, Values("btnRequest", "Request"))
+        Assert.Equal(1L, CLng(SiteTests.Sql("SELECT COUNT(*) FROM Sch_OfficerRequest WHERE fk_OTEventID = @ot AND fk_officer_id = 1 AND is_ot = 1", "@ot", ot)))
+        Assert.Equal(1L, CLng(SiteTests.Sql("SELECT COUNT(*) FROM Sch_OfficerDailyInfo WHERE fk_OTEventID = @ot AND `date` = '2025-03-15'", "@ot", ot)))
+    End Sub
+
     ''' <summary>UserDailyEventPrint (the browse page's Print) prints the user's daily events of the chosen dates.</summary>
     <Fact>
     Public Sub DailyEventPrintShowsTheEventsOfTheChosenDates()
