@@ -179,4 +179,68 @@ Public Class EntityTests
         Assert.Contains("<span>Pam " & lastName & "</span>", page)
     End Sub
 
+    ''' <summary>A case report of the admin's group with one arrested contact; returns (report id, contact id).</summary>
+    Private Shared Function ReportWithContact(ByVal lastName As String) As Tuple(Of Guid, String)
+        Dim reportId As Guid = Guid.NewGuid()
+        Using conn As New SqlClient.SqlConnection(ConnectionString)
+            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@id, 1, 103, 1, 'C-5')", conn)
+            cmd.Parameters.AddWithValue("@id", reportId)
+            conn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+        Dim entityId As Object = Exec("EntityInsert", "@fk_User", 1, "@fk_Report", reportId, "@fk_EntityType", 100, "@FirstName", "Al", "@LastName", lastName, "@IsArrested", True)
+        Return Tuple.Create(reportId, entityId.ToString())
+    End Function
+
+    Private Const P As String = "ctl00$ContentPlaceHolder1$"
+
+    <Fact>
+    Public Sub WarrantWithAViolationIsSavedForTheContact()
+        Dim report As Tuple(Of Guid, String) = ReportWithContact("Wrt" & Date.Now.Ticks Mod 1000000)
+        Dim statute As String = "PC" & Date.Now.Ticks Mod 1000000
+        Using conn As New SqlClient.SqlConnection(ConnectionString)
+            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Statute (Statute, Description) VALUES (@s, 'Burglary')", conn)
+            cmd.Parameters.AddWithValue("@s", statute)
+            conn.Open()
+            cmd.ExecuteNonQuery()
+            cmd.CommandText = "SELECT pk_Statute FROM Statute WHERE Statute = @s"
+            statute = cmd.ExecuteScalar().ToString()
+        End Using
+        Dim b As New Browser
+        b.Logon()
+        Dim url As String = "Reporting/Warrant.aspx?groupid=1&reportid=" & report.Item1.ToString()
+        Dim page As String = b.Post(url, b.Get(url), P & "ddContact$Item", report.Item2)
+        page = b.Post(url, page, P & "ddContact$Item", report.Item2, P & "attViolation$value", statute, P & "btnAddViolation", "Add Violation")
+        Assert.Contains("Burglary", page)
+        b.Post(url, page, P & "ddContact$Item", report.Item2, P & "txtWarrant$Textbox1", "W-555", P & "txtCounts$Textbox1", "2", P & "btnSave", "Save")
+
+        page = b.Post(url, b.Get(url), P & "ddContact$Item", report.Item2)
+        Assert.Contains("value=""W-555""", page)
+        Assert.Contains("Burglary", page)
+    End Sub
+
+    <Fact>
+    Public Sub ProbableCauseIsSavedWithTheReport()
+        Dim report As Tuple(Of Guid, String) = ReportWithContact("Pcs" & Date.Now.Ticks Mod 1000000)
+        Dim b As New Browser
+        b.Logon()
+        Dim url As String = "Reporting/ProbableCause.aspx?groupid=1&reportid=" & report.Item1.ToString()
+        b.Post(url, b.Get(url), P & "tbNarrativeEditBox$Textbox1", "Seen breaking a window", "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3")
+        Assert.Contains("Seen breaking a window", b.Get(url))
+    End Sub
+
+    <Fact>
+    Public Sub PersonalPropertyItemIsListedForTheContact()
+        Dim report As Tuple(Of Guid, String) = ReportWithContact("Ppr" & Date.Now.Ticks Mod 1000000)
+        Dim b As New Browser
+        b.Logon()
+        Dim url As String = "Reporting/PersonalProperty.aspx?groupid=1&reportid=" & report.Item1.ToString()
+        Dim page As String = b.Post(url, b.Get(url), P & "ddContact$Item", report.Item2)
+        b.Post(url, page, P & "ddContact$Item", report.Item2, P & "txtPropertyItem$Textbox1", "Wallet", P & "txtDescription$Textbox1", "Brown leather",
+               P & "txtQuantity$Textbox1", "1", P & "txtItemValue$Textbox1", "20", P & "ddEnteredBy$Item", "1", P & "btnSave", "Save")
+
+        page = b.Post(url, b.Get(url), P & "ddContact$Item", report.Item2)
+        Assert.Matches("<td>Wallet</td><td>[^<]*</td><td>Brown leather</td>", page)
+    End Sub
+
 End Class

@@ -16,7 +16,7 @@
   <div><asp:Button ID="btnCancel" runat="server" Text="Cancel" /></div>
   <div><asp:Button ID="btnPrint" runat="server" Text="Print" /></div>
   <asp:GridView ID="gvPropertyList" runat="server" DataKeyNames="pk_RecordID">
-    <Columns><asp:TemplateField><ItemTemplate><asp:ImageButton ID="btnEdit" runat="server" AlternateText="Edit" OnClick="btn_EditClick" /> <asp:ImageButton ID="btnDelete" runat="server" AlternateText="Delete" OnClick="btnDelete_Click" /></ItemTemplate></asp:TemplateField></Columns>
+    <Columns><asp:BoundField DataField="pk_RecordID" /><asp:TemplateField><ItemTemplate><asp:ImageButton ID="btnEdit" runat="server" AlternateText="Edit" OnClick="btn_EditClick" /> <asp:ImageButton ID="btnDelete" runat="server" AlternateText="Delete" OnClick="btnDelete_Click" /></ItemTemplate></asp:TemplateField></Columns>
   </asp:GridView>
 </asp:Content>
 

@@ -20,7 +20,7 @@
   <div><asp:RequiredFieldValidator ID="RFV1" runat="server" ControlToValidate="TextBox1" ErrorMessage="Required" /></div>
   <div>Text Box1 <asp:TextBox ID="TextBox1" runat="server" /></div>
   <asp:Repeater ID="ViolationRepeator" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_ArrestReportViolation") %>' /> <%# Eval("Statute") %> <%# Eval("Description") %> <%# Eval("FineAmount") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Label ID="lblCounts" runat="server" Text="Counts" /> <zen:ZENMERELTextBox ID="txtCounts" runat="server" /></div>
   <div><asp:Label ID="lblCourtDate" runat="server" Text="Court Date" /> <zen:ZENMERELDatePicker ID="dateCourt" runat="server" /></div>
