@@ -59,6 +59,82 @@ Public Class ShiftTests
         Assert.DoesNotContain(mark & " +200", page)
     End Sub
 
+    ''' <summary>Posts back a form whose fields may repeat (a multiple-choice list), with its hidden fields.</summary>
+    Private Shared Function PostPairs(ByVal b As Browser, ByVal page As String, ByVal html As String, ByVal ParamArray nameValues() As String) As String
+        Dim body As New Text.StringBuilder
+        For Each m As Match In Regex.Matches(html, "<input type=""hidden"" name=""([^""]*)"" id=""[^""]*"" value=""([^""]*)""")
+            body.Append(Net.WebUtility.UrlEncode(m.Groups(1).Value) & "=" & Net.WebUtility.UrlEncode(Net.WebUtility.HtmlDecode(m.Groups(2).Value)) & "&")
+        Next
+        For i As Integer = 0 To nameValues.Length - 1 Step 2
+            body.Append(Net.WebUtility.UrlEncode(nameValues(i)) & "=" & Net.WebUtility.UrlEncode(nameValues(i + 1)) & "&")
+        Next
+        b.Headers(Net.HttpRequestHeader.ContentType) = "application/x-www-form-urlencoded"
+        Return b.UploadString(SiteTests.SiteUrl & page, body.ToString())
+    End Function
+
+    ''' <summary>
+    ''' ShowReportsOptions' Print (several officers, the monthly report's dates) runs the daily event log for them and
+    ''' opens it through OpenReport; BlankReport serves that run report from the session.
+    ''' </summary>
+    <Fact>
+    Public Sub ShowReportsOptionsPrintsTheChosenOfficersDailyEventLog()
+        Dim mark As String = "Lockup " & Date.Now.Ticks
+        Dim officer As Object = SiteTests.Sql("INSERT INTO `User` (`User`, Password) VALUES (@name, 1); SELECT LAST_INSERT_ID();", "@name", "of" & Date.Now.Ticks Mod 100000000)
+        SiteTests.Sql("INSERT INTO GroupMember (fk_Group, fk_Member, IsGroup) VALUES (1, @id, 0)", "@id", officer)
+        For Each ev As String() In New String()() {New String() {"1", "2024-04-05 10:00", "admin April"}, New String() {officer.ToString, "2024-04-06 11:00", "officer April"},
+                                                   New String() {"1", "2024-05-05 10:00", "admin May"}}
+            SiteTests.Sql("INSERT INTO UserDailyEvent (fk_User, fk_Officer, fk_Group, EventStart, Note) VALUES (@u, @u, 1, @start, @note)",
+                          "@u", CInt(ev(0)), "@start", ev(1), "@note", mark & " " & ev(2))
+        Next
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "ShowReportsOptions.aspx?groupid=1"
+        Dim done As String = PostPairs(b, page, b.Get(page), "rdlReportOptions", "2", "lstboxOfficerList", "1", "lstboxOfficerList", officer.ToString,
+                                       "ddMonths", "4", "ddYears", "2024",
+                                       "qdDateRangeForMonthlyReport$qdDateRangeForMonthlyReport_QuickDateTimeRange_start", "4/1/2024",
+                                       "qdDateRangeForMonthlyReport$qdDateRangeForMonthlyReport_QuickDateTimeRange_end", "4/30/2024", "btnPrint", "Print")
+        Assert.Contains("OpenReport('1," & officer.ToString & "'", done)
+        Dim report As String = b.Get("BlankReport.aspx?fromPage=ShiftInformation.aspx")
+        Assert.Contains(mark & " admin April", report)
+        Assert.Contains(mark & " officer April", report)
+        Assert.DoesNotContain(mark & " admin May", report)
+    End Sub
+
+    ''' <summary>
+    ''' WeekSchedule shows the shifts of the chosen week (its calendar's AjaxRequest); the notes window of a row
+    ''' (WeeklyViewNotesPopup) stores a note that the week then shows.
+    ''' </summary>
+    <Fact>
+    Public Sub WeekScheduleShowsTheWeeksShiftsAndTakesANote()
+        Dim shift As String = "Sw" & Date.Now.Ticks Mod 100000000
+        Dim shiftId As Object = SiteTests.Sql("INSERT INTO Sch_Shift (shift_name, start_tm, end_tm, fk_groupid) VALUES (@n, '06:00', '14:00', 1); SELECT LAST_INSERT_ID();", "@n", shift)
+        SiteTests.Sql("INSERT INTO Sch_OfficerDailyInfo (fk_officer_id, `date`, fk_groupid, fk_shift_id) VALUES (1, '2025-03-12', 1, @s)", "@s", shiftId)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "WeekSchedule.aspx?groupid=1"
+        Dim week As String = b.Post(page, b.Get(page), Values("__EVENTTARGET", "RadAjaxPanel1", "__EVENTARGUMENT", "week$$3/9/2025"))
+        Assert.Contains(shift & " 06:00-14:00", week)
+        Dim id As String = Regex.Match(week, shift & " 06:00-14:00.*?WeeklyViewNotesPopup\.aspx\?id=(\d+)", RegexOptions.Singleline).Groups(1).Value
+        Dim popup As String = "WeeklyViewNotesPopup.aspx?id=" & id
+        b.Post(popup, b.Get(popup), Values("txtAddNotes$Textbox1", "Relieve at gate " & shift, "btnOk", "Ok"))
+        Assert.Contains("Relieve at gate " & shift, b.Post(page, b.Get(page), Values("__EVENTTARGET", "RadAjaxPanel1", "__EVENTARGUMENT", "week$$3/12/2025")))
+    End Sub
+
+    ''' <summary>OTDetails shows an overtime event; Request writes the officer's request and (an approver's) day.</summary>
+    <Fact>
+    Public Sub OvertimeRequestIsWritten()
+        Dim name As String = "Game night " & Date.Now.Ticks
+        Dim ot As Object = SiteTests.Sql("INSERT INTO Sch_OTEvent (fk_groupid, OTEvent, StartTime, Endtime, NumberOfOfficers) VALUES (1, @n, '2025-03-15 18:00', '2025-03-15 23:00', 3); SELECT LAST_INSERT_ID();", "@n", name)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "Modules/Scheduling/OTDetails.aspx?OTEventID=" & ot.ToString & "&SELECTEDDATE=3/15/2025&groupid=1"
+        Dim details As String = b.Get(page)
+        Assert.Contains(name, details)
+        b.Post(page, details, Values("btnRequest", "Request"))
+        Assert.Equal(1L, CLng(SiteTests.Sql("SELECT COUNT(*) FROM Sch_OfficerRequest WHERE fk_OTEventID = @ot AND fk_officer_id = 1 AND is_ot = 1", "@ot", ot)))
+        Assert.Equal(1L, CLng(SiteTests.Sql("SELECT COUNT(*) FROM Sch_OfficerDailyInfo WHERE fk_OTEventID = @ot AND `date` = '2025-03-15'", "@ot", ot)))
+    End Sub
+
     ''' <summary>UserDailyEventPrint (the browse page's Print) prints the user's daily events of the chosen dates.</summary>
     <Fact>
     Public Sub DailyEventPrintShowsTheEventsOfTheChosenDates()
