@@ -245,10 +245,20 @@ Public Class CallSearchTests
                                                               grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("Name").Value.ToString = name).Selected = True
                                                               Find(Of Button)(f, button).PerformClick()
                                                           End Sub
+        ' Reports > Saved opens the saved search on a search window of its own and prints it.
+        Dim main As New frmMain
+        Answer(Of frmReportSelect)(Sub(f)
+                                       Find(Of RadioButton)(f, "rbSaved").Checked = True
+                                       Find(Of Button)(f, "btnOK").PerformClick()
+                                   End Sub)
         Answer(Of frmSavedSearches)(Sub(f) pick(f, "btnLoad"))
-        Find(Of Button)(search, "btnSaved").PerformClick()
-        Assert.True(Find(Of CheckBox)(search, "cbDispatchNumber").Checked)
-        Assert.Equal({"26-00002"}, Numbers(search))
+        Item(Of ToolStripItem)(main, "ToolStripButton_Reports").PerformClick()
+        Assert.Matches("Total Calls \| 1\b", Window_Text(Of frmSummaryDataReportWindow)())
+        Dim report As ctlCallSearch = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Text = "Reports").Controls.Find("Search", True).OfType(Of ctlCallSearch).First
+        Assert.True(Find(Of CheckBox)(report, "cbDispatchNumber").Checked)
+        Assert.Equal({"26-00002"}, Numbers(report))
+        report.FindForm.Close()
+        main.Dispose()
 
         Dim left As Integer = -1
         Answer(Of frmSavedSearches)(Sub(f)
