@@ -82,6 +82,11 @@ INSERT IGNORE INTO VehicleColor (pk_VehicleColor, VehicleColor) VALUES (1, 'Blac
 INSERT IGNORE INTO VehicleStyle (pk_VehicleStyle, VehicleStyle) VALUES (1, 'Sedan'), (2, 'SUV'), (3, 'Pickup'), (4, 'Van');
 INSERT IGNORE INTO ContactType (pk_ContactType, ContactType) VALUES (1, 'Victim'), (2, 'Witness'), (3, 'Suspect'), (4, 'Complainant'), (5, 'Trespasser');
 
+-- A contact's trespass details (EntitySingle's trespass tab, ReportSync; the trespass letters read them).
+CREATE TABLE IF NOT EXISTS EntityTrespass (
+  fk_Entity INT PRIMARY KEY, fk_Report CHAR(36) NULL, ExpirationDate DATETIME NULL, BarredFrom VARCHAR(500) NULL,
+  PoliceRefNum VARCHAR(50) NULL, PoliceOfficer VARCHAR(100) NULL, Reason INT NULL, Conditions VARCHAR(2000) NULL);
+
 -- An entity's lists. EntityAddress rows are the person's addresses (the business address of a business too).
 CREATE TABLE IF NOT EXISTS EntityPhone (
   pk_EntityPhone INT AUTO_INCREMENT PRIMARY KEY, fk_Entity INT NOT NULL, fk_PhoneType INT NULL,
@@ -406,6 +411,22 @@ BEGIN
    LIMIT 100;
 END //
 
+-- MasterNameEdit's contact history (dlParent): the reports that name this person (the same first and last name and
+-- date of birth), newest first.
+DROP PROCEDURE IF EXISTS EntityContactHistory //
+CREATE PROCEDURE EntityContactHistory(IN fk_User INT, IN pk_Entity INT)
+BEGIN
+  SELECT rp.pk_Report, COALESCE(rp.RecordDate, rp.CreateDate) AS ReportDate, IFNULL(ct.ContactType, '') AS ContactType,
+         rt.ReportType, REPLACE(rt.ReportType, ' ', '') AS ReportUrlName, rp.ReferenceNumber
+    FROM Entity m JOIN Entity o ON o.LastName = m.LastName AND o.FirstName = m.FirstName AND o.DateOfBirth <=> m.DateOfBirth
+         AND o.IsDeleted = 0
+    JOIN Report rp ON rp.pk_Report = o.fk_Report
+    LEFT JOIN ReportType rt ON rt.pk_ReportType = rp.fk_ReportType LEFT JOIN ContactType ct ON ct.pk_ContactType = o.fk_ContactType
+   WHERE m.pk_Entity = pk_Entity AND rp.fk_ReportStatus <> 111
+   ORDER BY ReportDate DESC;
+END //
+
+
 -- The rap sheet (EntityRapSheetDataDriver, read by position): one entity (pk_entity) and the other
 -- rows of the same person (same first and last name and date of birth), in 15 result sets: main info,
 -- involved reports, their incidents, addresses, features, other ids, aliases, phones, associates,
@@ -504,8 +525,27 @@ END //
 
 
 
+-- A report's contacts (ReportMenuOffline, MasterPageReport, TrespassLetterPrint), read by position: id, contact type,
+-- entity type, name, address, date of birth.
+DROP PROCEDURE IF EXISTS ReportEntityList //
+CREATE PROCEDURE ReportEntityList(IN fk_Report CHAR(36))
+BEGIN
+  SELECT e.pk_Entity, e.fk_ContactType, IFNULL(e.fk_EntityType, 100) AS fk_EntityType,
+         IFNULL(e.BusinessName, CONCAT_WS(', ', e.LastName, e.FirstName)) AS Name,
+         CONCAT_WS(' ', e.StreetNumber, e.Street) AS Address, DATE_FORMAT(e.DateOfBirth, '%c/%e/%Y') AS DateOfBirth
+    FROM Entity e WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0 ORDER BY e.pk_Entity;
+END //
+
+DROP PROCEDURE IF EXISTS EntityTrespassUpdate //
+CREATE PROCEDURE EntityTrespassUpdate(IN fk_User INT, IN fk_Entity INT, IN ExpirationDate DATETIME, IN BarredFrom VARCHAR(500),
+    IN PoliceRefNum VARCHAR(50), IN PoliceOfficer VARCHAR(100), IN Reason INT, IN Conditions VARCHAR(2000), IN fk_Report CHAR(36))
+BEGIN
+  REPLACE INTO EntityTrespass (fk_Entity, fk_Report, ExpirationDate, BarredFrom, PoliceRefNum, PoliceOfficer, Reason, Conditions)
+    VALUES (fk_Entity, fk_Report, ExpirationDate, BarredFrom, PoliceRefNum, PoliceOfficer, Reason, Conditions);
+END //
+
 -- The trespass letters and barring notices (TrespassLetter, TrespassBarring): one row per contact id of the
--- comma-separated EntityList on the report, with its trespass details (EntityTrespass, db/003-offline.sql).
+-- comma-separated EntityList on the report, with its trespass details (EntityTrespass).
 DROP PROCEDURE IF EXISTS TrespassLetterGet //
 CREATE PROCEDURE TrespassLetterGet(IN fk_User INT, IN fk_Report CHAR(36), IN EntityList VARCHAR(4000))
 BEGIN

@@ -101,7 +101,7 @@
   <div><asp:Label ID="lblReport" runat="server" Text="Report" /></div>
   <div id="divGrid" runat="server"></div>
   <asp:DataList ID="dlParent" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><%# Eval("ReportDate", "{0:d}") %> <%# Eval("ContactType") %> <asp:HyperLink ID="hlReport" runat="server" Text='<%# Eval("ReportType") & " " & Eval("ReferenceNumber") %>' /></div></ItemTemplate>
   </asp:DataList>
   <div><asp:Panel ID="pnlAditionalInfo" runat="server" /></div>
   <div><asp:Panel ID="FeaturesPanel" runat="server" /></div>

@@ -379,6 +379,7 @@ Partial Public Class MasterNameEdit
             databindrepeaters()
             LoadPhoneData()
             LoadAddressData()
+            LoadContactHistory()
         End If
     End Sub
 
@@ -764,6 +765,41 @@ Partial Public Class MasterNameEdit
                 CType(e.Item.FindControl("btnEditAddress"), Button).Enabled = False
                 CType(e.Item.FindControl("btnDeleteAddress"), Button).Enabled = False
             End If
+        End If
+    End Sub
+#End Region
+
+#Region "Contact history"
+    ''' <summary>
+    ''' The reports that name this person (dbo.[EntityContactHistory]); the grid is shown only when there are some.
+    ''' </summary>
+    Private Sub LoadContactHistory()
+        sqlCommand = New SqlClient.SqlCommand("dbo.[EntityContactHistory]", sqlConnection)
+        sqlCommand.CommandType = CommandType.StoredProcedure
+        sqlCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_User", SqlDbType.Int, 4)).Value = Session("userguid")
+        sqlCommand.Parameters.Add(New SqlClient.SqlParameter("@pk_Entity", SqlDbType.Int, 4)).Value = ViewState("entityId")
+        Try
+            sqlConnection.Open()
+            Dim reader As SqlClient.SqlDataReader = sqlCommand.ExecuteReader()
+            dlParent.DataSource = reader
+            dlParent.DataBind()
+            reader.Close()
+        Finally
+            If sqlConnection.State = ConnectionState.Open Then
+                sqlConnection.Close()
+            End If
+        End Try
+        divGrid.Visible = dlParent.Items.Count > 0
+        tblGrid.Visible = divGrid.Visible
+    End Sub
+
+    ''' <summary>
+    ''' Each report links to its page, as the warrant report list does.
+    ''' </summary>
+    Private Sub dlParent_ItemDataBound(ByVal sender As Object, ByVal e As DataListItemEventArgs) Handles dlParent.ItemDataBound
+        If e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem Then
+            Dim report As System.Data.Common.DbDataRecord = CType(e.Item.DataItem, System.Data.Common.DbDataRecord)
+            CType(e.Item.FindControl("hlReport"), HyperLink).NavigateUrl = "Reporting/" & report("ReportUrlName").ToString() & "Main.aspx?reportid=" & report("pk_Report").ToString()
         End If
     End Sub
 #End Region

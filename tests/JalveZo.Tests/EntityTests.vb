@@ -67,8 +67,12 @@ Public Class EntityTests
         b.Logon()
         Dim lastName As String = "Zyx" & Date.Now.Ticks Mod 1000000
         Dim id As String = AddPerson(b, lastName)
+        ' A case report that names the same person shows in the person's contact history.
+        Dim report As Tuple(Of Guid, String) = ReportWithContact(lastName)
+        Exec("EntityUpdate", "@fk_User", 1, "@pk_entity", report.Item2, "@FirstName", "Ann", "@LastName", lastName, "@DateOfBirth", "3/7/1990")
 
         Dim person As String = b.Get("MasterNameEdit.aspx?entityid=" & id)
+        Assert.Contains("href=""Reporting/CaseReportMain.aspx?reportid=" & report.Item1.ToString() & """>Case Report C-5</a>", person)
         Assert.Contains("value=""" & lastName & """", person)
         Assert.Contains("value=""03/07/1990""", person)
         For Each shown As String In {"Annie " & lastName, "555-0142", "Elm", "Springfield", "Loose dog", "Carries a knife"}
