@@ -123,6 +123,8 @@ Public Class CleryInvestigationTests
         Assert.DoesNotContain(outside, page)
         Assert.Matches(inside & "</a></td><td>[^<]*</td><td>[^<]*</td><td>[^<]*</td><td>[^<]*</td><td>On Campus</td><td>[^<]*</td><td>0</td><td>1</td><td>0</td><td>1</td><td>0</td><td>0</td>", page)
         Assert.Contains("CaseReportMain.aspx?reportid=", page)
+        Dim link As String = WebUtility.HtmlDecode(Regex.Match(page, "href=""([^""]*CaseReportMain\.aspx\?reportid=[^""]*)"" target=""_blank"">" & inside & "<").Groups(1).Value)
+        Assert.Contains("value=""" & inside & """", b.DownloadString(New Uri(New Uri(SiteUrl & "Modules/Clery/CleryReviewSearch.aspx"), link)))
         Assert.DoesNotMatch("lblTotalAlchArrest"">0<", page)
 
         page = b.Post("Modules/Clery/CleryReviewSearch.aspx", "ctl00$ContentMain$cbClery", "on",
@@ -134,6 +136,12 @@ Public Class CleryInvestigationTests
         Assert.StartsWith("%PDF", pdf)
         Assert.Contains(inside, pdf)
         Assert.DoesNotContain(outside, pdf)
+
+        ' A case report no Clery reviewer has decided on is listed for review, linked to the case report.
+        Sql("UPDATE CaseReport c JOIN Report r ON r.pk_Report = c.fk_Report SET c.IsCleryReportable = NULL WHERE r.ReferenceNumber = @p0", outside)
+        page = b.Get("Modules/Clery/CleryReportsReviewList.aspx")
+        link = WebUtility.HtmlDecode(Regex.Match(page, "<td>" & outside & "</td><td><a [^>]*href=""([^""]*CaseReportMain\.aspx\?reportid=[^""]*)""").Groups(1).Value)
+        Assert.Contains("value=""" & outside & """", b.DownloadString(New Uri(New Uri(SiteUrl & "Modules/Clery/CleryReportsReviewList.aspx"), link)))
     End Sub
 
     ''' <summary>The link of a grid row's LinkButton: the target its __doPostBack names.</summary>
