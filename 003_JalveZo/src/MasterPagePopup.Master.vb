@@ -65,6 +65,104 @@ Partial Public Class MasterPagePopup
     Protected WithEvents ReportMenu1 As Global.JalveZo.ReportMenuOffline
 
 
+#Region "Properties"
+    Public Property ReportId() As String
+        Get
+            Return CStr(ViewState("reportid"))
+        End Get
+        Set(ByVal value As String)
+            ViewState("reportid") = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Set by LoadReportInfo from the report's status.
+    ''' </summary>
+    Public Property ReportStatus() As Integer
+        Get
+            Return CInt(IIf(ViewState("reportstatus") Is Nothing, 0, ViewState("reportstatus")))
+        End Get
+        Set(ByVal value As Integer)
+            ViewState("reportstatus") = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' -1 means no group has been stored.
+    ''' </summary>
+    Public Property ReportGroupID() As Integer
+        Get
+            Return CInt(IIf(ViewState("groupid") Is Nothing, -1, ViewState("groupid")))
+        End Get
+        Set(ByVal value As Integer)
+            ViewState("groupid") = value
+        End Set
+    End Property
+
+    Public Property HasOfflineSupport() As Boolean
+        Get
+            Return ViewState("hasofflinesupport") IsNot Nothing AndAlso CBool(ViewState("hasofflinesupport"))
+        End Get
+        Set(ByVal value As Boolean)
+            ViewState("hasofflinesupport") = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' An empty value means the request path is used as the page key.
+    ''' </summary>
+    Public Property PageUrl() As String
+        Get
+            Return CStr(IIf(ViewState("PageUrl") Is Nothing, "", ViewState("PageUrl")))
+        End Get
+        Set(ByVal value As String)
+            ViewState("PageUrl") = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' ModuleId and IsAllPages are kept in fields: a content page sets them on every request.
+    ''' </summary>
+    Public Property ModuleId() As Integer = -1
+    Public Property IsAllPages() As Boolean
+
+    ''' <summary>
+    ''' The three group settings are set by LoadGroupInfo.
+    ''' </summary>
+    Public Property HasGroupLocation() As Boolean
+        Get
+            Return ViewState("hasgrouplocation") IsNot Nothing AndAlso CBool(ViewState("hasgrouplocation"))
+        End Get
+        Set(ByVal value As Boolean)
+            ViewState("hasgrouplocation") = value
+        End Set
+    End Property
+
+    Public Property HasGroupIncidentType() As Boolean
+        Get
+            Return ViewState("hasgroupincidenttype") IsNot Nothing AndAlso CBool(ViewState("hasgroupincidenttype"))
+        End Get
+        Set(ByVal value As Boolean)
+            ViewState("hasgroupincidenttype") = value
+        End Set
+    End Property
+
+    Public Property HasGroupViolation() As Boolean
+        Get
+            Return ViewState("hasgroupviolation") IsNot Nothing AndAlso CBool(ViewState("hasgroupviolation"))
+        End Get
+        Set(ByVal value As Boolean)
+            ViewState("hasgroupviolation") = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The document the media loaders create their elements in; the caller's xmlDigitalMedia
+    ''' must belong to it.
+    ''' </summary>
+    Public Property LoadXmlDocument As New XmlDocument
+#End Region
+
 #Region "Load Report Info"
 
     ''' <summary>
@@ -831,8 +929,8 @@ Partial Public Class MasterPagePopup
             ' Date and Time are always emitted, and are empty for a null time. Time is TimeOfDay,
             ' so 2:05 PM gives "14:05:00"; Date follows the server's short date format.
             If Not (Reader.Item("ContactTime") Is System.DBNull.Value) Then
-                xmlContactedDate.InnerText = DateTime.Parse(Reader.Item("ContactTime")).ToShortDateString
-                xmlContactedTime.InnerText = DateTime.Parse(Reader.Item("ContactTime")).TimeOfDay.ToString
+                xmlContactedDate.InnerText = Date.Parse(Reader.Item("ContactTime")).ToShortDateString
+                xmlContactedTime.InnerText = Date.Parse(Reader.Item("ContactTime")).TimeOfDay.ToString
             End If
             xmlContacted.AppendChild(xmlContactedDate)
             xmlContacted.AppendChild(xmlContactedTime)
@@ -842,8 +940,8 @@ Partial Public Class MasterPagePopup
             xmlArrivedDate = xmlDocument1.CreateElement("Date")
             xmlArrivedTime = xmlDocument1.CreateElement("Time")
             If Not (Reader.Item("ArrivalTime") Is System.DBNull.Value) Then
-                xmlArrivedDate.InnerText = DateTime.Parse(Reader.Item("ArrivalTime")).ToShortDateString
-                xmlArrivedTime.InnerText = DateTime.Parse(Reader.Item("ArrivalTime")).TimeOfDay.ToString
+                xmlArrivedDate.InnerText = Date.Parse(Reader.Item("ArrivalTime")).ToShortDateString
+                xmlArrivedTime.InnerText = Date.Parse(Reader.Item("ArrivalTime")).TimeOfDay.ToString
             End If
 
             xmlArrived.AppendChild(xmlArrivedDate)
@@ -854,8 +952,8 @@ Partial Public Class MasterPagePopup
             xmlClearedDate = xmlDocument1.CreateElement("Date")
             xmlClearedTime = xmlDocument1.CreateElement("Time")
             If Not (Reader.Item("ClearedTime") Is System.DBNull.Value) Then
-                xmlClearedDate.InnerText = DateTime.Parse(Reader.Item("ClearedTime")).ToShortDateString
-                xmlClearedTime.InnerText = DateTime.Parse(Reader.Item("ClearedTime")).TimeOfDay.ToString
+                xmlClearedDate.InnerText = Date.Parse(Reader.Item("ClearedTime")).ToShortDateString
+                xmlClearedTime.InnerText = Date.Parse(Reader.Item("ClearedTime")).TimeOfDay.ToString
             End If
 
             xmlCleared.AppendChild(xmlClearedDate)
@@ -1242,8 +1340,8 @@ Partial Public Class MasterPagePopup
                 If Not (Reader1.Item("TicketOffense") Is System.DBNull.Value) Then xmlTicketOffense.InnerText = Reader1.Item("TicketOffense")
                 If Not (Reader1.Item("TicketNumber") Is System.DBNull.Value) Then xmlTicketNumber.InnerText = Reader1.Item("TicketNumber")
                 If Not (Reader1.Item("TicketDateTime") Is System.DBNull.Value) Then
-                    xmlTicketDate.InnerText = DateTime.Parse(Reader1.Item("TicketDateTime")).ToShortDateString
-                    xmlTicketTime.InnerText = DateTime.Parse(Reader1.Item("TicketDateTime")).TimeOfDay.ToString
+                    xmlTicketDate.InnerText = Date.Parse(Reader1.Item("TicketDateTime")).ToShortDateString
+                    xmlTicketTime.InnerText = Date.Parse(Reader1.Item("TicketDateTime")).TimeOfDay.ToString
                 End If
                 ' To get the Animal Caution
                 Command3.CommandText = "dbo.[AnimalCautionGet]"
@@ -2401,7 +2499,7 @@ Partial Public Class MasterPagePopup
                             Case 33
                                 CType(ContentPlaceHolder1.FindControl(fieldItem.ControlId), AutoTypeTextBoxLocation).IsRequired = fieldItem.IsRequired
                             Case 59
-                                CType(ContentPlaceHolder1.FindControl(fieldItem.ControlId), ZENMERELTreeLocation).IsRequired = fieldItem.IsRequired
+                                CType(ContentPlaceHolder1.FindControl(fieldItem.ControlId), ZENMERELTree).IsRequired = fieldItem.IsRequired
                         End Select
 
                     End If
@@ -2449,13 +2547,13 @@ Partial Public Class MasterPagePopup
                             End If
 
                         Case "45"
-                            Dim treeControl As ZENMERELTree = ContentPlaceHolder1.FindControl(fieldItem.ControlLabelId)
+                            Dim treeControl As ZENMERELTreeOffline = ContentPlaceHolder1.FindControl(fieldItem.ControlLabelId)
                             treeControl.QuickCodeLabel.Text = fieldItem.CustomLabel
                         Case "46"
-                            Dim incidentQuickCodeControl As ZENMERELTreeIncident = ContentPlaceHolder1.FindControl(fieldItem.ControlLabelId)
+                            Dim incidentQuickCodeControl As ZENMERELTreeIncidentOffline = ContentPlaceHolder1.FindControl(fieldItem.ControlLabelId)
                             incidentQuickCodeControl.QuickCodeLabel.Text = fieldItem.CustomLabel
                         Case "47"
-                            Dim incidentLabelControl As ZENMERELTreeIncident = ContentPlaceHolder1.FindControl(fieldItem.ControlLabelId)
+                            Dim incidentLabelControl As ZENMERELTreeIncidentOffline = ContentPlaceHolder1.FindControl(fieldItem.ControlLabelId)
                             incidentLabelControl.IncidentLabel.Text = fieldItem.CustomLabel
                     End Select
                 End If
