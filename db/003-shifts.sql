@@ -89,3 +89,57 @@ BEGIN
 END //
 
 DELIMITER ;
+
+DELIMITER //
+
+-- MonthlyView's overtime calendar: the scheduled days of an officer in the group between two dates, and the
+-- department's days (fk_officer_id 0, their day type in notes). Shift: name and times; day_type.
+DROP PROCEDURE IF EXISTS Sch_GetOfficerMonthSchedule //
+CREATE PROCEDURE Sch_GetOfficerMonthSchedule(IN officerId INT, IN groupid INT, IN StartDate DATETIME, IN EndDate DATETIME)
+BEGIN
+  SELECT d.`date`, IFNULL(CONCAT(s.shift_name, ' ', TIME_FORMAT(s.start_tm, '%H:%i'), '-', TIME_FORMAT(s.end_tm, '%H:%i')), '') AS Shift,
+         IFNULL(IF(d.fk_officer_id = 0, d.notes, t.day_type), '') AS day_type, d.is_any_ot
+    FROM Sch_OfficerDailyInfo d
+    LEFT JOIN Sch_Shift s ON s.pk_shift_id = d.fk_shift_id
+    LEFT JOIN Sch_DayType t ON t.pk_day_type = d.fk_day_type
+   WHERE d.`date` >= StartDate AND d.`date` < EndDate AND d.fk_groupid = groupid
+     AND (d.fk_officer_id = officerId OR d.fk_officer_id = 0)
+   ORDER BY d.`date`;
+END //
+
+DROP PROCEDURE IF EXISTS Sch_GetOTEventsByGroup //
+CREATE PROCEDURE Sch_GetOTEventsByGroup(IN groupid INT, IN StartDate DATETIME, IN EndDate DATETIME)
+BEGIN
+  SELECT o.pk_OTEventID, o.OTEvent, o.StartTime, o.Endtime, o.NumberOfOfficers
+    FROM Sch_OTEvent o
+   WHERE o.fk_groupid = groupid AND o.StartTime >= StartDate AND o.StartTime < EndDate
+   ORDER BY o.StartTime;
+END //
+
+DROP PROCEDURE IF EXISTS Sch_InsertOTEvent //
+CREATE PROCEDURE Sch_InsertOTEvent(IN fk_groupid INT, IN OTEvent VARCHAR(100), IN StartTime DATETIME, IN fk_ScheduledBy INT)
+BEGIN
+  INSERT INTO Sch_OTEvent (fk_groupid, OTEvent, StartTime, fk_ScheduledBy) VALUES (fk_groupid, OTEvent, StartTime, fk_ScheduledBy);
+END //
+
+-- MonthlyView's department date type (BlackOut, No More Day Off, Holiday) on each day of a range.
+DROP PROCEDURE IF EXISTS Sch_InsertDepartmentDayType //
+CREATE PROCEDURE Sch_InsertDepartmentDayType(IN groupid INT, IN StartDate DATETIME, IN EndDate DATETIME, IN DayType VARCHAR(50))
+BEGIN
+  DECLARE d DATE DEFAULT DATE(StartDate);
+  WHILE d <= DATE(EndDate) DO
+    INSERT INTO Sch_OfficerDailyInfo (fk_officer_id, `date`, notes, fk_groupid) VALUES (0, d, DayType, groupid);
+    SET d = DATE_ADD(d, INTERVAL 1 DAY);
+  END WHILE;
+END //
+
+-- MonthlyView's Clear Officers: an officer's scheduled days in the group, all or from today on.
+DROP PROCEDURE IF EXISTS Sch_DeleteOfficerShifts //
+CREATE PROCEDURE Sch_DeleteOfficerShifts(IN officerId INT, IN groupid INT, IN OnlyFuture BOOLEAN)
+BEGIN
+  DELETE FROM Sch_OfficerDailyInfo
+   WHERE Sch_OfficerDailyInfo.fk_officer_id = officerId AND Sch_OfficerDailyInfo.fk_groupid = groupid
+     AND (IFNULL(OnlyFuture, 0) = 0 OR Sch_OfficerDailyInfo.`date` >= CURDATE());
+END //
+
+DELIMITER ;

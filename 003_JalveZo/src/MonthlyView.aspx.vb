@@ -338,4 +338,134 @@ Partial Public Class MonthlyView
 
     End Sub
 
+#Region " Schedule and overtime calendar"
+
+    ''' <summary>
+    ''' Fills DSShiftSchedule (the scheduled days of the officer chosen in ddOfficer, and the department's day
+    ''' types) and DTOtEvents (the group's overtime events) for the month RadCalendarOT shows.
+    ''' </summary>
+    Private Sub BindOTCalendar()
+        Dim monthStart As New Date(RadCalendarOT.FocusedDate.Year, RadCalendarOT.FocusedDate.Month, 1)
+        Dim myConnection As New SqlClient.SqlConnection(CType(Application("SQLConnectionString"), String))
+
+        Dim scheduleCMD As New SqlClient.SqlCommand("Sch_GetOfficerMonthSchedule", myConnection)
+        scheduleCMD.CommandType = CommandType.StoredProcedure
+        scheduleCMD.Parameters.Add("@officerId", SqlDbType.Int).Value = ddOfficer.SelectedValue
+        scheduleCMD.Parameters.Add("@groupid", SqlDbType.Int).Value = Me.ViewState("groupid")
+        scheduleCMD.Parameters.Add("@StartDate", SqlDbType.DateTime).Value = monthStart
+        scheduleCMD.Parameters.Add("@EndDate", SqlDbType.DateTime).Value = monthStart.AddMonths(1)
+        Dim schedule As New DataSet("ShiftSchedule")
+        Dim da As New SqlClient.SqlDataAdapter(scheduleCMD)
+        da.Fill(schedule)
+        DSShiftSchedule = schedule
+
+        Dim otCMD As New SqlClient.SqlCommand("Sch_GetOTEventsByGroup", myConnection)
+        otCMD.CommandType = CommandType.StoredProcedure
+        otCMD.Parameters.Add("@groupid", SqlDbType.Int).Value = Me.ViewState("groupid")
+        otCMD.Parameters.Add("@StartDate", SqlDbType.DateTime).Value = monthStart
+        otCMD.Parameters.Add("@EndDate", SqlDbType.DateTime).Value = monthStart.AddMonths(1)
+        Dim otEvents As New DataTable("OtEvents")
+        da = New SqlClient.SqlDataAdapter(otCMD)
+        da.Fill(otEvents)
+        DTOtEvents = otEvents
+        ViewState("OTMonth") = monthStart
+    End Sub
+
+    Private Sub ddOfficer_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ddOfficer.SelectedIndexChanged
+        BindOTCalendar()
+    End Sub
+
+    Private Sub RadCalendarOT_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadCalendarOT.PreRender
+        ' Loaded again when the calendar shows another month than the one loaded.
+        If DTOtEvents Is Nothing OrElse Not New Date(RadCalendarOT.FocusedDate.Year, RadCalendarOT.FocusedDate.Month, 1).Equals(ViewState("OTMonth")) Then
+            BindOTCalendar()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A day of the overtime calendar lists the officer's shift and day type and the overtime events, each
+    ''' event linking to its OTDetails.
+    ''' </summary>
+    Private Sub RadCalendarOT_DayRender(ByVal sender As Object, ByVal e As DayRenderEventArgs) Handles RadCalendarOT.DayRender
+        Dim html As New System.Text.StringBuilder
+        If DSShiftSchedule IsNot Nothing AndAlso DSShiftSchedule.Tables.Count > 0 Then
+            For Each row As DataRow In DSShiftSchedule.Tables(0).Rows
+                If CDate(row("date")).Date = e.Day.Date Then
+                    html.Append("<br/>" & HttpUtility.HtmlEncode((row("Shift").ToString & " " & row("day_type").ToString).Trim))
+                End If
+            Next
+        End If
+        If DTOtEvents IsNot Nothing Then
+            For Each row As DataRow In DTOtEvents.Rows
+                If CDate(row("StartTime")).Date = e.Day.Date Then
+                    html.Append("<br/><a target=""_blank"" href=""" & ResolveUrl("~/Modules/Scheduling/OTDetails.aspx") & "?OTEventID=" & row("pk_OTEventID").ToString & _
+                                "&amp;SELECTEDDATE=" & HttpUtility.UrlEncode(e.Day.Date.ToString("M/d/yyyy")) & "&amp;groupid=" & Me.ViewState("groupid").ToString & """>" & _
+                                HttpUtility.HtmlEncode(row("OTEvent").ToString) & "</a>")
+                End If
+            Next
+        End If
+        If html.Length > 0 Then e.Cell.Controls.Add(New LiteralControl(html.ToString))
+    End Sub
+
+    ''' <summary>
+    ''' "refresh" loads the calendar again (OTDetails after a request); "AddOT$date$name" adds an overtime
+    ''' event of the group on that date (RadMenuOT) and shows its month.
+    ''' </summary>
+    Private Sub RadAjaxPanel1_AjaxRequest(ByVal sender As Object, ByVal e As Telerik.WebControls.AjaxRequestEventArgs) Handles RadAjaxPanel1.AjaxRequest
+        Dim args() As String = e.Argument.Split("$"c)
+        If args(0) = "AddOT" AndAlso args.Length > 2 Then
+            Dim otDate As Date = Convert.ToDateTime(args(1), Globalization.CultureInfo.InvariantCulture)
+            Dim myConnection As New SqlClient.SqlConnection(CType(Application("SQLConnectionString"), String))
+            Dim insertCMD As New SqlClient.SqlCommand("Sch_InsertOTEvent", myConnection)
+            insertCMD.CommandType = CommandType.StoredProcedure
+            insertCMD.Parameters.Add("@fk_groupid", SqlDbType.Int).Value = Me.ViewState("groupid")
+            insertCMD.Parameters.Add("@OTEvent", SqlDbType.VarChar, 100).Value = args(2)
+            insertCMD.Parameters.Add("@StartTime", SqlDbType.DateTime).Value = otDate
+            insertCMD.Parameters.Add("@fk_ScheduledBy", SqlDbType.Int).Value = Session("userguid")
+            Try
+                myConnection.Open()
+                insertCMD.ExecuteNonQuery()
+            Finally
+                myConnection.Close()
+            End Try
+            RadCalendarOT.FocusedDate = otDate
+        End If
+        BindOTCalendar()
+    End Sub
+
+    ''' <summary>The department day type chosen is set on every day of the date range.</summary>
+    Private Sub btnDateTypeDep_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDateTypeDep.Click
+        Dim myConnection As New SqlClient.SqlConnection(CType(Application("SQLConnectionString"), String))
+        Dim cmd As New SqlClient.SqlCommand("Sch_InsertDepartmentDayType", myConnection)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add("@groupid", SqlDbType.Int).Value = Me.ViewState("groupid")
+        cmd.Parameters.Add("@StartDate", SqlDbType.DateTime).Value = qdrDateRange.StartDate
+        cmd.Parameters.Add("@EndDate", SqlDbType.DateTime).Value = qdrDateRange.EndDate
+        cmd.Parameters.Add("@DayType", SqlDbType.VarChar, 50).Value = ddlDateTypeDepartment.SelectedText
+        Try
+            myConnection.Open()
+            cmd.ExecuteNonQuery()
+        Finally
+            myConnection.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Removes the chosen officer's scheduled days in the group: all, or those from today on.</summary>
+    Private Sub btnClearOfficers_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClearOfficers.Click
+        Dim myConnection As New SqlClient.SqlConnection(CType(Application("SQLConnectionString"), String))
+        Dim cmd As New SqlClient.SqlCommand("Sch_DeleteOfficerShifts", myConnection)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add("@officerId", SqlDbType.Int).Value = ddlClearOfficers.SelectedValue
+        cmd.Parameters.Add("@groupid", SqlDbType.Int).Value = Me.ViewState("groupid")
+        cmd.Parameters.Add("@OnlyFuture", SqlDbType.Bit).Value = (rdbtnlstDeleteShifts.SelectedValue = "1")
+        Try
+            myConnection.Open()
+            cmd.ExecuteNonQuery()
+        Finally
+            myConnection.Close()
+        End Try
+    End Sub
+
+#End Region
+
 End Class

@@ -120,6 +120,26 @@ Public Class ShiftTests
         Assert.Contains("Relieve at gate " & shift, b.Post(page, b.Get(page), Values("__EVENTTARGET", "RadAjaxPanel1", "__EVENTARGUMENT", "week$$3/12/2025")))
     End Sub
 
+    ''' <summary>
+    ''' MonthlyView's overtime calendar: the menu's AjaxRequest adds an overtime event (Sch_OTEvent) that the month
+    ''' shows with its OTDetails link; choosing an officer shows that officer's shifts.
+    ''' </summary>
+    <Fact>
+    Public Sub MonthlyViewAddsOvertimeEventsAndShowsTheOfficersShifts()
+        Dim mark As String = "M" & Date.Now.Ticks Mod 100000000
+        Dim shiftId As Object = SiteTests.Sql("INSERT INTO Sch_Shift (shift_name, start_tm, end_tm, fk_groupid) VALUES (@n, '22:00', '06:00', 1); SELECT LAST_INSERT_ID();", "@n", mark & "night")
+        SiteTests.Sql("INSERT INTO Sch_OfficerDailyInfo (fk_officer_id, `date`, fk_groupid, fk_shift_id) VALUES (1, '2025-04-09', 1, @s)", "@s", shiftId)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "MonthlyView.aspx?groupid=1&selectedsubmenutab=2"
+        Dim month As String = b.Post(page, b.Get(page), Values("__EVENTTARGET", "ctl00$ContentMain$RadAjaxPanel1", "__EVENTARGUMENT", "AddOT$4/22/2025$" & mark & " parade"))
+        Dim ot As Object = SiteTests.Sql("SELECT pk_OTEventID FROM Sch_OTEvent WHERE OTEvent = @n AND StartTime = '2025-04-22' AND fk_groupid = 1", "@n", mark & " parade")
+        Assert.NotNull(ot)
+        Assert.Contains("OTDetails.aspx?OTEventID=" & ot.ToString & "&amp;SELECTEDDATE=4%2f22%2f2025&amp;groupid=1"">" & mark & " parade</a>", month)
+        Assert.DoesNotContain(mark & "night", month)
+        Assert.Contains(mark & "night 22:00-06:00", b.Post(page, month, Values("ctl00$ContentMain$ddOfficer$Item", "1")))
+    End Sub
+
     ''' <summary>OTDetails shows an overtime event; Request writes the officer's request and (an approver's) day.</summary>
     <Fact>
     Public Sub OvertimeRequestIsWritten()
