@@ -290,6 +290,43 @@ BEGIN
     DELETE FROM EntityOtherID WHERE EntityOtherID.pk_EntityOtherID = pk_EntityOtherID;
 END$$
 
+-- A person master name (an earlier record of the person): the person, the phone numbers, the
+-- other numbers.
+CREATE PROCEDURE Dispatch_V3_Master_Get_Person(IN pk_MasterName INT)
+BEGIN
+    SELECT e.pk_Entity AS pk_MasterName, e.FirstName, e.MiddleName, e.LastName, e.DateOfBirth, e.DriversLicenseNumber,
+           e.DriversLicenseState, CAST(NULLIF(e.Height, '') AS INT) AS Height, CAST(NULLIF(e.Weight, '') AS INT) AS Weight,
+           e.fk_Gender, e.fk_Race, e.fk_HairColor, e.fk_EyeColor AS fk_Eyecolor, e.StreetNumber, e.fk_Direction,
+           e.Street AS StreetName, e.fk_StreetType, e.Apartment, e.City, e.State, e.Zip
+        FROM Entity e WHERE e.pk_Entity = pk_MasterName;
+    CALL Dispatch_V3_Entity_Phone_List(pk_MasterName);
+    CALL Dispatch_V3_Entity_OtherID_List(pk_MasterName);
+END$$
+
+-- The cautions recorded for a person (db/003-entities.sql's EntityUseCaution).
+CREATE PROCEDURE Dispatch_V2_EntityCautionList(IN fk_entity INT, IN fk_User INT, IN ismaster BOOLEAN)
+BEGIN
+    SELECT c.pk_EntityUseCaution, IFNULL(t.CautionType, '') AS CautionType, c.Note
+        FROM EntityUseCaution c LEFT JOIN CautionType t ON t.pk_CautionType = c.fk_CautionType
+        WHERE c.fk_Entity = fk_entity ORDER BY c.pk_EntityUseCaution;
+END$$
+
+-- A contact's history: the calls on which the same person (first and last name) or business was
+-- recorded, newest first (frmContactDetails).
+CREATE PROCEDURE Dispatch_V2_EntityCallHistory(IN pk_Entity INT)
+BEGIN
+    SELECT c.fk_Report AS pk_Report, c.CallDateTime AS ReportDate, t.SecurityCallType AS ReportType, c.Location,
+           CASE o.fk_EntityType WHEN 101 THEN 'BUSINESS' WHEN 102 THEN 'AGENCY REPRESENTATIVE' ELSE 'PERSON' END AS ContactType,
+           c.pk_DispatchCall, c.fk_Group AS pk_Group, c.IsCompleted
+        FROM Entity e
+        JOIN Entity o ON o.fk_EntityType = e.fk_EntityType AND (o.BusinessName = e.BusinessName
+            OR (o.FirstName = e.FirstName AND o.LastName = e.LastName))
+        JOIN DispatchCall c ON c.fk_Report = o.fk_Report AND c.IsDeleted = 0
+        LEFT JOIN SecurityCallType t ON t.pk_SecurityCallType = COALESCE(c.fk_FinalCallType, c.fk_InitialCallType)
+        WHERE e.pk_Entity = pk_Entity
+        ORDER BY c.CallDateTime DESC;
+END$$
+
 -- The businesses recorded before (the master names of businesses): the business's first record
 -- stands for it (pk_MasterName), found by the beginning of its name (the contact window's quick search).
 CREATE PROCEDURE Dispatch_V3_Master_List_Business(IN Business VARCHAR(100))

@@ -257,11 +257,11 @@ Public Class CallWindowTests
             contacts.dgvContacts.Rows(0).Selected = True
             Dim shownName As String = ""
             When_Shown(Of frmContactDetails)(Sub(f)
-                                                 shownName = f.tbFirstName.Text & " " & f.tbLastName.Text
+                                                 shownName = f.tbFirstName.Text & " " & f.tbLastName.Text & " " & Rows_Of(f.dgvReports)(0)("Location").ToString
                                                  f.btnOK.PerformClick()
                                              End Sub)
             contacts.btnDetails.PerformClick()
-            Assert.Equal("Pat Witness", shownName)
+            Assert.Equal("Pat Witness " & location, shownName)
             Dim person As Integer = CInt(Rows_Of(contacts.dgvContacts)(0)("pk_Entity"))
             Assert.Equal("555-0100", Sql("SELECT PhoneNumber FROM EntityPhone WHERE fk_Entity = " & person).Rows(0)(0))
             Assert.Equal("S1234567", Sql("SELECT Number FROM EntityOtherID WHERE fk_Entity = " & person).Rows(0)(0))
