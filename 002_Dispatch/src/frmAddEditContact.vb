@@ -785,6 +785,7 @@ Partial Public Class frmAddEditContact
                 tbCity.Text = Entity.City
                 tbState.Text = Entity.State
                 tbZip.Text = Entity.Zip
+                Show_Numbers()
             Case "BUSINESS"
                 Business.Load_Entity(_Entity_ID)
                 tbBusinessName.Text = Business.Business
@@ -907,6 +908,104 @@ Partial Public Class frmAddEditContact
         labelContactDLState.BackColor = UserSettings.Call_Background_Color
         labelContactDLState.ForeColor = UserSettings.Call_Font_Color
         Update_Label("labelContactDLState", labelContactDLState.Text)
+    End Sub
+#End Region
+#Region "Phone and Other Numbers"
+    ''' <summary>
+    ''' A new contact keeps its numbers in Entity's tables until OK saves them with it; an edited
+    ''' contact's numbers are saved and removed at once.
+    ''' </summary>
+    Private Sub Show_Numbers()
+        If Entity.Entity_Phone_Information Is Nothing Then
+            Entity.Entity_Phone_Information = New DataTable
+            Entity.Entity_Phone_Information.Columns.Add("pk_EntityPhone", GetType(Integer))
+            Entity.Entity_Phone_Information.Columns.Add("fk_PhoneType", GetType(Integer))
+            Entity.Entity_Phone_Information.Columns.Add("PhoneNumber", GetType(String))
+            Entity.Entity_Phone_Information.Columns.Add("Extension", GetType(String))
+        End If
+        If Entity.Entity_Other_Information Is Nothing Then
+            Entity.Entity_Other_Information = New DataTable
+            Entity.Entity_Other_Information.Columns.Add("pk_EntityOtherID", GetType(Integer))
+            Entity.Entity_Other_Information.Columns.Add("fk_IDNumberType", GetType(Integer))
+            Entity.Entity_Other_Information.Columns.Add("Number", GetType(String))
+        End If
+        dgvPhoneNumbers.DataSource = Entity.Entity_Phone_Information
+        dgvOther.DataSource = Entity.Entity_Other_Information
+    End Sub
+
+    Private Sub btnPhoneAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPhoneAdd.Click
+        If tbPhone.Text.Trim = "" Then Exit Sub
+        Show_Numbers()
+        If _Editing_Current_Contact Then
+            Entity.Save_Entity_Phone_Data(ctlPhoneType.Selected_Value, tbPhone.Text, tbPhoneExt.Text, _Master_ID)
+            Entity.Entity_Phone_Information = Entity.Load_Entity_Phone_Information()
+        Else
+            Entity.Entity_Phone_Information.Rows.Add(DBNull.Value, ctlPhoneType.Selected_Value, tbPhone.Text, tbPhoneExt.Text)
+        End If
+        tbPhone.Clear()
+        tbPhoneExt.Clear()
+        Show_Numbers()
+    End Sub
+
+    Private Sub btnRemovePhone_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRemovePhone.Click
+        If dgvPhoneNumbers.CurrentRow Is Nothing Then Exit Sub
+        Dim row As DataRow = CType(dgvPhoneNumbers.CurrentRow.DataBoundItem, DataRowView).Row
+        If _Editing_Current_Contact Then
+            Entity.Delete_Entity_Phone_Data(CInt(row("pk_EntityPhone")), _Master_ID, row("PhoneNumber").ToString)
+            Entity.Entity_Phone_Information = Entity.Load_Entity_Phone_Information()
+        Else
+            row.Table.Rows.Remove(row)
+        End If
+        Show_Numbers()
+    End Sub
+
+    Private Sub btnOtherAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOtherAdd.Click
+        If tbOtherNumber.Text.Trim = "" Then Exit Sub
+        Show_Numbers()
+        If _Editing_Current_Contact Then
+            Entity.Save_Entity_Other_Data(ctlOtherType.Selected_Value, tbOtherNumber.Text)
+            Entity.Entity_Other_Information = Entity.Load_Entity_OtherID()
+        Else
+            Entity.Entity_Other_Information.Rows.Add(DBNull.Value, ctlOtherType.Selected_Value, tbOtherNumber.Text)
+        End If
+        tbOtherNumber.Clear()
+        Show_Numbers()
+    End Sub
+
+    Private Sub btnOtherRemove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOtherRemove.Click
+        If dgvOther.CurrentRow Is Nothing Then Exit Sub
+        Dim row As DataRow = CType(dgvOther.CurrentRow.DataBoundItem, DataRowView).Row
+        If _Editing_Current_Contact Then
+            Entity.Delete_Entity_Other_Data(CInt(row("pk_EntityOtherID")))
+            Entity.Entity_Other_Information = Entity.Load_Entity_OtherID()
+        Else
+            row.Table.Rows.Remove(row)
+        End If
+        Show_Numbers()
+    End Sub
+#End Region
+#Region "Business Quick Search"
+    ''' <summary>
+    ''' A business name that was recorded before offers its earlier records (frmBusinessQuickSearch);
+    ''' the chosen one fills the address.
+    ''' </summary>
+    Private Sub tbBusinessName_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbBusinessName.LostFocus
+        If _First_Load OrElse _Editing_Current_Contact OrElse tbBusinessName.Text.Trim = "" Then Exit Sub
+        Dim Parameters As New ArrayList
+        Parameters.Add(New Object() {"@Business", SqlDbType.VarChar, 100, tbBusinessName.Text.Trim})
+        Dim found As DataTable = Data_Fetcher.Get_Data("Dispatch_V3_Master_List_Business", Parameters)
+        If found.Rows.Count = 0 Then Exit Sub
+        Dim search As New frmBusinessQuickSearch With {.MasterData = found}
+        If search.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Business.Load_Entity_From_Master(search.Selected_Business)
+        _Master_ID = search.Selected_Business
+        tbBusinessName.Text = Business.Business
+        tbBusinessStreetNumber.Text = Business.Street_Number
+        tbBusinessStreet.Text = Business.Street
+        tbBusinessApartment.Text = Business.AptSuite
+        tbBusinessCity.Text = Business.City
+        tbBusinessState.Text = Business.State
+        tbBusinessZip.Text = Business.Zip
     End Sub
 #End Region
 End Class
