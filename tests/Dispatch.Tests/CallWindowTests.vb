@@ -231,6 +231,10 @@ Public Class CallWindowTests
             When_Shown(Of frmAddEditContact)(Sub(f)
                                                  f.tbFirstName.Text = "Pat"
                                                  f.tbLastName.Text = "Witness"
+                                                 f.tbPhone.Text = "555-0100"
+                                                 f.btnPhoneAdd.PerformClick()
+                                                 f.tbOtherNumber.Text = "S1234567"
+                                                 f.btnOtherAdd.PerformClick()
                                                  f.btnOK.PerformClick()
                                              End Sub)
             contacts.btnAdd.PerformClick()
@@ -253,11 +257,14 @@ Public Class CallWindowTests
             contacts.dgvContacts.Rows(0).Selected = True
             Dim shownName As String = ""
             When_Shown(Of frmContactDetails)(Sub(f)
-                                                 shownName = f.tbFirstName.Text & " " & f.tbLastName.Text
+                                                 shownName = f.tbFirstName.Text & " " & f.tbLastName.Text & " " & Rows_Of(f.dgvReports)(0)("Location").ToString
                                                  f.btnOK.PerformClick()
                                              End Sub)
             contacts.btnDetails.PerformClick()
-            Assert.Equal("Pat Witness", shownName)
+            Assert.Equal("Pat Witness " & location, shownName)
+            Dim person As Integer = CInt(Rows_Of(contacts.dgvContacts)(0)("pk_Entity"))
+            Assert.Equal("555-0100", Sql("SELECT PhoneNumber FROM EntityPhone WHERE fk_Entity = " & person).Rows(0)(0))
+            Assert.Equal("S1234567", Sql("SELECT Number FROM EntityOtherID WHERE fk_Entity = " & person).Rows(0)(0))
 
             ' A vehicle, an outside agency and a note.
             Dim vehicles As ctlVehicles = Part_Of(Of ctlVehicles)(main.childCall.Tab_Page_Vehicles)
@@ -394,6 +401,60 @@ Public Class CallWindowTests
             Assert.Equal("Mobile Hall " & officer, sent.Rows(0)("Location"))
         Finally
             Sql("UPDATE DispatcherGroup SET SilentDispatch = 0 WHERE pk_DispatcherGroup = 200")
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_Business_Recorded_Before_Fills_The_Address_From_The_Quick_Search()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim name As String = "Bakery " & Guid.NewGuid.ToString("N").Substring(0, 8)
+            New_Call(main, "Bakery Hall")
+            Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.TabControl_Entity.SelectedTab = f.TabPage_Business
+                                                 f.tbBusinessName.Text = name
+                                                 f.tbBusinessCity.Text = "Springfield"
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            ' On another call, the name's first letters offer the bakery; OK takes its address.
+            New_Call(main, "Second Hall")
+            contacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.TabControl_Entity.SelectedTab = f.TabPage_Business
+                                                 f.tbBusinessName.Text = name.Substring(0, 10)
+                                                 When_Shown(Of frmBusinessQuickSearch)(Sub(q) q.btnOK.PerformClick())
+                                                 Raise(f.tbBusinessName, "OnLostFocus", EventArgs.Empty)
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            Dim row As DataRow = Rows_Of(contacts.dgvContacts)(0)
+            Assert.Equal(name, row("Name"))
+            Assert.Equal("Springfield", row("City"))
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub The_Notes_Are_Checked_As_Typed_And_Take_A_Timestamp()
+        Dim main As frmMain = Start_Main()
+        Try
+            main.ToolStripButton_New.PerformClick()
+            Dim notes As Keyoti.RapidSpell.AYTRichTextBox = main.childCall.rtbNotes
+            notes.Text = "Gate left qzxwv"
+            Pump()
+            notes.Select(10, 5)
+            Assert.True(notes.SelectionFont.Underline)
+            notes.Select(0, 4)
+            Assert.False(notes.SelectionFont.Underline)
+            notes.Select(notes.TextLength, 0)
+            main.childCall.btnNotes_Timestamp.PerformClick()
+            Assert.StartsWith("Gate left qzxwv", notes.Text)
+            Assert.EndsWith(" dispatcher: ", notes.Text)
+        Finally
             Close_Main(main)
         End Try
     End Sub
