@@ -101,19 +101,27 @@ Public Class EntityTests
     End Sub
 
     <Fact>
-    Public Sub VehicleSearchFindsAVehicleByItsPlate()
+    Public Sub VehicleSearchesFindAVehicleByItsPlate()
+        ' A towed vehicle report (type 108) with its vehicle.
         Dim plate As String = "T" & Date.Now.Ticks Mod 100000
-        Using conn As New SqlClient.SqlConnection("Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026")
-            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Vehicle (fk_Report, Plate, PlateState, fk_PlateType, fk_VehicleMake, Model, RecordDate) " &
-                                                "VALUES (NEWID(), @plate, 'NY', 1, 2, 'Corolla', GETDATE())", conn)
-            cmd.Parameters.AddWithValue("@plate", plate)
+        Dim reportId As Guid = Guid.NewGuid()
+        Using conn As New SqlClient.SqlConnection(ConnectionString)
+            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@id, 1, 108, 1, 'TV-9')", conn)
+            cmd.Parameters.AddWithValue("@id", reportId)
             conn.Open()
+            cmd.ExecuteNonQuery()
+            cmd.CommandText = "INSERT INTO Vehicle (fk_Report, Plate, PlateState, fk_PlateType, fk_VehicleMake, VehicleYear, Model, RecordDate) " &
+                              "VALUES (@id, @plate, 'NY', 1, 2, '2015', 'Corolla', GETDATE())"
+            cmd.Parameters.AddWithValue("@plate", plate)
             cmd.ExecuteNonQuery()
         End Using
         Dim b As New Browser
         b.Logon()
         Dim page As String = b.Get("VehicleSearch.aspx?platenumber=" & plate.Substring(0, 4))
         Assert.Matches("<td>" & plate & "</td><td>Passenger</td><td>Toyota</td><td>Corolla</td><td>NY</td>", page)
+
+        page = b.Post("Reporting/VehicleSearchMain2.aspx", b.Get("Reporting/VehicleSearchMain2.aspx"), "ctl00$ContentMain$tbPlate$Textbox1", plate, "ctl00$ContentMain$btnSearch", "Search")
+        Assert.Contains("href=""TowedVehicleReportMain.aspx?reportid=" & reportId.ToString() & """>" & plate & " NY</a> 2015 Corolla", page)
     End Sub
 
     Private Const ConnectionString As String = "Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026"

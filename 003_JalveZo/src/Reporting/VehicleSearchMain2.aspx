@@ -17,8 +17,8 @@
   <div><asp:Panel ID="SearchResultsPanel" runat="server" /></div>
   <div><asp:Label ID="lblsearchresults" runat="server" /></div>
   <asp:Repeater ID="ResultsRepeater" runat="server">
-    <ItemTemplate><div><asp:HyperLink ID="A55" runat="server" NavigateUrl='<%# Eval("reporttype") & "Main.aspx?reportid=" & Eval("fk_Report") %>' Text='<%# Eval("Plate") & " " & Eval("PlateState") %>' /> <%# Eval("VehicleYear") %> <%# Eval("Model") %> <%# Eval("VIN") %> <%# Eval("ReferenceNumber") %></div></ItemTemplate>
-    <AlternatingItemTemplate><div><asp:HyperLink ID="A56" runat="server" NavigateUrl='<%# Eval("reporttype") & "Main.aspx?reportid=" & Eval("fk_Report") %>' Text='<%# Eval("Plate") & " " & Eval("PlateState") %>' /> <%# Eval("VehicleYear") %> <%# Eval("Model") %> <%# Eval("VIN") %> <%# Eval("ReferenceNumber") %></div></AlternatingItemTemplate>
+    <ItemTemplate><div><asp:HyperLink ID="A55" runat="server" NavigateUrl='<%# Eval("reporttype") & "Main.aspx?reportid=" & Eval("fk_Report").ToString() %>' Text='<%# Eval("Plate") & " " & Eval("PlateState") %>' /> <%# Eval("VehicleYear") %> <%# Eval("Model") %> <%# Eval("VIN") %> <%# Eval("ReferenceNumber") %></div></ItemTemplate>
+    <AlternatingItemTemplate><div><asp:HyperLink ID="A56" runat="server" NavigateUrl='<%# Eval("reporttype") & "Main.aspx?reportid=" & Eval("fk_Report").ToString() %>' Text='<%# Eval("Plate") & " " & Eval("PlateState") %>' /> <%# Eval("VehicleYear") %> <%# Eval("Model") %> <%# Eval("VIN") %> <%# Eval("ReferenceNumber") %></div></AlternatingItemTemplate>
   </asp:Repeater>
 </asp:Content>
 
