@@ -173,8 +173,8 @@
   <div><asp:Label ID="lbl_EntityName" runat="server" Text="Entity Name" /></div>
   <div><asp:Label ID="lbl_Recorder" runat="server" Text="Recorder" /></div>
   <div><asp:Label ID="lblRecordDate" runat="server" Text="Record Date" /></div>
-  <asp:DataList ID="dlTabs" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+  <asp:DataList ID="dlTabs" runat="server" RepeatDirection="Horizontal">
+    <ItemTemplate><asp:HyperLink ID="lnkTab" runat="server" /></ItemTemplate>
   </asp:DataList>
   <div><asp:Label ID="validator" runat="server" Text="Validator" /></div>
   <div><asp:Panel ID="NameAddressPanel" runat="server" /></div>

@@ -1,4 +1,6 @@
 Imports System.Data.SqlClient
+Imports System.Xml
+Imports System.Web.UI.WebControls
 
 Partial Public Class EntitySingleOffline
   Inherits System.Web.UI.Page
@@ -21,5 +23,138 @@ Partial Public Class EntitySingleOffline
   ''' new instance.
   ''' </summary>
   Public Sub New()
+  End Sub
+
+  ''' <summary>
+  ''' The query names the report (reportid), the contact (Id, 0 for a new one) and its kind (Type:
+  ''' 100 person, 101 business, 102 agency representative, 103 trespasser). The contact's XML is
+  ''' started on the first request; later requests carry it in hdnXML.
+  ''' </summary>
+  Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    MPR = CType(Master, MasterPageReportOffline)
+    MPR.PageUrl = "/Reporting/EntitySingle.aspx"
+    PeterBlum.PetersDatePackage.Globals.Page.Licensing = "YOUR-LICENSE-KEY"
+    SqlConnection1.ConnectionString = CType(Application("SQLConnectionString"), String)
+    MPR.GetScreenPermission()
+
+    If Not IsPostBack Then
+      ViewState.Add("reportid", CStr(Request.Params("reportid")))
+      ViewState.Add("entityid", If(String.IsNullOrEmpty(Request.Params("Id")), 0, Integer.Parse(Request.Params("Id"))))
+      ViewState.Add("EntityTypeId", If(String.IsNullOrEmpty(Request.Params("Type")), 100, Integer.Parse(Request.Params("Type"))))
+      MakeInitialXML()
+      dlTabs.DataSource = TabList()
+      dlTabs.DataBind()
+    End If
+  End Sub
+
+  ''' <summary>
+  ''' Shows the sections of the contact's kind and hides the others.
+  ''' </summary>
+  Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
+    Dim sections As ArrayList = TabList()
+    NameAddressPanel.Visible = sections.Contains("NameAddress")
+    DescriptionPanel.Visible = sections.Contains("Description")
+    InjuryPanel.Visible = sections.Contains("Injury")
+    ForcePanel.Visible = sections.Contains("Force")
+    pnlTrespassInfo.Visible = sections.Contains("Trespass")
+    BusinessNamePanel.Visible = sections.Contains("BusinessName")
+    AgencyRepPanel.Visible = sections.Contains("AgencyRepresentative")
+    Select Case CInt(ViewState("EntityTypeId"))
+      Case 101 : MPR.ReportMenu.FirstFocusControl = tbBusinessName
+      Case 102 : MPR.ReportMenu.FirstFocusControl = tbAFirstName
+      Case Else : MPR.ReportMenu.FirstFocusControl = tbFirstName
+    End Select
+  End Sub
+
+  Private Sub Page_PreRenderComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRenderComplete
+    MPR.ReportToolBar.ButtonVisibility(ReportToolBarOffline.ToolBarButton.New, False)
+    MPR.ReportToolBar.ButtonVisibility(ReportToolBarOffline.ToolBarButton.Finish, False)
+  End Sub
+
+  ''' <summary>
+  ''' Each tab links to its section on the page.
+  ''' </summary>
+  Private Sub dlTabs_ItemDataBound(ByVal sender As Object, ByVal e As DataListItemEventArgs) Handles dlTabs.ItemDataBound
+    Dim link As HyperLink = CType(e.Item.FindControl("lnkTab"), HyperLink)
+    If Not link Is Nothing Then
+      link.Text = CStr(e.Item.DataItem)
+      link.NavigateUrl = "#" & CStr(e.Item.DataItem)
+    End If
+  End Sub
+
+  ''' <summary>
+  ''' A contact with a single section (a business or an agency representative) shows no tabs.
+  ''' </summary>
+  Private Sub dlTabs_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles dlTabs.PreRender
+    dlTabs.Visible = dlTabs.Items.Count > 1
+  End Sub
+
+  Private Sub MPR_SideButtonSaveClick() Handles MPR.SideButtonSaveClick, MPR.ReportSave
+    SaveXML()
+  End Sub
+
+  ''' <summary>
+  ''' The sections of the contact's kind, in the order of its tabs.
+  ''' </summary>
+  Private Function TabList() As ArrayList
+    Dim sections As New ArrayList
+    Select Case CInt(ViewState("EntityTypeId"))
+      Case 101
+        sections.Add("BusinessName")
+      Case 102
+        sections.Add("AgencyRepresentative")
+      Case Else
+        sections.AddRange(New String() {"NameAddress", "Description", "Injury", "Force"})
+        If CInt(ViewState("EntityTypeId")) = 103 Then sections.Add("Trespass")
+    End Select
+    Return sections
+  End Function
+
+  ''' <summary>
+  ''' The contact's XML as ReportSync reads it, with every field empty.
+  ''' </summary>
+  Private Sub MakeInitialXML()
+    hdnXML.Value = "<Contact entityId= """" IsNewContact= """" IsDeleted =""False""><Entity Id = """" Type="""" IsNewEntity= """" ><Person><ContactType Id=""-1"" ></ContactType><ContactInformation><Name><FirstName></FirstName><MiddleName></MiddleName><LastName></LastName></Name><DateOfBirth></DateOfBirth><Age></Age><Addresses></Addresses><Phones></Phones></ContactInformation><Description> <DriverLicense> <Number></Number> <State></State> <SocialSecurityId></SocialSecurityId> </DriverLicense> <Gender Id=""-1"" ></Gender><Race Id=""-1"" ></Race><Height></Height><Weight></Weight><HairColor Id=""-1"" ></HairColor><EyeColor Id=""-1"" ></EyeColor></Description></Person><Business  > <Name></Name> <Type></Type><Addresses> </Addresses><Phones></Phones></Business><AgencyRepresentatives  >  <Name>   <First></First>  <Middle></Middle>  <Last></Last></Name><Title></Title><BadgeNumber></BadgeNumber><Agency Id=""-1""></Agency></AgencyRepresentatives></Entity><AdditionalInfo ><DistinguishingFeatures></DistinguishingFeatures><KnownAssociates></KnownAssociates><Cautions></Cautions><NickNames></NickNames><OtherIdNumbers></OtherIdNumbers></AdditionalInfo><Arrested HasArrestedInfo="""" HasForcedInfo="""" > <ArrestInfo>  <WasSubjectArrested Id=""-1""></WasSubjectArrested> <DateOfArrest>  <Date></Date>  <Time></Time></DateOfArrest><SubjectResist Id=""-1""></SubjectResist> <HandcuffsUsed Id=""-1""></HandcuffsUsed><ReasonForArrest></ReasonForArrest></ArrestInfo> <OffenderForceUsed>  <ForceUsedByOffender Id=""-1""></ForceUsedByOffender></OffenderForceUsed><OfficerForceUsed></OfficerForceUsed><ForceComment></ForceComment></Arrested><InjuryInfo HasInjuryInfo=""""> <InjuryType Id=""-1""></InjuryType><InjuryStatus Id=""-1""></InjuryStatus><Description></Description><WearingGlasses Id=""-1""></WearingGlasses><WearingContacts Id=""-1""></WearingContacts><CarryingPackages Id=""-1""></CarryingPackages><NoOfPackages></NoOfPackages> <ShoeType></ShoeType><HeelType></HeelType><HeelHeight></HeelHeight><NameOfSpouseOrCompanion></NameOfSpouseOrCompanion><PhysicalDevice Id=""-1""></PhysicalDevice> <WasFamilyFriendNotified Id=""-1""></WasFamilyFriendNotified> <WasTreatmentOffered Id=""-1""></WasTreatmentOffered><Refused Id=""-1""></Refused><PhysicianReferred Id=""-1""></PhysicianReferred><ReferredReason></ReferredReason><TakenToHospital Id=""-1""></TakenToHospital><WhatHospital Id=""-1""></WhatHospital><TransportingAgency Id=""-1""></TransportingAgency><UnitNo></UnitNo><TimeOfTransport></TimeOfTransport><CheckThoseThatApply>  <SlurredSpeech></SlurredSpeech> <OdorOfAlcohol></OdorOfAlcohol><StaggeredGait></StaggeredGait><BloodShotEyes></BloodShotEyes></CheckThoseThatApply></InjuryInfo><TressPasserInfo HasTressPasserInfo=""""> <ExpireDate></ExpireDate><Quickdate></Quickdate><BarredFrom></BarredFrom><PoliceReferencedNo></PoliceReferencedNo><PrimaryPoliceOfficer></PrimaryPoliceOfficer><ReasonForBarring Id=""-1"" ></ReasonForBarring><AdditionalComments></AdditionalComments></TressPasserInfo><RestrainingInfo HasRestrainingInfo=""""> <RestrainingOrderIssued Id=""-1""></RestrainingOrderIssued><IssuingCourt></IssuingCourt><RestrainingOrderNo></RestrainingOrderNo><DateRestrainingExpire></DateRestrainingExpire><ConditionsOfRestainingOrder></ConditionsOfRestainingOrder><Victim Id=""-1"" ></Victim></RestrainingInfo></Contact>"
+  End Sub
+
+  ''' <summary>
+  ''' Writes what was entered into the contact's XML: drop-downs as text with the value in Id, the
+  ''' contact's id once it has one, and its kind.
+  ''' </summary>
+  Private Sub SaveXML()
+    Dim doc As New XmlDocument
+    doc.XmlResolver = Nothing
+    doc.LoadXml(hdnXML.Value)
+    Dim root As XmlElement = doc.DocumentElement
+    Dim entity As XmlElement = CType(root.SelectSingleNode("/Contact/Entity"), XmlElement)
+    If ViewState("entityid") <> 0 Then
+      root.SetAttribute("entityId", ViewState("entityid").ToString())
+      entity.SetAttribute("Id", ViewState("entityid").ToString())
+    End If
+    entity.SetAttribute("Type", ViewState("EntityTypeId").ToString())
+
+    SetItem(root, "/Contact/Entity/Person/ContactType", ddlContactType)
+    root.SelectSingleNode("/Contact/Entity/Person/ContactInformation/Name/FirstName").InnerText = tbFirstName.Text
+    root.SelectSingleNode("/Contact/Entity/Person/ContactInformation/Name/MiddleName").InnerText = tbMiddleName.Text
+    root.SelectSingleNode("/Contact/Entity/Person/ContactInformation/Name/LastName").InnerText = tbLastName.Text
+    root.SelectSingleNode("/Contact/Entity/Person/ContactInformation/DateOfBirth").InnerText = dateDOB.Text
+    SetItem(root, "/Contact/Entity/Person/Description/Gender", ddlGender)
+    SetItem(root, "/Contact/Entity/Person/Description/Race", ddlRace)
+    root.SelectSingleNode("/Contact/Entity/Person/Description/Height").InnerText = tbHeight.Text
+    root.SelectSingleNode("/Contact/Entity/Person/Description/Weight").InnerText = tbWeight.Text
+    SetItem(root, "/Contact/Entity/Person/Description/HairColor", ddlHaircolor)
+    SetItem(root, "/Contact/Entity/Person/Description/EyeColor", ddlEyeColor)
+
+    root.SelectSingleNode("/Contact/Entity/Business/Name").InnerText = tbBusinessName.Text
+    root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Name/First").InnerText = tbAFirstName.Text
+    root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Name/Middle").InnerText = tbAMiddleName.Text
+    root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Name/Last").InnerText = tbALastName.Text
+    hdnXML.Value = root.OuterXml
+  End Sub
+
+  Private Sub SetItem(ByVal root As XmlElement, ByVal path As String, ByVal list As JalteNor.ZENMERELDropDown)
+    Dim item As XmlElement = CType(root.SelectSingleNode(path), XmlElement)
+    item.InnerText = list.SelectedText
+    item.SetAttribute("Id", CStr(list.SelectedValue))
   End Sub
 End Class

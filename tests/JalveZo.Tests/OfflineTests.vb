@@ -164,6 +164,31 @@ Public Class OfflineTests
         Assert.Equal("T-77", Scalar("SELECT Tag FROM Animal WHERE Name = @p0", name))
     End Sub
 
+    ''' <summary>
+    ''' The side Save of the contact screen writes the person into the page's XML; that XML, in an
+    ''' activity report file, is brought into the database by ReportSync as the report's contact.
+    ''' </summary>
+    <Fact>
+    Public Sub PersonSideSaveWritesTheXmlThatReportSyncStores()
+        Dim b As Browser = Browser.LoggedOn()
+        b.NewActivityReport()
+        Dim report As Xml.XmlDocument = b.PageXml()
+        b.Open("EntitySingleOffline.aspx?Id=0&Type=100&reportid=" & b.NewActivityReport())
+        Assert.Contains("href=""#Injury""", b.Page)
+        Dim lastName As String = "Hopper" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "tbFirstName$Textbox1", "Grace", C & "tbLastName$Textbox1", lastName))
+        Dim contact As Xml.XmlDocument = b.PageXml()
+        Assert.Equal(lastName, contact.SelectSingleNode("//Person/ContactInformation/Name/LastName").InnerText)
+
+        ' What the offline client adds when it files the report: the record date and the new-contact flags.
+        report.DocumentElement.SetAttribute("RecordDate", "12/14/2026 10:00:00")
+        contact.DocumentElement.SetAttribute("IsNewContact", "True")
+        CType(contact.SelectSingleNode("/Contact/Entity"), Xml.XmlElement).SetAttribute("IsNewEntity", "True")
+        AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & report.OuterXml & "<Contacts>" & contact.OuterXml &
+                             "</Contacts><Animals/><Vehicles/><Properties/><ExternalAgencyInformations/></Report>"))
+        Assert.Equal("Grace", Scalar("SELECT FirstName FROM Entity WHERE LastName = @p0 AND fk_Report IS NOT NULL", lastName))
+    End Sub
+
     ''' <summary>The module toolbar's Save inserts the single shift.</summary>
     <Fact>
     Public Sub SingleShiftToolbarSaveInsertsTheShift()
