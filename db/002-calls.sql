@@ -303,6 +303,14 @@ BEGIN
     CALL Dispatch_V3_Entity_OtherID_List(pk_MasterName);
 END$$
 
+-- The persons recorded before with this first and last name, newest first (the contact window's Search).
+CREATE PROCEDURE Dispatch_V3_Master_List_Person(IN FirstName VARCHAR(50), IN LastName VARCHAR(50))
+BEGIN
+    SELECT e.pk_Entity AS pk_MasterName, e.FirstName, e.LastName, e.DateOfBirth
+        FROM Entity e WHERE e.fk_EntityType = 100 AND e.FirstName = FirstName AND e.LastName = LastName
+        ORDER BY e.pk_Entity DESC;
+END$$
+
 -- The cautions recorded for a person (db/003-entities.sql's EntityUseCaution).
 CREATE PROCEDURE Dispatch_V2_EntityCautionList(IN fk_entity INT, IN fk_User INT, IN ismaster BOOLEAN)
 BEGIN

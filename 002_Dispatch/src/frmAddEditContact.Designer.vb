@@ -306,6 +306,19 @@ Partial Class frmAddEditContact
         Layout_Helper.Place(Me.pnlLayout, Me.tbRepLastName, "tbRepLastName", New System.Drawing.Size(160, 21))
         Me.dgvBusinessPhoneNumbers.AllowUserToAddRows = False
         Layout_Helper.Place(Me.pnlLayout, Me.dgvBusinessPhoneNumbers, "dgvBusinessPhoneNumbers", New System.Drawing.Size(640, 220))
+        Me.dgvBusinessPhoneNumbers.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn16, Me.DataGridViewTextBoxColumn17, Me.DataGridViewTextBoxColumn18, Me.BusinessPhoneID})
+        Me.DataGridViewTextBoxColumn16.Name = "DataGridViewTextBoxColumn16"
+        Me.DataGridViewTextBoxColumn16.DataPropertyName = "PhoneNumber"
+        Me.DataGridViewTextBoxColumn16.HeaderText = "Phone Number"
+        Me.DataGridViewTextBoxColumn17.Name = "DataGridViewTextBoxColumn17"
+        Me.DataGridViewTextBoxColumn17.DataPropertyName = "Extension"
+        Me.DataGridViewTextBoxColumn17.HeaderText = "Extension"
+        Me.DataGridViewTextBoxColumn18.Name = "DataGridViewTextBoxColumn18"
+        Me.DataGridViewTextBoxColumn18.DataPropertyName = "fk_PhoneType"
+        Me.DataGridViewTextBoxColumn18.Visible = False
+        Me.BusinessPhoneID.Name = "BusinessPhoneID"
+        Me.BusinessPhoneID.DataPropertyName = "pk_EntityPhone"
+        Me.BusinessPhoneID.Visible = False
         Layout_Helper.Place(Me.pnlLayout, Me.ctlRepAgency, "ctlRepAgency", New System.Drawing.Size(220, 120))
         Layout_Helper.Place(Me.pnlLayout, Me.Label40, "Label40", "Label40")
         Layout_Helper.Place(Me.pnlLayout, Me.ctlGender, "ctlGender")

@@ -795,6 +795,7 @@ Partial Public Class frmAddEditContact
                 tbBusinessCity.Text = Business.City
                 tbBusinessState.Text = Business.State
                 tbBusinessZip.Text = Business.Zip
+                Show_Business_Phones()
             Case "AGENCY REPRESENTATIVE"
                 Agency.Load_Entity(_Entity_ID)
                 tbRepFirstName.Text = Agency.First_Name
@@ -857,6 +858,11 @@ Partial Public Class frmAddEditContact
                     .Update_Entity(_Entity_ID)
                 Else
                     .Entity_ID = .Save_New_Entity()
+                    If .Business_Phone_Information IsNot Nothing Then
+                        For Each phone As DataRow In .Business_Phone_Information.Rows
+                            .Save_Business_Phone_Data(GlobalSettings.Authentication.ActiveUser.Id, .Entity_ID, CInt(phone("fk_PhoneType")), phone("PhoneNumber").ToString, phone("Extension").ToString, _Master_ID)
+                        Next
+                    End If
                 End If
             End With
         Else
@@ -1006,6 +1012,131 @@ Partial Public Class frmAddEditContact
         tbBusinessCity.Text = Business.City
         tbBusinessState.Text = Business.State
         tbBusinessZip.Text = Business.Zip
+    End Sub
+#End Region
+#Region "Edit Numbers, Business Phones, Search"
+    ''' <summary>
+    ''' Edit writes the number fields into the selected number.
+    ''' </summary>
+    Private Sub btnPhoneEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPhoneEdit.Click
+        If dgvPhoneNumbers.CurrentRow Is Nothing OrElse tbPhone.Text.Trim = "" Then Exit Sub
+        Dim row As DataRow = CType(dgvPhoneNumbers.CurrentRow.DataBoundItem, DataRowView).Row
+        If _Editing_Current_Contact Then
+            Entity.Update_Entity_Phone_Data(ctlPhoneType.Selected_Value, tbPhone.Text, tbPhoneExt.Text, CInt(row("pk_EntityPhone")), _Master_ID)
+            Entity.Entity_Phone_Information = Entity.Load_Entity_Phone_Information()
+        Else
+            row("fk_PhoneType") = ctlPhoneType.Selected_Value
+            row("PhoneNumber") = tbPhone.Text
+            row("Extension") = tbPhoneExt.Text
+        End If
+        Show_Numbers()
+    End Sub
+
+    Private Sub btnOtherEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOtherEdit.Click
+        If dgvOther.CurrentRow Is Nothing OrElse tbOtherNumber.Text.Trim = "" Then Exit Sub
+        Dim row As DataRow = CType(dgvOther.CurrentRow.DataBoundItem, DataRowView).Row
+        If _Editing_Current_Contact Then
+            Entity.Update_Entity_Other_Data(CInt(row("fk_IDNumberType")), tbOtherNumber.Text)
+            Entity.Entity_Other_Information = Entity.Load_Entity_OtherID()
+        Else
+            row("Number") = tbOtherNumber.Text
+        End If
+        Show_Numbers()
+    End Sub
+
+    ''' <summary>
+    ''' A business's phones: kept until OK saves a new business, saved at once for an edited one.
+    ''' </summary>
+    Private Sub Show_Business_Phones()
+        If Business.Business_Phone_Information Is Nothing Then
+            Business.Business_Phone_Information = New DataTable
+            Business.Business_Phone_Information.Columns.Add("pk_EntityPhone", GetType(Integer))
+            Business.Business_Phone_Information.Columns.Add("fk_PhoneType", GetType(Integer))
+            Business.Business_Phone_Information.Columns.Add("PhoneNumber", GetType(String))
+            Business.Business_Phone_Information.Columns.Add("Extension", GetType(String))
+        End If
+        dgvBusinessPhoneNumbers.DataSource = Business.Business_Phone_Information
+    End Sub
+
+    Private Sub btnBPhoneAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBPhoneAdd.Click
+        If tbBPhone.Text.Trim = "" Then Exit Sub
+        Show_Business_Phones()
+        If _Editing_Current_Contact Then
+            Business.Save_Business_Phone_Data(GlobalSettings.Authentication.ActiveUser.Id, _Entity_ID, ctlBPhoneType.Selected_Value, tbBPhone.Text, tbBExt.Text, _Master_ID)
+            Business.Business_Phone_Information = Business.Load_Business_Phone_Information()
+        Else
+            Business.Business_Phone_Information.Rows.Add(DBNull.Value, ctlBPhoneType.Selected_Value, tbBPhone.Text, tbBExt.Text)
+        End If
+        tbBPhone.Clear()
+        tbBExt.Clear()
+        Show_Business_Phones()
+    End Sub
+
+    Private Sub btnBPhoneEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBPhoneEdit.Click
+        If dgvBusinessPhoneNumbers.CurrentRow Is Nothing OrElse tbBPhone.Text.Trim = "" Then Exit Sub
+        Dim row As DataRow = CType(dgvBusinessPhoneNumbers.CurrentRow.DataBoundItem, DataRowView).Row
+        If _Editing_Current_Contact Then
+            Business.Update_Entity_Phone_Data(GlobalSettings.Authentication.ActiveUser.Id, _Entity_ID, ctlBPhoneType.Selected_Value, tbBPhone.Text, tbBExt.Text, CInt(row("pk_EntityPhone")), _Master_ID)
+            Business.Business_Phone_Information = Business.Load_Business_Phone_Information()
+        Else
+            row("fk_PhoneType") = ctlBPhoneType.Selected_Value
+            row("PhoneNumber") = tbBPhone.Text
+            row("Extension") = tbBExt.Text
+        End If
+        Show_Business_Phones()
+    End Sub
+
+    Private Sub btnBPhoneRemove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBPhoneRemove.Click
+        If dgvBusinessPhoneNumbers.CurrentRow Is Nothing Then Exit Sub
+        Dim row As DataRow = CType(dgvBusinessPhoneNumbers.CurrentRow.DataBoundItem, DataRowView).Row
+        If _Editing_Current_Contact Then
+            Business.Delete_Business_Phone_Data(GlobalSettings.Authentication.ActiveUser.Id, CInt(row("pk_EntityPhone")), _Master_ID, row("PhoneNumber").ToString)
+            Business.Business_Phone_Information = Business.Load_Business_Phone_Information()
+        Else
+            row.Table.Rows.Remove(row)
+        End If
+        Show_Business_Phones()
+    End Sub
+
+    ''' <summary>
+    ''' Enter in the date of birth goes on to the next field.
+    ''' </summary>
+    Private Sub tbDOB_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tbDOB.KeyDown
+        If e.KeyCode = Keys.Return Then Me.SelectNextControl(tbDOB, True, True, True, True)
+    End Sub
+
+    ''' <summary>
+    ''' Search finds the person's earlier record by first and last name and fills the person from it
+    ''' (its cautions are shown); with none, "no records" shows for a moment.
+    ''' </summary>
+    Private Sub btnSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSearch.Click
+        Dim Parameters As New ArrayList
+        Parameters.Add(New Object() {"@FirstName", SqlDbType.VarChar, 50, tbFirstName.Text.Trim})
+        Parameters.Add(New Object() {"@LastName", SqlDbType.VarChar, 50, tbLastName.Text.Trim})
+        Dim found As DataTable = Data_Fetcher.Get_Data("Dispatch_V3_Master_List_Person", Parameters)
+        If found.Rows.Count = 0 Then
+            lblNoRecords.Visible = True
+            tmrNoRecords.Enabled = True
+            Exit Sub
+        End If
+        Entity.Load_Entity_From_Master(CInt(found.Rows(0)("pk_MasterName")))
+        _Master_ID = Entity.Master_ID
+        tbMiddleName.Text = Entity.Middle_Name
+        tbDOB.Text = If(Entity.Date_Of_Birth = "", "", CDate(Entity.Date_Of_Birth).ToString("MM/dd/yyyy"))
+        tbLicenseNumber.Text = Entity.Drivers_License
+        tbLicState.Text = Entity.License_State
+        tbStreetNumber.Text = Entity.Street_Number
+        tbStreet.Text = Entity.Street
+        tbAptNumber.Text = Entity.AptSuite
+        tbCity.Text = Entity.City
+        tbState.Text = Entity.State
+        tbZip.Text = Entity.Zip
+        Show_Numbers()
+    End Sub
+
+    Private Sub tmrNoRecords_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrNoRecords.Tick
+        lblNoRecords.Visible = False
+        tmrNoRecords.Enabled = False
     End Sub
 #End Region
 End Class

@@ -406,7 +406,7 @@ Public Class CallWindowTests
     End Sub
 
     <Fact>
-    Public Sub A_Business_Recorded_Before_Fills_The_Address_From_The_Quick_Search()
+    Public Sub A_Business_Keeps_Its_Phones_And_Fills_The_Address_From_The_Quick_Search()
         Dim main As frmMain = Start_Main()
         Try
             Dim name As String = "Bakery " & Guid.NewGuid.ToString("N").Substring(0, 8)
@@ -416,9 +416,13 @@ Public Class CallWindowTests
                                                  f.TabControl_Entity.SelectedTab = f.TabPage_Business
                                                  f.tbBusinessName.Text = name
                                                  f.tbBusinessCity.Text = "Springfield"
+                                                 f.tbBPhone.Text = "555-0199"
+                                                 f.btnBPhoneAdd.PerformClick()
                                                  f.btnOK.PerformClick()
                                              End Sub)
             contacts.btnAdd.PerformClick()
+            Dim bakery As Integer = CInt(Rows_Of(contacts.dgvContacts)(0)("pk_Entity"))
+            Assert.Equal("555-0199", Sql("SELECT PhoneNumber FROM EntityPhone WHERE fk_Entity = " & bakery).Rows(0)(0))
             ' On another call, the name's first letters offer the bakery; OK takes its address.
             New_Call(main, "Second Hall")
             contacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
@@ -454,6 +458,40 @@ Public Class CallWindowTests
             main.childCall.btnNotes_Timestamp.PerformClick()
             Assert.StartsWith("Gate left qzxwv", notes.Text)
             Assert.EndsWith(" dispatcher: ", notes.Text)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Search_Fills_A_Person_Recorded_Before()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim last As String = "Searched" & Guid.NewGuid.ToString("N").Substring(0, 8)
+            New_Call(main, "Search Hall")
+            Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.tbFirstName.Text = "Lee"
+                                                 f.tbLastName.Text = last
+                                                 f.tbCity.Text = "Shelbyville"
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            Dim city As String = Nothing
+            Dim noRecords As Boolean
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.tbFirstName.Text = "Nobody"
+                                                 f.tbLastName.Text = last
+                                                 f.btnSearch.PerformClick()
+                                                 noRecords = f.lblNoRecords.Visible
+                                                 f.tbFirstName.Text = "Lee"
+                                                 f.btnSearch.PerformClick()
+                                                 city = f.tbCity.Text
+                                                 f.btnCancel.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            Assert.True(noRecords)
+            Assert.Equal("Shelbyville", city)
         Finally
             Close_Main(main)
         End Try
