@@ -229,6 +229,16 @@ Public Class EntityTests
         page = b.Post(url, b.Get(url), P & "ddContact$Item", report.Item2)
         Assert.Contains("value=""W-555""", page)
         Assert.Contains("Burglary", page)
+
+        ' The warrant lists the report it was saved on.
+        Dim warrantId As String
+        Using conn As New SqlClient.SqlConnection(ConnectionString)
+            Dim cmd As New SqlClient.SqlCommand("SELECT pk_Warrant FROM Warrant WHERE fk_MasterName = @id", conn)
+            cmd.Parameters.AddWithValue("@id", CInt(report.Item2))
+            conn.Open()
+            warrantId = cmd.ExecuteScalar().ToString()
+        End Using
+        Assert.Contains("reportid=" & report.Item1.ToString() & """>Case Report C-5</a>", b.Get("EntityWarrantReports.aspx?warrantid=" & warrantId))
     End Sub
 
     <Fact>
