@@ -189,6 +189,30 @@ Public Class OfflineTests
         Assert.Equal("Grace", Scalar("SELECT FirstName FROM Entity WHERE LastName = @p0 AND fk_Report IS NOT NULL", lastName))
     End Sub
 
+    ''' <summary>
+    ''' The property screen lists the property dispositions and holds the item's XML; filled in and
+    ''' filed in an activity report, ReportSync stores the item.
+    ''' </summary>
+    <Fact>
+    Public Sub PropertyXmlIsStoredByReportSync()
+        Dim b As Browser = Browser.LoggedOn()
+        b.NewActivityReport()
+        Dim report As Xml.XmlDocument = b.PageXml()
+        b.Open("PropertySingleOffline.aspx?propertyid=0&itemtype=105&reporttype=104&reportid=" & b.NewActivityReport())
+        Assert.Contains(">Returned to owner<", b.Page)   ' dispositionlist 135
+        Dim item As Xml.XmlDocument = b.PageXml()
+        Dim description As String = "Bicycle " & Guid.NewGuid().ToString("N")
+
+        ' What the offline client writes into the item and the report before filing them.
+        item.SelectSingleNode("/Property/PropertyDescription").InnerText = description
+        item.SelectSingleNode("/Property/Brand").InnerText = "Trek"
+        item.DocumentElement.SetAttribute("IsNewProperty", "True")
+        report.DocumentElement.SetAttribute("RecordDate", "12/14/2026 10:00:00")
+        AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & report.OuterXml & "<Contacts/><Animals/><Vehicles/><Properties>" &
+                             item.OuterXml & "</Properties><ExternalAgencyInformations/></Report>"))
+        Assert.Equal("Trek", Scalar("SELECT Brand FROM Property WHERE Description = @p0", description))
+    End Sub
+
     ''' <summary>The module toolbar's Save inserts the single shift.</summary>
     <Fact>
     Public Sub SingleShiftToolbarSaveInsertsTheShift()
