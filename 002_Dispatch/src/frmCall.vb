@@ -432,6 +432,17 @@ Partial Public Class frmCall
         Insert_Timestamp(rtbNotes)
     End Sub
 
+    ''' <summary>
+    ''' Spell Check turns the underlining of unknown words in the notes on or off.
+    ''' </summary>
+    Private Sub btnNotes_SpellCheck_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNotes_SpellCheck.Click
+        RapidSpellAsYouType_Notes.CheckAsYouType = Not RapidSpellAsYouType_Notes.CheckAsYouType
+    End Sub
+
+    Private Sub btnConfNotes_SpellCheck_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnConfNotes_SpellCheck.Click
+        RapidSpellAsYouType_ConfidentialNotes.CheckAsYouType = Not RapidSpellAsYouType_ConfidentialNotes.CheckAsYouType
+    End Sub
+
     Private Sub btnConfNotes_Timestamp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnConfNotes_Timestamp.Click
         Insert_Timestamp(rtbConfidentialNotes)
     End Sub
