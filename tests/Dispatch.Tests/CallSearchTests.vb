@@ -367,6 +367,18 @@ Public Class CallSearchTests
         Assert.Equal("Library", raised.Rows(0)("Location").ToString)
         Assert.Equal(1, CInt(raised.Rows(0)("fk_InitialCallType")))
         Assert.DoesNotContain(Data_Fetcher.Get_Data("Dispatch_V2_Scheduling_GetList", New ArrayList).Rows.Cast(Of DataRow), Function(r) r("Note").ToString = note)
+
+        ' The editor's Event Types keeps the miscellaneous event types (frmEventType).
+        Dim kind As String = "Lockout " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim listed As Boolean = False
+        Answer(Of frmEventType)(Sub(f)
+                                    Find(Of TextBox)(f, "txtEventType").Text = kind
+                                    Find(Of Button)(f, "btnAdd").PerformClick()
+                                    listed = CType(Find(Of DataGridView)(f, "dgvEventTypes").DataSource, DataTable).Rows.Cast(Of DataRow).Any(Function(r) r("Event_Type").ToString = kind)
+                                    Find(Of Button)(f, "btnDone").PerformClick()
+                                End Sub)
+        Find(Of Button)(editor, "btnEventTypes").PerformClick()
+        Assert.True(listed)
         editor.FindForm.Close()
         main.Dispose()
     End Sub
