@@ -263,14 +263,23 @@ Public Class OfflineTests
         Assert.Equal(New Date(2026, 12, 14, 8, 0, 0), CDate(Scalar("SELECT ShiftStart FROM GroupShiftInformation WHERE Narrative = @p0", narrative)))
     End Sub
 
-    ''' <summary>The citation screen (WebForm2, served as CitationReportMainOffline.aspx) creates its report and lists its dispositions.</summary>
+    ''' <summary>
+    ''' The citation screen (WebForm2, served as CitationReportMainOffline.aspx) creates its report and
+    ''' lists its dispositions; its XML with a citation number, filed by the offline client, is stored by ReportSync.
+    ''' </summary>
     <Fact>
-    Public Sub CitationScreenCreatesItsReport()
+    Public Sub CitationXmlIsStoredByReportSync()
         Dim b As Browser = Browser.LoggedOn()
         AssertNoError(b.Open("CitationReportMainOffline.aspx?groupid=1"))
         Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
         Assert.Equal(111, CInt(Scalar("SELECT fk_ReportType FROM Report WHERE pk_Report = @p0", reportId)))
         Assert.Contains(">Voided<", b.Page)   ' dispositionlist 111
+
+        Dim citation As Xml.XmlDocument = b.PageXml()
+        Dim number As String = "C" & Guid.NewGuid().ToString("N").Substring(0, 12)
+        citation.SelectSingleNode("//CitationNumber").InnerText = number
+        AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & citation.OuterXml & "<Contacts/><Animals/><Vehicles/><Properties/><ExternalAgencyInformations/></Report>"))
+        Assert.Equal(111, CInt(Scalar("SELECT r.fk_ReportType FROM Report r JOIN CitationReport c ON c.fk_Report = r.pk_Report WHERE r.ReferenceNumber = @p0", number)))
     End Sub
 
 End Class
