@@ -67,8 +67,12 @@ Public Class EntityTests
         b.Logon()
         Dim lastName As String = "Zyx" & Date.Now.Ticks Mod 1000000
         Dim id As String = AddPerson(b, lastName)
+        ' A case report that names the same person shows in the person's contact history.
+        Dim report As Tuple(Of Guid, String) = ReportWithContact(lastName)
+        Exec("EntityUpdate", "@fk_User", 1, "@pk_entity", report.Item2, "@FirstName", "Ann", "@LastName", lastName, "@DateOfBirth", "3/7/1990")
 
         Dim person As String = b.Get("MasterNameEdit.aspx?entityid=" & id)
+        Assert.Contains("href=""Reporting/CaseReportMain.aspx?reportid=" & report.Item1.ToString() & """>Case Report C-5</a>", person)
         Assert.Contains("value=""" & lastName & """", person)
         Assert.Contains("value=""03/07/1990""", person)
         For Each shown As String In {"Annie " & lastName, "555-0142", "Elm", "Springfield", "Loose dog", "Carries a knife"}
@@ -97,19 +101,27 @@ Public Class EntityTests
     End Sub
 
     <Fact>
-    Public Sub VehicleSearchFindsAVehicleByItsPlate()
+    Public Sub VehicleSearchesFindAVehicleByItsPlate()
+        ' A towed vehicle report (type 108) with its vehicle.
         Dim plate As String = "T" & Date.Now.Ticks Mod 100000
-        Using conn As New SqlClient.SqlConnection("Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026")
-            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Vehicle (fk_Report, Plate, PlateState, fk_PlateType, fk_VehicleMake, Model, RecordDate) " &
-                                                "VALUES (NEWID(), @plate, 'NY', 1, 2, 'Corolla', GETDATE())", conn)
-            cmd.Parameters.AddWithValue("@plate", plate)
+        Dim reportId As Guid = Guid.NewGuid()
+        Using conn As New SqlClient.SqlConnection(ConnectionString)
+            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@id, 1, 108, 1, 'TV-9')", conn)
+            cmd.Parameters.AddWithValue("@id", reportId)
             conn.Open()
+            cmd.ExecuteNonQuery()
+            cmd.CommandText = "INSERT INTO Vehicle (fk_Report, Plate, PlateState, fk_PlateType, fk_VehicleMake, VehicleYear, Model, RecordDate) " &
+                              "VALUES (@id, @plate, 'NY', 1, 2, '2015', 'Corolla', GETDATE())"
+            cmd.Parameters.AddWithValue("@plate", plate)
             cmd.ExecuteNonQuery()
         End Using
         Dim b As New Browser
         b.Logon()
         Dim page As String = b.Get("VehicleSearch.aspx?platenumber=" & plate.Substring(0, 4))
         Assert.Matches("<td>" & plate & "</td><td>Passenger</td><td>Toyota</td><td>Corolla</td><td>NY</td>", page)
+
+        page = b.Post("Reporting/VehicleSearchMain2.aspx", b.Get("Reporting/VehicleSearchMain2.aspx"), "ctl00$ContentMain$tbPlate$Textbox1", plate, "ctl00$ContentMain$btnSearch", "Search")
+        Assert.Contains("href=""TowedVehicleReportMain.aspx?reportid=" & reportId.ToString() & """>" & plate & " NY</a> 2015 Corolla", page)
     End Sub
 
     Private Const ConnectionString As String = "Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026"
@@ -217,6 +229,16 @@ Public Class EntityTests
         page = b.Post(url, b.Get(url), P & "ddContact$Item", report.Item2)
         Assert.Contains("value=""W-555""", page)
         Assert.Contains("Burglary", page)
+
+        ' The warrant lists the report it was saved on.
+        Dim warrantId As String
+        Using conn As New SqlClient.SqlConnection(ConnectionString)
+            Dim cmd As New SqlClient.SqlCommand("SELECT pk_Warrant FROM Warrant WHERE fk_MasterName = @id", conn)
+            cmd.Parameters.AddWithValue("@id", CInt(report.Item2))
+            conn.Open()
+            warrantId = cmd.ExecuteScalar().ToString()
+        End Using
+        Assert.Contains("reportid=" & report.Item1.ToString() & """>Case Report C-5</a>", b.Get("EntityWarrantReports.aspx?warrantid=" & warrantId))
     End Sub
 
     <Fact>
