@@ -92,6 +92,16 @@ Namespace DataDynamics.ActiveReports.Chart
     Public Class DataPointCollection
         Inherits Collection(Of DataPoint)
 
+        Default Public Overloads ReadOnly Property Item(ByVal index As Integer) As DataPoint
+            Get
+                ' A chart's layout gives it its points (one per day or hour); a chart made without them has them on use.
+                While Count <= index
+                    Add(New DataPoint)
+                End While
+                Return MyBase.Item(index)
+            End Get
+        End Property
+
         Public Function AddXY(ByVal xValue As Object, ByVal ParamArray yValues As Double()) As DataPoint
             Dim p As New DataPoint
             p.XValue = xValue

@@ -1,0 +1,314 @@
+-- 003_JalveZo: the statistics and print reports (the ActiveReports classes' r_* procedures and the
+-- procedures the Crystal stand-in runs for the Crystal reports). They read what the pages write:
+-- daily events (UserDailyEvent), field incidents (the activity reports: ActivityReport), incidents
+-- (the case reports' ReportIncident with CaseReport's time and location), the reports themselves
+-- (ORIO counts), group shifts and property. Re-runnable: procedures dropped first.
+-- Common filters: the officer (fk_UserToGet, -1 or none for all), the dates (whole days from StartDate
+-- to EndDate), the group (fk_Group, else the user's groups) and the chosen types and locations (comma
+-- lists of their keys; empty for all).
+
+DELIMITER //
+
+-- Counts go out as INT (SQL Server's COUNT type), which the report classes DirectCast to Integer.
+DROP FUNCTION IF EXISTS r_Int //
+CREATE FUNCTION r_Int(v BIGINT) RETURNS INT DETERMINISTIC
+RETURN IFNULL(v, 0) //
+
+-- Fills the temporary table r_Rows with the rows of one kind (D daily events, F field incidents,
+-- I incidents) that pass the filters: the type, group, officer, location, start, end and case number.
+DROP PROCEDURE IF EXISTS r_RowsFill //
+CREATE PROCEDURE r_RowsFill(IN Kind CHAR(1), IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT,
+    IN fk_Group INT, IN Types VARCHAR(8000), IN Locations VARCHAR(8000))
+BEGIN
+  DROP TEMPORARY TABLE IF EXISTS r_Rows;
+  CREATE TEMPORARY TABLE r_Rows (pk VARCHAR(36), fk_Type INT, TypeName VARCHAR(200), fk_Group INT, fk_Officer INT, fk_Location INT,
+    EventStart DATETIME, EventEnd DATETIME, CaseNumber VARCHAR(50), GroupName VARCHAR(50), OfficerName VARCHAR(200), Location VARCHAR(200));
+  IF Kind = 'D' THEN
+    INSERT INTO r_Rows (pk, fk_Type, TypeName, fk_Group, fk_Officer, fk_Location, EventStart, EventEnd, CaseNumber)
+    SELECT d.pk_UserDailyEvent, d.fk_ActivityType, a.ActivityType, d.fk_Group, IFNULL(d.fk_Officer, d.fk_User), d.fk_Location,
+           d.EventStart, d.EventEnd, r.ReferenceNumber
+      FROM UserDailyEvent d LEFT JOIN ActivityType a ON a.pk_ActivityType = d.fk_ActivityType
+      LEFT JOIN Report r ON r.pk_Report = d.fk_Report
+     WHERE d.IsDeleted = 0;
+  ELSEIF Kind = 'F' THEN
+    INSERT INTO r_Rows (pk, fk_Type, TypeName, fk_Group, fk_Officer, fk_Location, EventStart, EventEnd, CaseNumber)
+    SELECT r.pk_Report, a.fk_ActivityType, t.ActivityType, r.fk_Group, r.fk_User, a.fk_Location,
+           COALESCE(a.ActivityTime, r.RecordDate, r.CreateDate), NULL, COALESCE(NULLIF(a.ReferenceNumber, ''), r.ReferenceNumber)
+      FROM ActivityReport a JOIN Report r ON r.pk_Report = a.fk_Report
+      LEFT JOIN ActivityType t ON t.pk_ActivityType = a.fk_ActivityType
+     WHERE r.IsIssuedInError = 0;
+  ELSE
+    INSERT INTO r_Rows (pk, fk_Type, TypeName, fk_Group, fk_Officer, fk_Location, EventStart, EventEnd, CaseNumber)
+    SELECT r.pk_Report, i.fk_IncidentType, t.IncidentType, r.fk_Group, r.fk_User, c.fk_Location,
+           COALESCE(c.OccurredAfter, c.DateReported, r.RecordDate, r.CreateDate), c.OccurredBefore, r.ReferenceNumber
+      FROM ReportIncident i JOIN Report r ON r.pk_Report = i.fk_Report
+      LEFT JOIN CaseReport c ON c.fk_Report = r.pk_Report
+      LEFT JOIN h_IncidentType t ON t.pk_IncidentType = i.fk_IncidentType
+     WHERE r.IsIssuedInError = 0;
+  END IF;
+  DELETE FROM r_Rows
+   WHERE r_Rows.EventStart IS NULL OR r_Rows.EventStart < DATE(StartDate) OR r_Rows.EventStart >= DATE_ADD(DATE(EndDate), INTERVAL 1 DAY)
+      OR (IFNULL(fk_UserToGet, -1) > 0 AND IFNULL(r_Rows.fk_Officer, -1) <> fk_UserToGet)
+      OR (IFNULL(fk_Group, -1) > 0 AND IFNULL(r_Rows.fk_Group, -1) <> fk_Group)
+      OR (IFNULL(fk_Group, -1) <= 0 AND IFNULL(r_Rows.fk_Group, -1) NOT IN
+          (SELECT gm.fk_Group FROM GroupMember gm WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0))
+      OR (IFNULL(Types, '') <> '' AND FIND_IN_SET(r_Rows.fk_Type, REPLACE(Types, ' ', '')) = 0)
+      OR (IFNULL(Locations, '') <> '' AND FIND_IN_SET(r_Rows.fk_Location, REPLACE(Locations, ' ', '')) = 0);
+  UPDATE r_Rows t
+    LEFT JOIN `Group` g ON g.pk_Group = t.fk_Group
+    LEFT JOIN `User` u ON u.pk_User = t.fk_Officer LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+    LEFT JOIN h_Location l ON l.pk_Location = t.fk_Location
+     SET t.GroupName = g.`Group`, t.OfficerName = COALESCE(NULLIF(CONCAT_WS(', ', p.LastName, p.FirstName), ''), u.`User`),
+         t.Location = l.Location;
+END //
+
+DROP PROCEDURE IF EXISTS r_DailyEventCounts //
+CREATE PROCEDURE r_DailyEventCounts(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN showDetails BOOLEAN, IN Activities VARCHAR(8000), IN Locations VARCHAR(255), IN GroupBy VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('D', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Activities, Locations);
+  IF GroupBy = 'Locations' THEN
+    SELECT MAX(t.TypeName) AS ActivityType, r_Int(COUNT(*)) AS ActivityCount, t.Location FROM r_Rows t GROUP BY t.Location ORDER BY t.Location;
+  ELSE
+    SELECT t.TypeName AS ActivityType, r_Int(COUNT(*)) AS ActivityCount, MAX(t.Location) AS Location FROM r_Rows t GROUP BY t.TypeName ORDER BY t.TypeName;
+  END IF;
+  SELECT t.TypeName, t.GroupName, t.OfficerName, t.Location, t.EventStart, t.EventEnd, t.pk, t.CaseNumber
+    FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS r_DailyEventCountsByDayofWeek //
+CREATE PROCEDURE r_DailyEventCountsByDayofWeek(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN showDetails BOOLEAN, IN Activities VARCHAR(8000), IN Locations VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('D', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Activities, Locations);
+  SELECT r_Int(SUM(DAYOFWEEK(t.EventStart) = 1)) AS SundayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 2)) AS MondayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 3)) AS TuesdayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 4)) AS WednesdayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 5)) AS ThursdayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 6)) AS FridayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 7)) AS SaturdayTotal
+    FROM r_Rows t;
+  SELECT t.TypeName, t.GroupName, t.OfficerName, t.Location, t.EventStart, t.EventEnd, t.EventStart AS IncidentDate,
+         t.EventStart AS IncidentTime, t.CaseNumber, DAYOFWEEK(t.EventStart) AS DayNumber
+    FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS r_DailyEventCountsbytimeofdaycombined //
+CREATE PROCEDURE r_DailyEventCountsbytimeofdaycombined(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN showDetails BOOLEAN, IN Activities VARCHAR(8000), IN Locations VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('D', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Activities, Locations);
+  SELECT r_Int(SUM(HOUR(t.EventStart) = 0)) AS `0000`,
+         r_Int(SUM(HOUR(t.EventStart) = 1)) AS `0100`,
+         r_Int(SUM(HOUR(t.EventStart) = 2)) AS `0200`,
+         r_Int(SUM(HOUR(t.EventStart) = 3)) AS `0300`,
+         r_Int(SUM(HOUR(t.EventStart) = 4)) AS `0400`,
+         r_Int(SUM(HOUR(t.EventStart) = 5)) AS `0500`,
+         r_Int(SUM(HOUR(t.EventStart) = 6)) AS `0600`,
+         r_Int(SUM(HOUR(t.EventStart) = 7)) AS `0700`,
+         r_Int(SUM(HOUR(t.EventStart) = 8)) AS `0800`,
+         r_Int(SUM(HOUR(t.EventStart) = 9)) AS `0900`,
+         r_Int(SUM(HOUR(t.EventStart) = 10)) AS `1000`,
+         r_Int(SUM(HOUR(t.EventStart) = 11)) AS `1100`,
+         r_Int(SUM(HOUR(t.EventStart) = 12)) AS `1200`,
+         r_Int(SUM(HOUR(t.EventStart) = 13)) AS `1300`,
+         r_Int(SUM(HOUR(t.EventStart) = 14)) AS `1400`,
+         r_Int(SUM(HOUR(t.EventStart) = 15)) AS `1500`,
+         r_Int(SUM(HOUR(t.EventStart) = 16)) AS `1600`,
+         r_Int(SUM(HOUR(t.EventStart) = 17)) AS `1700`,
+         r_Int(SUM(HOUR(t.EventStart) = 18)) AS `1800`,
+         r_Int(SUM(HOUR(t.EventStart) = 19)) AS `1900`,
+         r_Int(SUM(HOUR(t.EventStart) = 20)) AS `2000`,
+         r_Int(SUM(HOUR(t.EventStart) = 21)) AS `2100`,
+         r_Int(SUM(HOUR(t.EventStart) = 22)) AS `2200`,
+         r_Int(SUM(HOUR(t.EventStart) = 23)) AS `2300`
+    FROM r_Rows t;
+  SELECT t.TypeName, t.GroupName, t.OfficerName, t.Location, t.EventStart, t.EventEnd, t.EventStart AS IncidentDate,
+         t.EventStart AS IncidentTime, t.CaseNumber, DAYOFWEEK(t.EventStart) AS DayNumber
+    FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS r_FieldIncidentCounts //
+CREATE PROCEDURE r_FieldIncidentCounts(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN showDetails BOOLEAN, IN Activities VARCHAR(8000), IN Locations VARCHAR(255), IN GroupBy VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('F', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Activities, Locations);
+  IF GroupBy = 'Locations' THEN
+    SELECT MAX(t.TypeName) AS ActivityType, r_Int(COUNT(*)) AS ActivityCount, t.Location FROM r_Rows t GROUP BY t.Location ORDER BY t.Location;
+  ELSE
+    SELECT t.TypeName AS ActivityType, r_Int(COUNT(*)) AS ActivityCount, MAX(t.Location) AS Location FROM r_Rows t GROUP BY t.TypeName ORDER BY t.TypeName;
+  END IF;
+  SELECT t.TypeName, t.GroupName, t.OfficerName, t.Location, t.EventStart, t.EventEnd, t.CaseNumber
+    FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS r_FieldIncidentCountsByDayofWeek //
+CREATE PROCEDURE r_FieldIncidentCountsByDayofWeek(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN showDetails BOOLEAN, IN Activities VARCHAR(8000), IN Locations VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('F', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Activities, Locations);
+  SELECT r_Int(SUM(DAYOFWEEK(t.EventStart) = 1)) AS SundayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 2)) AS MondayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 3)) AS TuesdayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 4)) AS WednesdayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 5)) AS ThursdayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 6)) AS FridayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 7)) AS SaturdayTotal
+    FROM r_Rows t;
+  SELECT t.TypeName, t.GroupName, t.OfficerName, t.Location, t.EventStart, t.EventEnd, t.EventStart AS IncidentDate,
+         t.EventStart AS IncidentTime, t.CaseNumber, DAYOFWEEK(t.EventStart) AS DayNumber
+    FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS r_FieldIncidentCountsbytimeofdaycombined //
+CREATE PROCEDURE r_FieldIncidentCountsbytimeofdaycombined(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN showDetails BOOLEAN, IN Activities VARCHAR(8000), IN Locations VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('F', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Activities, Locations);
+  SELECT r_Int(SUM(HOUR(t.EventStart) = 0)) AS `0000`,
+         r_Int(SUM(HOUR(t.EventStart) = 1)) AS `0100`,
+         r_Int(SUM(HOUR(t.EventStart) = 2)) AS `0200`,
+         r_Int(SUM(HOUR(t.EventStart) = 3)) AS `0300`,
+         r_Int(SUM(HOUR(t.EventStart) = 4)) AS `0400`,
+         r_Int(SUM(HOUR(t.EventStart) = 5)) AS `0500`,
+         r_Int(SUM(HOUR(t.EventStart) = 6)) AS `0600`,
+         r_Int(SUM(HOUR(t.EventStart) = 7)) AS `0700`,
+         r_Int(SUM(HOUR(t.EventStart) = 8)) AS `0800`,
+         r_Int(SUM(HOUR(t.EventStart) = 9)) AS `0900`,
+         r_Int(SUM(HOUR(t.EventStart) = 10)) AS `1000`,
+         r_Int(SUM(HOUR(t.EventStart) = 11)) AS `1100`,
+         r_Int(SUM(HOUR(t.EventStart) = 12)) AS `1200`,
+         r_Int(SUM(HOUR(t.EventStart) = 13)) AS `1300`,
+         r_Int(SUM(HOUR(t.EventStart) = 14)) AS `1400`,
+         r_Int(SUM(HOUR(t.EventStart) = 15)) AS `1500`,
+         r_Int(SUM(HOUR(t.EventStart) = 16)) AS `1600`,
+         r_Int(SUM(HOUR(t.EventStart) = 17)) AS `1700`,
+         r_Int(SUM(HOUR(t.EventStart) = 18)) AS `1800`,
+         r_Int(SUM(HOUR(t.EventStart) = 19)) AS `1900`,
+         r_Int(SUM(HOUR(t.EventStart) = 20)) AS `2000`,
+         r_Int(SUM(HOUR(t.EventStart) = 21)) AS `2100`,
+         r_Int(SUM(HOUR(t.EventStart) = 22)) AS `2200`,
+         r_Int(SUM(HOUR(t.EventStart) = 23)) AS `2300`
+    FROM r_Rows t;
+  SELECT t.TypeName, t.GroupName, t.OfficerName, t.Location, t.EventStart, t.EventEnd, t.EventStart AS IncidentDate,
+         t.EventStart AS IncidentTime, t.CaseNumber, DAYOFWEEK(t.EventStart) AS DayNumber
+    FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS r_IncidentCountsByDayofWeek //
+CREATE PROCEDURE r_IncidentCountsByDayofWeek(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN showDetails BOOLEAN, IN Incidents VARCHAR(255), IN Locations VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('I', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Incidents, Locations);
+  SELECT r_Int(SUM(DAYOFWEEK(t.EventStart) = 1)) AS SundayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 2)) AS MondayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 3)) AS TuesdayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 4)) AS WednesdayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 5)) AS ThursdayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 6)) AS FridayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 7)) AS SaturdayTotal
+    FROM r_Rows t;
+  SELECT t.TypeName AS IncidentType, t.GroupName, t.OfficerName, t.CaseNumber, t.Location, t.EventStart AS IncidentDate,
+         t.EventStart AS IncidentTime, DAYOFWEEK(t.EventStart) AS DayNumber
+    FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS r_IncidentCountsByTimeofDayCombined //
+CREATE PROCEDURE r_IncidentCountsByTimeofDayCombined(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN showDetails BOOLEAN, IN Incidents VARCHAR(255), IN Locations VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('I', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Incidents, Locations);
+  SELECT r_Int(SUM(HOUR(t.EventStart) = 0)) AS `0000`,
+         r_Int(SUM(HOUR(t.EventStart) = 1)) AS `0100`,
+         r_Int(SUM(HOUR(t.EventStart) = 2)) AS `0200`,
+         r_Int(SUM(HOUR(t.EventStart) = 3)) AS `0300`,
+         r_Int(SUM(HOUR(t.EventStart) = 4)) AS `0400`,
+         r_Int(SUM(HOUR(t.EventStart) = 5)) AS `0500`,
+         r_Int(SUM(HOUR(t.EventStart) = 6)) AS `0600`,
+         r_Int(SUM(HOUR(t.EventStart) = 7)) AS `0700`,
+         r_Int(SUM(HOUR(t.EventStart) = 8)) AS `0800`,
+         r_Int(SUM(HOUR(t.EventStart) = 9)) AS `0900`,
+         r_Int(SUM(HOUR(t.EventStart) = 10)) AS `1000`,
+         r_Int(SUM(HOUR(t.EventStart) = 11)) AS `1100`,
+         r_Int(SUM(HOUR(t.EventStart) = 12)) AS `1200`,
+         r_Int(SUM(HOUR(t.EventStart) = 13)) AS `1300`,
+         r_Int(SUM(HOUR(t.EventStart) = 14)) AS `1400`,
+         r_Int(SUM(HOUR(t.EventStart) = 15)) AS `1500`,
+         r_Int(SUM(HOUR(t.EventStart) = 16)) AS `1600`,
+         r_Int(SUM(HOUR(t.EventStart) = 17)) AS `1700`,
+         r_Int(SUM(HOUR(t.EventStart) = 18)) AS `1800`,
+         r_Int(SUM(HOUR(t.EventStart) = 19)) AS `1900`,
+         r_Int(SUM(HOUR(t.EventStart) = 20)) AS `2000`,
+         r_Int(SUM(HOUR(t.EventStart) = 21)) AS `2100`,
+         r_Int(SUM(HOUR(t.EventStart) = 22)) AS `2200`,
+         r_Int(SUM(HOUR(t.EventStart) = 23)) AS `2300`
+    FROM r_Rows t;
+  SELECT t.TypeName AS IncidentType, t.GroupName, t.OfficerName, t.CaseNumber, t.Location, t.EventStart AS IncidentDate,
+         t.EventStart AS IncidentTime, DAYOFWEEK(t.EventStart) AS DayNumber
+    FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+-- ORIO counts: one row per report (its type, group and officer) made in the dates; the report counts them.
+DROP PROCEDURE IF EXISTS r_ORIOCounts //
+CREATE PROCEDURE r_ORIOCounts(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36),
+    IN fk_Group INT)
+BEGIN
+  SELECT rt.ReportType, g.`Group` AS GroupName, COALESCE(NULLIF(CONCAT_WS(', ', p.LastName, p.FirstName), ''), u.`User`) AS OfficerName
+    FROM Report r JOIN ReportType rt ON rt.pk_ReportType = r.fk_ReportType
+    LEFT JOIN `Group` g ON g.pk_Group = r.fk_Group
+    LEFT JOIN `User` u ON u.pk_User = r.fk_User LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+   WHERE r.IsIssuedInError = 0
+     AND COALESCE(r.RecordDate, r.CreateDate) >= DATE(StartDate) AND COALESCE(r.RecordDate, r.CreateDate) < DATE_ADD(DATE(EndDate), INTERVAL 1 DAY)
+     AND (IFNULL(fk_UserToGet, -1) <= 0 OR r.fk_User = fk_UserToGet)
+     AND ((IFNULL(fk_Group, -1) > 0 AND r.fk_Group = fk_Group)
+       OR (IFNULL(fk_Group, -1) <= 0 AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0)))
+   ORDER BY g.`Group`, OfficerName, rt.ReportType;
+END //
+
+-- Group activity: the group names, the activity totals and each group's activities, from the daily
+-- events of the group (or, with IsAllGroups, of all the user's groups). PerDay divides by the days.
+DROP PROCEDURE IF EXISTS r_groupactivityFill //
+CREATE PROCEDURE r_groupactivityFill(IN fk_Group INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN IsAllGroups BOOLEAN,
+    IN PerDay BOOLEAN)
+BEGIN
+  DECLARE days INT DEFAULT IF(PerDay, GREATEST(DATEDIFF(EndDate, StartDate) + 1, 1), 1);
+  CALL r_RowsFill('D', -1, StartDate, EndDate, fk_User, IF(IFNULL(IsAllGroups, 0), -1, fk_Group), '', '');
+  SELECT DISTINCT t.GroupName AS groupName FROM r_Rows t ORDER BY t.GroupName;
+  SELECT t.TypeName AS activityType, r_Int(ROUND(COUNT(*) / days)) AS activityCount FROM r_Rows t GROUP BY t.TypeName ORDER BY t.TypeName;
+  SELECT t.fk_Group AS groupid, t.GroupName AS groupname, t.TypeName AS activityType, r_Int(ROUND(COUNT(*) / days)) AS activityCount
+    FROM r_Rows t GROUP BY t.fk_Group, t.GroupName, t.TypeName ORDER BY t.GroupName, t.TypeName;
+END //
+
+DROP PROCEDURE IF EXISTS r_groupactivitysummary //
+CREATE PROCEDURE r_groupactivitysummary(IN fk_Group INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36),
+    IN IsAllGroups BOOLEAN)
+BEGIN
+  CALL r_groupactivityFill(fk_Group, StartDate, EndDate, fk_User, IsAllGroups, 0);
+END //
+
+DROP PROCEDURE IF EXISTS r_groupactivityaveragebyday //
+CREATE PROCEDURE r_groupactivityaveragebyday(IN fk_Group INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36),
+    IN IsAllGroups BOOLEAN)
+BEGIN
+  CALL r_groupactivityFill(fk_Group, StartDate, EndDate, fk_User, IsAllGroups, 1);
+END //
+
+-- The group's daily summary: its group shifts (IsShiftInfo, with the narrative) and daily events, by time.
+DROP PROCEDURE IF EXISTS r_groupactivityget //
+CREATE PROCEDURE r_groupactivityget(IN fk_Group INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36))
+BEGIN
+  CALL r_RowsFill('D', -1, StartDate, EndDate, fk_User, fk_Group, '', '');
+  SELECT 1 AS IsShiftInfo, s.ShiftStart AS EventStart, s.ShiftEnd AS EventEnd, s.Narrative, NULL AS Location, NULL AS Address,
+         NULL AS ActivityType, NULL AS Note
+    FROM GroupShiftInformation s
+   WHERE s.fk_Group = fk_Group AND s.ShiftStart >= DATE(StartDate) AND s.ShiftStart < DATE_ADD(DATE(EndDate), INTERVAL 1 DAY)
+  UNION ALL
+  SELECT 0, t.EventStart, t.EventEnd, NULL, t.Location, CONCAT_WS(' ', d.StreetNumber, d.Street, d.Apartment), t.TypeName, d.Note
+    FROM r_Rows t JOIN UserDailyEvent d ON d.pk_UserDailyEvent = t.pk
+  ORDER BY 2;
+END //
+
+-- The property release letter (PropertyReleaseLetter, PropertyOnHandRelease): the property item, how it
+-- is released (its disposition) and its note.
+DROP PROCEDURE IF EXISTS r_PropertyOnHandReleaseForm //
+CREATE PROCEDURE r_PropertyOnHandReleaseForm(IN fk_PropertyOnHand INT, IN fk_User INT, IN SessionID VARCHAR(36))
+BEGIN
+  SELECT p.pk_Property AS pk_PropertyOnHand, p.Description, d.Disposition AS PropertyReleaseMethod, p.Note
+    FROM Property p LEFT JOIN Disposition d ON d.pk_Disposition = p.fk_Disposition
+   WHERE p.pk_Property = fk_PropertyOnHand;
+END //
+
+DELIMITER ;

@@ -1,0 +1,110 @@
+Imports DataDynamics.ActiveReports
+Imports DataDynamics.ActiveReports.Export.Pdf
+
+''' <summary>
+''' The statistics and print reports (db/003-reports.sql), one family each, on rows the test enters as the pages
+''' write them (on a day of their own, so other rows stay out): the printed PDF lists those rows. The statistics
+''' classes, which no page of the site creates, run as a page would run them, on the site's database.
+''' </summary>
+Public Class ReportPrintTests
+
+    Private Const ConnectionString As String = "Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026"
+
+    ''' <summary>A day of its own for each test run, and a mark to name its rows.</summary>
+    Private ReadOnly _day As Date = New Date(2031, 1, 1).AddDays(CInt(Date.Now.Ticks \ TimeSpan.TicksPerSecond Mod 3000))
+    Private ReadOnly _mark As String = "R" & (Date.Now.Ticks Mod 100000000).ToString
+
+    Private Shared Function Pdf(ByVal rpt As ActiveReport) As String
+        rpt.Run()
+        Dim ms As New MemoryStream
+        Call New PdfExport().Export(rpt.Document, ms)
+        ms.Position = 0
+        Dim text As String = New StreamReader(ms, System.Text.Encoding.GetEncoding(28591)).ReadToEnd()
+        Assert.StartsWith("%PDF", text)
+        Return text
+    End Function
+
+    Private Function NewKey(ByVal table As String, ByVal column As String, ByVal name As String) As Integer
+        SiteTests.Sql("INSERT INTO " & table & " (" & column & ") VALUES (@n)", "@n", name)
+        Return CInt(SiteTests.Sql("SELECT MAX(pk_" & column & ") FROM " & table & " WHERE " & column & " = @n", "@n", name))
+    End Function
+
+    ''' <summary>A report of the admin's group (1) with its reference number, made on the test's day at the hour.</summary>
+    Private Function NewReport(ByVal reportType As Integer, ByVal hour As Integer, ByVal reference As String) As String
+        Dim id As String = Guid.NewGuid().ToString()
+        SiteTests.Sql("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, RecordDate) VALUES (@id, 1, @t, 1, @ref, @d)",
+                      "@id", id, "@t", reportType, "@ref", reference, "@d", _day.AddHours(hour))
+        Return id
+    End Function
+
+    ''' <summary>Daily event counts: the activities of the day's events, counted by type, with each event's officer.</summary>
+    <Fact>
+    Public Sub DailyEventCountsCountTheDaysEventsByActivity()
+        Dim activity As Integer = NewKey("ActivityType", "ActivityType", "Patrol " & _mark)
+        For Each hour As Integer In New Integer() {9, 22}
+            SiteTests.Sql("INSERT INTO UserDailyEvent (fk_User, fk_Officer, fk_Group, fk_ActivityType, EventStart, EventEnd, Note) VALUES (1, 1, 1, @a, @s, @s, 'x')",
+                          "@a", activity, "@s", _day.AddHours(hour))
+        Next
+        Dim rpt As New JalveZo.DailyEventCounts With {.CONNECTIONSTRING = ConnectionString, .FK_USER = 1, .USERTOGET = -1, .FK_Group = 1,
+            .SESSIONID = "t", .STARTDATE = _day, .ENDDATE = _day, .GroupBy = "Activities", .SortBy = "Date", .Activities = "", .Locations = "",
+            .ReportName = "Daily Event Counts", .IncludeDetails = True}
+        Dim pdf As String = ReportPrintTests.Pdf(rpt)
+        Assert.Contains("Patrol " & _mark & " = 2", pdf)
+    End Sub
+
+    ''' <summary>Field incident counts: the day's activity reports, counted by activity type.</summary>
+    <Fact>
+    Public Sub FieldIncidentCountsCountTheDaysActivityReports()
+        Dim activity As Integer = NewKey("ActivityType", "ActivityType", "Escort " & _mark)
+        For Each hour As Integer In New Integer() {8, 10, 23}
+            SiteTests.Sql("INSERT INTO ActivityReport (fk_Report, ActivityTime, fk_ActivityType) VALUES (@r, @t, @a)",
+                          "@r", NewReport(104, hour, _mark & "-" & hour), "@t", _day.AddHours(hour), "@a", activity)
+        Next
+        Dim rpt As New JalveZo.FieldIncidentCounts With {.CONNECTIONSTRING = ConnectionString, .FK_USER = 1, .USERTOGET = -1, .FK_Group = 1,
+            .SESSIONID = "t", .STARTDATE = _day, .ENDDATE = _day, .GroupBy = "Activities", .SortBy = "Date", .Activities = "", .Locations = "",
+            .ReportName = "Field Incident Counts", .IncludeDetails = True}
+        Dim pdf As String = ReportPrintTests.Pdf(rpt)
+        Assert.Contains("Escort " & _mark & " = 3", pdf)
+    End Sub
+
+    ''' <summary>Incident counts by day of week: the incidents of the day's case reports, on the day's weekday.</summary>
+    <Fact>
+    Public Sub IncidentCountsByDayOfWeekCountTheCaseReportsIncidents()
+        Dim incident As Integer = NewKey("h_IncidentType", "IncidentType", "Vandalism " & _mark)
+        Dim report As String = NewReport(103, 14, _mark)
+        SiteTests.Sql("INSERT INTO CaseReport (fk_Report, OccurredAfter, DateReported) VALUES (@r, @d, @d)", "@r", report, "@d", _day.AddHours(14))
+        SiteTests.Sql("INSERT INTO ReportIncident (fk_Report, fk_IncidentType, IsAttempted) VALUES (@r, @i, 0)", "@r", report, "@i", incident)
+        Dim rpt As New JalveZo.IncidentCountsByDayofWeek With {.CONNECTIONSTRING = ConnectionString, .FK_USER = 1, .USERTOGET = -1, .FK_Group = 1,
+            .SESSIONID = "t", .STARTDATE = _day, .ENDDATE = _day, .Incidents = "", .Locations = "", .ReportName = "Incident Counts", .IncludeDetails = True}
+        Dim pdf As String = ReportPrintTests.Pdf(rpt)
+        Assert.Contains("Vandalism " & _mark, pdf)
+        Assert.Contains(_day.DayOfWeek.ToString() & " = 1", pdf)
+    End Sub
+
+    ''' <summary>ORIO counts: the day's reports by type, under their group and officer.</summary>
+    <Fact>
+    Public Sub OrioCountsListTheDaysReportsByType()
+        NewReport(103, 9, _mark & "-a")
+        NewReport(103, 11, _mark & "-b")
+        Dim rpt As New JalveZo.OrioCounts With {.CONNECTIONSTRING = ConnectionString, .FK_USER = 1, .USERTOGET = 1, .FK_Group = 1,
+            .SESSIONID = "t", .STARTDATE = _day, .ENDDATE = _day}
+        Dim pdf As String = ReportPrintTests.Pdf(rpt)
+        Assert.Contains("Administration", pdf)
+        Assert.Contains("Case Report", pdf)
+    End Sub
+
+    ''' <summary>Group activity summary: the group's daily events counted by activity.</summary>
+    <Fact>
+    Public Sub GroupActivitySummaryCountsTheGroupsActivities()
+        Dim activity As Integer = NewKey("ActivityType", "ActivityType", "Lockup " & _mark)
+        For Each hour As Integer In New Integer() {1, 2, 3}
+            SiteTests.Sql("INSERT INTO UserDailyEvent (fk_User, fk_Officer, fk_Group, fk_ActivityType, EventStart, Note) VALUES (1, 1, 1, @a, @s, 'x')",
+                          "@a", activity, "@s", _day.AddHours(hour))
+        Next
+        Dim rpt As New JalveZo.groupactivityUberReport With {.CONNECTIONSTRING = ConnectionString, .FK_USER = 1, .GROUPTOGET = 1,
+            .SESSIONID = "t", .STARTDATE = _day, .ENDDATE = _day, .IsAllGroups = False}
+        Dim pdf As String = ReportPrintTests.Pdf(rpt)
+        Assert.Contains("Lockup " & _mark, pdf)
+    End Sub
+
+End Class
