@@ -542,6 +542,42 @@ Partial Public Class EntitySingle
     Protected WithEvents tbAgencyTitle As JalteNor.ZENMERELTextBox
     Protected WithEvents tbABadgeNumber As JalteNor.ZENMERELTextBox
     Protected WithEvents ddtAgency As Agency
+    ''' <summary>
+    ''' Controls the page's code uses that the designer files do not declare: the offline snapshot field, the person's
+    ''' and the business's address fields, the associate and caution inputs and the person's age.
+    ''' </summary>
+    Protected WithEvents hdnXML As System.Web.UI.WebControls.HiddenField
+    Protected WithEvents lblPersonAge As System.Web.UI.WebControls.Label
+    Protected WithEvents tbStreetNumber As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddlStreetDirection As JalteNor.ZENMERELDropDown
+    Protected WithEvents tbStreetName As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddlStreetType As JalteNor.ZENMERELDropDown
+    Protected WithEvents tbAptSte As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbBStreetNumber As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddlBStreetDirection As JalteNor.ZENMERELDropDown
+    Protected WithEvents tbBStreetName As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddlBStreetType As JalteNor.ZENMERELDropDown
+    Protected WithEvents tbBAptSte As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbBCity As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbBState As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbBZip As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddlBAddressType As JalteNor.ZENMERELDropDown
+    Protected WithEvents chkBHasCaution As System.Web.UI.WebControls.CheckBox
+    Protected WithEvents tbBAddressCaution As JalteNor.ZENMERELTextBox
+    Protected WithEvents lblBAddressMessage As System.Web.UI.WebControls.Label
+    Protected WithEvents btnAddBusinessAddress As System.Web.UI.WebControls.Button
+    Protected WithEvents ddlAssociateType As JalteNor.ZENMERELDropDown
+    Protected WithEvents tbAssociateName As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddlCautionType As JalteNor.ZENMERELDropDown
+    Protected WithEvents tbCaution As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbBphoneNumber As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbBPhoneExt As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddBPhoneType As JalteNor.ZENMERELDropDown
+    Protected WithEvents AliasRepeater As System.Web.UI.WebControls.Repeater
+    Protected WithEvents AssociateRepeater As System.Web.UI.WebControls.Repeater
+    Protected WithEvents CautionRepeater As System.Web.UI.WebControls.Repeater
+    Protected WithEvents FeatureRepeater As System.Web.UI.WebControls.Repeater
+    Protected WithEvents OtherIDSRepeater As System.Web.UI.WebControls.Repeater
 
 #Region "insert Methods"
     ''' <summary>
@@ -968,6 +1004,351 @@ Partial Public Class EntitySingle
 
 
 #End Region
+
+#Region "Load and update"
+    ''' <summary>
+    ''' With entityFrom=C the contact is a child record; its list buttons work only while it is being edited.
+    ''' </summary>
+    Private Property IsChildInEdit() As Boolean
+        Get
+            Return ViewState("IsChildInEdit") IsNot Nothing AndAlso CBool(ViewState("IsChildInEdit"))
+        End Get
+        Set(ByVal value As Boolean)
+            ViewState("IsChildInEdit") = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Fills the person, business and agency fields from dbo.[EntityGet]; the entity's type picks the tabs shown.
+    ''' </summary>
+    Private Sub LoadEntity()
+        Dim cmd As New SqlCommand("dbo.[EntityGet]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4)).Value = Session("userguid")
+        cmd.Parameters.Add(New SqlParameter("@pk_Entity", SqlDbType.Int, 4)).Value = ViewState("entityid")
+        Try
+            SqlConnection1.Open()
+            Dim reader As SqlDataReader = cmd.ExecuteReader()
+            If reader.Read() Then
+                ViewState("EntityTypeId") = CInt(reader("fk_EntityType"))
+                If Not reader("fk_ContactType") Is DBNull.Value Then ddlContactType.SelectedValue = reader("fk_ContactType")
+                tbFirstName.Text = reader("FirstName").ToString()
+                tbMiddleName.Text = reader("MiddleName").ToString()
+                tbLastName.Text = reader("LastName").ToString()
+                If Not reader("DateOfBirth") Is DBNull.Value Then
+                    dateDOB.xDate = CDate(reader("DateOfBirth"))
+                    lblPersonAge.Text = reader("Age").ToString()
+                End If
+                If Not reader("fk_Gender") Is DBNull.Value Then ddlGender.SelectedValue = reader("fk_Gender")
+                If Not reader("fk_Race") Is DBNull.Value Then ddlRace.SelectedValue = reader("fk_Race")
+                If Not reader("fk_HairColor") Is DBNull.Value Then ddlHaircolor.SelectedValue = reader("fk_HairColor")
+                If Not reader("fk_EyeColor") Is DBNull.Value Then ddlEyeColor.SelectedValue = reader("fk_EyeColor")
+                tbHeight.Text = reader("Height").ToString()
+                tbWeight.Text = reader("Weight").ToString()
+                tbDriversLicense.Text = reader("DriversLicenseNumber").ToString()
+                tbDriversLicenseState.Text = reader("DriversLicenseState").ToString()
+                tbSSNumber.Text = reader("SSNumber").ToString()
+                txtEmail.Text = reader("Email").ToString()
+                tbDescriptionNotes.Text = reader("Notes").ToString()
+                tbForceComments.Text = reader("ForceComments").ToString()
+                tbBusinessName.Text = reader("BusinessName").ToString()
+                txtBusinessNumber.Text = reader("BusinessNumber").ToString()
+                tbAFirstName.Text = reader("AgencyFirstName").ToString()
+                tbAMiddleName.Text = reader("AgencyMiddleName").ToString()
+                tbALastName.Text = reader("AgencyLastName").ToString()
+                tbAgencyTitle.Text = reader("Title").ToString()
+                tbABadgeNumber.Text = reader("BadgeNumber").ToString()
+                cbIncludeInjury.Checked = CBool(reader("IsInjured"))
+                cbIncludeArrest.Checked = CBool(reader("IsArrested"))
+                cbIncludeForce.Checked = CBool(reader("IsForceUsed"))
+                cbIncludeTrespass.Checked = CBool(reader("IsTrespasser"))
+                cbIncludeRestrain.Checked = CBool(reader("IsRestrained"))
+                lblRecordDate.Text = ZENMERELTimeFormat.formatZENMERELDateTime(CDate(reader("RecordDate")), False)
+            End If
+            reader.Close()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Saves the page's fields on the stored entity through dbo.[EntityUpdate]; reloadEntity reads it back,
+    ''' reloadRepeaters binds its lists again.
+    ''' </summary>
+    Private Sub UpdateEntity(ByVal reloadEntity As Boolean, ByVal reloadRepeaters As Boolean)
+        Dim cmd As New SqlCommand("dbo.[EntityUpdate]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        With cmd.Parameters
+            .Add(New SqlParameter("@fk_User", SqlDbType.Int, 4)).Value = Session("userguid")
+            .Add(New SqlParameter("@pk_entity", SqlDbType.Int, 4)).Value = ViewState("entityid")
+            .Add(New SqlParameter("@pk_EntityType", SqlDbType.Int, 4)).Value = ViewState("EntityTypeId")
+            If Me.ViewState("EntityTypeId") = 100 And Not ddlContactType.SelectedValue = -1 Then
+                .Add(New SqlParameter("@fk_ContactType", SqlDbType.Int, 4)).Value = ddlContactType.SelectedValue
+            ElseIf Me.ViewState("EntityTypeId") = 101 And Not ddBusinessType.SelectedValue = -1 Then
+                .Add(New SqlParameter("@fk_ContactType", SqlDbType.Int, 4)).Value = ddBusinessType.SelectedValue
+            End If
+            .Add(New SqlParameter("@FirstName", SqlDbType.VarChar, 50)).Value = tbFirstName.Text.Trim
+            .Add(New SqlParameter("@MiddleName", SqlDbType.VarChar, 50)).Value = tbMiddleName.Text.Trim
+            .Add(New SqlParameter("@LastName", SqlDbType.VarChar, 50)).Value = tbLastName.Text.Trim
+            If Not dateDOB.xIsEmpty Then
+                .Add(New SqlParameter("@DateOfBirth", SqlDbType.VarChar, 50)).Value = dateDOB.xDate.ToString("M/d/yyyy")
+            End If
+            .Add(New SqlParameter("@AgencyFirstName", SqlDbType.VarChar, 50)).Value = tbAFirstName.Text
+            .Add(New SqlParameter("@AgencyMiddleName", SqlDbType.VarChar, 50)).Value = tbAMiddleName.Text
+            .Add(New SqlParameter("@AgencyLastName", SqlDbType.VarChar, 50)).Value = tbALastName.Text
+            If Not ddlGender.SelectedValue = -1 Then .Add(New SqlParameter("@fk_Gender", SqlDbType.Int, 4)).Value = ddlGender.SelectedValue
+            If Not ddlRace.SelectedValue = -1 Then .Add(New SqlParameter("@fk_Race", SqlDbType.Int, 4)).Value = ddlRace.SelectedValue
+            If Not ddlHaircolor.SelectedValue = -1 Then .Add(New SqlParameter("@fk_HairColor", SqlDbType.Int, 4)).Value = ddlHaircolor.SelectedValue
+            If Not ddlEyeColor.SelectedValue = -1 Then .Add(New SqlParameter("@fk_EyeColor", SqlDbType.Int, 4)).Value = ddlEyeColor.SelectedValue
+            If ZENMERELGlobals.ConvertToInteger(tbHeight.Text) <> -1 Then .Add(New SqlParameter("@Height", SqlDbType.Int, 4)).Value = ZENMERELGlobals.ConvertToInteger(tbHeight.Text)
+            If ZENMERELGlobals.ConvertToDecimal(tbWeight.Text) <> -1 Then .Add(New SqlParameter("@Weight", SqlDbType.Int, 4)).Value = ZENMERELGlobals.ConvertToDecimal(tbWeight.Text)
+            .Add(New SqlParameter("@DriversLicenseNumber", SqlDbType.VarChar, 50)).Value = tbDriversLicense.Text
+            .Add(New SqlParameter("@DriversLicenseState", SqlDbType.VarChar, 50)).Value = tbDriversLicenseState.Text
+            .Add(New SqlParameter("@Business", SqlDbType.VarChar, 50)).Value = tbBusinessName.Text
+            .Add(New SqlParameter("@Title", SqlDbType.VarChar, 50)).Value = tbAgencyTitle.Text
+            .Add(New SqlParameter("@BadgeNumber", SqlDbType.VarChar, 50)).Value = tbABadgeNumber.Text
+            If Not ddtAgency.SelectedValue = -1 Then .Add(New SqlParameter("@fk_Agency", SqlDbType.Int, 4)).Value = ddtAgency.SelectedValue
+            .Add(New SqlParameter("@IsInjured", SqlDbType.Bit, 1)).Value = cbIncludeInjury.Checked
+            .Add(New SqlParameter("@IsArrested", SqlDbType.Bit, 1)).Value = cbIncludeArrest.Checked
+            .Add(New SqlParameter("@IsForceUsed", SqlDbType.Bit, 1)).Value = cbIncludeForce.Checked
+            .Add(New SqlParameter("@IsTrespasser", SqlDbType.Bit, 1)).Value = cbIncludeTrespass.Checked
+            .Add(New SqlParameter("@IsRestrained", SqlDbType.Bit, 1)).Value = cbIncludeRestrain.Checked
+            .Add(New SqlParameter("@SSNumber", SqlDbType.VarChar, 40)).Value = tbSSNumber.Text
+            .Add(New SqlParameter("@ForceComments", SqlDbType.VarChar, 500)).Value = tbForceComments.Text
+            .Add(New SqlParameter("@Notes", SqlDbType.VarChar, 2000)).Value = tbDescriptionNotes.Text
+            .Add(New SqlParameter("@BusinessNumber", SqlDbType.VarChar, 50)).Value = txtBusinessNumber.Text
+            .Add(New SqlParameter("@Email", SqlDbType.VarChar, 150)).Value = txtEmail.Text
+            .Add(New SqlParameter("@EncryptionKey", SqlDbType.VarChar, 50)).Value = ZENMERELGlobals.EncryptionKey
+        End With
+        Try
+            SqlConnection1.Open()
+            cmd.ExecuteNonQuery()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+        If reloadEntity Then
+            LoadEntity()
+        End If
+        If reloadRepeaters Then
+            databindrepeaters()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Binds one of the entity's lists from its procedure on the already open SqlConnection1 (databindrepeaters opens it).
+    ''' </summary>
+    Private Sub BindEntityList(ByVal repeater As Repeater, ByVal procedure As String, ByVal withIsMaster As Boolean)
+        Dim cmd As New SqlCommand("dbo.[" & procedure & "]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4)).Value = Session("userguid")
+        cmd.Parameters.Add(New SqlParameter("@fk_Entity", SqlDbType.Int, 4)).Value = ViewState("entityid")
+        If withIsMaster Then
+            cmd.Parameters.Add(New SqlParameter("@isMaster", SqlDbType.Bit, 1)).Value = False
+        End If
+        Dim reader As SqlDataReader = cmd.ExecuteReader()
+        Try
+            repeater.DataSource = reader
+            repeater.DataBind()
+        Finally
+            reader.Close()
+        End Try
+    End Sub
+
+    Private Sub LoadAliasData()
+        BindEntityList(AliasRepeater, "EntityOtherNamesList", True)
+        ViewState("isalias") = (AliasRepeater.Items.Count > 0).ToString()
+    End Sub
+
+    Private Sub LoadAssociatesData()
+        BindEntityList(AssociateRepeater, "EntityKnownAssociateList", True)
+        ViewState("isassociate") = (AssociateRepeater.Items.Count > 0).ToString()
+    End Sub
+
+    Private Sub LoadFeaturesData()
+        BindEntityList(FeatureRepeater, "EntityDistinguishingFeaturesList", True)
+        ViewState("isfeatures") = (FeatureRepeater.Items.Count > 0).ToString()
+    End Sub
+
+    Private Sub LoadOtherIDSData()
+        BindEntityList(OtherIDSRepeater, "EntityOtherIDList", True)
+        ViewState("isotherid") = (OtherIDSRepeater.Items.Count > 0).ToString()
+    End Sub
+
+    Private Sub LoadCautionData()
+        BindEntityList(CautionRepeater, "EntityCautionList", True)
+        ViewState("iscaution") = (CautionRepeater.Items.Count > 0).ToString()
+    End Sub
+
+    Private Sub LoadPhoneData()
+        BindEntityList(PhoneRepeater, "EntityPhoneList", False)
+    End Sub
+
+    ''' <summary>
+    ''' The person's addresses (dbo.[GetEntityAddress]) on their own connection.
+    ''' </summary>
+    Private Sub LoadAddressData()
+        Dim cmd As New SqlCommand("dbo.[GetEntityAddress]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_Entity", SqlDbType.Int, 4)).Value = ViewState("entityid")
+        Try
+            SqlConnection1.Open()
+            Dim reader As SqlDataReader = cmd.ExecuteReader()
+            rptAddressList.DataSource = reader
+            rptAddressList.DataBind()
+            reader.Close()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+    End Sub
+
+    Private Sub DeleteContactAddress(ByVal addressId As Integer)
+        Dim cmd As New SqlCommand("dbo.[EntityAddressDelete]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@pk_EntityAddress", SqlDbType.Int, 4)).Value = addressId
+        Try
+            SqlConnection1.Open()
+            cmd.ExecuteNonQuery()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Adds the typed phone (person or business) through dbo.[EntityPhoneInsert]; an empty number adds nothing.
+    ''' SaveLastSelectedTabs calls these with no EventArgs.
+    ''' </summary>
+    Private Sub AddPhone(ByVal number As JalteNor.ZENMERELTextBox, ByVal extension As JalteNor.ZENMERELTextBox, ByVal phoneType As JalteNor.ZENMERELDropDown)
+        If number.Text.Trim = "" Then
+            Exit Sub
+        End If
+        If Me.ViewState("entityid") = 0 Then
+            InsertEntity()
+        End If
+        Dim cmd As New SqlCommand("dbo.[EntityPhoneInsert]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4)).Value = Session("userguid")
+        cmd.Parameters.Add(New SqlParameter("@fk_Entity", SqlDbType.Int, 4)).Value = ViewState("entityid")
+        cmd.Parameters.Add(New SqlParameter("@fk_PhoneType", SqlDbType.Int, 4)).Value = If(phoneType.SelectedValue = -1, DBNull.Value, CObj(phoneType.SelectedValue))
+        cmd.Parameters.Add(New SqlParameter("@PhoneNumber", SqlDbType.VarChar, 20)).Value = number.Text
+        cmd.Parameters.Add(New SqlParameter("@Extension", SqlDbType.VarChar, 10)).Value = extension.Text
+        Try
+            SqlConnection1.Open()
+            Dim phoneId As String = cmd.ExecuteScalar().ToString()
+            If MPR.HasOfflineSupport Then
+                AddPersonPhone(phoneId)
+            End If
+            LoadPhoneData()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+        number.Text = String.Empty
+        extension.Text = String.Empty
+    End Sub
+
+    Private Sub btnAddPhone_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddPhone.Click
+        AddPhone(tbPhoneNumber, tbPhoneExt, ddlPhoneType)
+    End Sub
+
+    Private Sub btnBPhoneAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBPhoneAdd.Click
+        AddPhone(tbBphoneNumber, tbBPhoneExt, ddBPhoneType)
+    End Sub
+
+    ''' <summary>
+    ''' The master page's side Save saves the tab being shown.
+    ''' </summary>
+    Private Sub MPR_SideButtonSaveClick() Handles MPR.SideButtonSaveClick
+        SaveLastSelectedTabs(CStr(Me.ViewState("tabSelected")))
+    End Sub
+#End Region
+
+#Region "Offline snapshot"
+    ''' <summary>
+    ''' Appends an Address element under the given Addresses node, its Id the database id, from the person's (or the
+    ''' business's) address fields; marked as already stored.
+    ''' </summary>
+    Private Sub AppendAddressXml(ByVal addressesPath As String, ByVal Id As String, ByVal streetNumber As JalteNor.ZENMERELTextBox,
+                                 ByVal streetName As JalteNor.ZENMERELTextBox, ByVal streetType As JalteNor.ZENMERELDropDown,
+                                 ByVal direction As JalteNor.ZENMERELDropDown, ByVal apartment As JalteNor.ZENMERELTextBox,
+                                 ByVal city As JalteNor.ZENMERELTextBox, ByVal state As JalteNor.ZENMERELTextBox, ByVal zip As JalteNor.ZENMERELTextBox,
+                                 ByVal caution As JalteNor.ZENMERELTextBox, ByVal addressType As JalteNor.ZENMERELDropDown)
+        Dim doc As System.Xml.XmlDocument = New System.Xml.XmlDocument()
+        doc.XmlResolver = Nothing
+        doc.LoadXml(hdnXML.Value)
+        Dim root As System.Xml.XmlElement = doc.DocumentElement
+        Dim addresses As System.Xml.XmlElement = CType(root.SelectSingleNode(addressesPath), System.Xml.XmlElement)
+        Dim address As System.Xml.XmlElement = doc.CreateElement("Address")
+        address.SetAttribute("Id", Id)
+        address.SetAttribute("IsUpdatedDB", "True")
+        address.SetAttribute("IsDeleted", "False")
+        For Each part As KeyValuePair(Of String, String) In New KeyValuePair(Of String, String)() {
+                New KeyValuePair(Of String, String)("StreetNumber", streetNumber.Text), New KeyValuePair(Of String, String)("StreetName", streetName.Text),
+                New KeyValuePair(Of String, String)("StreetType", streetType.SelectedText), New KeyValuePair(Of String, String)("Direction", direction.SelectedText),
+                New KeyValuePair(Of String, String)("Apartment", apartment.Text), New KeyValuePair(Of String, String)("City", city.Text),
+                New KeyValuePair(Of String, String)("State", state.Text), New KeyValuePair(Of String, String)("Zip", zip.Text),
+                New KeyValuePair(Of String, String)("Caution", caution.Text), New KeyValuePair(Of String, String)("AddressType", addressType.SelectedText)}
+            Dim element As System.Xml.XmlElement = doc.CreateElement(part.Key)
+            element.InnerText = part.Value
+            address.AppendChild(element)
+        Next
+        CType(address.SelectSingleNode("StreetType"), System.Xml.XmlElement).SetAttribute("Id", streetType.SelectedValue.ToString())
+        CType(address.SelectSingleNode("Direction"), System.Xml.XmlElement).SetAttribute("Id", direction.SelectedValue.ToString())
+        CType(address.SelectSingleNode("AddressType"), System.Xml.XmlElement).SetAttribute("Id", addressType.SelectedValue.ToString())
+        addresses.AppendChild(address)
+        hdnXML.Value = root.OuterXml
+    End Sub
+
+    Private Sub AddAddressXml(ByVal Id As String)
+        AppendAddressXml("/Contact/Entity/Person/ContactInformation/Addresses", Id, tbStreetNumber, tbStreetName, ddlStreetType, ddlStreetDirection,
+                         tbAptSte, tbCity, tbState, tbZip, tbAddressCaution, ddlAddressType)
+    End Sub
+
+    Private Sub AddBusinessAddressXml(ByVal Id As String)
+        AppendAddressXml("/Contact/Entity/Business/Addresses", Id, tbBStreetNumber, tbBStreetName, ddlBStreetType, ddlBStreetDirection,
+                         tbBAptSte, tbBCity, tbBState, tbBZip, tbBAddressCaution, ddlBAddressType)
+    End Sub
+
+    ''' <summary>
+    ''' Copies the business's name and type into the snapshot.
+    ''' </summary>
+    Private Sub SaveXMLBusinessInfo()
+        Dim xd As System.Xml.XmlDocument = New System.Xml.XmlDocument()
+        xd.XmlResolver = Nothing
+        xd.LoadXml(hdnXML.Value)
+        Dim root As System.Xml.XmlElement = xd.DocumentElement
+        root.SelectSingleNode("/Contact/Entity/Business/Name").InnerText = tbBusinessName.Text
+        root.SelectSingleNode("/Contact/Entity/Business/Type").InnerText = ddBusinessType.SelectedText
+        CType(root.SelectSingleNode("/Contact/Entity/Business/Type"), System.Xml.XmlElement).SetAttribute("Id", ddBusinessType.SelectedValue.ToString())
+        hdnXML.Value = root.OuterXml
+    End Sub
+
+    ''' <summary>
+    ''' Copies the agency representative's name, title, badge number and agency into the snapshot.
+    ''' </summary>
+    Private Sub SaveXMLAgencyRepresentative()
+        Dim xd As System.Xml.XmlDocument = New System.Xml.XmlDocument()
+        xd.XmlResolver = Nothing
+        xd.LoadXml(hdnXML.Value)
+        Dim root As System.Xml.XmlElement = xd.DocumentElement
+        root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Name/First").InnerText = tbAFirstName.Text
+        root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Name/Middle").InnerText = tbAMiddleName.Text
+        root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Name/Last").InnerText = tbALastName.Text
+        root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Title").InnerText = tbAgencyTitle.Text
+        root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/BadgeNumber").InnerText = tbABadgeNumber.Text
+        CType(root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Agency"), System.Xml.XmlElement).SetAttribute("Id", ddtAgency.SelectedValue.ToString())
+        hdnXML.Value = root.OuterXml
+    End Sub
+#End Region
+
 
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
