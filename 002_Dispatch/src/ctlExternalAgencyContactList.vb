@@ -27,7 +27,7 @@ Public Class ctlExternalAgencyContactList
         Dim Parameters As New ArrayList
         Parameters.Add(New Object() {"@fk_Report", SqlDbType.UniqueIdentifier, 16, GlobalSettings.Active_Report_ID})
         dgvAgencies.DataSource = Data_Fetcher.Get_Data("Dispatch_V2_ReportAgencyList", Parameters)
-        btnAdd.Enabled = GlobalSettings.Active_Report_ID <> Guid.Empty
+        btnAdd.Enabled = GlobalSettings.Active_Report_ID <> Guid.Empty AndAlso Not GlobalSettings.Read_Only
     End Sub
 
     Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAdd.Click

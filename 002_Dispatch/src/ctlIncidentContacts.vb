@@ -26,13 +26,13 @@ Public Class ctlIncidentContacts
     End Sub
 
     ''' <summary>
-    ''' Lists the contacts of the active call's report; a call not saved yet has none to add to.
+    ''' Lists the contacts of the active call's report; a call not saved yet, or read only, takes none.
     ''' </summary>
     Public Sub Load_Data()
         Dim Parameters As New ArrayList
         Parameters.Add(New Object() {"@fk_Report", SqlDbType.UniqueIdentifier, 16, GlobalSettings.Active_Report_ID})
         dgvContacts.DataSource = Data_Fetcher.Get_Data("Dispatch_V2_ReportEntityList", Parameters)
-        btnAdd.Enabled = GlobalSettings.Active_Report_ID <> Guid.Empty
+        btnAdd.Enabled = GlobalSettings.Active_Report_ID <> Guid.Empty AndAlso Not GlobalSettings.Read_Only
     End Sub
 
     Private Function Selected_Row() As DataRowView

@@ -345,6 +345,7 @@ Public Class CallWindowTests
             Assert.True(main.childCall.lblReadOnly.Visible)
             Assert.Equal("Read only: admin", main.childCall.lblReadOnly.Text)
             Assert.False(main.childCall.tbLocation2.Enabled)
+            Assert.False(Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts).btnAdd.Enabled)
             main.childCall.tbLocation2.Text = "Changed"
             main.ToolStripButton_Save.PerformClick()
             Assert.Equal(location, Sql("SELECT Location FROM DispatchCall WHERE pk_DispatchCall = " & callId).Rows(0)(0))
