@@ -162,6 +162,22 @@ Public Class SiteTests
         Assert.Contains(name, b.Get("TreeOffline.aspx?tablename=Violation"))
     End Sub
 
+    ''' <summary>
+    ''' ReportExportHandler serves TempReports/*.pdf from the PDF a page left in the session (TrespassLetterPrint's
+    ''' barring notice), and sends a session without one back to main.aspx.
+    ''' </summary>
+    <Fact>
+    Public Sub ReportExportHandlerServesTheSessionsPdf()
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        b.Get("TempReports/Report-1.pdf")
+        Assert.EndsWith("/frameleft.aspx", b.LastUrl.AbsolutePath)
+        b.Get("TrespassLetterPrint.aspx?reportid=" & Guid.NewGuid().ToString() & "&printtype=1&entityid=1")
+        Dim pdf As Byte() = b.DownloadData(SiteUrl & "TempReports/Report-1.pdf")
+        Assert.Equal("application/pdf", b.ResponseHeaders("Content-Type"))
+        Assert.Equal("%PDF", System.Text.Encoding.ASCII.GetString(pdf, 0, 4))
+    End Sub
+
     ''' <summary>Runs SQL on the site's database (through the SQL Server stand-in); returns the first value.</summary>
     Friend Shared Function Sql(ByVal text As String, ByVal ParamArray nameValues() As Object) As Object
         Using conn As New SqlClient.SqlConnection("Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026")
