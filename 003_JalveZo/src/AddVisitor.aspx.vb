@@ -33,7 +33,7 @@ Partial Public Class AddVisitor
         Get
             If ViewState("Vehicles") Is Nothing Then
                 Dim dt As New DataTable("Vehicles")
-                For Each c As String In New String() {"Plate", "State", "VehicleYear", "Model", "fk_VehicleMake", "VehicleMake", "fk_VehicleColor", "VehicleColor"}
+                For Each c As String In New String() {"Plate", "State", "VehicleYear", "Model", "fk_VehicleMake", "fk_VehicleColor"}
                     dt.Columns.Add(c)
                 Next
                 ViewState("Vehicles") = dt
@@ -199,9 +199,7 @@ Partial Public Class AddVisitor
         row("VehicleYear") = txtVehicleYear.Text
         row("Model") = txtVehicleModel.Text
         row("fk_VehicleMake") = ddVehicleMake.SelectedValue
-        row("VehicleMake") = ddVehicleMake.SelectedText
         row("fk_VehicleColor") = ddVehicleColor.SelectedValue
-        row("VehicleColor") = ddVehicleColor.SelectedText
         Vehicles.Rows.Add(row)
         txtVehiclePlate.Text = ""
         txtVehicleState.Text = ""
@@ -224,13 +222,14 @@ Partial Public Class AddVisitor
         ddVehicleMake.DataBind()
     End Sub
 
+    ''' <summary>Make and colour are kept as ids; the rows show the names their lists give them.</summary>
     Private Sub grid_VehicleInformation_RowDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewRowEventArgs) Handles grid_VehicleInformation.RowDataBound
         If e.Row.RowType = DataControlRowType.DataRow Then
             Dim row As DataRowView = CType(e.Row.DataItem, DataRowView)
-            e.Row.ToolTip = "Earlier visits: Vehicle History with plate " & row("Plate").ToString()
-            ' Make and colour show their names; no choice shows nothing.
-            If row("fk_VehicleMake").ToString() = "-1" Then e.Row.Cells(4).Text = ""
-            If row("fk_VehicleColor").ToString() = "-1" Then e.Row.Cells(5).Text = ""
+            Dim make As Telerik.WebControls.RadComboBoxItem = ddVehicleMake.DropDown.FindItemByValue(row("fk_VehicleMake").ToString())
+            Dim color As Telerik.WebControls.RadComboBoxItem = ddVehicleColor.DropDown.FindItemByValue(row("fk_VehicleColor").ToString())
+            e.Row.Cells(4).Text = If(make Is Nothing, "", Server.HtmlEncode(make.Text))
+            e.Row.Cells(5).Text = If(color Is Nothing, "", Server.HtmlEncode(color.Text))
         End If
     End Sub
 

@@ -60,8 +60,8 @@
           <asp:BoundField DataField="State" HeaderText="State" />
           <asp:BoundField DataField="VehicleYear" HeaderText="Year" />
           <asp:BoundField DataField="Model" HeaderText="Model" />
-          <asp:BoundField DataField="VehicleMake" HeaderText="Make" />
-          <asp:BoundField DataField="VehicleColor" HeaderText="Color" />
+          <asp:BoundField DataField="fk_VehicleMake" HeaderText="Make" />
+          <asp:BoundField DataField="fk_VehicleColor" HeaderText="Color" />
         </Columns>
       </asp:GridView>
       <div><asp:Label ID="lblVehPlate" runat="server" Text="Plate" /> <zen:ZENMERELTextBox ID="txtVehiclePlate" runat="server" />
