@@ -189,6 +189,30 @@ Public Class OfflineTests
         Assert.Equal("Grace", Scalar("SELECT FirstName FROM Entity WHERE LastName = @p0 AND fk_Report IS NOT NULL", lastName))
     End Sub
 
+    ''' <summary>
+    ''' The property screen lists the property dispositions and holds the item's XML; filled in and
+    ''' filed in an activity report, ReportSync stores the item.
+    ''' </summary>
+    <Fact>
+    Public Sub PropertyXmlIsStoredByReportSync()
+        Dim b As Browser = Browser.LoggedOn()
+        b.NewActivityReport()
+        Dim report As Xml.XmlDocument = b.PageXml()
+        b.Open("PropertySingleOffline.aspx?propertyid=0&itemtype=105&reporttype=104&reportid=" & b.NewActivityReport())
+        Assert.Contains(">Returned to owner<", b.Page)   ' dispositionlist 135
+        Dim item As Xml.XmlDocument = b.PageXml()
+        Dim description As String = "Bicycle " & Guid.NewGuid().ToString("N")
+
+        ' What the offline client writes into the item and the report before filing them.
+        item.SelectSingleNode("/Property/PropertyDescription").InnerText = description
+        item.SelectSingleNode("/Property/Brand").InnerText = "Trek"
+        item.DocumentElement.SetAttribute("IsNewProperty", "True")
+        report.DocumentElement.SetAttribute("RecordDate", "12/14/2026 10:00:00")
+        AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & report.OuterXml & "<Contacts/><Animals/><Vehicles/><Properties>" &
+                             item.OuterXml & "</Properties><ExternalAgencyInformations/></Report>"))
+        Assert.Equal("Trek", Scalar("SELECT Brand FROM Property WHERE Description = @p0", description))
+    End Sub
+
     ''' <summary>The module toolbar's Save inserts the single shift.</summary>
     <Fact>
     Public Sub SingleShiftToolbarSaveInsertsTheShift()
@@ -239,14 +263,23 @@ Public Class OfflineTests
         Assert.Equal(New Date(2026, 12, 14, 8, 0, 0), CDate(Scalar("SELECT ShiftStart FROM GroupShiftInformation WHERE Narrative = @p0", narrative)))
     End Sub
 
-    ''' <summary>The citation screen (WebForm2, served as CitationReportMainOffline.aspx) creates its report and lists its dispositions.</summary>
+    ''' <summary>
+    ''' The citation screen (WebForm2, served as CitationReportMainOffline.aspx) creates its report and
+    ''' lists its dispositions; its XML with a citation number, filed by the offline client, is stored by ReportSync.
+    ''' </summary>
     <Fact>
-    Public Sub CitationScreenCreatesItsReport()
+    Public Sub CitationXmlIsStoredByReportSync()
         Dim b As Browser = Browser.LoggedOn()
         AssertNoError(b.Open("CitationReportMainOffline.aspx?groupid=1"))
         Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
         Assert.Equal(111, CInt(Scalar("SELECT fk_ReportType FROM Report WHERE pk_Report = @p0", reportId)))
         Assert.Contains(">Voided<", b.Page)   ' dispositionlist 111
+
+        Dim citation As Xml.XmlDocument = b.PageXml()
+        Dim number As String = "C" & Guid.NewGuid().ToString("N").Substring(0, 12)
+        citation.SelectSingleNode("//CitationNumber").InnerText = number
+        AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & citation.OuterXml & "<Contacts/><Animals/><Vehicles/><Properties/><ExternalAgencyInformations/></Report>"))
+        Assert.Equal(111, CInt(Scalar("SELECT r.fk_ReportType FROM Report r JOIN CitationReport c ON c.fk_Report = r.pk_Report WHERE r.ReferenceNumber = @p0", number)))
     End Sub
 
 End Class
