@@ -578,6 +578,33 @@ Partial Public Class EntitySingle
     Protected WithEvents CautionRepeater As System.Web.UI.WebControls.Repeater
     Protected WithEvents FeatureRepeater As System.Web.UI.WebControls.Repeater
     Protected WithEvents OtherIDSRepeater As System.Web.UI.WebControls.Repeater
+    Protected WithEvents dateArrest As JalteNor.ZENMERELDatePicker
+    Protected WithEvents timeArrest As JalteNor.ZENMERELNewTimePicker
+    Protected WithEvents ddArrestResist As JalteNor.ZENMERELDropDown
+    Protected WithEvents ddArrestHandcuffs As JalteNor.ZENMERELDropDown
+    Protected WithEvents tbArrestReason As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddlInjuryType As JalteNor.ZENMERELDropDown
+    Protected WithEvents cbInjurySlurred As System.Web.UI.WebControls.CheckBox
+    Protected WithEvents cbInjuryOdor As System.Web.UI.WebControls.CheckBox
+    Protected WithEvents cbInjuryGait As System.Web.UI.WebControls.CheckBox
+    Protected WithEvents cbInjuryBloodshot As System.Web.UI.WebControls.CheckBox
+    Protected WithEvents tbInjuryDescription As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddlInjuryWearingGlasses As JalteNor.ZENMERELDropDown
+    Protected WithEvents ddlInjuryWearingContacts As JalteNor.ZENMERELDropDown
+    Protected WithEvents ddlInjuryCarryingPackages As JalteNor.ZENMERELDropDown
+    Protected WithEvents tbInjuryNumPackages As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbInjuryShoeType As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbInjuryHeelType As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbInjuryHeelHeight As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbInjurySpouseName As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddlInjuryPhysicalDevice As JalteNor.ZENMERELDropDown
+    Protected WithEvents tbTresCond As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddHasRestrain As JalteNor.ZENMERELDropDown
+    Protected WithEvents tbIssueCrt As JalteNor.ZENMERELTextBox
+    Protected WithEvents tbRestrainNum As JalteNor.ZENMERELTextBox
+    Protected WithEvents dtRestrainExp As JalteNor.ZENMERELDatePicker
+    Protected WithEvents tbResCond As JalteNor.ZENMERELTextBox
+    Protected WithEvents ddResVictim As JalteNor.ZENMERELDropDown
 
 #Region "insert Methods"
     ''' <summary>
@@ -1348,6 +1375,212 @@ Partial Public Class EntitySingle
         hdnXML.Value = root.OuterXml
     End Sub
 #End Region
+
+#Region "Arrest, injury, restraint and trespass"
+    ''' <summary>
+    ''' A procedure of the contact's details with @fk_User and @fk_Entity, run on the caller's open connection.
+    ''' </summary>
+    Private Function EntityDetailCommand(ByVal procedure As String, ByVal conn As SqlConnection) As SqlCommand
+        Dim cmd As New SqlCommand("dbo.[" & procedure & "]", conn)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4)).Value = Session("userguid")
+        cmd.Parameters.Add(New SqlParameter("@fk_Entity", SqlDbType.Int, 4)).Value = ViewState("entityid")
+        Return cmd
+    End Function
+
+    ''' <summary>
+    ''' The date, or DBNull when the picker is empty.
+    ''' </summary>
+    Private Function DateValue(ByVal picker As JalteNor.ZENMERELDatePicker) As Object
+        If picker.xIsEmpty Then
+            Return DBNull.Value
+        End If
+        Return picker.xDate
+    End Function
+
+    ''' <summary>
+    ''' A drop-down's id, or DBNull for its empty choice (-1).
+    ''' </summary>
+    Private Function DropDownValue(ByVal ddl As ZENMERELDropDown) As Object
+        If ddl.SelectedValue = -1 Then
+            Return DBNull.Value
+        End If
+        Return ddl.SelectedValue
+    End Function
+
+    ''' <summary>
+    ''' dbo.[EntityArrestUpdate]: whether and when the contact was arrested, resisted, was handcuffed, and why.
+    ''' </summary>
+    Private Sub SaveArrestInfo(ByVal conn As SqlConnection)
+        Dim cmd As SqlCommand = EntityDetailCommand("EntityArrestUpdate", conn)
+        cmd.Parameters.AddWithValue("@ArrestReason", tbArrestReason.Text)
+        cmd.Parameters.AddWithValue("@ArrestResisted", GetBooleanValue(ddArrestResist))
+        cmd.Parameters.AddWithValue("@ArrestHandcuffsUsed", GetBooleanValue(ddArrestHandcuffs))
+        If dateArrest.xIsEmpty Then
+            cmd.Parameters.AddWithValue("@ArrestTime", DBNull.Value)
+        ElseIf timeArrest.xIsEmpty Then
+            cmd.Parameters.AddWithValue("@ArrestTime", dateArrest.xDate)
+        Else
+            cmd.Parameters.AddWithValue("@ArrestTime", dateArrest.xDate.Date.Add(timeArrest.xDateTime.TimeOfDay))
+        End If
+        cmd.Parameters.AddWithValue("@Arrested", GetBooleanValue(ddIsArrested))
+        cmd.ExecuteNonQuery()
+    End Sub
+
+    ''' <summary>
+    ''' dbo.[EntityInjuryUpdate]: the injury tab's fields.
+    ''' </summary>
+    Private Sub SaveInjuryInfo(ByVal conn As SqlConnection)
+        Dim cmd As SqlCommand = EntityDetailCommand("EntityInjuryUpdate", conn)
+        With cmd.Parameters
+            .AddWithValue("@IsWearingGlasses", GetBooleanValue(ddlInjuryWearingGlasses))
+            .AddWithValue("@IsCarryingPackages", GetBooleanValue(ddlInjuryCarryingPackages))
+            .AddWithValue("@NumberOfPackages", If(ZENMERELGlobals.ConvertToInteger(tbInjuryNumPackages.Text) = -1, DBNull.Value, CObj(ZENMERELGlobals.ConvertToInteger(tbInjuryNumPackages.Text))))
+            .AddWithValue("@ShoeType", tbInjuryShoeType.Text)
+            .AddWithValue("@HeelType", tbInjuryHeelType.Text)
+            .AddWithValue("@fk_InjuryType", DropDownValue(ddlInjuryType))
+            .AddWithValue("@WasFamilyFriendNotified", GetBooleanValue(ddlInjuryFamilyFriendNotified))
+            .AddWithValue("@HasSlurredSpeech", cbInjurySlurred.Checked)
+            .AddWithValue("@HasStaggeredGait", cbInjuryGait.Checked)
+            .AddWithValue("@HasOdorOfAlcohol", cbInjuryOdor.Checked)
+            .AddWithValue("@HasBloodshotEyes", cbInjuryBloodshot.Checked)
+            .AddWithValue("@fk_PhysicalDevice", DropDownValue(ddlInjuryPhysicalDevice))
+            .AddWithValue("@WasMedicalOffered", GetBooleanValue(ddlInjuryMedicalOffered))
+            .AddWithValue("@WasPhysicianReferred", GetBooleanValue(ddlInjuryPhysicianReferred))
+            .AddWithValue("@NoReferralReason", tbInjuryNoRefReason.Text)
+            .AddWithValue("@IsWearingContacts", GetBooleanValue(ddlInjuryWearingContacts))
+            .AddWithValue("@HeelHeight", tbInjuryHeelHeight.Text)
+            .AddWithValue("@WasTakenToHospital", GetBooleanValue(ddlInjuryTakenToHospital))
+            .AddWithValue("@fk_Hospital", DropDownValue(ddlInjuryHospital))
+            .AddWithValue("@TransportTime", If(timeInjuryTransport.xIsEmpty, DBNull.Value, CObj(timeInjuryTransport.xDateTime)))
+            .AddWithValue("@fk_TransportingAgency", DropDownValue(ddlInjuryTransportingAgency))
+            .AddWithValue("@TransportingUnitNumber", tbInjuryUnitNumber.Text)
+            .AddWithValue("@SpouseOrCompanionName", tbInjurySpouseName.Text)
+            .AddWithValue("@InjuryDescription", tbInjuryDescription.Text)
+            .AddWithValue("@WasMedicalRefused", GetBooleanValue(ddlInjuryMedicalRefused))
+            .AddWithValue("@fk_InjuryStatus", DropDownValue(ddlInjuryStatus))
+        End With
+        cmd.ExecuteNonQuery()
+    End Sub
+
+    ''' <summary>
+    ''' dbo.[EntityRestrainUpdate]: the restraining order the contact is under.
+    ''' </summary>
+    Private Sub SaveRestrainInfo(ByVal conn As SqlConnection)
+        Dim cmd As SqlCommand = EntityDetailCommand("EntityRestrainUpdate", conn)
+        cmd.Parameters.AddWithValue("@HasRestrainingOrder", GetBooleanValue(ddHasRestrain))
+        cmd.Parameters.AddWithValue("@IssuingCourt", tbIssueCrt.Text)
+        cmd.Parameters.AddWithValue("@OrderNumber", tbRestrainNum.Text)
+        cmd.Parameters.AddWithValue("@ExpirationDate", DateValue(dtRestrainExp))
+        cmd.Parameters.AddWithValue("@Conditions", tbResCond.Text)
+        cmd.Parameters.AddWithValue("@fk_Victim", DropDownValue(ddResVictim))
+        cmd.ExecuteNonQuery()
+    End Sub
+
+    ''' <summary>
+    ''' dbo.[EntityTrespassUpdate]: when the trespass expires, where the contact is barred from, the police reference,
+    ''' officer, reason and conditions.
+    ''' </summary>
+    Private Sub SaveTrespassInfo(ByVal conn As SqlConnection)
+        Dim cmd As SqlCommand = EntityDetailCommand("EntityTrespassUpdate", conn)
+        cmd.Parameters.AddWithValue("@ExpirationDate", DateValue(dtTresExp))
+        cmd.Parameters.AddWithValue("@BarredFrom", tbBarredFrom.Text)
+        cmd.Parameters.AddWithValue("@PoliceRefNum", tbPoliceRefNum.Text)
+        cmd.Parameters.AddWithValue("@PoliceOfficer", tbPoliceOfficer.Text)
+        cmd.Parameters.AddWithValue("@Reason", If(ddtReason.SelectedValue = -1, DBNull.Value, CObj(ddtReason.SelectedValue)))
+        cmd.Parameters.AddWithValue("@Conditions", tbTresCond.Text)
+        cmd.Parameters.AddWithValue("@fk_Report", New Guid(Me.ViewState("reportid").ToString))
+        cmd.ExecuteNonQuery()
+    End Sub
+
+    ''' <summary>
+    ''' Sets one element of the snapshot (its text and, for a list, its Id attribute).
+    ''' </summary>
+    Private Sub SetXmlValue(ByVal root As System.Xml.XmlElement, ByVal path As String, ByVal text As String, Optional ByVal id As Object = Nothing)
+        Dim node As System.Xml.XmlElement = CType(root.SelectSingleNode(path), System.Xml.XmlElement)
+        node.InnerText = text
+        If id IsNot Nothing Then
+            node.SetAttribute("Id", id.ToString())
+        End If
+    End Sub
+
+    Private Sub SaveXMLArrestedInfo()
+        Dim xd As New System.Xml.XmlDocument()
+        xd.XmlResolver = Nothing
+        xd.LoadXml(hdnXML.Value)
+        Dim root As System.Xml.XmlElement = xd.DocumentElement
+        CType(root.SelectSingleNode("/Contact/Arrested"), System.Xml.XmlElement).SetAttribute("HasArrestedInfo", cbIncludeArrest.Checked.ToString())
+        CType(root.SelectSingleNode("/Contact/Arrested"), System.Xml.XmlElement).SetAttribute("HasForcedInfo", cbIncludeForce.Checked.ToString())
+        SetXmlValue(root, "/Contact/Arrested/ArrestInfo/WasSubjectArrested", ddIsArrested.SelectedText, ddIsArrested.SelectedValue)
+        SetXmlValue(root, "/Contact/Arrested/ArrestInfo/DateOfArrest/Date", dateArrest.Text)
+        SetXmlValue(root, "/Contact/Arrested/ArrestInfo/DateOfArrest/Time", timeArrest.Text)
+        SetXmlValue(root, "/Contact/Arrested/ArrestInfo/SubjectResist", ddArrestResist.SelectedText, ddArrestResist.SelectedValue)
+        SetXmlValue(root, "/Contact/Arrested/ArrestInfo/HandcuffsUsed", ddArrestHandcuffs.SelectedText, ddArrestHandcuffs.SelectedValue)
+        SetXmlValue(root, "/Contact/Arrested/ArrestInfo/ReasonForArrest", tbArrestReason.Text)
+        SetXmlValue(root, "/Contact/Arrested/ForceComment", tbForceComments.Text)
+        hdnXML.Value = root.OuterXml
+    End Sub
+
+    Private Sub SaveXMLInjuryInfo()
+        Dim xd As New System.Xml.XmlDocument()
+        xd.XmlResolver = Nothing
+        xd.LoadXml(hdnXML.Value)
+        Dim root As System.Xml.XmlElement = xd.DocumentElement
+        Dim p As String = "/Contact/InjuryInfo/"
+        CType(root.SelectSingleNode("/Contact/InjuryInfo"), System.Xml.XmlElement).SetAttribute("HasInjuryInfo", cbIncludeInjury.Checked.ToString())
+        SetXmlValue(root, p & "InjuryType", ddlInjuryType.SelectedText, ddlInjuryType.SelectedValue)
+        SetXmlValue(root, p & "InjuryStatus", ddlInjuryStatus.SelectedText, ddlInjuryStatus.SelectedValue)
+        SetXmlValue(root, p & "Description", tbInjuryDescription.Text)
+        SetXmlValue(root, p & "WearingGlasses", ddlInjuryWearingGlasses.SelectedText, ddlInjuryWearingGlasses.SelectedValue)
+        SetXmlValue(root, p & "WearingContacts", ddlInjuryWearingContacts.SelectedText, ddlInjuryWearingContacts.SelectedValue)
+        SetXmlValue(root, p & "CarryingPackages", ddlInjuryCarryingPackages.SelectedText, ddlInjuryCarryingPackages.SelectedValue)
+        SetXmlValue(root, p & "NoOfPackages", tbInjuryNumPackages.Text)
+        SetXmlValue(root, p & "ShoeType", tbInjuryShoeType.Text)
+        SetXmlValue(root, p & "HeelType", tbInjuryHeelType.Text)
+        SetXmlValue(root, p & "HeelHeight", tbInjuryHeelHeight.Text)
+        SetXmlValue(root, p & "NameOfSpouseOrCompanion", tbInjurySpouseName.Text)
+        SetXmlValue(root, p & "PhysicalDevice", ddlInjuryPhysicalDevice.SelectedText, ddlInjuryPhysicalDevice.SelectedValue)
+        SetXmlValue(root, p & "WasFamilyFriendNotified", ddlInjuryFamilyFriendNotified.SelectedText, ddlInjuryFamilyFriendNotified.SelectedValue)
+        SetXmlValue(root, p & "WasTreatmentOffered", ddlInjuryMedicalOffered.SelectedText, ddlInjuryMedicalOffered.SelectedValue)
+        SetXmlValue(root, p & "Refused", ddlInjuryMedicalRefused.SelectedText, ddlInjuryMedicalRefused.SelectedValue)
+        SetXmlValue(root, p & "PhysicianReferred", ddlInjuryPhysicianReferred.SelectedText, ddlInjuryPhysicianReferred.SelectedValue)
+        SetXmlValue(root, p & "ReferredReason", tbInjuryNoRefReason.Text)
+        SetXmlValue(root, p & "TakenToHospital", ddlInjuryTakenToHospital.SelectedText, ddlInjuryTakenToHospital.SelectedValue)
+        SetXmlValue(root, p & "WhatHospital", ddlInjuryHospital.SelectedText, ddlInjuryHospital.SelectedValue)
+        SetXmlValue(root, p & "TransportingAgency", ddlInjuryTransportingAgency.SelectedText, ddlInjuryTransportingAgency.SelectedValue)
+        SetXmlValue(root, p & "UnitNo", tbInjuryUnitNumber.Text)
+        SetXmlValue(root, p & "TimeOfTransport", timeInjuryTransport.Text)
+        SetXmlValue(root, p & "CheckThoseThatApply/SlurredSpeech", cbInjurySlurred.Checked.ToString())
+        SetXmlValue(root, p & "CheckThoseThatApply/OdorOfAlcohol", cbInjuryOdor.Checked.ToString())
+        SetXmlValue(root, p & "CheckThoseThatApply/StaggeredGait", cbInjuryGait.Checked.ToString())
+        SetXmlValue(root, p & "CheckThoseThatApply/BloodShotEyes", cbInjuryBloodshot.Checked.ToString())
+        hdnXML.Value = root.OuterXml
+    End Sub
+
+    Private Sub SaveXMLTresspassOrRestraining()
+        Dim xd As New System.Xml.XmlDocument()
+        xd.XmlResolver = Nothing
+        xd.LoadXml(hdnXML.Value)
+        Dim root As System.Xml.XmlElement = xd.DocumentElement
+        CType(root.SelectSingleNode("/Contact/TressPasserInfo"), System.Xml.XmlElement).SetAttribute("HasTressPasserInfo", cbIncludeTrespass.Checked.ToString())
+        SetXmlValue(root, "/Contact/TressPasserInfo/ExpireDate", dtTresExp.Text)
+        SetXmlValue(root, "/Contact/TressPasserInfo/Quickdate", ddtrespassQuickDate.SelectedValue)
+        SetXmlValue(root, "/Contact/TressPasserInfo/BarredFrom", tbBarredFrom.Text)
+        SetXmlValue(root, "/Contact/TressPasserInfo/PoliceReferencedNo", tbPoliceRefNum.Text)
+        SetXmlValue(root, "/Contact/TressPasserInfo/PrimaryPoliceOfficer", tbPoliceOfficer.Text)
+        SetXmlValue(root, "/Contact/TressPasserInfo/ReasonForBarring", ddtReason.Text, ddtReason.SelectedValue)
+        SetXmlValue(root, "/Contact/TressPasserInfo/AdditionalComments", tbTresCond.Text)
+        CType(root.SelectSingleNode("/Contact/RestrainingInfo"), System.Xml.XmlElement).SetAttribute("HasRestrainingInfo", cbIncludeRestrain.Checked.ToString())
+        SetXmlValue(root, "/Contact/RestrainingInfo/RestrainingOrderIssued", ddHasRestrain.SelectedText, ddHasRestrain.SelectedValue)
+        SetXmlValue(root, "/Contact/RestrainingInfo/IssuingCourt", tbIssueCrt.Text)
+        SetXmlValue(root, "/Contact/RestrainingInfo/RestrainingOrderNo", tbRestrainNum.Text)
+        SetXmlValue(root, "/Contact/RestrainingInfo/DateRestrainingExpire", dtRestrainExp.Text)
+        SetXmlValue(root, "/Contact/RestrainingInfo/ConditionsOfRestainingOrder", tbResCond.Text)
+        SetXmlValue(root, "/Contact/RestrainingInfo/Victim", ddResVictim.SelectedText, ddResVictim.SelectedValue)
+        hdnXML.Value = root.OuterXml
+    End Sub
+#End Region
+
 
 
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
