@@ -22,8 +22,8 @@ Partial Public Class CaseReportMain
     Private Sub MakeInitialXML(ByVal reportType As String, ByVal groupName As String, ByVal reportStatus As String)
 
 
-        hdnXML.Value = "<ReportMainInfo ReportId=" & """" & Me.ViewState("reportid").ToString & """" & " GroupId=" & """" & Me.ViewState("groupId").ToString & """" & _
-                        " GroupName=" & """" & ZENMERELGlobals.GetGroupName(Convert.ToInt32(Me.ViewState("groupId"))).Replace("&", "&amp;") & """" & " ReportType=" & """" & reportType & """" & " ReportName = " & """" & ZENMERELGlobals.GetReportName(Convert.ToInt32(reportType)) & """" & _
+        hdnXML.Value = "<ReportMainInfo ReportId=" & """" & Me.ViewState("reportid").ToString & """" & " GroupId=" & """" & Me.ViewState("groupid").ToString & """" & _
+                        " GroupName=" & """" & ZENMERELGlobals.GetGroupName(Convert.ToInt32(Me.ViewState("groupid"))).Replace("&", "&amp;") & """" & " ReportType=" & """" & reportType & """" & " ReportName = " & """" & ZENMERELGlobals.GetReportName(Convert.ToInt32(reportType)) & """" & _
                         " IsNewReport= " & """" & "False" & """" & " Recorder=" & """" & Session("userfirstName") & Session("userlastName") & """" & " RecorderId=" & """" & Session("userguid") & """" & " RecordDate= " & """" & ZENMERELGlobals.GetClientDate() & """" & " ReportStatus=" & """" & reportStatus & """" & " IsDeleted=" & """" & "False" & """" & _
                         " IsFinished=" & """" & "False" & """" & " >" & _
                         "	<CaseMainInfo>" & _

@@ -1626,6 +1626,12 @@ Partial Public Class CaseReportMain
             LoadExistingCaseReport()
             MPR.ReportGroupID = CInt(ViewState("groupid"))
             MPR.LoadGroupInfo()
+            ' A report type kept offline also keeps the report as XML (hdnXML), which Save fills.
+            MPR.HasOfflineSupport = ZENMERELGlobals.CheckOfflineSupport(ReportType.CaseReport, True)
+            If MPR.HasOfflineSupport Then
+                MPR.ReportToolBar.GetReportInfo()
+                MakeInitialXML(CStr(ReportType.CaseReport), ZENMERELGlobals.GetGroupName(CInt(ViewState("groupid"))), CStr(MPR.ReportStatus))
+            End If
 
             ddUserList.TableName = "SQL:Exec VisibleUsersListByGroup " & Session("userguid") & ", " & ViewState("groupid")
             ddUserList.DataBind()
@@ -2473,7 +2479,7 @@ Partial Public Class CaseReportMain
             If rdr.Read Then
 
                 xmlReportMainInfo.SetAttribute("ReportId", ViewState("reportid").ToString)
-                xmlReportMainInfo.SetAttribute("GroupId", ViewState("groupId").ToString)
+                xmlReportMainInfo.SetAttribute("GroupId", ViewState("groupid").ToString)
                 xmlReportMainInfo.SetAttribute("GroupName", groupName)
                 xmlReportMainInfo.SetAttribute("ReportType", reportType)
                 xmlReportMainInfo.SetAttribute("IsNewReport", "False")
@@ -3796,7 +3802,7 @@ Partial Public Class CaseReportMain
     ''' </summary>
     Private Sub downloaddataNew(ByVal id As String, ByVal contentType As String, ByVal extension As String, ByVal isNew As Boolean, ByVal title As String, ByVal detail As String, ByVal parentid As String, ByVal newparentid As String, ByVal itemtype As Integer)
         Dim newId As String = Guid.NewGuid().ToString()
-        Dim docManager As DocumentManager = ZENMERELGlobals.getDocumentManagerObject(CInt(ViewState("groupId")))
+        Dim docManager As DocumentManager = ZENMERELGlobals.getDocumentManagerObject(CInt(ViewState("groupid")))
         Dim fileLength As Integer
         docManager.SetNewFile(docManager.GetFiles(id, fileLength), newId)
 
