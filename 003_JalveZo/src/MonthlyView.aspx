@@ -51,6 +51,7 @@
   <div><rad:AjaxLoadingPanel ID="AjaxLoadingPanel2" runat="server" /></div>
   <div><asp:Image ID="Image1" runat="server" /></div>
   <div><rad:RadCalendar ID="RadCalendarOT" runat="server" /></div>
+  <div><iframe name="OTDetails" style="width:100%;height:320px;border:0"></iframe></div>
   <div><rad:RadMenu ID="RadMenuOT" runat="server" OnClientItemClicked="AddOTEvent"><Items><rad:RadMenuItem Text="Add overtime event" Value="AddOT" /></Items></rad:RadMenu></div>
 </asp:Content>
 

@@ -384,7 +384,7 @@ Partial Public Class MonthlyView
 
     ''' <summary>
     ''' A day of the overtime calendar lists the officer's shift and day type and the overtime events, each
-    ''' event linking to its OTDetails.
+    ''' event linking to its OTDetails (in the page's OTDetails frame; its Request refreshes this calendar).
     ''' </summary>
     Private Sub RadCalendarOT_DayRender(ByVal sender As Object, ByVal e As DayRenderEventArgs) Handles RadCalendarOT.DayRender
         Dim html As New System.Text.StringBuilder
@@ -398,7 +398,7 @@ Partial Public Class MonthlyView
         If DTOtEvents IsNot Nothing Then
             For Each row As DataRow In DTOtEvents.Rows
                 If CDate(row("StartTime")).Date = e.Day.Date Then
-                    html.Append("<br/><a target=""_blank"" href=""" & ResolveUrl("~/Modules/Scheduling/OTDetails.aspx") & "?OTEventID=" & row("pk_OTEventID").ToString & _
+                    html.Append("<br/><a target=""OTDetails"" href=""" & ResolveUrl("~/Modules/Scheduling/OTDetails.aspx") & "?OTEventID=" & row("pk_OTEventID").ToString & _
                                 "&amp;SELECTEDDATE=" & HttpUtility.UrlEncode(e.Day.Date.ToString("M/d/yyyy")) & "&amp;groupid=" & Me.ViewState("groupid").ToString & """>" & _
                                 HttpUtility.HtmlEncode(row("OTEvent").ToString) & "</a>")
                 End If

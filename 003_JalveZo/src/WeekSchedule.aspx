@@ -7,7 +7,8 @@
 <body>
 <form id="form1" runat="server">
   <div><uc:ScheduleReportHeader ID="ctlReportHeader" runat="server" /></div>
-  <div><rad:RadDatePicker ID="dpCurrentDate" runat="server" /></div>
+  <div><rad:RadDatePicker ID="dpCurrentDate" runat="server" />
+    <input type="button" value="Show week" onclick="window['<%= RadAjaxPanel1.ClientID %>'].AjaxRequest('week$$' + document.getElementById('<%= dpCurrentDate.ClientID %>').value);" /></div>
   <div><asp:Button ID="btnPrintReport" runat="server" Text="Print Report" /></div>
   <div><rad:RadAjaxPanel ID="RadAjaxPanel1" runat="server" /></div>
   <div><rad:AjaxLoadingPanel ID="AjaxLoadingPanel1" runat="server" /></div>
