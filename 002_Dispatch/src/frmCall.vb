@@ -120,8 +120,8 @@ Partial Public Class frmCall
     Friend WithEvents labelSpecificLocation As System.Windows.Forms.TextBox
     Friend WithEvents labelLocation As System.Windows.Forms.TextBox
     Friend WithEvents ctlAddress As Global.Dispatch.ctlAddress
-    Friend WithEvents rtbNotes As System.Windows.Forms.TextBox
-    Friend WithEvents rtbConfidentialNotes As System.Windows.Forms.TextBox
+    Friend WithEvents rtbNotes As Keyoti.RapidSpell.AYTRichTextBox
+    Friend WithEvents rtbConfidentialNotes As Keyoti.RapidSpell.AYTRichTextBox
     Friend WithEvents chkNotAvailable As System.Windows.Forms.CheckBox
 
     Private lv As New ListView
@@ -286,9 +286,9 @@ Partial Public Class frmCall
         End With
         lblReadOnly.Visible = GlobalSettings.Call_Locked
         If GlobalSettings.Call_Locked Then lblReadOnly.Text = "Read only: " & GlobalSettings.Active_Editor_Name
-        GlobalSettings.Read_Only = GlobalSettings.Call_Locked
+        GlobalSettings.Read_Only = GlobalSettings.Call_Locked OrElse GlobalSettings.Reviewing
         For Each field As Control In New Control() {cbCallSource, cbInitialCallType, cbFinalCallType, cbPriority, cbGroups, dtpDateTime, tbLocation2, tbSpecificLocation, tbFirstName, tbMiddleName, tbLastName, tbPhone, rtbNotes, rtbConfidentialNotes}
-            field.Enabled = Not GlobalSettings.Call_Locked
+            field.Enabled = Not GlobalSettings.Read_Only
         Next
         Tab_Page_Dispatched_Officers.Controls.Add(Dispatched_Officers)
         Dispatched_Officers.Dock = DockStyle.Fill
@@ -299,6 +299,8 @@ Partial Public Class frmCall
             part.Key.Controls.Add(part.Value)
             part.Value.Dock = DockStyle.Fill
         Next
+        RapidSpellAsYouType_Notes.TextComponent = rtbNotes
+        RapidSpellAsYouType_ConfidentialNotes.TextComponent = rtbConfidentialNotes
         pnlNotes.Controls.Add(Advanced_Notes)
         Advanced_Notes.Dock = DockStyle.Fill
         Load_Parts()
@@ -421,13 +423,24 @@ Partial Public Class frmCall
     ''' <summary>
     ''' Puts the time and the dispatcher at the caret of the notes.
     ''' </summary>
-    Private Sub Insert_Timestamp(ByVal notes As TextBox)
+    Private Sub Insert_Timestamp(ByVal notes As TextBoxBase)
         notes.SelectedText = UserSettings.Format_DateTime(Now.ToString) & " " & GlobalSettings.UserName & ": "
         notes.Focus()
     End Sub
 
     Private Sub btnNotes_Timestamp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNotes_Timestamp.Click
         Insert_Timestamp(rtbNotes)
+    End Sub
+
+    ''' <summary>
+    ''' Spell Check turns the underlining of unknown words in the notes on or off.
+    ''' </summary>
+    Private Sub btnNotes_SpellCheck_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNotes_SpellCheck.Click
+        RapidSpellAsYouType_Notes.CheckAsYouType = Not RapidSpellAsYouType_Notes.CheckAsYouType
+    End Sub
+
+    Private Sub btnConfNotes_SpellCheck_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnConfNotes_SpellCheck.Click
+        RapidSpellAsYouType_ConfidentialNotes.CheckAsYouType = Not RapidSpellAsYouType_ConfidentialNotes.CheckAsYouType
     End Sub
 
     Private Sub btnConfNotes_Timestamp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnConfNotes_Timestamp.Click

@@ -199,6 +199,25 @@ Public Class CallSearchTests
         Assert.StartsWith("200,Library,North entrance,officer1,dispatcher,,Alarm,", calls(1))
         Assert.Contains(",26-00001,Alarm sounding,1 - High,1,", calls(1))
         Assert.Contains("200,OFFICER1,Unit 1,Oscar,Officer,", IO.File.ReadAllText(path.Replace(".csv", "_Officers.csv")))
+
+        ' A group with advanced notes exports a call's timestamped notes in its note column.
+        Dim noted As New Security_Call With {.Group_ID = 200, .Location = "Export Hall", .Priority = 2}
+        noted.Save_Call()
+        Data_Fetcher.Execute("Dispatch_V2_Master_SQL_Engine_Select", New ArrayList From {New Object() {"@strSQL", SqlDbType.Text, Integer.MaxValue, "INSERT INTO DispatchAdvancedNote (fk_DispatchCall, fk_User, Note, [TimeStamp], [User]) VALUES (" & noted.ID & ", 200, 'Gate was open', NOW(), 'dispatcher')"}})
+        Find(Of TextBox)(search, "tbDispatchNumber").Text = noted.Dispatch_Number
+        Find(Of Button)(search, "btnSearch").PerformClick()
+        Answer(Of frmExportSelection)(Sub(f)
+                                          Find(Of CheckBox)(f, "cbExcel").Checked = True
+                                          Save_As(path)
+                                          Find(Of Button)(f, "btnOK").PerformClick()
+                                      End Sub)
+        GroupSettings.Use_Advanced_Notes = True
+        Try
+            Find(Of Button)(search, "btnExport").PerformClick()
+        Finally
+            GroupSettings.Use_Advanced_Notes = False
+        End Try
+        Assert.Contains("dispatcher: Gate was open", IO.File.ReadAllLines(path.Replace(".csv", "_Calls.csv"))(1))
         search.FindForm.Close()
     End Sub
 
@@ -226,10 +245,20 @@ Public Class CallSearchTests
                                                               grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("Name").Value.ToString = name).Selected = True
                                                               Find(Of Button)(f, button).PerformClick()
                                                           End Sub
+        ' Reports > Saved opens the saved search on a search window of its own and prints it.
+        Dim main As New frmMain
+        Answer(Of frmReportSelect)(Sub(f)
+                                       Find(Of RadioButton)(f, "rbSaved").Checked = True
+                                       Find(Of Button)(f, "btnOK").PerformClick()
+                                   End Sub)
         Answer(Of frmSavedSearches)(Sub(f) pick(f, "btnLoad"))
-        Find(Of Button)(search, "btnSaved").PerformClick()
-        Assert.True(Find(Of CheckBox)(search, "cbDispatchNumber").Checked)
-        Assert.Equal({"26-00002"}, Numbers(search))
+        Item(Of ToolStripItem)(main, "ToolStripButton_Reports").PerformClick()
+        Assert.Matches("Total Calls \| 1\b", Window_Text(Of frmSummaryDataReportWindow)())
+        Dim report As ctlCallSearch = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Text = "Reports").Controls.Find("Search", True).OfType(Of ctlCallSearch).First
+        Assert.True(Find(Of CheckBox)(report, "cbDispatchNumber").Checked)
+        Assert.Equal({"26-00002"}, Numbers(report))
+        report.FindForm.Close()
+        main.Dispose()
 
         Dim left As Integer = -1
         Answer(Of frmSavedSearches)(Sub(f)
@@ -338,6 +367,18 @@ Public Class CallSearchTests
         Assert.Equal("Library", raised.Rows(0)("Location").ToString)
         Assert.Equal(1, CInt(raised.Rows(0)("fk_InitialCallType")))
         Assert.DoesNotContain(Data_Fetcher.Get_Data("Dispatch_V2_Scheduling_GetList", New ArrayList).Rows.Cast(Of DataRow), Function(r) r("Note").ToString = note)
+
+        ' The editor's Event Types keeps the miscellaneous event types (frmEventType).
+        Dim kind As String = "Lockout " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim listed As Boolean = False
+        Answer(Of frmEventType)(Sub(f)
+                                    Find(Of TextBox)(f, "txtEventType").Text = kind
+                                    Find(Of Button)(f, "btnAdd").PerformClick()
+                                    listed = CType(Find(Of DataGridView)(f, "dgvEventTypes").DataSource, DataTable).Rows.Cast(Of DataRow).Any(Function(r) r("Event_Type").ToString = kind)
+                                    Find(Of Button)(f, "btnDone").PerformClick()
+                                End Sub)
+        Find(Of Button)(editor, "btnEventTypes").PerformClick()
+        Assert.True(listed)
         editor.FindForm.Close()
         main.Dispose()
     End Sub
@@ -505,6 +546,48 @@ Public Class CallSearchTests
         Assert.Contains(employees.Rows.Cast(Of DataRow), Function(r) r("Badge").ToString = "officer1" AndAlso r("LastName").ToString = "Officer")
         window.Close()
         main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub The_Shift_Reporting_Window_Lists_The_Shifts()
+        Log_On()
+        Dim main As New frmMain
+        Answer(Of frmShiftParameterSelection)(Sub(f) f.btnOK.PerformClick())
+        Item(Of ToolStripItem)(main, "ShiftSetupToolStripMenuItem1").PerformClick()
+        Dim shifts As String = Window_Text(Of frmShiftReportingWindow)()
+        Assert.Contains("Officer, Oscar", shifts)
+        Assert.Contains("Patrol, Olivia", shifts)
+        main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Review_Opens_A_Call_Read_Only_And_Takes_It_From_The_List()
+        Log_On()
+        Dim main As New frmMain
+        GroupSettings.Master_Form = main
+        Item(Of ToolStripItem)(main, "ToolStripButton_Review").PerformClick()
+        Pump()
+        Dim window As Form = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Text = "Review Calls")
+        Dim search As ctlCallSearch = window.Controls.Find("Search", True).OfType(Of ctlCallSearch).First
+        Assert.True(search.Reviewing)
+        Try
+            Dim grid As DataGridView = Find(Of DataGridView)(search, "dgvCallSearch")
+            Dim count As Integer = grid.Rows.Count
+            grid.Rows(Numbers(search).IndexOf("26-00002")).Selected = True
+            Find(Of Button)(search, "btnOpen").PerformClick()
+            Assert.Equal("26-00002", main.childCall.ActiveCall.Dispatch_Number)
+            Assert.True(GlobalSettings.Read_Only)
+            Assert.Equal(count - 1, grid.Rows.Count)
+            Assert.DoesNotContain("26-00002", Numbers(search))
+            Assert.False(Find(Of TextBox)(main.childCall, "tbLocation2").Enabled)
+        Finally
+            main.Close_Current_Call()
+            GlobalSettings.Read_Only = False
+            window.Close()
+            window.Dispose()
+            main.Dispose()
+        End Try
+        Assert.False(GlobalSettings.Reviewing)
     End Sub
 
 End Class

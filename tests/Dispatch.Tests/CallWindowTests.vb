@@ -231,6 +231,10 @@ Public Class CallWindowTests
             When_Shown(Of frmAddEditContact)(Sub(f)
                                                  f.tbFirstName.Text = "Pat"
                                                  f.tbLastName.Text = "Witness"
+                                                 f.tbPhone.Text = "555-0100"
+                                                 f.btnPhoneAdd.PerformClick()
+                                                 f.tbOtherNumber.Text = "S1234567"
+                                                 f.btnOtherAdd.PerformClick()
                                                  f.btnOK.PerformClick()
                                              End Sub)
             contacts.btnAdd.PerformClick()
@@ -253,11 +257,14 @@ Public Class CallWindowTests
             contacts.dgvContacts.Rows(0).Selected = True
             Dim shownName As String = ""
             When_Shown(Of frmContactDetails)(Sub(f)
-                                                 shownName = f.tbFirstName.Text & " " & f.tbLastName.Text
+                                                 shownName = f.tbFirstName.Text & " " & f.tbLastName.Text & " " & Rows_Of(f.dgvReports)(0)("Location").ToString
                                                  f.btnOK.PerformClick()
                                              End Sub)
             contacts.btnDetails.PerformClick()
-            Assert.Equal("Pat Witness", shownName)
+            Assert.Equal("Pat Witness " & location, shownName)
+            Dim person As Integer = CInt(Rows_Of(contacts.dgvContacts)(0)("pk_Entity"))
+            Assert.Equal("555-0100", Sql("SELECT PhoneNumber FROM EntityPhone WHERE fk_Entity = " & person).Rows(0)(0))
+            Assert.Equal("S1234567", Sql("SELECT Number FROM EntityOtherID WHERE fk_Entity = " & person).Rows(0)(0))
 
             ' A vehicle, an outside agency and a note.
             Dim vehicles As ctlVehicles = Part_Of(Of ctlVehicles)(main.childCall.Tab_Page_Vehicles)
@@ -338,9 +345,157 @@ Public Class CallWindowTests
             Assert.True(main.childCall.lblReadOnly.Visible)
             Assert.Equal("Read only: admin", main.childCall.lblReadOnly.Text)
             Assert.False(main.childCall.tbLocation2.Enabled)
+            Assert.False(Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts).btnAdd.Enabled)
             main.childCall.tbLocation2.Text = "Changed"
             main.ToolStripButton_Save.PerformClick()
             Assert.Equal(location, Sql("SELECT Location FROM DispatchCall WHERE pk_DispatchCall = " & callId).Rows(0)(0))
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub The_Officers_Panel_Filters_By_Group_And_Duty_And_Hides_Columns()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim onDuty As Integer = New_Officer(True)
+            Dim offDuty As Integer = New_Officer(False)
+            main.Force_Master_Lists_Refresh()
+            Dim officers As frmOfficers = main.childOfficers
+            Dim shown As Func(Of List(Of Integer)) = Function() officers.dgvOfficers.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("fk_User").Value)).ToList()
+            officers.cbGroups.SelectedValue = 200
+            Pump()
+            Assert.Contains(onDuty, shown())
+            Assert.DoesNotContain(offDuty, shown())
+            officers.ckShowNotOnDuty.Checked = True
+            Pump()
+            Assert.Contains(offDuty, shown())
+            officers.ckShowNotOnDuty.Checked = False
+            Pump()
+            Assert.DoesNotContain(offDuty, shown())
+
+            ' The right click menu's Hide/Show Columns hides an unchecked column.
+            Assert.True(officers.dgvOfficers.Columns("LastName").Visible)
+            When_Shown(Of frmHideShowAvailable)(Sub(f)
+                                                    f.clbColumns.SetItemChecked(f.clbColumns.Items.IndexOf("Last Name"), False)
+                                                    f.btnDone.PerformClick()
+                                                End Sub)
+            officers.dgvOfficers.ContextMenu.MenuItems(0).PerformClick()
+            Assert.False(officers.dgvOfficers.Columns("LastName").Visible)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_Dispatch_Notifies_The_Officers_Mobile_Where_The_Group_Asks()
+        Sql("UPDATE DispatcherGroup SET SilentDispatch = 1 WHERE pk_DispatcherGroup = 200")
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim officer As Integer = New_Officer(True)
+            Sql("INSERT INTO DispatchMobileUser (fk_User, AutoNotify, NotificationType) VALUES (" & officer & ", 1, 2)")
+            Dim callId As Integer = New_Call(main, "Mobile Hall " & officer)
+            Dim index As Integer = Select_Officer(main, officer)
+            Raise(main.childOfficers.dgvOfficers, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, index))
+            Dim sent As DataTable = Sql("SELECT Call_Id, Location FROM DispatchMobileClient WHERE User_Id = " & officer)
+            Assert.Equal(callId, CInt(sent.Rows(0)("Call_Id")))
+            Assert.Equal("Mobile Hall " & officer, sent.Rows(0)("Location"))
+        Finally
+            Sql("UPDATE DispatcherGroup SET SilentDispatch = 0 WHERE pk_DispatcherGroup = 200")
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_Business_Keeps_Its_Phones_And_Fills_The_Address_From_The_Quick_Search()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim name As String = "Bakery " & Guid.NewGuid.ToString("N").Substring(0, 8)
+            New_Call(main, "Bakery Hall")
+            Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.TabControl_Entity.SelectedTab = f.TabPage_Business
+                                                 f.tbBusinessName.Text = name
+                                                 f.tbBusinessCity.Text = "Springfield"
+                                                 f.tbBPhone.Text = "555-0199"
+                                                 f.btnBPhoneAdd.PerformClick()
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            Dim bakery As Integer = CInt(Rows_Of(contacts.dgvContacts)(0)("pk_Entity"))
+            Assert.Equal("555-0199", Sql("SELECT PhoneNumber FROM EntityPhone WHERE fk_Entity = " & bakery).Rows(0)(0))
+            ' On another call, the name's first letters offer the bakery; OK takes its address.
+            New_Call(main, "Second Hall")
+            contacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.TabControl_Entity.SelectedTab = f.TabPage_Business
+                                                 f.tbBusinessName.Text = name.Substring(0, 10)
+                                                 When_Shown(Of frmBusinessQuickSearch)(Sub(q) q.btnOK.PerformClick())
+                                                 Raise(f.tbBusinessName, "OnLostFocus", EventArgs.Empty)
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            Dim row As DataRow = Rows_Of(contacts.dgvContacts)(0)
+            Assert.Equal(name, row("Name"))
+            Assert.Equal("Springfield", row("City"))
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub The_Notes_Are_Checked_As_Typed_And_Take_A_Timestamp()
+        Dim main As frmMain = Start_Main()
+        Try
+            main.ToolStripButton_New.PerformClick()
+            Dim notes As Keyoti.RapidSpell.AYTRichTextBox = main.childCall.rtbNotes
+            notes.Text = "Gate left qzxwv"
+            Pump()
+            notes.Select(10, 5)
+            Assert.True(notes.SelectionFont.Underline)
+            notes.Select(0, 4)
+            Assert.False(notes.SelectionFont.Underline)
+            main.childCall.btnNotes_SpellCheck.PerformClick()
+            notes.Select(10, 5)
+            Assert.False(notes.SelectionFont.Underline)
+            notes.Select(notes.TextLength, 0)
+            main.childCall.btnNotes_Timestamp.PerformClick()
+            Assert.StartsWith("Gate left qzxwv", notes.Text)
+            Assert.EndsWith(" dispatcher: ", notes.Text)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Search_Fills_A_Person_Recorded_Before()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim last As String = "Searched" & Guid.NewGuid.ToString("N").Substring(0, 8)
+            New_Call(main, "Search Hall")
+            Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.tbFirstName.Text = "Lee"
+                                                 f.tbLastName.Text = last
+                                                 f.tbCity.Text = "Shelbyville"
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            Dim city As String = Nothing
+            Dim noRecords As Boolean
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.tbFirstName.Text = "Nobody"
+                                                 f.tbLastName.Text = last
+                                                 f.btnSearch.PerformClick()
+                                                 noRecords = f.lblNoRecords.Visible
+                                                 f.tbFirstName.Text = "Lee"
+                                                 f.btnSearch.PerformClick()
+                                                 city = f.tbCity.Text
+                                                 f.btnCancel.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            Assert.True(noRecords)
+            Assert.Equal("Shelbyville", city)
         Finally
             Close_Main(main)
         End Try
