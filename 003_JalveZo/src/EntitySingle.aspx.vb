@@ -605,6 +605,7 @@ Partial Public Class EntitySingle
     Protected WithEvents dtRestrainExp As JalteNor.ZENMERELDatePicker
     Protected WithEvents tbResCond As JalteNor.ZENMERELTextBox
     Protected WithEvents ddResVictim As JalteNor.ZENMERELDropDown
+    Protected WithEvents txtProbableCause As JalteNor.ZENMERELTextBox
 
 #Region "insert Methods"
     ''' <summary>
@@ -1578,6 +1579,163 @@ Partial Public Class EntitySingle
         SetXmlValue(root, "/Contact/RestrainingInfo/ConditionsOfRestainingOrder", tbResCond.Text)
         SetXmlValue(root, "/Contact/RestrainingInfo/Victim", ddResVictim.SelectedText, ddResVictim.SelectedValue)
         hdnXML.Value = root.OuterXml
+    End Sub
+#End Region
+
+#Region "Medical officer, charges, intake, force and location"
+    ''' <summary>
+    ''' The text of one entry control as stored: a check box's state, a drop-down's id, or the control's text.
+    ''' </summary>
+    Private Function FieldText(ByVal field As Control) As String
+        If TypeOf field Is CheckBox Then Return CType(field, CheckBox).Checked.ToString()
+        If TypeOf field Is ZENMERELDropDown Then Return CType(field, ZENMERELDropDown).SelectedValue.ToString()
+        If TypeOf field Is ZENMERELTextBox Then Return CType(field, ZENMERELTextBox).Text
+        If TypeOf field Is ZENMERELDatePicker Then Return CType(field, ZENMERELDatePicker).Text
+        If TypeOf field Is ZENMERELNewTimePicker Then Return CType(field, ZENMERELNewTimePicker).Text
+        If TypeOf field Is HiddenField Then Return CType(field, HiddenField).Value
+        Return String.Empty
+    End Function
+
+    ''' <summary>
+    ''' Saves the fields of one of the contact's sections (each control's ID and value) through dbo.[EntitySectionSave],
+    ''' on SqlConnection1, which is left as it was found.
+    ''' </summary>
+    Private Sub SaveSection(ByVal section As String, ByVal ParamArray fields() As Control)
+        Dim cmd As New SqlCommand("dbo.[EntitySectionSave]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4)).Value = Session("userguid")
+        cmd.Parameters.Add(New SqlParameter("@fk_Entity", SqlDbType.Int, 4)).Value = ViewState("entityid")
+        cmd.Parameters.Add(New SqlParameter("@Section", SqlDbType.VarChar, 50)).Value = section
+        cmd.Parameters.Add(New SqlParameter("@FieldName", SqlDbType.VarChar, 100))
+        cmd.Parameters.Add(New SqlParameter("@FieldValue", SqlDbType.VarChar, 4000))
+        Dim wasOpen As Boolean = (SqlConnection1.State = ConnectionState.Open)
+        Try
+            If Not wasOpen Then SqlConnection1.Open()
+            For Each field As Control In fields
+                If field Is Nothing Then Continue For
+                cmd.Parameters("@FieldName").Value = field.ID
+                cmd.Parameters("@FieldValue").Value = FieldText(field)
+                cmd.ExecuteNonQuery()
+            Next
+        Finally
+            If Not wasOpen AndAlso SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The description tab's entries typed but not yet added (feature, associate, caution) are added with it.
+    ''' </summary>
+    Private Sub SaveRepeaterEntries()
+        SaveSection("Description", ddlDistinguishingFeature, tbFeatureDescription, ddlAssociateType, tbAssociateName, ddlCautionType, tbCaution)
+    End Sub
+
+    ''' <summary>
+    ''' The injured contact's medical officer record; once stored, MORecordID holds the contact's id and later saves update it.
+    ''' </summary>
+    Private Sub InsertMOData()
+        UpdateMOData()
+        ViewState("MORecordID") = ViewState("entityid")
+    End Sub
+
+    Private Sub UpdateMOData()
+        SaveSection("MORecord", txtDoctorName, txtPhoneNumber, txtChiefComplaint, chkOralAirway, chkDressingBandages, chkOxygen,
+                    TimeOxygen, txtLiterDosage, chkNasalCanula, chkNonbreather, txtSignificantPastHistory, ddConciousnessLevel, ddSkin)
+    End Sub
+
+    ''' <summary>
+    ''' The arrest charges; once stored, PKArrestCharges holds the contact's id and later saves update them.
+    ''' </summary>
+    Private Sub InsertCharges()
+        UpdateCharges()
+        ViewState("PKArrestCharges") = ViewState("entityid")
+    End Sub
+
+    Private Sub UpdateCharges()
+        SaveSection("Charges", timeOffence, txtArrestLocation, dateArrestCharges, timeArrestCharges, ddCourtLocation, dateCourt, timeCourt,
+                    ddCrimeClass, ddAttempted, ddArrestedBy, txtComments, txtMotherFirst, txtFatherFirst, txtOccupation, txtEmployer, txtPhone)
+    End Sub
+
+    ''' <summary>
+    ''' The report's probable cause (dbo.[ArrestProbableCause_InsertUpdate], as the ProbableCause page saves it).
+    ''' </summary>
+    Private Sub InsertProbableCause()
+        Dim cmd As New SqlCommand("dbo.[ArrestProbableCause_InsertUpdate]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_ReportID", SqlDbType.UniqueIdentifier, 16)).Value = New Guid(Me.ViewState("reportid").ToString)
+        cmd.Parameters.Add(New SqlParameter("@txtProbableCause", SqlDbType.Text)).Value = txtProbableCause.Text
+        Try
+            SqlConnection1.Open()
+            cmd.ExecuteNonQuery()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+    End Sub
+
+    Private Sub InsertIntakeInformation()
+        SaveSection("Intake", txtInjuries, txtAppearance, txtClothing, txtBuild, txtSkinTone, txtHairLength, txtEyeAppearance, txtComplexion,
+                    txtHairStyle, ddMustache, ddhanded, txtScars, txtSuicideRemarks, txtSubjectArmed, txtSubjectBehaviour, txtTeeth, txtSpeech,
+                    ddGlasses, ddbeard, dateMirandaReadDate, dateMirandaReadTime, txtMirandaReadBy, txtSubjectReleaseInfo, txtWitness1,
+                    txtWitness2, txtcellNumbers, ddActivityType, DateIncidentEnded, TimeIncidentEnded)
+    End Sub
+
+    ''' <summary>
+    ''' The call made for the arrested contact (to whom, number, date and time), added to its calls when a name or number
+    ''' is entered (dbo.[EntityPhoneCallInsert]).
+    ''' </summary>
+    Private Sub SaveWarrantCall()
+        If txtCallTo.Text.Trim = "" And txtPhoneNo.Text.Trim = "" Then
+            Exit Sub
+        End If
+        Dim cmd As New SqlCommand("dbo.[EntityPhoneCallInsert]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4)).Value = Session("userguid")
+        cmd.Parameters.Add(New SqlParameter("@fk_Entity", SqlDbType.Int, 4)).Value = ViewState("entityid")
+        cmd.Parameters.Add(New SqlParameter("@CallTo", SqlDbType.VarChar, 100)).Value = txtCallTo.Text
+        cmd.Parameters.Add(New SqlParameter("@PhoneNumber", SqlDbType.VarChar, 50)).Value = txtPhoneNo.Text
+        cmd.Parameters.Add(New SqlParameter("@CallDate", SqlDbType.VarChar, 50)).Value = datePhoneCallDate.Text
+        cmd.Parameters.Add(New SqlParameter("@CallTime", SqlDbType.VarChar, 50)).Value = datePhoneCallTime.Text
+        Try
+            SqlConnection1.Open()
+            cmd.ExecuteNonQuery()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+        txtCallTo.Text = String.Empty
+        txtPhoneNo.Text = String.Empty
+    End Sub
+
+    Private Sub SaveOfficerForceAdditionalInfo()
+        SaveSection("ForceAdditional", ddlOfficePresenceAtIncident, txtOfficerInvolved, chbPoliceAssisted, txtOfOfficers, ddlAttire, ddlTypeOfTeam,
+                    hdnHotSpots, ddlTypeOfAssignment, cbOCSprayUsed, tbTimesSprayed, ddlSprayUsed, ddlSprayUsedDistance, tbSprayusedDuration,
+                    tbSprayUsedTakeEffect, cbSprayEffective, tbSprayEffectiveNotes, cbTaserUsed, tbTimesApplied, cbTaserusedDisplayOnly,
+                    cbTaserusedPenetrateSkin, cbTaserusedArcDisplayOnly, ddlTaserusedDistance, cbTaserusedWarningGiven, cbTaserusedStunContact,
+                    cbTaserusedDartContct, cbTaserEffect, tbDartContactReason, cbFirearmUsed, ddlTypeOfFirearmUsed, txtRoundsUsed, ddlDistance,
+                    hdnSubject1)
+    End Sub
+
+    Private Sub SaveLocationInfo()
+        SaveSection("Location", cbOutdoor, ddlOutdoor, cbIndoor, ddlIndoor, cbPublicProperty, ddlPublicProperty, ddlWeatherConditions,
+                    ddlLightingConditions)
+    End Sub
+
+    ''' <summary>
+    ''' The force used by the offender, the reason for the officer's force and the comment, on the caller's open connection.
+    ''' </summary>
+    Private Sub SaveUsedForcedDetail(ByVal conn As SqlConnection)
+        SaveSection("Force", ddlOffenderForceUsed, ddtReasonOfForce, tbForceComments)
+    End Sub
+
+    ''' <summary>
+    ''' The force the officers used on the contact (dbo.[EntityOfficerForceList]) on the open SqlConnection1.
+    ''' </summary>
+    Private Sub LoadOfficerForceRepeater()
+        BindEntityList(RepeaterOfficerForceUsed, "EntityOfficerForceList", False)
     End Sub
 #End Region
 
