@@ -312,3 +312,51 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- Training records (the Training module's own pages are not in the first commit): a person's training of a type,
+-- when it was taken and when it expires. TrainingReportPrint prints a person's (PersonTrainingReport),
+-- TrainingReporting the expired ones (Training_Expired_Report.rpt).
+CREATE TABLE IF NOT EXISTS TrainingType (
+  pk_TrainingType INT AUTO_INCREMENT PRIMARY KEY,
+  TrainingType VARCHAR(100) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+
+CREATE TABLE IF NOT EXISTS PersonTraining (
+  pk_PersonTraining INT AUTO_INCREMENT PRIMARY KEY,
+  fk_Person INT NOT NULL,
+  fk_TrainingType INT NOT NULL,
+  fk_Group INT NULL,
+  TrainingDate DATETIME NULL,
+  ExpirationDate DATETIME NULL,
+  Note VARCHAR(500) NULL,
+  KEY ix_PersonTraining_Person (fk_Person)
+);
+
+DELIMITER //
+
+DROP PROCEDURE IF EXISTS r_PersonTraining //
+CREATE PROCEDURE r_PersonTraining(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36),
+    IN TrainingType INT)
+BEGIN
+  SELECT CONCAT_WS(', ', p.LastName, p.FirstName) AS PersonName, tt.TrainingType, t.TrainingDate, t.ExpirationDate, t.Note
+    FROM PersonTraining t JOIN Person p ON p.pk_Person = t.fk_Person
+    LEFT JOIN TrainingType tt ON tt.pk_TrainingType = t.fk_TrainingType
+   WHERE t.fk_Person = fk_UserToGet
+     AND t.TrainingDate >= DATE(StartDate) AND t.TrainingDate < DATE_ADD(DATE(EndDate), INTERVAL 1 DAY)
+     AND (IFNULL(TrainingType, -1) <= 0 OR t.fk_TrainingType = TrainingType)
+   ORDER BY t.TrainingDate;
+END //
+
+DROP PROCEDURE IF EXISTS Training_Expired_Report //
+CREATE PROCEDURE Training_Expired_Report()
+BEGIN
+  SELECT CONCAT_WS(', ', p.LastName, p.FirstName) AS PersonName, tt.TrainingType, g.`Group` AS GroupName, t.TrainingDate, t.ExpirationDate
+    FROM PersonTraining t JOIN Person p ON p.pk_Person = t.fk_Person
+    LEFT JOIN TrainingType tt ON tt.pk_TrainingType = t.fk_TrainingType
+    LEFT JOIN `Group` g ON g.pk_Group = t.fk_Group
+   WHERE t.ExpirationDate < NOW()
+   ORDER BY p.LastName, p.FirstName, t.ExpirationDate;
+END //
+
+DELIMITER ;

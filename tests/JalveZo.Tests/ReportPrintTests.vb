@@ -1,5 +1,6 @@
 Imports DataDynamics.ActiveReports
 Imports DataDynamics.ActiveReports.Export.Pdf
+Imports Browser = JalveZo.Tests.SiteTests.Browser
 
 ''' <summary>
 ''' The statistics and print reports (db/003-reports.sql), one family each, on rows the test enters as the pages
@@ -105,6 +106,50 @@ Public Class ReportPrintTests
             .SESSIONID = "t", .STARTDATE = _day, .ENDDATE = _day, .IsAllGroups = False}
         Dim pdf As String = ReportPrintTests.Pdf(rpt)
         Assert.Contains("Lockup " & _mark, pdf)
+    End Sub
+
+    ''' <summary>The property release letter (PropertyReleaseLetter's Print): the item, how it is released and its note.</summary>
+    <Fact>
+    Public Sub PropertyReleaseLetterPrintsTheItem()
+        Dim report As String = NewReport(103, 12, _mark)
+        Dim disposition As Object = SiteTests.Sql("SELECT MIN(pk_Disposition) FROM Disposition")
+        SiteTests.Sql("INSERT INTO Property (fk_Report, fk_User, Description, Note, fk_Disposition, IsPropertyOnHand) VALUES (@r, 1, @d, 'Blue strap', @p, 1)",
+                      "@r", report, "@d", "Wristwatch " & _mark, "@p", disposition)
+        Dim id As Object = SiteTests.Sql("SELECT pk_Property FROM Property WHERE fk_Report = @r", "@r", report)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "PropertyReleaseLetter.aspx?propertyid=" & id.ToString
+        Dim form As String = b.Get(page)
+        Dim printed As String = b.Post(page, form, New Specialized.NameValueCollection From {{"RadioButtonList1", "False"}, {"btnPrint", "Print"}})
+        Assert.Contains("Wristwatch " & _mark, printed)
+        Assert.Contains("Blue strap", printed)
+        Assert.Contains(CStr(SiteTests.Sql("SELECT Disposition FROM Disposition WHERE pk_Disposition = @p", "@p", disposition)), printed)
+    End Sub
+
+    ''' <summary>
+    ''' Training: TrainingReportPrint prints a person's training of the dates; TrainingReporting's print opens the expired
+    ''' training (Training_Expired_Report.rpt, which the first commit lacks) in the Crystal viewer as a PDF.
+    ''' </summary>
+    <Fact>
+    Public Sub TrainingPrintsListThePersonsTraining()
+        SiteTests.Sql("INSERT INTO Person (FirstName, LastName) VALUES ('Ada', @n)", "@n", _mark)
+        Dim person As Object = SiteTests.Sql("SELECT pk_Person FROM Person WHERE LastName = @n", "@n", _mark)
+        Dim type As Integer = NewKey("TrainingType", "TrainingType", "First aid " & _mark)
+        SiteTests.Sql("INSERT INTO PersonTraining (fk_Person, fk_TrainingType, fk_Group, TrainingDate, ExpirationDate) VALUES (@p, @t, 1, '2024-03-05', '2025-03-05')",
+                      "@p", person, "@t", type)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim record As String = b.Get("TrainingReportPrint.aspx?sdate=3/1/2024&edate=3/31/2024&trainingtype=-1&personid=" & person.ToString)
+        Assert.Contains(_mark & ", Ada", record)
+        Assert.Contains("First aid " & _mark, record)
+
+        Dim page As String = "Reporting/TrainingReporting.aspx"
+        Dim form As String = b.Get(page)
+        b.Post(page, form, New Specialized.NameValueCollection From {{"ctl00$ContentMain$Button1", "Button1"}})
+        Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteTests.SiteUrl & "Reporting/CrystalreportViewer.aspx"))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("Training_Expired_Report", pdf)
+        Assert.Contains("First aid " & _mark, pdf)
     End Sub
 
 End Class
