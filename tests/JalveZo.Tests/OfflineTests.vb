@@ -227,7 +227,7 @@ Public Class OfflineTests
 
     ''' <summary>
     ''' ReportSync's Submit reads the offline case report file named in hdnFilesToDeleteList from
-    ''' NetworkPath and writes the report, its contact and its vehicle; the person search finds the contact.
+    ''' NetworkPath and writes the report, its contact and its vehicle, which the online case report page shows.
     ''' </summary>
     <Fact>
     Public Sub ReportSyncSubmitBringsAnOfflineCaseReportIn()
@@ -245,8 +245,10 @@ Public Class OfflineTests
         Assert.Equal("Civic", Scalar("SELECT Model FROM Vehicle WHERE fk_Report = @p0 AND Plate = @p1", reportId, "P" & tag))
         Assert.Equal(reportId, Scalar("SELECT fk_Report FROM Entity WHERE LastName = @p0", lastName))
 
-        b.Open("EntitySearchMain.aspx")
-        Assert.Contains(lastName & ", Ada", b.Post("ctl00$ContentMain$tbLastName$Textbox1", lastName, "ctl00$ContentMain$btnSearch", "Search"))
+        AssertNoError(b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId.ToString() & "&reporttype=103&groupid=1"))
+        For Each shown As String In {"Bike taken " & tag, lastName, "P" & tag}
+            Assert.Contains(shown, b.Page)
+        Next
     End Sub
 
     ''' <summary>The group shift screen's XML, filled in and filed by the offline client, is stored by ReportSync's module sync.</summary>
