@@ -63,10 +63,10 @@ Public Class CaseReportTests
             Return Page
         End Function
 
-        Public Shared Function LoggedOn() As Browser
+        Public Shared Function LoggedOn(Optional ByVal user As String = "admin") As Browser
             Dim b As New Browser
             b.Open("logon.aspx")
-            b.Post("tbUserName", "admin", "tbPassword", "admin", "btnLogon", "Log on",
+            b.Post("tbUserName", user, "tbPassword", "admin", "btnLogon", "Log on",
                    "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture))
             Return b
         End Function
@@ -165,6 +165,21 @@ Public Class CaseReportTests
         Assert.Equal(1, CInt(Scalar("SELECT ReviewLevel FROM ReviewReport WHERE fk_Report = @p0", reportId)))
         Assert.Equal(112, CInt(Scalar("SELECT fk_ReportStatus FROM Report WHERE pk_Report = @p0", reportId)))
         Assert.Equal("Oak", Scalar("SELECT Street FROM CaseReport WHERE fk_Report = @p0", reportId))
+    End Sub
+
+    ''' <summary>A user of no group who opens a case report is sent to UnauthorizedReportAccess, which shows the report's summary.</summary>
+    <Fact>
+    Public Sub ReportOfAnotherGroupIsRefused()
+        Dim user As String = "out" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Scalar("INSERT INTO `User` (`User`, Password) SELECT @p0, Password FROM `User` WHERE `User` = 'admin'", user)
+        Dim reportId As String = Guid.NewGuid().ToString()
+        Dim reference As String = "R-" & reportId.Substring(0, 8)
+        Scalar("CALL ReportNew(1, @p0, 103, 1, @p1)", reportId, reference)
+        Dim b As Browser = Browser.LoggedOn(user)
+
+        b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
+        Assert.Equal("/Reporting/UnauthorizedReportAccess.aspx", b.LastUrl.AbsolutePath)
+        Assert.Contains(reference, b.Page)
     End Sub
 
     ''' <summary>The review level popup returns to CloseMe, which closes the window.</summary>
