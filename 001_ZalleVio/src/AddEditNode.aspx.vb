@@ -124,12 +124,12 @@ Public Class AddEditNode
                 ' An unchanged abbreviation matches the node's own entry and is accepted.
                 If Request("abr") = tbAbr.Text Then
                     SaveNode()
-            Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(0);</script>")
+                    Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(0);</script>")
                 Else
                     If TreeAbbreviationExists() = False Then
                         lblMsg.Text = ""
                         SaveNode()
-            Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(0);</script>")
+                        Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(0);</script>")
                     Else
                         lblMsg.Text = "This Abbreviation already exists. Please use another abbreviation."
                     End If
@@ -155,7 +155,7 @@ Public Class AddEditNode
 
             Else
                 SaveNode()
-            Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(1);</script>")
+                Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(1);</script>")
             End If
 
         End If
