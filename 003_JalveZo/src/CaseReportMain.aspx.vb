@@ -1,4 +1,4 @@
-﻿Imports System.Data.Sql
+Imports System.Data.Sql
 Imports System.Data.SqlClient
 Imports System.Data.Common
 Imports System.Security.Permissions
