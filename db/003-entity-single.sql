@@ -1,15 +1,15 @@
 -- 003_JalveZo: what EntitySingle (a report's contact) saves beyond db/003-entities.sql: the fields of its medical
--- officer, charges, intake, force and location sections (one row per section and field, named by the control), the
--- calls made for an arrested contact, and the list of force officers used on it (EntityOffenderForceUsedByOfficer,
+-- officer, charges, intake, force and location sections (one row per section and field, named by the control), its
+-- calls, medications and offender force, and the list of force officers used on it (EntityOffenderForceUsedByOfficer,
 -- db/003-offline.sql). Re-runnable: tables IF NOT EXISTS, procedures dropped first.
 
 CREATE TABLE IF NOT EXISTS EntitySectionField (
   fk_Entity INT NOT NULL, Section VARCHAR(50) NOT NULL, FieldName VARCHAR(100) NOT NULL, FieldValue TEXT NULL,
   fk_User INT NULL, PRIMARY KEY (fk_Entity, Section, FieldName));
-CREATE TABLE IF NOT EXISTS EntityPhoneCall (
-  pk_EntityPhoneCall INT AUTO_INCREMENT PRIMARY KEY, fk_Entity INT NOT NULL, CallTo VARCHAR(100) NULL,
-  PhoneNumber VARCHAR(50) NULL, CallDate VARCHAR(50) NULL, CallTime VARCHAR(50) NULL, fk_User INT NULL,
-  KEY ix_EntityPhoneCall_Entity (fk_Entity));
+CREATE TABLE IF NOT EXISTS EntityListItem (
+  pk_EntityListItem INT AUTO_INCREMENT PRIMARY KEY, fk_Entity INT NOT NULL, ListName VARCHAR(50) NOT NULL,
+  Item1 VARCHAR(500) NULL, Item2 VARCHAR(500) NULL, Item3 VARCHAR(500) NULL, Item4 VARCHAR(500) NULL, fk_User INT NULL,
+  KEY ix_EntityListItem_Entity (fk_Entity, ListName));
 
 DELIMITER //
 
@@ -20,12 +20,27 @@ BEGIN
     ON DUPLICATE KEY UPDATE FieldValue = VALUES(FieldValue), fk_User = VALUES(fk_User);
 END //
 
-DROP PROCEDURE IF EXISTS EntityPhoneCallInsert //
-CREATE PROCEDURE EntityPhoneCallInsert(IN fk_User INT, IN fk_Entity INT, IN CallTo VARCHAR(100), IN PhoneNumber VARCHAR(50),
-    IN CallDate VARCHAR(50), IN CallTime VARCHAR(50))
+-- The contact's short lists (ListName PhoneCall: to whom, number, date, time; Medication: medication, date, time
+-- released; OffenderForce: force id, force).
+DROP PROCEDURE IF EXISTS EntityListItemInsert //
+CREATE PROCEDURE EntityListItemInsert(IN fk_User INT, IN fk_Entity INT, IN ListName VARCHAR(50), IN Item1 VARCHAR(500),
+    IN Item2 VARCHAR(500), IN Item3 VARCHAR(500), IN Item4 VARCHAR(500))
 BEGIN
-  INSERT INTO EntityPhoneCall (fk_Entity, CallTo, PhoneNumber, CallDate, CallTime, fk_User) VALUES (fk_Entity, CallTo, PhoneNumber, CallDate, CallTime, fk_User);
-  SELECT LAST_INSERT_ID() AS pk_EntityPhoneCall;
+  INSERT INTO EntityListItem (fk_Entity, ListName, Item1, Item2, Item3, Item4, fk_User) VALUES (fk_Entity, ListName, Item1, Item2, Item3, Item4, fk_User);
+  SELECT LAST_INSERT_ID() AS pk_EntityListItem;
+END //
+
+DROP PROCEDURE IF EXISTS EntityListItemList //
+CREATE PROCEDURE EntityListItemList(IN fk_Entity INT, IN ListName VARCHAR(50))
+BEGIN
+  SELECT i.pk_EntityListItem, i.Item1, i.Item2, i.Item3, i.Item4 FROM EntityListItem i
+   WHERE i.fk_Entity = fk_Entity AND i.ListName = ListName ORDER BY i.pk_EntityListItem;
+END //
+
+DROP PROCEDURE IF EXISTS EntityListItemDelete //
+CREATE PROCEDURE EntityListItemDelete(IN fk_User INT, IN pk_EntityListItem INT)
+BEGIN
+  DELETE FROM EntityListItem WHERE EntityListItem.pk_EntityListItem = pk_EntityListItem;
 END //
 
 -- The force officers used on a contact; Fullstring names the force item.

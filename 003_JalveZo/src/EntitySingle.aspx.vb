@@ -1582,6 +1582,287 @@ Partial Public Class EntitySingle
     End Sub
 #End Region
 
+#Region "Page"
+    ''' <summary>
+    ''' The query names the report (reportid), the contact (Id, 0 for a new one) and its kind (Type: 100 person,
+    ''' 101 business, 102 agency representative, 103 trespasser), as the report menu links the contact screen.
+    ''' </summary>
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        MPR = Master
+        MPR.PageUrl = "/Reporting/EntitySingle.aspx"
+        SqlConnection1 = New SqlConnection(CType(Application("SQLConnectionString"), String))
+        attViolation.MPR = MPR
+        AddHandler btnAddBusinessAddress.Click, AddressOf btnAddBusinessAddress_Click
+
+        If Not IsPostBack Then
+            ViewState.Add("reportid", New Guid(Request.Params("reportid")))
+            ViewState.Add("entityid", If(String.IsNullOrEmpty(Request.Params("Id")), 0, Integer.Parse(Request.Params("Id"))))
+            ViewState.Add("EntityTypeId", If(String.IsNullOrEmpty(Request.Params("Type")), 100, Integer.Parse(Request.Params("Type"))))
+            IsChildInEdit = (Request.Params("entityFrom") = "C")
+            Dim tabs As New ArrayList
+            Select Case CInt(ViewState("EntityTypeId"))
+                Case 101
+                    tabs.Add("BusinessName")
+                Case 102
+                    tabs.Add("AgencyRepresentative")
+                Case Else
+                    tabs.AddRange(New String() {"NameAddress", "Description", "Injury", "Arrest", "Force"})
+                    If CInt(ViewState("EntityTypeId")) = 103 Then tabs.Add("Trespass")
+            End Select
+            dlTabs.DataSource = tabs
+            dlTabs.DataBind()
+            If CInt(ViewState("entityid")) <> 0 Then
+                LoadEntity()
+                databindrepeaters()
+                LoadAddressData()
+                LoadEntityLists()
+            End If
+            ShowDefaultPanel()
+        End If
+        MPR.GetScreenPermission()
+        SetLabels()
+    End Sub
+
+    Private Sub MPR_ReportSaveClick() Handles MPR.ReportSave
+        MPR_ReportSave()
+    End Sub
+#End Region
+
+#Region "Lists of the arrest, injury and force tabs"
+    ''' <summary>
+    ''' Runs one procedure of the contact's lists with @fk_User and the given parameters; returns its first value.
+    ''' </summary>
+    Private Function ExecuteListProcedure(ByVal procedure As String, ByVal ParamArray nameValues() As Object) As Object
+        Dim cmd As New SqlCommand("dbo.[" & procedure & "]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4)).Value = Session("userguid")
+        For i As Integer = 0 To nameValues.Length - 1 Step 2
+            cmd.Parameters.AddWithValue(CStr(nameValues(i)), nameValues(i + 1))
+        Next
+        Try
+            SqlConnection1.Open()
+            Return cmd.ExecuteScalar()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Binds a repeater to one of the contact's lists kept in dbo.[EntityListItem] (calls, medications, offender force).
+    ''' </summary>
+    Private Sub BindListItems(ByVal repeater As Repeater, ByVal listName As String)
+        Dim cmd As New SqlCommand("dbo.[EntityListItemList]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_Entity", SqlDbType.Int, 4)).Value = ViewState("entityid")
+        cmd.Parameters.Add(New SqlParameter("@ListName", SqlDbType.VarChar, 50)).Value = listName
+        Try
+            SqlConnection1.Open()
+            Dim reader As SqlDataReader = cmd.ExecuteReader()
+            repeater.DataSource = reader
+            repeater.DataBind()
+            reader.Close()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The contact's charges (violations), calls, medications and offender force.
+    ''' </summary>
+    Private Sub LoadEntityLists()
+        LoadViolationRepeator()
+        BindListItems(PhoneCallRepeater, "PhoneCall")
+        BindListItems(MedicationRepeater1, "Medication")
+        BindListItems(RepeaterOffenderForce, "OffenderForce")
+    End Sub
+
+    Private Sub AddListItem(ByVal listName As String, ByVal ParamArray items() As String)
+        If Me.ViewState("entityid") = 0 Then
+            InsertEntity()
+        End If
+        ExecuteListProcedure("EntityListItemInsert", "@fk_Entity", ViewState("entityid"), "@ListName", listName,
+                             "@Item1", items(0), "@Item2", If(items.Length > 1, items(1), ""), "@Item3", If(items.Length > 2, items(2), ""),
+                             "@Item4", If(items.Length > 3, items(3), ""))
+    End Sub
+
+    ''' <summary>
+    ''' A Delete in a list removes its row (CommandArgument holds the key); rows of a read-only screen can't be deleted.
+    ''' </summary>
+    Private Sub ListItem_ItemCommand(ByVal source As Object, ByVal e As RepeaterCommandEventArgs) Handles PhoneCallRepeater.ItemCommand, MedicationRepeater1.ItemCommand, RepeaterOffenderForce.ItemCommand
+        If e.CommandName = "Delete" Then
+            ExecuteListProcedure("EntityListItemDelete", "@pk_EntityListItem", CInt(e.CommandArgument))
+            LoadEntityLists()
+        End If
+    End Sub
+
+    Private Sub ListItem_ItemDataBound(ByVal sender As Object, ByVal e As RepeaterItemEventArgs) Handles PhoneCallRepeater.ItemDataBound, MedicationRepeater1.ItemDataBound, RepeaterOffenderForce.ItemDataBound, ViolationRepeator.ItemDataBound, RepeaterOfficerForceUsed.ItemDataBound
+        If e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem Then
+            Dim delete As Button = CType(e.Item.FindControl("btnDelete"), Button)
+            If delete IsNot Nothing Then
+                delete.Enabled = Not MPR.IsScreenReadOnly
+            End If
+        End If
+    End Sub
+
+    Private Sub btnAddCall_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddCall.Click
+        SaveWarrantCall()
+        BindListItems(PhoneCallRepeater, "PhoneCall")
+    End Sub
+
+    Private Sub btnAddMedication_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddMedication.Click
+        If tbMedicationTaken.Text.Trim = "" Then
+            Exit Sub
+        End If
+        AddListItem("Medication", tbMedicationTaken.Text, dateMedicationDate.Text, dateTimeReleased.Text)
+        tbMedicationTaken.Text = String.Empty
+        BindListItems(MedicationRepeater1, "Medication")
+    End Sub
+
+    Private Sub btnAddOffenderForce_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddOffenderForce.Click
+        If ddlOffenderForceUsed.SelectedValue = -1 Then
+            Exit Sub
+        End If
+        AddListItem("OffenderForce", ddlOffenderForceUsed.SelectedValue.ToString(), ddlOffenderForceUsed.SelectedText)
+        BindListItems(RepeaterOffenderForce, "OffenderForce")
+    End Sub
+
+    Private Sub btnAddTypeOfForce_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddTypeOfForce.Click
+        If ddtTypeOfForceUsed.SelectedValue <= 0 Then
+            Exit Sub
+        End If
+        If Me.ViewState("entityid") = 0 Then
+            InsertEntity()
+        End If
+        ExecuteListProcedure("EntityOfficerForceInsert", "@fk_Entity", ViewState("entityid"), "@fk_Force", ddtTypeOfForceUsed.SelectedValue)
+        databindrepeaters()
+    End Sub
+
+    Private Sub RepeaterOfficerForceUsed_ItemCommand(ByVal source As Object, ByVal e As RepeaterCommandEventArgs) Handles RepeaterOfficerForceUsed.ItemCommand
+        If e.CommandName = "Delete" Then
+            ExecuteListProcedure("EntityOfficerForceDelete", "@pk_EntityOffenderForceUsedByOfficer", CInt(e.CommandArgument))
+            databindrepeaters()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Adds the chosen violation to the contact's charges (dbo.[ArrestReportViolationInsert], as the Warrant page does).
+    ''' </summary>
+    Private Sub btnAddViolation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddViolation.Click
+        If attViolation.SelectedValue = -1 Then
+            Exit Sub
+        End If
+        If Me.ViewState("entityid") = 0 Then
+            InsertEntity()
+        End If
+        Dim fineAmount As Object = DBNull.Value
+        If Not attViolation.tbFineAmount.Text = "" Then
+            fineAmount = Math.Round(CDbl(attViolation.tbFineAmount.Text), 2)
+        End If
+        ExecuteListProcedure("ArrestReportViolationInsert", "@fk_Report", New Guid(Me.ViewState("reportid").ToString), "@fk_Violation", attViolation.SelectedValue,
+                             "@FineAmount", fineAmount, "@fk_MasterName", ViewState("entityid"))
+        LoadViolationRepeator()
+    End Sub
+
+    Private Sub LoadViolationRepeator()
+        attViolation.SelectedText = ""
+        attViolation.SelectedValue = -1
+        attViolation.tbFineAmount.TextBox1.Text = ""
+        Dim cmd As New SqlCommand("dbo.[ArrestReportViolationList]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_MasterName", SqlDbType.Int, 4)).Value = ViewState("entityid")
+        Try
+            SqlConnection1.Open()
+            Dim reader As SqlDataReader = cmd.ExecuteReader()
+            ViolationRepeator.DataSource = reader
+            ViolationRepeator.DataBind()
+            reader.Close()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+    End Sub
+
+    Private Sub ViolationRepeator_ItemCommand(ByVal source As Object, ByVal e As RepeaterCommandEventArgs) Handles ViolationRepeator.ItemCommand
+        If e.CommandName = "Delete" Then
+            ExecuteListProcedure("ArrestReportViolationDelete", "@violationId", CInt(e.CommandArgument))
+            LoadViolationRepeator()
+        End If
+    End Sub
+
+    Private Sub btnAddFeature_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddFeature.Click
+        If Me.ViewState("entityid") = 0 Then
+            InsertEntity()
+        End If
+        ExecuteListProcedure("EntityDistinguishingFeaturesInsert", "@fk_Entity", ViewState("entityid"),
+                             "@fk_DistinguishingFeature", DropDownValue(ddlDistinguishingFeature), "@Description", tbFeatureDescription.Text)
+        tbFeatureDescription.Text = String.Empty
+        databindrepeaters()
+    End Sub
+
+    Private Sub PhoneRepeater_ItemCommand(ByVal source As Object, ByVal e As RepeaterCommandEventArgs) Handles PhoneRepeater.ItemCommand
+        If e.CommandName = "Delete" Then
+            ExecuteListProcedure("EntityPhoneDelete", "@pk_EntityPhone", CInt(e.CommandArgument))
+            SqlConnection1.Open()
+            Try
+                LoadPhoneData()
+            Finally
+                SqlConnection1.Close()
+            End Try
+        End If
+    End Sub
+
+    Private Sub rptAddressList_ItemCommand(ByVal source As Object, ByVal e As DataListCommandEventArgs) Handles rptAddressList.ItemCommand
+        If e.CommandName = "Delete" Then
+            DeleteContactAddress(CInt(e.CommandArgument))
+            LoadAddressData()
+        End If
+    End Sub
+
+    Private Sub rptAddressList_ItemDataBound(ByVal sender As Object, ByVal e As DataListItemEventArgs) Handles rptAddressList.ItemDataBound
+        If e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem Then
+            CType(e.Item.FindControl("lblCaution"), Label).Visible = Not DataBinder.Eval(e.Item.DataItem, "Caution") Is DBNull.Value
+            CType(e.Item.FindControl("btnDeleteAddress"), Button).Enabled = Not MPR.IsScreenReadOnly
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The windows that add a court location, a hospital or an offender force refresh their drop-down when closed.
+    ''' </summary>
+    Private Sub CourtLocationRadAjaxPanel_AjaxRequest(ByVal sender As Object, ByVal e As AjaxRequestEventArgs) Handles CourtLocationRadAjaxPanel.AjaxRequest
+        ddCourtLocation.DataBind()
+    End Sub
+
+    Private Sub InjuryHospitalRadAjaxPanel_AjaxRequest(ByVal sender As Object, ByVal e As AjaxRequestEventArgs) Handles InjuryHospitalRadAjaxPanel.AjaxRequest
+        ddlInjuryHospital.DataBind()
+    End Sub
+
+    Private Sub RadAjaxPanelOffenderForce_AjaxRequest(ByVal sender As Object, ByVal e As AjaxRequestEventArgs) Handles RadAjaxPanelOffenderForce.AjaxRequest
+        ddlOffenderForceUsed.DataBind()
+    End Sub
+
+    ''' <summary>
+    ''' The trespass quick dates: ticking Quick Date shows the list; a choice (days from today) sets the expiry date.
+    ''' </summary>
+    Private Sub chkQuickDate_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkQuickDate.CheckedChanged
+        ddtrespassQuickDate.Visible = chkQuickDate.Checked
+    End Sub
+
+    Private Sub ddtrespassQuickDate_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ddtrespassQuickDate.SelectedIndexChanged
+        If ZENMERELGlobals.ConvertToInteger(ddtrespassQuickDate.SelectedValue) > 0 Then
+            dtTresExp.xDate = ZENMERELGlobals.GetClientDate.Date.AddDays(CInt(ddtrespassQuickDate.SelectedValue))
+        End If
+    End Sub
+
+    Private Sub ddlPhoneType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ddlPhoneType.SelectedIndexChanged
+        tbPhoneNumber.TextBox1.Focus()
+    End Sub
+#End Region
+
 #Region "Medical officer, charges, intake, force and location"
     ''' <summary>
     ''' The text of one entry control as stored: a check box's state, a drop-down's id, or the control's text.
@@ -1684,28 +1965,13 @@ Partial Public Class EntitySingle
 
     ''' <summary>
     ''' The call made for the arrested contact (to whom, number, date and time), added to its calls when a name or number
-    ''' is entered (dbo.[EntityPhoneCallInsert]).
+    ''' is entered.
     ''' </summary>
     Private Sub SaveWarrantCall()
         If txtCallTo.Text.Trim = "" And txtPhoneNo.Text.Trim = "" Then
             Exit Sub
         End If
-        Dim cmd As New SqlCommand("dbo.[EntityPhoneCallInsert]", SqlConnection1)
-        cmd.CommandType = CommandType.StoredProcedure
-        cmd.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4)).Value = Session("userguid")
-        cmd.Parameters.Add(New SqlParameter("@fk_Entity", SqlDbType.Int, 4)).Value = ViewState("entityid")
-        cmd.Parameters.Add(New SqlParameter("@CallTo", SqlDbType.VarChar, 100)).Value = txtCallTo.Text
-        cmd.Parameters.Add(New SqlParameter("@PhoneNumber", SqlDbType.VarChar, 50)).Value = txtPhoneNo.Text
-        cmd.Parameters.Add(New SqlParameter("@CallDate", SqlDbType.VarChar, 50)).Value = datePhoneCallDate.Text
-        cmd.Parameters.Add(New SqlParameter("@CallTime", SqlDbType.VarChar, 50)).Value = datePhoneCallTime.Text
-        Try
-            SqlConnection1.Open()
-            cmd.ExecuteNonQuery()
-        Finally
-            If SqlConnection1.State = ConnectionState.Open Then
-                SqlConnection1.Close()
-            End If
-        End Try
+        AddListItem("PhoneCall", txtCallTo.Text, txtPhoneNo.Text, datePhoneCallDate.Text, datePhoneCallTime.Text)
         txtCallTo.Text = String.Empty
         txtPhoneNo.Text = String.Empty
     End Sub

@@ -44,7 +44,7 @@
   <div>Crime Class <zen:ZENMERELDropDown ID="ddCrimeClass" runat="server" TableName="CrimeClass" /></div>
   <table><tr><td id="tdViolationRepeator" runat="server"></td></tr></table>
   <asp:Repeater ID="ViolationRepeator" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><asp:Button ID="btnDelete" runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_ArrestReportViolation") %>' /> <%# Eval("Statute") %> <%# Eval("Description") %> <%# Eval("FineAmount") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Label ID="lblAttempted" runat="server" Text="Attempted" /> <zen:ZENMERELDropDown ID="ddAttempted" runat="server" TableName="Attempted" /></div>
   <div><asp:Label ID="lblArrestedBy" runat="server" Text="Arrested By" /> <zen:ZENMERELDropDown ID="ddArrestedBy" runat="server" TableName="ArrestedBy" /></div>
@@ -85,7 +85,7 @@
   <div><asp:Label ID="lblCallTime" runat="server" Text="Call Time" /> <zen:ZENMERELNewTimePicker ID="datePhoneCallTime" runat="server" /></div>
   <div><asp:Button ID="btnAddCall" runat="server" Text="Add Call" /></div>
   <asp:Repeater ID="PhoneCallRepeater" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><asp:Button ID="btnDelete" runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityListItem") %>' /> <%# Eval("Item1") %> <%# Eval("Item2") %> <%# Eval("Item3") %> <%# Eval("Item4") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Panel ID="pnlSubjectMirandaInfo" runat="server" /></div>
   <div><asp:Label ID="lblMirandaReadDate" runat="server" Text="Miranda Read Date" /> <zen:ZENMERELDatePicker ID="dateMirandaReadDate" runat="server" /></div>
@@ -114,7 +114,7 @@
   <div><asp:Label ID="lblReasonOfForce" runat="server" Text="Reason Of Force" /> <zen:ZENMERELDropDown ID="ddtReasonOfForce" runat="server" TableName="ReasonOfForce" /></div>
   <div><asp:Button ID="btnAddTypeOfForce" runat="server" Text="Add Type Of Force" /></div>
   <asp:Repeater ID="RepeaterOfficerForceUsed" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><asp:Button ID="btnDelete" runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityOffenderForceUsedByOfficer") %>' /> <%# Eval("Fullstring") %></div></ItemTemplate>
   </asp:Repeater>
   <div><rad:RadAjaxPanel ID="RadAjaxPanelOffenderForceUsed" runat="server" /></div>
   <div><rad:AjaxLoadingPanel ID="AjaxLoadingPanel11" runat="server" /></div>
@@ -122,7 +122,7 @@
   <div><asp:Label ID="lblOffendersForceUsed" runat="server" Text="Offenders Force Used" /> <zen:ZENMERELDropDown ID="ddlOffenderForceUsed" runat="server" TableName="OffenderForceUsed" /></div>
   <div><asp:Button ID="btnAddOffenderForce" runat="server" Text="Add Offender Force" /></div>
   <asp:Repeater ID="RepeaterOffenderForce" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><asp:Button ID="btnDelete" runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityListItem") %>' /> <%# Eval("Item2") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Label ID="lblForceComments" runat="server" Text="Force Comments" /> <zen:ZENMERELTextBox ID="tbForceComments" runat="server" /></div>
   <div><asp:Panel ID="pnlOfficerForceAdditionalInfo" runat="server" /></div>
@@ -202,7 +202,7 @@
   <div>Date Time Released <zen:ZENMERELNewTimePicker ID="dateTimeReleased" runat="server" /></div>
   <div><asp:Button ID="btnAddMedication" runat="server" Text="Add Medication" /></div>
   <asp:Repeater ID="MedicationRepeater1" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><asp:Button ID="btnDelete" runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityListItem") %>' /> <%# Eval("Item1") %> <%# Eval("Item2") %> <%# Eval("Item3") %> <%# Eval("Item4") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Label ID="lblMOConsciousnessLevel" runat="server" Text="MOConsciousness Level" /> <zen:ZENMERELDropDown ID="ddConciousnessLevel" runat="server" TableName="ConciousnessLevel" /></div>
   <div><asp:Label ID="lblMOSkin" runat="server" Text="MOSkin" /> <zen:ZENMERELDropDown ID="ddSkin" runat="server" TableName="Skin" /></div>
@@ -222,7 +222,9 @@
   <div><asp:Label ID="lblAddressMessage" runat="server" /></div>
   <div id="AddressDiv" runat="server"></div>
   <asp:DataList ID="rptAddressList" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><%# Eval("AddressType") %> <%# Eval("Address") %>
+      <asp:Label ID="lblCaution" runat="server" Text='<%# Eval("Caution") %>' />
+      <asp:Button ID="btnDeleteAddress" runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityAddress") %>' /></div></ItemTemplate>
   </asp:DataList>
   <div><asp:Label ID="lblPhones" runat="server" Text="Phones" /></div>
   <div><rad:RadAjaxPanel ID="RadAjaxPanel4" runat="server" /></div>
@@ -237,7 +239,7 @@
   <div><asp:Button ID="btnAddPhone" runat="server" Text="Add Phone" /></div>
   <asp:Repeater ID="PhoneRepeater" runat="server">
     <ItemTemplate><div>
-      <asp:Button runat="server" Text="Delete" OnClientClick="return false;" /> <%# DataBinder.Eval(Container.DataItem, "[1]") %></div></ItemTemplate>
+      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityPhone") %>' /> <%# Eval("PhoneType") %> <%# Eval("PhoneNumber") %> <%# Eval("Extension") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Label ID="lblEmail" runat="server" Text="Email" /> <zen:ZENMERELTextBox ID="txtEmail" runat="server" /></div>
   <div><asp:Label ID="lblDescription1" runat="server" Text="Description1" /></div>
@@ -307,7 +309,7 @@
   <div>Is Arrested <zen:ZENMERELDropDown ID="ddIsArrested" runat="server" TableName="IsArrested" /></div>
   <div><asp:Panel ID="InjuryPanel" runat="server" /></div>
   <asp:DataList ID="dlTabs" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><a href='#<%# Container.DataItem %>'><%# Container.DataItem %></a></ItemTemplate>
   </asp:DataList>
   <div><asp:Panel ID="ForcePanel" runat="server" /></div>
   <div><asp:Label ID="lblRecordDate" runat="server" /></div>
@@ -360,23 +362,98 @@
   <div><asp:Label ID="lblWeatherConditions" runat="server" Text="Weather Conditions" /> <zen:ZENMERELDropDown ID="ddlWeatherConditions" runat="server" TableName="WeatherConditions" /></div>
   <div><asp:Label ID="lblLightingConditions" runat="server" Text="Lighting Conditions" /> <zen:ZENMERELDropDown ID="ddlLightingConditions" runat="server" TableName="LightingConditions" /></div>
   <div><asp:Button ID="btnPrintUsedForce" runat="server" Text="Print Used Force" /></div>
-  <div><asp:Panel ID="pnlTrespassInfo" runat="server" /></div>
-  <div><asp:Label ID="lblTrespasserInformation" runat="server" Text="Trespasser Information" /></div>
-  <div><asp:Label ID="lblTrespassExpiresDate" runat="server" Text="Trespass Expires Date" /> <zen:ZENMERELDatePicker ID="dtTresExp" runat="server" /></div>
-  <div>Dummy <zen:ZENMERELDatePicker ID="dtDummy" runat="server" /></div>
-  <div><asp:Button ID="btnPrintTres" runat="server" Text="Print Tres" /></div>
-  <div>Ddtrespass Quick Date <asp:DropDownList ID="ddtrespassQuickDate" runat="server" /></div>
-  <div><asp:CheckBox ID="chkQuickDate" runat="server" Text="Quick Date" /></div>
-  <div><asp:Button ID="btnPrintBarring" runat="server" Text="Print Barring" /></div>
-  <div><asp:Label ID="lblBarredFrom" runat="server" Text="Barred From" /> <zen:ZENMERELTextBox ID="tbBarredFrom" runat="server" /></div>
-  <div><asp:Label ID="lblPoliceReferenceNumber" runat="server" Text="Police Reference Number" /> <zen:ZENMERELTextBox ID="tbPoliceRefNum" runat="server" /></div>
-  <div><asp:Label ID="lblPrimaryPoliceOfficer" runat="server" Text="Primary Police Officer" /> <zen:ZENMERELTextBox ID="tbPoliceOfficer" runat="server" /></div>
-  <div><asp:Label ID="lblReasonForBarring" runat="server" Text="Reason For Barring" /></div>
-  <div><rad:RadAjaxPanel ID="RadAjaxPanelEntitySingle" runat="server" /></div>
-  <div><rad:AjaxLoadingPanel ID="AjaxLoadingPanel2" runat="server" /></div>
-  <div><asp:Image ID="Image2" runat="server" /></div>
-  <div><uc:ZENMERELTreeIncident ID="ddtReason" runat="server" /></div>
-  <div><asp:Button ID="btnAddReason" runat="server" Text="Add Reason" /></div>
+  <asp:Panel ID="pnlTrespassInfo" runat="server">
+    <div><asp:Label ID="lblTrespasserInformation" runat="server" Text="Trespasser Information" /></div>
+    <div><asp:Label ID="lblTrespassExpiresDate" runat="server" Text="Trespass Expires Date" /> <zen:ZENMERELDatePicker ID="dtTresExp" runat="server" /></div>
+    <div>Dummy <zen:ZENMERELDatePicker ID="dtDummy" runat="server" /></div>
+    <div><asp:Button ID="btnPrintTres" runat="server" Text="Print Tres" /></div>
+    <div>Ddtrespass Quick Date <asp:DropDownList ID="ddtrespassQuickDate" runat="server" AutoPostBack="true"><asp:ListItem Value="0" Text="" /><asp:ListItem Value="30" Text="30 days" /><asp:ListItem Value="90" Text="90 days" /><asp:ListItem Value="180" Text="6 months" /><asp:ListItem Value="365" Text="1 year" /></asp:DropDownList></div>
+    <div><asp:CheckBox ID="chkQuickDate" runat="server" Text="Quick Date" AutoPostBack="true" /></div>
+    <div><asp:Button ID="btnPrintBarring" runat="server" Text="Print Barring" /></div>
+    <div><asp:Label ID="lblBarredFrom" runat="server" Text="Barred From" /> <zen:ZENMERELTextBox ID="tbBarredFrom" runat="server" /></div>
+    <div><asp:Label ID="lblPoliceReferenceNumber" runat="server" Text="Police Reference Number" /> <zen:ZENMERELTextBox ID="tbPoliceRefNum" runat="server" /></div>
+    <div><asp:Label ID="lblPrimaryPoliceOfficer" runat="server" Text="Primary Police Officer" /> <zen:ZENMERELTextBox ID="tbPoliceOfficer" runat="server" /></div>
+    <div><asp:Label ID="lblReasonForBarring" runat="server" Text="Reason For Barring" /></div>
+    <div><rad:RadAjaxPanel ID="RadAjaxPanelEntitySingle" runat="server" /></div>
+    <div><rad:AjaxLoadingPanel ID="AjaxLoadingPanel2" runat="server" /></div>
+    <div><asp:Image ID="Image2" runat="server" /></div>
+    <div><uc:ZENMERELTreeIncident ID="ddtReason" runat="server" /></div>
+    <div><asp:Button ID="btnAddReason" runat="server" Text="Add Reason" /></div>
+  </asp:Panel>
+  <div><asp:HiddenField ID="hdnXML" runat="server" /></div>
+  <div>Age <asp:Label ID="lblPersonAge" runat="server" /></div>
+  <div>Street Number <zen:ZENMERELTextBox ID="tbStreetNumber" runat="server" /></div>
+  <div>Direction <zen:ZENMERELDropDown ID="ddlStreetDirection" runat="server" TableName="StreetDirection" /></div>
+  <div>Street Name <zen:ZENMERELTextBox ID="tbStreetName" runat="server" /></div>
+  <div>Street Type <zen:ZENMERELDropDown ID="ddlStreetType" runat="server" TableName="StreetType" /></div>
+  <div>Apartment <zen:ZENMERELTextBox ID="tbAptSte" runat="server" /></div>
+  <div>Business Street Number <zen:ZENMERELTextBox ID="tbBStreetNumber" runat="server" /></div>
+  <div>Direction <zen:ZENMERELDropDown ID="ddlBStreetDirection" runat="server" TableName="StreetDirection" /></div>
+  <div>Street Name <zen:ZENMERELTextBox ID="tbBStreetName" runat="server" /></div>
+  <div>Street Type <zen:ZENMERELDropDown ID="ddlBStreetType" runat="server" TableName="StreetType" /></div>
+  <div>Apartment <zen:ZENMERELTextBox ID="tbBAptSte" runat="server" /></div>
+  <div>City <zen:ZENMERELTextBox ID="tbBCity" runat="server" /></div>
+  <div>State <zen:ZENMERELTextBox ID="tbBState" runat="server" /></div>
+  <div>Zip <zen:ZENMERELTextBox ID="tbBZip" runat="server" /></div>
+  <div>Address Type <zen:ZENMERELDropDown ID="ddlBAddressType" runat="server" TableName="AddressType" /></div>
+  <div><asp:CheckBox ID="chkBHasCaution" runat="server" Text="Has Caution" /></div>
+  <div>Address Caution <zen:ZENMERELTextBox ID="tbBAddressCaution" runat="server" /></div>
+  <div><asp:Button ID="btnAddBusinessAddress" runat="server" Text="Add Address" /></div>
+  <div><asp:Label ID="lblBAddressMessage" runat="server" /></div>
+  <div>Business Phone <zen:ZENMERELTextBox ID="tbBphoneNumber" runat="server" /></div>
+  <div>Ext <zen:ZENMERELTextBox ID="tbBPhoneExt" runat="server" /></div>
+  <div>Phone Type <zen:ZENMERELDropDown ID="ddBPhoneType" runat="server" TableName="PhoneType" /></div>
+  <div>Associate Type <zen:ZENMERELDropDown ID="ddlAssociateType" runat="server" TableName="AssociateType" /></div>
+  <div>Associate <zen:ZENMERELTextBox ID="tbAssociateName" runat="server" /></div>
+  <div>Caution Type <zen:ZENMERELDropDown ID="ddlCautionType" runat="server" TableName="CautionType" /></div>
+  <div>Caution <zen:ZENMERELTextBox ID="tbCaution" runat="server" /></div>
+  <asp:Repeater ID="FeatureRepeater" runat="server">
+    <ItemTemplate><div>
+      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityDistinguishingFeatures") %>' /> <%# Eval("DistinguishingFeature") %> <%# Eval("Description") %></div></ItemTemplate>
+  </asp:Repeater>
+  <asp:Repeater ID="AssociateRepeater" runat="server">
+    <ItemTemplate><div>
+      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityKnownAssociate") %>' /> <%# Eval("KnownAssociateType") %> <%# Eval("Associate") %></div></ItemTemplate>
+  </asp:Repeater>
+  <asp:Repeater ID="CautionRepeater" runat="server">
+    <ItemTemplate><div>
+      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityUseCaution") %>' /> <%# Eval("CautionType") %> <%# Eval("Note") %></div></ItemTemplate>
+  </asp:Repeater>
+  <asp:Repeater ID="AliasRepeater" runat="server">
+    <ItemTemplate><div>
+      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityOtherNames") %>' /> <%# Eval("OtherNameType") %> <%# Eval("Name") %></div></ItemTemplate>
+  </asp:Repeater>
+  <asp:Repeater ID="OtherIDSRepeater" runat="server">
+    <ItemTemplate><div>
+      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityOtherID") %>' /> <%# Eval("IDNumberType") %> <%# Eval("Number") %></div></ItemTemplate>
+  </asp:Repeater>
+  <div>Date Of Arrest <zen:ZENMERELDatePicker ID="dateArrest" runat="server" /> <zen:ZENMERELNewTimePicker ID="timeArrest" runat="server" /></div>
+  <div>Subject Resist <zen:ZENMERELDropDown ID="ddArrestResist" runat="server" TableName="YesNo" /></div>
+  <div>Handcuffs Used <zen:ZENMERELDropDown ID="ddArrestHandcuffs" runat="server" TableName="YesNo" /></div>
+  <div>Reason For Arrest <zen:ZENMERELTextBox ID="tbArrestReason" runat="server" /></div>
+  <div>Probable Cause <zen:ZENMERELTextBox ID="txtProbableCause" runat="server" TextMode="MultiLine" /></div>
+  <div>Injury Type <zen:ZENMERELDropDown ID="ddlInjuryType" runat="server" TableName="InjuryType" /></div>
+  <div>Injury Description <zen:ZENMERELTextBox ID="tbInjuryDescription" runat="server" /></div>
+  <div><asp:CheckBox ID="cbInjurySlurred" runat="server" Text="Slurred Speech" /></div>
+  <div><asp:CheckBox ID="cbInjuryOdor" runat="server" Text="Odor Of Alcohol" /></div>
+  <div><asp:CheckBox ID="cbInjuryGait" runat="server" Text="Staggered Gait" /></div>
+  <div><asp:CheckBox ID="cbInjuryBloodshot" runat="server" Text="Bloodshot Eyes" /></div>
+  <div>Wearing Glasses <zen:ZENMERELDropDown ID="ddlInjuryWearingGlasses" runat="server" TableName="YesNo" /></div>
+  <div>Wearing Contacts <zen:ZENMERELDropDown ID="ddlInjuryWearingContacts" runat="server" TableName="YesNo" /></div>
+  <div>Carrying Packages <zen:ZENMERELDropDown ID="ddlInjuryCarryingPackages" runat="server" TableName="YesNo" /></div>
+  <div>Number Of Packages <zen:ZENMERELTextBox ID="tbInjuryNumPackages" runat="server" /></div>
+  <div>Shoe Type <zen:ZENMERELTextBox ID="tbInjuryShoeType" runat="server" /></div>
+  <div>Heel Type <zen:ZENMERELTextBox ID="tbInjuryHeelType" runat="server" /></div>
+  <div>Heel Height <zen:ZENMERELTextBox ID="tbInjuryHeelHeight" runat="server" /></div>
+  <div>Spouse Or Companion <zen:ZENMERELTextBox ID="tbInjurySpouseName" runat="server" /></div>
+  <div>Physical Device <zen:ZENMERELDropDown ID="ddlInjuryPhysicalDevice" runat="server" TableName="PhysicalDevice" /></div>
+  <div>Additional Comments <zen:ZENMERELTextBox ID="tbTresCond" runat="server" /></div>
+  <div>Restraining Order Issued <zen:ZENMERELDropDown ID="ddHasRestrain" runat="server" TableName="YesNo" /></div>
+  <div>Issuing Court <zen:ZENMERELTextBox ID="tbIssueCrt" runat="server" /></div>
+  <div>Restraining Order No <zen:ZENMERELTextBox ID="tbRestrainNum" runat="server" /></div>
+  <div>Restraining Order Expires <zen:ZENMERELDatePicker ID="dtRestrainExp" runat="server" /></div>
+  <div>Conditions Of Restraining Order <zen:ZENMERELTextBox ID="tbResCond" runat="server" /></div>
+  <div>Victim <zen:ZENMERELDropDown ID="ddResVictim" runat="server" /></div>
   <div><asp:Label ID="Body" runat="server" Text="Body" /></div>
 </asp:Content>
 

@@ -1,0 +1,96 @@
+Imports System.Net
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' A report's contact on EntitySingle through the running site (SITE_URL, default http://127.0.0.1:8080/), logged on as admin.
+''' </summary>
+Public Class EntitySingleTests
+
+    Private Shared ReadOnly SiteUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
+    Private Const ConnectionString As String = "Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026"
+    Private Const P As String = "ctl00$ContentPlaceHolder1$"
+
+    ''' <summary>A browser session: keeps the cookie; Post sends a page's hidden fields back with the given fields.</summary>
+    Private Class Browser
+        Inherits WebClient
+        Private ReadOnly _cookies As New CookieContainer
+
+        Protected Overrides Function GetWebRequest(ByVal address As Uri) As WebRequest
+            Dim request As HttpWebRequest = CType(MyBase.GetWebRequest(address), HttpWebRequest)
+            request.CookieContainer = _cookies
+            request.Timeout = 120000
+            Return request
+        End Function
+
+        Public Function [Get](ByVal page As String) As String
+            Return DownloadString(SiteUrl & page)
+        End Function
+
+        Public Function Post(ByVal page As String, ByVal form As String, ByVal ParamArray fields() As String) As String
+            Dim values As New Specialized.NameValueCollection
+            For Each m As Match In Regex.Matches(form, "<input type=""hidden"" name=""([^""]+)"" id=""[^""]*"" value=""([^""]*)""")
+                values.Add(m.Groups(1).Value, WebUtility.HtmlDecode(m.Groups(2).Value))
+            Next
+            For i As Integer = 0 To fields.Length - 1 Step 2
+                values.Set(fields(i), fields(i + 1))
+            Next
+            Return Encoding.UTF8.GetString(UploadValues(SiteUrl & page, values))
+        End Function
+    End Class
+
+    ''' <summary>Runs SQL with @p0, @p1... and returns its first value.</summary>
+    Private Shared Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
+        Using conn As New SqlClient.SqlConnection(ConnectionString)
+            Dim cmd As New SqlClient.SqlCommand(sql, conn)
+            For i As Integer = 0 To values.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, values(i))
+            Next
+            conn.Open()
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' A person on a case report opens in EntitySingle; a phone and a violation added there show again when it is opened anew.
+    ''' </summary>
+    <Fact>
+    Public Sub PhoneAndViolationAddedToAContactShowAfterReload()
+        Dim reportId As Guid = Guid.NewGuid()
+        Dim lastName As String = "Esg" & Date.Now.Ticks Mod 1000000
+        Dim statute As String = "ES" & Date.Now.Ticks Mod 1000000
+        Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 103, 1, 'C-7')", reportId)
+        Scalar("INSERT INTO Entity (fk_Report, fk_EntityType, FirstName, LastName, RecordDate) VALUES (@p0, 100, 'Bo', @p1, NOW())", reportId.ToString(), lastName)
+        Dim entityId As String = Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", lastName).ToString()
+        Scalar("INSERT INTO Statute (Statute, Description) VALUES (@p0, 'Vandalism')", statute)
+        Dim statuteId As String = Scalar("SELECT pk_Statute FROM Statute WHERE Statute = @p0", statute).ToString()
+
+        Dim b As New Browser
+        b.Post("logon.aspx", b.Get("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
+               "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        Dim url As String = "Reporting/EntitySingle.aspx?Type=100&Id=" & entityId & "&reportid=" & reportId.ToString()
+        Dim page As String = b.Get(url)
+        Assert.Contains("value=""" & lastName & """", page)
+        page = b.Post(url, page, P & "tbPhoneNumber$Textbox1", "555-0199", P & "btnAddPhone", "Add Phone")
+        page = b.Post(url, page, P & "attViolation$value", statuteId, P & "btnAddViolation", "Add Violation")
+
+        page = b.Get(url)
+        Assert.Contains("555-0199", page)
+        Assert.Contains("Vandalism", page)
+    End Sub
+
+    ''' <summary>
+    ''' A new contact (Id=0) is stored on the report by the side Save with its name.
+    ''' </summary>
+    <Fact>
+    Public Sub SideSaveStoresANewContactOnTheReport()
+        Dim reportId As Guid = Guid.NewGuid()
+        Dim lastName As String = "Esn" & Date.Now.Ticks Mod 1000000
+        Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 103, 1, 'C-8')", reportId)
+        Dim b As New Browser
+        b.Post("logon.aspx", b.Get("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
+               "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        Dim url As String = "Reporting/EntitySingle.aspx?Type=100&Id=0&reportid=" & reportId.ToString()
+        b.Post(url, b.Get(url), "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "tbFirstName$Textbox1", "Cy", P & "tbLastName$Textbox1", lastName)
+        Assert.Equal("Cy", Scalar("SELECT FirstName FROM Entity WHERE LastName = @p0 AND fk_Report = @p1", lastName, reportId.ToString()))
+    End Sub
+End Class
