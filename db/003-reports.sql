@@ -360,3 +360,51 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- Online reporting: a complaint filed online (its module type, the group it went to, who filed it and what
+-- happened). The online reporting site that files them is not in the first commit; PrintOLRComplaints
+-- prints one (Online_Reporting_Main.rpt).
+CREATE TABLE IF NOT EXISTS OLRComplaint (
+  pk_OLRComplaint INT AUTO_INCREMENT PRIMARY KEY,
+  ComplaintNumber VARCHAR(50) NOT NULL,
+  ModuleType INT NOT NULL,
+  fk_Group INT NULL,
+  ComplainantName VARCHAR(100) NULL,
+  ComplainantPhone VARCHAR(30) NULL,
+  IncidentDate DATETIME NULL,
+  Location VARCHAR(200) NULL,
+  Complaint TEXT NULL,
+  RecordDate DATETIME(3) NOT NULL DEFAULT CURRENT_TIMESTAMP(3),
+  KEY ix_OLRComplaint_Number (ComplaintNumber)
+);
+
+DELIMITER //
+
+DROP PROCEDURE IF EXISTS Online_Reporting_Main //
+CREATE PROCEDURE Online_Reporting_Main(IN ComplaintNumber VARCHAR(50), IN ModuleType INT, IN MainID INT, IN GroupId INT)
+BEGIN
+  SELECT c.ComplaintNumber, c.ModuleType, g.`Group` AS GroupName, c.ComplainantName, c.ComplainantPhone, c.IncidentDate, c.Location,
+         c.Complaint, c.RecordDate
+    FROM OLRComplaint c LEFT JOIN `Group` g ON g.pk_Group = c.fk_Group
+   WHERE c.ComplaintNumber = ComplaintNumber AND c.ModuleType = ModuleType
+     AND (IFNULL(MainID, -1) <= 0 OR c.pk_OLRComplaint = MainID)
+     AND (IFNULL(GroupId, -1) <= 0 OR c.fk_Group = GroupId);
+END //
+
+-- PrintIntermediatePage's PropertyTrackingReport.rpt: a property item of a report and its check-outs and check-ins.
+DROP PROCEDURE IF EXISTS PropertyTrackingReport //
+CREATE PROCEDURE PropertyTrackingReport(IN pk_PropertyId INT, IN fk_Report VARCHAR(50))
+BEGIN
+  SELECT p.pk_Property, r.ReferenceNumber, p.Description, p.Brand, p.Model, p.SerialNumber, c.CheckOutDate, c.ExpReturnDate,
+         c.WhereBeingBrought, c.CheckoutNotes, c.CheckinDate, c.CheckInNotes,
+         COALESCE(NULLIF(CONCAT_WS(', ', po.LastName, po.FirstName), ''), uo.`User`) AS CheckOutOfficerName,
+         COALESCE(NULLIF(CONCAT_WS(', ', pi.LastName, pi.FirstName), ''), ui.`User`) AS CheckInOfficerName
+    FROM Property p LEFT JOIN Report r ON r.pk_Report = p.fk_Report
+    LEFT JOIN PropertyCheckInOut c ON c.fk_PropertyId = p.pk_Property
+    LEFT JOIN `User` uo ON uo.pk_User = c.CheckOutOfficer LEFT JOIN Person po ON po.pk_Person = uo.fk_Person
+    LEFT JOIN `User` ui ON ui.pk_User = c.OfficerCheckingIn LEFT JOIN Person pi ON pi.pk_Person = ui.fk_Person
+   WHERE p.pk_Property = pk_PropertyId AND (IFNULL(fk_Report, '') = '' OR p.fk_Report = fk_Report)
+   ORDER BY c.CheckOutDate;
+END //
+
+DELIMITER ;

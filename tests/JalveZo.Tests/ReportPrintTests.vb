@@ -152,4 +152,35 @@ Public Class ReportPrintTests
         Assert.Contains("First aid " & _mark, pdf)
     End Sub
 
+    ''' <summary>PrintIntermediatePage (a property item's tracking): the item and its check-out, shown as PDF by the Crystal viewer.</summary>
+    <Fact>
+    Public Sub PropertyTrackingPrintsTheItemsCheckOuts()
+        Dim report As String = NewReport(103, 12, _mark)
+        SiteTests.Sql("INSERT INTO Property (fk_Report, fk_User, Description, IsPropertyOnHand) VALUES (@r, 1, @d, 1)", "@r", report, "@d", "Laptop " & _mark)
+        Dim id As Object = SiteTests.Sql("SELECT pk_Property FROM Property WHERE fk_Report = @r", "@r", report)
+        SiteTests.Sql("INSERT INTO PropertyCheckInOut (fk_PropertyId, CheckOutDate, CheckOutOfficer, WhereBeingBrought) VALUES (@p, @d, 1, 'Crime lab')",
+                      "@p", id, "@d", _day)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(
+            b.DownloadData(SiteTests.SiteUrl & "Modules/PropertyOnHand/PrintIntermediatePage.aspx?pkid=" & id.ToString & "&reportid=" & report))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("Laptop " & _mark, pdf)
+        Assert.Contains("Crime lab", pdf)
+    End Sub
+
+    ''' <summary>PrintOLRComplaints: the online complaint of the number and module type, as a PDF.</summary>
+    <Fact>
+    Public Sub OnlineComplaintPrintsAsPdf()
+        SiteTests.Sql("INSERT INTO OLRComplaint (ComplaintNumber, ModuleType, fk_Group, ComplainantName, Complaint) VALUES (@n, 2, 1, 'Lee Park', 'Bike stolen from rack')",
+                      "@n", _mark)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteTests.SiteUrl & "PrintOLRComplaints.aspx?m=2&GroupId=1&cn=" & _mark))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("Online_Reporting_Main", pdf)
+        Assert.Contains("Lee Park", pdf)
+        Assert.Contains("Bike stolen from rack", pdf)
+    End Sub
+
 End Class
