@@ -408,3 +408,152 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- Year to date (from the first of January), by time of day per type and group (with the details of one), and the
+-- field incidents' average by weekday (per week of the dates).
+DELIMITER //
+
+DROP PROCEDURE IF EXISTS r_DailyEventYTDCounts //
+CREATE PROCEDURE r_DailyEventYTDCounts(IN fk_UserToGet INT, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN Activities VARCHAR(8000), IN Locations VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('D', fk_UserToGet, MAKEDATE(YEAR(NOW()), 1), NOW(), fk_User, fk_Group, Activities, Locations);
+  SELECT t.TypeName AS ActivityType, r_Int(COUNT(*)) AS ActivityCount FROM r_Rows t GROUP BY t.TypeName ORDER BY t.TypeName;
+  SELECT t.TypeName AS ReportType, t.GroupName, t.OfficerName, t.EventStart AS `date` FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS r_FieldIncidentYTDCounts //
+CREATE PROCEDURE r_FieldIncidentYTDCounts(IN fk_UserToGet INT, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN Activities VARCHAR(8000), IN Locations VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('F', fk_UserToGet, MAKEDATE(YEAR(NOW()), 1), NOW(), fk_User, fk_Group, Activities, Locations);
+  SELECT t.TypeName AS ActivityType, r_Int(COUNT(*)) AS ActivityCount FROM r_Rows t GROUP BY t.TypeName ORDER BY t.TypeName;
+  SELECT t.TypeName AS ReportType, t.GroupName, t.OfficerName, t.EventStart AS `date` FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS r_IncidentYTDCounts //
+CREATE PROCEDURE r_IncidentYTDCounts(IN fk_UserToGet INT, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN Incidents VARCHAR(8000), IN Locations VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('I', fk_UserToGet, MAKEDATE(YEAR(NOW()), 1), NOW(), fk_User, fk_Group, Incidents, Locations);
+  SELECT t.TypeName AS IncidentType, r_Int(COUNT(*)) AS IncidentCount FROM r_Rows t GROUP BY t.TypeName ORDER BY t.TypeName;
+  SELECT t.TypeName AS ReportType, t.GroupName, t.OfficerName, t.EventStart AS `date` FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS r_FieldIncidentCountsByTimeofDay //
+CREATE PROCEDURE r_FieldIncidentCountsByTimeofDay(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN showDetails BOOLEAN, IN Activities VARCHAR(8000), IN Locations VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('F', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Activities, Locations);
+  SELECT r_Int(SUM(HOUR(t.EventStart) = 0)) AS `0000`,
+         r_Int(SUM(HOUR(t.EventStart) = 1)) AS `0100`,
+         r_Int(SUM(HOUR(t.EventStart) = 2)) AS `0200`,
+         r_Int(SUM(HOUR(t.EventStart) = 3)) AS `0300`,
+         r_Int(SUM(HOUR(t.EventStart) = 4)) AS `0400`,
+         r_Int(SUM(HOUR(t.EventStart) = 5)) AS `0500`,
+         r_Int(SUM(HOUR(t.EventStart) = 6)) AS `0600`,
+         r_Int(SUM(HOUR(t.EventStart) = 7)) AS `0700`,
+         r_Int(SUM(HOUR(t.EventStart) = 8)) AS `0800`,
+         r_Int(SUM(HOUR(t.EventStart) = 9)) AS `0900`,
+         r_Int(SUM(HOUR(t.EventStart) = 10)) AS `1000`,
+         r_Int(SUM(HOUR(t.EventStart) = 11)) AS `1100`,
+         r_Int(SUM(HOUR(t.EventStart) = 12)) AS `1200`,
+         r_Int(SUM(HOUR(t.EventStart) = 13)) AS `1300`,
+         r_Int(SUM(HOUR(t.EventStart) = 14)) AS `1400`,
+         r_Int(SUM(HOUR(t.EventStart) = 15)) AS `1500`,
+         r_Int(SUM(HOUR(t.EventStart) = 16)) AS `1600`,
+         r_Int(SUM(HOUR(t.EventStart) = 17)) AS `1700`,
+         r_Int(SUM(HOUR(t.EventStart) = 18)) AS `1800`,
+         r_Int(SUM(HOUR(t.EventStart) = 19)) AS `1900`,
+         r_Int(SUM(HOUR(t.EventStart) = 20)) AS `2000`,
+         r_Int(SUM(HOUR(t.EventStart) = 21)) AS `2100`,
+         r_Int(SUM(HOUR(t.EventStart) = 22)) AS `2200`,
+         r_Int(SUM(HOUR(t.EventStart) = 23)) AS `2300`,
+         t.TypeName AS ActivityType, t.fk_Type AS pk_ActivityType, t.GroupName, t.fk_Group AS pk_group
+    FROM r_Rows t GROUP BY t.fk_Type, t.TypeName, t.fk_Group, t.GroupName ORDER BY t.GroupName, t.TypeName;
+END //
+
+DROP PROCEDURE IF EXISTS r_FieldIncidentCountsByTimeofDayDetails //
+CREATE PROCEDURE r_FieldIncidentCountsByTimeofDayDetails(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN showDetails BOOLEAN, IN Activities VARCHAR(8000), IN Locations VARCHAR(255), IN pk_ActivityType VARCHAR(255), IN pk_group VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('F', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Activities, Locations);
+  SELECT t.TypeName, t.GroupName, t.OfficerName, t.CaseNumber, t.Location, t.EventStart, t.EventStart, DAYOFWEEK(t.EventStart)
+    FROM r_Rows t WHERE t.fk_Type = pk_ActivityType AND t.fk_Group = pk_group ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS r_IncidentCountsByTimeofDay //
+CREATE PROCEDURE r_IncidentCountsByTimeofDay(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN showDetails BOOLEAN, IN Incidents VARCHAR(8000), IN Locations VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('I', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Incidents, Locations);
+  SELECT r_Int(SUM(HOUR(t.EventStart) = 0)) AS `0000`,
+         r_Int(SUM(HOUR(t.EventStart) = 1)) AS `0100`,
+         r_Int(SUM(HOUR(t.EventStart) = 2)) AS `0200`,
+         r_Int(SUM(HOUR(t.EventStart) = 3)) AS `0300`,
+         r_Int(SUM(HOUR(t.EventStart) = 4)) AS `0400`,
+         r_Int(SUM(HOUR(t.EventStart) = 5)) AS `0500`,
+         r_Int(SUM(HOUR(t.EventStart) = 6)) AS `0600`,
+         r_Int(SUM(HOUR(t.EventStart) = 7)) AS `0700`,
+         r_Int(SUM(HOUR(t.EventStart) = 8)) AS `0800`,
+         r_Int(SUM(HOUR(t.EventStart) = 9)) AS `0900`,
+         r_Int(SUM(HOUR(t.EventStart) = 10)) AS `1000`,
+         r_Int(SUM(HOUR(t.EventStart) = 11)) AS `1100`,
+         r_Int(SUM(HOUR(t.EventStart) = 12)) AS `1200`,
+         r_Int(SUM(HOUR(t.EventStart) = 13)) AS `1300`,
+         r_Int(SUM(HOUR(t.EventStart) = 14)) AS `1400`,
+         r_Int(SUM(HOUR(t.EventStart) = 15)) AS `1500`,
+         r_Int(SUM(HOUR(t.EventStart) = 16)) AS `1600`,
+         r_Int(SUM(HOUR(t.EventStart) = 17)) AS `1700`,
+         r_Int(SUM(HOUR(t.EventStart) = 18)) AS `1800`,
+         r_Int(SUM(HOUR(t.EventStart) = 19)) AS `1900`,
+         r_Int(SUM(HOUR(t.EventStart) = 20)) AS `2000`,
+         r_Int(SUM(HOUR(t.EventStart) = 21)) AS `2100`,
+         r_Int(SUM(HOUR(t.EventStart) = 22)) AS `2200`,
+         r_Int(SUM(HOUR(t.EventStart) = 23)) AS `2300`,
+         t.TypeName AS IncidentType, t.fk_Type AS pk_IncidentType, t.GroupName, t.fk_Group AS pk_group
+    FROM r_Rows t GROUP BY t.fk_Type, t.TypeName, t.fk_Group, t.GroupName ORDER BY t.GroupName, t.TypeName;
+END //
+
+DROP PROCEDURE IF EXISTS r_IncidentCountsByTimeofDayDetails //
+CREATE PROCEDURE r_IncidentCountsByTimeofDayDetails(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN showDetails BOOLEAN, IN Incidents VARCHAR(8000), IN Locations VARCHAR(255), IN pk_IncidentType VARCHAR(255), IN pk_group VARCHAR(255))
+BEGIN
+  CALL r_RowsFill('I', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Incidents, Locations);
+  SELECT t.TypeName, t.GroupName, t.OfficerName, t.CaseNumber, t.Location, t.EventStart, t.EventStart, DAYOFWEEK(t.EventStart)
+    FROM r_Rows t WHERE t.fk_Type = pk_IncidentType AND t.fk_Group = pk_group ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS r_FieldIncidentAverageByDay //
+CREATE PROCEDURE r_FieldIncidentAverageByDay(IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT, IN Activities VARCHAR(8000), IN Locations VARCHAR(255))
+BEGIN
+  DECLARE weeks INT DEFAULT GREATEST(CEIL((DATEDIFF(EndDate, StartDate) + 1) / 7), 1);
+  CALL r_RowsFill('F', -1, StartDate, EndDate, fk_User, fk_Group, Activities, Locations);
+  SELECT r_Int(SUM(DAYOFWEEK(t.EventStart) = 1)) AS SundayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 2)) AS MondayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 3)) AS TuesdayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 4)) AS WednesdayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 5)) AS ThursdayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 6)) AS FridayTotal,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 7)) AS SaturdayTotal
+    FROM r_Rows t;
+  SELECT t.GroupName, t.TypeName AS ActivityType,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 1)) AS Sunday, SUM(DAYOFWEEK(t.EventStart) = 1) / weeks AS SundayAverage,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 2)) AS Monday, SUM(DAYOFWEEK(t.EventStart) = 2) / weeks AS MondayAverage,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 3)) AS Tuesday, SUM(DAYOFWEEK(t.EventStart) = 3) / weeks AS TuesdayAverage,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 4)) AS Wednesday, SUM(DAYOFWEEK(t.EventStart) = 4) / weeks AS WednesdayAverage,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 5)) AS Thursday, SUM(DAYOFWEEK(t.EventStart) = 5) / weeks AS ThursdayAverage,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 6)) AS Friday, SUM(DAYOFWEEK(t.EventStart) = 6) / weeks AS FridayAverage,
+         r_Int(SUM(DAYOFWEEK(t.EventStart) = 7)) AS Saturday, SUM(DAYOFWEEK(t.EventStart) = 7) / weeks AS SaturdayAverage
+    FROM r_Rows t GROUP BY t.fk_Group, t.GroupName, t.TypeName ORDER BY t.GroupName, t.TypeName;
+END //
+
+DROP PROCEDURE IF EXISTS r_ORIOYTDCounts //
+CREATE PROCEDURE r_ORIOYTDCounts(IN fk_UserToGet INT, IN fk_User INT, IN SessionID VARCHAR(36), IN fk_Group INT)
+BEGIN
+  SELECT rt.ReportType, g.`Group` AS GroupName, COALESCE(NULLIF(CONCAT_WS(', ', p.LastName, p.FirstName), ''), u.`User`) AS OfficerName,
+         COALESCE(r.RecordDate, r.CreateDate) AS `date`
+    FROM Report r JOIN ReportType rt ON rt.pk_ReportType = r.fk_ReportType
+    LEFT JOIN `Group` g ON g.pk_Group = r.fk_Group
+    LEFT JOIN `User` u ON u.pk_User = r.fk_User LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+   WHERE r.IsIssuedInError = 0 AND COALESCE(r.RecordDate, r.CreateDate) >= MAKEDATE(YEAR(NOW()), 1)
+     AND (IFNULL(fk_UserToGet, -1) <= 0 OR r.fk_User = fk_UserToGet)
+     AND ((IFNULL(fk_Group, -1) > 0 AND r.fk_Group = fk_Group)
+       OR (IFNULL(fk_Group, -1) <= 0 AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0)))
+   ORDER BY g.`Group`, OfficerName, rt.ReportType;
+END //
+
+DELIMITER ;
