@@ -1781,3 +1781,21 @@ BEGIN
 END$$
 
 DELIMITER ;
+
+-- A report's custom fields as the offline report carries them (ReportSync.SyncCustomFieldXml): the
+-- CustomFields element, kept whole per report.
+CREATE TABLE ReportCustomField (
+  fk_Report CHAR(36) PRIMARY KEY,
+  fk_Group INT NULL,
+  fk_User INT NULL,
+  FieldsXml LONGTEXT NULL
+);
+
+DELIMITER $$
+
+CREATE PROCEDURE CustomFieldSave(IN GroupId INT, IN UserId INT, IN ReportId CHAR(36), IN strXML LONGTEXT)
+BEGIN
+    REPLACE INTO ReportCustomField (fk_Report, fk_Group, fk_User, FieldsXml) VALUES (ReportId, GroupId, UserId, strXML);
+END$$
+
+DELIMITER ;
