@@ -557,3 +557,32 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- ReportContactPrint: the report's titles (its type and reference number), and its print (UseOfForceReport.rpt) of
+-- the chosen contacts (entityId: their keys as a quoted comma list) with the force used on them and by whom.
+DELIMITER //
+
+DROP PROCEDURE IF EXISTS r_superreporttitles //
+CREATE PROCEDURE r_superreporttitles(IN pk_Report VARCHAR(36))
+BEGIN
+  SELECT rt.ReportType, r.ReferenceNumber, g.`Group` AS GroupName
+    FROM Report r LEFT JOIN ReportType rt ON rt.pk_ReportType = r.fk_ReportType LEFT JOIN `Group` g ON g.pk_Group = r.fk_Group
+   WHERE r.pk_Report = pk_Report;
+END //
+
+DROP PROCEDURE IF EXISTS UseOfForceReport //
+CREATE PROCEDURE UseOfForceReport(IN entityId VARCHAR(8000), IN entityAddressId VARCHAR(8000), IN ReportId VARCHAR(50), IN pk_report VARCHAR(50),
+    IN groupId INT)
+BEGIN
+  SELECT r.ReferenceNumber, e.pk_Entity, CONCAT_WS(' ', e.FirstName, e.LastName) AS ContactName, e.BusinessName, f.fk_Force AS ForceUsed,
+         COALESCE(NULLIF(CONCAT_WS(', ', p.LastName, p.FirstName), ''), u.`User`) AS OfficerName
+    FROM Entity e JOIN Report r ON r.pk_Report = e.fk_Report
+    LEFT JOIN EntityOffenderForceUsedByOfficer f ON f.fk_Entity = e.pk_Entity
+    LEFT JOIN `User` u ON u.pk_User = f.fk_User LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+   WHERE e.fk_Report = TRIM(BOTH CHAR(39) FROM IFNULL(pk_report, ReportId))
+     AND FIND_IN_SET(e.pk_Entity, REPLACE(TRIM(BOTH CHAR(39) FROM entityId), ' ', '')) > 0
+   ORDER BY e.LastName, e.FirstName;
+END //
+
+DELIMITER ;
+

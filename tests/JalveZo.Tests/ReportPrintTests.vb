@@ -183,4 +183,26 @@ Public Class ReportPrintTests
         Assert.Contains("Bike stolen from rack", pdf)
     End Sub
 
+    ''' <summary>ReportContactPrint's Print: the ticked contact of the report, with the force used on it, in the Crystal viewer.</summary>
+    <Fact>
+    Public Sub ReportContactPrintPrintsTheTickedContact()
+        Dim report As String = NewReport(103, 12, _mark)
+        For Each name As String In New String() {"Ticked", "Unticked"}
+            SiteTests.Sql("INSERT INTO Entity (fk_Report, FirstName, LastName) VALUES (@r, @f, @l)", "@r", report, "@f", name, "@l", _mark)
+        Next
+        SiteTests.Sql("INSERT INTO EntityOffenderForceUsedByOfficer (fk_Entity, fk_Force, fk_User) SELECT pk_Entity, 3, 1 FROM Entity WHERE fk_Report = @r AND FirstName = 'Ticked'", "@r", report)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "Reporting/ReportContactPrint.aspx?reportid=" & report
+        Dim form As String = b.Get(page)
+        Dim row As String = Text.RegularExpressions.Regex.Match(form, "name=""([^""]*chk)""[^>]*>(?:(?!</tr>).)*Ticked", Text.RegularExpressions.RegexOptions.Singleline).Groups(1).Value
+        Assert.NotEqual("", row)
+        b.Post(page, form, New Specialized.NameValueCollection From {{row, "on"}, {"btnPrint", "Print"}})
+        Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteTests.SiteUrl & "Reporting/CrystalreportViewer.aspx"))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("UseOfForceReport", pdf)
+        Assert.Contains("Ticked " & _mark, pdf)
+        Assert.DoesNotContain("Unticked", pdf)
+    End Sub
+
 End Class
