@@ -152,4 +152,57 @@ Public Class ReportPrintTests
         Assert.Contains("First aid " & _mark, pdf)
     End Sub
 
+    ''' <summary>PrintIntermediatePage (a property item's tracking): the item and its check-out, shown as PDF by the Crystal viewer.</summary>
+    <Fact>
+    Public Sub PropertyTrackingPrintsTheItemsCheckOuts()
+        Dim report As String = NewReport(103, 12, _mark)
+        SiteTests.Sql("INSERT INTO Property (fk_Report, fk_User, Description, IsPropertyOnHand) VALUES (@r, 1, @d, 1)", "@r", report, "@d", "Laptop " & _mark)
+        Dim id As Object = SiteTests.Sql("SELECT pk_Property FROM Property WHERE fk_Report = @r", "@r", report)
+        SiteTests.Sql("INSERT INTO PropertyCheckInOut (fk_PropertyId, CheckOutDate, CheckOutOfficer, WhereBeingBrought) VALUES (@p, @d, 1, 'Crime lab')",
+                      "@p", id, "@d", _day)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(
+            b.DownloadData(SiteTests.SiteUrl & "Modules/PropertyOnHand/PrintIntermediatePage.aspx?pkid=" & id.ToString & "&reportid=" & report))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("Laptop " & _mark, pdf)
+        Assert.Contains("Crime lab", pdf)
+    End Sub
+
+    ''' <summary>PrintOLRComplaints: the online complaint of the number and module type, as a PDF.</summary>
+    <Fact>
+    Public Sub OnlineComplaintPrintsAsPdf()
+        SiteTests.Sql("INSERT INTO OLRComplaint (ComplaintNumber, ModuleType, fk_Group, ComplainantName, Complaint) VALUES (@n, 2, 1, 'Lee Park', 'Bike stolen from rack')",
+                      "@n", _mark)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteTests.SiteUrl & "PrintOLRComplaints.aspx?m=2&GroupId=1&cn=" & _mark))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("Online_Reporting_Main", pdf)
+        Assert.Contains("Lee Park", pdf)
+        Assert.Contains("Bike stolen from rack", pdf)
+    End Sub
+
+    ''' <summary>ReportContactPrint's Print: the ticked contact of the report, with the force used on it, in the Crystal viewer.</summary>
+    <Fact>
+    Public Sub ReportContactPrintPrintsTheTickedContact()
+        Dim report As String = NewReport(103, 12, _mark)
+        For Each name As String In New String() {"Ticked", "Unticked"}
+            SiteTests.Sql("INSERT INTO Entity (fk_Report, FirstName, LastName) VALUES (@r, @f, @l)", "@r", report, "@f", name, "@l", _mark)
+        Next
+        SiteTests.Sql("INSERT INTO EntityOffenderForceUsedByOfficer (fk_Entity, fk_Force, fk_User) SELECT pk_Entity, 3, 1 FROM Entity WHERE fk_Report = @r AND FirstName = 'Ticked'", "@r", report)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "Reporting/ReportContactPrint.aspx?reportid=" & report
+        Dim form As String = b.Get(page)
+        Dim row As String = Text.RegularExpressions.Regex.Match(form, "name=""([^""]*chk)""[^>]*>(?:(?!</tr>).)*Ticked", Text.RegularExpressions.RegexOptions.Singleline).Groups(1).Value
+        Assert.NotEqual("", row)
+        b.Post(page, form, New Specialized.NameValueCollection From {{row, "on"}, {"btnPrint", "Print"}})
+        Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteTests.SiteUrl & "Reporting/CrystalreportViewer.aspx"))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("UseOfForceReport", pdf)
+        Assert.Contains("Ticked " & _mark, pdf)
+        Assert.DoesNotContain("Unticked", pdf)
+    End Sub
+
 End Class
