@@ -1,7 +1,7 @@
 -- 003_JalveZo: what EntitySingle (a report's contact) saves beyond db/003-entities.sql: the fields of its medical
 -- officer, charges, intake, force and location sections (one row per section and field, named by the control), its
 -- calls, medications and offender force, and the list of force officers used on it (EntityOffenderForceUsedByOfficer,
--- db/003-offline.sql). Re-runnable: tables IF NOT EXISTS, procedures dropped first.
+-- db/003-offline.sql), and PropertyPSearch's property search. Re-runnable: tables IF NOT EXISTS, procedures dropped first.
 
 CREATE TABLE IF NOT EXISTS EntitySectionField (
   fk_Entity INT NOT NULL, Section VARCHAR(50) NOT NULL, FieldName VARCHAR(100) NOT NULL, FieldValue TEXT NULL,
@@ -49,6 +49,23 @@ CREATE PROCEDURE EntityOfficerForceList(IN fk_User INT, IN fk_Entity INT)
 BEGIN
   SELECT f.pk_EntityOffenderForceUsedByOfficer, f.fk_Force, CAST(f.fk_Force AS CHAR) AS Fullstring
     FROM EntityOffenderForceUsedByOfficer f WHERE f.fk_Entity = fk_Entity ORDER BY f.pk_EntityOffenderForceUsedByOfficer;
+END //
+
+DELIMITER ;
+
+-- PropertyPSearch: the property of the reports of one type (the found item reports' matches among the lost ones and
+-- the other way round) whose description holds the text; InCustody keeps only the property on hand.
+DELIMITER //
+
+DROP PROCEDURE IF EXISTS PropertyQuickSearchReportExec //
+CREATE PROCEDURE PropertyQuickSearchReportExec(IN Description VARCHAR(200), IN ReportType INT, IN InCustody BOOLEAN)
+BEGIN
+  SELECT p.pk_Property, r.ReferenceNumber, p.Description, p.fk_PropertyCategory, p.fk_PropertyType, p.Brand, p.Model, p.UPC,
+         p.SerialNumber
+    FROM Property p JOIN Report r ON r.pk_Report = p.fk_Report
+   WHERE r.fk_ReportType = ReportType AND p.IsDeleted = 0 AND p.Description LIKE CONCAT('%', Description, '%')
+     AND (IFNULL(InCustody, 0) = 0 OR p.IsPropertyOnHand = 1)
+   ORDER BY p.pk_Property DESC;
 END //
 
 DELIMITER ;

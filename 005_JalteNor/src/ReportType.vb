@@ -17,4 +17,11 @@ Public Enum ReportType
     EmergencyResponseReport = 160
     WPVMainReport = 159
     Profiling = 176
+    ''' <summary>
+    ''' PropertyPSearch's names for the found and lost item reports, and its search of found property in custody, which
+    ''' is no report type of its own.
+    ''' </summary>
+    FoundProperty = FoundItemReport
+    LostProperty = LostItemReport
+    Found_Lost = 1140
 End Enum

@@ -93,4 +93,26 @@ Public Class EntitySingleTests
         b.Post(url, b.Get(url), "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "tbFirstName$Textbox1", "Cy", P & "tbLastName$Textbox1", lastName)
         Assert.Equal("Cy", Scalar("SELECT FirstName FROM Entity WHERE LastName = @p0 AND fk_Report = @p1", lastName, reportId.ToString()))
     End Sub
+
+    ''' <summary>
+    ''' PropertyPSearch, opened from a found item report, lists the lost items whose description holds the text; the
+    ''' search of found property in custody keeps only the items on hand.
+    ''' </summary>
+    <Fact>
+    Public Sub PropertySearchListsTheMatchesOfTheOtherReportType()
+        Dim reportId As Guid = Guid.NewGuid()
+        Dim word As String = "Kayak" & Date.Now.Ticks Mod 1000000
+        Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 110, 1, 'L-9')", reportId)
+        Scalar("INSERT INTO Property (fk_Report, Description, IsPropertyOnHand) VALUES (@p0, @p1, 1), (@p0, @p2, 0)", reportId.ToString(), "Red " & word, "Blue " & word)
+        Dim b As New Browser
+        b.Post("logon.aspx", b.Get("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
+               "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        Dim page As String = b.Get("PropertyPSearch.aspx?reporttype=140&description=" & word)
+        Assert.Contains("Found Property Matches In System", page)
+        Assert.Contains("Red " & word, page)
+        Assert.Contains("Blue " & word, page)
+        page = b.Get("PropertyPSearch.aspx?reporttype=1140&description=" & word)
+        Assert.Contains("Red " & word, page)
+        Assert.DoesNotContain("Blue " & word, page)
+    End Sub
 End Class
