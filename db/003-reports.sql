@@ -586,3 +586,19 @@ END //
 
 DELIMITER ;
 
+-- PersonalProperty's print (Jail_Personal_Property.rpt, its values set by position): the personal property kept
+-- for the contact, under the company's name.
+DELIMITER //
+
+DROP PROCEDURE IF EXISTS Jail_Personal_Property //
+CREATE PROCEDURE Jail_Personal_Property(IN fk_MasterName INT, IN CompanyName VARCHAR(200))
+BEGIN
+  SELECT CompanyName AS CompanyName, CONCAT_WS(' ', e.FirstName, e.LastName) AS ContactName, a.PropertyItem, a.ItemColor, a.Description,
+         a.Quantity, a.ItemValue, a.PropertyStored, a.RecordDate
+    FROM ArrestPersonalProperty a LEFT JOIN Entity e ON e.pk_Entity = a.fk_MasterName
+   WHERE a.fk_MasterName = fk_MasterName
+   ORDER BY a.RecordDate;
+END //
+
+DELIMITER ;
+

@@ -205,4 +205,25 @@ Public Class ReportPrintTests
         Assert.DoesNotContain("Unticked", pdf)
     End Sub
 
+    ''' <summary>PersonalProperty's Print: the personal property kept for the chosen contact (Jail_Personal_Property.rpt) as PDF.</summary>
+    <Fact>
+    Public Sub PersonalPropertyPrintsTheContactsProperty()
+        Dim report As String = NewReport(103, 12, _mark)
+        SiteTests.Sql("INSERT INTO Entity (fk_Report, fk_EntityType, FirstName, LastName) VALUES (@r, 100, 'Al', @l)", "@r", report, "@l", _mark)
+        Dim contact As String = SiteTests.Sql("SELECT pk_Entity FROM Entity WHERE fk_Report = @r", "@r", report).ToString
+        SiteTests.Sql("INSERT INTO ArrestPersonalProperty (fk_ReportID, fk_MasterName, PropertyItem, Description, Quantity) VALUES (@r, @e, 'Wallet', 'Brown leather', 1)",
+                      "@r", report, "@e", contact)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "Reporting/PersonalProperty.aspx?groupid=1&reportid=" & report
+        Const P As String = "ctl00$ContentPlaceHolder1$"
+        Dim form As String = b.Post(page, b.Get(page), New Specialized.NameValueCollection From {{P & "ddContact$Item", contact}})
+        b.Post(page, form, New Specialized.NameValueCollection From {{P & "ddContact$Item", contact}, {P & "btnPrint", "Print"}})
+        Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteTests.SiteUrl & "Reporting/CrystalreportViewer.aspx"))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("Jail_Personal_Property", pdf)
+        Assert.Contains("Al " & _mark, pdf)
+        Assert.Contains("Brown leather", pdf)
+    End Sub
+
 End Class

@@ -130,7 +130,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
                 cn.Open()
                 Dim wanted As New List(Of String)
                 Try
-                    Using q As New SqlCommand("SELECT PARAMETER_NAME FROM INFORMATION_SCHEMA.PARAMETERS WHERE SPECIFIC_NAME = @name", cn)
+                    Using q As New SqlCommand("SELECT PARAMETER_NAME FROM INFORMATION_SCHEMA.PARAMETERS WHERE SPECIFIC_NAME = @name ORDER BY ORDINAL_POSITION", cn)
                         q.Parameters.AddWithValue("@name", proc.Substring(proc.LastIndexOf("."c) + 1))
                         Using r As SqlDataReader = q.ExecuteReader()
                             While r.Read()
@@ -145,6 +145,9 @@ Namespace CrystalDecisions.CrystalReports.Engine
                     cmd.CommandType = CommandType.StoredProcedure
                     For Each p As KeyValuePair(Of String, Object) In parameters
                         Dim bare As String = p.Key.TrimStart("@"c)
+                        ' A value set by position (SetParameterValue(0, ...)) goes to the procedure's parameter of that position.
+                        Dim index As Integer
+                        If Integer.TryParse(bare, index) AndAlso index >= 0 AndAlso index < wanted.Count Then bare = wanted(index)
                         If wanted.Count > 0 AndAlso Not wanted.Exists(Function(w) String.Equals(w, bare, StringComparison.OrdinalIgnoreCase)) Then Continue For
                         If cmd.Parameters.Contains("@" & bare) Then Continue For
                         cmd.Parameters.AddWithValue("@" & bare, If(p.Value, DBNull.Value))
