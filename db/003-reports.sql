@@ -602,3 +602,34 @@ END //
 
 DELIMITER ;
 
+-- PrintIntermediatePage's inventory prints of a group's property on hand (pk_Group): Property_Inventory_Scanned
+-- lists the items that are in custody (not checked out), ordered by OrderBy (Location, Description or the
+-- reference number; @Count, when given, keeps that many); Property_Inventory_Difference lists the items on hand
+-- that are not in the property room (checked out and not checked back in).
+DELIMITER //
+
+DROP PROCEDURE IF EXISTS Property_Inventory_Scanned //
+CREATE PROCEDURE Property_Inventory_Scanned(IN `Count` INT, IN OrderBy VARCHAR(50), IN pk_Group INT)
+BEGIN
+  DECLARE n INT DEFAULT IF(IFNULL(`Count`, 0) > 0, `Count`, 1000000);
+  SELECT p.pk_Property, r.ReferenceNumber, p.Description, p.Brand, p.Model, p.SerialNumber, l.PropertyLocation AS Location
+    FROM Property p JOIN Report r ON r.pk_Report = p.fk_Report
+    LEFT JOIN h_PropertyLocation l ON l.pk_PropertyLocation = p.fk_PropertyLocation
+   WHERE p.IsPropertyOnHand = 1 AND p.IsDeleted = 0 AND r.fk_Group = pk_Group
+     AND NOT EXISTS (SELECT 1 FROM PropertyCheckInOut c WHERE c.fk_PropertyId = p.pk_Property AND c.CheckOutDate IS NOT NULL AND c.CheckinDate IS NULL)
+   ORDER BY CASE OrderBy WHEN 'Location' THEN l.PropertyLocation WHEN 'Description' THEN p.Description ELSE r.ReferenceNumber END, p.pk_Property
+   LIMIT n;
+END //
+
+DROP PROCEDURE IF EXISTS Property_Inventory_Difference //
+CREATE PROCEDURE Property_Inventory_Difference(IN pk_Group INT)
+BEGIN
+  SELECT p.pk_Property, r.ReferenceNumber, p.Description, c.CheckOutDate, c.ExpReturnDate, c.WhereBeingBrought
+    FROM Property p JOIN Report r ON r.pk_Report = p.fk_Report
+    JOIN PropertyCheckInOut c ON c.fk_PropertyId = p.pk_Property AND c.CheckOutDate IS NOT NULL AND c.CheckinDate IS NULL
+   WHERE p.IsPropertyOnHand = 1 AND p.IsDeleted = 0 AND r.fk_Group = pk_Group
+   ORDER BY c.CheckOutDate;
+END //
+
+DELIMITER ;
+

@@ -152,12 +152,13 @@ Public Class ReportPrintTests
         Assert.Contains("First aid " & _mark, pdf)
     End Sub
 
-    ''' <summary>PrintIntermediatePage (a property item's tracking): the item and its check-out, shown as PDF by the Crystal viewer.</summary>
+    ''' <summary>PrintIntermediatePage (a property item's tracking, the group's inventory): the item and its check-out, shown as PDF by the Crystal viewer.</summary>
     <Fact>
     Public Sub PropertyTrackingPrintsTheItemsCheckOuts()
         Dim report As String = NewReport(103, 12, _mark)
         SiteTests.Sql("INSERT INTO Property (fk_Report, fk_User, Description, IsPropertyOnHand) VALUES (@r, 1, @d, 1)", "@r", report, "@d", "Laptop " & _mark)
         Dim id As Object = SiteTests.Sql("SELECT pk_Property FROM Property WHERE fk_Report = @r", "@r", report)
+        SiteTests.Sql("INSERT INTO Property (fk_Report, fk_User, Description, IsPropertyOnHand) VALUES (@r, 1, @d, 1)", "@r", report, "@d", "Radio " & _mark)
         SiteTests.Sql("INSERT INTO PropertyCheckInOut (fk_PropertyId, CheckOutDate, CheckOutOfficer, WhereBeingBrought) VALUES (@p, @d, 1, 'Crime lab')",
                       "@p", id, "@d", _day)
         Dim b As New Browser
@@ -167,6 +168,14 @@ Public Class ReportPrintTests
         Assert.StartsWith("%PDF", pdf)
         Assert.Contains("Laptop " & _mark, pdf)
         Assert.Contains("Crime lab", pdf)
+
+        ' The group's inventory: the checked-out item is in the difference, not among the items in custody.
+        Dim print As Func(Of String, String) = Function(query) System.Text.Encoding.GetEncoding(28591).GetString(
+            b.DownloadData(SiteTests.SiteUrl & "Modules/PropertyOnHand/PrintIntermediatePage.aspx?pk_Group=1&" & query))
+        Assert.Contains("Laptop " & _mark, print("InventoryReportOption=1"))
+        Dim scanned As String = print("InventoryReportOption=2&OrderBy=Location")
+        Assert.Contains("Radio " & _mark, scanned)
+        Assert.DoesNotContain("Laptop " & _mark, scanned)
     End Sub
 
     ''' <summary>PrintOLRComplaints: the online complaint of the number and module type, as a PDF.</summary>
