@@ -152,12 +152,13 @@ Public Class ReportPrintTests
         Assert.Contains("First aid " & _mark, pdf)
     End Sub
 
-    ''' <summary>PrintIntermediatePage (a property item's tracking): the item and its check-out, shown as PDF by the Crystal viewer.</summary>
+    ''' <summary>PrintIntermediatePage (a property item's tracking, the group's inventory): the item and its check-out, shown as PDF by the Crystal viewer.</summary>
     <Fact>
     Public Sub PropertyTrackingPrintsTheItemsCheckOuts()
         Dim report As String = NewReport(103, 12, _mark)
         SiteTests.Sql("INSERT INTO Property (fk_Report, fk_User, Description, IsPropertyOnHand) VALUES (@r, 1, @d, 1)", "@r", report, "@d", "Laptop " & _mark)
         Dim id As Object = SiteTests.Sql("SELECT pk_Property FROM Property WHERE fk_Report = @r", "@r", report)
+        SiteTests.Sql("INSERT INTO Property (fk_Report, fk_User, Description, IsPropertyOnHand) VALUES (@r, 1, @d, 1)", "@r", report, "@d", "Radio " & _mark)
         SiteTests.Sql("INSERT INTO PropertyCheckInOut (fk_PropertyId, CheckOutDate, CheckOutOfficer, WhereBeingBrought) VALUES (@p, @d, 1, 'Crime lab')",
                       "@p", id, "@d", _day)
         Dim b As New Browser
@@ -167,6 +168,14 @@ Public Class ReportPrintTests
         Assert.StartsWith("%PDF", pdf)
         Assert.Contains("Laptop " & _mark, pdf)
         Assert.Contains("Crime lab", pdf)
+
+        ' The group's inventory: the checked-out item is in the difference, not among the items in custody.
+        Dim print As Func(Of String, String) = Function(query) System.Text.Encoding.GetEncoding(28591).GetString(
+            b.DownloadData(SiteTests.SiteUrl & "Modules/PropertyOnHand/PrintIntermediatePage.aspx?pk_Group=1&" & query))
+        Assert.Contains("Laptop " & _mark, print("InventoryReportOption=1"))
+        Dim scanned As String = print("InventoryReportOption=2&OrderBy=Location")
+        Assert.Contains("Radio " & _mark, scanned)
+        Assert.DoesNotContain("Laptop " & _mark, scanned)
     End Sub
 
     ''' <summary>PrintOLRComplaints: the online complaint of the number and module type, as a PDF.</summary>
@@ -203,6 +212,27 @@ Public Class ReportPrintTests
         Assert.Contains("UseOfForceReport", pdf)
         Assert.Contains("Ticked " & _mark, pdf)
         Assert.DoesNotContain("Unticked", pdf)
+    End Sub
+
+    ''' <summary>PersonalProperty's Print: the personal property kept for the chosen contact (Jail_Personal_Property.rpt) as PDF.</summary>
+    <Fact>
+    Public Sub PersonalPropertyPrintsTheContactsProperty()
+        Dim report As String = NewReport(103, 12, _mark)
+        SiteTests.Sql("INSERT INTO Entity (fk_Report, fk_EntityType, FirstName, LastName) VALUES (@r, 100, 'Al', @l)", "@r", report, "@l", _mark)
+        Dim contact As String = SiteTests.Sql("SELECT pk_Entity FROM Entity WHERE fk_Report = @r", "@r", report).ToString
+        SiteTests.Sql("INSERT INTO ArrestPersonalProperty (fk_ReportID, fk_MasterName, PropertyItem, Description, Quantity) VALUES (@r, @e, 'Wallet', 'Brown leather', 1)",
+                      "@r", report, "@e", contact)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "Reporting/PersonalProperty.aspx?groupid=1&reportid=" & report
+        Const P As String = "ctl00$ContentPlaceHolder1$"
+        Dim form As String = b.Post(page, b.Get(page), New Specialized.NameValueCollection From {{P & "ddContact$Item", contact}})
+        b.Post(page, form, New Specialized.NameValueCollection From {{P & "ddContact$Item", contact}, {P & "btnPrint", "Print"}})
+        Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteTests.SiteUrl & "Reporting/CrystalreportViewer.aspx"))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("Jail_Personal_Property", pdf)
+        Assert.Contains("Al " & _mark, pdf)
+        Assert.Contains("Brown leather", pdf)
     End Sub
 
 End Class
