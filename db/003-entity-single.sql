@@ -69,3 +69,7 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- EntitySingle's yes/no drop-downs (arrested, resisted, handcuffs, the injury questions, restraining order): 1 yes, 0 no.
+CREATE TABLE IF NOT EXISTS YesNo (pk_YesNo INT PRIMARY KEY, YesNo VARCHAR(10) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO YesNo (pk_YesNo, YesNo) VALUES (1, 'Yes'), (0, 'No');

@@ -276,7 +276,7 @@ Partial Public Class EntitySingle
     ''' <summary>
     ''' A report-level save does the same as the side Save button.
     ''' </summary>
-    Private Sub MPR_ReportSave()
+    Private Sub MPR_ReportSave() Handles MPR.ReportSave
         MPR_SideButtonSaveClick()
     End Sub
 
@@ -1597,19 +1597,13 @@ Partial Public Class EntitySingle
         If Not IsPostBack Then
             ViewState.Add("reportid", New Guid(Request.Params("reportid")))
             ViewState.Add("entityid", If(String.IsNullOrEmpty(Request.Params("Id")), 0, Integer.Parse(Request.Params("Id"))))
-            ViewState.Add("EntityTypeId", If(String.IsNullOrEmpty(Request.Params("Type")), 100, Integer.Parse(Request.Params("Type"))))
+            ' A trespasser (Type 103, the report menu's Add Trespasser) is a person with the trespass tab.
+            Dim entityType As Integer = If(String.IsNullOrEmpty(Request.Params("Type")), 100, Integer.Parse(Request.Params("Type")))
+            ViewState.Add("EntityTypeId", If(entityType = 103, 100, entityType))
+            ViewState.Add("trespasser", entityType = 103 OrElse Request.Params("trespasser") = "1")
+            cbIncludeTrespass.Checked = CBool(ViewState("trespasser"))
             IsChildInEdit = (Request.Params("entityFrom") = "C")
-            Dim tabs As New ArrayList
-            Select Case CInt(ViewState("EntityTypeId"))
-                Case 101
-                    tabs.Add("BusinessName")
-                Case 102
-                    tabs.Add("AgencyRepresentative")
-                Case Else
-                    tabs.AddRange(New String() {"NameAddress", "Description", "Injury", "Arrest", "Force"})
-                    If CInt(ViewState("EntityTypeId")) = 103 Then tabs.Add("Trespass")
-            End Select
-            dlTabs.DataSource = tabs
+            dlTabs.DataSource = TabList()
             dlTabs.DataBind()
             If CInt(ViewState("entityid")) <> 0 Then
                 LoadEntity()
@@ -1617,15 +1611,45 @@ Partial Public Class EntitySingle
                 LoadAddressData()
                 LoadEntityLists()
             End If
-            ShowDefaultPanel()
+            If String.IsNullOrEmpty(Request.Params("tab")) Then
+                ShowDefaultPanel()
+            Else
+                DeterminePanelToShow(Request.Params("tab"))
+            End If
         End If
         MPR.GetScreenPermission()
         SetLabels()
     End Sub
 
-    Private Sub MPR_ReportSaveClick() Handles MPR.ReportSave
-        MPR_ReportSave()
+    ''' <summary>
+    ''' The tabs link the page again with the tab to show (tab=), for the contact as it now stands.
+    ''' </summary>
+    Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
+        dlTabs.DataSource = TabList()
+        dlTabs.DataBind()
     End Sub
+
+    Protected Function TabUrl(ByVal tab As Object) As String
+        Return "EntitySingle.aspx?reportid=" & ViewState("reportid").ToString() & "&Id=" & ViewState("entityid").ToString() &
+               "&Type=" & ViewState("EntityTypeId").ToString() & "&tab=" & tab.ToString()
+    End Function
+
+    ''' <summary>
+    ''' The sections of the contact's kind, in the order of its tabs.
+    ''' </summary>
+    Private Function TabList() As ArrayList
+        Dim tabs As New ArrayList
+        Select Case CInt(ViewState("EntityTypeId"))
+            Case 101
+                tabs.Add("BusinessName")
+            Case 102
+                tabs.Add("AgencyRepresentative")
+            Case Else
+                tabs.AddRange(New String() {"NameAddress", "Description", "Injury", "Arrest", "Force"})
+                If CBool(ViewState("trespasser")) OrElse cbIncludeTrespass.Checked Then tabs.Add("Trespass")
+        End Select
+        Return tabs
+    End Function
 #End Region
 
 #Region "Lists of the arrest, injury and force tabs"
@@ -1860,6 +1884,29 @@ Partial Public Class EntitySingle
 
     Private Sub ddlPhoneType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ddlPhoneType.SelectedIndexChanged
         tbPhoneNumber.TextBox1.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Prints the force used on this contact (UseOfForceReport.rpt, as ReportContactPrint prints the ticked contacts) in
+    ''' the Crystal viewer.
+    ''' </summary>
+    Private Sub btnPrintUsedForce_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrintUsedForce.Click
+        Dim rptDoc As New CrystalDecisions.CrystalReports.Engine.ReportDocument
+        Dim reportPath As String = "../CrystalReports/Custom/UseOfForceReport.rpt"
+        If Not New IO.FileInfo(Server.MapPath(reportPath)).Exists Then
+            reportPath = "../CrystalReports/UseOfForceReport.rpt"
+        End If
+        rptDoc.Load(Server.MapPath(reportPath))
+        rptDoc.SetParameterValue("@sessionID", Session.SessionID, "CRRptIncident.rpt")
+        rptDoc.SetParameterValue("@entityId", "'" & ViewState("entityid").ToString & "'")
+        rptDoc.SetParameterValue("@entityAddressId", "''")
+        rptDoc.SetParameterValue("@ReportId", "'" & Me.ViewState("reportid").ToString & "'")
+        rptDoc.SetParameterValue("@pk_report", "'" & Me.ViewState("reportid").ToString & "'")
+        rptDoc.SetParameterValue("@groupId", IIf(Session("groupid") Is Nothing, -1, Convert.ToInt32(Session("groupid").ToString())))
+        Dim sqlCon As SqlConnection = New SqlConnection(HttpContext.Current.Application("SQLConnectionString"))
+        ZENMERELGlobals.Logon(rptDoc, sqlCon.DataSource, sqlCon.Database, ZENMERELGlobals.GetConnectionUserId(), ZENMERELGlobals.GetConnectionPassword())
+        Session("Myreport") = rptDoc
+        Response.Redirect("CrystalReportViewer.aspx")
     End Sub
 #End Region
 

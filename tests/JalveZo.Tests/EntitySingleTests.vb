@@ -79,19 +79,29 @@ Public Class EntitySingleTests
     End Sub
 
     ''' <summary>
-    ''' A new contact (Id=0) is stored on the report by the side Save with its name.
+    ''' A new trespasser (Id=0) is stored on the report by the side Save with its name; its Trespass tab saves the trespass.
     ''' </summary>
     <Fact>
-    Public Sub SideSaveStoresANewContactOnTheReport()
+    Public Sub SideSaveStoresANewTrespasserAndItsTrespassTab()
         Dim reportId As Guid = Guid.NewGuid()
         Dim lastName As String = "Esn" & Date.Now.Ticks Mod 1000000
         Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 103, 1, 'C-8')", reportId)
         Dim b As New Browser
         b.Post("logon.aspx", b.Get("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
                "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
-        Dim url As String = "Reporting/EntitySingle.aspx?Type=100&Id=0&reportid=" & reportId.ToString()
-        b.Post(url, b.Get(url), "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "tbFirstName$Textbox1", "Cy", P & "tbLastName$Textbox1", lastName)
+        Dim url As String = "Reporting/EntitySingle.aspx?Type=103&Id=0&reportid=" & reportId.ToString()
+        Dim page As String = b.Post(url, b.Get(url), "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "cbIncludeTrespass", "on", P & "tbFirstName$Textbox1", "Cy", P & "tbLastName$Textbox1", lastName)
         Assert.Equal("Cy", Scalar("SELECT FirstName FROM Entity WHERE LastName = @p0 AND fk_Report = @p1", lastName, reportId.ToString()))
+
+        ' Its Trespass tab, opened from the tab link, saves the trespass with the side Save.
+        Dim tab As String = WebUtility.HtmlDecode(Regex.Match(page, "href='(EntitySingle.aspx\?[^']*tab=Trespass)'").Groups(1).Value)
+        Assert.DoesNotContain("Id=0&", tab)
+        url = "Reporting/" & tab
+        ' The reason for barring is required: picked in its tree (the tree's AJAX request with the item's value).
+        page = b.Post(url, b.Get(url), "__EVENTTARGET", P & "ddtReason$Radajaxpanel3", "__EVENTARGUMENT", "3")
+        b.Post(url, page, "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "cbIncludeTrespass", "on", P & "tbBarredFrom$Textbox1", "Library")
+        Assert.Equal("Library", Scalar("SELECT t.BarredFrom FROM EntityTrespass t JOIN Entity e ON e.pk_Entity = t.fk_Entity WHERE e.LastName = @p0", lastName))
+        Assert.Equal(3, CInt(Scalar("SELECT t.Reason FROM EntityTrespass t JOIN Entity e ON e.pk_Entity = t.fk_Entity WHERE e.LastName = @p0", lastName)))
     End Sub
 
     ''' <summary>
@@ -114,5 +124,23 @@ Public Class EntitySingleTests
         page = b.Get("PropertyPSearch.aspx?reporttype=1140&description=" & word)
         Assert.Contains("Red " & word, page)
         Assert.DoesNotContain("Blue " & word, page)
+    End Sub
+
+    ''' <summary>EntitySingle's force print shows the contact in the use of force report.</summary>
+    <Fact>
+    Public Sub PrintUsedForceShowsTheContact()
+        Dim reportId As Guid = Guid.NewGuid()
+        Dim lastName As String = "Esf" & Date.Now.Ticks Mod 1000000
+        Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 103, 1, 'C-9')", reportId)
+        Scalar("INSERT INTO Entity (fk_Report, fk_EntityType, FirstName, LastName, RecordDate) VALUES (@p0, 100, 'Di', @p1, NOW())", reportId.ToString(), lastName)
+        Dim entityId As String = Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", lastName).ToString()
+        Dim b As New Browser
+        b.Post("logon.aspx", b.Get("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
+               "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        Dim url As String = "Reporting/EntitySingle.aspx?Type=100&Id=" & entityId & "&reportid=" & reportId.ToString()
+        b.Post(url, b.Get(url), P & "btnPrintUsedForce", "Print Used Force")
+        Dim pdf As String = Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteUrl & "Reporting/CrystalreportViewer.aspx"))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("Di " & lastName, pdf)
     End Sub
 End Class

@@ -158,12 +158,12 @@
   <div><zen:ZENMERELCheckbox ID="cbTaserusedDisplayOnly" runat="server" Text="Taserused Display Only" /></div>
   <div><zen:ZENMERELCheckbox ID="cbTaserusedPenetrateSkin" runat="server" Text="Taserused Penetrate Skin" /></div>
   <div><zen:ZENMERELCheckbox ID="cbTaserusedArcDisplayOnly" runat="server" Text="Taserused Arc Display Only" /></div>
-  <div><asp:Label ID="lblInjuryFamilyFriendNotified" runat="server" Text="Injury Family Friend Notified" /> <zen:ZENMERELDropDown ID="ddlInjuryFamilyFriendNotified" runat="server" TableName="InjuryFamilyFriendNotified" /></div>
-  <div><asp:Label ID="lblInjuryMedicalOffered" runat="server" Text="Injury Medical Offered" /> <zen:ZENMERELDropDown ID="ddlInjuryMedicalOffered" runat="server" TableName="InjuryMedicalOffered" /></div>
-  <div><asp:Label ID="lblInjuryMedicalRefused" runat="server" Text="Injury Medical Refused" /> <zen:ZENMERELDropDown ID="ddlInjuryMedicalRefused" runat="server" TableName="InjuryMedicalRefused" /></div>
-  <div><asp:Label ID="lblInjuryPhysicianReferred" runat="server" Text="Injury Physician Referred" /> <zen:ZENMERELDropDown ID="ddlInjuryPhysicianReferred" runat="server" TableName="InjuryPhysicianReferred" /></div>
+  <div><asp:Label ID="lblInjuryFamilyFriendNotified" runat="server" Text="Injury Family Friend Notified" /> <zen:ZENMERELDropDown ID="ddlInjuryFamilyFriendNotified" runat="server" TableName="YesNo" /></div>
+  <div><asp:Label ID="lblInjuryMedicalOffered" runat="server" Text="Injury Medical Offered" /> <zen:ZENMERELDropDown ID="ddlInjuryMedicalOffered" runat="server" TableName="YesNo" /></div>
+  <div><asp:Label ID="lblInjuryMedicalRefused" runat="server" Text="Injury Medical Refused" /> <zen:ZENMERELDropDown ID="ddlInjuryMedicalRefused" runat="server" TableName="YesNo" /></div>
+  <div><asp:Label ID="lblInjuryPhysicianReferred" runat="server" Text="Injury Physician Referred" /> <zen:ZENMERELDropDown ID="ddlInjuryPhysicianReferred" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblInjuryNoRefReason" runat="server" Text="Injury No Ref Reason" /> <zen:ZENMERELTextBox ID="tbInjuryNoRefReason" runat="server" /></div>
-  <div><asp:Label ID="lblInjuryTakenToHospital" runat="server" Text="Injury Taken To Hospital" /> <zen:ZENMERELDropDown ID="ddlInjuryTakenToHospital" runat="server" TableName="InjuryTakenToHospital" /></div>
+  <div><asp:Label ID="lblInjuryTakenToHospital" runat="server" Text="Injury Taken To Hospital" /> <zen:ZENMERELDropDown ID="ddlInjuryTakenToHospital" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblInjuryHospital" runat="server" Text="Injury Hospital" /></div>
   <div><rad:RadAjaxPanel ID="InjuryHospitalRadAjaxPanel" runat="server" /></div>
   <div><rad:AjaxLoadingPanel ID="InjuryHospitalAjaxLoadingPanel" runat="server" /></div>
@@ -306,10 +306,10 @@
   <div><input type="hidden" id="entityChangeType" runat="server" /></div>
   <div>Injury Status <zen:ZENMERELDropDown ID="ddlInjuryStatus" runat="server" TableName="InjuryStatus" /></div>
   <div><asp:Panel ID="ArrestPanel" runat="server" /></div>
-  <div>Is Arrested <zen:ZENMERELDropDown ID="ddIsArrested" runat="server" TableName="IsArrested" /></div>
+  <div>Is Arrested <zen:ZENMERELDropDown ID="ddIsArrested" runat="server" TableName="YesNo" /></div>
   <div><asp:Panel ID="InjuryPanel" runat="server" /></div>
   <asp:DataList ID="dlTabs" runat="server">
-    <ItemTemplate><a href='#<%# Container.DataItem %>'><%# Container.DataItem %></a></ItemTemplate>
+    <ItemTemplate><a href='<%# TabUrl(Container.DataItem) %>'><%# Container.DataItem %></a></ItemTemplate>
   </asp:DataList>
   <div><asp:Panel ID="ForcePanel" runat="server" /></div>
   <div><asp:Label ID="lblRecordDate" runat="server" /></div>
@@ -377,7 +377,7 @@
     <div><rad:RadAjaxPanel ID="RadAjaxPanelEntitySingle" runat="server" /></div>
     <div><rad:AjaxLoadingPanel ID="AjaxLoadingPanel2" runat="server" /></div>
     <div><asp:Image ID="Image2" runat="server" /></div>
-    <div><uc:ZENMERELTreeIncident ID="ddtReason" runat="server" /></div>
+    <div><uc:ZENMERELTreeIncident ID="ddtReason" runat="server" TableName="IncidentType" /></div>
     <div><asp:Button ID="btnAddReason" runat="server" Text="Add Reason" /></div>
   </asp:Panel>
   <div><asp:HiddenField ID="hdnXML" runat="server" /></div>
