@@ -633,3 +633,148 @@ END //
 
 DELIMITER ;
 
+-- The typed Crystal reports that no page of the first commit creates, each run by the Crystal stand-in as the
+-- procedure of its name with the report's parameters: incident counts and lists (with their costs, damage and
+-- injuries), the daily event logs, a report's contacts and property, a contact's force and the property inventory.
+DELIMITER //
+
+DROP PROCEDURE IF EXISTS Incident_Counts //
+CREATE PROCEDURE Incident_Counts(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN Incidents VARCHAR(8000), IN Locations VARCHAR(8000))
+BEGIN
+  CALL r_RowsFill('I', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Incidents, Locations);
+  SELECT t.TypeName AS IncidentType, t.GroupName, t.OfficerName, t.CaseNumber, t.Location, t.EventStart AS IncidentDate,
+         DAYNAME(t.EventStart) AS DayName
+    FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS Incident_Counts_by_Day_of_Week //
+CREATE PROCEDURE Incident_Counts_by_Day_of_Week(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN Incidents VARCHAR(8000), IN Locations VARCHAR(8000))
+BEGIN
+  CALL r_RowsFill('I', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Incidents, Locations);
+  SELECT t.TypeName AS IncidentType, t.GroupName, t.OfficerName, t.CaseNumber, t.Location, t.EventStart AS IncidentDate,
+         DAYNAME(t.EventStart) AS DayName
+    FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS Incident_Report_List //
+CREATE PROCEDURE Incident_Report_List(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN Incidents VARCHAR(8000), IN Locations VARCHAR(8000))
+BEGIN
+  CALL r_RowsFill('I', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Incidents, Locations);
+  SELECT t.TypeName AS IncidentType, t.GroupName, t.OfficerName, t.CaseNumber, t.Location, t.EventStart AS IncidentDate,
+         DAYNAME(t.EventStart) AS DayName
+    FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS Incident_Counts_Cost_Report //
+CREATE PROCEDURE Incident_Counts_Cost_Report(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN Incidents VARCHAR(8000), IN Locations VARCHAR(8000))
+BEGIN
+  CALL r_RowsFill('I', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Incidents, Locations);
+  SELECT t.TypeName AS IncidentType, t.GroupName, t.OfficerName, t.CaseNumber, t.Location, t.EventStart AS IncidentDate,
+         DAYNAME(t.EventStart) AS DayName, (SELECT SUM(CAST(c.ItemCost AS DECIMAL(19,2))) FROM IncidentCost c WHERE c.fk_Report = t.pk) AS Cost
+    FROM r_Rows t ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS Incident_Counts_Damage_Reported //
+CREATE PROCEDURE Incident_Counts_Damage_Reported(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN Locations VARCHAR(8000))
+BEGIN
+  CALL r_RowsFill('I', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, '', Locations);
+  SELECT t.TypeName AS IncidentType, t.GroupName, t.OfficerName, t.CaseNumber, t.Location, t.EventStart AS IncidentDate,
+         DAYNAME(t.EventStart) AS DayName, d.DamagedItems, d.EstDamageAmount
+    FROM r_Rows t JOIN DamageInfoReport d ON d.fk_Report = t.pk ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS Incident_Counts_Injury_Cost_Report //
+CREATE PROCEDURE Incident_Counts_Injury_Cost_Report(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN Incidents VARCHAR(8000), IN Locations VARCHAR(8000))
+BEGIN
+  CALL r_RowsFill('I', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Incidents, Locations);
+  SELECT t.TypeName AS IncidentType, t.GroupName, t.OfficerName, t.CaseNumber, t.Location, t.EventStart AS IncidentDate,
+         DAYNAME(t.EventStart) AS DayName, j.LocationOfInjury, j.FirstAidGiven
+    FROM r_Rows t JOIN InjuryInfoReport j ON j.fk_Report = t.pk ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS DailyEventLog_CR //
+CREATE PROCEDURE DailyEventLog_CR(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN Activities VARCHAR(8000), IN Locations VARCHAR(8000))
+BEGIN
+  CALL r_RowsFill('D', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Activities, Locations);
+  SELECT t.EventStart, t.EventEnd, t.OfficerName, t.GroupName, t.TypeName AS ActivityType, t.Location, t.CaseNumber, d.Note
+    FROM r_Rows t JOIN UserDailyEvent d ON d.pk_UserDailyEvent = t.pk ORDER BY t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS DailyEventLog_CR_ByOfficer //
+CREATE PROCEDURE DailyEventLog_CR_ByOfficer(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN Activities VARCHAR(8000), IN Locations VARCHAR(8000))
+BEGIN
+  CALL r_RowsFill('D', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Activities, Locations);
+  SELECT t.EventStart, t.EventEnd, t.OfficerName, t.GroupName, t.TypeName AS ActivityType, t.Location, t.CaseNumber, d.Note
+    FROM r_Rows t JOIN UserDailyEvent d ON d.pk_UserDailyEvent = t.pk ORDER BY t.OfficerName, t.EventStart;
+END //
+
+DROP PROCEDURE IF EXISTS DailyEventShifts_CR //
+CREATE PROCEDURE DailyEventShifts_CR(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN Activities VARCHAR(8000), IN Locations VARCHAR(8000))
+BEGIN
+  CALL r_RowsFill('D', fk_UserToGet, StartDate, EndDate, fk_User, fk_Group, Activities, Locations);
+  SELECT 1 AS IsShiftInfo, s.ShiftStart AS EventStart, s.ShiftEnd AS EventEnd, NULL AS OfficerName, g.`Group` AS GroupName,
+         NULL AS ActivityType, NULL AS Location, s.Narrative AS Note
+    FROM GroupShiftInformation s LEFT JOIN `Group` g ON g.pk_Group = s.fk_Group
+   WHERE s.ShiftStart >= DATE(StartDate) AND s.ShiftStart < DATE_ADD(DATE(EndDate), INTERVAL 1 DAY)
+     AND (IFNULL(fk_Group, -1) <= 0 OR s.fk_Group = fk_Group)
+  UNION ALL
+  SELECT 0, t.EventStart, t.EventEnd, t.OfficerName, t.GroupName, t.TypeName, t.Location, d.Note
+    FROM r_Rows t JOIN UserDailyEvent d ON d.pk_UserDailyEvent = t.pk
+  ORDER BY 2;
+END //
+
+DROP PROCEDURE IF EXISTS Reporting_Report_Contacts //
+CREATE PROCEDURE Reporting_Report_Contacts(IN REPORTID VARCHAR(50))
+BEGIN
+  SELECT e.pk_Entity, e.FirstName, e.MiddleName, e.LastName, e.BusinessName, e.DateOfBirth,
+         CONCAT_WS(' ', e.StreetNumber, e.Street, e.Apartment) AS Address, e.City, e.State, e.Zip
+    FROM Entity e WHERE e.fk_Report = TRIM(BOTH CHAR(39) FROM REPORTID) ORDER BY e.LastName, e.FirstName;
+END //
+
+DROP PROCEDURE IF EXISTS Reporting_Report_Property //
+CREATE PROCEDURE Reporting_Report_Property(IN REPORTID VARCHAR(50))
+BEGIN
+  SELECT p.pk_Property, p.Description, p.Brand, p.Model, p.SerialNumber, p.Quantity, p.Value, p.Note
+    FROM Property p WHERE p.fk_Report = TRIM(BOTH CHAR(39) FROM REPORTID) AND p.IsDeleted = 0 ORDER BY p.pk_Property;
+END //
+
+DROP PROCEDURE IF EXISTS OfficerForce //
+CREATE PROCEDURE OfficerForce(IN fk_Entity INT, IN fk_User INT)
+BEGIN
+  SELECT f.pk_EntityOffenderForceUsedByOfficer, f.fk_Force AS ForceUsed,
+         COALESCE(NULLIF(CONCAT_WS(', ', p.LastName, p.FirstName), ''), u.`User`) AS OfficerName
+    FROM EntityOffenderForceUsedByOfficer f LEFT JOIN `User` u ON u.pk_User = f.fk_User LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+   WHERE f.fk_Entity = fk_Entity;
+END //
+
+DROP PROCEDURE IF EXISTS Property_Full_Inventory_Report //
+CREATE PROCEDURE Property_Full_Inventory_Report(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN OrderBy VARCHAR(50))
+BEGIN
+  SELECT p.pk_Property, r.ReferenceNumber, p.Description, p.Brand, p.Model, p.SerialNumber, p.Quantity, p.Value,
+         COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) AS RecordDate, g.`Group` AS GroupName
+    FROM Property p JOIN Report r ON r.pk_Report = p.fk_Report LEFT JOIN `Group` g ON g.pk_Group = r.fk_Group
+   WHERE p.IsDeleted = 0
+     AND COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) >= DATE(StartDate)
+     AND COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) < DATE_ADD(DATE(EndDate), INTERVAL 1 DAY)
+     AND (IFNULL(fk_UserToGet, -1) <= 0 OR r.fk_User = fk_UserToGet)
+     AND ((IFNULL(fk_Group, -1) > 0 AND r.fk_Group = fk_Group)
+       OR (IFNULL(fk_Group, -1) <= 0 AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0)))
+   ORDER BY r.ReferenceNumber, p.pk_Property;
+END //
+
+DROP PROCEDURE IF EXISTS Property_Inventory_In_Custody_Report //
+CREATE PROCEDURE Property_Inventory_In_Custody_Report(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN OrderBy VARCHAR(50))
+BEGIN
+  SELECT p.pk_Property, r.ReferenceNumber, p.Description, p.Brand, p.Model, p.SerialNumber, p.Quantity, p.Value,
+         COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) AS RecordDate, g.`Group` AS GroupName
+    FROM Property p JOIN Report r ON r.pk_Report = p.fk_Report LEFT JOIN `Group` g ON g.pk_Group = r.fk_Group
+   WHERE p.IsDeleted = 0 AND p.IsPropertyOnHand = 1
+     AND COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) >= DATE(StartDate)
+     AND COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) < DATE_ADD(DATE(EndDate), INTERVAL 1 DAY)
+     AND (IFNULL(fk_UserToGet, -1) <= 0 OR r.fk_User = fk_UserToGet)
+     AND ((IFNULL(fk_Group, -1) > 0 AND r.fk_Group = fk_Group)
+       OR (IFNULL(fk_Group, -1) <= 0 AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0)))
+   ORDER BY r.ReferenceNumber, p.pk_Property;
+END //
+
+DELIMITER ;

@@ -68,7 +68,8 @@ Public Class ReportPrintTests
         Assert.Contains("Escort " & _mark & " = 3", pdf)
     End Sub
 
-    ''' <summary>Incident counts by day of week: the incidents of the day's case reports, on the day's weekday.</summary>
+    ''' <summary>Incident counts by day of week: the incidents of the day's case reports, on the day's weekday; the Crystal
+    ''' damage report lists them with their damage.</summary>
     <Fact>
     Public Sub IncidentCountsByDayOfWeekCountTheCaseReportsIncidents()
         Dim incident As Integer = NewKey("h_IncidentType", "IncidentType", "Vandalism " & _mark)
@@ -80,6 +81,23 @@ Public Class ReportPrintTests
         Dim pdf As String = ReportPrintTests.Pdf(rpt)
         Assert.Contains("Vandalism " & _mark, pdf)
         Assert.Contains(_day.DayOfWeek.ToString() & " = 1", pdf)
+
+        ' The typed Crystal damage report (created by no page) runs its procedure once logged on.
+        SiteTests.Sql("INSERT INTO DamageInfoReport (fk_Report, DamagedItems, EstDamageAmount) VALUES (@r, 'Lobby window', 400)", "@r", report)
+        Dim crystal As New JalveZo.Incident_Counts_Damage_Reported
+        For Each p As KeyValuePair(Of String, Object) In New Dictionary(Of String, Object) From {{"@fk_UserToGet", -1}, {"@StartDate", _day}, {"@EndDate", _day},
+                                                                                                 {"@fk_User", 1}, {"@fk_Group", 1}, {"@Locations", ""}}
+            crystal.SetParameterValue(p.Key, p.Value)
+        Next
+        For Each t As CrystalDecisions.CrystalReports.Engine.Table In crystal.Database.Tables
+            Dim logon As CrystalDecisions.Shared.TableLogOnInfo = t.LogOnInfo
+            logon.ConnectionInfo = New CrystalDecisions.Shared.ConnectionInfo With {.ServerName = "127.0.0.1", .DatabaseName = "zenmerel", .UserID = "sa", .Password = "Zen_Sa_2026"}
+            t.ApplyLogOnInfo(logon)
+        Next
+        Dim stream As Stream = crystal.ExportToStream(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat)
+        pdf = New StreamReader(stream, System.Text.Encoding.GetEncoding(28591)).ReadToEnd()
+        Assert.Contains("Vandalism " & _mark, pdf)
+        Assert.Contains("Lobby window", pdf)
     End Sub
 
     ''' <summary>ORIO counts: the day's reports by type, under their group and officer.</summary>
