@@ -778,3 +778,88 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- More typed Crystal reports that nothing creates: the lost, found and returned property, the citations due
+-- (unpaid; IsOverdueOnly keeps those past their due date) and the incident types by year.
+DELIMITER //
+
+DROP PROCEDURE IF EXISTS Property_Lost_Item_Report //
+CREATE PROCEDURE Property_Lost_Item_Report(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN OrderBy VARCHAR(50))
+BEGIN
+  SELECT p.pk_Property, r.ReferenceNumber, p.Description, p.Brand, p.Model, p.SerialNumber, p.Quantity, p.Value,
+         COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) AS RecordDate, g.`Group` AS GroupName, d.Disposition
+    FROM Property p JOIN Report r ON r.pk_Report = p.fk_Report LEFT JOIN `Group` g ON g.pk_Group = r.fk_Group
+    LEFT JOIN Disposition d ON d.pk_Disposition = p.fk_Disposition
+   WHERE p.IsDeleted = 0 AND r.fk_ReportType = 110
+     AND COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) >= DATE(StartDate)
+     AND COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) < DATE_ADD(DATE(EndDate), INTERVAL 1 DAY)
+     AND (IFNULL(fk_UserToGet, -1) <= 0 OR r.fk_User = fk_UserToGet)
+     AND ((IFNULL(fk_Group, -1) > 0 AND r.fk_Group = fk_Group)
+       OR (IFNULL(fk_Group, -1) <= 0 AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0)))
+   ORDER BY r.ReferenceNumber, p.pk_Property;
+END //
+
+DROP PROCEDURE IF EXISTS Property_Found_Item_Report //
+CREATE PROCEDURE Property_Found_Item_Report(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN OrderBy VARCHAR(50))
+BEGIN
+  SELECT p.pk_Property, r.ReferenceNumber, p.Description, p.Brand, p.Model, p.SerialNumber, p.Quantity, p.Value,
+         COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) AS RecordDate, g.`Group` AS GroupName, d.Disposition
+    FROM Property p JOIN Report r ON r.pk_Report = p.fk_Report LEFT JOIN `Group` g ON g.pk_Group = r.fk_Group
+    LEFT JOIN Disposition d ON d.pk_Disposition = p.fk_Disposition
+   WHERE p.IsDeleted = 0 AND r.fk_ReportType = 140
+     AND COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) >= DATE(StartDate)
+     AND COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) < DATE_ADD(DATE(EndDate), INTERVAL 1 DAY)
+     AND (IFNULL(fk_UserToGet, -1) <= 0 OR r.fk_User = fk_UserToGet)
+     AND ((IFNULL(fk_Group, -1) > 0 AND r.fk_Group = fk_Group)
+       OR (IFNULL(fk_Group, -1) <= 0 AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0)))
+   ORDER BY r.ReferenceNumber, p.pk_Property;
+END //
+
+DROP PROCEDURE IF EXISTS Property_Returned_To_Owner_Report //
+CREATE PROCEDURE Property_Returned_To_Owner_Report(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN OrderBy VARCHAR(50))
+BEGIN
+  SELECT p.pk_Property, r.ReferenceNumber, p.Description, p.Brand, p.Model, p.SerialNumber, p.Quantity, p.Value,
+         COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) AS RecordDate, g.`Group` AS GroupName, d.Disposition
+    FROM Property p JOIN Report r ON r.pk_Report = p.fk_Report LEFT JOIN `Group` g ON g.pk_Group = r.fk_Group
+    LEFT JOIN Disposition d ON d.pk_Disposition = p.fk_Disposition
+   WHERE p.IsDeleted = 0 AND d.Disposition = 'Returned to owner'
+     AND COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) >= DATE(StartDate)
+     AND COALESCE(p.RecordDate, r.RecordDate, r.CreateDate) < DATE_ADD(DATE(EndDate), INTERVAL 1 DAY)
+     AND (IFNULL(fk_UserToGet, -1) <= 0 OR r.fk_User = fk_UserToGet)
+     AND ((IFNULL(fk_Group, -1) > 0 AND r.fk_Group = fk_Group)
+       OR (IFNULL(fk_Group, -1) <= 0 AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0)))
+   ORDER BY r.ReferenceNumber, p.pk_Property;
+END //
+
+DROP PROCEDURE IF EXISTS Citations_OverDue_Letter //
+CREATE PROCEDURE Citations_OverDue_Letter(IN fk_UserToGet INT, IN StartDate DATETIME, IN EndDate DATETIME, IN fk_User INT, IN fk_Group INT, IN Locations VARCHAR(8000), IN IsOverdueOnly BOOLEAN)
+BEGIN
+  SELECT r.ReferenceNumber, c.ActivityTime, c.DueDate, c.FineAmount, CONCAT_WS(' ', e.FirstName, e.LastName) AS ContactName,
+         CONCAT_WS(' ', e.StreetNumber, e.Street, e.Apartment) AS Address, e.City, e.State, e.Zip, l.Location
+    FROM CitationReport c JOIN Report r ON r.pk_Report = c.fk_Report
+    LEFT JOIN CitationPayment pay ON pay.fk_Report = r.pk_Report
+    LEFT JOIN Entity e ON e.fk_Report = r.pk_Report
+    LEFT JOIN h_Location l ON l.pk_Location = c.fk_Location
+   WHERE r.IsIssuedInError = 0 AND c.IsWarning = 0 AND IFNULL(pay.IsPaid, 0) = 0 AND IFNULL(pay.IsCancelled, 0) = 0
+     AND COALESCE(c.ActivityTime, r.RecordDate) >= DATE(StartDate) AND COALESCE(c.ActivityTime, r.RecordDate) < DATE_ADD(DATE(EndDate), INTERVAL 1 DAY)
+     AND (IFNULL(IsOverdueOnly, 0) = 0 OR c.DueDate < NOW())
+     AND (IFNULL(Locations, '') = '' OR FIND_IN_SET(c.fk_Location, REPLACE(Locations, ' ', '')) > 0)
+     AND (IFNULL(fk_UserToGet, -1) <= 0 OR r.fk_User = fk_UserToGet)
+     AND (IFNULL(fk_Group, -1) <= 0 OR r.fk_Group = fk_Group)
+   ORDER BY c.DueDate;
+END //
+
+DROP PROCEDURE IF EXISTS IncidentTypeAnalysis_report //
+CREATE PROCEDURE IncidentTypeAnalysis_report(IN startyear INT, IN endyear INT, IN ReportType INT)
+BEGIN
+  SELECT t.IncidentType, YEAR(COALESCE(c.OccurredAfter, c.DateReported, r.RecordDate, r.CreateDate)) AS IncidentYear,
+         r_Int(COUNT(*)) AS IncidentCount
+    FROM ReportIncident i JOIN Report r ON r.pk_Report = i.fk_Report
+    LEFT JOIN CaseReport c ON c.fk_Report = r.pk_Report
+    JOIN h_IncidentType t ON t.pk_IncidentType = i.fk_IncidentType
+   WHERE r.IsIssuedInError = 0 AND (IFNULL(ReportType, -1) <= 0 OR r.fk_ReportType = ReportType)
+     AND YEAR(COALESCE(c.OccurredAfter, c.DateReported, r.RecordDate, r.CreateDate)) BETWEEN startyear AND endyear
+   GROUP BY t.IncidentType, IncidentYear ORDER BY t.IncidentType, IncidentYear;
+END //
+
+DELIMITER ;
