@@ -607,9 +607,11 @@ END //
 
 DELIMITER ;
 
+-- Item 1 is the tree's hidden top node (as db/001-admin.sql's trees); the incident types are its children.
 INSERT IGNORE INTO h_IncidentType (pk_IncidentType, IncidentType, Abbreviation, FullString, ParentID, IsCleryReportable) VALUES
-  (1, 'Theft', 'THF', 'Theft', NULL, 0), (2, 'Assault', 'ASL', 'Assault', NULL, 1), (3, 'Vandalism', 'VAN', 'Vandalism', NULL, 0),
-  (4, 'Liquor Law Violation', 'LLV', 'Liquor Law Violation', NULL, 1), (5, 'Drug Law Violation', 'DLV', 'Drug Law Violation', NULL, 1);
+  (1, 'Incident Type', NULL, NULL, NULL, 0), (6, 'Theft', 'THF', 'Theft', 1, 0), (2, 'Assault', 'ASL', 'Assault', 1, 1),
+  (3, 'Vandalism', 'VAN', 'Vandalism', 1, 0), (4, 'Liquor Law Violation', 'LLV', 'Liquor Law Violation', 1, 1),
+  (5, 'Drug Law Violation', 'DLV', 'Drug Law Violation', 1, 1);
 
 DELIMITER //
 
