@@ -1,5 +1,6 @@
 Imports DataDynamics.ActiveReports
 Imports DataDynamics.ActiveReports.Export.Pdf
+Imports Browser = JalveZo.Tests.SiteTests.Browser
 
 ''' <summary>
 ''' The statistics and print reports (db/003-reports.sql), one family each, on rows the test enters as the pages
@@ -105,6 +106,103 @@ Public Class ReportPrintTests
             .SESSIONID = "t", .STARTDATE = _day, .ENDDATE = _day, .IsAllGroups = False}
         Dim pdf As String = ReportPrintTests.Pdf(rpt)
         Assert.Contains("Lockup " & _mark, pdf)
+    End Sub
+
+    ''' <summary>The property release letter (PropertyReleaseLetter's Print): the item, how it is released and its note.</summary>
+    <Fact>
+    Public Sub PropertyReleaseLetterPrintsTheItem()
+        Dim report As String = NewReport(103, 12, _mark)
+        Dim disposition As Object = SiteTests.Sql("SELECT MIN(pk_Disposition) FROM Disposition")
+        SiteTests.Sql("INSERT INTO Property (fk_Report, fk_User, Description, Note, fk_Disposition, IsPropertyOnHand) VALUES (@r, 1, @d, 'Blue strap', @p, 1)",
+                      "@r", report, "@d", "Wristwatch " & _mark, "@p", disposition)
+        Dim id As Object = SiteTests.Sql("SELECT pk_Property FROM Property WHERE fk_Report = @r", "@r", report)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "PropertyReleaseLetter.aspx?propertyid=" & id.ToString
+        Dim form As String = b.Get(page)
+        Dim printed As String = b.Post(page, form, New Specialized.NameValueCollection From {{"RadioButtonList1", "False"}, {"btnPrint", "Print"}})
+        Assert.Contains("Wristwatch " & _mark, printed)
+        Assert.Contains("Blue strap", printed)
+        Assert.Contains(CStr(SiteTests.Sql("SELECT Disposition FROM Disposition WHERE pk_Disposition = @p", "@p", disposition)), printed)
+    End Sub
+
+    ''' <summary>
+    ''' Training: TrainingReportPrint prints a person's training of the dates; TrainingReporting's print opens the expired
+    ''' training (Training_Expired_Report.rpt, which the first commit lacks) in the Crystal viewer as a PDF.
+    ''' </summary>
+    <Fact>
+    Public Sub TrainingPrintsListThePersonsTraining()
+        SiteTests.Sql("INSERT INTO Person (FirstName, LastName) VALUES ('Ada', @n)", "@n", _mark)
+        Dim person As Object = SiteTests.Sql("SELECT pk_Person FROM Person WHERE LastName = @n", "@n", _mark)
+        Dim type As Integer = NewKey("TrainingType", "TrainingType", "First aid " & _mark)
+        SiteTests.Sql("INSERT INTO PersonTraining (fk_Person, fk_TrainingType, fk_Group, TrainingDate, ExpirationDate) VALUES (@p, @t, 1, '2024-03-05', '2025-03-05')",
+                      "@p", person, "@t", type)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim record As String = b.Get("TrainingReportPrint.aspx?sdate=3/1/2024&edate=3/31/2024&trainingtype=-1&personid=" & person.ToString)
+        Assert.Contains(_mark & ", Ada", record)
+        Assert.Contains("First aid " & _mark, record)
+
+        Dim page As String = "Reporting/TrainingReporting.aspx"
+        Dim form As String = b.Get(page)
+        b.Post(page, form, New Specialized.NameValueCollection From {{"ctl00$ContentMain$Button1", "Button1"}})
+        Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteTests.SiteUrl & "Reporting/CrystalreportViewer.aspx"))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("Training_Expired_Report", pdf)
+        Assert.Contains("First aid " & _mark, pdf)
+    End Sub
+
+    ''' <summary>PrintIntermediatePage (a property item's tracking): the item and its check-out, shown as PDF by the Crystal viewer.</summary>
+    <Fact>
+    Public Sub PropertyTrackingPrintsTheItemsCheckOuts()
+        Dim report As String = NewReport(103, 12, _mark)
+        SiteTests.Sql("INSERT INTO Property (fk_Report, fk_User, Description, IsPropertyOnHand) VALUES (@r, 1, @d, 1)", "@r", report, "@d", "Laptop " & _mark)
+        Dim id As Object = SiteTests.Sql("SELECT pk_Property FROM Property WHERE fk_Report = @r", "@r", report)
+        SiteTests.Sql("INSERT INTO PropertyCheckInOut (fk_PropertyId, CheckOutDate, CheckOutOfficer, WhereBeingBrought) VALUES (@p, @d, 1, 'Crime lab')",
+                      "@p", id, "@d", _day)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(
+            b.DownloadData(SiteTests.SiteUrl & "Modules/PropertyOnHand/PrintIntermediatePage.aspx?pkid=" & id.ToString & "&reportid=" & report))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("Laptop " & _mark, pdf)
+        Assert.Contains("Crime lab", pdf)
+    End Sub
+
+    ''' <summary>PrintOLRComplaints: the online complaint of the number and module type, as a PDF.</summary>
+    <Fact>
+    Public Sub OnlineComplaintPrintsAsPdf()
+        SiteTests.Sql("INSERT INTO OLRComplaint (ComplaintNumber, ModuleType, fk_Group, ComplainantName, Complaint) VALUES (@n, 2, 1, 'Lee Park', 'Bike stolen from rack')",
+                      "@n", _mark)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteTests.SiteUrl & "PrintOLRComplaints.aspx?m=2&GroupId=1&cn=" & _mark))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("Online_Reporting_Main", pdf)
+        Assert.Contains("Lee Park", pdf)
+        Assert.Contains("Bike stolen from rack", pdf)
+    End Sub
+
+    ''' <summary>ReportContactPrint's Print: the ticked contact of the report, with the force used on it, in the Crystal viewer.</summary>
+    <Fact>
+    Public Sub ReportContactPrintPrintsTheTickedContact()
+        Dim report As String = NewReport(103, 12, _mark)
+        For Each name As String In New String() {"Ticked", "Unticked"}
+            SiteTests.Sql("INSERT INTO Entity (fk_Report, FirstName, LastName) VALUES (@r, @f, @l)", "@r", report, "@f", name, "@l", _mark)
+        Next
+        SiteTests.Sql("INSERT INTO EntityOffenderForceUsedByOfficer (fk_Entity, fk_Force, fk_User) SELECT pk_Entity, 3, 1 FROM Entity WHERE fk_Report = @r AND FirstName = 'Ticked'", "@r", report)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "Reporting/ReportContactPrint.aspx?reportid=" & report
+        Dim form As String = b.Get(page)
+        Dim row As String = Text.RegularExpressions.Regex.Match(form, "name=""([^""]*chk)""[^>]*>(?:(?!</tr>).)*Ticked", Text.RegularExpressions.RegexOptions.Singleline).Groups(1).Value
+        Assert.NotEqual("", row)
+        b.Post(page, form, New Specialized.NameValueCollection From {{row, "on"}, {"btnPrint", "Print"}})
+        Dim pdf As String = System.Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteTests.SiteUrl & "Reporting/CrystalreportViewer.aspx"))
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("UseOfForceReport", pdf)
+        Assert.Contains("Ticked " & _mark, pdf)
+        Assert.DoesNotContain("Unticked", pdf)
     End Sub
 
 End Class
