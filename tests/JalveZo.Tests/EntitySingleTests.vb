@@ -143,4 +143,25 @@ Public Class EntitySingleTests
         Assert.StartsWith("%PDF", pdf)
         Assert.Contains("Di " & lastName, pdf)
     End Sub
+
+    ''' <summary>The side Save of the injury, arrest and force tabs stores each tab's section.</summary>
+    <Fact>
+    Public Sub EachTabsSideSaveStoresItsSection()
+        Dim reportId As Guid = Guid.NewGuid()
+        Dim lastName As String = "Esi" & Date.Now.Ticks Mod 1000000
+        Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 103, 1, 'C-9')", reportId)
+        Scalar("INSERT INTO Entity (fk_Report, fk_EntityType, FirstName, LastName, RecordDate) VALUES (@p0, 100, 'Di', @p1, NOW())", reportId.ToString(), lastName)
+        Dim entityId As String = Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", lastName).ToString()
+        Dim b As New Browser
+        b.Post("logon.aspx", b.Get("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
+               "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        For Each t As String In {"Injury", "Arrest", "Force"}
+            Dim url As String = "Reporting/EntitySingle.aspx?Type=100&Id=" & entityId & "&reportid=" & reportId.ToString() & "&tab=" & t
+            Dim page As String = b.Post(url, b.Get(url), "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "cbIncludeInjury", "on", P & "cbIncludeArrest", "on", P & "cbIncludeForce", "on", P & "tbInjuryDescription$Textbox1", "Cut", P & "tbArrestReason$Textbox1", "Theft", P & "tbForceComments$Textbox1", "Pushed", P & "ddIsArrested$Item", "1")
+            Assert.DoesNotContain("<li>", page)
+        Next
+        Assert.Equal("Cut", Scalar("SELECT InjuryDescription FROM EntityInjury WHERE fk_Entity = @p0", CInt(entityId)))
+        Assert.Equal("Theft", Scalar("SELECT ArrestReason FROM EntityArrest WHERE fk_Entity = @p0", CInt(entityId)))
+        Assert.Equal("Pushed", Scalar("SELECT FieldValue FROM EntitySectionField WHERE fk_Entity = @p0 AND FieldName = 'tbForceComments'", CInt(entityId)))
+    End Sub
 End Class

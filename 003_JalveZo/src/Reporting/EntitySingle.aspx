@@ -178,7 +178,7 @@
   <div>Time Arrived <zen:ZENMERELNewTimePicker ID="timeArrived" runat="server" /></div>
   <div><asp:Label ID="lbltimeInjuryTransport" runat="server" Text="Lbltime Injury Transport" /> <zen:ZENMERELNewTimePicker ID="timeInjuryTransport" runat="server" /></div>
   <div><asp:Label ID="lblPhysialAssessment" runat="server" Text="Physial Assessment" /> <zen:ZENMERELTextBox ID="tbPhysialAssessment" runat="server" /></div>
-  <div><asp:Panel ID="pnlInjuredMORecord" runat="server" /></div>
+  <div><asp:Panel ID="pnlInjuredMORecord" runat="server" Visible="false" /></div>
   <div><asp:Label ID="lblMODoctorName" runat="server" Text="MODoctor Name" /> <zen:ZENMERELTextBox ID="txtDoctorName" runat="server" /></div>
   <div><asp:Label ID="lblMOPhoneNumber" runat="server" Text="MOPhone Number" /> <zen:ZENMERELTextBox ID="txtPhoneNumber" runat="server" /></div>
   <div><asp:Label ID="lblMOChiefComplaint" runat="server" Text="MOChief Complaint" /> <zen:ZENMERELTextBox ID="txtChiefComplaint" runat="server" /></div>
