@@ -1953,10 +1953,18 @@ Partial Public Class EntitySingle
     End Sub
 
     ''' <summary>
-    ''' The description tab's entries typed but not yet added (feature, associate, caution) are added with it.
+    ''' The description tab's feature and associate, typed but not yet added to their lists, are added with it.
     ''' </summary>
     Private Sub SaveRepeaterEntries()
-        SaveSection("Description", ddlDistinguishingFeature, tbFeatureDescription, ddlAssociateType, tbAssociateName, ddlCautionType, tbCaution)
+        If tbFeatureDescription.Text.Trim <> "" Then
+            btnAddFeature_Click(btnAddFeature, Nothing)
+        End If
+        If tbAssociateName.Text.Trim <> "" Then
+            ExecuteListProcedure("EntityKnownAssociateInsert", "@fk_Entity", ViewState("entityid"),
+                                 "@fk_KnownAssociateType", DropDownValue(ddlAssociateType), "@Associate", tbAssociateName.Text)
+            tbAssociateName.Text = String.Empty
+            databindrepeaters()
+        End If
     End Sub
 
     ''' <summary>

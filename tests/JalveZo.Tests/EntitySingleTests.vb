@@ -144,7 +144,7 @@ Public Class EntitySingleTests
         Assert.Contains("Di " & lastName, pdf)
     End Sub
 
-    ''' <summary>The side Save of the injury, arrest and force tabs stores each tab's section.</summary>
+    ''' <summary>The side Save of the injury, arrest, force and description tabs stores each tab's section.</summary>
     <Fact>
     Public Sub EachTabsSideSaveStoresItsSection()
         Dim reportId As Guid = Guid.NewGuid()
@@ -155,13 +155,14 @@ Public Class EntitySingleTests
         Dim b As New Browser
         b.Post("logon.aspx", b.Get("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
                "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
-        For Each t As String In {"Injury", "Arrest", "Force"}
+        For Each t As String In {"Injury", "Arrest", "Force", "Description"}
             Dim url As String = "Reporting/EntitySingle.aspx?Type=100&Id=" & entityId & "&reportid=" & reportId.ToString() & "&tab=" & t
-            Dim page As String = b.Post(url, b.Get(url), "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "cbIncludeInjury", "on", P & "cbIncludeArrest", "on", P & "cbIncludeForce", "on", P & "tbInjuryDescription$Textbox1", "Cut", P & "tbArrestReason$Textbox1", "Theft", P & "tbForceComments$Textbox1", "Pushed", P & "ddIsArrested$Item", "1")
+            Dim page As String = b.Post(url, b.Get(url), "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "cbIncludeInjury", "on", P & "cbIncludeArrest", "on", P & "cbIncludeForce", "on", P & "tbInjuryDescription$Textbox1", "Cut", P & "tbArrestReason$Textbox1", "Theft", P & "tbForceComments$Textbox1", "Pushed", P & "ddIsArrested$Item", "1", P & "tbFeatureDescription$Textbox1", "Scar")
             Assert.DoesNotContain("<li>", page)
         Next
         Assert.Equal("Cut", Scalar("SELECT InjuryDescription FROM EntityInjury WHERE fk_Entity = @p0", CInt(entityId)))
         Assert.Equal("Theft", Scalar("SELECT ArrestReason FROM EntityArrest WHERE fk_Entity = @p0", CInt(entityId)))
         Assert.Equal("Pushed", Scalar("SELECT FieldValue FROM EntitySectionField WHERE fk_Entity = @p0 AND FieldName = 'tbForceComments'", CInt(entityId)))
+        Assert.Equal("Scar", Scalar("SELECT Description FROM EntityDistinguishingFeatures WHERE fk_Entity = @p0", CInt(entityId)))
     End Sub
 End Class
