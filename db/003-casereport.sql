@@ -25,9 +25,12 @@ DELIMITER $$
 
 -- The print of a report (ZenmerelReportData, for UberReport): its result sets in this order: the
 -- report row, its sections, the rows of its type's main section (for a case report with its alarm, damage,
--- fire, injury and theft sections where they are ticked), vehicles, external agencies,
+-- fire, injury and theft sections where they are ticked; a WPV report's and an emergency response's
+-- row under the names WPVReport_Activity reads), vehicles, external agencies,
 -- narratives (with those of the supplements listed in SupplementIDs, comma separated), digital
--- media and the reviewers of its group at its review level.
+-- media, contacts, property, the WPV actions (one per person the report names), the emergency
+-- notifications, the incident types, costs, hate crime types and injured persons, and at position
+-- 15 (where WPVReport_Activity looks for them) the reviewers of its group at its review level.
 DROP PROCEDURE IF EXISTS UberReportGet$$
 CREATE PROCEDURE UberReportGet(IN fk_User INT, IN pk_Report CHAR(36), IN SupplementIDs VARCHAR(4000))
 BEGIN
@@ -44,6 +47,20 @@ BEGIN
     IF t = 104 THEN
         SELECT a.ActivityTime, a.StreetNumber, a.Street, a.Apartment, a.ReferenceNumber, a.fk_ActivityType, a.fk_Disposition
           FROM ActivityReport a WHERE a.fk_Report = pk_Report;
+    ELSEIF t = 159 THEN
+        SELECT r.ReferenceNumber AS `WPVReport#`, r.ReferenceNumber AS TrackingNumber, w.DateOccured AS `Date`,
+               h.FullString AS Location, w.EventType, w.Disposition, w.Synopsis AS DescribetheEvent,
+               (SELECT COUNT(*) FROM Entity e WHERE e.fk_Report = w.fk_Report AND e.fk_ContactType = 2) AS `Witness#`,
+               (SELECT GROUP_CONCAT(CONCAT_WS(' ', e.FirstName, e.LastName) SEPARATOR ', ') FROM Entity e
+                 WHERE e.fk_Report = w.fk_Report AND e.fk_ContactType = 2) AS Witness
+          FROM WPVReport w JOIN Report r ON r.pk_Report = w.fk_Report
+          LEFT JOIN h_Location h ON h.pk_Location = w.fk_Location
+         WHERE w.fk_Report = pk_Report;
+    ELSEIF t = 160 THEN
+        SELECT r.ReferenceNumber AS TrackingNumber, l.ResponseLevel, e.EmergencySynopsis, e.Notes
+          FROM EmergencyResponse e JOIN Report r ON r.pk_Report = e.fk_Report
+          LEFT JOIN ResponseLevel l ON l.pk_ResponseLevel = e.fk_ResponseLevel
+         WHERE e.fk_Report = pk_Report;
     ELSE
         SELECT c.DateReported, c.OccurredAfter, c.OccurredBefore, c.StreetNumber, c.Street, c.Apartment,
                c.IsConfidential, c.IsJuvenileRelated, c.IsDomesticViolence, c.IsHateCrime, c.Synopsis,
@@ -63,6 +80,29 @@ BEGIN
      WHERE n.fk_Report = pk_Report OR FIND_IN_SET(n.fk_Report, IFNULL(SupplementIDs, '')) > 0
      ORDER BY n.RecordDate;
     SELECT d.Title, d.Extension, d.Detail FROM DigitalMedia d WHERE d.ParentID = pk_Report AND d.IsDeleted = 0 ORDER BY d.RecordDate;
+    SELECT TRIM(CONCAT_WS(' ', e.FirstName, e.MiddleName, e.LastName, e.BusinessName)) AS Name, c.ContactType,
+           e.DateOfBirth, e.SSNumber, e.StreetNumber, e.Street, e.Apartment, e.City, e.State, e.Zip,
+           (e.DateOfBirth IS NOT NULL AND TIMESTAMPDIFF(YEAR, e.DateOfBirth, NOW()) < 18) AS IsJuvenile
+      FROM Entity e LEFT JOIN ContactType c ON c.pk_ContactType = e.fk_ContactType
+     WHERE e.fk_Report = pk_Report ORDER BY e.pk_Entity;
+    SELECT p.Description, p.Brand, p.Model, p.SerialNumber, p.Size, p.Quantity, p.Value, p.Note
+      FROM Property p WHERE p.fk_Report = pk_Report AND p.IsDeleted = 0 ORDER BY p.pk_Property;
+    SELECT TRIM(CONCAT_WS(' ', e.FirstName, e.LastName, e.BusinessName)) AS ActionTakenFor, e.RecordDate AS `Date`,
+           u.`User` AS ActionBy, c.ContactType AS NameTypelabel
+      FROM Entity e JOIN Report r ON r.pk_Report = e.fk_Report
+      LEFT JOIN `User` u ON u.pk_User = r.fk_User
+      LEFT JOIN ContactType c ON c.pk_ContactType = e.fk_ContactType
+     WHERE e.fk_Report = pk_Report AND t = 159 ORDER BY e.pk_Entity;
+    SELECT y.EmergencyNotificationType, n.DepartmentName, h.FullString AS LocationSentTo, n.ContactName,
+           n.NotifiedDate, n.RespondedDate, n.DepartedDate, n.ArrivedDate
+      FROM EmergencyNotification n
+      LEFT JOIN EmergencyNotificationType y ON y.pk_EmergencyNotificationType = n.fk_EmergencyNotificationType
+      LEFT JOIN h_Location h ON h.pk_Location = n.fk_LocationSentTo
+     WHERE n.fk_Report = pk_Report ORDER BY y.EmergencyNotificationType, n.pk_EmergencyNotification;
+    SELECT i.fk_IncidentType, i.IsAttempted FROM ReportIncident i WHERE i.fk_Report = pk_Report;
+    SELECT c.fk_IncidentCostItem, c.ItemCost FROM IncidentCost c WHERE c.fk_Report = pk_Report ORDER BY c.pk_IncidentCost;
+    SELECT h.fk_HateCrimeType FROM ReportHateCrime h WHERE h.fk_Report = pk_Report;
+    SELECT e.FirstName, e.LastName FROM ReportInjuredPerson i JOIN Entity e ON e.pk_Entity = i.fk_Entity WHERE i.fk_Report = pk_Report;
     SELECT u.`User` AS ReviewerName, v.RecordDate AS ReviewDate
       FROM ReviewReport v
       JOIN Report r ON r.pk_Report = v.fk_Report

@@ -1456,6 +1456,10 @@ CREATE TABLE EntityOffenderForceUsedByOfficer (
 INSERT IGNORE INTO SubReportType (pk_SubReportType, SubReportType) VALUES (1000, 'People'), (1001, 'Property');
 INSERT IGNORE INTO ReportTypeSection (fk_ReportType, fk_SubReportType, SortOrder) VALUES
   (103, 1000, 6), (103, 1001, 7), (104, 1000, 6), (104, 1001, 7);
+-- The main section of a WPV report (159) and of an emergency response (160), which UberReport prints
+-- through WPVReport_Activity and EmergencyResponse_Activity.
+INSERT IGNORE INTO SubReportType (pk_SubReportType, SubReportType) VALUES (1059, 'Workplace Violence'), (1060, 'Emergency Response');
+INSERT IGNORE INTO ReportTypeSection (fk_ReportType, fk_SubReportType, SortOrder) VALUES (159, 1059, 1), (160, 1060, 1);
 
 DELIMITER $$
 

@@ -78,6 +78,7 @@ Public Class UberReport
                 End If
             Next
         End If
+        ApplyContactOptions(ReportData.DataSource.Tables("Contacts"))
         Me.DataSource = ReportData.DataSource
         Me.DataMember = ReportData.DataSource.Tables(ZenmerelReportData.SectionTable).TableName
 
@@ -118,10 +119,31 @@ Public Class UberReport
     End Sub
 
     ''' <summary>
-    ''' The print options leave out vehicles, narratives and digital media.
+    ''' The contacts print without juveniles when HideJuvenileContacts is set or PrintJuvenile is not,
+    ''' without their address unless PrintAddress and without their SSN unless PrintSSN.
+    ''' </summary>
+    Private Sub ApplyContactOptions(ByVal contacts As DataTable)
+        For Each r As DataRow In contacts.Select()
+            If CInt(r("IsJuvenile")) <> 0 AndAlso (HideJuvenileContacts OrElse Not PrintJuvenile) Then contacts.Rows.Remove(r)
+        Next
+        contacts.Columns.Remove("IsJuvenile")
+        If Not PrintSSN Then contacts.Columns.Remove("SSNumber")
+        If Not PrintAddress Then
+            For Each c As String In New String() {"StreetNumber", "Street", "Apartment", "City", "State", "Zip"}
+                contacts.Columns.Remove(c)
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The print options leave out contacts, property, vehicles, narratives and digital media.
     ''' </summary>
     Private Function SectionPrinted(ByVal section As Integer) As Boolean
         Select Case section
+            Case ZenmerelReportData.ContactsSection
+                Return PrintContacts
+            Case ZenmerelReportData.PropertySection
+                Return PrintProperty
             Case ZenmerelReportData.VehiclesSection
                 Return PrintVehicles
             Case ZenmerelReportData.NarrativeSection

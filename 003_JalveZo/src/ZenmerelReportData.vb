@@ -4,7 +4,8 @@ Imports DataDynamics.ActiveReports
 ''' <summary>
 ''' The data of one report for its print (UberReport): the result sets of UberReportGet in a
 ''' DataSet, at fixed positions (the report row, its sections, the rows of the report type's main
-''' section, vehicles, external agencies, narratives, digital media, reviewers). The subreports of
+''' section, vehicles, external agencies, narratives, digital media, contacts, property, WPV actions,
+''' emergency notifications, incident types, costs, hate crimes, injured persons, reviewers). The subreports of
 ''' the print read the tables by position and tell it when they start (SubReportStarted).
 ''' </summary>
 Partial Public Class ZenmerelReportData
@@ -16,8 +17,10 @@ Partial Public Class ZenmerelReportData
     Public Const ExternalAgenciesSection As Integer = 1033
     Public Const NarrativeSection As Integer = 1008
     Public Const DigitalMediaSection As Integer = 1006
+    Public Const ContactsSection As Integer = 1000
+    Public Const PropertySection As Integer = 1001
 
-    Private Shared ReadOnly TableNames() As String = {"Report", "Sections", "ReportMain", "Vehicles", "ExternalAgencies", "Narratives", "DigitalMedia", "ReportReviewers"}
+    Private Shared ReadOnly TableNames() As String = {"Report", "Sections", "ReportMain", "Vehicles", "ExternalAgencies", "Narratives", "DigitalMedia", "Contacts", "Property", "WPVActions", "EmergencyNotificatiopnTypes", "Incidents", "IncidentCosts", "HateCrimes", "InjuredPersons", "ReportReviewers"}
 
     Private _dataSource As DataSet
     Private ReadOnly _startedSubReports As New List(Of String)
@@ -101,6 +104,8 @@ Partial Public Class ZenmerelReportData
             Case VehiclesSection : t = _dataSource.Tables("Vehicles")
             Case ExternalAgenciesSection : t = _dataSource.Tables("ExternalAgencies")
             Case DigitalMediaSection : t = _dataSource.Tables("DigitalMedia")
+            Case ContactsSection : t = _dataSource.Tables("Contacts")
+            Case PropertySection : t = _dataSource.Tables("Property")
             Case NarrativeSection
                 If SynopsisInsteadOfNarrative AndAlso _dataSource.Tables(MainTable).Columns.Contains("Synopsis") AndAlso _dataSource.Tables(MainTable).Rows.Count > 0 Then
                     Return "Synopsis: " & _dataSource.Tables(MainTable).Rows(0)("Synopsis").ToString()
