@@ -10,6 +10,17 @@
   <p><b><%= Session("userfirstname") %> <%= Session("userlastname") %></b></p>
   <p><a href="Dashboard.aspx" target="content">Dashboard</a><br />
      <a href="LogOut.aspx" target="_top">Log out</a></p>
+  <p><b>New</b><br />
+     <a href="Reporting/CaseReportMain.aspx?refreshp=y&amp;groupid=<%= Session("groupid") %>" target="content">Case report</a><br />
+     <a href="Reporting/EmergencyResponseMain.aspx?refreshp=y&amp;groupid=<%= Session("groupid") %>" target="content">Emergency response</a><br />
+     <a href="Modules/Investigation/Investigation.aspx?InvestigationID=" target="content">Investigation</a></p>
+  <p><b>Offline</b><br />
+     <a href="CaseReportMainOffline.aspx?groupid=<%= Session("groupid") %>" target="content">Case report</a><br />
+     <a href="ActivityReportMainOffline.aspx?groupid=<%= Session("groupid") %>" target="content">Activity report</a><br />
+     <a href="CitationReportMainOffline.aspx?groupid=<%= Session("groupid") %>" target="content">Citation</a><br />
+     <a href="ShiftInformationSingleOffline.aspx?id=new&amp;groupid=<%= Session("groupid") %>" target="content">Shift</a><br />
+     <a href="ShiftInformationGroupOffline.aspx?groupid=<%= Session("groupid") %>" target="content">Group shift</a><br />
+     <a href="ReportSync.aspx" target="content">Report sync</a></p>
   <p><b>Modules</b><br />
      <a href="Modules/EventShift/UserDailyEventBrowse.aspx" target="content">Daily events</a><br />
      <a href="Modules/EventShift/ShiftInformationGroup.aspx?groupid=<%= Session("groupid") %>&amp;windowed=false" target="content">Shift narrative</a><br />
