@@ -73,3 +73,76 @@ DELIMITER ;
 -- EntitySingle's yes/no drop-downs (arrested, resisted, handcuffs, the injury questions, restraining order): 1 yes, 0 no.
 CREATE TABLE IF NOT EXISTS YesNo (pk_YesNo INT PRIMARY KEY, YesNo VARCHAR(10) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
 INSERT IGNORE INTO YesNo (pk_YesNo, YesNo) VALUES (1, 'Yes'), (0, 'No');
+
+-- EntitySingle's parent report search (reports of the user's groups whose number holds the text, recorded between the
+-- dates when given), its zip lookup (city and state of the addresses stored with that zip), the person's unpaid
+-- citations (those of a contact with the same name) and the arrest prints (ArrestCharges, MirandaWarning, IntakeForm,
+-- JailLog: the contact and the fields of its section, each named after its .rpt).
+DELIMITER //
+
+DROP PROCEDURE IF EXISTS EntityParentReportSearch //
+CREATE PROCEDURE EntityParentReportSearch(IN fk_User INT, IN SearchText VARCHAR(50), IN FromDate DATETIME, IN ToDate DATETIME)
+BEGIN
+  SELECT r.pk_Report, r.ReferenceNumber, COALESCE(r.RecordDate, r.CreateDate) AS RecordDate
+    FROM Report r
+   WHERE r.IsIssuedInError = 0 AND r.ReferenceNumber LIKE CONCAT('%', IFNULL(SearchText, ''), '%')
+     AND (FromDate IS NULL OR COALESCE(r.RecordDate, r.CreateDate) >= DATE(FromDate))
+     AND (ToDate IS NULL OR COALESCE(r.RecordDate, r.CreateDate) < DATE_ADD(DATE(ToDate), INTERVAL 1 DAY))
+     AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0)
+   ORDER BY COALESCE(r.RecordDate, r.CreateDate) DESC;
+END //
+
+DROP PROCEDURE IF EXISTS EntityZipLookup //
+CREATE PROCEDURE EntityZipLookup(IN Zip VARCHAR(20))
+BEGIN
+  SELECT a.City, a.State FROM EntityAddress a WHERE a.Zip = Zip AND IFNULL(a.City, '') <> ''
+   ORDER BY a.pk_EntityAddress DESC LIMIT 1;
+END //
+
+DROP PROCEDURE IF EXISTS EntityUnPaidCitations //
+CREATE PROCEDURE EntityUnPaidCitations(IN fk_Entity INT)
+BEGIN
+  SELECT r.pk_Report, r.ReferenceNumber, c.ActivityTime, c.FineAmount
+    FROM Entity me JOIN Entity e ON e.FirstName = me.FirstName AND e.LastName = me.LastName
+    JOIN Report r ON r.pk_Report = e.fk_Report AND r.fk_ReportType = 111 AND r.IsIssuedInError = 0
+    JOIN CitationReport c ON c.fk_Report = r.pk_Report
+    LEFT JOIN CitationPayment pay ON pay.fk_Report = r.pk_Report
+   WHERE me.pk_Entity = fk_Entity AND c.IsWarning = 0 AND IFNULL(pay.IsPaid, 0) = 0 AND IFNULL(pay.IsCancelled, 0) = 0
+   ORDER BY c.ActivityTime DESC;
+END //
+
+DROP PROCEDURE IF EXISTS EntitySectionReport //
+CREATE PROCEDURE EntitySectionReport(IN entityId INT, IN Section VARCHAR(50), IN FieldNames VARCHAR(2000))
+BEGIN
+  SELECT CONCAT_WS(' ', e.FirstName, e.LastName) AS ContactName, r.ReferenceNumber, f.FieldName, f.FieldValue
+    FROM Entity e JOIN Report r ON r.pk_Report = e.fk_Report
+    LEFT JOIN EntitySectionField f ON f.fk_Entity = e.pk_Entity AND f.Section = Section
+         AND (FieldNames IS NULL OR FIND_IN_SET(f.FieldName, FieldNames) > 0)
+   WHERE e.pk_Entity = entityId ORDER BY f.FieldName;
+END //
+
+DROP PROCEDURE IF EXISTS ArrestCharges //
+CREATE PROCEDURE ArrestCharges(IN entityId INT)
+BEGIN
+  CALL EntitySectionReport(entityId, 'Charges', NULL);
+END //
+
+DROP PROCEDURE IF EXISTS MirandaWarning //
+CREATE PROCEDURE MirandaWarning(IN entityId INT)
+BEGIN
+  CALL EntitySectionReport(entityId, 'Intake', 'dateMirandaReadDate,dateMirandaReadTime,txtMirandaReadBy');
+END //
+
+DROP PROCEDURE IF EXISTS IntakeForm //
+CREATE PROCEDURE IntakeForm(IN entityId INT)
+BEGIN
+  CALL EntitySectionReport(entityId, 'Intake', NULL);
+END //
+
+DROP PROCEDURE IF EXISTS JailLog //
+CREATE PROCEDURE JailLog(IN entityId INT)
+BEGIN
+  CALL EntitySectionReport(entityId, 'Intake', 'txtcellNumbers,ddActivityType,DateIncidentEnded,TimeIncidentEnded');
+END //
+
+DELIMITER ;

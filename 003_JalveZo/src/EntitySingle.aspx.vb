@@ -102,6 +102,7 @@ Partial Public Class EntitySingle
     Protected WithEvents Image2 As System.Web.UI.WebControls.Image
     Protected WithEvents ddtReason As ZalleVio.ZENMERELTreeIncident
     Protected WithEvents btnAddReason As Button
+    Protected WithEvents ReasonRepeater As Repeater
 #Region "Fields"
     Private SqlConnection1 As SqlConnection
 
@@ -1702,6 +1703,8 @@ Partial Public Class EntitySingle
         BindListItems(PhoneCallRepeater, "PhoneCall")
         BindListItems(MedicationRepeater1, "Medication")
         BindListItems(RepeaterOffenderForce, "OffenderForce")
+        BindListItems(ReasonRepeater, "TrespassReason")
+        LoadUnPaidCitations()
     End Sub
 
     Private Sub AddListItem(ByVal listName As String, ByVal ParamArray items() As String)
@@ -1716,14 +1719,14 @@ Partial Public Class EntitySingle
     ''' <summary>
     ''' A Delete in a list removes its row (CommandArgument holds the key); rows of a read-only screen can't be deleted.
     ''' </summary>
-    Private Sub ListItem_ItemCommand(ByVal source As Object, ByVal e As RepeaterCommandEventArgs) Handles PhoneCallRepeater.ItemCommand, MedicationRepeater1.ItemCommand, RepeaterOffenderForce.ItemCommand
+    Private Sub ListItem_ItemCommand(ByVal source As Object, ByVal e As RepeaterCommandEventArgs) Handles PhoneCallRepeater.ItemCommand, MedicationRepeater1.ItemCommand, RepeaterOffenderForce.ItemCommand, ReasonRepeater.ItemCommand
         If e.CommandName = "Delete" Then
             ExecuteListProcedure("EntityListItemDelete", "@pk_EntityListItem", CInt(e.CommandArgument))
             LoadEntityLists()
         End If
     End Sub
 
-    Private Sub ListItem_ItemDataBound(ByVal sender As Object, ByVal e As RepeaterItemEventArgs) Handles PhoneCallRepeater.ItemDataBound, MedicationRepeater1.ItemDataBound, RepeaterOffenderForce.ItemDataBound, ViolationRepeator.ItemDataBound, RepeaterOfficerForceUsed.ItemDataBound
+    Private Sub ListItem_ItemDataBound(ByVal sender As Object, ByVal e As RepeaterItemEventArgs) Handles PhoneCallRepeater.ItemDataBound, MedicationRepeater1.ItemDataBound, RepeaterOffenderForce.ItemDataBound, ReasonRepeater.ItemDataBound, ViolationRepeator.ItemDataBound, RepeaterOfficerForceUsed.ItemDataBound
         If e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem Then
             Dim delete As Button = CType(e.Item.FindControl("btnDelete"), Button)
             If delete IsNot Nothing Then
@@ -1907,6 +1910,150 @@ Partial Public Class EntitySingle
         ZENMERELGlobals.Logon(rptDoc, sqlCon.DataSource, sqlCon.Database, ZENMERELGlobals.GetConnectionUserId(), ZENMERELGlobals.GetConnectionPassword())
         Session("Myreport") = rptDoc
         Response.Redirect("CrystalReportViewer.aspx")
+    End Sub
+#End Region
+
+#Region "Parent report search, zip lookup, citations, reasons and the arrest prints"
+    ''' <summary>
+    ''' Lists the reports whose number holds the typed text (recorded between the two dates when given) in
+    ''' SearchResultRepeater; picking one makes it the contact's parent report.
+    ''' </summary>
+    Private Sub btnGoSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGoSearch.Click
+        Dim cmd As New SqlCommand("dbo.[EntityParentReportSearch]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4)).Value = Session("userguid")
+        cmd.Parameters.Add(New SqlParameter("@SearchText", SqlDbType.VarChar, 50)).Value = tbSearchInput.Text.Trim
+        cmd.Parameters.Add(New SqlParameter("@FromDate", SqlDbType.DateTime)).Value = If(dateRefineDate.xIsEmpty, DBNull.Value, CObj(dateRefineDate.xDate))
+        cmd.Parameters.Add(New SqlParameter("@ToDate", SqlDbType.DateTime)).Value = If(dateEndDate.xIsEmpty, DBNull.Value, CObj(dateEndDate.xDate))
+        Try
+            SqlConnection1.Open()
+            Dim reader As SqlDataReader = cmd.ExecuteReader()
+            SearchResultRepeater.DataSource = reader
+            SearchResultRepeater.DataBind()
+            reader.Close()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+        lblRecordsMessage.Text = SearchResultRepeater.Items.Count & " record(s) found"
+    End Sub
+
+    Private Sub SearchResultRepeater_ItemDataBound(ByVal sender As Object, ByVal e As RepeaterItemEventArgs) Handles SearchResultRepeater.ItemDataBound
+        If e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem Then
+            Dim link As LinkButton = CType(e.Item.FindControl("lnkSelect"), LinkButton)
+            link.Text = DataBinder.Eval(e.Item.DataItem, "ReferenceNumber").ToString() & " " & DataBinder.Eval(e.Item.DataItem, "RecordDate", "{0:M/d/yyyy}")
+            link.CommandArgument = DataBinder.Eval(e.Item.DataItem, "pk_Report").ToString()
+            link.Enabled = Not MPR.IsScreenReadOnly
+        End If
+    End Sub
+
+    Private Sub SearchResultRepeater_ItemCommand(ByVal source As Object, ByVal e As RepeaterCommandEventArgs) Handles SearchResultRepeater.ItemCommand
+        If e.CommandName = "Select" Then
+            If Me.ViewState("entityid") = 0 Then
+                InsertEntity()
+            End If
+            ExecuteListProcedure("EntitySectionSave", "@fk_Entity", ViewState("entityid"), "@Section", "Charges", "@FieldName", "ParentReport",
+                                 "@FieldValue", e.CommandArgument.ToString())
+            lblRecordsMessage.Text = "Parent report: " & CType(e.Item.FindControl("lnkSelect"), LinkButton).Text
+            SearchResultRepeater.DataSource = Nothing
+            SearchResultRepeater.DataBind()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Fills the city and state of the typed zip from the addresses already stored with it.
+    ''' </summary>
+    Private Sub btnZipLookup_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles btnZipLookup.Click
+        Dim cmd As New SqlCommand("dbo.[EntityZipLookup]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@Zip", SqlDbType.VarChar, 20)).Value = tbZip.Text.Trim
+        Try
+            SqlConnection1.Open()
+            Dim reader As SqlDataReader = cmd.ExecuteReader()
+            If reader.Read() Then
+                tbCity.Text = reader("City").ToString()
+                tbState.Text = reader("State").ToString()
+                zipCheck.Text = String.Empty
+            Else
+                zipCheck.Text = "Zip not found"
+            End If
+            reader.Close()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The unpaid citations of the person (citations of a contact with the same name).
+    ''' </summary>
+    Private Sub LoadUnPaidCitations()
+        Dim cmd As New SqlCommand("dbo.[EntityUnPaidCitations]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_Entity", SqlDbType.Int, 4)).Value = ViewState("entityid")
+        Try
+            SqlConnection1.Open()
+            Dim reader As SqlDataReader = cmd.ExecuteReader()
+            dlUnPaidCitations.DataSource = reader
+            dlUnPaidCitations.DataBind()
+            reader.Close()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+        lblUnpaid.Visible = dlUnPaidCitations.Items.Count > 0
+    End Sub
+
+    Private Sub dlUnPaidCitations_ItemDataBound(ByVal sender As Object, ByVal e As DataListItemEventArgs) Handles dlUnPaidCitations.ItemDataBound
+        If e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem Then
+            CType(e.Item.FindControl("lblCitation"), Label).Text = DataBinder.Eval(e.Item.DataItem, "ReferenceNumber").ToString() & " " &
+                DataBinder.Eval(e.Item.DataItem, "ActivityTime", "{0:M/d/yyyy}") & " " & DataBinder.Eval(e.Item.DataItem, "FineAmount", "{0:C}")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Adds the reason picked in the trespass reason tree to the trespasser's reasons.
+    ''' </summary>
+    Private Sub btnAddReason_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddReason.Click
+        If ddtReason.SelectedValue = -1 Then
+            Exit Sub
+        End If
+        AddListItem("TrespassReason", ddtReason.SelectedValue.ToString(), ddtReason.Text)
+        BindListItems(ReasonRepeater, "TrespassReason")
+    End Sub
+
+    ''' <summary>
+    ''' Prints one arrest section of this contact (the .rpt of that name, its data from the procedure of that name) in the
+    ''' Crystal viewer, as Print Used Force does.
+    ''' </summary>
+    Private Sub PrintContactReport(ByVal reportName As String)
+        Dim rptDoc As New CrystalDecisions.CrystalReports.Engine.ReportDocument
+        rptDoc.Load(Server.MapPath("../CrystalReports/" & reportName & ".rpt"))
+        rptDoc.SetParameterValue("@entityId", ViewState("entityid"))
+        rptDoc.SetParameterValue("@ReportId", Me.ViewState("reportid").ToString)
+        Dim sqlCon As SqlConnection = New SqlConnection(HttpContext.Current.Application("SQLConnectionString"))
+        ZENMERELGlobals.Logon(rptDoc, sqlCon.DataSource, sqlCon.Database, ZENMERELGlobals.GetConnectionUserId(), ZENMERELGlobals.GetConnectionPassword())
+        Session("Myreport") = rptDoc
+        Response.Redirect("CrystalReportViewer.aspx")
+    End Sub
+
+    Private Sub btnChargesPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnChargesPrint.Click
+        PrintContactReport("ArrestCharges")
+    End Sub
+
+    Private Sub btnMirandaWarning_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnMirandaWarning.Click
+        PrintContactReport("MirandaWarning")
+    End Sub
+
+    Private Sub btnPrintIntakeForm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrintIntakeForm.Click
+        PrintContactReport("IntakeForm")
+    End Sub
+
+    Private Sub btnPrintLog_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrintLog.Click
+        PrintContactReport("JailLog")
     End Sub
 #End Region
 

@@ -29,7 +29,7 @@
   <div><asp:Label ID="lblRecordsMessage" runat="server" Text="Records Message" /></div>
   <table><tr id="trSearchResultRepeater" runat="server"><td></td></tr></table>
   <asp:Repeater ID="SearchResultRepeater" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><asp:LinkButton ID="lnkSelect" runat="server" CommandName="Select" /></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Label ID="lblChargesMsg" runat="server" Text="Charges Msg" /></div>
   <div><asp:Panel ID="pnlViolation" runat="server" /></div>
@@ -266,7 +266,7 @@
   <div><asp:Label ID="lblDescriptionNotes" runat="server" Text="Description Notes" /> <zen:ZENMERELTextBox ID="tbDescriptionNotes" runat="server" /></div>
   <div><asp:Label ID="lblUnpaid" runat="server" Text="Unpaid" /></div>
   <asp:DataList ID="dlUnPaidCitations" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><asp:Label ID="lblCitation" runat="server" /></div></ItemTemplate>
   </asp:DataList>
   <div><asp:Panel ID="DescriptionPanel" runat="server" /></div>
   <div><asp:Panel ID="FeaturesPanel" runat="server" /></div>
@@ -379,6 +379,9 @@
     <div><asp:Image ID="Image2" runat="server" /></div>
     <div><uc:ZENMERELTreeIncident ID="ddtReason" runat="server" TableName="IncidentType" /></div>
     <div><asp:Button ID="btnAddReason" runat="server" Text="Add Reason" /></div>
+    <asp:Repeater ID="ReasonRepeater" runat="server">
+      <ItemTemplate><div><asp:Button ID="btnDelete" runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityListItem") %>' /> <%# Eval("Item2") %></div></ItemTemplate>
+    </asp:Repeater>
   </asp:Panel>
   <div><asp:HiddenField ID="hdnXML" runat="server" /></div>
   <div>Age <asp:Label ID="lblPersonAge" runat="server" /></div>
