@@ -57,23 +57,6 @@ Partial Public Class AddVisitor
     End Sub
 
 #Region "Data"
-    Private Function NewCommand(ByVal procedure As String) As SqlClient.SqlCommand
-        Dim cmd As New SqlClient.SqlCommand(procedure, New SqlClient.SqlConnection(CStr(Application("SQLConnectionString"))))
-        cmd.CommandType = CommandType.StoredProcedure
-        Return cmd
-    End Function
-
-    Private Function Execute(ByVal cmd As SqlClient.SqlCommand, Optional ByVal scalar As Boolean = False) As Object
-        Try
-            cmd.Connection.Open()
-            If scalar Then Return cmd.ExecuteScalar()
-            cmd.ExecuteNonQuery()
-            Return Nothing
-        Finally
-            cmd.Connection.Close()
-        End Try
-    End Function
-
     ' The date of a date box with the time of its time box; DBNull when no date is entered.
     Private Shared Function DateAndTime(ByVal d As ZENMERELDatePicker, ByVal t As ZENMERELNewTimePicker) As Object
         If d.xIsEmpty Then Return DBNull.Value

@@ -28,4 +28,23 @@ Public Class BasePage
             Me.Theme = ThemeName
         End If
     End Sub
+
+    ''' <summary>A stored procedure command on its own connection to the site's database.</summary>
+    Protected Function NewCommand(ByVal procedure As String) As SqlClient.SqlCommand
+        Dim cmd As New SqlClient.SqlCommand(procedure, New SqlClient.SqlConnection(CStr(Application("SQLConnectionString"))))
+        cmd.CommandType = CommandType.StoredProcedure
+        Return cmd
+    End Function
+
+    ''' <summary>Runs the command on its own connection: the first value when scalar, else nothing.</summary>
+    Protected Function Execute(ByVal cmd As SqlClient.SqlCommand, Optional ByVal scalar As Boolean = False) As Object
+        Try
+            cmd.Connection.Open()
+            If scalar Then Return cmd.ExecuteScalar()
+            cmd.ExecuteNonQuery()
+            Return Nothing
+        Finally
+            cmd.Connection.Close()
+        End Try
+    End Function
 End Class

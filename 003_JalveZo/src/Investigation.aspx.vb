@@ -110,24 +110,6 @@ Partial Public Class Investigation
     End Sub
 
 #Region "Data"
-    Private Function NewCommand(ByVal procedure As String) As SqlClient.SqlCommand
-        Dim cmd As New SqlClient.SqlCommand(procedure, New SqlClient.SqlConnection(CStr(Application("SQLConnectionString"))))
-        cmd.CommandType = CommandType.StoredProcedure
-        Return cmd
-    End Function
-
-    ' Runs the command on its own connection: the first value when scalar, else nothing.
-    Private Function Execute(ByVal cmd As SqlClient.SqlCommand, Optional ByVal scalar As Boolean = False) As Object
-        Try
-            cmd.Connection.Open()
-            If scalar Then Return cmd.ExecuteScalar()
-            cmd.ExecuteNonQuery()
-            Return Nothing
-        Finally
-            cmd.Connection.Close()
-        End Try
-    End Function
-
     Private Function Fill(ByVal cmd As SqlClient.SqlCommand) As DataSet
         Dim ds As New DataSet
         Dim da As New SqlClient.SqlDataAdapter(cmd)
