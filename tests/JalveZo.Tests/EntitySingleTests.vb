@@ -10,34 +10,6 @@ Public Class EntitySingleTests
     Private Const ConnectionString As String = "Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026"
     Private Const P As String = "ctl00$ContentPlaceHolder1$"
 
-    ''' <summary>A browser session: keeps the cookie; Post sends a page's hidden fields back with the given fields.</summary>
-    Private Class Browser
-        Inherits WebClient
-        Private ReadOnly _cookies As New CookieContainer
-
-        Protected Overrides Function GetWebRequest(ByVal address As Uri) As WebRequest
-            Dim request As HttpWebRequest = CType(MyBase.GetWebRequest(address), HttpWebRequest)
-            request.CookieContainer = _cookies
-            request.Timeout = 120000
-            Return request
-        End Function
-
-        Public Function [Get](ByVal page As String) As String
-            Return DownloadString(SiteUrl & page)
-        End Function
-
-        Public Function Post(ByVal page As String, ByVal form As String, ByVal ParamArray fields() As String) As String
-            Dim values As New Specialized.NameValueCollection
-            For Each m As Match In Regex.Matches(form, "<input type=""hidden"" name=""([^""]+)"" id=""[^""]*"" value=""([^""]*)""")
-                values.Add(m.Groups(1).Value, WebUtility.HtmlDecode(m.Groups(2).Value))
-            Next
-            For i As Integer = 0 To fields.Length - 1 Step 2
-                values.Set(fields(i), fields(i + 1))
-            Next
-            Return Encoding.UTF8.GetString(UploadValues(SiteUrl & page, values))
-        End Function
-    End Class
-
     ''' <summary>Runs SQL with @p0, @p1... and returns its first value.</summary>
     Private Shared Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
         Using conn As New SqlClient.SqlConnection(ConnectionString)
@@ -64,9 +36,8 @@ Public Class EntitySingleTests
         Scalar("INSERT INTO Statute (Statute, Description) VALUES (@p0, 'Vandalism')", statute)
         Dim statuteId As String = Scalar("SELECT pk_Statute FROM Statute WHERE Statute = @p0", statute).ToString()
 
-        Dim b As New Browser
-        b.Post("logon.aspx", b.Get("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
-               "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        Dim b As New EntityTests.Browser
+        b.Logon()
         Dim url As String = "Reporting/EntitySingle.aspx?Type=100&Id=" & entityId & "&reportid=" & reportId.ToString()
         Dim page As String = b.Get(url)
         Assert.Contains("value=""" & lastName & """", page)
@@ -86,9 +57,8 @@ Public Class EntitySingleTests
         Dim reportId As Guid = Guid.NewGuid()
         Dim lastName As String = "Esn" & Date.Now.Ticks Mod 1000000
         Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 103, 1, 'C-8')", reportId)
-        Dim b As New Browser
-        b.Post("logon.aspx", b.Get("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
-               "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        Dim b As New EntityTests.Browser
+        b.Logon()
         Dim url As String = "Reporting/EntitySingle.aspx?Type=103&Id=0&reportid=" & reportId.ToString()
         Dim page As String = b.Post(url, b.Get(url), "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "cbIncludeTrespass", "on", P & "tbFirstName$Textbox1", "Cy", P & "tbLastName$Textbox1", lastName)
         Assert.Equal("Cy", Scalar("SELECT FirstName FROM Entity WHERE LastName = @p0 AND fk_Report = @p1", lastName, reportId.ToString()))
@@ -114,9 +84,8 @@ Public Class EntitySingleTests
         Dim word As String = "Kayak" & Date.Now.Ticks Mod 1000000
         Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 110, 1, 'L-9')", reportId)
         Scalar("INSERT INTO Property (fk_Report, Description, IsPropertyOnHand) VALUES (@p0, @p1, 1), (@p0, @p2, 0)", reportId.ToString(), "Red " & word, "Blue " & word)
-        Dim b As New Browser
-        b.Post("logon.aspx", b.Get("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
-               "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        Dim b As New EntityTests.Browser
+        b.Logon()
         Dim page As String = b.Get("PropertyPSearch.aspx?reporttype=140&description=" & word)
         Assert.Contains("Found Property Matches In System", page)
         Assert.Contains("Red " & word, page)
@@ -134,9 +103,8 @@ Public Class EntitySingleTests
         Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 103, 1, 'C-9')", reportId)
         Scalar("INSERT INTO Entity (fk_Report, fk_EntityType, FirstName, LastName, RecordDate) VALUES (@p0, 100, 'Di', @p1, NOW())", reportId.ToString(), lastName)
         Dim entityId As String = Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", lastName).ToString()
-        Dim b As New Browser
-        b.Post("logon.aspx", b.Get("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
-               "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        Dim b As New EntityTests.Browser
+        b.Logon()
         Dim url As String = "Reporting/EntitySingle.aspx?Type=100&Id=" & entityId & "&reportid=" & reportId.ToString()
         b.Post(url, b.Get(url), P & "btnPrintUsedForce", "Print Used Force")
         Dim pdf As String = Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteUrl & "Reporting/CrystalreportViewer.aspx"))
@@ -152,9 +120,8 @@ Public Class EntitySingleTests
         Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 103, 1, 'C-9')", reportId)
         Scalar("INSERT INTO Entity (fk_Report, fk_EntityType, FirstName, LastName, RecordDate) VALUES (@p0, 100, 'Di', @p1, NOW())", reportId.ToString(), lastName)
         Dim entityId As String = Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", lastName).ToString()
-        Dim b As New Browser
-        b.Post("logon.aspx", b.Get("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
-               "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        Dim b As New EntityTests.Browser
+        b.Logon()
         For Each t As String In {"Injury", "Arrest", "Force", "Description"}
             Dim url As String = "Reporting/EntitySingle.aspx?Type=100&Id=" & entityId & "&reportid=" & reportId.ToString() & "&tab=" & t
             Dim page As String = b.Post(url, b.Get(url), "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "cbIncludeInjury", "on", P & "cbIncludeArrest", "on", P & "cbIncludeForce", "on", P & "tbInjuryDescription$Textbox1", "Cut", P & "tbArrestReason$Textbox1", "Theft", P & "tbForceComments$Textbox1", "Pushed", P & "ddIsArrested$Item", "1", P & "tbFeatureDescription$Textbox1", "Scar")
@@ -167,12 +134,11 @@ Public Class EntitySingleTests
     End Sub
 
     ''' <summary>A contact on a new case report, opened in EntitySingle by a logged-on admin; returns the page's url.</summary>
-    Private Shared Function OpenContact(ByVal b As Browser, ByVal reportId As Guid, ByVal reference As String, ByVal lastName As String) As String
+    Private Shared Function OpenContact(ByVal b As EntityTests.Browser, ByVal reportId As Guid, ByVal reference As String, ByVal lastName As String) As String
         Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, RecordDate) VALUES (@p0, 1, 103, 1, @p1, NOW())", reportId, reference)
         Scalar("INSERT INTO Entity (fk_Report, fk_EntityType, FirstName, LastName, RecordDate) VALUES (@p0, 100, 'Ed', @p1, NOW())", reportId.ToString(), lastName)
         Dim entityId As String = Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", lastName).ToString()
-        b.Post("logon.aspx", b.Get("logon.aspx"), "tbUserName", "admin", "tbPassword", "admin",
-               "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
+        b.Logon()
         Return "Reporting/EntitySingle.aspx?Type=100&Id=" & entityId & "&reportid=" & reportId.ToString()
     End Function
 
@@ -182,7 +148,7 @@ Public Class EntitySingleTests
         Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
         Dim parentId As Guid = Guid.NewGuid()
         Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, RecordDate) VALUES (@p0, 1, 103, 1, @p1, NOW())", parentId, "PR-" & stamp)
-        Dim b As New Browser
+        Dim b As New EntityTests.Browser
         Dim url As String = OpenContact(b, Guid.NewGuid(), "CH-" & stamp, "Eps" & stamp)
         Dim page As String = b.Post(url, b.Get(url), P & "tbSearchInput$Textbox1", "PR-" & stamp, P & "btnGoSearch", "Go Search")
         Dim link As Match = Regex.Match(page, "__doPostBack\(&#39;([^&]*lnkSelect)&#39;,&#39;&#39;\)"">PR-" & stamp)
@@ -197,7 +163,7 @@ Public Class EntitySingleTests
     <Fact>
     Public Sub PrintIntakeFormShowsTheSavedIntake()
         Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
-        Dim b As New Browser
+        Dim b As New EntityTests.Browser
         Dim url As String = OpenContact(b, Guid.NewGuid(), "CI-" & stamp, "Epi" & stamp)
         Dim entityId As Integer = CInt(Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", "Epi" & stamp))
         Scalar("INSERT INTO EntitySectionField (fk_Entity, Section, FieldName, FieldValue) VALUES (@p0, 'Intake', 'txtClothing', 'Red coat')", entityId)

@@ -10,7 +10,7 @@ Public Class EntityTests
     Private Shared ReadOnly SiteUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
 
     ''' <summary>A browser session: keeps the cookie; Post sends a page's hidden fields back with the given fields.</summary>
-    Private Class Browser
+    Friend Class Browser
         Inherits WebClient
         Private ReadOnly _cookies As New CookieContainer
 
