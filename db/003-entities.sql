@@ -283,7 +283,7 @@ BEGIN
 END //
 
 DROP PROCEDURE IF EXISTS EntityAddressDelete //
-CREATE PROCEDURE EntityAddressDelete(IN pk_EntityAddress INT)
+CREATE PROCEDURE EntityAddressDelete(IN fk_User INT, IN pk_EntityAddress INT)
 BEGIN
   DELETE FROM EntityAddress WHERE EntityAddress.pk_EntityAddress = pk_EntityAddress;
 END //
@@ -430,7 +430,8 @@ END //
 -- The rap sheet (EntityRapSheetDataDriver, read by position): one entity (pk_entity) and the other
 -- rows of the same person (same first and last name and date of birth), in 15 result sets: main info,
 -- involved reports, their incidents, addresses, features, other ids, aliases, phones, associates,
--- cautions, descriptions, digital media, vehicles, contact history, address history.
+-- cautions, descriptions, digital media, vehicles, contact history (IncidentTypes: the contact's charges,
+-- its ArrestReportViolation rows), address history.
 DROP PROCEDURE IF EXISTS r_ContactSuperReport //
 CREATE PROCEDURE r_ContactSuperReport(IN fk_User INT, IN pk_entity INT, IN IsMasterID INT, IN sessionID VARCHAR(36),
     IN firstname VARCHAR(50), IN Middlename VARCHAR(50), IN lastname VARCHAR(50), IN DateOfBirth VARCHAR(50))
@@ -504,7 +505,10 @@ BEGIN
     LEFT JOIN VehicleStyle vs ON vs.pk_VehicleStyle = v.fk_VehicleStyle LEFT JOIN PlateType pt ON pt.pk_PlateType = v.fk_PlateType;
 
   SELECT rp.pk_Report, COALESCE(rp.RecordDate, rp.CreateDate) AS ReportDate, rp.ReferenceNumber, ct.ContactType, rt.ReportType,
-         REPLACE(rt.ReportType, ' ', '') AS ReportUrlName, e.IsTrespasser, rp.fk_ReportType, NULL AS IncidentTypes, NULL AS Location,
+         REPLACE(rt.ReportType, ' ', '') AS ReportUrlName, e.IsTrespasser, rp.fk_ReportType,
+         (SELECT GROUP_CONCAT(CONCAT_WS(' ', s.Statute, s.Description) ORDER BY v.pk_ArrestReportViolation SEPARATOR ', ')
+            FROM ArrestReportViolation v LEFT JOIN Statute s ON s.pk_Statute = v.fk_Violation WHERE v.fk_MasterName = e.pk_Entity) AS IncidentTypes,
+         NULL AS Location,
          CAST(rp.fk_User AS CHAR) AS OfficerId
     FROM rap_Entity x JOIN Entity e ON e.pk_Entity = x.pk_Entity JOIN Report rp ON rp.pk_Report = e.fk_Report
     LEFT JOIN ReportType rt ON rt.pk_ReportType = rp.fk_ReportType LEFT JOIN ContactType ct ON ct.pk_ContactType = e.fk_ContactType
@@ -583,7 +587,7 @@ END //
 DROP PROCEDURE IF EXISTS ProfilingSearch //
 CREATE PROCEDURE ProfilingSearch(IN fk_User INT, IN SearchString VARCHAR(500), IN DaysBack INT, IN Records VARCHAR(50))
 BEGIN
-  DECLARE v_limit INT DEFAULT IFNULL(NULLIF(CAST(IFNULL(REGEXP_SUBSTR(Records, '[0-9]+'), '0') AS INT), 0), 1000000);
+  DECLARE v_limit INT DEFAULT IFNULL(NULLIF(CAST(IFNULL(NULLIF(REGEXP_SUBSTR(Records, '[0-9]+'), ''), '0') AS INT), 0), 1000000);
   SELECT r.pk_Report AS ReportId, r.ReferenceNumber AS TrackingNumber,
          (SELECT GROUP_CONCAT(TRIM(CONCAT_WS(' ', NULLIF(e.FirstName, ''), NULLIF(e.LastName, ''))) ORDER BY e.pk_Entity SEPARATOR ', ')
             FROM Entity e WHERE e.fk_Report = r.pk_Report AND e.IsDeleted = 0) AS ProfileNumber,
@@ -709,7 +713,7 @@ BEGIN
 END //
 
 DROP PROCEDURE IF EXISTS ArrestReportViolationDelete //
-CREATE PROCEDURE ArrestReportViolationDelete(IN violationId INT)
+CREATE PROCEDURE ArrestReportViolationDelete(IN fk_User INT, IN violationId INT)
 BEGIN
   DELETE FROM ArrestReportViolation WHERE pk_ArrestReportViolation = violationId;
 END //

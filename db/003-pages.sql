@@ -136,7 +136,8 @@ BEGIN
 END //
 
 -- MasterNamePrint: the people (Entity rows) that match the given name and address parts; empty or
--- missing criteria match everything. Age and its range are in years from DateOfBirth.
+-- missing criteria match everything. The address shown is the person's first EntityAddress (MasterNameEdit's
+-- addresses), else the Entity row's own. Age and its range are in years from DateOfBirth.
 DROP PROCEDURE IF EXISTS EntityFind4 //
 CREATE PROCEDURE EntityFind4(IN fk_User INT, IN FirstName VARCHAR(50), IN MiddleName VARCHAR(50), IN LastName VARCHAR(50),
                              IN Age INT, IN ageRange INT, IN StreetNumber VARCHAR(20), IN fk_Direction INT, IN Street VARCHAR(50),
@@ -148,9 +149,12 @@ BEGIN
   SELECT e.pk_Entity, e.fk_Report,
          TRIM(CONCAT_WS(' ', NULLIF(e.FirstName, ''), NULLIF(e.MiddleName, ''), NULLIF(e.LastName, ''))) AS FullName,
          e.FirstName, e.MiddleName, e.LastName, e.BusinessName, e.DateOfBirth,
-         TRIM(CONCAT_WS(' ', NULLIF(e.StreetNumber, ''), NULLIF(e.Street, ''), NULLIF(e.Apartment, ''))) AS Address,
-         e.City, e.State, e.Zip
+         IF(a.pk_EntityAddress IS NULL, TRIM(CONCAT_WS(' ', NULLIF(e.StreetNumber, ''), NULLIF(e.Street, ''), NULLIF(e.Apartment, ''))),
+            TRIM(CONCAT_WS(' ', NULLIF(a.StreetNumber, ''), NULLIF(a.StreetName, ''), NULLIF(a.Apartment, '')))) AS Address,
+         IF(a.pk_EntityAddress IS NULL, e.City, a.City) AS City, IF(a.pk_EntityAddress IS NULL, e.State, a.State) AS State,
+         IF(a.pk_EntityAddress IS NULL, e.Zip, a.Zip) AS Zip
     FROM Entity e
+    LEFT JOIN EntityAddress a ON a.pk_EntityAddress = (SELECT MIN(x.pk_EntityAddress) FROM EntityAddress x WHERE x.fk_Entity = e.pk_Entity)
    WHERE (IFNULL(FirstName, '') = '' OR e.FirstName LIKE CONCAT(FirstName, '%'))
      AND (IFNULL(MiddleName, '') = '' OR e.MiddleName LIKE CONCAT(MiddleName, '%'))
      AND (IFNULL(LastName, '') = '' OR e.LastName LIKE CONCAT(LastName, '%'))

@@ -1,7 +1,8 @@
 ''' <summary>
 ''' The rap sheet that EntityRapSheetDataDriver builds: bound to the driver's DataSet with MainInfo
 ''' as its DataMember, it prints the person's profile and, unless PrintAddress is False, the
-''' Addresses and AddressHistory tables of the same DataSet through their subreports.
+''' Addresses and AddressHistory tables of the same DataSet through their subreports; then the person's
+''' reports (ContactHistory, with the charges in IncidentTypes), aliases, phones, cautions and features.
 ''' </summary>
 Public Class EntityRapSheetReport
     Inherits EntityAuxillaryReport
@@ -52,6 +53,13 @@ Public Class EntityRapSheetReport
             subAddresses.Visible = False
             subAddressHistory.Visible = False
         End If
+        With Me.UberDataset.Tables
+            subReports.Report = New ListReport("Reports", .Item("ContactHistory"), "ReferenceNumber", "ReportType", "ContactType", "ReportDate", "IncidentTypes")
+            subAliases.Report = New ListReport("Aliases", .Item("Aliases"), "otherNameType", "Name")
+            subPhones.Report = New ListReport("Phones", .Item("Phones"), "PhoneType", "PhoneNumber")
+            subCautions.Report = New ListReport("Cautions", .Item("Cautions"), "CautionType", "Note")
+            subFeatures.Report = New ListReport("Features", .Item("Features"), "DistinguishingFeature", "Description")
+        End With
     End Sub
 
 #Region "ActiveReports Designer generated code"
@@ -64,6 +72,11 @@ Public Class EntityRapSheetReport
     Private txtZip As DataDynamics.ActiveReports.TextBox = Nothing
     Private subAddresses As DataDynamics.ActiveReports.SubReport = Nothing
     Private subAddressHistory As DataDynamics.ActiveReports.SubReport = Nothing
+    Private subReports As DataDynamics.ActiveReports.SubReport = Nothing
+    Private subAliases As DataDynamics.ActiveReports.SubReport = Nothing
+    Private subPhones As DataDynamics.ActiveReports.SubReport = Nothing
+    Private subCautions As DataDynamics.ActiveReports.SubReport = Nothing
+    Private subFeatures As DataDynamics.ActiveReports.SubReport = Nothing
     Public Sub InitializeReport()
         ' Controls are taken by position in the Detail section of the .rpx.
         Me.LoadLayout(Me.GetType(), "JalveZo.EntityRapSheetReport.rpx")
@@ -76,6 +89,11 @@ Public Class EntityRapSheetReport
         Me.txtZip = CType(Me.Detail.Controls(6), DataDynamics.ActiveReports.TextBox)
         Me.subAddresses = CType(Me.Detail.Controls(20), DataDynamics.ActiveReports.SubReport)
         Me.subAddressHistory = CType(Me.Detail.Controls(21), DataDynamics.ActiveReports.SubReport)
+        Me.subReports = CType(Me.Detail.Controls(22), DataDynamics.ActiveReports.SubReport)
+        Me.subAliases = CType(Me.Detail.Controls(23), DataDynamics.ActiveReports.SubReport)
+        Me.subPhones = CType(Me.Detail.Controls(24), DataDynamics.ActiveReports.SubReport)
+        Me.subCautions = CType(Me.Detail.Controls(25), DataDynamics.ActiveReports.SubReport)
+        Me.subFeatures = CType(Me.Detail.Controls(26), DataDynamics.ActiveReports.SubReport)
     End Sub
 #End Region
 
