@@ -304,9 +304,9 @@ Partial Public Class TrespassLetterPrint
         If e.Item.ItemType = ListItemType.AlternatingItem Or e.Item.ItemType = ListItemType.Item Then
             Dim rowView As DbDataRecord = e.Item.DataItem
             Dim cb As JalteNor.ZENMERELCheckbox = e.Item.Controls(1)
-            ' Relies on the column order of ReportEntityList. Column 4 is the label, and column 0
+            ' Relies on the column order of ReportEntityList. Column 3 is the name, and column 0
             ' is the id sent in ENTITYLIST.
-            cb.Text = rowView(4)
+            cb.Text = rowView(3)
             cb.HiddenTag = rowView(0)
         End If
     End Sub

@@ -129,6 +129,8 @@ Public Class Warrant
         If Page.IsValid Then
             If ViewState("IsNewRecord") Then
                 InsertWarrant()
+                ' Reads the new warrant back: its id goes to warrantID and the next Save updates it.
+                LoadWarrant()
             Else
                 UpdateWarrant()
             End If
