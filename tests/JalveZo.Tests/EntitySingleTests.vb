@@ -23,7 +23,8 @@ Public Class EntitySingleTests
     End Function
 
     ''' <summary>
-    ''' A person on a case report opens in EntitySingle; a phone and a violation added there show again when it is opened anew.
+    ''' A person on a case report opens in EntitySingle; a phone and a violation added there show again when it is opened anew;
+    ''' the violation's Delete removes it for good.
     ''' </summary>
     <Fact>
     Public Sub PhoneAndViolationAddedToAContactShowAfterReload()
@@ -47,6 +48,10 @@ Public Class EntitySingleTests
         page = b.Get(url)
         Assert.Contains("555-0199", page)
         Assert.Contains("Vandalism", page)
+
+        Dim button As Match = Regex.Match(page, "name=""([^""]*ViolationRepeator[^""]+)"" value=""Delete""")
+        b.Post(url, page, button.Groups(1).Value, "Delete")
+        Assert.DoesNotContain("Vandalism", b.Get(url))
     End Sub
 
     ''' <summary>

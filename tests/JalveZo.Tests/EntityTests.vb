@@ -83,6 +83,14 @@ Public Class EntityTests
         Dim button As Match = Regex.Match(person, "name=""(CautionRepeater[^""]+)"" value=""Delete""")
         person = b.Post("MasterNameEdit.aspx?entityid=" & id, person, button.Groups(1).Value, "Delete")
         Assert.DoesNotContain("Carries a knife", b.Get("MasterNameEdit.aspx?entityid=" & id))
+
+        ' So does a second address's.
+        person = b.Post("MasterNameEdit.aspx?entityid=" & id, b.Get("MasterNameEdit.aspx?entityid=" & id), "tbStreetNumber$Textbox1", "14", "tbStreetName$Textbox1", "Oak", "btnAddAddress", "Add Address")
+        button = Regex.Match(person, "Oak[^<]*<input[^>]*>\s*<input type=""submit"" name=""([^""]+)"" value=""Delete""")
+        b.Post("MasterNameEdit.aspx?entityid=" & id, person, button.Groups(1).Value, "Delete")
+        person = b.Get("MasterNameEdit.aspx?entityid=" & id)
+        Assert.DoesNotContain("Oak", person)
+        Assert.Contains("Elm", person)
     End Sub
 
     <Fact>
@@ -91,13 +99,28 @@ Public Class EntityTests
         b.Logon()
         Dim lastName As String = "Pqr" & Date.Now.Ticks Mod 1000000
         Dim id As String = AddPerson(b, lastName)
+        ' The same person on a case report, with a charge.
+        Dim report As Tuple(Of Guid, String) = ReportWithContact(lastName)
+        Exec("EntityUpdate", "@fk_User", 1, "@pk_entity", report.Item2, "@FirstName", "Ann", "@LastName", lastName, "@DateOfBirth", "3/7/1990")
+        Dim statute As String = "RS" & Date.Now.Ticks Mod 1000000
+        Using conn As New SqlClient.SqlConnection(ConnectionString)
+            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Statute (Statute, Description) VALUES (@s, 'Arson')", conn)
+            cmd.Parameters.AddWithValue("@s", statute)
+            conn.Open()
+            cmd.ExecuteNonQuery()
+            cmd.CommandText = "SELECT pk_Statute FROM Statute WHERE Statute = @s"
+            Exec("ArrestReportViolationInsert", "@fk_Report", report.Item1, "@fk_Violation", cmd.ExecuteScalar(), "@fk_MasterName", report.Item2)
+        End Using
 
-        Assert.Contains("MasterNameEdit.aspx?entityid=" & id & """>Ann " & lastName & "</a>", b.Get("MasterNamePrint.aspx?l=" & lastName))
+        Assert.Matches("MasterNameEdit.aspx\?entityid=" & id & """>Ann " & lastName & "</a>[^<]* 12 Elm Springfield</div>", b.Get("MasterNamePrint.aspx?l=" & lastName))
 
         Dim form As String = b.Get("EntityRapSheetPrint.aspx?mid=" & id & "&entityId=" & id)
         Dim sheet As String = b.Post("EntityRapSheetPrint.aspx?mid=" & id & "&entityId=" & id, form, "RadioButtonList1", "pdf", "btnPrint", "Print")
         Assert.Contains("Ann | " & lastName & " | 03/07/1990", sheet)
         Assert.Contains("12 Elm Springfield", sheet)
+        For Each shown As String In {"Annie " & lastName, "555-0142", "Carries a knife", "C-5 | Case Report", statute & " Arson"}
+            Assert.Contains(shown, sheet)
+        Next
     End Sub
 
     <Fact>
@@ -158,16 +181,27 @@ Public Class EntityTests
         Dim b As New Browser
         b.Logon()
         Dim page As String = b.Get("TrespassLetterPrint.aspx?reportid=" & reportId.ToString())
-        Dim box As Match = Regex.Match(page, "name=""(DataList1[^""]+cbIncludeInLetter)""")
+        Dim box As Match = Regex.Match(page, "name=""(DataList1[^""]+cbIncludeInLetter)"" /><label[^>]*>" & lastName & ", Bob</label>")
         Dim letter As String = b.Post("TrespassLetterPrint.aspx?reportid=" & reportId.ToString(), page, box.Groups(1).Value, "on", "btnPrint", "Print")
         Assert.Contains("Trespass Warning | Bob " & lastName & " | 5 Main St Town | ", letter)
         Assert.Contains("| Library | " & Date.Today.AddYears(2).ToString("MM/dd/yyyy") & " | ", letter)
         Assert.Contains("| T-77", letter)
+        ' The barring notice (second choice) shows the premises and until when.
+        Dim notice As String = b.Post("TrespassLetterPrint.aspx?reportid=" & reportId.ToString(), page, box.Groups(1).Value, "on", "RadioButtonList2", "1", "btnPrint", "Print")
+        Assert.Contains("| Library | " & Date.Today.AddYears(2).ToString("MM/dd/yyyy") & " | ", notice)
 
-        Dim prep As String = b.Get("Reporting/ActiveTrespassPrintPrep.aspx")
-        prep = b.Post("Reporting/ActiveTrespassPrintPrep.aspx", prep, "ctl00$ContentMain$ddGroups$Item", "1", "ctl00$ContentMain$btnReport", "Report")
-        Dim printUrl As Match = Regex.Match(prep, "window.open\('../(PrintReport.aspx\?reportid=[^']+)'")
-        Assert.Matches("<td>" & lastName & ", Bob</td><td>[^<]*</td><td>Library</td>", b.Get(printUrl.Groups(1).Value))
+        For Each format As String In {"HTML", "PDF"}
+            Dim prep As String = b.Get("Reporting/ActiveTrespassPrintPrep.aspx")
+            prep = b.Post("Reporting/ActiveTrespassPrintPrep.aspx", prep, "ctl00$ContentMain$ddGroups$Item", "1", "ctl00$ContentMain$rdlExportFormat", format, "ctl00$ContentMain$btnReport", "Report")
+            Dim printUrl As Match = Regex.Match(prep, "window.open\('../(PrintReport.aspx\?reportid=[^']+)'")
+            Dim printed As String = Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteUrl & printUrl.Groups(1).Value))
+            If format = "HTML" Then
+                Assert.Matches("<td>" & lastName & ", Bob</td><td>[^<]*</td><td>Library</td>", printed)
+            Else
+                Assert.StartsWith("%PDF", printed)
+                Assert.Contains(lastName & ", Bob", printed)
+            End If
+        Next
     End Sub
 
     <Fact>
@@ -188,6 +222,10 @@ Public Class EntityTests
         page = b.Post("Modules/Profiling/ProfilingSearch.aspx", page, "ctl00$ContentMain$tbSearch$Textbox1", lastName, "ctl00$ContentMain$RadioButtonList1", "30",
                       "ctl00$ContentMain$ddRecords", "50", "ctl00$ContentMain$btnSearch", "Search")
         Assert.Contains("ProfilingMain.aspx?reportid=" & reportId.ToString() & "&amp;refreshp=no""><span>PRF-9</span></a>", page)
+        Assert.Contains("<span>Pam " & lastName & "</span>", page)
+        ' Records left at All.
+        page = b.Post("Modules/Profiling/ProfilingSearch.aspx", page, "ctl00$ContentMain$tbSearch$Textbox1", lastName, "ctl00$ContentMain$RadioButtonList1", "30",
+                      "ctl00$ContentMain$ddRecords", "-1", "ctl00$ContentMain$btnSearch", "Search")
         Assert.Contains("<span>Pam " & lastName & "</span>", page)
     End Sub
 
@@ -224,6 +262,8 @@ Public Class EntityTests
         Dim page As String = b.Post(url, b.Get(url), P & "ddContact$Item", report.Item2)
         page = b.Post(url, page, P & "ddContact$Item", report.Item2, P & "attViolation$value", statute, P & "btnAddViolation", "Add Violation")
         Assert.Contains("Burglary", page)
+        ' Saved twice in the same visit: one warrant.
+        page = b.Post(url, page, P & "ddContact$Item", report.Item2, P & "txtWarrant$Textbox1", "W-554", P & "txtCounts$Textbox1", "2", P & "btnSave", "Save")
         b.Post(url, page, P & "ddContact$Item", report.Item2, P & "txtWarrant$Textbox1", "W-555", P & "txtCounts$Textbox1", "2", P & "btnSave", "Save")
 
         page = b.Post(url, b.Get(url), P & "ddContact$Item", report.Item2)
@@ -237,6 +277,8 @@ Public Class EntityTests
             cmd.Parameters.AddWithValue("@id", CInt(report.Item2))
             conn.Open()
             warrantId = cmd.ExecuteScalar().ToString()
+            cmd.CommandText = "SELECT COUNT(*) FROM Warrant WHERE fk_MasterName = @id"
+            Assert.Equal(1, CInt(cmd.ExecuteScalar()))
         End Using
         Assert.Contains("reportid=" & report.Item1.ToString() & """>Case Report C-5</a>", b.Get("EntityWarrantReports.aspx?warrantid=" & warrantId))
     End Sub
