@@ -11,10 +11,10 @@ Partial Public Class AddVisitor
     ' The designer file lacks the vehicle make list of RadVehicleMake.
     Protected WithEvents ddVehicleMake As JalteNor.ZENMERELDropDown
 
-    ''' <summary>The URL the capture page posts its snapshot to (its UrlForUpload).</summary>
+    ''' <summary>The absolute URL the capture page posts its snapshot to (its UrlForUpload).</summary>
     Protected ReadOnly Property UploadUrl() As String
         Get
-            Return ResolveUrl("~/CustomHttpHandler.ashx") & "?RequestType=" & CInt(CustomHttpHandlerRequestType.VisitorRegistrationImageSave)
+            Return JalteNor.ZENMERELGlobals.GetApplicationBaseUrl & "CustomHttpHandler.ashx?RequestType=" & CInt(CustomHttpHandlerRequestType.VisitorRegistrationImageSave)
         End Get
     End Property
 

@@ -61,15 +61,17 @@ Public Class VisitorTests
         jpeg(0) = &HFF : jpeg(1) = &HD8 : jpeg(4094) = &HFF : jpeg(4095) = &HD9
         Dim b As New Browser
         b.Logon()
+        Dim url As String = Page & "?PID=" & MakePerson("Photo" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        ' The page hands the capture page its upload address; WebRequest.Create needs it absolute.
+        Dim upload As String = Regex.Match(b.Get(url), "UrlForUpload=([^""]*)""").Groups(1).Value
+        Assert.Matches("^http://[^/]+/CustomHttpHandler\.ashx\?RequestType=4$", upload)
         ' MainPage posts the encoded snapshot as the request body, with this content type.
         b.Headers(HttpRequestHeader.ContentType) = "application/x-www-form-urlencoded"
-        Dim answer As String = Text.Encoding.UTF8.GetString(b.UploadData(SiteUrl & "CustomHttpHandler.ashx?RequestType=4", "POST", jpeg))
+        Dim answer As String = Text.Encoding.UTF8.GetString(b.UploadData(upload, "POST", jpeg))
         Dim m As Match = Regex.Match(answer, "<Result>([^<]+)</Result>")
         Assert.True(m.Success, answer)
         Dim stored As String = m.Groups(1).Value
 
-        Dim url As String = Page & "?PID=" & MakePerson("Photo" & Guid.NewGuid().ToString("N").Substring(0, 6))
-        b.Get(url)
         ' FileUploadComplete puts the name in hidCapturedImageID and raises PersonImageAjaxPanel.AjaxRequest.
         Dim html As String = b.Post(url, "ctl00$ContentMain$hidCapturedImageID", stored, "__EVENTTARGET", "ctl00$ContentMain$PersonImageAjaxPanel", "__EVENTARGUMENT", "")
         Dim img As Match = Regex.Match(html, "id=""ctl00_ContentMain_Image1""[^>]*src=""([^""]+)""|src=""([^""]+)""[^>]*id=""ctl00_ContentMain_Image1""")
