@@ -819,7 +819,7 @@ END$$
 CREATE PROCEDURE PropertyLocationNotInGroupList(IN fk_Group INT)
 BEGIN
     SELECT p.pk_PropertyLocation, p.FullString FROM h_PropertyLocation p
-     WHERE p.IsInactive = 0
+     WHERE p.IsInactive = 0 AND p.pk_PropertyLocation <> 1
        AND NOT EXISTS (SELECT 1 FROM GroupPropertyLocation x WHERE x.fk_Group = fk_Group AND x.fk_PropertyLocation = p.pk_PropertyLocation)
      ORDER BY p.FullString;
 END$$

@@ -232,6 +232,21 @@ Public Class AdminPagesTests
     End Sub
 
     <Fact>
+    Public Sub GroupPropertyLocationsListNoBlankItem()
+        Dim b As New Browser
+        b.Logon()
+        Dim id As String = NewGroup(b, "g" & Tag())
+        b.Open("Admin/Group.aspx?groupid=" & id)
+        b.Click("Group modules")
+        b.Click("Add Property")
+        b.Open("Admin/GroupPropertyLocationConfig.aspx")
+        Dim list As String = Regex.Match(b.Post("ddGroupType$Item", id, "__EVENTTARGET", "ddGroupType$Item"), "name=""ddPropertyLocations\$Item""[\s\S]*?</select>").Value
+        Assert.Contains(">Evidence Room<", list)
+        ' The tree's hidden top node (item 1) is no choice.
+        Assert.DoesNotContain("value=""1""", list)
+    End Sub
+
+    <Fact>
     Public Sub MenuItemIsRenamedAndSaved()
         Dim b As New Browser
         b.Logon()
