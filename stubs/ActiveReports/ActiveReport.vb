@@ -243,6 +243,8 @@ Namespace DataDynamics.ActiveReports
             If count = 0 Then
                 RaiseEvent NoData(Me, EventArgs.Empty)
                 If _cancelled Then
+                    ' Nothing of it prints, its headers neither (a subreport adds no lines).
+                    _body.Clear()
                     Finish(True)
                     Return
                 End If
