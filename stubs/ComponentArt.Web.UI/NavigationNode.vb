@@ -70,11 +70,15 @@ Public MustInherit Class NavigationNode
         For i As Integer = 0 To keys.Count - 1
             _attributes.Add(CStr(keys(i)), CStr(values(i)))
         Next
-        ChildNodes.Clear()
-        For Each childState As Object() In CType(state(17), ArrayList)
-            Dim child As NavigationNode = CreateChild()
-            child.Load(childState)
-            ChildNodes.Add(child)
+        Dim childStates As ArrayList = CType(state(17), ArrayList)
+        If ChildNodes.Count <> childStates.Count Then
+            ChildNodes.Clear()
+            For i As Integer = 1 To childStates.Count
+                ChildNodes.Add(CreateChild())
+            Next
+        End If
+        For i As Integer = 0 To childStates.Count - 1
+            CType(ChildNodes(i), NavigationNode).Load(CType(childStates(i), Object()))
         Next
         LoadExtra(state(18))
     End Sub
@@ -94,12 +98,17 @@ Public MustInherit Class NavigationNode
         Return list
     End Function
 
+    ' The nodes the markup built stay the same objects (the page's fields hold them, as the
+    ' parser assigned them) when the saved list has as many: their state is loaded into them.
     Friend Shared Sub LoadNodes(Of T As {NavigationNode, New})(ByVal nodes As IList, ByVal list As ArrayList)
-        nodes.Clear()
-        For Each state As Object() In list
-            Dim node As New T()
-            node.Load(state)
-            nodes.Add(node)
+        If nodes.Count <> list.Count Then
+            nodes.Clear()
+            For i As Integer = 1 To list.Count
+                nodes.Add(New T())
+            Next
+        End If
+        For i As Integer = 0 To list.Count - 1
+            CType(nodes(i), NavigationNode).Load(CType(list(i), Object()))
         Next
     End Sub
 

@@ -185,7 +185,7 @@
   <div><asp:Label ID="lblDamageonPurpose" runat="server" Text="Damageon Purpose" /> <zen:ZENMERELDropDown ID="ddDamageonPurpose" runat="server" TableName="DamageonPurpose" /></div>
   <div><asp:Panel ID="pnlFire" runat="server" /></div>
   <div><ComponentArt:TabStrip ID="TabStrip2" runat="server"><Tabs><ComponentArt:TabStripTab ID="MainFireReport" Text="Main Fire Report" /><ComponentArt:TabStripTab ID="BuildingAutomationInformation" Text="Building Automation Information" /><ComponentArt:TabStripTab ID="ActionTaken" Text="Action Taken" /></Tabs></ComponentArt:TabStrip></div>
-  <div><asp:Panel ID="pnlFireMain" runat="server" /></div>
+  <asp:Panel ID="pnlFireMain" runat="server">
   <div><asp:HyperLink ID="HyperLink3" runat="server" Text="Hyper Link3" /></div>
   <div><asp:Label ID="lblDeptArrived" runat="server" Text="Dept Arrived" /> <zen:ZENMERELDatePicker ID="dpDeptArrived" runat="server" /></div>
   <div><asp:Label ID="lblDeptArrivedat" runat="server" Text="Dept Arrivedat" /></div>
@@ -203,7 +203,7 @@
   <div><asp:Label ID="lblPersonWhoStartedFire" runat="server" Text="Person Who Started Fire" /> <zen:ZENMERELDropDown ID="ddPersonWhoStartedFire" runat="server" TableName="PersonStartedFire" /></div>
   <div><asp:Label ID="lblArsonSuspected" runat="server" Text="Arson Suspected" /> <zen:ZENMERELDropDown ID="ddArsonSuspected" runat="server" TableName="ArsonSuspected" /></div>
   <div><asp:Label ID="Label4" runat="server" /></div>
-  <div><asp:Panel ID="pnlFireAutomation" runat="server" /></div>
+  </asp:Panel><asp:Panel ID="pnlFireAutomation" runat="server">
   <div><asp:HyperLink ID="HyperLink4" runat="server" Text="Hyper Link4" /></div>
   <div><asp:Label ID="lblNatureofAlarm" runat="server" Text="Natureof Alarm" /> <zen:ZENMERELDropDown ID="ddNatureofAlarm" runat="server" TableName="AlarmNature" /></div>
   <div><asp:Label ID="lblMethodofAlarm" runat="server" Text="Methodof Alarm" /> <zen:ZENMERELDropDown ID="ddMethodofAlarm" runat="server" TableName="AlarmMethod" /></div>
@@ -214,7 +214,7 @@
   <div><zen:ZENMERELCheckbox ID="cbFireDepartmentNotified" runat="server" Text="Fire Department Notified" /></div>
   <div><zen:ZENMERELCheckbox ID="cbSecurityDepartmentNotified" runat="server" Text="Security Department Notified" /></div>
   <div><zen:ZENMERELCheckbox ID="cbMaintenanceNotified" runat="server" Text="Maintenance Notified" /></div>
-  <div><asp:Panel ID="pnlFireAction" runat="server" /></div>
+  </asp:Panel><asp:Panel ID="pnlFireAction" runat="server">
   <div><asp:HyperLink ID="HyperLink5" runat="server" Text="Hyper Link5" /></div>
   <div><asp:Label ID="lblWasanyoneInjured" runat="server" Text="Wasanyone Injured" /> <zen:ZENMERELDropDown ID="ddWasAnyoneInjured" runat="server" TableName="WasAnyoneInjured" /></div>
   <table><tr id="trRequiresTreatment" runat="server"><td></td></tr></table>
@@ -238,5 +238,6 @@
   <div>Wasit Replaced <zen:ZENMERELDropDown ID="ddWasitReplaced" runat="server" TableName="WasitReplaced" /></div>
   <div><zen:ZENMERELCheckbox ID="cbFireCouldhavebeenPrevented" runat="server" Text="Fire Couldhavebeen Prevented" /></div>
   <div>How <zen:ZENMERELTextBox ID="tbHow" runat="server" /></div>
+  </asp:Panel>
 </asp:Content>
 
