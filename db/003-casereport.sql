@@ -62,11 +62,27 @@ BEGIN
           LEFT JOIN ResponseLevel l ON l.pk_ResponseLevel = e.fk_ResponseLevel
          WHERE e.fk_Report = pk_Report;
     ELSE
+        -- The main section prints each field of the case report and of its ticked sections.
         SELECT c.DateReported, c.OccurredAfter, c.OccurredBefore, c.StreetNumber, c.Street, c.Apartment,
                c.IsConfidential, c.IsJuvenileRelated, c.IsDomesticViolence, c.IsHateCrime, c.Synopsis,
-               a.AlarmLocation, a.AlarmTrigger, d.DamageLocation, d.DamagedItems, f.IgnitionLocation, f.IgnitionSource,
-               j.SurfaceCondition, t.PoliceCaseNumber, t.StolenItemDescription
+               dp.Disposition, c.Reference AS RelatedNumber, c.Prefix,
+               a.AlarmLocation, a.AlarmTrigger, a.KeyholderArrivalTime, a.KeyholderLeftTime, a.OfficerArrivalTime, a.KeyholderId,
+               a.FalseAlarm, d.DamageLocation, d.DamagedItems, d.EstDamageAmount AS DamageAmount, d.SourceOfDamage,
+               d.WasDamageOnPurpose, f.IgnitionLocation, f.IgnitionSource, f.TimeFireDeptArrived, f.TimeFireControlled,
+               f.TimeAllClear, f.EstDamageAmount AS FireDamageAmount, f.WasFireOutOnArrival, f.DamagedPropertyDesc,
+               f.IsArsonSuspected, f.AlarmPoint, f.WasFireDeptNotified, f.WasSecurityDeptNotified, f.WasMaintenanceNotified,
+               f.WasAnyoneInjured, f.DamagedItems AS FireDamagedItems, f.ItemRepairRequestNeeded, f.ItemRepairSubmitDate,
+               f.SmokeSource, f.FireExtinguishedBy, f.WasFireExtUsed, f.WasFireExtCorrectType, f.WasFireExtReplaced,
+               f.FireExtLocation, f.WasFirePreventable, f.HowWasFirePreventable, f.IsOnCampus, f.RequiresTreatment,
+               f.WereDeathsRelatedToFire, f.NoOfDeaths,
+               j.SurfaceCondition, j.ForeignMaterial, j.Temperature, j.ContributingFactors, j.WasWellLit, j.WasOffenderInvolved,
+               j.SurfaceDamage, j.LocationOfInjury, j.WellLitExplanation, j.FirstAidGiven, j.SceneNotExaminedExplain,
+               j.OfficerDispatchedDate, j.OfficerArrivedDate, j.OtherOfficers,
+               t.TimeSubjectEnteredOffice, t.TimeSubjectLeftOffice, t.MoneyOnPerson, t.PoliceCaseNumber, t.StolenItemDescription,
+               t.StolenItemValue, t.LocationOfConcealment, t.TimeOfConcealment, t.LocationOfApprehension, t.TimeOfApprehension,
+               t.LocationFirstObserved, t.TimeFirstObserved, t.IsRetailTheft
           FROM CaseReport c
+          LEFT JOIN Disposition dp ON dp.pk_Disposition = c.fk_Disposition
           LEFT JOIN AlarmInfoReport a ON c.IsAlarmRelated AND a.fk_Report = c.fk_Report
           LEFT JOIN DamageInfoReport d ON c.IsDamageRelated AND d.fk_Report = c.fk_Report
           LEFT JOIN FireInfoReport f ON c.IsFireRelated AND f.fk_Report = c.fk_Report
@@ -168,15 +184,21 @@ BEGIN
       FROM ReportInjuredPerson i JOIN Entity e ON e.pk_Entity = i.fk_Entity WHERE i.fk_Report = fk_Report;
 END$$
 
--- The reports this report is a supplement to.
+-- The reports this report is a supplement to; SupplementToReports reads the date at position 2 and the
+-- location at position 8, the rest by name (ReportType without spaces names its page, <ReportType>Main.aspx).
 DROP PROCEDURE IF EXISTS ReportSupplementalToList$$
 CREATE PROCEDURE ReportSupplementalToList(IN pk_Report CHAR(36))
 BEGIN
-    SELECT r.pk_Report, r.ReferenceNumber, rt.ReportType
+    SELECT r.pk_Report, r.fk_ReportType, COALESCE(r.RecordDate, r.CreateDate) AS RecordDate, r.ReferenceNumber AS number,
+           r.fk_Group, rt.ReportType AS Description, REPLACE(rt.ReportType, ' ', '') AS ReportType, rt.ReportType AS CustomLabel,
+           IFNULL(h.FullString, '') AS Location
       FROM ReportSupplement s
       JOIN Report r ON r.pk_Report = s.fk_SupplementTo
       LEFT JOIN ReportType rt ON rt.pk_ReportType = r.fk_ReportType
-     WHERE s.fk_Report = pk_Report;
+      LEFT JOIN CaseReport c ON c.fk_Report = r.pk_Report
+      LEFT JOIN h_Location h ON h.pk_Location = c.fk_Location
+     WHERE s.fk_Report = pk_Report
+     ORDER BY RecordDate;
 END$$
 
 -- UnauthorizedReportAccess: name, group, type, reference number, status, by position.

@@ -168,6 +168,7 @@ CREATE TABLE CaseReport (
   fk_Investigation INT NULL,
   Prefix VARCHAR(50) NULL,
   Reference VARCHAR(50) NULL,
+  Recorder INT NULL,
   IsDeleted BOOLEAN NOT NULL DEFAULT 0
 );
 
@@ -711,9 +712,14 @@ BEGIN
            c.IsJuvenileRelated, c.IsConfidential, r.ReferenceNumber, r.ReferenceNumber AS TrackingNumber, c.IsHateCrime,
            c.fk_UcrIncidentCode, c.fk_UcrExceptionalClearCode, c.fk_UcrDispositionCode, IFNULL(c.Synopsis, '') AS Synopsis,
            c.IsAlarmRelated, c.IsDamageRelated, c.IsFireRelated, c.IsInjuryRelated, c.IsTheftRelated,
-           c.fk_SupervisorOnDuty, c.IsSupervisorNotified, c.fk_Investigation, r.fk_Group, r.fk_ReportStatus
+           c.fk_SupervisorOnDuty, c.IsSupervisorNotified, c.fk_Investigation, r.fk_Group, r.fk_ReportStatus,
+           c.Recorder, c.Prefix, c.Reference, g.`Group` AS GroupName,
+           TRIM(CONCAT(IFNULL(p.LastName, u.`User`), IF(p.FirstName IS NULL, '', CONCAT(', ', p.FirstName)))) AS RecorderName
       FROM Report r
       LEFT JOIN CaseReport c ON c.fk_Report = r.pk_Report
+      LEFT JOIN `Group` g ON g.pk_Group = r.fk_Group
+      LEFT JOIN `User` u ON u.pk_User = IFNULL(c.Recorder, r.fk_User)
+      LEFT JOIN Person p ON p.pk_Person = u.fk_Person
      WHERE r.pk_Report = pk_Report;
 END$$
 
@@ -739,7 +745,8 @@ BEGIN
            c.IsDamageRelated = IsDamageRelated, c.IsFireRelated = IsFireRelated, c.IsInjuryRelated = IsInjuryRelated,
            c.IsTheftRelated = IsTheftRelated, c.fk_SupervisorOnDuty = fk_SupervisorOnDuty,
            c.IsSupervisorNotified = IsSupervisorNotified, c.IsHateCrime = IsHateCrime,
-           c.Prefix = IFNULL(Prefix, c.Prefix), c.Reference = IFNULL(Reference, c.Reference)
+           c.Prefix = IFNULL(Prefix, c.Prefix), c.Reference = IFNULL(Reference, c.Reference),
+           c.Recorder = IFNULL(Recorder, c.Recorder)
      WHERE c.fk_Report = pk_Report;
     UPDATE Report r
        SET r.fk_ReportStatus = IFNULL(fk_Status, r.fk_ReportStatus), r.RecordDate = IFNULL(RecordDate, r.RecordDate),

@@ -1896,6 +1896,16 @@ Partial Public Class CaseReportMain
                         Me.ddManagerNotified.SelectedValue = CType(IIf(CType(objDataReader("IsSupervisorNotified"), Boolean), 1, 0), Integer)
                     End If
 
+                    If objDataReader("Recorder") IsNot DBNull.Value Then
+                        Me.ddUserList.SelectedValue = CType(objDataReader("Recorder"), Integer)
+                    End If
+                    If objDataReader("Reference") IsNot DBNull.Value Then
+                        Me.txtRelatedNumber.Text = CType(objDataReader("Reference"), String)
+                    End If
+                    MPR.ReportRecorder = objDataReader("RecorderName").ToString()
+                    MPR.ReportGroup = objDataReader("GroupName").ToString()
+                    MPR.ReportStatus = CType(objDataReader("fk_ReportStatus"), Integer)
+
                     'Use to rebuild the hyperlink for the invesigation
                     If Not MPR.IsScreenReadOnly Then
                         strURL = "&i=y"
@@ -1965,6 +1975,7 @@ Partial Public Class CaseReportMain
         UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@IsHateCrime", SqlDbType.Bit))
         UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@RecordDate", SqlDbType.DateTime, 8))
         UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@Recorder", SqlDbType.Int, 4))
+        UpdateCommand.Parameters.Add(New SqlClient.SqlParameter("@Reference", SqlDbType.VarChar, 50))
 
         ' A parameter whose Value is never set stays Nothing, and SqlClient then leaves it out of
         ' the call, so the procedure's own default applies. Every "<> -1" and empty-text check
@@ -1976,6 +1987,7 @@ Partial Public Class CaseReportMain
                 .Item("@Recorder").Value = CInt(ddUserList.DropDown.SelectedValue)
             End If
             .Item("@RecordDate").Value = ZENMERELGlobals.GetClientDate
+            .Item("@Reference").Value = txtRelatedNumber.Text
             ' Parameters from here on are set by position, so each index must match the order of
             ' the Add calls above: 0 is @fk_User, 1 is @pk_Report, and so on up to 28 for
             ' @IsHateCrime. Inserting or reordering an Add call shifts every later index.

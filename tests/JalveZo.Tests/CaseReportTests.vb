@@ -132,6 +132,51 @@ Public Class CaseReportTests
         Next
     End Sub
 
+    ''' <summary>The second and third fire tabs show their own panel and hide the others.</summary>
+    <Fact>
+    Public Sub FireTabsShowTheirPanel()
+        Dim b As Browser = Browser.LoggedOn()
+        SavedCaseReport(b, "Fire tabs " & Guid.NewGuid().ToString("N").Substring(0, 8))
+        b.Post(C & "TabStrip2", "1")
+        AssertNoError(b)
+        Assert.Contains("tbAlarmPoint", b.Page)
+        Assert.DoesNotContain("tbIgnitionLocation", b.Page)
+        Assert.DoesNotContain("tbWhoExtinguishedFire", b.Page)
+        b.Post(C & "TabStrip2", "2")
+        Assert.Contains("tbWhoExtinguishedFire", b.Page)
+        Assert.DoesNotContain("tbAlarmPoint", b.Page)
+    End Sub
+
+    ''' <summary>The related number, recorder, disposition, an injury field and the damage amount are kept:
+    ''' the reopened report and its RunReport PDF show them, the header names the recorder, group and status.</summary>
+    <Fact>
+    Public Sub KeptFieldsShowAfterReopeningAndInThePrint()
+        Dim b As Browser = Browser.LoggedOn()
+        b.Open("Reporting/CaseReportMain.aspx?refreshp=y&groupid=1")
+        Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
+        Dim related As String = "REL-" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "tbReportSynopsis$Textbox1", "Slipped on ice",
+               C & "txtRelatedNumber$Textbox1", related, C & "ddUserList$Item", "1", C & "ddDisposition$Item", "3",
+               C & "cbInjury", "on", C & "tbSurfaceCondition$Textbox1", "Icy steps", C & "cbDamage", "on", C & "tbEstDamage$Textbox1", "125.50")
+        AssertNoError(b)
+
+        b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
+        AssertNoError(b)
+        Assert.Contains("value=""" & related & """", b.Page)
+        Assert.Matches("ddUserList\$Item""[^>]*>\s*(<option[^>]*>[^<]*</option>)*<option value=""1"" selected=""selected"">", b.Page)
+        Assert.Matches("lblRecorder"">[^<]+<", b.Page)
+        Assert.Contains("lblGroup"">Administration<", b.Page)
+        Assert.Contains("lblStatus"">102<", b.Page)
+
+        b.Open("RunReport.aspx?reportid=" & reportId & "&format=pdf" & PrintOptions)
+        Dim data As String = Regex.Match(b.Page, "data:application/pdf;base64,([A-Za-z0-9+/=]+)").Groups(1).Value
+        ' The PDF's long lines go on in lines of their own ("(  " ...): joined here.
+        Dim pdf As String = Regex.Replace(Text.Encoding.GetEncoding(28591).GetString(Convert.FromBase64String(data)), "\) '\n\(  ", "")
+        For Each expected As String In {related, "Disposition: Referred", "SurfaceCondition: Icy steps", "DamageAmount: 125.5"}
+            Assert.Contains(expected, pdf)
+        Next
+    End Sub
+
     ''' <summary>A dispatched call's report opens with its dispatch number; its contacts print lists the call's contacts.</summary>
     <Fact>
     Public Sub DispatchCallReportAndItsContactsPrintOpen()

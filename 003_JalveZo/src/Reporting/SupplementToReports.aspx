@@ -8,7 +8,10 @@
     <div><asp:Label ID="lblSupplementsinReport" runat="server" Text="This report is a supplement to:" /></div>
     <div id="supplementrepeaterdiv" runat="server">
       <asp:Repeater ID="SupplementsRepeater" runat="server">
-        <ItemTemplate><div><%# Eval("ReferenceNumber") %> <%# Eval("ReportType") %></div></ItemTemplate>
+        <HeaderTemplate><table></HeaderTemplate>
+        <ItemTemplate><tr><td id="td1" runat="server"></td><td id="td3" runat="server"></td><td><asp:HyperLink ID="Hyperlink2" runat="server" /></td></tr></ItemTemplate>
+        <AlternatingItemTemplate><tr><td id="td2" runat="server"></td><td id="td4" runat="server"></td><td><asp:HyperLink ID="Hyperlink1" runat="server" /></td></tr></AlternatingItemTemplate>
+        <FooterTemplate></table></FooterTemplate>
       </asp:Repeater>
     </div>
   </asp:Panel>
