@@ -349,13 +349,19 @@ BEGIN
 END //
 
 DROP PROCEDURE IF EXISTS Training_Expired_Report //
-CREATE PROCEDURE Training_Expired_Report()
+-- TrainingReporting passes the range of expiration dates, the group (-1: the user's groups) and the description.
+CREATE PROCEDURE Training_Expired_Report(IN StartDate DATETIME, IN EndDate DATETIME, IN fk_Group INT, IN fk_User INT,
+    IN Description VARCHAR(200))
 BEGIN
-  SELECT CONCAT_WS(', ', p.LastName, p.FirstName) AS PersonName, tt.TrainingType, g.`Group` AS GroupName, t.TrainingDate, t.ExpirationDate
+  SELECT CONCAT_WS(', ', p.LastName, p.FirstName) AS PersonName, tt.TrainingType, g.`Group` AS GroupName, t.TrainingDate, t.ExpirationDate,
+         Description AS ReportDescription
     FROM PersonTraining t JOIN Person p ON p.pk_Person = t.fk_Person
     LEFT JOIN TrainingType tt ON tt.pk_TrainingType = t.fk_TrainingType
     LEFT JOIN `Group` g ON g.pk_Group = t.fk_Group
    WHERE t.ExpirationDate < NOW()
+     AND t.ExpirationDate >= DATE(StartDate) AND t.ExpirationDate < DATE_ADD(DATE(EndDate), INTERVAL 1 DAY)
+     AND (IFNULL(fk_Group, -1) > 0 AND t.fk_Group = fk_Group
+          OR IFNULL(fk_Group, -1) <= 0 AND t.fk_Group IN (SELECT m.fk_Group FROM GroupMember m WHERE m.fk_Member = fk_User AND m.IsGroup = 0))
    ORDER BY p.LastName, p.FirstName, t.ExpirationDate;
 END //
 

@@ -8,7 +8,9 @@ Public Class TaskNotes
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Call LoadNotes()
+        If Not IsPostBack Then
+            Call LoadNotes()
+        End If
 
         If Request("isEdit") = 0 Then
             tbNotes.IsReadOnly = True

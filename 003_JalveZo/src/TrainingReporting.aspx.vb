@@ -197,6 +197,14 @@ Public Class TrainingReporting
         Dim connect As New SqlClient.SqlConnection(CStr(HttpContext.Current.Application("SQLConnectionString")))
 
         Me.Logon(objReportDoc, connect.DataSource, connect.Database, GetConnectionUserId(), GetConnectionPassword())
+        ' The report's procedure takes the range (the custom one when chosen, else the quick date), the
+        ' group (-1: all the user's groups) and the description entered on the form.
+        Dim range As JalteNor.ZENMERELQuickDateRange = If(rdoCustomRange.Checked, qdrDateRange, qdQuickDate)
+        objReportDoc.SetParameterValue("@StartDate", range.StartDate)
+        objReportDoc.SetParameterValue("@EndDate", range.EndDate)
+        objReportDoc.SetParameterValue("@fk_Group", If(rbl_GroupSelect.SelectedValue = "select", ddGroups.SelectedValue, -1))
+        objReportDoc.SetParameterValue("@fk_User", Session("userguid"))
+        objReportDoc.SetParameterValue("@Description", tbReportDescription.Text)
         ' Clears the previous report before the new one is stored for the viewer page to read from
         ' Session("MyReport").
         ClearSessionReport()

@@ -13,7 +13,7 @@
   <p><b>New</b><br />
      <a href="Reporting/CaseReportMain.aspx?refreshp=y&amp;groupid=<%= Session("groupid") %>" target="content">Case report</a><br />
      <a href="Reporting/EmergencyResponseMain.aspx?refreshp=y&amp;groupid=<%= Session("groupid") %>" target="content">Emergency response</a><br />
-     <a href="Modules/Investigation/Investigation.aspx?InvestigationID=" target="content">Investigation</a></p>
+     <a href="Modules/Investigation/Investigation.aspx?InvestigationID=&amp;groupid=<%= Session("groupid") %>" target="content">Investigation</a></p>
   <p><b>Offline</b><br />
      <a href="CaseReportMainOffline.aspx?groupid=<%= Session("groupid") %>" target="content">Case report</a><br />
      <a href="ActivityReportMainOffline.aspx?groupid=<%= Session("groupid") %>" target="content">Activity report</a><br />

@@ -26,8 +26,13 @@ Public Class NewTimeOfDayTextBox
                 qdc = CType(Me.Page.FindControl(tempArray(0)), ZENMERELQuickDateTimeRange)
                 If qdc Is Nothing Then
                     ' Page.FindControl does not search inside naming containers, so the lookup
-                    ' falls back to ContentPlaceHolder1 under the page's first control.
-                    qdc = CType(Me.Page.Controls(0).FindControl("ContentPlaceHolder1").FindControl(tempArray(0)), ZENMERELQuickDateTimeRange)
+                    ' goes up this box's naming containers to the one that holds the range control
+                    ' (the master's content placeholder, whatever the master names it).
+                    Dim container As System.Web.UI.Control = Me.NamingContainer
+                    Do While qdc Is Nothing AndAlso container IsNot Nothing
+                        qdc = TryCast(container.FindControl(tempArray(0)), ZENMERELQuickDateTimeRange)
+                        container = container.NamingContainer
+                    Loop
                 End If
                 ' The full ID is looked up inside the range control.
                 tb = CType(qdc.FindControl(xDateTextBoxControlID), DateTextBox)

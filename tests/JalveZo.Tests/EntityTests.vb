@@ -238,7 +238,7 @@ Public Class EntityTests
             conn.Open()
             warrantId = cmd.ExecuteScalar().ToString()
         End Using
-        Assert.Contains("reportid=" & report.Item1.ToString() & """>Case Report C-5</a>", b.Get("EntityWarrantReports.aspx?warrantid=" & warrantId))
+        Assert.Contains("reportid=" & report.Item1.ToString() & """>Case Report C-5</a>", b.Get("Reporting/EntityWarrantReports.aspx?warrantid=" & warrantId))
     End Sub
 
     <Fact>

@@ -5,9 +5,9 @@
   <div><asp:Label ID="lblMessage" runat="server" Text="Message" /></div>
   <div><asp:Label ID="lblError" runat="server" Text="Error" /></div>
   <div><asp:Label ID="lblQuickDates" runat="server" Text="Quick Dates" /></div>
-  <div><asp:RadioButton ID="rdoQuickDate" runat="server" Text="Rdo Quick Date" /></div>
+  <div><asp:RadioButton ID="rdoQuickDate" runat="server" GroupName="DateChoice" Text="Rdo Quick Date" /></div>
   <div>Quick Date <zen:ZENMERELQuickDate ID="qdQuickDate" runat="server" /></div>
-  <div><asp:RadioButton ID="rdoCustomRange" runat="server" Text="Rdo Custom Range" /></div>
+  <div><asp:RadioButton ID="rdoCustomRange" runat="server" GroupName="DateChoice" AutoPostBack="true" Text="Rdo Custom Range" /></div>
   <div>Date Range <zen:ZENMERELQuickDateRange ID="qdrDateRange" runat="server" /></div>
   <div><asp:Label ID="lblOfficer" runat="server" Text="Officer" /> <zen:ZENMERELDropDown ID="ddOfficerQuery" runat="server" TableName="OfficerQuery" /></div>
   <div>Group Select <asp:RadioButtonList ID="rbl_GroupSelect" runat="server" AutoPostBack="true" RepeatDirection="Horizontal"><asp:ListItem Value="all" Selected="True">All my groups</asp:ListItem><asp:ListItem Value="select">Select a group</asp:ListItem></asp:RadioButtonList></div>
