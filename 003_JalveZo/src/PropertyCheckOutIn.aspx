@@ -4,6 +4,7 @@
 <html>
 <head runat="server"><title>Property Check Out In</title></head>
 <body>
+<script type="text/javascript" src="Javascript/RadWindow.js"></script>
 <form id="form1" runat="server">
   <div><asp:MultiView ID="MCheckOutView" runat="server"><asp:View ID="chkOutPanel" runat="server"></asp:View><asp:View ID="chkinPanel" runat="server"></asp:View></asp:MultiView></div>
   <div><asp:Label ID="lblLastCheckInDate" runat="server" /></div>

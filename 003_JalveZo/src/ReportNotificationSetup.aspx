@@ -15,6 +15,12 @@
   <div><asp:Label ID="lblNoteMessage" runat="server" Text="Note Message" /></div>
   <div><asp:Label ID="lblCondition" runat="server" Text="Condition" /></div>
   <div><asp:HiddenField ID="hdnNodeValue" runat="server" /></div>
+  <script type="text/javascript">
+    // The incident clicked in the tree (RadTreeView2's AfterClientClick), which Add Incidents adds.
+    function GetClientSelectedNodeValue(node) {
+      document.getElementById('<%= hdnNodeValue.ClientID %>').value = node.Value;
+    }
+  </script>
   <div><asp:Label ID="lblDays" runat="server" Text="Days" /> <asp:DropDownList ID="ddConditions" runat="server" /></div>
   <div>Days <zen:ZENMERELTextBox ID="txtDays" runat="server" /></div>
   <div><asp:Label ID="lblNotificationType" runat="server" Text="Notification Type" /></div>

@@ -3,6 +3,7 @@
 <html>
 <head id="Head1" runat="server"><title>Review Level Send To Creator</title><link id="Style1" runat="server" rel="stylesheet" type="text/css" href="" /></head>
 <body>
+<script type="text/javascript" src="Javascript/RadWindow.js"></script>
 <form id="form1" runat="server">
   <div><asp:Label ID="lblReason" runat="server" Text="Reason" /> <asp:DropDownList ID="ddReason" runat="server" /></div>
   <div><asp:Label ID="Label3" runat="server" /></div>

@@ -3,7 +3,8 @@ Imports Browser = JalveZo.Tests.EntityTests.Browser
 
 ''' <summary>
 ''' The report pages around the case report through the running site (SITE_URL), logged on as admin: the
-''' supplements list, a warrant's report link, task notes, a new investigation from frameleft and the expired
+''' supplements list, a warrant's report link, the client functions of the report menu, the notification rules'
+''' tree and the property check-out dialog, task notes, a new investigation from frameleft and the expired
 ''' training report's custom range.
 ''' </summary>
 Public Class ReportPagesTests
@@ -53,6 +54,64 @@ Public Class ReportPagesTests
         b.Logon()
         Dim page As String = b.Get("Reporting/EntityWarrantReports.aspx?warrantid=" & warrant.ToString())
         Assert.Contains("value=""W-" & Mark & """", OpenReportLink(b, page, "Case Report W-" & Mark))
+    End Sub
+
+    ''' <summary>The report menu's items call CanNavigate (GetMainPageUrl for the main section), which the master loads:
+    ''' the script maps an item's page to the page served under that name, and that page opens for the same report.</summary>
+    <Fact>
+    Public Sub ReportMenuItemOpensTheSectionOfTheReport()
+        Dim report As String = NewCaseReport("M-" & Mark)
+        Dim b As New Browser
+        b.Logon()
+        Dim page As String = b.Get("Reporting/CaseReportMain.aspx?reporttype=103&groupid=1&reportid=" & report)
+        Dim script As Match = Regex.Match(page, "<script type=""text/javascript"" src=""/(Javascript/ReportMenu\.js)""></script>")
+        Assert.True(script.Success)
+        Assert.Contains("CanNavigate(GetMainPageUrl(),&#39;reporttype=103&#39;)", page)
+        Assert.Contains("CanNavigate(&#39;Reporting/Entitysingle.htm&#39;,&#39;reporttype=103&amp;Id=0&amp;Type=100", page)
+        Dim js As String = b.Get(script.Groups(1).Value)
+        Assert.Contains("function CanNavigate(page, query)", js)
+        Assert.Contains("function GetMainPageUrl()", js)
+        Assert.Contains("'entitysingle': 'Reporting/EntitySingle.aspx'", js)
+        ' Where the item leads: the person section of the same report, and back to the report.
+        Dim section As String = b.Get("Reporting/EntitySingle.aspx?reportid=" & report & "&groupid=1&reporttype=103&Id=0&Type=100&sm=rm_entity_newperson")
+        Assert.DoesNotContain("An error occurred", section)
+        Assert.Contains("EntitySingle.aspx?reportid=" & report & "&amp;groupid=1", section)
+        Assert.Contains("value=""M-" & Mark & """", b.Get("Reporting/CaseReportMain.aspx?reportid=" & report & "&groupid=1&reporttype=103"))
+    End Sub
+
+    ''' <summary>A click in the incident tree fills hdnNodeValue (GetClientSelectedNodeValue, on the page); Add Incidents
+    ''' then lists the incident and Save stores the rule with it.</summary>
+    <Fact>
+    Public Sub NotificationRuleIsSavedFromTheTree()
+        Dim b As New Browser
+        b.Logon()
+        Dim url As String = "ReportNotificationSetup.aspx?groupid=1"
+        Dim page As String = b.Get(url)
+        Assert.Matches("function GetClientSelectedNodeValue\(node\) \{\s*document\.getElementById\('hdnNodeValue'\)\.value = node\.Value;", page)
+        Dim node As Match = Regex.Match(page, "GetClientSelectedNodeValue\(\{Text:&#39;([^&]+)&#39;,Value:&#39;(\d+)&#39;")
+        Assert.True(node.Success)
+        page = b.Post(url, page, "hdnNodeValue", node.Groups(2).Value, "btnAddIncidents", "Add Incidents")
+        Assert.Contains(node.Groups(1).Value, page)
+        b.Post(url, page, "ddConditions", "0", "txtDays$Textbox1", "3", "ddNotificationType", "0", "txtEmails$Textbox1", Mark & "@example.org", "btnSave", "Save")
+        Assert.Equal(CLng(1), CLng(SiteTests.Sql("SELECT COUNT(*) FROM IncidentSetup s JOIN IncidentSetupIncident i ON i.fk_IncidentSetup = s.pk_IncidentSetup " &
+                                                 "WHERE s.Emails = @e AND i.fk_IncidentType = @t", "@e", Mark & "@example.org", "@t", CInt(node.Groups(2).Value))))
+    End Sub
+
+    ''' <summary>A property check-out's Save stores it and calls CloseDialogRefreshParent, which the page loads from Javascript/RadWindow.js.</summary>
+    <Fact>
+    Public Sub PropertyCheckOutSaveClosesTheDialog()
+        Dim report As String = NewCaseReport("P-" & Mark)
+        SiteTests.Sql("INSERT INTO Property (fk_Report, fk_User, Description, IsPropertyOnHand) VALUES (@r, 1, @d, 1)", "@r", report, "@d", "Camera " & Mark)
+        Dim pid As String = SiteTests.Sql("SELECT pk_Property FROM Property WHERE Description = @d", "@d", "Camera " & Mark).ToString()
+        Dim b As New Browser
+        b.Logon()
+        Dim url As String = "PropertyCheckOutIn.aspx?mode=0&groupid=1&pid=" & pid
+        Dim page As String = b.Get(url)
+        Assert.Contains("<script type=""text/javascript"" src=""Javascript/RadWindow.js""></script>", page)
+        Assert.Contains("function CloseDialogRefreshParent(", b.Get("Javascript/RadWindow.js"))
+        page = b.Post(url, page, "dtChkOutDate$DateTextBox", "5/4/2026", "ddlChkOutOfficers$Item", "1", "txtWhereBeingBrought", "Lab " & Mark, "btnSave", "Save")
+        Assert.Contains("CloseDialogRefreshParent(", page)
+        Assert.Equal("Lab " & Mark, SiteTests.Sql("SELECT WhereBeingBrought FROM PropertyCheckInOut WHERE fk_PropertyId = @p", "@p", CInt(pid)))
     End Sub
 
     ''' <summary>A task note typed and saved is stored and shows when the notes open again.</summary>
