@@ -106,6 +106,9 @@ CREATE TABLE DispatchedOfficer (
     Recorder INT NULL,
     RecordDate DATETIME NULL
 );
+-- IsPrimary is a bit column in SQL Server, which keeps any non-zero value (frmOfficers writes True as -1) as 1.
+CREATE TRIGGER DispatchedOfficer_IsPrimary_Insert BEFORE INSERT ON DispatchedOfficer FOR EACH ROW SET NEW.IsPrimary = (NEW.IsPrimary <> 0);
+CREATE TRIGGER DispatchedOfficer_IsPrimary_Update BEFORE UPDATE ON DispatchedOfficer FOR EACH ROW SET NEW.IsPrimary = (NEW.IsPrimary <> 0);
 
 -- The captions of the call and contact windows (Label, DefaultValue, CustomValue).
 CREATE TABLE DispatchLabelTitles (
