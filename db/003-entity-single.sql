@@ -47,8 +47,9 @@ END //
 DROP PROCEDURE IF EXISTS EntityOfficerForceList //
 CREATE PROCEDURE EntityOfficerForceList(IN fk_User INT, IN fk_Entity INT)
 BEGIN
-  SELECT f.pk_EntityOffenderForceUsedByOfficer, f.fk_Force, CAST(f.fk_Force AS CHAR) AS Fullstring
-    FROM EntityOffenderForceUsedByOfficer f WHERE f.fk_Entity = fk_Entity ORDER BY f.pk_EntityOffenderForceUsedByOfficer;
+  SELECT f.pk_EntityOffenderForceUsedByOfficer, f.fk_Force, IFNULL(h.FullString, CAST(f.fk_Force AS CHAR)) AS Fullstring
+    FROM EntityOffenderForceUsedByOfficer f LEFT JOIN h_Force h ON h.pk_Force = f.fk_Force
+   WHERE f.fk_Entity = fk_Entity ORDER BY f.pk_EntityOffenderForceUsedByOfficer;
 END //
 
 DELIMITER ;
@@ -143,6 +144,51 @@ DROP PROCEDURE IF EXISTS JailLog //
 CREATE PROCEDURE JailLog(IN entityId INT)
 BEGIN
   CALL EntitySectionReport(entityId, 'Intake', 'txtcellNumbers,ddActivityType,DateIncidentEnded,TimeIncidentEnded');
+END //
+
+DELIMITER ;
+
+-- EntitySingle's force lists: the force tree (h_Force, item 1 its hidden top node; the Force picker, ForceGet gives an
+-- item's name) and the drop-downs of the offender's force and of the reason for the officers' force.
+CREATE TABLE IF NOT EXISTS h_Force (
+  pk_Force INT AUTO_INCREMENT PRIMARY KEY, `Force` VARCHAR(200) NOT NULL, Abbreviation VARCHAR(10) NULL,
+  FullString VARCHAR(1000) NULL, ParentID INT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0, KEY ix_h_Force_ParentID (ParentID));
+INSERT IGNORE INTO HierarchicalTable (TableName) VALUES ('Force');
+INSERT IGNORE INTO h_Force (pk_Force, `Force`, Abbreviation, FullString, ParentID) VALUES
+  (1, 'Force', NULL, NULL, NULL), (2, 'Physical', 'PHY', 'Physical', 1), (3, 'Takedown', 'TKD', 'Physical/Takedown', 2),
+  (4, 'OC Spray', 'OC', 'OC Spray', 1), (5, 'Taser', 'TSR', 'Taser', 1), (6, 'Baton', 'BAT', 'Baton', 1);
+CREATE TABLE IF NOT EXISTS OffenderForceUsed (pk_OffenderForceUsed INT AUTO_INCREMENT PRIMARY KEY,
+  OffenderForceUsed VARCHAR(100) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO OffenderForceUsed (pk_OffenderForceUsed, OffenderForceUsed) VALUES
+  (1, 'None'), (2, 'Verbal resistance'), (3, 'Pulled away'), (4, 'Struck officer'), (5, 'Used a weapon');
+CREATE TABLE IF NOT EXISTS ReasonOfForce (pk_ReasonOfForce INT AUTO_INCREMENT PRIMARY KEY,
+  ReasonOfForce VARCHAR(100) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO ReasonOfForce (pk_ReasonOfForce, ReasonOfForce) VALUES
+  (1, 'To effect an arrest'), (2, 'Self defense'), (3, 'Defense of another'), (4, 'To prevent an escape');
+
+DELIMITER //
+
+DROP PROCEDURE IF EXISTS ForceGet //
+CREATE PROCEDURE ForceGet(IN fk_Force INT)
+BEGIN
+  SELECT f.FullString FROM h_Force f WHERE f.pk_Force = fk_Force;
+END //
+
+-- What EntitySingle shows again of a stored contact: the fields of its sections (EntitySectionSave), its arrest
+-- (EntityArrestUpdate) and its trespass details (EntityTrespassUpdate).
+DROP PROCEDURE IF EXISTS EntitySectionList //
+CREATE PROCEDURE EntitySectionList(IN fk_Entity INT)
+BEGIN
+  SELECT f.Section, f.FieldName, f.FieldValue FROM EntitySectionField f WHERE f.fk_Entity = fk_Entity;
+END //
+
+DROP PROCEDURE IF EXISTS EntityArrestTrespassGet //
+CREATE PROCEDURE EntityArrestTrespassGet(IN fk_Entity INT)
+BEGIN
+  SELECT e.IsArrested, a.ArrestReason, a.ArrestResisted, a.ArrestHandcuffsUsed, a.ArrestTime
+    FROM EntityArrest a JOIN Entity e ON e.pk_Entity = a.fk_Entity WHERE a.fk_Entity = fk_Entity;
+  SELECT t.ExpirationDate, t.BarredFrom, t.PoliceRefNum, t.PoliceOfficer, t.Reason, t.Conditions
+    FROM EntityTrespass t WHERE t.fk_Entity = fk_Entity;
 END //
 
 DELIMITER ;

@@ -181,21 +181,24 @@ Partial Public Class EntitySingle
 
                 If (Page.IsValid) Then
 
-                    ' Only the first visible panel in this chain is saved, so the order of the
-                    ' checks decides which one wins.
+                    ' Each panel of the tab that is shown is saved.
                     If (pnlArrestMain.Visible) Then
                         SaveMainInfo("SaveArrestInfo")
-                    ElseIf (pnlCharges.Visible) Then
+                    End If
+                    If (pnlCharges.Visible) Then
                         If (ViewState("PKArrestCharges") <> Nothing And ViewState("PKArrestCharges") > 0) Then
                             UpdateCharges()
                         Else
                             InsertCharges()
                         End If
-                    ElseIf (pnlProbableCause.Visible) Then
+                    End If
+                    If (pnlProbableCause.Visible) Then
                         InsertProbableCause()
-                    ElseIf (pnlIntakeInformation.Visible) Then
+                    End If
+                    If (pnlIntakeInformation.Visible) Then
                         InsertIntakeInformation()
-                    ElseIf (pnlWarrant.Visible) Then
+                    End If
+                    If (pnlWarrant.Visible) Then
                         SaveWarrantCall()
                     End If
 
@@ -206,10 +209,12 @@ Partial Public Class EntitySingle
 
                     If (pnlForceMain.Visible) Then
                         SaveMainInfo("SaveUsedForcedDetail")
-                    ElseIf (pnlOfficerForceAdditionalInfo.Visible _
+                    End If
+                    If (pnlOfficerForceAdditionalInfo.Visible _
                                 OrElse pnlOffenderForceAdditionalInfo.Visible) Then
                         SaveOfficerForceAdditionalInfo()
-                    ElseIf (pnlLocationInfo.Visible) Then
+                    End If
+                    If (pnlLocationInfo.Visible) Then
                         SaveLocationInfo()
                     End If
                 End If
@@ -297,6 +302,8 @@ Partial Public Class EntitySingle
                 SqlConnection1.Close()
             End If
         End Try
+        ' The contact's barring notice (TrespassLetterPrint's printtype 1).
+        Response.Redirect("../TrespassLetterPrint.aspx?printtype=1&reportid=" & Me.ViewState("reportid").ToString() & "&entityid=" & ViewState("entityid").ToString())
     End Sub
 
 #End Region
@@ -1496,6 +1503,42 @@ Partial Public Class EntitySingle
     End Sub
 
     ''' <summary>
+    ''' Shows the stored arrest and trespass details again (dbo.[EntityArrestTrespassGet]: the arrest, then the trespass).
+    ''' </summary>
+    Private Sub LoadArrestAndTrespass()
+        Dim cmd As New SqlCommand("dbo.[EntityArrestTrespassGet]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_Entity", SqlDbType.Int, 4)).Value = ViewState("entityid")
+        Try
+            SqlConnection1.Open()
+            Dim reader As SqlDataReader = cmd.ExecuteReader()
+            If reader.Read() Then
+                ddIsArrested.SelectedValue = If(CBool(reader("IsArrested")), 1, 0)
+                tbArrestReason.Text = reader("ArrestReason").ToString()
+                If Not reader("ArrestResisted") Is DBNull.Value Then ddArrestResist.SelectedValue = If(CBool(reader("ArrestResisted")), 1, 0)
+                If Not reader("ArrestHandcuffsUsed") Is DBNull.Value Then ddArrestHandcuffs.SelectedValue = If(CBool(reader("ArrestHandcuffsUsed")), 1, 0)
+                If Not reader("ArrestTime") Is DBNull.Value Then
+                    dateArrest.xDate = CDate(reader("ArrestTime"))
+                    If CDate(reader("ArrestTime")).TimeOfDay > TimeSpan.Zero Then timeArrest.xDateTime = CDate(reader("ArrestTime"))
+                End If
+            End If
+            If reader.NextResult() AndAlso reader.Read() Then
+                If Not reader("ExpirationDate") Is DBNull.Value Then dtTresExp.xDate = CDate(reader("ExpirationDate"))
+                tbBarredFrom.Text = reader("BarredFrom").ToString()
+                tbPoliceRefNum.Text = reader("PoliceRefNum").ToString()
+                tbPoliceOfficer.Text = reader("PoliceOfficer").ToString()
+                If Not reader("Reason") Is DBNull.Value Then ddtReason.SelectedValue = CInt(reader("Reason"))
+                tbTresCond.Text = reader("Conditions").ToString()
+            End If
+            reader.Close()
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Sets one element of the snapshot (its text and, for a list, its Id attribute).
     ''' </summary>
     Private Sub SetXmlValue(ByVal root As System.Xml.XmlElement, ByVal path As String, ByVal text As String, Optional ByVal id As Object = Nothing)
@@ -1608,6 +1651,8 @@ Partial Public Class EntitySingle
             dlTabs.DataBind()
             If CInt(ViewState("entityid")) <> 0 Then
                 LoadEntity()
+                LoadArrestAndTrespass()
+                LoadSections()
                 databindrepeaters()
                 LoadAddressData()
                 LoadEntityLists()
@@ -2097,6 +2142,51 @@ Partial Public Class EntitySingle
                 SqlConnection1.Close()
             End If
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows the stored fields of the contact's sections again (dbo.[EntitySectionList]), each in the control it was saved
+    ''' from, and the report's probable cause (dbo.[ArrestProbableCause_GetByReportID]).
+    ''' </summary>
+    Private Sub LoadSections()
+        Dim cmd As New SqlCommand("dbo.[EntitySectionList]", SqlConnection1)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_Entity", SqlDbType.Int, 4)).Value = ViewState("entityid")
+        Dim cause As New SqlCommand("dbo.[ArrestProbableCause_GetByReportID]", SqlConnection1)
+        cause.CommandType = CommandType.StoredProcedure
+        cause.Parameters.Add(New SqlParameter("@fk_ReportID", SqlDbType.UniqueIdentifier, 16)).Value = New Guid(Me.ViewState("reportid").ToString)
+        Try
+            SqlConnection1.Open()
+            Dim reader As SqlDataReader = cmd.ExecuteReader()
+            While reader.Read()
+                SetFieldText(txtComments.NamingContainer.FindControl(reader("FieldName").ToString()), reader("FieldValue").ToString())
+            End While
+            reader.Close()
+            txtProbableCause.Text = Convert.ToString(cause.ExecuteScalar())
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Puts a stored value back into its entry control, as FieldText reads it.
+    ''' </summary>
+    Private Sub SetFieldText(ByVal field As Control, ByVal text As String)
+        If TypeOf field Is CheckBox Then
+            CType(field, CheckBox).Checked = (text = Boolean.TrueString)
+        ElseIf TypeOf field Is ZENMERELDropDown Then
+            CType(field, ZENMERELDropDown).SelectedValue = CInt(text)
+        ElseIf TypeOf field Is ZENMERELTextBox Then
+            CType(field, ZENMERELTextBox).Text = text
+        ElseIf TypeOf field Is ZENMERELDatePicker Then
+            CType(field, ZENMERELDatePicker).Text = text
+        ElseIf TypeOf field Is ZENMERELNewTimePicker Then
+            CType(field, ZENMERELNewTimePicker).Text = text
+        ElseIf TypeOf field Is HiddenField Then
+            CType(field, HiddenField).Value = text
+        End If
     End Sub
 
     ''' <summary>

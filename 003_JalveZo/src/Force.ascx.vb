@@ -99,7 +99,7 @@ Partial Public Class Force
             btnForce.Attributes.Remove("onclick")
             ' The handler is removed first so the attribute is never doubled. "return false" keeps
             ' the button from posting back, and the dialog does the selection.
-            btnForce.Attributes.Add("onclick", "OpenDialog('../tree.aspx?tablename=Force&parentitem=&reportid=',450,350,'Select an item','OnClientClose2');return false;")
+            btnForce.Attributes.Add("onclick", "OpenDialog('../Admin/WebTreePage/Tree.aspx?tablename=Force&parentitem=&reportid=',450,350,'Select an item','OnClientClose2');return false;")
             ' Runs only on the first request, so SelectedValue must be set by the host before Load
             ' for the title to show.
             LoadForce()

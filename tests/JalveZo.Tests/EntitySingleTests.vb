@@ -173,4 +173,82 @@ Public Class EntitySingleTests
         Assert.Contains("Ed Epi" & stamp, pdf)
         Assert.Contains("Red coat", pdf)
     End Sub
+
+    ''' <summary>The value an input of the page shows (its name without the content prefix).</summary>
+    Private Shared Function Shown(ByVal page As String, ByVal name As String) As String
+        Dim input As String = Regex.Match(page, "<input[^>]* name=""" & Regex.Escape(P & name) & """[^>]*>").Value
+        Return WebUtility.HtmlDecode(Regex.Match(input, " value=""([^""]*)""").Groups(1).Value)
+    End Function
+
+    ''' <summary>
+    ''' The arrest tab's charges, Miranda time and intake, saved with the side Save, show again after reload and in the
+    ''' Charges, Miranda warning and intake prints.
+    ''' </summary>
+    <Fact>
+    Public Sub ArrestTabSavesChargesMirandaAndIntakeForReloadAndPrints()
+        Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
+        Dim b As New EntityTests.Browser
+        Dim url As String = OpenContact(b, Guid.NewGuid(), "CA-" & stamp, "Ear" & stamp) & "&tab=Arrest"
+        b.Post(url, b.Get(url), "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "cbIncludeArrest", "on", P & "tbArrestReason$Textbox1", "Theft",
+               P & "txtComments$Textbox1", "Booked " & stamp, P & "dateMirandaReadDate$DateTextBox", "12/01/2026", P & "dateMirandaReadTime$TimeBox", "10:15",
+               P & "txtClothing$Textbox1", "Blue coat " & stamp)
+        Dim page As String = b.Get(url)
+        Assert.Equal("Booked " & stamp, Shown(page, "txtComments$Textbox1"))
+        Assert.Contains("10:15", Shown(page, "dateMirandaReadTime$TimeBox"))
+        Assert.Equal("Blue coat " & stamp, Shown(page, "txtClothing$Textbox1"))
+        Assert.Equal("Theft", Shown(page, "tbArrestReason$Textbox1"))
+        For Each print As String() In {New String() {"btnChargesPrint", "Booked " & stamp}, New String() {"btnMirandaWarning", "10:15"}, New String() {"btnPrintIntakeForm", "Blue coat " & stamp}}
+            b.Post(url, b.Get(url), P & print(0), "Print")
+            Dim pdf As String = Text.Encoding.GetEncoding(28591).GetString(b.DownloadData(SiteUrl & "Reporting/CrystalreportViewer.aspx"))
+            Assert.Contains(print(1), pdf)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A contact's stored trespass details show again on its trespass tab, and Print Barring prints the barring notice
+    ''' with them, leaving them as stored.
+    ''' </summary>
+    <Fact>
+    Public Sub TrespassDetailsShowAgainAndPrintBarringKeepsThem()
+        Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
+        Dim b As New EntityTests.Browser
+        Dim url As String = OpenContact(b, Guid.NewGuid(), "CT-" & stamp, "Etr" & stamp) & "&tab=Trespass"
+        Dim entityId As Integer = CInt(Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", "Etr" & stamp))
+        Scalar("UPDATE Entity SET IsTrespasser = 1 WHERE pk_Entity = @p0", entityId)
+        Scalar("INSERT INTO EntityTrespass (fk_Entity, ExpirationDate, BarredFrom, PoliceRefNum, Reason, Conditions) VALUES (@p0, '2027-12-31', @p1, 'PR-1', 3, 'No entry after dark')", entityId, "Library " & stamp)
+        Dim page As String = b.Get(url)
+        Dim fields As New List(Of String)
+        For Each name As String In {"dtTresExp$DateTextBox", "tbBarredFrom$Textbox1", "tbPoliceRefNum$Textbox1", "tbPoliceOfficer$Textbox1", "tbTresCond$Textbox1"}
+            fields.AddRange({P & name, Shown(page, name)})
+        Next
+        Assert.Contains("2027", fields(1))
+        Assert.Equal("Library " & stamp, fields(3))
+        Assert.Equal("No entry after dark", fields(9))
+        Dim notice As String = b.Post(url, page, fields.Concat({P & "cbIncludeTrespass", "on", P & "btnPrintBarring", "Print Barring"}).ToArray())
+        Assert.Contains("Library " & stamp, notice)
+        Assert.Contains("2027", notice)
+        Assert.Equal("No entry after dark", Scalar("SELECT Conditions FROM EntityTrespass WHERE fk_Entity = @p0", entityId))
+        Assert.Equal(New Date(2027, 12, 31), CDate(Scalar("SELECT ExpirationDate FROM EntityTrespass WHERE fk_Entity = @p0", entityId)))
+        Assert.Equal(3, CInt(Scalar("SELECT Reason FROM EntityTrespass WHERE fk_Entity = @p0", entityId)))
+    End Sub
+
+    ''' <summary>
+    ''' The force tab's picker opens the force tree; an item picked there (the tree's AJAX request with its value) and an
+    ''' offender force chosen in its list are added and show again after reload.
+    ''' </summary>
+    <Fact>
+    Public Sub ForcePickedFromItsTreeAndOffenderForceAreSaved()
+        Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
+        Dim b As New EntityTests.Browser
+        Dim url As String = OpenContact(b, Guid.NewGuid(), "CF-" & stamp, "Efo" & stamp) & "&tab=Force"
+        Dim page As String = b.Get(url)
+        Dim tree As String = Regex.Match(page, "OpenDialog\(&#39;\.\./([^&]*\?tablename=Force)").Groups(1).Value
+        Assert.Contains("Takedown", b.Get(tree))
+        page = b.Post(url, page, "__EVENTTARGET", P & "ddtTypeOfForceUsed$RadAjaxPanel2", "__EVENTARGUMENT", "3")
+        page = b.Post(url, page, P & "btnAddTypeOfForce", "Add Type Of Force")
+        b.Post(url, page, P & "ddlOffenderForceUsed$Item", "4", P & "btnAddOffenderForce", "Add Offender Force")
+        page = b.Get(url)
+        Assert.Contains("Physical/Takedown", page)
+        Assert.Contains("Struck officer", page)
+    End Sub
 End Class
