@@ -320,6 +320,7 @@ Partial Class frmAddEditContact
         Me.BusinessPhoneID.DataPropertyName = "pk_EntityPhone"
         Me.BusinessPhoneID.Visible = False
         Layout_Helper.Place(Me.pnlLayout, Me.ctlRepAgency, "ctlRepAgency", New System.Drawing.Size(220, 120))
+        Me.ctlRepAgency.Tree_Type = "External Agency"
         Layout_Helper.Place(Me.pnlLayout, Me.Label40, "Label40", "Label40")
         Layout_Helper.Place(Me.pnlLayout, Me.ctlGender, "ctlGender")
         Layout_Helper.Place(Me.pnlLayout, Me.lblCautionType, "lblCautionType", "Caution Type")

@@ -31,4 +31,36 @@ Partial Public Class CallWindowTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub A_Representative_Keeps_The_Agency_Picked_In_Its_Tree()
+        Dim agency As String = "Agency " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Sql("INSERT INTO h_Agency (Agency, FullString, ParentID) VALUES ('" & agency & "', '" & agency & "', 1)")
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim callId As Integer = New_Call(main, "Liaison Hall " & agency)
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.TabControl_Entity.SelectedTab = f.TabPage_Agency
+                                                 f.tbRepLastName.Text = "Liaison"
+                                                 Dim tree As TreeView = f.ctlRepAgency.tvContent
+                                                 tree.SelectedNode = tree.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = agency)
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts).btnAdd.PerformClick()
+
+            main.ToolStripButton_Close.PerformClick()
+            main.Open_Call(callId)
+            Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            contacts.dgvContacts.Rows(0).Selected = True
+            Dim shown As String = ""
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 shown = f.ctlRepAgency.tvContent.SelectedNode?.Text
+                                                 f.btnCancel.PerformClick()
+                                             End Sub)
+            contacts.btnEdit.PerformClick()
+            Assert.Equal(agency, shown)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
 End Class
