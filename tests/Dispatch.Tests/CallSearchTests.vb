@@ -21,12 +21,7 @@ Public Class CallSearchTests
         Group_Generic_Call_Data.Group_Generic_Call_DataSet.Tables.Clear()
         GlobalSettings.Issued_In_Error.Clear()
         Group_Generic_Call_Data.Load_Data()
-        ' The stock themes next to the runner, where the program looks for them (as DispatchTests).
-        Dim themes As String = IO.Path.Combine(Application.StartupPath, "Settings", "Themes")
-        IO.Directory.CreateDirectory(themes)
-        For Each file As String In IO.Directory.GetFiles(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(UserSettings).Assembly.Location), "Settings", "Themes"))
-            IO.File.Copy(file, IO.Path.Combine(themes, IO.Path.GetFileName(file)), True)
-        Next
+        DispatchTests.Copy_Stock_Themes()
         UserSettings.Initilize_Theme("Default")
     End Sub
 

@@ -67,6 +67,7 @@ Public Class CallWindowTests
                                     logon.btnOK.PerformClick()
                                 End Sub)
         Start_Watchdog()
+        DispatchTests.Copy_Stock_Themes()
         GlobalSettings.Issued_In_Error.Clear()   ' kept by an earlier main window of this process
         Dim main As New frmMain
         main.Show()

@@ -11,6 +11,18 @@ Public Class DispatchTests
         Return logon
     End Function
 
+    ''' <summary>
+    ''' Initilize_Theme reads <Application.StartupPath>\Settings\Themes, the runner's folder here, which
+    ''' a new machine's runner lacks: the stock themes built next to the tests go there first.
+    ''' </summary>
+    Friend Shared Sub Copy_Stock_Themes()
+        Dim themes As String = IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "Settings", "Themes")
+        IO.Directory.CreateDirectory(themes)
+        For Each file As String In IO.Directory.GetFiles(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(UserSettings).Assembly.Location), "Settings", "Themes"))
+            IO.File.Copy(file, IO.Path.Combine(themes, IO.Path.GetFileName(file)), True)
+        Next
+    End Sub
+
     ' The rows the list form's grid (its only control) shows.
     Private Shared Function Rows_Of(ByVal list As System.Windows.Forms.Form) As IEnumerable(Of DataRow)
         Return CType(CType(list.Controls(0), System.Windows.Forms.DataGridView).DataSource, DataTable).Rows.Cast(Of DataRow)()
@@ -56,13 +68,7 @@ Public Class DispatchTests
 
     <Fact>
     Public Sub A_Theme_Changes_The_Colours()
-        ' Initilize_Theme reads <Application.StartupPath>\Settings\Themes, the runner's folder here:
-        ' the stock themes built next to this test go there first.
-        Dim themes As String = IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "Settings", "Themes")
-        IO.Directory.CreateDirectory(themes)
-        For Each file As String In IO.Directory.GetFiles(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(UserSettings).Assembly.Location), "Settings", "Themes"))
-            IO.File.Copy(file, IO.Path.Combine(themes, IO.Path.GetFileName(file)), True)
-        Next
+        Copy_Stock_Themes()
         Log_On()
         Dim pending As New frmPendingSecurityCalls
         UserSettings.Initilize_Theme("Default")
