@@ -130,6 +130,74 @@ Public Class PropertySingleOffline
         "</Property>"
     End Sub
 
+    Private Sub MPR_SideButtonSaveClick() Handles MPR.SideButtonSaveClick, MPR.ReportSave
+        SaveXML()
+    End Sub
+
+    ''' <summary>
+    ''' Writes what was entered into the item's XML and files it, as the offline client does, in its
+    ''' report's file in NetworkPath, where ReportSync reads it: the file is started with the report's
+    ''' main information when the report has none yet, and a later Save replaces the item it added.
+    ''' </summary>
+    Private Sub SaveXML()
+        Dim xDoc As New System.Xml.XmlDocument
+        xDoc.LoadXml(hdnXML.Value)
+        Dim item As System.Xml.XmlElement = xDoc.DocumentElement
+        Dim propertyId As String = CStr(ViewState("propertyid"))
+
+        If propertyId = "" OrElse propertyId = "0" Then
+            item.SetAttribute("IsNewProperty", "True")
+        Else
+            item.SetAttribute("Id", propertyId)
+            item.SetAttribute("IsNewProperty", "False")
+        End If
+        item.SelectSingleNode("PropertyReferenceNumber").InnerText = tbPropertyReferenceNo.Text
+        item.SelectSingleNode("PropertyDescription").InnerText = tbPropertyDescription.Text
+        CType(item.SelectSingleNode("PropertyCategory"), System.Xml.XmlElement).SetAttribute("Id", CStr(ddPropertyCategory.SelectedValue))
+        CType(item.SelectSingleNode("UCR"), System.Xml.XmlElement).SetAttribute("Id", CStr(ddUCRCode.SelectedValue))
+        CType(item.SelectSingleNode("PropertyDisposition"), System.Xml.XmlElement).SetAttribute("Id", CStr(ddPropertyDisposition.SelectedValue))
+        CType(item.SelectSingleNode("PropertyType"), System.Xml.XmlElement).SetAttribute("Id", CStr(ddPropertyType.SelectedValue))
+        item.SelectSingleNode("SerialNumber").InnerText = tbSerialNumber.Text
+        item.SelectSingleNode("Brand").InnerText = tbBrand.Text
+        item.SelectSingleNode("Model").InnerText = tbModel.Text
+        item.SelectSingleNode("BarcodeNumber").InnerText = tbBarcodeNumber.Text
+        item.SelectSingleNode("RecoveredValue").InnerText = tbRecoveredValue.Text
+        If Not dpRecoveredDate.xIsEmpty Then item.SelectSingleNode("RecoveredDate").InnerText = dpRecoveredDate.xDate.ToShortDateString()
+        CType(item.SelectSingleNode("TurnedInBy"), System.Xml.XmlElement).SetAttribute("Id", CStr(ddRecoveredBy.SelectedValue))
+        item.SelectSingleNode("ApproximateSize").InnerText = tbApproximateSize.Text
+        item.SelectSingleNode("ApproximateValue").InnerText = tbApproximateValue.Text
+        item.SelectSingleNode("Quantity").InnerText = tbQuantity.Text
+        item.SelectSingleNode("TotalValue").InnerText = tbTotalValue.Text
+        CType(item.SelectSingleNode("Owner"), System.Xml.XmlElement).SetAttribute("Id", CStr(ddOwner.SelectedValue))
+        item.SelectSingleNode("Note").InnerText = tbNote.Text
+        item.SelectSingleNode("IsPropertyOnHand").InnerText = CStr(cbIsPropertyOnHand.Checked)
+        CType(item.SelectSingleNode("PropertyLocation"), System.Xml.XmlElement).SetAttribute("Id", CStr(ddPropertyLocation.SelectedValue))
+        item.SelectSingleNode("IsDamaged").InnerText = CStr(cbSpecificDamage.Checked)
+        item.SelectSingleNode("SpecificDamage").InnerText = tbSpecificDamage.Text
+        hdnXML.Value = item.OuterXml
+
+        Dim reportId As New Guid(ViewState("reportid").ToString())
+        Dim fileName As String = System.IO.Path.Combine(ZENMERELGlobals.GetNetworkPath(), reportId.ToString() & ".xml")
+        Dim report As New System.Xml.XmlDocument
+        If System.IO.File.Exists(fileName) Then
+            report.Load(fileName)
+        Else
+            Dim groupId As Integer = New JalteNor.ZENMERELPermissions(CInt(Session("userguid")), CStr(Application("SQLConnectionString"))).GetGroupID(reportId)
+            report.LoadXml("<Report><ReportMainInfo ReportId=""" & reportId.ToString() & """ IsNewReport=""False"" GroupId=""" & groupId & """ ReportType=""" & CStr(ViewState("reporttype")) &
+                """ RecordDate=""" & ZENMERELGlobals.GetClientDate() & """ RecorderId=""" & Session("userguid") & """ IsFinished=""False"" IsDeleted=""False"" />" &
+                "<Contacts/><Animals/><Vehicles/><Properties/><ExternalAgencyInformations/></Report>")
+        End If
+        Dim properties As System.Xml.XmlNode = report.DocumentElement.SelectSingleNode("Properties")
+        Dim saved As System.Xml.XmlNode = report.ImportNode(item, True)
+        If ViewState("fileindex") Is Nothing Then
+            ViewState("fileindex") = properties.ChildNodes.Count
+            properties.AppendChild(saved)
+        Else
+            properties.ReplaceChild(saved, properties.ChildNodes(CInt(ViewState("fileindex"))))
+        End If
+        report.Save(fileName)
+    End Sub
+
     Private Function IncludeUCR() As Boolean
         Dim _command As New SqlClient.SqlCommand
         _command.CommandText = "dbo.[DataGet]"

@@ -300,6 +300,8 @@ Partial Class ReportSync
 
     Private Sub SyncCaseReportMainXml(ByVal xmlReport As XmlElement)
         Dim xmlReportMainInfo As XmlElement = xmlReport.SelectSingleNode("ReportMainInfo")
+        ' A file that an item screen started (PropertySingleOffline) holds the report's items without its main section.
+        If xmlReportMainInfo.SelectSingleNode("CaseMainInfo") Is Nothing Then Exit Sub
         UpdateCaseReportXml(xmlReportMainInfo)
         SyncReportIncidentXml(xmlReportMainInfo)
         SyncReportCostXml(xmlReportMainInfo)
@@ -638,6 +640,8 @@ Partial Class ReportSync
         Dim reportGuid As Guid
         Dim xmlReportMainInfo As XmlElement
         xmlReportMainInfo = xmlReport.SelectSingleNode("ReportMainInfo")
+        ' A file that an item screen started (PropertySingleOffline) holds the report's items without its main section.
+        If xmlReportMainInfo.SelectSingleNode("CitationMainInfo") Is Nothing Then Exit Sub
         paid = CType(xmlReportMainInfo.SelectSingleNode("//CitationMainInfo"), XmlElement).GetAttribute("paid")
         unPaid = CType(xmlReportMainInfo.SelectSingleNode("//CitationMainInfo"), XmlElement).GetAttribute("unpaid")
         cancel = CType(xmlReportMainInfo.SelectSingleNode("//CitationMainInfo"), XmlElement).GetAttribute("cancel")
@@ -999,6 +1003,8 @@ Partial Class ReportSync
     Private Sub SyncActivityReportMainXml(ByVal xmlReport As System.Xml.XmlElement)
         Dim xmlReportMainInfo As System.Xml.XmlElement
         xmlReportMainInfo = xmlReport.SelectSingleNode("ReportMainInfo")
+        ' A file that an item screen started (PropertySingleOffline) holds the report's items without its main section.
+        If xmlReportMainInfo.SelectSingleNode("ActivityMainInfo") Is Nothing Then Exit Sub
 
         Call UpdateActivityReportXml(xmlReportMainInfo)
 

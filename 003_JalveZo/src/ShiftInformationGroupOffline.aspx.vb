@@ -40,9 +40,36 @@ Partial Class ShiftInformationGroupOffline
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PreRender
 
 
-        ' Runs on every request, postbacks included, after Load has stored groupid in ViewState,
-        ' so hdnXML always holds the empty template.
-        MakeInitialXML()
+        ' Runs after Load has stored groupid in ViewState; on a postback hdnXML keeps what Save wrote.
+        If Not IsPostBack Then
+            MakeInitialXML()
+        End If
+    End Sub
+
+    Private Sub ModuleToolBar1_MenuSave() Handles ModuleToolBar1.MenuSave
+        SaveXML()
+    End Sub
+
+    ''' <summary>
+    ''' Writes what was entered into the shift's XML and files it, as the offline client does, as a
+    ''' module file in NetworkPath, where ReportSync reads it; a later Save rewrites the same file.
+    ''' </summary>
+    Private Sub SaveXML()
+        Dim xDoc As New XmlDocument
+        xDoc.LoadXml(hdnXML.Value)
+        Dim root As XmlElement = xDoc.DocumentElement
+        Dim shift As XmlElement = CType(root.SelectSingleNode("ShiftInformationGroup"), XmlElement)
+
+        root.SetAttribute("ClientRecordDate", ZENMERELGlobals.GetClientDate().ToString())
+        If Not dateShiftStartTime.xIsEmpty Then shift.SelectSingleNode("ShiftStart/Date").InnerText = dateShiftStartTime.xDate.ToShortDateString()
+        shift.SelectSingleNode("ShiftStart/Time").InnerText = timeShiftStartTime.Text
+        If Not dateShiftEndTime.xIsEmpty Then shift.SelectSingleNode("ShiftEnd/Date").InnerText = dateShiftEndTime.xDate.ToShortDateString()
+        shift.SelectSingleNode("ShiftEnd/Time").InnerText = timeShiftEndTime.Text
+        shift.SelectSingleNode("Narrative").InnerText = tbNarrative.Text
+        hdnXML.Value = root.OuterXml
+
+        If ViewState("filename") Is Nothing Then ViewState("filename") = Guid.NewGuid().ToString("N") & ".xml"
+        IO.File.WriteAllText(IO.Path.Combine(ZENMERELGlobals.GetNetworkPath(), CStr(ViewState("filename"))), "<Module>" & hdnXML.Value & "</Module>")
     End Sub
 
     Private Sub GetGroupName(ByVal groupId As Integer)

@@ -59,7 +59,9 @@ Public Class CitationReportMainOffline
 
         MPR.BodyPage.Attributes("onload") = "WindowResize()"
 
-        MakeInitialXML()
+        If Not IsPostBack Then
+            MakeInitialXML()
+        End If
 
     End Sub
 
@@ -222,6 +224,61 @@ Public Class CitationReportMainOffline
             vbTab & vbTab & vbTab & "<Appartment>" & "</Appartment>" &
             vbTab & vbTab & "</SpecificLocation>" &
             vbTab & "</CitationMainInfo>" & "  </ReportMainInfo>"
+    End Sub
+
+    Private Sub MPR_ReportSave() Handles MPR.ReportSave, MPR.SideButtonSaveClick, MPR.NavigateSave
+        SaveXML()
+    End Sub
+
+    ''' <summary>
+    ''' Writes what was entered into the citation's XML and files it, as the offline client does,
+    ''' as the report's file in NetworkPath, where ReportSync reads it. The report was created when
+    ''' the page opened, so the file updates that report.
+    ''' </summary>
+    Private Sub SaveXML()
+        Dim xDoc As New System.Xml.XmlDocument
+        xDoc.LoadXml(hdnXML.Value)
+        Dim root As System.Xml.XmlElement = xDoc.DocumentElement
+        Dim info As System.Xml.XmlElement = CType(root.SelectSingleNode("CitationMainInfo"), System.Xml.XmlElement)
+
+        root.SetAttribute("ReportId", ViewState("reportid").ToString())
+        root.SetAttribute("IsNewReport", "False")
+        CType(info.SelectSingleNode("Officer"), System.Xml.XmlElement).SetAttribute("Id", CStr(ddUserList.SelectedValue))
+        If Not dateDateOfCitation.xIsEmpty Then info.SelectSingleNode("CitationOccured/Date").InnerText = dateDateOfCitation.xDate.ToShortDateString()
+        info.SelectSingleNode("CitationOccured/Time").InnerText = timeDateOfCitation.Text
+        info.SelectSingleNode("CitationNumber").InnerText = tbCitationNumber.Text
+        If Not dateOverDueDate.xIsEmpty Then info.SelectSingleNode("PaymentDueDate").InnerText = dateOverDueDate.xDate.ToShortDateString()
+        CType(info.SelectSingleNode("CitationDisposition"), System.Xml.XmlElement).SetAttribute("Id", CStr(ddDisposition.SelectedValue))
+        Dim violation As System.Xml.XmlElement = CType(info.SelectSingleNode("Violation"), System.Xml.XmlElement)
+        violation.SetAttribute("HasWarning", CStr(cbIsWarning.Checked))
+        If attViolation.SelectedValue <> -1 Then
+            ' ReportSync adds each violation listed under Violation, with its fine.
+            Dim item As System.Xml.XmlElement = xDoc.CreateElement("Violation")
+            item.SetAttribute("Id", CStr(attViolation.SelectedValue))
+            item.SetAttribute("IsDeleted", "False")
+            item.AppendChild(xDoc.CreateElement("FineAmount")).InnerText = attViolation.tbFineAmount.Text
+            violation.AppendChild(item)
+        End If
+        info.SelectSingleNode("FineAmount").InnerText = attViolation.tbFineAmount.Text
+        info.SelectSingleNode("PermitNumber").InnerText = tbPermit.Text
+        CType(info.SelectSingleNode("Location"), System.Xml.XmlElement).SetAttribute("Id", CStr(Location1.SelectedValue))
+        info.SelectSingleNode("SpecificLocation/StreetNumber").InnerText = tbStreetNumber.Text
+        CType(info.SelectSingleNode("SpecificLocation/Direction"), System.Xml.XmlElement).SetAttribute("Id", CStr(ddStreetDirection.SelectedValue))
+        info.SelectSingleNode("SpecificLocation/StreetName").InnerText = tbStreetName.Text
+        CType(info.SelectSingleNode("SpecificLocation/StreetType"), System.Xml.XmlElement).SetAttribute("Id", CStr(ddStreetType.SelectedValue))
+        info.SelectSingleNode("SpecificLocation/Appartment").InnerText = tbAptSuite.Text
+        hdnXML.Value = root.OuterXml
+
+        ' The items already filed in the report's file (its property, ...) stay.
+        Dim fileName As String = System.IO.Path.Combine(ZENMERELGlobals.GetNetworkPath(), ViewState("reportid").ToString() & ".xml")
+        Dim report As New System.Xml.XmlDocument
+        If System.IO.File.Exists(fileName) Then
+            report.Load(fileName)
+        Else
+            report.LoadXml("<Report><ReportMainInfo/><Contacts/><Animals/><Vehicles/><Properties/><ExternalAgencyInformations/></Report>")
+        End If
+        report.DocumentElement.ReplaceChild(report.ImportNode(root, True), report.DocumentElement.SelectSingleNode("ReportMainInfo"))
+        report.Save(fileName)
     End Sub
 
     Private Function IsUserDispatcher() As Boolean

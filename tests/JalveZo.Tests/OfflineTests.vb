@@ -75,6 +75,11 @@ Public Class OfflineTests
             Dim name As String = Guid.NewGuid().ToString("N") & ".xml"
             Directory.CreateDirectory(NetworkPath)
             File.WriteAllText(Path.Combine(NetworkPath, name), xml)
+            Return Submit(listField, name)
+        End Function
+
+        ''' <summary>Submits the NetworkPath file name on ReportSync.</summary>
+        Public Function Submit(ByVal listField As String, ByVal name As String) As String
             Open("ReportSync.aspx")
             Return Post(listField, name, "Button1", "Submit")
         End Function
@@ -190,27 +195,22 @@ Public Class OfflineTests
     End Sub
 
     ''' <summary>
-    ''' The property screen lists the property dispositions and holds the item's XML; filled in and
-    ''' filed in an activity report, ReportSync stores the item.
+    ''' The property screen lists the property dispositions; its side Save files the item in its
+    ''' report's file in NetworkPath, which ReportSync's Submit stores with the report.
     ''' </summary>
     <Fact>
-    Public Sub PropertyXmlIsStoredByReportSync()
+    Public Sub PropertySideSaveFilesTheItemThatReportSyncStores()
         Dim b As Browser = Browser.LoggedOn()
-        b.NewActivityReport()
-        Dim report As Xml.XmlDocument = b.PageXml()
-        b.Open("PropertySingleOffline.aspx?propertyid=0&itemtype=105&reporttype=104&reportid=" & b.NewActivityReport())
+        Dim reportId As String = b.NewActivityReport()
+        b.Open("PropertySingleOffline.aspx?propertyid=0&itemtype=105&reporttype=104&reportid=" & reportId)
         Assert.Contains(">Returned to owner<", b.Page)   ' dispositionlist 135
-        Dim item As Xml.XmlDocument = b.PageXml()
         Dim description As String = "Bicycle " & Guid.NewGuid().ToString("N")
+        Directory.CreateDirectory(NetworkPath)
+        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "tbPropertyDescription$Textbox1", description, C & "tbBrand$Textbox1", "Trek"))
+        Assert.Contains(description, File.ReadAllText(Path.Combine(NetworkPath, reportId & ".xml")))
 
-        ' What the offline client writes into the item and the report before filing them.
-        item.SelectSingleNode("/Property/PropertyDescription").InnerText = description
-        item.SelectSingleNode("/Property/Brand").InnerText = "Trek"
-        item.DocumentElement.SetAttribute("IsNewProperty", "True")
-        report.DocumentElement.SetAttribute("RecordDate", "12/14/2026 10:00:00")
-        AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & report.OuterXml & "<Contacts/><Animals/><Vehicles/><Properties>" &
-                             item.OuterXml & "</Properties><ExternalAgencyInformations/></Report>"))
-        Assert.Equal("Trek", Scalar("SELECT Brand FROM Property WHERE Description = @p0", description))
+        AssertNoError(b.Submit("hdnFilesToDeleteList", reportId & ".xml"))
+        Assert.Equal("Trek", Scalar("SELECT Brand FROM Property WHERE Description = @p0 AND fk_Report = @p1", description, reportId))
     End Sub
 
     ''' <summary>The module toolbar's Save inserts the single shift.</summary>
@@ -251,37 +251,42 @@ Public Class OfflineTests
         Next
     End Sub
 
-    ''' <summary>The group shift screen's XML, filled in and filed by the offline client, is stored by ReportSync's module sync.</summary>
+    ''' <summary>The group shift screen's toolbar Save files the shift in NetworkPath; ReportSync's module sync stores it.</summary>
     <Fact>
-    Public Sub GroupShiftXmlIsStoredByReportSync()
+    Public Sub GroupShiftToolbarSaveFilesTheShiftThatReportSyncStores()
         Dim b As Browser = Browser.LoggedOn()
         b.Open("ShiftInformationGroupOffline.aspx?groupid=1")
-        Dim shift As Xml.XmlDocument = b.PageXml()
         Dim narrative As String = "Group shift " & Guid.NewGuid().ToString("N")
-        shift.SelectSingleNode("//ShiftStart/Date").InnerText = "12/14/2026"
-        shift.SelectSingleNode("//ShiftStart/Time").InnerText = "08:00"
-        shift.SelectSingleNode("//Narrative").InnerText = narrative
-        AssertNoError(b.Sync("hdnModuleFilesToDeleteList", "<Module>" & shift.OuterXml & "</Module>"))
+        Directory.CreateDirectory(NetworkPath)
+        AssertNoError(b.Post("__EVENTTARGET", C & "ModuleToolBar1", "__EVENTARGUMENT", "Save", C & "tbNarrative$Textbox1", narrative,
+                             C & "dateShiftStartTime$DateTextBox", "12/14/2026", C & "timeShiftStartTime$TimeBox", "08:00"))
+        Dim saved As String = Directory.GetFiles(NetworkPath).Single(Function(f) File.ReadAllText(f).Contains(narrative))
+
+        AssertNoError(b.Submit("hdnModuleFilesToDeleteList", Path.GetFileName(saved)))
         Assert.Equal(New Date(2026, 12, 14, 8, 0, 0), CDate(Scalar("SELECT ShiftStart FROM GroupShiftInformation WHERE Narrative = @p0", narrative)))
     End Sub
 
     ''' <summary>
     ''' The citation screen (WebForm2, served as CitationReportMainOffline.aspx) creates its report and
-    ''' lists its dispositions; its XML with a citation number, filed by the offline client, is stored by ReportSync.
+    ''' lists its dispositions; its toolbar Save files the citation as the report's file in NetworkPath,
+    ''' which ReportSync's Submit stores in that report.
     ''' </summary>
     <Fact>
-    Public Sub CitationXmlIsStoredByReportSync()
+    Public Sub CitationToolbarSaveFilesTheReportThatReportSyncStores()
         Dim b As Browser = Browser.LoggedOn()
         AssertNoError(b.Open("CitationReportMainOffline.aspx?groupid=1"))
         Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
         Assert.Equal(111, CInt(Scalar("SELECT fk_ReportType FROM Report WHERE pk_Report = @p0", reportId)))
         Assert.Contains(">Voided<", b.Page)   ' dispositionlist 111
 
-        Dim citation As Xml.XmlDocument = b.PageXml()
         Dim number As String = "C" & Guid.NewGuid().ToString("N").Substring(0, 12)
-        citation.SelectSingleNode("//CitationNumber").InnerText = number
-        AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & citation.OuterXml & "<Contacts/><Animals/><Vehicles/><Properties/><ExternalAgencyInformations/></Report>"))
-        Assert.Equal(111, CInt(Scalar("SELECT r.fk_ReportType FROM Report r JOIN CitationReport c ON c.fk_Report = r.pk_Report WHERE r.ReferenceNumber = @p0", number)))
+        Directory.CreateDirectory(NetworkPath)
+        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save", C & "tbCitationNumber$Textbox1", number))
+        Assert.Contains(number, b.PageXml().OuterXml)
+
+        AssertNoError(b.Submit("hdnFilesToDeleteList", reportId & ".xml"))
+        Assert.Equal(number, Scalar("SELECT ReferenceNumber FROM Report WHERE pk_Report = @p0", reportId))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM CitationReport WHERE fk_Report = @p0", reportId)))
     End Sub
 
 End Class
