@@ -36,6 +36,7 @@ Public Class ActivityReportMainOffline
                 ' New Guid throws a FormatException when reportid is not a GUID.
                 Me.ViewState.Add("reportid", New Guid(Request.Params("reportid")))
                 Me.ViewState.Add("groupid", Request.Params("groupid"))
+                LoadExistingActivityReport()
             End If
         End If
 
@@ -215,9 +216,9 @@ Public Class ActivityReportMainOffline
 
             '14 reportnumber
             If Not reader.Item(14) Is DBNull.Value Then
-                CType(Master, MasterPageReportOffline).ReportNumber = CType(reader.Item(12), String)
-            Else
                 CType(Master, MasterPageReportOffline).ReportNumber = CType(reader.Item(14), String)
+            Else
+                CType(Master, MasterPageReportOffline).ReportNumber = CType(reader.Item(12), String)
             End If
 
             reader.Close()

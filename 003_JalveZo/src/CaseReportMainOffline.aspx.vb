@@ -318,6 +318,7 @@ Partial Public Class CaseReportMainOffline
                 ' reportid must be a GUID string or the Guid constructor throws a FormatException.
                 ViewState.Add("reportid", New Guid(Request.Params("reportid")))
                 BuildDropdownLists()
+                LoadExistingCaseReport()
             End If
         Else
             ' Page fields are not kept between requests, so on postback the edit status is read
