@@ -129,7 +129,14 @@ Partial Public Class EntitySingleOffline
     Dim entity As XmlElement = CType(root.SelectSingleNode("/Contact/Entity"), XmlElement)
     If ViewState("entityid") <> 0 Then
       root.SetAttribute("entityId", ViewState("entityid").ToString())
+      root.SetAttribute("IsNewContact", "False")
       entity.SetAttribute("Id", ViewState("entityid").ToString())
+      entity.SetAttribute("IsNewEntity", "False")
+    Else
+      ' ReportSync inserts a contact marked new; -1 is a new contact's id.
+      root.SetAttribute("entityId", "-1")
+      root.SetAttribute("IsNewContact", "True")
+      entity.SetAttribute("IsNewEntity", "True")
     End If
     entity.SetAttribute("Type", ViewState("EntityTypeId").ToString())
 
@@ -149,7 +156,61 @@ Partial Public Class EntitySingleOffline
     root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Name/First").InnerText = tbAFirstName.Text
     root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Name/Middle").InnerText = tbAMiddleName.Text
     root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Name/Last").InnerText = tbALastName.Text
+
+    SetInclude(root, "/Contact/InjuryInfo", "HasInjuryInfo", cbIncludeInjury)
+    SetItem(root, "/Contact/InjuryInfo/InjuryType", ddlInjuryType)
+    SetItem(root, "/Contact/InjuryInfo/InjuryStatus", ddlInjuryStatus)
+    root.SelectSingleNode("/Contact/InjuryInfo/Description").InnerText = tbInjuryDescription.Text
+    SetItem(root, "/Contact/InjuryInfo/WearingGlasses", ddlInjuryWearingGlasses)
+    SetItem(root, "/Contact/InjuryInfo/WearingContacts", ddlInjuryWearingContacts)
+    SetItem(root, "/Contact/InjuryInfo/CarryingPackages", ddlInjuryCarryingPackages)
+    root.SelectSingleNode("/Contact/InjuryInfo/NoOfPackages").InnerText = tbInjuryNumPackages.Text
+    root.SelectSingleNode("/Contact/InjuryInfo/ShoeType").InnerText = tbInjuryShoeType.Text
+    root.SelectSingleNode("/Contact/InjuryInfo/HeelType").InnerText = tbInjuryHeelType.Text
+    root.SelectSingleNode("/Contact/InjuryInfo/HeelHeight").InnerText = tbInjuryHeelHeight.Text
+    root.SelectSingleNode("/Contact/InjuryInfo/NameOfSpouseOrCompanion").InnerText = tbInjurySpouseName.Text
+    SetItem(root, "/Contact/InjuryInfo/PhysicalDevice", ddlInjuryPhysicalDevice)
+    SetItem(root, "/Contact/InjuryInfo/WasFamilyFriendNotified", ddlInjuryFamilyFriendNotified)
+    SetItem(root, "/Contact/InjuryInfo/WasTreatmentOffered", ddlInjuryMedicalOffered)
+    SetItem(root, "/Contact/InjuryInfo/Refused", ddlInjuryMedicalRefused)
+    SetItem(root, "/Contact/InjuryInfo/PhysicianReferred", ddlInjuryPhysicianReferred)
+    root.SelectSingleNode("/Contact/InjuryInfo/ReferredReason").InnerText = tbInjuryNoRefReason.Text
+    SetItem(root, "/Contact/InjuryInfo/TakenToHospital", ddlInjuryTakenToHospital)
+    SetItem(root, "/Contact/InjuryInfo/WhatHospital", ddlInjuryHospital)
+    SetItem(root, "/Contact/InjuryInfo/TransportingAgency", ddlInjuryTransportingAgency)
+    root.SelectSingleNode("/Contact/InjuryInfo/UnitNo").InnerText = tbInjuryUnitNumber.Text
+    root.SelectSingleNode("/Contact/InjuryInfo/TimeOfTransport").InnerText = timeInjuryTransport.Text
+    root.SelectSingleNode("/Contact/InjuryInfo/CheckThoseThatApply/SlurredSpeech").InnerText = CStr(cbInjurySlurred.Checked)
+    root.SelectSingleNode("/Contact/InjuryInfo/CheckThoseThatApply/OdorOfAlcohol").InnerText = CStr(cbInjuryOdor.Checked)
+    root.SelectSingleNode("/Contact/InjuryInfo/CheckThoseThatApply/StaggeredGait").InnerText = CStr(cbInjuryGait.Checked)
+    root.SelectSingleNode("/Contact/InjuryInfo/CheckThoseThatApply/BloodShotEyes").InnerText = CStr(cbInjuryBloodshot.Checked)
+
+    SetInclude(root, "/Contact/Arrested", "HasArrestedInfo", cbIncludeArrest)
+    SetInclude(root, "/Contact/Arrested", "HasForcedInfo", cbIncludeForce)
+    SetItem(root, "/Contact/Arrested/ArrestInfo/WasSubjectArrested", ddIsArrested)
+    If Not dateArrest.xIsEmpty Then root.SelectSingleNode("/Contact/Arrested/ArrestInfo/DateOfArrest/Date").InnerText = dateArrest.xDate.ToShortDateString()
+    root.SelectSingleNode("/Contact/Arrested/ArrestInfo/DateOfArrest/Time").InnerText = timeArrest.Text
+    SetItem(root, "/Contact/Arrested/ArrestInfo/SubjectResist", ddArrestResist)
+    SetItem(root, "/Contact/Arrested/ArrestInfo/HandcuffsUsed", ddArrestHandcuffs)
+    root.SelectSingleNode("/Contact/Arrested/ArrestInfo/ReasonForArrest").InnerText = tbArrestReason.Text
+    SetItem(root, "/Contact/Arrested/OffenderForceUsed/ForceUsedByOffender", ddlOffenderForce)
+    root.SelectSingleNode("/Contact/Arrested/ForceComment").InnerText = tbForceComments.Text
+
+    SetInclude(root, "/Contact/TressPasserInfo", "HasTressPasserInfo", cbIncludeTrespass)
+    If Not dtTresExp.xIsEmpty Then root.SelectSingleNode("/Contact/TressPasserInfo/ExpireDate").InnerText = dtTresExp.xDate.ToShortDateString()
+    root.SelectSingleNode("/Contact/TressPasserInfo/BarredFrom").InnerText = tbBarredFrom.Text
+    root.SelectSingleNode("/Contact/TressPasserInfo/PoliceReferencedNo").InnerText = tbPoliceRefNum.Text
+    root.SelectSingleNode("/Contact/TressPasserInfo/PrimaryPoliceOfficer").InnerText = tbPoliceOfficer.Text
+    CType(root.SelectSingleNode("/Contact/TressPasserInfo/ReasonForBarring"), XmlElement).SetAttribute("Id", CStr(ddtReason.SelectedValue))
+    root.SelectSingleNode("/Contact/TressPasserInfo/AdditionalComments").InnerText = tbTresCond.Text
     hdnXML.Value = root.OuterXml
+  End Sub
+
+  ''' <summary>
+  ''' A section's flag: "True" when its Include box is checked, which ReportSync reads to write it.
+  ''' </summary>
+  Private Sub SetInclude(ByVal root As XmlElement, ByVal path As String, ByVal flag As String, ByVal include As CheckBox)
+    CType(root.SelectSingleNode(path), XmlElement).SetAttribute(flag, CStr(include.Checked))
   End Sub
 
   Private Sub SetItem(ByVal root As XmlElement, ByVal path As String, ByVal list As JalteNor.ZENMERELDropDown)

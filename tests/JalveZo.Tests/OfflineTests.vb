@@ -114,26 +114,34 @@ Public Class OfflineTests
         Assert.DoesNotContain("An error occurred", page)
     End Sub
 
-    ''' <summary>The toolbar's Save stores the activity report; the hidden XML posts without a validation error.</summary>
+    ''' <summary>
+    ''' The toolbar's Save stores the activity report (the hidden XML posts without a validation
+    ''' error); opened again with its reportid, the page shows what was saved.
+    ''' </summary>
     <Fact>
-    Public Sub ActivityReportToolbarSaveStoresTheReport()
+    Public Sub ActivityReportToolbarSaveStoresTheReportThatReopens()
         Dim b As Browser = Browser.LoggedOn()
         Dim reportId As String = b.NewActivityReport()
         Assert.Contains("Completed", b.Page)   ' dispositionlist 104
         Dim street As String = "Elm " & Guid.NewGuid().ToString("N").Substring(0, 8)
         AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save", C & "tbStreetName$Textbox1", street))
         Assert.Equal(street, Scalar("SELECT Street FROM ActivityReport WHERE fk_Report = @p0", reportId))
+        Assert.Contains("value=""" & street & """", b.Open("ActivityReportMainOffline.aspx?reportid=" & reportId & "&reporttype=104&groupid=1"))
     End Sub
 
-    ''' <summary>The toolbar's Save of the offline case report stores its main fields and its sections.</summary>
+    ''' <summary>
+    ''' The toolbar's Save of the offline case report stores its main fields and its sections;
+    ''' opened again with its reportid, the page shows what was saved.
+    ''' </summary>
     <Fact>
-    Public Sub CaseReportToolbarSaveStoresTheReport()
+    Public Sub CaseReportToolbarSaveStoresTheReportThatReopens()
         Dim b As Browser = Browser.LoggedOn()
         b.Open("CaseReportMainOffline.aspx?groupid=1")
         Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
         AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save", C & "tbStreetName$Textbox1", "Oak " & reportId.Substring(0, 8)))
         Assert.Equal("Oak " & reportId.Substring(0, 8), Scalar("SELECT Street FROM CaseReport WHERE fk_Report = @p0", reportId))
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM AlarmInfoReport WHERE fk_Report = @p0", reportId)))
+        Assert.Contains("value=""Oak " & reportId.Substring(0, 8) & """", b.Open("CaseReportMainOffline.aspx?reportid=" & reportId & "&reporttype=103&groupid=1"))
     End Sub
 
     ''' <summary>The side Save of the Clery entry stores the report's Clery incident.</summary>
@@ -170,8 +178,9 @@ Public Class OfflineTests
     End Sub
 
     ''' <summary>
-    ''' The side Save of the contact screen writes the person into the page's XML; that XML, in an
-    ''' activity report file, is brought into the database by ReportSync as the report's contact.
+    ''' The side Save of the contact screen writes the person, its injury details and the new-contact
+    ''' flags into the page's XML; that XML, in an activity report file, is brought into the database
+    ''' by ReportSync as the report's new contact with its injury.
     ''' </summary>
     <Fact>
     Public Sub PersonSideSaveWritesTheXmlThatReportSyncStores()
@@ -181,17 +190,17 @@ Public Class OfflineTests
         b.Open("EntitySingleOffline.aspx?Id=0&Type=100&reportid=" & b.NewActivityReport())
         Assert.Contains("href=""#Injury""", b.Page)
         Dim lastName As String = "Hopper" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "tbFirstName$Textbox1", "Grace", C & "tbLastName$Textbox1", lastName))
+        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "tbFirstName$Textbox1", "Grace", C & "tbLastName$Textbox1", lastName,
+                             C & "cbIncludeInjury", "on", C & "tbInjuryDescription$Textbox1", "Sprained ankle"))
         Dim contact As Xml.XmlDocument = b.PageXml()
         Assert.Equal(lastName, contact.SelectSingleNode("//Person/ContactInformation/Name/LastName").InnerText)
 
-        ' What the offline client adds when it files the report: the record date and the new-contact flags.
+        ' What the offline client adds when it files the report: the record date.
         report.DocumentElement.SetAttribute("RecordDate", "12/14/2026 10:00:00")
-        contact.DocumentElement.SetAttribute("IsNewContact", "True")
-        CType(contact.SelectSingleNode("/Contact/Entity"), Xml.XmlElement).SetAttribute("IsNewEntity", "True")
         AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & report.OuterXml & "<Contacts>" & contact.OuterXml &
                              "</Contacts><Animals/><Vehicles/><Properties/><ExternalAgencyInformations/></Report>"))
         Assert.Equal("Grace", Scalar("SELECT FirstName FROM Entity WHERE LastName = @p0 AND fk_Report IS NOT NULL", lastName))
+        Assert.Equal("Sprained ankle", Scalar("SELECT i.InjuryDescription FROM EntityInjury i JOIN Entity e ON e.pk_Entity = i.fk_Entity WHERE e.LastName = @p0", lastName))
     End Sub
 
     ''' <summary>
