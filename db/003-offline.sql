@@ -1803,3 +1803,49 @@ BEGIN
 END$$
 
 DELIMITER ;
+
+-- The lists of CleryEntryOffline (ddLocationType: the incident's Clery location code, 1 on campus,
+-- 3 off campus, 4 adjacent to campus, as the Clery statistics count them; ddCleryCrimeType) and of
+-- AnimalOffline (ddlAnimalType, ddlBreed, ddlHairColor, ddlHairLength), read through DropDownListGet.
+CREATE TABLE LocationType (
+  pk_LocationType INT AUTO_INCREMENT PRIMARY KEY,
+  LocationType VARCHAR(50) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO LocationType (pk_LocationType, LocationType) VALUES (1, 'On Campus'), (3, 'Off Campus'), (4, 'Adjacent to Campus');
+
+CREATE TABLE CleryCrimeType (
+  pk_CleryCrimeType INT AUTO_INCREMENT PRIMARY KEY,
+  CleryCrimeType VARCHAR(100) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO CleryCrimeType (CleryCrimeType) VALUES ('Murder/Non-Negligent Manslaughter'), ('Negligent Manslaughter'), ('Rape'),
+  ('Fondling'), ('Robbery'), ('Aggravated Assault'), ('Burglary'), ('Motor Vehicle Theft'), ('Arson'), ('Stalking');
+
+CREATE TABLE AnimalType (
+  pk_AnimalType INT AUTO_INCREMENT PRIMARY KEY,
+  AnimalType VARCHAR(50) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO AnimalType (AnimalType) VALUES ('Dog'), ('Cat'), ('Horse'), ('Bird'), ('Other');
+
+CREATE TABLE AnimalBreed (
+  pk_AnimalBreed INT AUTO_INCREMENT PRIMARY KEY,
+  AnimalBreed VARCHAR(50) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO AnimalBreed (AnimalBreed) VALUES ('Labrador Retriever'), ('German Shepherd'), ('Beagle'), ('Mixed Breed'), ('Siamese'), ('Domestic Shorthair');
+
+CREATE TABLE AnimalHairColor (
+  pk_AnimalHairColor INT AUTO_INCREMENT PRIMARY KEY,
+  AnimalHairColor VARCHAR(50) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO AnimalHairColor (AnimalHairColor) VALUES ('Black'), ('Brown'), ('White'), ('Tan'), ('Gray'), ('Spotted');
+
+CREATE TABLE HairLength (
+  pk_HairLength INT AUTO_INCREMENT PRIMARY KEY,
+  HairLength VARCHAR(50) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO HairLength (HairLength) VALUES ('Short'), ('Medium'), ('Long'), ('Hairless');

@@ -104,8 +104,83 @@ Partial Public Class CleryEntryOffline
                 End If
             End Try
         End With
+        InsertCleryCrimesAndOffenders(CInt(ViewState("cleryincidentid")))
 
     End Sub
+    ''' <summary>
+    ''' Add Crime: a crime of the chosen type, with its description, joins the entry's CrimeList.
+    ''' </summary>
+    Private Sub btnAddCrime_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddCrime.ServerClick
+        Dim doc As New System.Xml.XmlDocument
+        doc.LoadXml(hdnXML.Value)
+        Dim crime As System.Xml.XmlElement = doc.CreateElement("Crime")
+        crime.SetAttribute("Id", "-1")
+        crime.SetAttribute("IsDeleted", "False")
+        Dim code As System.Xml.XmlElement = CType(crime.AppendChild(doc.CreateElement("CrimeCode")), System.Xml.XmlElement)
+        code.SetAttribute("Id", CStr(ddCleryCrimeType.SelectedValue))
+        code.InnerText = ddCleryCrimeType.SelectedText
+        crime.AppendChild(doc.CreateElement("CrimeDesc")).InnerText = tbCleryCrimeDesc.Text
+        doc.DocumentElement.SelectSingleNode("CrimeList").AppendChild(crime)
+        hdnXML.Value = doc.DocumentElement.OuterXml
+    End Sub
+
+    ''' <summary>
+    ''' Add Person: an offender joins the entry's OffenderList, with no arrest or referral marked.
+    ''' </summary>
+    Private Sub btnAddPerson_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddPerson.ServerClick
+        Dim doc As New System.Xml.XmlDocument
+        doc.LoadXml(hdnXML.Value)
+        Dim offenders As System.Xml.XmlNode = doc.DocumentElement.SelectSingleNode("OffenderList")
+        Dim person As System.Xml.XmlElement = doc.CreateElement("Person")
+        person.SetAttribute("Id", "-1")
+        person.SetAttribute("IsDeleted", "False")
+        person.AppendChild(doc.CreateElement("Name")).InnerText = "Person " & (offenders.ChildNodes.Count + 1).ToString()
+        For Each offence As String In New String() {"Alcohol", "Drug", "Weapon"}
+            Dim item As System.Xml.XmlNode = person.AppendChild(doc.CreateElement(offence))
+            item.AppendChild(doc.CreateElement("Arrested")).InnerText = "False"
+            item.AppendChild(doc.CreateElement("Referred")).InnerText = "False"
+        Next
+        offenders.AppendChild(person)
+        hdnXML.Value = doc.DocumentElement.OuterXml
+    End Sub
+
+    ''' <summary>
+    ''' Stores the crimes and offenders of the entry's lists under the incident just saved.
+    ''' </summary>
+    Private Sub InsertCleryCrimesAndOffenders(ByVal cleryIncidentId As Integer)
+        Dim doc As New System.Xml.XmlDocument
+        doc.LoadXml(hdnXML.Value)
+        Dim sqlConnection As New SqlConnection(CStr(Application("SQLConnectionString")))
+        Try
+            sqlConnection.Open()
+            For Each crime As System.Xml.XmlElement In doc.DocumentElement.SelectNodes("CrimeList/Crime[@IsDeleted='False']")
+                Dim cmd As New SqlCommand("CleryIncidentCrimeInsert", sqlConnection)
+                cmd.CommandType = CommandType.StoredProcedure
+                cmd.Parameters.Add("@fk_User", SqlDbType.Int, 4).Value = Session("userguid")
+                cmd.Parameters.Add("@fk_CleryIncident", SqlDbType.Int, 4).Value = cleryIncidentId
+                cmd.Parameters.Add("@CrimeCode", SqlDbType.Int, 4).Value = CInt(CType(crime.SelectSingleNode("CrimeCode"), System.Xml.XmlElement).GetAttribute("Id"))
+                cmd.Parameters.Add("@CrimeDesc", SqlDbType.VarChar, 100).Value = If(crime.SelectSingleNode("CrimeDesc").InnerText = "", CObj(DBNull.Value), crime.SelectSingleNode("CrimeDesc").InnerText)
+                cmd.ExecuteNonQuery()
+            Next
+            For Each person As System.Xml.XmlElement In doc.DocumentElement.SelectNodes("OffenderList/Person[@IsDeleted='False']")
+                Dim cmd As New SqlCommand("CleryIncidentOffenderInsert", sqlConnection)
+                cmd.CommandType = CommandType.StoredProcedure
+                cmd.Parameters.Add("@fk_User", SqlDbType.Int, 4).Value = Session("userguid")
+                cmd.Parameters.Add("@fk_CleryIncident", SqlDbType.Int, 4).Value = cleryIncidentId
+                For Each flag As String In New String() {"Alch", "Drug", "Weapon"}
+                    Dim item As System.Xml.XmlNode = person.SelectSingleNode(If(flag = "Alch", "Alcohol", flag))
+                    cmd.Parameters.Add("@Is" & flag & "Arrest", SqlDbType.Bit, 1).Value = (item.SelectSingleNode("Arrested").InnerText = "True")
+                    cmd.Parameters.Add("@Is" & flag & "Refer", SqlDbType.Bit, 1).Value = (item.SelectSingleNode("Referred").InnerText = "True")
+                Next
+                cmd.ExecuteNonQuery()
+            Next
+        Finally
+            If sqlConnection.State = ConnectionState.Open Then
+                sqlConnection.Close()
+            End If
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Replaces any existing hidden-field data with an empty skeleton.
     ''' </summary>

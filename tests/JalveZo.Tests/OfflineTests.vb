@@ -144,19 +144,33 @@ Public Class OfflineTests
         Assert.Contains("value=""Oak " & reportId.Substring(0, 8) & """", b.Open("CaseReportMainOffline.aspx?reportid=" & reportId & "&reporttype=103&groupid=1"))
     End Sub
 
-    ''' <summary>The side Save of the Clery entry stores the report's Clery incident.</summary>
+    ''' <summary>
+    ''' The Clery entry lists the Clery locations and crime types; a crime of a type and an offender
+    ''' added to the entry are stored by its side Save with the incident, and CleryStats counts the crime.
+    ''' </summary>
     <Fact>
-    Public Sub CleryEntrySideSaveStoresTheIncident()
+    Public Sub CleryEntryWithACrimeAndAnOffenderIsCountedByCleryStats()
         Dim b As Browser = Browser.LoggedOn()
         Dim reportId As String = b.NewActivityReport()
         b.Open("CleryEntryOffline.aspx?reportid=" & reportId)
-        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "cbRace", "on"))
+        Assert.Contains(">On Campus<", b.Page)
+        Dim burglary As String = Regex.Match(b.Page, "value=""(\d+)""[^>]*>Burglary<").Groups(1).Value
+        Dim crime As String = "Dorm burglary " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        AssertNoError(b.Post("__EVENTTARGET", C & "btnAddCrime", C & "ddCleryCrimeType$Item", burglary, C & "tbCleryCrimeDesc$Textbox1", crime))
+        AssertNoError(b.Post("__EVENTTARGET", C & "btnAddPerson"))
+        AssertNoError(b.Post("__EVENTTARGET", "", "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "ddLocationType$Item", "1", C & "cbRace", "on"))
         Assert.True(CBool(Scalar("SELECT IsRaceRelated FROM CleryIncident WHERE fk_Report = @p0", reportId)))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM CleryIncidentOffender o JOIN CleryIncident i ON i.pk_CleryIncident = o.fk_CleryIncident WHERE i.fk_Report = @p0", reportId)))
+
+        b.Open("CleryStats.aspx")
+        Dim year As Integer = CDate(Scalar("SELECT RecordDate FROM Report WHERE pk_Report = @p0", reportId)).Year
+        b.Post("ctl00$ContentMain$tb_EndYear$Textbox1", year.ToString(), "ctl00$ContentMain$btnPrint", "Print")
+        Assert.Matches(crime & "</span>\s*<span>0</span>\s*<span>0</span>\s*<span>1</span>", b.Page)
     End Sub
 
     ''' <summary>
-    ''' The side Save of the animal screen writes what was entered into the page's XML; that XML,
-    ''' in an activity report file, is brought into the database by ReportSync.
+    ''' The animal screen lists the animal types and breeds; its side Save writes what was entered into
+    ''' the page's XML; that XML, in an activity report file, is brought into the database by ReportSync.
     ''' </summary>
     <Fact>
     Public Sub AnimalSideSaveWritesTheXmlThatReportSyncStores()
@@ -165,7 +179,10 @@ Public Class OfflineTests
         Dim report As Xml.XmlDocument = b.PageXml()
         b.Open("AnimalOffline.aspx?entityid=0&reporttype=104&reportid=" & b.NewActivityReport())
         Dim name As String = "Rex" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "txtAnimalName$Textbox1", name, C & "txtTag$Textbox1", "T-77"))
+        Dim beagle As String = Regex.Match(b.Page, "value=""(\d+)""[^>]*>Beagle<").Groups(1).Value
+        Assert.Contains(">Dog<", b.Page)
+        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "txtAnimalName$Textbox1", name, C & "txtTag$Textbox1", "T-77",
+                             C & "ddlBreed$Item", beagle))
         Dim animal As Xml.XmlDocument = b.PageXml()
         Assert.Equal(name, animal.SelectSingleNode("/Animal/Name").InnerText)
 
@@ -175,6 +192,7 @@ Public Class OfflineTests
         AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & report.OuterXml & "<Contacts/><Animals>" & animal.OuterXml &
                              "</Animals><Vehicles/><Properties/><ExternalAgencyInformations/></Report>"))
         Assert.Equal("T-77", Scalar("SELECT Tag FROM Animal WHERE Name = @p0", name))
+        Assert.Equal(CInt(beagle), CInt(Scalar("SELECT fk_AnimalBreed FROM Animal WHERE Name = @p0", name)))
     End Sub
 
     ''' <summary>
