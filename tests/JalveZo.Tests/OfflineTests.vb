@@ -316,4 +316,15 @@ Public Class OfflineTests
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM CitationReport WHERE fk_Report = @p0", reportId)))
     End Sub
 
+    ''' <summary>The page shown after an offline daily event is added: its group in the title, the message and Yes/No.</summary>
+    <Fact>
+    Public Sub DailyEventSingleAddedOfflineShowsItsMessageAndChoices()
+        Dim b As Browser = Browser.LoggedOn()
+        AssertNoError(b.Open("DailyEventSingleAddedOffline.aspx?groupid=1&eventid=1"))
+        Assert.Contains("Successfully Added Daily Event For " & CStr(Scalar("SELECT [Group] FROM [Group] WHERE pk_Group = 1")) & ".", b.Page)
+        Assert.Contains("You have entered a SINGLE entry", b.Page)
+        Assert.Contains("value=""Yes""", b.Page)
+        Assert.Contains("value=""No""", b.Page)
+    End Sub
+
 End Class
