@@ -18,7 +18,7 @@
   <div><ComponentArt:TabStrip ID="Tabstrip1" runat="server" AutoPostBackOnSelect="true"><Tabs><ComponentArt:TabStripTab Text="Officers" /><ComponentArt:TabStripTab Text="Department" /><ComponentArt:TabStripTab Text="Overtime" /></Tabs></ComponentArt:TabStrip></div>
   <table><tr><td id="tdHeader" runat="server"></td></tr></table>
   <table><tr id="trMonthlyView" runat="server"><td></td></tr></table>
-  <div><asp:Label ID="lblOfficerListLabel" runat="server" Text="Officer List Label" /> <zen:ZENMERELDropDown ID="ddlOfficer" runat="server" /></div>
+  <div><asp:Label ID="lblOfficerListLabel" runat="server" Text="Officer List Label" /> <zen:ZENMERELDropDown ID="ddlOfficer" runat="server" AutoPostBack="true" /></div>
   <div><rad:RadCalendar ID="RadCalendarOfficer" runat="server" /></div>
   <div>Rdbtnlst Monthly <asp:RadioButtonList ID="rdbtnlstMonthly" runat="server" RepeatDirection="Horizontal"><asp:ListItem Value="0" Selected="True">Schedule</asp:ListItem><asp:ListItem Value="1">Officer date type</asp:ListItem><asp:ListItem Value="2">Department date type</asp:ListItem><asp:ListItem Value="3">Clear officers</asp:ListItem><asp:ListItem Value="4">Overtime</asp:ListItem></asp:RadioButtonList></div>
   <div><asp:RadioButton ID="rdoQuickDate" runat="server" Text="Rdo Quick Date" /></div>

@@ -57,6 +57,8 @@ Partial Public Class MonthlyView
     Private IsAdmin As Boolean
     Private IsOfficer As Boolean
     Private MPS As MasterPageSchedule
+    Private _officerSchedule As DataSet
+    Private _officerOtEvents As DataTable
 
     Public Property IsOfficerView() As Boolean
         Get
@@ -346,29 +348,47 @@ Partial Public Class MonthlyView
     ''' </summary>
     Private Sub BindOTCalendar()
         Dim monthStart As New Date(RadCalendarOT.FocusedDate.Year, RadCalendarOT.FocusedDate.Month, 1)
+        Dim schedule As DataSet = Nothing
+        Dim otEvents As DataTable = Nothing
+        LoadMonth(monthStart, ddOfficer.SelectedValue, schedule, otEvents)
+        DSShiftSchedule = schedule
+        DTOtEvents = otEvents
+        ViewState("OTMonth") = monthStart
+    End Sub
+
+    ''' <summary>
+    ''' The scheduled days of an officer (and the department's day types) and the group's overtime events
+    ''' of the month that starts on monthStart.
+    ''' </summary>
+    Private Sub LoadMonth(ByVal monthStart As Date, ByVal officerId As Integer, ByRef schedule As DataSet, ByRef otEvents As DataTable)
         Dim myConnection As New SqlClient.SqlConnection(CType(Application("SQLConnectionString"), String))
 
         Dim scheduleCMD As New SqlClient.SqlCommand("Sch_GetOfficerMonthSchedule", myConnection)
         scheduleCMD.CommandType = CommandType.StoredProcedure
-        scheduleCMD.Parameters.Add("@officerId", SqlDbType.Int).Value = ddOfficer.SelectedValue
+        scheduleCMD.Parameters.Add("@officerId", SqlDbType.Int).Value = officerId
         scheduleCMD.Parameters.Add("@groupid", SqlDbType.Int).Value = Me.ViewState("groupid")
         scheduleCMD.Parameters.Add("@StartDate", SqlDbType.DateTime).Value = monthStart
         scheduleCMD.Parameters.Add("@EndDate", SqlDbType.DateTime).Value = monthStart.AddMonths(1)
-        Dim schedule As New DataSet("ShiftSchedule")
+        schedule = New DataSet("ShiftSchedule")
         Dim da As New SqlClient.SqlDataAdapter(scheduleCMD)
         da.Fill(schedule)
-        DSShiftSchedule = schedule
 
         Dim otCMD As New SqlClient.SqlCommand("Sch_GetOTEventsByGroup", myConnection)
         otCMD.CommandType = CommandType.StoredProcedure
         otCMD.Parameters.Add("@groupid", SqlDbType.Int).Value = Me.ViewState("groupid")
         otCMD.Parameters.Add("@StartDate", SqlDbType.DateTime).Value = monthStart
         otCMD.Parameters.Add("@EndDate", SqlDbType.DateTime).Value = monthStart.AddMonths(1)
-        Dim otEvents As New DataTable("OtEvents")
+        otEvents = New DataTable("OtEvents")
         da = New SqlClient.SqlDataAdapter(otCMD)
         da.Fill(otEvents)
-        DTOtEvents = otEvents
-        ViewState("OTMonth") = monthStart
+    End Sub
+
+    ''' <summary>
+    ''' The Officers (and Department) tab's calendar: the days of the officer chosen in ddlOfficer and the
+    ''' group's overtime events, for the month it shows.
+    ''' </summary>
+    Private Sub RadCalendarOfficer_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadCalendarOfficer.PreRender
+        LoadMonth(New Date(RadCalendarOfficer.FocusedDate.Year, RadCalendarOfficer.FocusedDate.Month, 1), ddlOfficer.SelectedValue, _officerSchedule, _officerOtEvents)
     End Sub
 
     Private Sub ddOfficer_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ddOfficer.SelectedIndexChanged
@@ -386,17 +406,19 @@ Partial Public Class MonthlyView
     ''' A day of the overtime calendar lists the officer's shift and day type and the overtime events, each
     ''' event linking to its OTDetails (in the page's OTDetails frame; its Request refreshes this calendar).
     ''' </summary>
-    Private Sub RadCalendarOT_DayRender(ByVal sender As Object, ByVal e As DayRenderEventArgs) Handles RadCalendarOT.DayRender
+    Private Sub RadCalendarOT_DayRender(ByVal sender As Object, ByVal e As DayRenderEventArgs) Handles RadCalendarOT.DayRender, RadCalendarOfficer.DayRender
         Dim html As New System.Text.StringBuilder
-        If DSShiftSchedule IsNot Nothing AndAlso DSShiftSchedule.Tables.Count > 0 Then
-            For Each row As DataRow In DSShiftSchedule.Tables(0).Rows
+        Dim schedule As DataSet = If(sender Is RadCalendarOfficer, _officerSchedule, DSShiftSchedule)
+        Dim otEvents As DataTable = If(sender Is RadCalendarOfficer, _officerOtEvents, DTOtEvents)
+        If schedule IsNot Nothing AndAlso schedule.Tables.Count > 0 Then
+            For Each row As DataRow In schedule.Tables(0).Rows
                 If CDate(row("date")).Date = e.Day.Date Then
                     html.Append("<br/>" & HttpUtility.HtmlEncode((row("Shift").ToString & " " & row("day_type").ToString).Trim))
                 End If
             Next
         End If
-        If DTOtEvents IsNot Nothing Then
-            For Each row As DataRow In DTOtEvents.Rows
+        If otEvents IsNot Nothing Then
+            For Each row As DataRow In otEvents.Rows
                 If CDate(row("StartTime")).Date = e.Day.Date Then
                     html.Append("<br/><a target=""OTDetails"" href=""" & ResolveUrl("~/Modules/Scheduling/OTDetails.aspx") & "?OTEventID=" & row("pk_OTEventID").ToString & _
                                 "&amp;SELECTEDDATE=" & HttpUtility.UrlEncode(e.Day.Date.ToString("M/d/yyyy")) & "&amp;groupid=" & Me.ViewState("groupid").ToString & """>" & _

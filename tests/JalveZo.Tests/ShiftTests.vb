@@ -140,6 +140,22 @@ Public Class ShiftTests
         Assert.Contains(mark & "night 22:00-06:00", b.Post(page, month, Values("ctl00$ContentMain$ddOfficer$Item", "1")))
     End Sub
 
+    ''' <summary>MonthlyView's Officers tab: choosing an officer shows that officer's shifts and the group's overtime events of the month.</summary>
+    <Fact>
+    Public Sub MonthlyViewOfficersTabShowsTheOfficersShifts()
+        Dim mark As String = "O" & Date.Now.Ticks Mod 100000000
+        Dim day As New Date(Date.Today.Year, Date.Today.Month, 10)
+        Dim shiftId As Object = SiteTests.Sql("INSERT INTO Sch_Shift (shift_name, start_tm, end_tm, fk_groupid) VALUES (@n, '07:00', '15:00', 1); SELECT LAST_INSERT_ID();", "@n", mark & "day")
+        SiteTests.Sql("INSERT INTO Sch_OfficerDailyInfo (fk_officer_id, `date`, fk_groupid, fk_shift_id) VALUES (1, @d, 1, @s)", "@d", day, "@s", shiftId)
+        SiteTests.Sql("INSERT INTO Sch_OTEvent (fk_groupid, OTEvent, StartTime) VALUES (1, @n, @d)", "@n", mark & " game", "@d", day)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "MonthlyView.aspx?groupid=1"
+        Dim month As String = b.Post(page, b.Get(page), Values("ctl00$ContentMain$ddlOfficer$Item", "1"))
+        Assert.Contains(mark & "day 07:00-15:00", month)
+        Assert.Contains(mark & " game</a>", month)
+    End Sub
+
     ''' <summary>OTDetails shows an overtime event; Request writes the officer's request and (an approver's) day.</summary>
     <Fact>
     Public Sub OvertimeRequestIsWritten()
