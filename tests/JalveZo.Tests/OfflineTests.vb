@@ -75,6 +75,11 @@ Public Class OfflineTests
             Dim name As String = Guid.NewGuid().ToString("N") & ".xml"
             Directory.CreateDirectory(NetworkPath)
             File.WriteAllText(Path.Combine(NetworkPath, name), xml)
+            Return Submit(listField, name)
+        End Function
+
+        ''' <summary>Submits the NetworkPath file name on ReportSync.</summary>
+        Public Function Submit(ByVal listField As String, ByVal name As String) As String
             Open("ReportSync.aspx")
             Return Post(listField, name, "Button1", "Submit")
         End Function
@@ -109,41 +114,63 @@ Public Class OfflineTests
         Assert.DoesNotContain("An error occurred", page)
     End Sub
 
-    ''' <summary>The toolbar's Save stores the activity report; the hidden XML posts without a validation error.</summary>
+    ''' <summary>
+    ''' The toolbar's Save stores the activity report (the hidden XML posts without a validation
+    ''' error); opened again with its reportid, the page shows what was saved.
+    ''' </summary>
     <Fact>
-    Public Sub ActivityReportToolbarSaveStoresTheReport()
+    Public Sub ActivityReportToolbarSaveStoresTheReportThatReopens()
         Dim b As Browser = Browser.LoggedOn()
         Dim reportId As String = b.NewActivityReport()
         Assert.Contains("Completed", b.Page)   ' dispositionlist 104
         Dim street As String = "Elm " & Guid.NewGuid().ToString("N").Substring(0, 8)
         AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save", C & "tbStreetName$Textbox1", street))
         Assert.Equal(street, Scalar("SELECT Street FROM ActivityReport WHERE fk_Report = @p0", reportId))
+        Assert.Contains("value=""" & street & """", b.Open("ActivityReportMainOffline.aspx?reportid=" & reportId & "&reporttype=104&groupid=1"))
     End Sub
 
-    ''' <summary>The toolbar's Save of the offline case report stores its main fields and its sections.</summary>
+    ''' <summary>
+    ''' The toolbar's Save of the offline case report stores its main fields and its sections;
+    ''' opened again with its reportid, the page shows what was saved.
+    ''' </summary>
     <Fact>
-    Public Sub CaseReportToolbarSaveStoresTheReport()
+    Public Sub CaseReportToolbarSaveStoresTheReportThatReopens()
         Dim b As Browser = Browser.LoggedOn()
         b.Open("CaseReportMainOffline.aspx?groupid=1")
         Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
         AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save", C & "tbStreetName$Textbox1", "Oak " & reportId.Substring(0, 8)))
         Assert.Equal("Oak " & reportId.Substring(0, 8), Scalar("SELECT Street FROM CaseReport WHERE fk_Report = @p0", reportId))
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM AlarmInfoReport WHERE fk_Report = @p0", reportId)))
-    End Sub
-
-    ''' <summary>The side Save of the Clery entry stores the report's Clery incident.</summary>
-    <Fact>
-    Public Sub CleryEntrySideSaveStoresTheIncident()
-        Dim b As Browser = Browser.LoggedOn()
-        Dim reportId As String = b.NewActivityReport()
-        b.Open("CleryEntryOffline.aspx?reportid=" & reportId)
-        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "cbRace", "on"))
-        Assert.True(CBool(Scalar("SELECT IsRaceRelated FROM CleryIncident WHERE fk_Report = @p0", reportId)))
+        Assert.Contains("value=""Oak " & reportId.Substring(0, 8) & """", b.Open("CaseReportMainOffline.aspx?reportid=" & reportId & "&reporttype=103&groupid=1"))
     End Sub
 
     ''' <summary>
-    ''' The side Save of the animal screen writes what was entered into the page's XML; that XML,
-    ''' in an activity report file, is brought into the database by ReportSync.
+    ''' The Clery entry lists the Clery locations and crime types; a crime of a type and an offender
+    ''' added to the entry are stored by its side Save with the incident, and CleryStats counts the crime.
+    ''' </summary>
+    <Fact>
+    Public Sub CleryEntryWithACrimeAndAnOffenderIsCountedByCleryStats()
+        Dim b As Browser = Browser.LoggedOn()
+        Dim reportId As String = b.NewActivityReport()
+        b.Open("CleryEntryOffline.aspx?reportid=" & reportId)
+        Assert.Contains(">On Campus<", b.Page)
+        Dim burglary As String = Regex.Match(b.Page, "value=""(\d+)""[^>]*>Burglary<").Groups(1).Value
+        Dim crime As String = "Dorm burglary " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        AssertNoError(b.Post("__EVENTTARGET", C & "btnAddCrime", C & "ddCleryCrimeType$Item", burglary, C & "tbCleryCrimeDesc$Textbox1", crime))
+        AssertNoError(b.Post("__EVENTTARGET", C & "btnAddPerson"))
+        AssertNoError(b.Post("__EVENTTARGET", "", "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "ddLocationType$Item", "1", C & "cbRace", "on"))
+        Assert.True(CBool(Scalar("SELECT IsRaceRelated FROM CleryIncident WHERE fk_Report = @p0", reportId)))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM CleryIncidentOffender o JOIN CleryIncident i ON i.pk_CleryIncident = o.fk_CleryIncident WHERE i.fk_Report = @p0", reportId)))
+
+        b.Open("CleryStats.aspx")
+        Dim year As Integer = CDate(Scalar("SELECT RecordDate FROM Report WHERE pk_Report = @p0", reportId)).Year
+        b.Post("ctl00$ContentMain$tb_EndYear$Textbox1", year.ToString(), "ctl00$ContentMain$btnPrint", "Print")
+        Assert.Matches(crime & "</span>\s*<span>0</span>\s*<span>0</span>\s*<span>1</span>", b.Page)
+    End Sub
+
+    ''' <summary>
+    ''' The animal screen lists the animal types and breeds; its side Save writes what was entered into
+    ''' the page's XML; that XML, in an activity report file, is brought into the database by ReportSync.
     ''' </summary>
     <Fact>
     Public Sub AnimalSideSaveWritesTheXmlThatReportSyncStores()
@@ -152,7 +179,10 @@ Public Class OfflineTests
         Dim report As Xml.XmlDocument = b.PageXml()
         b.Open("AnimalOffline.aspx?entityid=0&reporttype=104&reportid=" & b.NewActivityReport())
         Dim name As String = "Rex" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "txtAnimalName$Textbox1", name, C & "txtTag$Textbox1", "T-77"))
+        Dim beagle As String = Regex.Match(b.Page, "value=""(\d+)""[^>]*>Beagle<").Groups(1).Value
+        Assert.Contains(">Dog<", b.Page)
+        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "txtAnimalName$Textbox1", name, C & "txtTag$Textbox1", "T-77",
+                             C & "ddlBreed$Item", beagle))
         Dim animal As Xml.XmlDocument = b.PageXml()
         Assert.Equal(name, animal.SelectSingleNode("/Animal/Name").InnerText)
 
@@ -162,11 +192,13 @@ Public Class OfflineTests
         AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & report.OuterXml & "<Contacts/><Animals>" & animal.OuterXml &
                              "</Animals><Vehicles/><Properties/><ExternalAgencyInformations/></Report>"))
         Assert.Equal("T-77", Scalar("SELECT Tag FROM Animal WHERE Name = @p0", name))
+        Assert.Equal(CInt(beagle), CInt(Scalar("SELECT fk_AnimalBreed FROM Animal WHERE Name = @p0", name)))
     End Sub
 
     ''' <summary>
-    ''' The side Save of the contact screen writes the person into the page's XML; that XML, in an
-    ''' activity report file, is brought into the database by ReportSync as the report's contact.
+    ''' The side Save of the contact screen writes the person, its injury details and the new-contact
+    ''' flags into the page's XML; that XML, in an activity report file, is brought into the database
+    ''' by ReportSync as the report's new contact with its injury.
     ''' </summary>
     <Fact>
     Public Sub PersonSideSaveWritesTheXmlThatReportSyncStores()
@@ -176,41 +208,36 @@ Public Class OfflineTests
         b.Open("EntitySingleOffline.aspx?Id=0&Type=100&reportid=" & b.NewActivityReport())
         Assert.Contains("href=""#Injury""", b.Page)
         Dim lastName As String = "Hopper" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "tbFirstName$Textbox1", "Grace", C & "tbLastName$Textbox1", lastName))
+        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "tbFirstName$Textbox1", "Grace", C & "tbLastName$Textbox1", lastName,
+                             C & "cbIncludeInjury", "on", C & "tbInjuryDescription$Textbox1", "Sprained ankle"))
         Dim contact As Xml.XmlDocument = b.PageXml()
         Assert.Equal(lastName, contact.SelectSingleNode("//Person/ContactInformation/Name/LastName").InnerText)
 
-        ' What the offline client adds when it files the report: the record date and the new-contact flags.
+        ' What the offline client adds when it files the report: the record date.
         report.DocumentElement.SetAttribute("RecordDate", "12/14/2026 10:00:00")
-        contact.DocumentElement.SetAttribute("IsNewContact", "True")
-        CType(contact.SelectSingleNode("/Contact/Entity"), Xml.XmlElement).SetAttribute("IsNewEntity", "True")
         AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & report.OuterXml & "<Contacts>" & contact.OuterXml &
                              "</Contacts><Animals/><Vehicles/><Properties/><ExternalAgencyInformations/></Report>"))
         Assert.Equal("Grace", Scalar("SELECT FirstName FROM Entity WHERE LastName = @p0 AND fk_Report IS NOT NULL", lastName))
+        Assert.Equal("Sprained ankle", Scalar("SELECT i.InjuryDescription FROM EntityInjury i JOIN Entity e ON e.pk_Entity = i.fk_Entity WHERE e.LastName = @p0", lastName))
     End Sub
 
     ''' <summary>
-    ''' The property screen lists the property dispositions and holds the item's XML; filled in and
-    ''' filed in an activity report, ReportSync stores the item.
+    ''' The property screen lists the property dispositions; its side Save files the item in its
+    ''' report's file in NetworkPath, which ReportSync's Submit stores with the report.
     ''' </summary>
     <Fact>
-    Public Sub PropertyXmlIsStoredByReportSync()
+    Public Sub PropertySideSaveFilesTheItemThatReportSyncStores()
         Dim b As Browser = Browser.LoggedOn()
-        b.NewActivityReport()
-        Dim report As Xml.XmlDocument = b.PageXml()
-        b.Open("PropertySingleOffline.aspx?propertyid=0&itemtype=105&reporttype=104&reportid=" & b.NewActivityReport())
+        Dim reportId As String = b.NewActivityReport()
+        b.Open("PropertySingleOffline.aspx?propertyid=0&itemtype=105&reporttype=104&reportid=" & reportId)
         Assert.Contains(">Returned to owner<", b.Page)   ' dispositionlist 135
-        Dim item As Xml.XmlDocument = b.PageXml()
         Dim description As String = "Bicycle " & Guid.NewGuid().ToString("N")
+        Directory.CreateDirectory(NetworkPath)
+        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "tbPropertyDescription$Textbox1", description, C & "tbBrand$Textbox1", "Trek"))
+        Assert.Contains(description, File.ReadAllText(Path.Combine(NetworkPath, reportId & ".xml")))
 
-        ' What the offline client writes into the item and the report before filing them.
-        item.SelectSingleNode("/Property/PropertyDescription").InnerText = description
-        item.SelectSingleNode("/Property/Brand").InnerText = "Trek"
-        item.DocumentElement.SetAttribute("IsNewProperty", "True")
-        report.DocumentElement.SetAttribute("RecordDate", "12/14/2026 10:00:00")
-        AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & report.OuterXml & "<Contacts/><Animals/><Vehicles/><Properties>" &
-                             item.OuterXml & "</Properties><ExternalAgencyInformations/></Report>"))
-        Assert.Equal("Trek", Scalar("SELECT Brand FROM Property WHERE Description = @p0", description))
+        AssertNoError(b.Submit("hdnFilesToDeleteList", reportId & ".xml"))
+        Assert.Equal("Trek", Scalar("SELECT Brand FROM Property WHERE Description = @p0 AND fk_Report = @p1", description, reportId))
     End Sub
 
     ''' <summary>The module toolbar's Save inserts the single shift.</summary>
@@ -251,37 +278,53 @@ Public Class OfflineTests
         Next
     End Sub
 
-    ''' <summary>The group shift screen's XML, filled in and filed by the offline client, is stored by ReportSync's module sync.</summary>
+    ''' <summary>The group shift screen's toolbar Save files the shift in NetworkPath; ReportSync's module sync stores it.</summary>
     <Fact>
-    Public Sub GroupShiftXmlIsStoredByReportSync()
+    Public Sub GroupShiftToolbarSaveFilesTheShiftThatReportSyncStores()
         Dim b As Browser = Browser.LoggedOn()
         b.Open("ShiftInformationGroupOffline.aspx?groupid=1")
-        Dim shift As Xml.XmlDocument = b.PageXml()
         Dim narrative As String = "Group shift " & Guid.NewGuid().ToString("N")
-        shift.SelectSingleNode("//ShiftStart/Date").InnerText = "12/14/2026"
-        shift.SelectSingleNode("//ShiftStart/Time").InnerText = "08:00"
-        shift.SelectSingleNode("//Narrative").InnerText = narrative
-        AssertNoError(b.Sync("hdnModuleFilesToDeleteList", "<Module>" & shift.OuterXml & "</Module>"))
+        Directory.CreateDirectory(NetworkPath)
+        AssertNoError(b.Post("__EVENTTARGET", C & "ModuleToolBar1", "__EVENTARGUMENT", "Save", C & "tbNarrative$Textbox1", narrative,
+                             C & "dateShiftStartTime$DateTextBox", "12/14/2026", C & "timeShiftStartTime$TimeBox", "08:00"))
+        Dim saved As String = Directory.GetFiles(NetworkPath).Single(Function(f) File.ReadAllText(f).Contains(narrative))
+
+        AssertNoError(b.Submit("hdnModuleFilesToDeleteList", Path.GetFileName(saved)))
         Assert.Equal(New Date(2026, 12, 14, 8, 0, 0), CDate(Scalar("SELECT ShiftStart FROM GroupShiftInformation WHERE Narrative = @p0", narrative)))
     End Sub
 
     ''' <summary>
     ''' The citation screen (WebForm2, served as CitationReportMainOffline.aspx) creates its report and
-    ''' lists its dispositions; its XML with a citation number, filed by the offline client, is stored by ReportSync.
+    ''' lists its dispositions; its toolbar Save files the citation as the report's file in NetworkPath,
+    ''' which ReportSync's Submit stores in that report.
     ''' </summary>
     <Fact>
-    Public Sub CitationXmlIsStoredByReportSync()
+    Public Sub CitationToolbarSaveFilesTheReportThatReportSyncStores()
         Dim b As Browser = Browser.LoggedOn()
         AssertNoError(b.Open("CitationReportMainOffline.aspx?groupid=1"))
         Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
         Assert.Equal(111, CInt(Scalar("SELECT fk_ReportType FROM Report WHERE pk_Report = @p0", reportId)))
         Assert.Contains(">Voided<", b.Page)   ' dispositionlist 111
 
-        Dim citation As Xml.XmlDocument = b.PageXml()
         Dim number As String = "C" & Guid.NewGuid().ToString("N").Substring(0, 12)
-        citation.SelectSingleNode("//CitationNumber").InnerText = number
-        AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & citation.OuterXml & "<Contacts/><Animals/><Vehicles/><Properties/><ExternalAgencyInformations/></Report>"))
-        Assert.Equal(111, CInt(Scalar("SELECT r.fk_ReportType FROM Report r JOIN CitationReport c ON c.fk_Report = r.pk_Report WHERE r.ReferenceNumber = @p0", number)))
+        Directory.CreateDirectory(NetworkPath)
+        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save", C & "tbCitationNumber$Textbox1", number))
+        Assert.Contains(number, b.PageXml().OuterXml)
+
+        AssertNoError(b.Submit("hdnFilesToDeleteList", reportId & ".xml"))
+        Assert.Equal(number, Scalar("SELECT ReferenceNumber FROM Report WHERE pk_Report = @p0", reportId))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM CitationReport WHERE fk_Report = @p0", reportId)))
+    End Sub
+
+    ''' <summary>The page shown after an offline daily event is added: its group in the title, the message and Yes/No.</summary>
+    <Fact>
+    Public Sub DailyEventSingleAddedOfflineShowsItsMessageAndChoices()
+        Dim b As Browser = Browser.LoggedOn()
+        AssertNoError(b.Open("DailyEventSingleAddedOffline.aspx?groupid=1&eventid=1"))
+        Assert.Contains("Successfully Added Daily Event For " & CStr(Scalar("SELECT [Group] FROM [Group] WHERE pk_Group = 1")) & ".", b.Page)
+        Assert.Contains("You have entered a SINGLE entry", b.Page)
+        Assert.Contains("value=""Yes""", b.Page)
+        Assert.Contains("value=""No""", b.Page)
     End Sub
 
 End Class
