@@ -168,6 +168,7 @@ CREATE TABLE CaseReport (
   fk_Investigation INT NULL,
   Prefix VARCHAR(50) NULL,
   Reference VARCHAR(50) NULL,
+  Recorder INT NULL,
   IsDeleted BOOLEAN NOT NULL DEFAULT 0
 );
 
@@ -711,9 +712,14 @@ BEGIN
            c.IsJuvenileRelated, c.IsConfidential, r.ReferenceNumber, r.ReferenceNumber AS TrackingNumber, c.IsHateCrime,
            c.fk_UcrIncidentCode, c.fk_UcrExceptionalClearCode, c.fk_UcrDispositionCode, IFNULL(c.Synopsis, '') AS Synopsis,
            c.IsAlarmRelated, c.IsDamageRelated, c.IsFireRelated, c.IsInjuryRelated, c.IsTheftRelated,
-           c.fk_SupervisorOnDuty, c.IsSupervisorNotified, c.fk_Investigation, r.fk_Group, r.fk_ReportStatus
+           c.fk_SupervisorOnDuty, c.IsSupervisorNotified, c.fk_Investigation, r.fk_Group, r.fk_ReportStatus,
+           c.Recorder, c.Prefix, c.Reference, g.`Group` AS GroupName,
+           TRIM(CONCAT(IFNULL(p.LastName, u.`User`), IF(p.FirstName IS NULL, '', CONCAT(', ', p.FirstName)))) AS RecorderName
       FROM Report r
       LEFT JOIN CaseReport c ON c.fk_Report = r.pk_Report
+      LEFT JOIN `Group` g ON g.pk_Group = r.fk_Group
+      LEFT JOIN `User` u ON u.pk_User = IFNULL(c.Recorder, r.fk_User)
+      LEFT JOIN Person p ON p.pk_Person = u.fk_Person
      WHERE r.pk_Report = pk_Report;
 END$$
 
@@ -739,7 +745,8 @@ BEGIN
            c.IsDamageRelated = IsDamageRelated, c.IsFireRelated = IsFireRelated, c.IsInjuryRelated = IsInjuryRelated,
            c.IsTheftRelated = IsTheftRelated, c.fk_SupervisorOnDuty = fk_SupervisorOnDuty,
            c.IsSupervisorNotified = IsSupervisorNotified, c.IsHateCrime = IsHateCrime,
-           c.Prefix = IFNULL(Prefix, c.Prefix), c.Reference = IFNULL(Reference, c.Reference)
+           c.Prefix = IFNULL(Prefix, c.Prefix), c.Reference = IFNULL(Reference, c.Reference),
+           c.Recorder = IFNULL(Recorder, c.Recorder)
      WHERE c.fk_Report = pk_Report;
     UPDATE Report r
        SET r.fk_ReportStatus = IFNULL(fk_Status, r.fk_ReportStatus), r.RecordDate = IFNULL(RecordDate, r.RecordDate),
@@ -1803,3 +1810,49 @@ BEGIN
 END$$
 
 DELIMITER ;
+
+-- The lists of CleryEntryOffline (ddLocationType: the incident's Clery location code, 1 on campus,
+-- 3 off campus, 4 adjacent to campus, as the Clery statistics count them; ddCleryCrimeType) and of
+-- AnimalOffline (ddlAnimalType, ddlBreed, ddlHairColor, ddlHairLength), read through DropDownListGet.
+CREATE TABLE LocationType (
+  pk_LocationType INT AUTO_INCREMENT PRIMARY KEY,
+  LocationType VARCHAR(50) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO LocationType (pk_LocationType, LocationType) VALUES (1, 'On Campus'), (3, 'Off Campus'), (4, 'Adjacent to Campus');
+
+CREATE TABLE CleryCrimeType (
+  pk_CleryCrimeType INT AUTO_INCREMENT PRIMARY KEY,
+  CleryCrimeType VARCHAR(100) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO CleryCrimeType (CleryCrimeType) VALUES ('Murder/Non-Negligent Manslaughter'), ('Negligent Manslaughter'), ('Rape'),
+  ('Fondling'), ('Robbery'), ('Aggravated Assault'), ('Burglary'), ('Motor Vehicle Theft'), ('Arson'), ('Stalking');
+
+CREATE TABLE AnimalType (
+  pk_AnimalType INT AUTO_INCREMENT PRIMARY KEY,
+  AnimalType VARCHAR(50) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO AnimalType (AnimalType) VALUES ('Dog'), ('Cat'), ('Horse'), ('Bird'), ('Other');
+
+CREATE TABLE AnimalBreed (
+  pk_AnimalBreed INT AUTO_INCREMENT PRIMARY KEY,
+  AnimalBreed VARCHAR(50) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO AnimalBreed (AnimalBreed) VALUES ('Labrador Retriever'), ('German Shepherd'), ('Beagle'), ('Mixed Breed'), ('Siamese'), ('Domestic Shorthair');
+
+CREATE TABLE AnimalHairColor (
+  pk_AnimalHairColor INT AUTO_INCREMENT PRIMARY KEY,
+  AnimalHairColor VARCHAR(50) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO AnimalHairColor (AnimalHairColor) VALUES ('Black'), ('Brown'), ('White'), ('Tan'), ('Gray'), ('Spotted');
+
+CREATE TABLE HairLength (
+  pk_HairLength INT AUTO_INCREMENT PRIMARY KEY,
+  HairLength VARCHAR(50) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO HairLength (HairLength) VALUES ('Short'), ('Medium'), ('Long'), ('Hairless');

@@ -280,7 +280,7 @@ Public Class EntityTests
             cmd.CommandText = "SELECT COUNT(*) FROM Warrant WHERE fk_MasterName = @id"
             Assert.Equal(1, CInt(cmd.ExecuteScalar()))
         End Using
-        Assert.Contains("reportid=" & report.Item1.ToString() & """>Case Report C-5</a>", b.Get("EntityWarrantReports.aspx?warrantid=" & warrantId))
+        Assert.Contains("reportid=" & report.Item1.ToString() & """>Case Report C-5</a>", b.Get("Reporting/EntityWarrantReports.aspx?warrantid=" & warrantId))
     End Sub
 
     <Fact>
