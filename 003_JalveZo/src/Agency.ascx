@@ -1,5 +1,6 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="Agency.ascx.vb" Inherits="JalveZo.Agency" %>
 <%@ Register Assembly="Telerik.WebControls" Namespace="Telerik.WebControls" TagPrefix="rad" %>
+<script type="text/javascript" src="<%= ResolveUrl("~/Javascript/RadWindow.js") %>"></script>
 <rad:RadAjaxPanel ID="RadAjaxPanel2" runat="server">
   <asp:Label ID="tbAgency" runat="server" />
   <asp:Button ID="btnAgency" runat="server" Text="Agency" />

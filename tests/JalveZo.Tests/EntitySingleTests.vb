@@ -238,8 +238,9 @@ Public Class EntitySingleTests
     End Sub
 
     ''' <summary>
-    ''' The force tab's picker opens the force tree; an item picked there (the tree's AJAX request with its value) and an
-    ''' offender force chosen in its list are added and show again after reload.
+    ''' The force tab's picker opens the force tree through OpenDialog; an item clicked there is handed back by CloseDialog
+    ''' to the picker's callback (both in Javascript/RadWindow.js, loaded by the page and the tree), which sends it as the
+    ''' picker's AJAX request; it and an offender force chosen in its list are added and show again after reload.
     ''' </summary>
     <Fact>
     Public Sub ForcePickedFromItsTreeAndOffenderForceAreSaved()
@@ -247,8 +248,17 @@ Public Class EntitySingleTests
         Dim b As New EntityTests.Browser
         Dim url As String = OpenContact(b, Guid.NewGuid(), "CF-" & stamp, "Efo" & stamp) & "&tab=Force"
         Dim page As String = b.Get(url)
-        Dim tree As String = Regex.Match(page, "OpenDialog\(&#39;\.\./([^&]*\?tablename=Force)").Groups(1).Value
-        Assert.Contains("Takedown", b.Get(tree))
+        Dim picker As Match = Regex.Match(page, "OpenDialog\(&#39;\.\./([^&]*\?tablename=Force[^&]*(?:&amp;[^&]*)*)&#39;,[^)]*,&#39;(\w+)&#39;\)")
+        Dim script As String = b.Get("Javascript/RadWindow.js")
+        Assert.Contains("<script type=""text/javascript"" src=""/Javascript/RadWindow.js""></script>", page)
+        Assert.Contains("function OpenDialog(", script)
+        Assert.Matches("(function|var) " & picker.Groups(2).Value & "\b", script)
+        Dim treeUrl As String = WebUtility.HtmlDecode(picker.Groups(1).Value)
+        Dim tree As String = b.Get(treeUrl)
+        Assert.Contains("<script type=""text/javascript"" src=""../../Javascript/RadWindow.js""></script>", tree)
+        Dim click As String = Regex.Match(tree, "__doPostBack\(&#39;RadTreeView1&#39;,&#39;(click:[\d_]+)&#39;\);return false;"">Takedown<").Groups(1).Value
+        Assert.Contains("CloseDialog('3')", b.Post(treeUrl, tree, "__EVENTTARGET", "RadTreeView1", "__EVENTARGUMENT", click))
+        Assert.Contains("function CloseDialog(", script)
         page = b.Post(url, page, "__EVENTTARGET", P & "ddtTypeOfForceUsed$RadAjaxPanel2", "__EVENTARGUMENT", "3")
         page = b.Post(url, page, P & "btnAddTypeOfForce", "Add Type Of Force")
         b.Post(url, page, P & "ddlOffenderForceUsed$Item", "4", P & "btnAddOffenderForce", "Add Offender Force")

@@ -6,12 +6,8 @@
 <head runat="server"><title>Select an item</title>
 <script type="text/javascript">
 function OnDropDownOpening(combo) { }
-// The choice is saved for the group: the page that opened this window shows it once reloaded.
-function CloseDialog(value) {
-  if (window.opener && !window.opener.closed) window.opener.location.reload();
-  window.close();
-}
 </script>
+<script type="text/javascript" src="../../Javascript/RadWindow.js"></script>
 </head>
 <body>
 <form id="Form1" runat="server">
