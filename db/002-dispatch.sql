@@ -590,10 +590,13 @@ CREATE PROCEDURE Dispatch_V2_Dispatched_Officers_New(IN pk_DispatchCall INT, IN 
 BEGIN
     SELECT o.pk_DispatchedOfficer, o.fk_DispatchDisposition, o.fk_User, o.IsAssociate, p.FirstName, p.LastName,
            u.AKA, u.`User` AS BadgeNumber, o.fk_Group, o.DispatchTime, o.EnRouteTime, o.ArrivalTime,
-           o.CompletedTime, o.fk_DispatchOfficerActivity, o.IsPrimary, o.IsActivelyDispatched
+           o.CompletedTime, o.fk_DispatchOfficerActivity, o.IsPrimary, o.IsActivelyDispatched,
+           u.`Rank`, x.DispatchDisposition, a.DispatchOfficerActivity
         FROM DispatchedOfficer o
         JOIN `User` u ON u.pk_User = o.fk_User
         LEFT JOIN Person p ON p.pk_Person = u.fk_Person
+        LEFT JOIN DispatchDisposition x ON x.pk_DispatchDisposition = o.fk_DispatchDisposition
+        LEFT JOIN DispatchOfficerActivity a ON a.pk_DispatchOfficerActivity = o.fk_DispatchOfficerActivity
         WHERE o.fk_DispatchCall = pk_DispatchCall AND (pk_Group IS NULL OR o.fk_Group = pk_Group)
         ORDER BY o.IsPrimary DESC, o.pk_DispatchedOfficer;
 END$$

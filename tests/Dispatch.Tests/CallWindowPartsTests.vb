@@ -32,6 +32,34 @@ Partial Public Class CallWindowTests
     End Sub
 
     <Fact>
+    Public Sub En_Rte_Hidden_In_The_Dispatched_Officers_Stays_Hidden_After_A_Restart()
+        IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "Settings", "Users"))
+        Dim main As frmMain = Start_Main()
+        Try
+            New_Call(main, "Columns Hall")
+            Dim grid As DataGridView = main.childCall.Dispatched_Officers.dgvDispatchedOfficers
+            Assert.Equal("En Rte", grid.Columns("EnRte").HeaderText)
+            Assert.True(grid.Columns("EnRte").Visible)
+            When_Shown(Of frmHideShowOfficers)(Sub(f)
+                                                   f.clbColumns.SetItemChecked(f.clbColumns.Items.IndexOf("En Rte"), False)
+                                                   f.btnDone.PerformClick()
+                                               End Sub)
+            grid.ContextMenuStrip.Items(0).PerformClick()
+            Assert.False(grid.Columns("EnRte").Visible)
+            Assert.True(grid.Columns("Arrived").Visible)
+            Close_Main(main)
+
+            main = Start_Main()
+            New_Call(main, "Columns Hall")
+            Assert.False(main.childCall.Dispatched_Officers.dgvDispatchedOfficers.Columns("EnRte").Visible)
+        Finally
+            UserSettings.Dispatched_Officer_Column_EnRte_Visibility = "True"
+            UserSettings.Save_User_Settings()
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub A_Representative_Keeps_The_Agency_Picked_In_Its_Tree()
         Dim agency As String = "Agency " & Guid.NewGuid.ToString("N").Substring(0, 8)
         Sql("INSERT INTO h_Agency (Agency, FullString, ParentID) VALUES ('" & agency & "', '" & agency & "', 1)")
