@@ -838,3 +838,9 @@ INSERT INTO DispatchLabelTitles (Label, DefaultValue) VALUES
     ('labelCallSource', 'Call Source'), ('labelInitialCallType', 'Initial Call Type'), ('labelFinalCallType', 'Final Call Type'),
     ('labelPriority', 'Priority'), ('labelGroup', 'Group'), ('labelLocation', 'Location'),
     ('labelSpecificLocation', 'Specific Location'), ('labelNotes', 'Notes'), ('labelConfidentialNotes', 'Confidential Notes');
+INSERT INTO DispatchLabelTitles (Label, DefaultValue) VALUES
+    ('labelDispatchNumber', 'Dispatch Number'), ('labelReportReference', 'Report Reference'),
+    ('labelReportingLocation', 'Reporting Location'), ('labelReportingPhone', 'Phone'), ('labelReportingLastName', 'Last Name'),
+    ('labelReportingMiddleName', 'Middle Name'), ('labelReportingFirstName', 'First Name'),
+    ('labelContactZip', 'Zip'), ('labelContactDLState', 'DL State'), ('labelContactHeight', 'Height'),
+    ('labelContactWeight', 'Weight'), ('labelContactState', 'State');

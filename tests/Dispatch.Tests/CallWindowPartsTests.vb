@@ -59,6 +59,56 @@ Partial Public Class CallWindowTests
         End Try
     End Sub
 
+    ''' <summary>The caption boxes (label...) of a window that show no text.</summary>
+    Private Shared Function Blank_Captions(ByVal window As Control) As List(Of String)
+        Dim blank As New List(Of String)
+        Dim pending As New Stack(Of Control)({window})
+        While pending.Count > 0
+            Dim c As Control = pending.Pop()
+            If TypeOf c Is TextBox AndAlso c.Name.StartsWith("label") AndAlso c.Text = "" Then blank.Add(c.Name)
+            For Each child As Control In c.Controls
+                pending.Push(child)
+            Next
+        End While
+        Return blank
+    End Function
+
+    <Fact>
+    Public Sub The_Call_And_Contact_Windows_Show_Every_Caption_And_Keep_A_Renamed_One()
+        Dim main As frmMain = Start_Main()
+        Try
+            New_Call(main, "Caption Hall")
+            Assert.Empty(Blank_Captions(main.childCall))
+            main.childCall.labelReportingLocation.Text = "Caller Spot"
+            Raise(main.childCall.labelReportingLocation, "OnLostFocus", EventArgs.Empty)
+            Dim blank As List(Of String) = Nothing
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 blank = Blank_Captions(f)
+                                                 Raise(f.labelContactZip, "OnDoubleClick", EventArgs.Empty)
+                                                 f.labelContactZip.Text = "Postcode"
+                                                 Raise(f.labelContactZip, "OnKeyDown", New KeyEventArgs(Keys.Return))
+                                                 f.btnCancel.PerformClick()
+                                             End Sub)
+            Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts).btnAdd.PerformClick()
+            Assert.Empty(blank)
+            Close_Main(main)
+
+            main = Start_Main()
+            New_Call(main, "Caption Hall")
+            Assert.Equal("Caller Spot", main.childCall.labelReportingLocation.Text)
+            Dim zip As String = ""
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 zip = f.labelContactZip.Text
+                                                 f.btnCancel.PerformClick()
+                                             End Sub)
+            Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts).btnAdd.PerformClick()
+            Assert.Equal("Postcode", zip)
+        Finally
+            Sql("UPDATE DispatchLabelTitles SET CustomValue = NULL WHERE Label IN ('labelReportingLocation', 'labelContactZip')")
+            Close_Main(main)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub A_Representative_Keeps_The_Agency_Picked_In_Its_Tree()
         Dim agency As String = "Agency " & Guid.NewGuid.ToString("N").Substring(0, 8)
