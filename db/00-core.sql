@@ -159,7 +159,7 @@ INSERT INTO GroupMemberRole (fk_GroupMember, fk_Role) SELECT 1, pk_Role FROM Rol
 INSERT INTO GroupModule (fk_Group, fk_Module, IsReader, IsPrinter, IsWriter) SELECT 1, pk_Module, 1, 1, 1 FROM Module WHERE pk_Module <> 1;
 
 INSERT INTO SystemData (DataType, Data) VALUES
-    ('TimeMode', 'AMPM'), ('DateFormatOverride', 'M/D/YYYY'), ('MeasurementSystem', 'Imperial'),
+    ('TimeMode', 'AMPM'), ('DateFormatOverride', 'M/d/yyyy'), ('MeasurementSystem', 'Imperial'),
     ('EnableOdbcModule', 'FALSE'), ('EnableReportAddress', 'FALSE'), ('StopAutoScreenMaximize', 'FALSE'),
     ('EmailReportsAfterWrittenEnable', 'FALSE'), ('EnableApplicationShutdownLogging', 'FALSE'),
     ('UseUCRCodes', 'FALSE'), ('RunningReleaseVersion', ''), ('MailServer', ''), ('MailPort', '25'),

@@ -115,7 +115,7 @@ CREATE TABLE IF NOT EXISTS EntityUseCaution (
 DELIMITER //
 
 -- Saves a contact (fk_Report set) or a master name (fk_Report NULL); returns the new pk_Entity.
--- DateOfBirth comes as text in M/d/yyyy form.
+-- DateOfBirth comes as text in M/d/yyyy form, with or without a time (M/d/yyyy h:mm:ss AM).
 DROP PROCEDURE IF EXISTS EntityInsert //
 CREATE PROCEDURE EntityInsert(IN fk_User INT, IN fk_Report CHAR(36), IN fk_ContactType INT, IN fk_EntityType INT,
     IN FirstName VARCHAR(50), IN MiddleName VARCHAR(50), IN LastName VARCHAR(50), IN DateOfBirth VARCHAR(50),
@@ -139,7 +139,7 @@ BEGIN
       fk_OffenderForce, IsInjured, IsArrested, IsForceUsed, IsTrespasser, IsRestrained, SSNumber, ForceComments, Notes,
       BusinessNumber, Email)
     VALUES (fk_Report, IFNULL(fk_EntityType, 100), fk_ContactType, FirstName, MiddleName, LastName, NULLIF(Business, ''),
-      STR_TO_DATE(NULLIF(DateOfBirth, ''), '%c/%e/%Y'),
+      STR_TO_DATE(NULLIF(DateOfBirth, ''), IF(DateOfBirth LIKE '% %M', '%c/%e/%Y %r', '%c/%e/%Y')),
       StreetNumber, fk_Direction, Street, fk_StreetType, Apartment, City, State, ZIP, IFNULL(RecordDate, NOW()),
       AgencyFirstName, AgencyMiddleName, AgencyLastName, BusinessStreetNumber, Businessfk_Direction, BusinessStreet,
       Businessfk_StreetType, BusinessApartment, BusinessCity, BusinessState, BusinessZIP, fk_Gender, fk_Race, fk_HairColor,

@@ -330,7 +330,7 @@ BEGIN
     LEFT JOIN `Group` g ON g.pk_Group = d.fk_Group
    WHERE d.IsDeleted = 0
      AND (StartDate IS NULL OR d.EventStart >= StartDate)
-     AND (EndDate IS NULL OR d.EventStart < DATE_ADD(EndDate, INTERVAL 1 DAY))
+     AND (EndDate IS NULL OR d.EventStart <= EndDate)
      AND ((fk_UserToGet IS NOT NULL AND IFNULL(d.fk_Officer, d.fk_User) = fk_UserToGet)
        OR (fk_UserToGet IS NULL AND d.fk_Group IN
             (SELECT gm.fk_Group FROM GroupMember gm JOIN GroupMemberRole gmr ON gmr.fk_GroupMember = gm.pk_GroupMember
