@@ -6,7 +6,7 @@
   <div>Case Number <zen:ZENMERELTextBox ID="tbCaseNumber" runat="server" /></div>
   <div><asp:Label ID="lblActivityOccurred" runat="server" Text="Activity Occurred" /></div>
   <div>Date Report <zen:ZENMERELDatePicker ID="dateReport" runat="server" /></div>
-  <div>Time Report <zen:ZENMERELNewTimePicker ID="timeReport" runat="server" /></div>
+  <div>Time Report <zen:ZENMERELNewTimePicker ID="timeReport" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateReport" /></div>
   <div><asp:Label ID="lblReportDisposition" runat="server" Text="Report Disposition" /> <zen:ZENMERELDropDownOffline ID="ddDisposition" runat="server" /></div>
   <div><asp:Label ID="lblActivityType" runat="server" Text="Activity Type" /> <zen:ZENMERELDropDownOffline ID="ddActivityType" runat="server" TableName="ActivityType" /></div>
   <div><asp:Label ID="lblLocation" runat="server" Text="Location" /></div>

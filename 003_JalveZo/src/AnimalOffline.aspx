@@ -31,7 +31,7 @@
   <div>Offense Ticket <zen:ZENMERELTextBox ID="txtOffenseTicket" runat="server" /></div>
   <div><asp:Label ID="lblTicketNumber" runat="server" Text="Ticket Number" /> <zen:ZENMERELTextBox ID="txtTicketNumber" runat="server" /></div>
   <div><asp:Label ID="lblDateTime" runat="server" Text="Date Time" /> <zen:ZENMERELDatePicker ID="dtDateTicket" runat="server" /></div>
-  <div>Time Ticket <zen:ZENMERELNewTimePicker ID="dtTimeTicket" runat="server" /></div>
+  <div>Time Ticket <zen:ZENMERELNewTimePicker ID="dtTimeTicket" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtDateTicket" /></div>
   <div><input type="hidden" id="zipQueryType" runat="server" /></div>
   <div><input type="hidden" id="zipQueryValue" runat="server" /></div>
   <div><asp:Label ID="lblCautions" runat="server" Text="Cautions" /></div>

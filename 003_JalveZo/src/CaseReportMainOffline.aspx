@@ -28,11 +28,11 @@
   <div><asp:CheckBox ID="cbFalseAlarm" runat="server" Text="False Alarm" /></div>
   <div><asp:Label ID="lblLocationofAlarm" runat="server" Text="Locationof Alarm" /> <zen:ZENMERELTextBox ID="tbLocationofAlarm" runat="server" /></div>
   <div><asp:Label ID="lblArrived" runat="server" Text="Arrived" /> <zen:ZENMERELDatePicker ID="dpArrived" runat="server" /></div>
-  <div><asp:Label ID="lblArrivedat" runat="server" Text="Arrivedat" /> <zen:ZENMERELNewTimePicker ID="tmOffAr" runat="server" /></div>
+  <div><asp:Label ID="lblArrivedat" runat="server" Text="Arrivedat" /> <zen:ZENMERELNewTimePicker ID="tmOffAr" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dpArrived" /></div>
   <div><asp:Label ID="lblKeyHolderArrived" runat="server" Text="Key Holder Arrived" /> <zen:ZENMERELDatePicker ID="dpKeyHolderArrived" runat="server" /></div>
-  <div><asp:Label ID="lblKeyHolderArrivedat" runat="server" Text="Key Holder Arrivedat" /> <zen:ZENMERELNewTimePicker ID="tmKeyAr" runat="server" /></div>
+  <div><asp:Label ID="lblKeyHolderArrivedat" runat="server" Text="Key Holder Arrivedat" /> <zen:ZENMERELNewTimePicker ID="tmKeyAr" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dpKeyHolderArrived" /></div>
   <div><asp:Label ID="lblKeyHolderDepTime" runat="server" Text="Key Holder Dep Time" /> <zen:ZENMERELDatePicker ID="dpKeyHolderDepTime" runat="server" /></div>
-  <div><asp:Label ID="lblKeyHolderDepat" runat="server" Text="Key Holder Depat" /> <zen:ZENMERELNewTimePicker ID="tmKeyDep" runat="server" /></div>
+  <div><asp:Label ID="lblKeyHolderDepat" runat="server" Text="Key Holder Depat" /> <zen:ZENMERELNewTimePicker ID="tmKeyDep" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dpKeyHolderDepTime" /></div>
   <div><asp:Label ID="lblAlarmType" runat="server" Text="Alarm Type" /> <zen:ZENMERELDropDownOffline ID="ddAlarmType" runat="server" TableName="AlarmType" /></div>
   <div><asp:Label ID="lblAlarmTrigger" runat="server" Text="Alarm Trigger" /> <zen:ZENMERELTextBox ID="tbAlarmTrigger" runat="server" /></div>
   <div><asp:Label ID="lblAlarmStartedBy" runat="server" Text="Alarm Started By" /> <zen:ZENMERELDropDownOffline ID="ddAlarmStartedBy" runat="server" /></div>
@@ -52,9 +52,9 @@
   <div><ComponentArt:TabStrip ID="TabStrip2" runat="server"><Tabs><ComponentArt:TabStripTab ID="MainFireReport" Text="Main Fire Report" /><ComponentArt:TabStripTab ID="BuildingAutomationInformation" Text="Building Automation Information" /><ComponentArt:TabStripTab ID="ActionTaken" Text="Action Taken" /></Tabs></ComponentArt:TabStrip></div>
   <div><asp:Panel ID="pnlFireMain" runat="server" /></div>
   <div><asp:Label ID="lblDeptArrived" runat="server" Text="Dept Arrived" /> <zen:ZENMERELDatePicker ID="dpDeptArrived" runat="server" /></div>
-  <div><asp:Label ID="lblDeptArrivedat" runat="server" Text="Dept Arrivedat" /> <zen:ZENMERELNewTimePicker ID="tmFDArr" runat="server" /></div>
+  <div><asp:Label ID="lblDeptArrivedat" runat="server" Text="Dept Arrivedat" /> <zen:ZENMERELNewTimePicker ID="tmFDArr" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dpDeptArrived" /></div>
   <div><asp:Label ID="lblFireControlled" runat="server" Text="Fire Controlled" /> <zen:ZENMERELDatePicker ID="dpFireControlled" runat="server" /></div>
-  <div><asp:Label ID="lblFireControledat" runat="server" Text="Fire Controledat" /> <zen:ZENMERELNewTimePicker ID="tmFDCont" runat="server" /></div>
+  <div><asp:Label ID="lblFireControledat" runat="server" Text="Fire Controledat" /> <zen:ZENMERELNewTimePicker ID="tmFDCont" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dpFireControlled" /></div>
   <div><asp:Label ID="lblStructureType" runat="server" Text="Structure Type" /> <zen:ZENMERELDropDownOffline ID="ddStructureType" runat="server" TableName="StructureType" /></div>
   <div><asp:Label ID="lblIgnitionLocation" runat="server" Text="Ignition Location" /> <zen:ZENMERELTextBox ID="tbIgnitionLocation" runat="server" /></div>
   <div><asp:Label ID="lblIgnitionSource" runat="server" Text="Ignition Source" /> <zen:ZENMERELTextBox ID="tbIgnitionSource" runat="server" /></div>
@@ -81,7 +81,7 @@
   <div><zen:ZENMERELCheckbox ID="cbRepairRequestNeeded" runat="server" Text="Repair Request Needed" /></div>
   <div id="DivcbRepairRequestNeeded" runat="server"></div>
   <div><asp:Label ID="lblRS" runat="server" Text="RS" /> <zen:ZENMERELDatePicker ID="dtRS" runat="server" /></div>
-  <div><asp:Label ID="lblRSat" runat="server" Text="RSat" /> <zen:ZENMERELNewTimePicker ID="tmRS" runat="server" /></div>
+  <div><asp:Label ID="lblRSat" runat="server" Text="RSat" /> <zen:ZENMERELNewTimePicker ID="tmRS" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtRS" /></div>
   <div><asp:Label ID="lblSmokeSmellLocation" runat="server" Text="Smoke Smell Location" /> <zen:ZENMERELTextBox ID="tbSmokeSmellLocation" runat="server" /></div>
   <div><zen:ZENMERELCheckbox ID="cbFirewasOutUponArrival" runat="server" Text="Firewas Out Upon Arrival" /></div>
   <div id="DivcbFirewasOutUponArrival" runat="server"></div>
@@ -131,13 +131,13 @@
   <table id="Table11" runat="server"><tr><td></td></tr></table>
   <div><asp:Label ID="lblFirstObservedTime" runat="server" Text="First Observed Time" /> <zen:ZENMERELTextBox ID="tbFirstObservedTime" runat="server" /></div>
   <div>FO <zen:ZENMERELDatePicker ID="dtFO" runat="server" /></div>
-  <div><asp:Label ID="lblFOat" runat="server" Text="FOat" /> <zen:ZENMERELNewTimePicker ID="tmFO" runat="server" /></div>
+  <div><asp:Label ID="lblFOat" runat="server" Text="FOat" /> <zen:ZENMERELNewTimePicker ID="tmFO" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtFO" /></div>
   <div><asp:Label ID="lblConcealment" runat="server" Text="Concealment" /> <zen:ZENMERELTextBox ID="tbConcealment" runat="server" /></div>
   <div>Conc <zen:ZENMERELDatePicker ID="dtConc" runat="server" /></div>
-  <div><asp:Label ID="lblConcat" runat="server" Text="Concat" /> <zen:ZENMERELNewTimePicker ID="tmConc" runat="server" /></div>
+  <div><asp:Label ID="lblConcat" runat="server" Text="Concat" /> <zen:ZENMERELNewTimePicker ID="tmConc" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtConc" /></div>
   <div><asp:Label ID="lblApprehension" runat="server" Text="Apprehension" /> <zen:ZENMERELTextBox ID="tbApprehension" runat="server" /></div>
   <div>App <zen:ZENMERELDatePicker ID="dtApp" runat="server" /></div>
-  <div><asp:Label ID="lblAppat" runat="server" Text="Appat" /> <zen:ZENMERELNewTimePicker ID="tmApp" runat="server" /></div>
+  <div><asp:Label ID="lblAppat" runat="server" Text="Appat" /> <zen:ZENMERELNewTimePicker ID="tmApp" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtApp" /></div>
   <div><asp:Label ID="lblApprehendedBy" runat="server" Text="Apprehended By" /> <zen:ZENMERELDropDownOffline ID="ddApprehendedBy" runat="server" /></div>
   <div><asp:Label ID="lblAmountMoneyonPerson" runat="server" Text="Amount Moneyon Person" /> <zen:ZENMERELTextBox ID="tbAmountMoneyonPerson" runat="server" /></div>
   <div><asp:Label ID="personmoneylbl" runat="server" /></div>
@@ -168,12 +168,12 @@
   <div><asp:Label ID="lblUserList" runat="server" Text="User List" /> <zen:ZENMERELDropDownOffline ID="ddUserList" runat="server" /></div>
   <div><asp:Label ID="lblReportSynopsisOverview" runat="server" Text="Report Synopsis Overview" /> <zen:ZENMERELTextBox ID="tbReportSynopsis" runat="server" /></div>
   <div><asp:Label ID="lblIncidentDiscovered" runat="server" Text="Incident Discovered" /> <zen:ZENMERELDatePicker ID="dtID" runat="server" /></div>
-  <div><asp:Label ID="lbldtIDat" runat="server" Text="Lbldt IDat" /> <zen:ZENMERELNewTimePicker ID="tmID" runat="server" /></div>
+  <div><asp:Label ID="lbldtIDat" runat="server" Text="Lbldt IDat" /> <zen:ZENMERELNewTimePicker ID="tmID" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtID" /></div>
   <div><asp:Label ID="lblIncidentOccuredBetween" runat="server" Text="Incident Occured Between" /></div>
   <div><asp:Label ID="lblDisposition" runat="server" Text="Disposition" /> <zen:ZENMERELDatePicker ID="dtIOB" runat="server" /></div>
-  <div><asp:Label ID="lbldtIOBat" runat="server" Text="Lbldt IOBat" /> <zen:ZENMERELNewTimePicker ID="tmIOB" runat="server" /></div>
+  <div><asp:Label ID="lbldtIOBat" runat="server" Text="Lbldt IOBat" /> <zen:ZENMERELNewTimePicker ID="tmIOB" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtIOB" /></div>
   <div>IOE <zen:ZENMERELDatePicker ID="dtIOE" runat="server" /></div>
-  <div><asp:Label ID="lblIOEat" runat="server" Text="IOEat" /> <zen:ZENMERELNewTimePicker ID="tmIOE" runat="server" /></div>
+  <div><asp:Label ID="lblIOEat" runat="server" Text="IOEat" /> <zen:ZENMERELNewTimePicker ID="tmIOE" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtIOE" /></div>
   <div>Disposition <zen:ZENMERELDropDownOffline ID="ddDisposition" runat="server" /></div>
   <div><asp:Label ID="lblLocation" runat="server" Text="Location" /></div>
   <div><uc:AutoTypeTextboxOffline ID="Location1" runat="server" /></div>

@@ -6,7 +6,7 @@
   <div><asp:Label ID="lblStatus" runat="server" Text="Status" /></div>
   <div>User List <zen:ZENMERELDropDownOffline ID="ddUserList" runat="server" /></div>
   <div>Date Date Of Citation <zen:ZENMERELDatePicker ID="dateDateOfCitation" runat="server" /></div>
-  <div>Time Date Of Citation <zen:ZENMERELNewTimePicker ID="timeDateOfCitation" runat="server" /></div>
+  <div>Time Date Of Citation <zen:ZENMERELNewTimePicker ID="timeDateOfCitation" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateDateOfCitation" /></div>
   <div>Citation Number <zen:ZENMERELTextBox ID="tbCitationNumber" runat="server" /></div>
   <div>Date Over Due Date <zen:ZENMERELDatePicker ID="dateOverDueDate" runat="server" /></div>
   <div>Disposition <zen:ZENMERELDropDownOffline ID="ddDisposition" runat="server" /></div>

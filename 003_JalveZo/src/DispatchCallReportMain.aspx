@@ -6,7 +6,7 @@
   <div><asp:Label ID="lbl_RecordDate" runat="server" /></div>
   <div><asp:Label ID="lbl_InternalTracking" runat="server" /></div>
   <div><asp:Label ID="lblReportedDate" runat="server" Text="Reported Date" /> <zen:ZENMERELDatePicker ID="dtReported" runat="server" /></div>
-  <div>Tm Reported <zen:ZENMERELNewTimePicker ID="tmReported" runat="server" /></div>
+  <div>Tm Reported <zen:ZENMERELNewTimePicker ID="tmReported" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtReported" /></div>
   <div><asp:Label ID="lblLocation" runat="server" Text="Location" /></div>
   <div><uc:ZENMERELTree ID="Location1" runat="server" /></div>
 </asp:Content>

@@ -47,7 +47,7 @@
   <div><asp:Label ID="lblWasSubjectArrested" runat="server" Text="Was Subject Arrested" /> <zen:ZENMERELDropDownOffline ID="ddIsArrested" runat="server" TableName="IsArrested" /></div>
   <div><asp:Label ID="lblDateOfArrest" runat="server" Text="Date Of Arrest" /> <zen:ZENMERELDatePicker ID="dateArrest" runat="server" /></div>
   <div><asp:Label ID="lblArresrat" runat="server" Text="Arresrat" /></div>
-  <div>Time Arrest <zen:ZENMERELNewTimePicker ID="timeArrest" runat="server" /></div>
+  <div>Time Arrest <zen:ZENMERELNewTimePicker ID="timeArrest" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateArrest" /></div>
   <div><asp:Label ID="lblSubjectResisted" runat="server" Text="Subject Resisted" /></div>
   <div>Arrest Resist <zen:ZENMERELDropDownOffline ID="ddArrestResist" runat="server" TableName="ArrestResist" /></div>
   <div><asp:Label ID="lblHandcuffsUsed" runat="server" Text="Handcuffs Used" /> <zen:ZENMERELDropDownOffline ID="ddArrestHandcuffs" runat="server" TableName="ArrestHandcuffs" /></div>

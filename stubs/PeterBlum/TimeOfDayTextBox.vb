@@ -13,28 +13,32 @@ Public Class TimeOfDayTextBox
         End Set
     End Property
 
-    ' True when Text holds no valid time.
+    ' True when Text holds no valid time and the linked DateTextBox (if any) holds no date.
     Public ReadOnly Property xIsEmpty() As Boolean
         Get
             Dim value As DateTime
-            Return Not TryParseTime(value)
+            If TryParseTime(value) Then
+                Return False
+            End If
+            Dim tb As DateTextBox = GetDateTextBox()
+            Return tb Is Nothing OrElse tb.xIsEmpty
         End Get
     End Property
 
-    ' The date of the linked DateTextBox (when it has one) plus the time in Text.
-    ' Setting it writes the time of day to Text and the date to the linked DateTextBox.
+    ' The date of the linked DateTextBox (when it has one) plus the time in Text (midnight when
+    ' Text is blank). Setting it writes the time of day to Text and the date to the linked DateTextBox.
     Public Property xDateTime() As DateTime
         Get
             Dim time As DateTime
-            If Not TryParseTime(time) Then
-                Return DateTime.MinValue
-            End If
-            Dim result As DateTime = DateTime.MinValue.Add(time.TimeOfDay)
+            Dim hasTime As Boolean = TryParseTime(time)
             Dim tb As DateTextBox = GetDateTextBox()
             If Not tb Is Nothing AndAlso Not tb.xIsEmpty Then
-                result = tb.xDate.Date.Add(time.TimeOfDay)
+                Return If(hasTime, tb.xDate.Date.Add(time.TimeOfDay), tb.xDate.Date)
             End If
-            Return result
+            If Not hasTime Then
+                Return DateTime.MinValue
+            End If
+            Return DateTime.MinValue.Add(time.TimeOfDay)
         End Get
         Set(ByVal value As DateTime)
             Text = value.ToString(CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern, CultureInfo.CurrentCulture)

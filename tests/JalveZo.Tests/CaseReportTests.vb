@@ -132,6 +132,30 @@ Public Class CaseReportTests
         Next
     End Sub
 
+    ''' <summary>The incident's dates and times (each time with its date box, one date without a time) are
+    ''' saved, shown again when the report is opened and printed by RunReport.</summary>
+    <Fact>
+    Public Sub IncidentDatesAndTimesAreSavedShownAndPrinted()
+        Dim b As Browser = Browser.LoggedOn()
+        Dim reportId As String = SavedCaseReport(b, "Dated " & Guid.NewGuid().ToString("N").Substring(0, 8))
+        b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "dtID$DateTextBox", "12/3/2026", C & "tmID$TimeBox", "9:15 PM",
+               C & "dtIOB$DateTextBox", "12/2/2026", C & "tmIOB$TimeBox", "8:40 PM", C & "dtIOE$DateTextBox", "12/3/2026")
+        AssertNoError(b)
+        Assert.Equal(New Date(2026, 12, 3, 21, 15, 0), CDate(Scalar("SELECT DateReported FROM CaseReport WHERE fk_Report = @p0", reportId)))
+        Assert.Equal(New Date(2026, 12, 3), CDate(Scalar("SELECT OccurredBefore FROM CaseReport WHERE fk_Report = @p0", reportId)))
+
+        b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
+        AssertNoError(b)
+        Assert.Contains("value=""12/2/2026"" name=""" & C & "dtIOB$DateTextBox""", b.Page)
+        Assert.Contains("value=""9:15 PM"" name=""" & C & "tmID$TimeBox""", b.Page)
+
+        b.Open("RunReport.aspx?reportid=" & reportId & "&format=pdf" & PrintOptions)
+        Dim data As String = Regex.Match(b.Page, "data:application/pdf;base64,([A-Za-z0-9+/=]+)").Groups(1).Value
+        Dim pdf As String = Text.Encoding.GetEncoding(28591).GetString(Convert.FromBase64String(data))
+        Assert.Contains("12/3/2026 9:15", pdf)
+        Assert.Contains("12/2/2026 8:40", pdf)
+    End Sub
+
     ''' <summary>A dispatched call's report opens with its dispatch number; its contacts print lists the call's contacts.</summary>
     <Fact>
     Public Sub DispatchCallReportAndItsContactsPrintOpen()

@@ -17,11 +17,11 @@
   <div><asp:Label ID="lblIOBAnd" runat="server" Text="IOBAnd" /></div>
   <div><asp:Label ID="lblIOEat" runat="server" Text="IOEat" /></div>
   <div>ID <zen:ZENMERELDatePicker ID="dtID" runat="server" /></div>
-  <div>Tm ID <zen:ZENMERELNewTimePicker ID="tmID" runat="server" /></div>
+  <div>Tm ID <zen:ZENMERELNewTimePicker ID="tmID" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtID" /></div>
   <div>IOB <zen:ZENMERELDatePicker ID="dtIOB" runat="server" /></div>
-  <div>Tm IOB <zen:ZENMERELNewTimePicker ID="tmIOB" runat="server" /></div>
+  <div>Tm IOB <zen:ZENMERELNewTimePicker ID="tmIOB" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtIOB" /></div>
   <div>IOE <zen:ZENMERELDatePicker ID="dtIOE" runat="server" /></div>
-  <div>Tm IOE <zen:ZENMERELNewTimePicker ID="tmIOE" runat="server" /></div>
+  <div>Tm IOE <zen:ZENMERELNewTimePicker ID="tmIOE" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtIOE" /></div>
   <div><asp:Label ID="lblLocation" runat="server" Text="Location" /></div>
   <div><uc:AutoTypeTextBoxLocation ID="Location1" runat="server" /></div>
   <div><asp:Label ID="lblSpecificLocation" runat="server" Text="Specific Location" /></div>
@@ -163,12 +163,12 @@
   <div>Whatwas Stolen <zen:ZENMERELTextBox ID="tbWhatwasStolen" runat="server" /></div>
   <div>Time Arrived <zen:ZENMERELNewTimePicker ID="timeArrived" runat="server" /></div>
   <div>Time Dispatched <zen:ZENMERELNewTimePicker ID="timeDispatched" runat="server" /></div>
-  <div>Tm App <zen:ZENMERELNewTimePicker ID="tmApp" runat="server" /></div>
-  <div>Tm Conc <zen:ZENMERELNewTimePicker ID="tmConc" runat="server" /></div>
-  <div>Tm FO <zen:ZENMERELNewTimePicker ID="tmFO" runat="server" /></div>
-  <div>Tm Key Ar <zen:ZENMERELNewTimePicker ID="tmKeyAr" runat="server" /></div>
-  <div>Tm Key Dep <zen:ZENMERELNewTimePicker ID="tmKeyDep" runat="server" /></div>
-  <div>Tm Off Ar <zen:ZENMERELNewTimePicker ID="tmOffAr" runat="server" /></div>
+  <div>Tm App <zen:ZENMERELNewTimePicker ID="tmApp" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtApp" /></div>
+  <div>Tm Conc <zen:ZENMERELNewTimePicker ID="tmConc" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtConc" /></div>
+  <div>Tm FO <zen:ZENMERELNewTimePicker ID="tmFO" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtFO" /></div>
+  <div>Tm Key Ar <zen:ZENMERELNewTimePicker ID="tmKeyAr" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dpKeyHolderArrived" /></div>
+  <div>Tm Key Dep <zen:ZENMERELNewTimePicker ID="tmKeyDep" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dpKeyHolderDepTime" /></div>
+  <div>Tm Off Ar <zen:ZENMERELNewTimePicker ID="tmOffAr" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dpArrived" /></div>
   <div>Tm Off In <zen:ZENMERELNewTimePicker ID="tmOffIn" runat="server" /></div>
   <div>Tm Off Out <zen:ZENMERELNewTimePicker ID="tmOffOut" runat="server" /></div>
   <div><zen:ZENMERELCheckbox ID="cbRetailTheft" runat="server" Text="Retail Theft" /></div>
@@ -189,10 +189,10 @@
   <div><asp:HyperLink ID="HyperLink3" runat="server" Text="Hyper Link3" /></div>
   <div><asp:Label ID="lblDeptArrived" runat="server" Text="Dept Arrived" /> <zen:ZENMERELDatePicker ID="dpDeptArrived" runat="server" /></div>
   <div><asp:Label ID="lblDeptArrivedat" runat="server" Text="Dept Arrivedat" /></div>
-  <div>Tm FDArr <zen:ZENMERELNewTimePicker ID="tmFDArr" runat="server" /></div>
+  <div>Tm FDArr <zen:ZENMERELNewTimePicker ID="tmFDArr" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dpDeptArrived" /></div>
   <div><asp:Label ID="lblFireControlled" runat="server" Text="Fire Controlled" /> <zen:ZENMERELDatePicker ID="dpFireControlled" runat="server" /></div>
   <div><asp:Label ID="lblFireControledat" runat="server" Text="Fire Controledat" /></div>
-  <div>Tm FDCont <zen:ZENMERELNewTimePicker ID="tmFDCont" runat="server" /></div>
+  <div>Tm FDCont <zen:ZENMERELNewTimePicker ID="tmFDCont" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dpFireControlled" /></div>
   <div><asp:Label ID="lblStructureType" runat="server" Text="Structure Type" /> <zen:ZENMERELDropDown ID="ddStructureType" runat="server" TableName="StructureType" /></div>
   <div><asp:CheckBox ID="cbIsOnCampus" runat="server" Text="Is On Campus" /></div>
   <div><asp:Label ID="lblIgnitionLocation" runat="server" Text="Ignition Location" /> <zen:ZENMERELTextBox ID="tbIgnitionLocation" runat="server" /></div>
@@ -226,7 +226,7 @@
   <div>Tbno Of Deaths <zen:ZENMERELTextBox ID="tbnoOfDeaths" runat="server" /></div>
   <div><zen:ZENMERELCheckbox ID="cbRepairRequestNeeded" runat="server" Text="Repair Request Needed" /></div>
   <div>RS <zen:ZENMERELDatePicker ID="dtRS" runat="server" /></div>
-  <div>Tm RS <zen:ZENMERELNewTimePicker ID="tmRS" runat="server" /></div>
+  <div>Tm RS <zen:ZENMERELNewTimePicker ID="tmRS" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtRS" /></div>
   <div>Smoke Smell Location <zen:ZENMERELTextBox ID="tbSmokeSmellLocation" runat="server" /></div>
   <div><zen:ZENMERELCheckbox ID="cbFirewasOutUponArrival" runat="server" Text="Firewas Out Upon Arrival" /></div>
   <div>Who Extinguished Fire <zen:ZENMERELTextBox ID="tbWhoExtinguishedFire" runat="server" /></div>

@@ -38,7 +38,7 @@
     <div><asp:Label ID="lblEmail" runat="server" Text="E-mail" /> <zen:ZENMERELTextBox ID="txtEmail" runat="server" />
       <asp:Button ID="btnSendMail" runat="server" Text="Send Mail" /></div>
     <div><asp:Label ID="lblNotifiedDateTime" runat="server" Text="Notified" /> <zen:ZENMERELDatePicker ID="dtDateNotified" runat="server" />
-      <asp:Label ID="lblNotifiedAt" runat="server" Text="at" /> <zen:ZENMERELNewTimePicker ID="dtTimeNotified" runat="server" /></div>
+      <asp:Label ID="lblNotifiedAt" runat="server" Text="at" /> <zen:ZENMERELNewTimePicker ID="dtTimeNotified" runat="server" xDateTextBoxControlID="ctl00$ContentMain$dtDateNotified" /></div>
     <div><asp:Label ID="lblNotificationMethod" runat="server" Text="Notification Method" />
       <rad:RadAjaxPanel ID="NotificationMethodPanel" runat="server" LoadingPanelID="NotificationMethodPanelAjaxLoadingPanel">
         <zen:ZENMERELDropDown ID="ddlNotificationMethod" runat="server" TableName="EmergencyNotificationType" />
@@ -47,7 +47,7 @@
       </rad:RadAjaxPanel>
       <rad:AjaxLoadingPanel ID="NotificationMethodPanelAjaxLoadingPanel" runat="server" /></div>
     <div><asp:Label ID="lblRespondedDateTime" runat="server" Text="Responded" /> <zen:ZENMERELDatePicker ID="dtDateResponded" runat="server" />
-      <asp:Label ID="lblRespondedAt" runat="server" Text="at" /> <zen:ZENMERELNewTimePicker ID="dtTimeResponded" runat="server" /></div>
+      <asp:Label ID="lblRespondedAt" runat="server" Text="at" /> <zen:ZENMERELNewTimePicker ID="dtTimeResponded" runat="server" xDateTextBoxControlID="ctl00$ContentMain$dtDateResponded" /></div>
     <div><asp:Label ID="lblLocationSentTo" runat="server" Text="Location Sent To" />
       <rad:RadAjaxPanel ID="RadAjaxPanel1" runat="server" LoadingPanelID="Ajaxloadingpanel1">
         <uc:ZENMERELTree ID="ctrlLocationSentTo" runat="server" TableName="location" />
@@ -55,9 +55,9 @@
       </rad:RadAjaxPanel>
       <rad:AjaxLoadingPanel ID="Ajaxloadingpanel1" runat="server" /></div>
     <div><asp:Label ID="lblArrivedDateTime" runat="server" Text="Arrived" /> <zen:ZENMERELDatePicker ID="dtDateArrived" runat="server" />
-      <asp:Label ID="lblArrivedAt" runat="server" Text="at" /> <zen:ZENMERELNewTimePicker ID="dtTimeArrived" runat="server" /></div>
+      <asp:Label ID="lblArrivedAt" runat="server" Text="at" /> <zen:ZENMERELNewTimePicker ID="dtTimeArrived" runat="server" xDateTextBoxControlID="ctl00$ContentMain$dtDateArrived" /></div>
     <div><asp:Label ID="lblDepartedDateTime" runat="server" Text="Departed" /> <zen:ZENMERELDatePicker ID="dtDateDeparted" runat="server" />
-      <asp:Label ID="lblDepartedAt" runat="server" Text="at" /> <zen:ZENMERELNewTimePicker ID="dtTimeDeparted" runat="server" /></div>
+      <asp:Label ID="lblDepartedAt" runat="server" Text="at" /> <zen:ZENMERELNewTimePicker ID="dtTimeDeparted" runat="server" xDateTextBoxControlID="ctl00$ContentMain$dtDateDeparted" /></div>
     <RapidSpellWeb:RapidSpellWebLauncher ID="RapidSpellWebLauncher1" runat="server" TextComponentName="txtContactInfo" />
   </rad:PageView>
 </asp:Content>

@@ -10,7 +10,7 @@
   <div>Time Offence <zen:ZENMERELNewTimePicker ID="timeOffence" runat="server" /></div>
   <div><asp:Label ID="lblArrestLocation" runat="server" Text="Arrest Location" /> <zen:ZENMERELTextBox ID="txtArrestLocation" runat="server" /></div>
   <div><asp:Label ID="lblArrestDate" runat="server" Text="Arrest Date" /> <zen:ZENMERELDatePicker ID="dateArrestCharges" runat="server" /></div>
-  <div><asp:Label ID="lblArrestTime" runat="server" Text="Arrest Time" /> <zen:ZENMERELNewTimePicker ID="timeArrestCharges" runat="server" /></div>
+  <div><asp:Label ID="lblArrestTime" runat="server" Text="Arrest Time" /> <zen:ZENMERELNewTimePicker ID="timeArrestCharges" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateArrestCharges" /></div>
   <div><asp:Label ID="lblCourtLocation" runat="server" Text="Court Location" /></div>
   <div><rad:RadAjaxPanel ID="CourtLocationRadAjaxPanel" runat="server" /></div>
   <div><rad:AjaxLoadingPanel ID="AjaxLoadingPanelCourtLocation" runat="server" /></div>
@@ -18,7 +18,7 @@
   <div>Court Location <zen:ZENMERELDropDown ID="ddCourtLocation" runat="server" TableName="CourtLocation" /></div>
   <div><asp:Button ID="btnCourtLocation" runat="server" Text="Court Location" /></div>
   <div><asp:Label ID="lblCourtDate" runat="server" Text="Court Date" /> <zen:ZENMERELDatePicker ID="dateCourt" runat="server" /></div>
-  <div><asp:Label ID="lblCourtTime" runat="server" Text="Court Time" /> <zen:ZENMERELNewTimePicker ID="timeCourt" runat="server" /></div>
+  <div><asp:Label ID="lblCourtTime" runat="server" Text="Court Time" /> <zen:ZENMERELNewTimePicker ID="timeCourt" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateCourt" /></div>
   <div><asp:Panel ID="SearchInputPanel" runat="server" /></div>
   <div><asp:Label ID="lblSelectParentReport" runat="server" Text="Select Parent Report" /> <zen:ZENMERELTextBox ID="tbSearchInput" runat="server" /></div>
   <div><asp:Button ID="btnGoSearch" runat="server" Text="Go Search" /></div>
@@ -82,14 +82,14 @@
   <div><asp:Label ID="lblCallMadeto" runat="server" Text="Call Madeto" /> <zen:ZENMERELTextBox ID="txtCallTo" runat="server" /></div>
   <div><asp:Label ID="lblCallDate" runat="server" Text="Call Date" /> <zen:ZENMERELDatePicker ID="datePhoneCallDate" runat="server" /></div>
   <div><asp:Label ID="lblCallNumber" runat="server" Text="Call Number" /> <zen:ZENMERELTextBox ID="txtPhoneNo" runat="server" /></div>
-  <div><asp:Label ID="lblCallTime" runat="server" Text="Call Time" /> <zen:ZENMERELNewTimePicker ID="datePhoneCallTime" runat="server" /></div>
+  <div><asp:Label ID="lblCallTime" runat="server" Text="Call Time" /> <zen:ZENMERELNewTimePicker ID="datePhoneCallTime" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$datePhoneCallDate" /></div>
   <div><asp:Button ID="btnAddCall" runat="server" Text="Add Call" /></div>
   <asp:Repeater ID="PhoneCallRepeater" runat="server">
     <ItemTemplate><div><asp:Button ID="btnDelete" runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityListItem") %>' /> <%# Eval("Item1") %> <%# Eval("Item2") %> <%# Eval("Item3") %> <%# Eval("Item4") %></div></ItemTemplate>
   </asp:Repeater>
   <div><asp:Panel ID="pnlSubjectMirandaInfo" runat="server" /></div>
   <div><asp:Label ID="lblMirandaReadDate" runat="server" Text="Miranda Read Date" /> <zen:ZENMERELDatePicker ID="dateMirandaReadDate" runat="server" /></div>
-  <div><asp:Label ID="lblMirandaReadTime" runat="server" Text="Miranda Read Time" /> <zen:ZENMERELNewTimePicker ID="dateMirandaReadTime" runat="server" /></div>
+  <div><asp:Label ID="lblMirandaReadTime" runat="server" Text="Miranda Read Time" /> <zen:ZENMERELNewTimePicker ID="dateMirandaReadTime" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateMirandaReadDate" /></div>
   <div><asp:Label ID="lblMirandaReadBy" runat="server" Text="Miranda Read By" /> <zen:ZENMERELTextBox ID="txtMirandaReadBy" runat="server" /></div>
   <div><asp:Panel ID="pnlSubjectReleaseInfo" runat="server" /></div>
   <div><asp:Label ID="lblReleaseNotes" runat="server" Text="Release Notes" /> <zen:ZENMERELTextBox ID="txtSubjectReleaseInfo" runat="server" /></div>
@@ -105,7 +105,7 @@
   <div><asp:Label ID="lblcellNumber" runat="server" Text="Lblcell Number" /> <zen:ZENMERELTextBox ID="txtcellNumbers" runat="server" /></div>
   <div><asp:Label ID="lblActivityType" runat="server" Text="Activity Type" /> <zen:ZENMERELDropDown ID="ddActivityType" runat="server" TableName="ActivityType" /></div>
   <div><asp:Label ID="lblDateChecked" runat="server" Text="Date Checked" /> <zen:ZENMERELDatePicker ID="DateIncidentEnded" runat="server" /></div>
-  <div><asp:Label ID="lblTimeIncidentEnded" runat="server" Text="Time Incident Ended" /> <zen:ZENMERELNewTimePicker ID="TimeIncidentEnded" runat="server" /></div>
+  <div><asp:Label ID="lblTimeIncidentEnded" runat="server" Text="Time Incident Ended" /> <zen:ZENMERELNewTimePicker ID="TimeIncidentEnded" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$DateIncidentEnded" /></div>
   <div><rad:RadAjaxPanel ID="RadAjaxPanelForceDetail" runat="server" /></div>
   <div><rad:AjaxLoadingPanel ID="AjaxLoadingPanel7" runat="server" /></div>
   <div><asp:Image ID="Image6" runat="server" /></div>
@@ -173,9 +173,9 @@
   <div><asp:Label ID="lblInjuryTransportingAgency" runat="server" Text="Injury Transporting Agency" /> <zen:ZENMERELDropDown ID="ddlInjuryTransportingAgency" runat="server" TableName="InjuryTransportingAgency" /></div>
   <div><asp:Label ID="lblInjuryUnitNumber" runat="server" Text="Injury Unit Number" /> <zen:ZENMERELTextBox ID="tbInjuryUnitNumber" runat="server" /></div>
   <div><asp:Label ID="lblAmbuCalled" runat="server" Text="Ambu Called" /> <zen:ZENMERELDatePicker ID="dateCalled" runat="server" /></div>
-  <div>Time Called <zen:ZENMERELNewTimePicker ID="timeCalled" runat="server" /></div>
+  <div>Time Called <zen:ZENMERELNewTimePicker ID="timeCalled" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateCalled" /></div>
   <div><asp:Label ID="lblAmbuArrived" runat="server" Text="Ambu Arrived" /> <zen:ZENMERELDatePicker ID="dateArrived" runat="server" /></div>
-  <div>Time Arrived <zen:ZENMERELNewTimePicker ID="timeArrived" runat="server" /></div>
+  <div>Time Arrived <zen:ZENMERELNewTimePicker ID="timeArrived" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateArrived" /></div>
   <div><asp:Label ID="lbltimeInjuryTransport" runat="server" Text="Lbltime Injury Transport" /> <zen:ZENMERELNewTimePicker ID="timeInjuryTransport" runat="server" /></div>
   <div><asp:Label ID="lblPhysialAssessment" runat="server" Text="Physial Assessment" /> <zen:ZENMERELTextBox ID="tbPhysialAssessment" runat="server" /></div>
   <div><asp:Panel ID="pnlInjuredMORecord" runat="server" Visible="false" /></div>
@@ -199,7 +199,7 @@
   <div><asp:Label ID="lblMDTime" runat="server" Text="MDTime" /> <zen:ZENMERELTextBox ID="tbMedicationTaken" runat="server" /></div>
   <div>Date Medication Date <zen:ZENMERELDatePicker ID="dateMedicationDate" runat="server" /></div>
   <table><tr><td id="ReleaseDateFields" runat="server"></td></tr></table>
-  <div>Date Time Released <zen:ZENMERELNewTimePicker ID="dateTimeReleased" runat="server" /></div>
+  <div>Date Time Released <zen:ZENMERELNewTimePicker ID="dateTimeReleased" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateMedicationDate" /></div>
   <div><asp:Button ID="btnAddMedication" runat="server" Text="Add Medication" /></div>
   <asp:Repeater ID="MedicationRepeater1" runat="server">
     <ItemTemplate><div><asp:Button ID="btnDelete" runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityListItem") %>' /> <%# Eval("Item1") %> <%# Eval("Item2") %> <%# Eval("Item3") %> <%# Eval("Item4") %></div></ItemTemplate>
@@ -430,7 +430,7 @@
     <ItemTemplate><div>
       <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityOtherID") %>' /> <%# Eval("IDNumberType") %> <%# Eval("Number") %></div></ItemTemplate>
   </asp:Repeater>
-  <div>Date Of Arrest <zen:ZENMERELDatePicker ID="dateArrest" runat="server" /> <zen:ZENMERELNewTimePicker ID="timeArrest" runat="server" /></div>
+  <div>Date Of Arrest <zen:ZENMERELDatePicker ID="dateArrest" runat="server" /> <zen:ZENMERELNewTimePicker ID="timeArrest" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateArrest" /></div>
   <div>Subject Resist <zen:ZENMERELDropDown ID="ddArrestResist" runat="server" TableName="YesNo" /></div>
   <div>Handcuffs Used <zen:ZENMERELDropDown ID="ddArrestHandcuffs" runat="server" TableName="YesNo" /></div>
   <div>Reason For Arrest <zen:ZENMERELTextBox ID="tbArrestReason" runat="server" /></div>

@@ -24,7 +24,7 @@
   </asp:Repeater>
   <div><asp:Label ID="lblCounts" runat="server" Text="Counts" /> <zen:ZENMERELTextBox ID="txtCounts" runat="server" /></div>
   <div><asp:Label ID="lblCourtDate" runat="server" Text="Court Date" /> <zen:ZENMERELDatePicker ID="dateCourt" runat="server" /></div>
-  <div><asp:Label ID="lblCourtTime" runat="server" Text="Court Time" /> <zen:ZENMERELNewTimePicker ID="timeCourt" runat="server" /></div>
+  <div><asp:Label ID="lblCourtTime" runat="server" Text="Court Time" /> <zen:ZENMERELNewTimePicker ID="timeCourt" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateCourt" /></div>
   <div><asp:Label ID="lblViolationType" runat="server" Text="Violation Type" /> <zen:ZENMERELDropDown ID="ddViolationType" runat="server" TableName="ViolationType" /></div>
   <div><asp:Label ID="lblCourtName" runat="server" Text="Court Name" /> <zen:ZENMERELDropDown ID="ddCourtName" runat="server" TableName="CourtName" /></div>
   <div><asp:Label ID="lblIssued" runat="server" Text="Issued" /> <zen:ZENMERELDatePicker ID="dateIssued" runat="server" /></div>

@@ -31,10 +31,10 @@
   <div><asp:Panel ID="pnlInvestigationEventAdd" runat="server" /></div>
   <div><asp:Label ID="Label6" runat="server" /></div>
   <div>EST <zen:ZENMERELDatePicker ID="dtEST" runat="server" /></div>
-  <div><asp:Label ID="lblAtEST" runat="server" Text="At EST" /> <zen:ZENMERELNewTimePicker ID="tmEST" runat="server" /></div>
+  <div><asp:Label ID="lblAtEST" runat="server" Text="At EST" /> <zen:ZENMERELNewTimePicker ID="tmEST" runat="server" xDateTextBoxControlID="dtEST" /></div>
   <div><asp:Label ID="Label8" runat="server" /></div>
   <div>EET <zen:ZENMERELDatePicker ID="dtEET" runat="server" /></div>
-  <div><asp:Label ID="lblAtEET" runat="server" Text="At EET" /> <zen:ZENMERELNewTimePicker ID="tmEET" runat="server" /></div>
+  <div><asp:Label ID="lblAtEET" runat="server" Text="At EET" /> <zen:ZENMERELNewTimePicker ID="tmEET" runat="server" xDateTextBoxControlID="dtEET" /></div>
   <div><asp:Label ID="Label15" runat="server" /></div>
   <div>Event <zen:ZENMERELDropDown ID="ddEvent" runat="server" TableName="Event" /></div>
   <div><asp:Label ID="Label11" runat="server" /></div>

@@ -13,9 +13,9 @@
     <img id="imgVisitingWhoDepartment" runat="server" alt="Add/Edit" src="" style="display:none" />
     Phone <zen:ZENMERELTextBox ID="tbVisitingWhoPhoneNo" runat="server" /></div>
   <div><asp:Label ID="lblEstDTArrival" runat="server" Text="Arrival" /> <zen:ZENMERELDatePicker ID="dtDateofArrival" runat="server" />
-    <asp:Label ID="lblAtArrival" runat="server" Text="at" /> <zen:ZENMERELNewTimePicker ID="dtTimeofArrival" runat="server" /></div>
+    <asp:Label ID="lblAtArrival" runat="server" Text="at" /> <zen:ZENMERELNewTimePicker ID="dtTimeofArrival" runat="server" xDateTextBoxControlID="ctl00$ContentMain$dtDateofArrival" /></div>
   <div><asp:Label ID="lblEstDTDeparture" runat="server" Text="Departure" /> <zen:ZENMERELDatePicker ID="dtDateofDeparture" runat="server" />
-    <asp:Label ID="lblAtDeparture" runat="server" Text="at" /> <zen:ZENMERELNewTimePicker ID="dtTimeofDeparture" runat="server" /></div>
+    <asp:Label ID="lblAtDeparture" runat="server" Text="at" /> <zen:ZENMERELNewTimePicker ID="dtTimeofDeparture" runat="server" xDateTextBoxControlID="ctl00$ContentMain$dtDateofDeparture" /></div>
   <div><asp:Label ID="lblChkInLoc" runat="server" Text="Checked in at" /> <uc:ZENMERELTree ID="ddTreeCheckedInLocation" runat="server" TableName="location" /></div>
   <div><asp:Label ID="lbldestLoc" runat="server" Text="Destination" /> <uc:ZENMERELTree ID="ddTreeDestinationLocation" runat="server" TableName="location" />
     <asp:Button ID="btnPrintFloorPlan" runat="server" Text="Print Floor Plan" /></div>
