@@ -1982,17 +1982,17 @@ Partial Public Class CaseReportMain
             .Item(0).Value = Session("userguid")
             .Item(1).Value = ViewState("reportid")
 
-            If tmID.xIsEmpty = False Then
+            If tmID.xIsEmpty = False Or dtID.xIsEmpty = False Then
                 .Item(2).Value = tmID.xDateTime
             End If
 
             ' For InTime of Occurance.
-            If tmIOB.xIsEmpty = False Then
+            If tmIOB.xIsEmpty = False Or dtIOB.xIsEmpty = False Then
                 .Item(3).Value = tmIOB.xDateTime
             End If
 
             ' For End Time of Occurance.
-            If tmIOE.xIsEmpty = False Then
+            If tmIOE.xIsEmpty = False Or dtIOE.xIsEmpty = False Then
                 .Item(4).Value = tmIOE.xDateTime
             End If
 

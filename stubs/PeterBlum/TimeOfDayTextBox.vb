@@ -13,15 +13,11 @@ Public Class TimeOfDayTextBox
         End Set
     End Property
 
-    ' True when Text holds no valid time and the linked DateTextBox (if any) holds no date.
+    ' True when Text holds no valid time.
     Public ReadOnly Property xIsEmpty() As Boolean
         Get
             Dim value As DateTime
-            If TryParseTime(value) Then
-                Return False
-            End If
-            Dim tb As DateTextBox = GetDateTextBox()
-            Return tb Is Nothing OrElse tb.xIsEmpty
+            Return Not TryParseTime(value)
         End Get
     End Property
 

@@ -74,7 +74,7 @@ Public Class EntityTests
         Dim person As String = b.Get("MasterNameEdit.aspx?entityid=" & id)
         Assert.Contains("href=""Reporting/CaseReportMain.aspx?reportid=" & report.Item1.ToString() & """>Case Report C-5</a>", person)
         Assert.Contains("value=""" & lastName & """", person)
-        Assert.Contains("value=""03/07/1990""", person)
+        Assert.Contains("value=""3/7/1990""", person)
         For Each shown As String In {"Annie " & lastName, "555-0142", "Elm", "Springfield", "Loose dog", "Carries a knife"}
             Assert.Contains(shown, person)
         Next

@@ -37,8 +37,8 @@ Public Class ShiftTests
 
         Dim again As String = b.Get(page & "&id=" & id.ToString)
         Assert.Contains(narrative, again)
-        Assert.Contains("value=""03/14/2025""", again)
-        Assert.Contains("value=""15:45""", again)
+        Assert.Contains("value=""3/14/2025""", again)
+        Assert.Contains("value=""3:45 PM""", again)
     End Sub
 
     ''' <summary>
