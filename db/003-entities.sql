@@ -149,7 +149,7 @@ BEGIN
   SELECT LAST_INSERT_ID() AS pk_Entity;
 END //
 
--- Updates a contact or master name (the parameters of EntityInsert, by pk_entity; DateOfBirth as M/d/yyyy text).
+-- Updates a contact or master name (the parameters of EntityInsert, by pk_entity; DateOfBirth as EntityInsert takes it).
 DROP PROCEDURE IF EXISTS EntityUpdate //
 CREATE PROCEDURE EntityUpdate(IN fk_User INT, IN pk_entity INT, IN fk_ContactType INT, IN pk_EntityType INT,
     IN FirstName VARCHAR(50), IN MiddleName VARCHAR(50), IN LastName VARCHAR(50), IN DateOfBirth VARCHAR(50),
@@ -167,7 +167,7 @@ CREATE PROCEDURE EntityUpdate(IN fk_User INT, IN pk_entity INT, IN fk_ContactTyp
 BEGIN
   UPDATE Entity e SET e.fk_ContactType = fk_ContactType, e.fk_EntityType = IFNULL(pk_EntityType, e.fk_EntityType),
       e.FirstName = FirstName, e.MiddleName = MiddleName, e.LastName = LastName,
-      e.DateOfBirth = STR_TO_DATE(NULLIF(DateOfBirth, ''), '%c/%e/%Y'), e.BusinessName = NULLIF(Business, ''),
+      e.DateOfBirth = STR_TO_DATE(NULLIF(DateOfBirth, ''), IF(DateOfBirth LIKE '% %M', '%c/%e/%Y %r', '%c/%e/%Y')), e.BusinessName = NULLIF(Business, ''),
       e.StreetNumber = StreetNumber, e.fk_Direction = fk_Direction, e.Street = Street, e.fk_StreetType = fk_StreetType,
       e.Apartment = Apartment, e.City = City, e.State = State, e.Zip = ZIP,
       e.BusinessStreetNumber = BusinessStreetNumber, e.Businessfk_Direction = Businessfk_Direction, e.BusinessStreet = BusinessStreet,

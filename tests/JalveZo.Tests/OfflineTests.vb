@@ -120,6 +120,16 @@ Public Class OfflineTests
         Assert.Equal(street, Scalar("SELECT Street FROM ActivityReport WHERE fk_Report = @p0", reportId))
     End Sub
 
+    ''' <summary>The activity report's date and time (the time box joined to the date box) are saved together.</summary>
+    <Fact>
+    Public Sub ActivityReportKeepsItsDateAndTime()
+        Dim b As Browser = Browser.LoggedOn()
+        Dim reportId As String = b.NewActivityReport()
+        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save",
+                             C & "dateReport$DateTextBox", "12/3/2026", C & "timeReport$TimeBox", "9:15 PM"))
+        Assert.Equal(New Date(2026, 12, 3, 21, 15, 0), CDate(Scalar("SELECT ActivityTime FROM ActivityReport WHERE fk_Report = @p0", reportId)))
+    End Sub
+
     ''' <summary>The toolbar's Save of the offline case report stores its main fields and its sections.</summary>
     <Fact>
     Public Sub CaseReportToolbarSaveStoresTheReport()
@@ -249,6 +259,18 @@ Public Class OfflineTests
         For Each shown As String In {"Bike taken " & tag, lastName, "P" & tag}
             Assert.Contains(shown, b.Page)
         Next
+    End Sub
+
+    ''' <summary>An offline case report whose person has a date of birth syncs with the report's data and that date.</summary>
+    <Fact>
+    Public Sub ReportSyncStoresThePersonsDateOfBirth()
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim xml As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OfflineCaseReport.xml")) _
+            .Replace("{SYNOPSIS}", "Born " & tag).Replace("{LASTNAME}", "Dob" & tag).Replace("{PLATE}", "D" & tag) _
+            .Replace("<DateOfBirth/>", "<DateOfBirth>3/4/1985</DateOfBirth>")
+        AssertNoError(Browser.LoggedOn().Sync("hdnFilesToDeleteList", xml))
+        Assert.Equal(New Date(1985, 3, 4), CDate(Scalar("SELECT DateOfBirth FROM Entity WHERE LastName = @p0", "Dob" & tag)))
+        Assert.NotNull(Scalar("SELECT fk_Report FROM CaseReport WHERE Synopsis = @p0", "Born " & tag))
     End Sub
 
     ''' <summary>The group shift screen's XML, filled in and filed by the offline client, is stored by ReportSync's module sync.</summary>
