@@ -59,6 +59,26 @@ Public Class ShiftTests
         Assert.DoesNotContain(mark & " +200", page)
     End Sub
 
+    ''' <summary>A browse of one day (start and end the same date) lists that day's events and not the next day's.</summary>
+    <Fact>
+    Public Sub DailyEventBrowseOfOneDayListsOnlyThatDay()
+        Dim mark As String = "Rounds " & Date.Now.Ticks
+        Dim day As Date = Date.Today.AddDays(30)
+        For Each days As Integer In New Integer() {0, 1}
+            SiteTests.Sql("INSERT INTO UserDailyEvent (fk_User, fk_Officer, fk_Group, EventStart, Note) VALUES (1, 1, 1, @start, @note)",
+                          "@start", day.AddDays(days).AddHours(9), "@note", mark & " +" & days)
+        Next
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "Modules/EventShift/UserDailyEventBrowse.aspx"
+        Dim shown As String = day.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture)
+        Dim listed As String = b.Post(page, b.Get(page), Values("ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_start", shown,
+                                                               "ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_end", shown,
+                                                               "ctl00$ContentMain$rdoList", "Myself", "ctl00$ContentMain$btnBrowse", "Browse"))
+        Assert.Contains(mark & " +0", listed)
+        Assert.DoesNotContain(mark & " +1", listed)
+    End Sub
+
     ''' <summary>Posts back a form whose fields may repeat (a multiple-choice list), with its hidden fields.</summary>
     Private Shared Function PostPairs(ByVal b As Browser, ByVal page As String, ByVal html As String, ByVal ParamArray nameValues() As String) As String
         Dim body As New Text.StringBuilder
