@@ -49,6 +49,24 @@ Public Class EntitySingleTests
         Assert.Contains("Vandalism", page)
     End Sub
 
+    ''' <summary>The person's unpaid citation shows with its date and its fine in dollars.</summary>
+    <Fact>
+    Public Sub UnpaidCitationShowsItsFineInDollars()
+        Dim reportId As Guid = Guid.NewGuid(), citationId As Guid = Guid.NewGuid()
+        Dim lastName As String = "Fine" & Date.Now.Ticks Mod 1000000
+        Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 103, 1, 'C-8')", reportId)
+        Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 111, 1, @p1)", citationId, "T-" & lastName)
+        Scalar("INSERT INTO CitationReport (fk_Report, ActivityTime, FineAmount) VALUES (@p0, '2026-12-14 10:00:00', 120)", citationId.ToString())
+        For Each report As Guid In {reportId, citationId}
+            Scalar("INSERT INTO Entity (fk_Report, fk_EntityType, FirstName, LastName, RecordDate) VALUES (@p0, 100, 'Al', @p1, NOW())", report.ToString(), lastName)
+        Next
+        Dim entityId As String = Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0 AND fk_Report = @p1", lastName, reportId.ToString()).ToString()
+
+        Dim b As New EntityTests.Browser
+        b.Logon()
+        Assert.Contains("T-" & lastName & " 12/14/2026 $120.00", b.Get("Reporting/EntitySingle.aspx?Type=100&Id=" & entityId & "&reportid=" & reportId.ToString()))
+    End Sub
+
     ''' <summary>
     ''' A new trespasser (Id=0) is stored on the report by the side Save with its name; its Trespass tab saves the trespass.
     ''' </summary>
