@@ -300,8 +300,10 @@ Public Class CleryInvestigationTests
         Assert.Contains("EmergencyResponseMain.aspx?reportid=" & id, page)
         Assert.Contains("<span>Level 2 - Serious</span>", page)
         Assert.Contains(synopsis, page)
+        Assert.Contains(">" & Date.Today.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture) & "<", page)
         page = b.Post("Modules/EmergencyResponse/EmergencyResponseSearch.aspx", "ctl00$ContentMain$btnPrint", "Print")
-        Assert.Contains("Reporting/CrystalreportViewer.aspx", page)
+        ' Print opens the viewer on the address the browser asked for, where the session's cookie goes.
+        Assert.Contains("window.open('" & SiteUrl & "Reporting/CrystalreportViewer.aspx'", page)
         Assert.Contains(synopsis, b.Get("Reporting/CrystalreportViewer.aspx"))
 
         Dim pdf As String = b.Get("PrintCrystalReport.aspx?Rpt=EmergencyResponse&ReportId=" & id)
