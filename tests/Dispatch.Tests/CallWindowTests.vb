@@ -296,6 +296,22 @@ Public Class CallWindowTests
         End Try
     End Sub
 
+    ''' <summary>A note's heading shows its time stamp with the date in the stored date format.</summary>
+    <Fact>
+    Public Sub A_Notes_Time_Stamp_Shows_Its_Date()
+        Dim main As frmMain = Start_Main()
+        Try
+            New_Call(main, "Note Hall " & Guid.NewGuid.ToString("N"))
+            Dim notes As ctlAdvancedNotes = Part_Of(Of ctlAdvancedNotes)(main.childCall.pnlNotes)
+            notes.tbNote.Text = "Door found open"
+            notes.btnAdd.PerformClick()
+            Dim note As ctlNote = notes.pnlNotes.Controls.OfType(Of ctlNote).Single()
+            Assert.StartsWith(note.Time_Stamp.ToString("M/d/yyyy hh:mm tt", Globalization.CultureInfo.InvariantCulture) & " : ", note.lblNote.Text)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub A_Quick_Call_Is_Listed_Under_Quick_Calls()
         Dim main As frmMain = Start_Main()
