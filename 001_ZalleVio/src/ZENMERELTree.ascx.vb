@@ -275,7 +275,7 @@ Public Class ZENMERELTree
             If Me.Visible = True Then
                 ' ClientScript registers only one startup script per type and key. A second
                 ' instance on the same page reusing "ShowDiv" does not add its own script.
-                Me.Parent.Page.ClientScript.RegisterStartupScript(GetType(String), "ShowDiv", "<script>document.getElementById('" & Me.ClientID & "_Div1').style.visibility='Hidden';</script>")
+                Me.Parent.Page.ClientScript.RegisterStartupScript(GetType(String), "ShowDiv", "<script>document.getElementById('" & Div1.ClientID & "').style.visibility='Hidden';</script>")
             End If
         End If
 
