@@ -184,7 +184,7 @@
   <div><asp:Label ID="lblPersonCausingDamage" runat="server" Text="Person Causing Damage" /> <zen:ZENMERELDropDown ID="ddPersonCausingDamage" runat="server" TableName="PersonCausingDamage" /></div>
   <div><asp:Label ID="lblDamageonPurpose" runat="server" Text="Damageon Purpose" /> <zen:ZENMERELDropDown ID="ddDamageonPurpose" runat="server" TableName="DamageonPurpose" /></div>
   <div><asp:Panel ID="pnlFire" runat="server" /></div>
-  <div><ComponentArt:TabStrip ID="TabStrip2" runat="server"><Tabs><ComponentArt:TabStripTab ID="MainFireReport" Text="Main Fire Report" /><ComponentArt:TabStripTab ID="BuildingAutomationInformation" Text="Building Automation Information" /><ComponentArt:TabStripTab ID="ActionTaken" Text="Action Taken" /></Tabs></ComponentArt:TabStrip></div>
+  <div><ComponentArt:TabStrip ID="TabStrip2" runat="server" AutoPostBackOnSelect="true"><Tabs><ComponentArt:TabStripTab ID="MainFireReport" Text="Main Fire Report" /><ComponentArt:TabStripTab ID="BuildingAutomationInformation" Text="Building Automation Information" /><ComponentArt:TabStripTab ID="ActionTaken" Text="Action Taken" /></Tabs></ComponentArt:TabStrip></div>
   <asp:Panel ID="pnlFireMain" runat="server">
   <div><asp:HyperLink ID="HyperLink3" runat="server" Text="Hyper Link3" /></div>
   <div><asp:Label ID="lblDeptArrived" runat="server" Text="Dept Arrived" /> <zen:ZENMERELDatePicker ID="dpDeptArrived" runat="server" /></div>
