@@ -129,6 +129,19 @@ Public Class OfflineTests
         Assert.Contains("value=""" & street & """", b.Open("ActivityReportMainOffline.aspx?reportid=" & reportId & "&reporttype=104&groupid=1"))
     End Sub
 
+    ''' <summary>The activity report's date and time (the time box joined to the date box) are saved and shown again.</summary>
+    <Fact>
+    Public Sub ActivityReportKeepsItsDateAndTime()
+        Dim b As Browser = Browser.LoggedOn()
+        Dim reportId As String = b.NewActivityReport()
+        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save",
+                             C & "dateReport$DateTextBox", "12/3/2026", C & "timeReport$TimeBox", "9:15 PM"))
+        Assert.Equal(New Date(2026, 12, 3, 21, 15, 0), CDate(Scalar("SELECT ActivityTime FROM ActivityReport WHERE fk_Report = @p0", reportId)))
+        b.Open("ActivityReportMainOffline.aspx?reportid=" & reportId & "&reporttype=104&groupid=1")
+        Assert.Contains("value=""12/3/2026"" name=""" & C & "dateReport$DateTextBox""", b.Page)
+        Assert.Contains("value=""9:15 PM"" name=""" & C & "timeReport$TimeBox""", b.Page)
+    End Sub
+
     ''' <summary>
     ''' The toolbar's Save of the offline case report stores its main fields and its sections;
     ''' opened again with its reportid, the page shows what was saved.
@@ -276,6 +289,18 @@ Public Class OfflineTests
         For Each shown As String In {"Bike taken " & tag, lastName, "P" & tag}
             Assert.Contains(shown, b.Page)
         Next
+    End Sub
+
+    ''' <summary>An offline case report whose person has a date of birth syncs with the report's data and that date.</summary>
+    <Fact>
+    Public Sub ReportSyncStoresThePersonsDateOfBirth()
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim xml As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OfflineCaseReport.xml")) _
+            .Replace("{SYNOPSIS}", "Born " & tag).Replace("{LASTNAME}", "Dob" & tag).Replace("{PLATE}", "D" & tag) _
+            .Replace("<DateOfBirth/>", "<DateOfBirth>3/4/1985</DateOfBirth>")
+        AssertNoError(Browser.LoggedOn().Sync("hdnFilesToDeleteList", xml))
+        Assert.Equal(New Date(1985, 3, 4), CDate(Scalar("SELECT DateOfBirth FROM Entity WHERE LastName = @p0", "Dob" & tag)))
+        Assert.NotNull(Scalar("SELECT fk_Report FROM CaseReport WHERE Synopsis = @p0", "Born " & tag))
     End Sub
 
     ''' <summary>The group shift screen's toolbar Save files the shift in NetworkPath; ReportSync's module sync stores it.</summary>
