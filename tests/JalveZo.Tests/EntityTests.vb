@@ -85,11 +85,11 @@ Public Class EntityTests
         Assert.DoesNotContain("Carries a knife", b.Get("MasterNameEdit.aspx?entityid=" & id))
 
         ' So does a second address's.
-        person = b.Post("MasterNameEdit.aspx?entityid=" & id, b.Get("MasterNameEdit.aspx?entityid=" & id), "tbStreetNumber$Textbox1", "14", "tbStreetName$Textbox1", "Oak", "btnAddAddress", "Add Address")
-        button = Regex.Match(person, "Oak[^<]*<input[^>]*>\s*<input type=""submit"" name=""([^""]+)"" value=""Delete""")
+        person = b.Post("MasterNameEdit.aspx?entityid=" & id, b.Get("MasterNameEdit.aspx?entityid=" & id), "tbStreetNumber$Textbox1", "14", "tbStreetName$Textbox1", "Oak " & lastName, "btnAddAddress", "Add Address")
+        button = Regex.Match(person, "Oak " & lastName & "[^<]*<input[^>]*>\s*<input type=""submit"" name=""([^""]+)"" value=""Delete""")
         b.Post("MasterNameEdit.aspx?entityid=" & id, person, button.Groups(1).Value, "Delete")
         person = b.Get("MasterNameEdit.aspx?entityid=" & id)
-        Assert.DoesNotContain("Oak", person)
+        Assert.DoesNotContain("Oak " & lastName, person)
         Assert.Contains("Elm", person)
     End Sub
 
