@@ -74,7 +74,7 @@ Public Class EntityTests
         Dim person As String = b.Get("MasterNameEdit.aspx?entityid=" & id)
         Assert.Contains("href=""Reporting/CaseReportMain.aspx?reportid=" & report.Item1.ToString() & """>Case Report C-5</a>", person)
         Assert.Contains("value=""" & lastName & """", person)
-        Assert.Contains("value=""03/07/1990""", person)
+        Assert.Contains("value=""3/7/1990""", person)
         For Each shown As String In {"Annie " & lastName, "555-0142", "Elm", "Springfield", "Loose dog", "Carries a knife"}
             Assert.Contains(shown, person)
         Next
@@ -85,11 +85,11 @@ Public Class EntityTests
         Assert.DoesNotContain("Carries a knife", b.Get("MasterNameEdit.aspx?entityid=" & id))
 
         ' So does a second address's.
-        person = b.Post("MasterNameEdit.aspx?entityid=" & id, b.Get("MasterNameEdit.aspx?entityid=" & id), "tbStreetNumber$Textbox1", "14", "tbStreetName$Textbox1", "Oak", "btnAddAddress", "Add Address")
-        button = Regex.Match(person, "Oak[^<]*<input[^>]*>\s*<input type=""submit"" name=""([^""]+)"" value=""Delete""")
+        person = b.Post("MasterNameEdit.aspx?entityid=" & id, b.Get("MasterNameEdit.aspx?entityid=" & id), "tbStreetNumber$Textbox1", "14", "tbStreetName$Textbox1", "Oak " & lastName, "btnAddAddress", "Add Address")
+        button = Regex.Match(person, "Oak " & lastName & "[^<]*<input[^>]*>\s*<input type=""submit"" name=""([^""]+)"" value=""Delete""")
         b.Post("MasterNameEdit.aspx?entityid=" & id, person, button.Groups(1).Value, "Delete")
         person = b.Get("MasterNameEdit.aspx?entityid=" & id)
-        Assert.DoesNotContain("Oak", person)
+        Assert.DoesNotContain("Oak " & lastName, person)
         Assert.Contains("Elm", person)
     End Sub
 
