@@ -174,6 +174,13 @@ BEGIN
   SELECT f.FullString FROM h_Force f WHERE f.pk_Force = fk_Force;
 END //
 
+-- The Agency picker's name of an agency of the agency tree (h_Agency).
+DROP PROCEDURE IF EXISTS AgencyGet //
+CREATE PROCEDURE AgencyGet(IN fk_Agency INT)
+BEGIN
+  SELECT a.Agency FROM h_Agency a WHERE a.pk_Agency = fk_Agency;
+END //
+
 -- What EntitySingle shows again of a stored contact: the fields of its sections (EntitySectionSave), its arrest
 -- (EntityArrestUpdate) and its trespass details (EntityTrespassUpdate).
 DROP PROCEDURE IF EXISTS EntitySectionList //

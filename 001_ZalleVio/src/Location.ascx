@@ -1,5 +1,6 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="Location.ascx.vb" Inherits="ZalleVio.Location" %>
 <%@ Register Assembly="Telerik.WebControls" Namespace="Telerik.WebControls" TagPrefix="rad" %>
+<script type="text/javascript" src="<%= ResolveUrl("~/Javascript/RadWindow.js") %>"></script>
   <asp:TextBox ID="TextBox1" runat="server" />
   <asp:RequiredFieldValidator ID="RFV1" runat="server" ControlToValidate="TextBox1" ErrorMessage="A value is required." Text="*" />
   <asp:RequiredFieldValidator ID="R1" runat="server" ControlToValidate="TextBox1" ErrorMessage="A value is required." Text="*" Enabled="false" />

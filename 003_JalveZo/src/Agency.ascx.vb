@@ -147,7 +147,7 @@ Partial Class Agency
 
         ' Returning false cancels the button's own postback; the choice is made in the dialog
         ' instead.
-        btnAgency.Attributes.Add("onclick", "OpenDialog('../tree.aspx?tablename=Agency&parentitem=&reportid=',450,350,'Select an item','OnClientClose2');return false;")
+        btnAgency.Attributes.Add("onclick", "OpenDialog('../Admin/WebTreePage/Tree.aspx?tablename=Agency&parentitem=&reportid=',450,350,'Select an item','OnClientClose2');return false;")
 
     End Sub
     Public Sub ClearValue()

@@ -1,5 +1,6 @@
 <%@ Control Language="vb" AutoEventWireup="false" CodeBehind="AutoTypeTextbox.ascx.vb" Inherits="JalveZo.AutoTypeTextbox" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="cc1" %>
+<script type="text/javascript" src="<%= ResolveUrl("~/Javascript/RadWindow.js") %>"></script>
 <asp:Label ID="Label" runat="server" />
 <asp:TextBox ID="value" runat="server" />
 <asp:TextBox ID="text" runat="server" />

@@ -284,4 +284,24 @@ Public Class EntitySingleTests
         Assert.Contains("Physical/Takedown", page)
         Assert.Contains("Struck officer", page)
     End Sub
+
+    ''' <summary>
+    ''' An agency representative's Agency picker opens the agency tree (the same tree page as the force picker); the agency
+    ''' picked there (its AJAX request) shows by name and the side Save stores it on the contact.
+    ''' </summary>
+    <Fact>
+    Public Sub AgencyPickedFromItsTreeIsStoredOnTheRepresentative()
+        Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
+        Scalar("INSERT INTO h_Agency (Agency, FullString, ParentID) VALUES (@p0, @p0, 1)", "Sheriff " & stamp)
+        Dim agencyId As Integer = CInt(Scalar("SELECT pk_Agency FROM h_Agency WHERE Agency = @p0", "Sheriff " & stamp))
+        Dim b As New EntityTests.Browser
+        Dim url As String = OpenContact(b, Guid.NewGuid(), "CA-" & stamp, "Eag" & stamp).Replace("Type=100", "Type=102")
+        Dim page As String = b.Get(url)
+        Dim tree As String = Regex.Match(page, "OpenDialog\(&#39;\.\./([^&]*\?tablename=Agency)").Groups(1).Value
+        Assert.Contains("Sheriff " & stamp, b.Get(tree))
+        page = b.Post(url, page, "__EVENTTARGET", P & "ddtAgency$RadAjaxPanel2", "__EVENTARGUMENT", agencyId.ToString())
+        Assert.Contains("Sheriff " & stamp, page)
+        b.Post(url, page, "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3")
+        Assert.Equal(agencyId, CInt(Scalar("SELECT fk_Agency FROM Entity WHERE LastName = @p0", "Eag" & stamp)))
+    End Sub
 End Class
