@@ -182,7 +182,7 @@ BEGIN
 END //
 
 -- What EntitySingle shows again of a stored contact: the fields of its sections (EntitySectionSave), its arrest
--- (EntityArrestUpdate) and its trespass details (EntityTrespassUpdate).
+-- (EntityArrestUpdate), its trespass details (EntityTrespassUpdate) and its restraining order (EntityRestrainUpdate).
 DROP PROCEDURE IF EXISTS EntitySectionList //
 CREATE PROCEDURE EntitySectionList(IN fk_Entity INT)
 BEGIN
@@ -196,6 +196,8 @@ BEGIN
     FROM EntityArrest a JOIN Entity e ON e.pk_Entity = a.fk_Entity WHERE a.fk_Entity = fk_Entity;
   SELECT t.ExpirationDate, t.BarredFrom, t.PoliceRefNum, t.PoliceOfficer, t.Reason, t.Conditions
     FROM EntityTrespass t WHERE t.fk_Entity = fk_Entity;
+  SELECT r.HasRestrainingOrder, r.IssuingCourt, r.OrderNumber, r.ExpirationDate, r.Conditions, r.fk_Victim
+    FROM EntityRestrain r WHERE r.fk_Entity = fk_Entity;
 END //
 
 DELIMITER ;

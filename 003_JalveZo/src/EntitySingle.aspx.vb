@@ -1503,7 +1503,8 @@ Partial Public Class EntitySingle
     End Sub
 
     ''' <summary>
-    ''' Shows the stored arrest and trespass details again (dbo.[EntityArrestTrespassGet]: the arrest, then the trespass).
+    ''' Shows the stored arrest, trespass and restraining order details again (dbo.[EntityArrestTrespassGet]: the arrest,
+    ''' then the trespass, then the restraining order, which ticks Include Restrain).
     ''' </summary>
     Private Sub LoadArrestAndTrespass()
         Dim cmd As New SqlCommand("dbo.[EntityArrestTrespassGet]", SqlConnection1)
@@ -1529,6 +1530,15 @@ Partial Public Class EntitySingle
                 tbPoliceOfficer.Text = reader("PoliceOfficer").ToString()
                 If Not reader("Reason") Is DBNull.Value Then ddtReason.SelectedValue = CInt(reader("Reason"))
                 tbTresCond.Text = reader("Conditions").ToString()
+            End If
+            If reader.NextResult() AndAlso reader.Read() Then
+                cbIncludeRestrain.Checked = True
+                If Not reader("HasRestrainingOrder") Is DBNull.Value Then ddHasRestrain.SelectedValue = If(CBool(reader("HasRestrainingOrder")), 1, 0)
+                tbIssueCrt.Text = reader("IssuingCourt").ToString()
+                tbRestrainNum.Text = reader("OrderNumber").ToString()
+                If Not reader("ExpirationDate") Is DBNull.Value Then dtRestrainExp.xDate = CDate(reader("ExpirationDate"))
+                tbResCond.Text = reader("Conditions").ToString()
+                If Not reader("fk_Victim") Is DBNull.Value Then ddResVictim.SelectedValue = CInt(reader("fk_Victim"))
             End If
             reader.Close()
         Finally

@@ -228,8 +228,8 @@ Public Class EntitySingleTests
     End Sub
 
     ''' <summary>
-    ''' A contact's stored trespass details show again on its trespass tab, and Print Barring prints the barring notice
-    ''' with them, leaving them as stored.
+    ''' A contact's stored trespass details and restraining order show again on its trespass tab, Print Barring prints the
+    ''' barring notice with them, leaving them as stored, and the tab's side Save keeps the restraining order.
     ''' </summary>
     <Fact>
     Public Sub TrespassDetailsShowAgainAndPrintBarringKeepsThem()
@@ -238,21 +238,28 @@ Public Class EntitySingleTests
         Dim url As String = OpenContact(b, Guid.NewGuid(), "CT-" & stamp, "Etr" & stamp) & "&tab=Trespass"
         Dim entityId As Integer = CInt(Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", "Etr" & stamp))
         Scalar("UPDATE Entity SET IsTrespasser = 1 WHERE pk_Entity = @p0", entityId)
+        Scalar("INSERT INTO EntityRestrain (fk_Entity, HasRestrainingOrder, OrderNumber, ExpirationDate) VALUES (@p0, 1, @p1, '2028-06-30')", entityId, "RO-" & stamp)
         Scalar("INSERT INTO EntityTrespass (fk_Entity, ExpirationDate, BarredFrom, PoliceRefNum, Reason, Conditions) VALUES (@p0, '2027-12-31', @p1, 'PR-1', 3, 'No entry after dark')", entityId, "Library " & stamp)
         Dim page As String = b.Get(url)
         Dim fields As New List(Of String)
-        For Each name As String In {"dtTresExp$DateTextBox", "tbBarredFrom$Textbox1", "tbPoliceRefNum$Textbox1", "tbPoliceOfficer$Textbox1", "tbTresCond$Textbox1"}
+        For Each name As String In {"dtTresExp$DateTextBox", "tbBarredFrom$Textbox1", "tbPoliceRefNum$Textbox1", "tbPoliceOfficer$Textbox1", "tbTresCond$Textbox1", "tbRestrainNum$Textbox1", "dtRestrainExp$DateTextBox", "ddtReason$tbLocation"}
             fields.AddRange({P & name, Shown(page, name)})
         Next
         Assert.Contains("2027", fields(1))
         Assert.Equal("Library " & stamp, fields(3))
         Assert.Equal("No entry after dark", fields(9))
+        Assert.Equal("RO-" & stamp, fields(11))
+        Assert.Contains("2028", fields(13))
+        Assert.Matches("name=""" & Regex.Escape(P & "cbIncludeRestrain") & """ checked=", page)
         Dim notice As String = b.Post(url, page, fields.Concat({P & "cbIncludeTrespass", "on", P & "btnPrintBarring", "Print Barring"}).ToArray())
         Assert.Contains("Library " & stamp, notice)
         Assert.Contains("2027", notice)
         Assert.Equal("No entry after dark", Scalar("SELECT Conditions FROM EntityTrespass WHERE fk_Entity = @p0", entityId))
         Assert.Equal(New Date(2027, 12, 31), CDate(Scalar("SELECT ExpirationDate FROM EntityTrespass WHERE fk_Entity = @p0", entityId)))
         Assert.Equal(3, CInt(Scalar("SELECT Reason FROM EntityTrespass WHERE fk_Entity = @p0", entityId)))
+        b.Post(url, b.Get(url), fields.Concat({P & "cbIncludeTrespass", "on", P & "cbIncludeRestrain", "on", P & "ddHasRestrain$Item", "1", P & "tbIssueCrt$Textbox1", "County Court",
+                                           "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3"}).ToArray())
+        Assert.Equal("County Court RO-" & stamp & " 2028-06-30", Scalar("SELECT CONCAT_WS(' ', IssuingCourt, OrderNumber, DATE(ExpirationDate)) FROM EntityRestrain WHERE fk_Entity = @p0", entityId))
     End Sub
 
     ''' <summary>
