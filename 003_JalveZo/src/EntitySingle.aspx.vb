@@ -1094,6 +1094,7 @@ Partial Public Class EntitySingle
                 tbALastName.Text = reader("AgencyLastName").ToString()
                 tbAgencyTitle.Text = reader("Title").ToString()
                 tbABadgeNumber.Text = reader("BadgeNumber").ToString()
+                If Not reader("fk_Agency") Is DBNull.Value Then ddtAgency.SelectedValue = CInt(reader("fk_Agency"))
                 cbIncludeInjury.Checked = CBool(reader("IsInjured"))
                 cbIncludeArrest.Checked = CBool(reader("IsArrested"))
                 cbIncludeForce.Checked = CBool(reader("IsForceUsed"))

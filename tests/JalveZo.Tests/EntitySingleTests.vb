@@ -294,7 +294,7 @@ Public Class EntitySingleTests
 
     ''' <summary>
     ''' An agency representative's Agency picker opens the agency tree (the same tree page as the force picker); the agency
-    ''' picked there (its AJAX request) shows by name and the side Save stores it on the contact.
+    ''' picked there (its AJAX request) shows by name, the side Save stores it on the contact, and it shows again after reload.
     ''' </summary>
     <Fact>
     Public Sub AgencyPickedFromItsTreeIsStoredOnTheRepresentative()
@@ -310,5 +310,6 @@ Public Class EntitySingleTests
         Assert.Contains("Sheriff " & stamp, page)
         b.Post(url, page, "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3")
         Assert.Equal(agencyId, CInt(Scalar("SELECT fk_Agency FROM Entity WHERE LastName = @p0", "Eag" & stamp)))
+        Assert.Contains("Sheriff " & stamp, b.Get(url))
     End Sub
 End Class
