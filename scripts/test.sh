@@ -13,10 +13,16 @@ runner=$(ls -d ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.co
 rc=0; passed=0; failed=0
 for p in $tested; do
   dll=$(dirname "$p")/bin/Debug/$(basename "$p" .vbproj).dll
-  out=$(xvfb-run -a mono "$runner" "$dll" -noshadow -parallel none 2>&1); r=$?
-  echo "$out"
+  # Mono can hang unloading the runner's AppDomain once the tests have finished, before the summary: the runner is
+  # stopped after 25 minutes, and a run whose tests all finished counts by its tests' own lines.
+  out=$(xvfb-run -a timeout -k 10 1500 mono "$runner" "$dll" -noshadow -parallel none -verbose 2>&1); r=$?
+  echo "$out" | grep -vE "\[(STARTING|FINISHED)\]"
   sum=$(echo "$out" | grep -E "^ *[^ ]+ +Total: " | tail -1)
   t=$(echo "$sum" | sed -nE 's/.*Total: ([0-9]+).*/\1/p'); f=$(echo "$sum" | sed -nE 's/.*Failed: ([0-9]+).*/\1/p'); e=$(echo "$sum" | sed -nE 's/.*Errors: ([0-9]+).*/\1/p')
+  if [ $r -eq 124 ] && [ -z "$sum" ] && echo "$out" | grep -q "^  Finished: "; then
+    t=$(echo "$out" | grep -c "\[FINISHED\]"); f=$(echo "$out" | grep -c "\[FAIL\]"); r=$f
+    echo "   $(basename "$dll" .dll): the runner hung after its tests finished and was stopped; Total: $t, Failed: $f"
+  fi
   passed=$((passed + ${t:-0} - ${f:-0})); failed=$((failed + ${f:-0}))
   [ $r -ne 0 ] && rc=1 && [ "${f:-0}" = 0 ] && failed=$((failed + 1))
 done

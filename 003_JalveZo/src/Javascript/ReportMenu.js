@@ -49,3 +49,9 @@ function CanNavigate(page, query) {
     if (ReportMenuParam('groupid') != '') url += '&groupid=' + ReportMenuParam('groupid');
     window.location.href = url + (rest == '' ? '' : '&' + rest);
 }
+
+// Fills the screen with the report's window (ReportMenuOffline registers it when StopAutoScreenMaximize is FALSE).
+function maximizeWindow() {
+    window.moveTo(0, 0);
+    window.resizeTo(screen.availWidth, screen.availHeight);
+}
