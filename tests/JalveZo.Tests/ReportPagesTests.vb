@@ -72,6 +72,8 @@ Public Class ReportPagesTests
         Assert.Contains("function CanNavigate(page, query)", js)
         Assert.Contains("function GetMainPageUrl()", js)
         Assert.Contains("'entitysingle': 'Reporting/EntitySingle.aspx'", js)
+        ' The offline report master builds the same menu and loads the same script.
+        Assert.Contains("src=""/Javascript/ReportMenu.js""", b.Get("ActivityReportMainOffline.aspx?groupid=1"))
         ' Where the item leads: the person section of the same report, and back to the report.
         Dim section As String = b.Get("Reporting/EntitySingle.aspx?reportid=" & report & "&groupid=1&reporttype=103&Id=0&Type=100&sm=rm_entity_newperson")
         Assert.DoesNotContain("An error occurred", section)
