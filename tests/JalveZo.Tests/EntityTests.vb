@@ -103,14 +103,7 @@ Public Class EntityTests
         Dim report As Tuple(Of Guid, String) = ReportWithContact(lastName)
         Exec("EntityUpdate", "@fk_User", 1, "@pk_entity", report.Item2, "@FirstName", "Ann", "@LastName", lastName, "@DateOfBirth", "3/7/1990")
         Dim statute As String = "RS" & Date.Now.Ticks Mod 1000000
-        Using conn As New SqlClient.SqlConnection(ConnectionString)
-            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Statute (Statute, Description) VALUES (@s, 'Arson')", conn)
-            cmd.Parameters.AddWithValue("@s", statute)
-            conn.Open()
-            cmd.ExecuteNonQuery()
-            cmd.CommandText = "SELECT pk_Statute FROM Statute WHERE Statute = @s"
-            Exec("ArrestReportViolationInsert", "@fk_Report", report.Item1, "@fk_Violation", cmd.ExecuteScalar(), "@fk_MasterName", report.Item2)
-        End Using
+        Exec("ArrestReportViolationInsert", "@fk_Report", report.Item1, "@fk_Violation", NewStatute(statute, "Arson"), "@fk_MasterName", report.Item2)
 
         Assert.Matches("MasterNameEdit.aspx\?entityid=" & id & """>Ann " & lastName & "</a>[^<]* 12 Elm Springfield</div>", b.Get("MasterNamePrint.aspx?l=" & lastName))
 
@@ -148,6 +141,19 @@ Public Class EntityTests
     End Sub
 
     Private Const ConnectionString As String = "Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026"
+
+    ''' <summary>A new statute (code and description); returns its key.</summary>
+    Private Shared Function NewStatute(ByVal code As String, ByVal description As String) As String
+        Using conn As New SqlClient.SqlConnection(ConnectionString)
+            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Statute (Statute, Description) VALUES (@s, @d)", conn)
+            cmd.Parameters.AddWithValue("@s", code)
+            cmd.Parameters.AddWithValue("@d", description)
+            conn.Open()
+            cmd.ExecuteNonQuery()
+            cmd.CommandText = "SELECT pk_Statute FROM Statute WHERE Statute = @s"
+            Return cmd.ExecuteScalar().ToString()
+        End Using
+    End Function
 
     ''' <summary>Runs a stored procedure with the given name/value pairs; returns its first value.</summary>
     Private Shared Function Exec(ByVal procedure As String, ByVal ParamArray nameValues() As Object) As Object
@@ -247,15 +253,7 @@ Public Class EntityTests
     <Fact>
     Public Sub WarrantWithAViolationIsSavedForTheContact()
         Dim report As Tuple(Of Guid, String) = ReportWithContact("Wrt" & Date.Now.Ticks Mod 1000000)
-        Dim statute As String = "PC" & Date.Now.Ticks Mod 1000000
-        Using conn As New SqlClient.SqlConnection(ConnectionString)
-            Dim cmd As New SqlClient.SqlCommand("INSERT INTO Statute (Statute, Description) VALUES (@s, 'Burglary')", conn)
-            cmd.Parameters.AddWithValue("@s", statute)
-            conn.Open()
-            cmd.ExecuteNonQuery()
-            cmd.CommandText = "SELECT pk_Statute FROM Statute WHERE Statute = @s"
-            statute = cmd.ExecuteScalar().ToString()
-        End Using
+        Dim statute As String = NewStatute("PC" & Date.Now.Ticks Mod 1000000, "Burglary")
         Dim b As New Browser
         b.Logon()
         Dim url As String = "Reporting/Warrant.aspx?groupid=1&reportid=" & report.Item1.ToString()

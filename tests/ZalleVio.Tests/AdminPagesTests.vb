@@ -224,26 +224,14 @@ Public Class AdminPagesTests
         b.Click("Group modules")
         b.Click("Add Property")
         b.Open("Admin/GroupPropertyLocationConfig.aspx")
-        b.Post("ddGroupType$Item", id, "__EVENTTARGET", "ddGroupType$Item")
-        b.Post("ddGroupType$Item", id, "ddPropertyLocations$Item", "2", "btnAddGo", "Add location")
-        Dim remove As String = Regex.Match(b.Page, ">Evidence Room</span>\s*<input type=""submit"" name=""([^""]+)"" value=""Remove""").Groups(1).Value
-        Assert.NotEqual("", remove)
-        Assert.Contains("No locations on record", b.Post("ddGroupType$Item", id, remove, "Remove"))
-    End Sub
-
-    <Fact>
-    Public Sub GroupPropertyLocationsListNoBlankItem()
-        Dim b As New Browser
-        b.Logon()
-        Dim id As String = NewGroup(b, "g" & Tag())
-        b.Open("Admin/Group.aspx?groupid=" & id)
-        b.Click("Group modules")
-        b.Click("Add Property")
-        b.Open("Admin/GroupPropertyLocationConfig.aspx")
         Dim list As String = Regex.Match(b.Post("ddGroupType$Item", id, "__EVENTTARGET", "ddGroupType$Item"), "name=""ddPropertyLocations\$Item""[\s\S]*?</select>").Value
         Assert.Contains(">Evidence Room<", list)
         ' The tree's hidden top node (item 1) is no choice.
         Assert.DoesNotContain("value=""1""", list)
+        b.Post("ddGroupType$Item", id, "ddPropertyLocations$Item", "2", "btnAddGo", "Add location")
+        Dim remove As String = Regex.Match(b.Page, ">Evidence Room</span>\s*<input type=""submit"" name=""([^""]+)"" value=""Remove""").Groups(1).Value
+        Assert.NotEqual("", remove)
+        Assert.Contains("No locations on record", b.Post("ddGroupType$Item", id, remove, "Remove"))
     End Sub
 
     <Fact>
