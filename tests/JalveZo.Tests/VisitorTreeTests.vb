@@ -12,17 +12,8 @@ Partial Public Class VisitorTests
         Dim b As New Browser
         b.Logon()
         ' A click on Campus in the checked-in tree; the form's submit records the post it would send.
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "addvisitor-" & pid & ".html")
-        IO.File.WriteAllText(file, b.Get(url).Replace("</body>", "<script>HTMLFormElement.prototype.submit = function () { document.title = 'posted|' + this.__EVENTTARGET.value + '|' + this.__EVENTARGUMENT.value; };" &
-            "addEventListener('load', function () { for (var a of document.querySelectorAll('#ctl00_ContentMain_ddTreeCheckedInLocation_Div1 a')) if (a.textContent == 'Campus CMP') a.click(); });</script></body>"))
-        Dim chromium As New Diagnostics.ProcessStartInfo("chromium", "--headless --no-sandbox --disable-gpu --user-data-dir=" & file & ".profile --dump-dom file://" & file) With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
-        Dim dom As String
-        Using p As Diagnostics.Process = Diagnostics.Process.Start(chromium)
-            p.BeginErrorReadLine()
-            dom = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-        End Using
+        Dim dom As String = b.RunInChromium(url, "HTMLFormElement.prototype.submit = function () { document.title = 'posted|' + this.__EVENTTARGET.value + '|' + this.__EVENTARGUMENT.value; };" &
+            "addEventListener('load', function () { for (var a of document.querySelectorAll('#ctl00_ContentMain_ddTreeCheckedInLocation_Div1 a')) if (a.textContent == 'Campus CMP') a.click(); });")
         Dim posted As Match = Regex.Match(dom, "<title>posted\|([^|]*)\|([^<]*)</title>")
         Assert.True(posted.Success, "the click sent no post")
 
