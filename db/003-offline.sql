@@ -938,7 +938,7 @@ BEGIN
     -- Unset text reads as empty and an unset choice as -1 ("none"), as the pages load them.
     SELECT x.fk_Report, IFNULL(x.fk_SurfaceType, -1) AS fk_SurfaceType,
            IFNULL(x.SurfaceCondition, '') AS SurfaceCondition, IFNULL(x.ForeignMaterial, '') AS ForeignMaterial,
-           IFNULL(x.fk_Lighting, -1) AS fk_Lighting, IFNULL(x.fk_Weather, -1) AS fk_Weather, x.Temperature,
+           IFNULL(x.fk_Lighting, -1) AS fk_Lighting, IFNULL(x.fk_Weather, -1) AS fk_Weather, IFNULL(x.Temperature, '') AS Temperature,
            IFNULL(x.ContributingFactors, '') AS ContributingFactors,
            IFNULL(x.fk_FirstAidOfficer, -1) AS fk_FirstAidOfficer,
            IFNULL(x.fk_SceneOfficer, -1) AS fk_SceneOfficer, x.WasWellLit, x.WasOffenderInvolved,
@@ -1856,3 +1856,18 @@ CREATE TABLE HairLength (
   IsInactive BOOLEAN NOT NULL DEFAULT 0
 );
 INSERT INTO HairLength (HairLength) VALUES ('Short'), ('Medium'), ('Long'), ('Hairless');
+
+-- PropertySingleOffline's ddPropertyCategory and ddPropertyType (Property.fk_PropertyCategory, fk_PropertyType).
+CREATE TABLE PropertyCategory (
+  pk_PropertyCategory INT AUTO_INCREMENT PRIMARY KEY,
+  PropertyCategory VARCHAR(50) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO PropertyCategory (PropertyCategory) VALUES ('Bicycle'), ('Clothing'), ('Currency'), ('Documents'), ('Electronics'), ('Jewelry'), ('Keys'), ('Other');
+
+CREATE TABLE PropertyType (
+  pk_PropertyType INT AUTO_INCREMENT PRIMARY KEY,
+  PropertyType VARCHAR(50) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO PropertyType (PropertyType) VALUES ('Found'), ('Lost'), ('Stolen'), ('Recovered'), ('Evidence'), ('Safekeeping');

@@ -192,7 +192,7 @@
   <table><tr><td id="H1" runat="server"></td></tr></table>
   <div>Street Number <zen:ZENMERELTextBox ID="tbStreetNumber" runat="server" /></div>
   <table><tr><td id="H2" runat="server"></td></tr></table>
-  <div>Street Direction <zen:ZENMERELDropDownOffline ID="ddStreetDirection" runat="server" TableName="Direction" /></div>
+  <div>Street Direction <zen:ZENMERELDropDownOffline ID="ddStreetDirection" runat="server" TableName="StreetDirection" /></div>
   <div>Street Name <zen:ZENMERELTextBox ID="tbStreetName" runat="server" /></div>
   <table><tr><td id="H3" runat="server"></td></tr></table>
   <div>Street Type <zen:ZENMERELDropDownOffline ID="ddStreetType" runat="server" TableName="StreetType" /></div>

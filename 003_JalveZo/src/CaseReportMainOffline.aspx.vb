@@ -319,6 +319,11 @@ Partial Public Class CaseReportMainOffline
                 ViewState.Add("reportid", New Guid(Request.Params("reportid")))
                 BuildDropdownLists()
                 LoadExistingCaseReport()
+                LoadAlarmReport()
+                LoadDamageReport()
+                LoadFireReport()
+                LoadInjuryReport()
+                LoadTheftReport()
             End If
         Else
             ' Page fields are not kept between requests, so on postback the edit status is read

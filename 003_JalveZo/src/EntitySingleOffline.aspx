@@ -11,7 +11,7 @@
   <div><asp:Label ID="lblBPhoneExt" runat="server" Text="BPhone Ext" /></div>
   <div><asp:Label ID="lblBPhoneType" runat="server" Text="BPhone Type" /> <zen:ZENMERELTextBox ID="tbBphoneNumber" runat="server" /></div>
   <div>BPhone Ext <zen:ZENMERELTextBox ID="tbBPhoneExt" runat="server" /></div>
-  <div>BPhone Type <zen:ZENMERELDropDownOffline ID="ddBPhoneType" runat="server" TableName="BPhoneType" /></div>
+  <div>BPhone Type <zen:ZENMERELDropDownOffline ID="ddBPhoneType" runat="server" TableName="PhoneType" /></div>
   <div><input type="button" id="btnBPhoneAdd" runat="server" value="BPhone Add" /></div>
   <div><asp:Panel ID="InjuryPanel" runat="server" /></div>
   <div><asp:Label ID="lblInjuryInformation" runat="server" Text="Injury Information" /></div>
@@ -23,34 +23,34 @@
   <div><asp:CheckBox ID="cbInjuryGait" runat="server" Text="Injury Gait" /></div>
   <div><asp:CheckBox ID="cbInjuryBloodshot" runat="server" Text="Injury Bloodshot" /></div>
   <div><asp:Label ID="lblInjuryDescription" runat="server" Text="Injury Description" /> <zen:ZENMERELTextBox ID="tbInjuryDescription" runat="server" /></div>
-  <div><asp:Label ID="lblWearingGlasses" runat="server" Text="Wearing Glasses" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryWearingGlasses" runat="server" TableName="InjuryWearingGlasses" /></div>
-  <div><asp:Label ID="lblWearingContacts" runat="server" Text="Wearing Contacts" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryWearingContacts" runat="server" TableName="InjuryWearingContacts" /></div>
-  <div><asp:Label ID="lblCarryingPackages" runat="server" Text="Carrying Packages" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryCarryingPackages" runat="server" TableName="InjuryCarryingPackages" /></div>
+  <div><asp:Label ID="lblWearingGlasses" runat="server" Text="Wearing Glasses" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryWearingGlasses" runat="server" TableName="YesNo" /></div>
+  <div><asp:Label ID="lblWearingContacts" runat="server" Text="Wearing Contacts" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryWearingContacts" runat="server" TableName="YesNo" /></div>
+  <div><asp:Label ID="lblCarryingPackages" runat="server" Text="Carrying Packages" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryCarryingPackages" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblInjuryNumPackages" runat="server" Text="Injury Num Packages" /> <zen:ZENMERELTextBox ID="tbInjuryNumPackages" runat="server" /></div>
   <div><asp:Label ID="lblShoeType" runat="server" Text="Shoe Type" /> <zen:ZENMERELTextBox ID="tbInjuryShoeType" runat="server" /></div>
   <div><asp:Label ID="lblHeelType" runat="server" Text="Heel Type" /> <zen:ZENMERELTextBox ID="tbInjuryHeelType" runat="server" /></div>
   <div><asp:Label ID="lblInjuryHeelHeight" runat="server" Text="Injury Heel Height" /> <zen:ZENMERELTextBox ID="tbInjuryHeelHeight" runat="server" /></div>
   <div><asp:Label ID="lblInjurySpouseName" runat="server" Text="Injury Spouse Name" /> <zen:ZENMERELTextBox ID="tbInjurySpouseName" runat="server" /></div>
   <div><asp:Label ID="lblInjuryPhysicalDevice" runat="server" Text="Injury Physical Device" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryPhysicalDevice" runat="server" TableName="InjuryPhysicalDevice" /></div>
-  <div><asp:Label ID="lblInjuryFamilyFriendNotified" runat="server" Text="Injury Family Friend Notified" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryFamilyFriendNotified" runat="server" TableName="InjuryFamilyFriendNotified" /></div>
-  <div><asp:Label ID="lblInjuryMedicalOffered" runat="server" Text="Injury Medical Offered" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryMedicalOffered" runat="server" TableName="InjuryMedicalOffered" /></div>
-  <div><asp:Label ID="lblInjuryMedicalRefused" runat="server" Text="Injury Medical Refused" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryMedicalRefused" runat="server" TableName="InjuryMedicalRefused" /></div>
-  <div><asp:Label ID="lblInjuryPhysicianReferred" runat="server" Text="Injury Physician Referred" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryPhysicianReferred" runat="server" TableName="InjuryPhysicianReferred" /></div>
+  <div><asp:Label ID="lblInjuryFamilyFriendNotified" runat="server" Text="Injury Family Friend Notified" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryFamilyFriendNotified" runat="server" TableName="YesNo" /></div>
+  <div><asp:Label ID="lblInjuryMedicalOffered" runat="server" Text="Injury Medical Offered" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryMedicalOffered" runat="server" TableName="YesNo" /></div>
+  <div><asp:Label ID="lblInjuryMedicalRefused" runat="server" Text="Injury Medical Refused" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryMedicalRefused" runat="server" TableName="YesNo" /></div>
+  <div><asp:Label ID="lblInjuryPhysicianReferred" runat="server" Text="Injury Physician Referred" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryPhysicianReferred" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblInjuryNoRefReason" runat="server" Text="Injury No Ref Reason" /> <zen:ZENMERELTextBox ID="tbInjuryNoRefReason" runat="server" /></div>
-  <div><asp:Label ID="lblInjuryTakenToHospital" runat="server" Text="Injury Taken To Hospital" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryTakenToHospital" runat="server" TableName="InjuryTakenToHospital" /></div>
+  <div><asp:Label ID="lblInjuryTakenToHospital" runat="server" Text="Injury Taken To Hospital" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryTakenToHospital" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblInjuryHospital" runat="server" Text="Injury Hospital" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryHospital" runat="server" TableName="InjuryHospital" /></div>
   <div><asp:Label ID="lblInjuryTransportingAgency" runat="server" Text="Injury Transporting Agency" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryTransportingAgency" runat="server" TableName="InjuryTransportingAgency" /></div>
   <div><asp:Label ID="lblInjuryUnitNumber" runat="server" Text="Injury Unit Number" /> <zen:ZENMERELTextBox ID="tbInjuryUnitNumber" runat="server" /></div>
   <div><asp:Label ID="lbltimeInjuryTransport" runat="server" Text="Lbltime Injury Transport" /> <zen:ZENMERELNewTimePicker ID="timeInjuryTransport" runat="server" /></div>
   <div><asp:Panel ID="ForcePanel" runat="server" /></div>
   <div><asp:Label ID="lblArrestInformation" runat="server" Text="Arrest Information" /></div>
-  <div><asp:Label ID="lblWasSubjectArrested" runat="server" Text="Was Subject Arrested" /> <zen:ZENMERELDropDownOffline ID="ddIsArrested" runat="server" TableName="IsArrested" /></div>
+  <div><asp:Label ID="lblWasSubjectArrested" runat="server" Text="Was Subject Arrested" /> <zen:ZENMERELDropDownOffline ID="ddIsArrested" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblDateOfArrest" runat="server" Text="Date Of Arrest" /> <zen:ZENMERELDatePicker ID="dateArrest" runat="server" /></div>
   <div><asp:Label ID="lblArresrat" runat="server" Text="Arresrat" /></div>
   <div>Time Arrest <zen:ZENMERELNewTimePicker ID="timeArrest" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateArrest" /></div>
   <div><asp:Label ID="lblSubjectResisted" runat="server" Text="Subject Resisted" /></div>
-  <div>Arrest Resist <zen:ZENMERELDropDownOffline ID="ddArrestResist" runat="server" TableName="ArrestResist" /></div>
-  <div><asp:Label ID="lblHandcuffsUsed" runat="server" Text="Handcuffs Used" /> <zen:ZENMERELDropDownOffline ID="ddArrestHandcuffs" runat="server" TableName="ArrestHandcuffs" /></div>
+  <div>Arrest Resist <zen:ZENMERELDropDownOffline ID="ddArrestResist" runat="server" TableName="YesNo" /></div>
+  <div><asp:Label ID="lblHandcuffsUsed" runat="server" Text="Handcuffs Used" /> <zen:ZENMERELDropDownOffline ID="ddArrestHandcuffs" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblReasonForArrest" runat="server" Text="Reason For Arrest" /> <zen:ZENMERELTextBox ID="tbArrestReason" runat="server" /></div>
   <div><asp:Label ID="lblOffenderForceUsed" runat="server" Text="Offender Force Used" /></div>
   <div><asp:Label ID="lblForceUsedByOffender" runat="server" Text="Force Used By Offender" /> <zen:ZENMERELDropDownOffline ID="ddlOffenderForce" runat="server" TableName="OffenderForce" /></div>
@@ -77,7 +77,7 @@
   <div>Tres Cond <zen:ZENMERELTextBox ID="tbTresCond" runat="server" /></div>
   <div><asp:Label ID="lblRestrainingInformation" runat="server" Text="Restraining Information" /></div>
   <div><asp:Label ID="lblRestrainingOrderIssued" runat="server" Text="Restraining Order Issued" /></div>
-  <div>Has Restrain <zen:ZENMERELDropDownOffline ID="ddHasRestrain" runat="server" TableName="HasRestrain" /></div>
+  <div>Has Restrain <zen:ZENMERELDropDownOffline ID="ddHasRestrain" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblIssuingCourt" runat="server" Text="Issuing Court" /></div>
   <div>Issue Crt <zen:ZENMERELTextBox ID="tbIssueCrt" runat="server" /></div>
   <div><asp:Label ID="lblRestrainingOrder" runat="server" Text="Restraining Order" /></div>
@@ -155,9 +155,9 @@
   <div><asp:Label ID="lblBStreetType" runat="server" Text="BStreet Type" /></div>
   <div><asp:Label ID="lblBAptSte" runat="server" Text="BApt Ste" /></div>
   <div>BStreet Number <zen:ZENMERELTextBox ID="tbBStreetNumber" runat="server" /></div>
-  <div>BStreet Direction <zen:ZENMERELDropDownOffline ID="ddlBStreetDirection" runat="server" TableName="BStreetDirection" /></div>
+  <div>BStreet Direction <zen:ZENMERELDropDownOffline ID="ddlBStreetDirection" runat="server" TableName="StreetDirection" /></div>
   <div>BStreet Name <zen:ZENMERELTextBox ID="tbBStreetName" runat="server" /></div>
-  <div>BStreet Type <zen:ZENMERELDropDownOffline ID="ddlBStreetType" runat="server" TableName="BStreetType" /></div>
+  <div>BStreet Type <zen:ZENMERELDropDownOffline ID="ddlBStreetType" runat="server" TableName="StreetType" /></div>
   <div>BApt Ste <zen:ZENMERELTextBox ID="tbBAptSte" runat="server" /></div>
   <div><asp:Label ID="lblBCity" runat="server" Text="BCity" /></div>
   <div><asp:Label ID="lblBState" runat="server" Text="BState" /></div>
@@ -167,7 +167,7 @@
   <div>BState <zen:ZENMERELTextBox ID="tbBState" runat="server" /></div>
   <div>BZip <zen:ZENMERELTextBox ID="tbBZip" runat="server" /></div>
   <div><asp:Label ID="Label1B" runat="server" Text="Label1 B" /></div>
-  <div>BAddress Type <zen:ZENMERELDropDownOffline ID="ddlBAddressType" runat="server" TableName="BAddressType" /></div>
+  <div>BAddress Type <zen:ZENMERELDropDownOffline ID="ddlBAddressType" runat="server" TableName="AddressType" /></div>
   <div><asp:CheckBox ID="chkBHasCaution" runat="server" Text="BHas Caution" /></div>
   <div><input type="hidden" id="hdnXML" runat="server" /></div>
   <div><asp:Label ID="lbl_EntityName" runat="server" Text="Entity Name" /></div>

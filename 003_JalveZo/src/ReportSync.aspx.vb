@@ -1206,6 +1206,7 @@ Partial Class ReportSync
 
 
         xmlAlarmInfo = xmlReportMainInfo.SelectSingleNode("AlarmInfo")
+        If xmlAlarmInfo Is Nothing Then Exit Sub
 
         Dim cmd As New SqlCommand
         cmd.CommandText = "dbo.[AlarmInfoReportUpdate]"
@@ -1353,6 +1354,7 @@ Partial Class ReportSync
         Dim xmlDamageInfo, xmlDamageReponsibeName, xmlWasDamageOnPurpose As Xml.XmlElement
         Dim strDamageLocation, strDamagedItems, strEstDamageAmount, strSourceOfDamage As String
         xmlDamageInfo = xmlReportMainInfo.SelectSingleNode("DamageInfo")
+        If xmlDamageInfo Is Nothing Then Exit Sub
         Dim cmd As New SqlCommand
         cmd.CommandText = "dbo.[DamageInfoReportUpdate]"
         cmd.CommandType = CommandType.StoredProcedure
@@ -1439,6 +1441,7 @@ Partial Class ReportSync
         'Get the xml Code Element nodes
         Dim xmlOutReportMainInfoNode As XmlElement = xmlReport.SelectSingleNode("ReportMainInfo")
         xmlOutFireInfoNode = xmlOutReportMainInfoNode.SelectSingleNode("FireInfo")
+        If xmlOutFireInfoNode Is Nothing Then Exit Sub
         SyncFireInfoSprocCmd = New SqlClient.SqlCommand
 
         'Set SyncFireInfoSprocCmd properties
@@ -1864,6 +1867,7 @@ Partial Class ReportSync
         'Get the xml Code Element nodes
         Dim xmlOutReportMainInfoNode As XmlElement = xmlReport.SelectSingleNode("ReportMainInfo")
         xmlOutInjuryInfoNode = xmlOutReportMainInfoNode.SelectSingleNode("InjuryInfo")
+        If xmlOutInjuryInfoNode Is Nothing Then Exit Sub
         SyncInjuryInfoSprocCmd = New SqlClient.SqlCommand
 
         'Set SyncInjuryInfoSprocCmd properties
@@ -2092,6 +2096,7 @@ Partial Class ReportSync
 
         xmlReportMainInfo = xmlReport.SelectSingleNode("ReportMainInfo")
         xmlTheftInfo = xmlReportMainInfo.SelectSingleNode("TheftInfo")
+        If xmlTheftInfo Is Nothing Then Exit Sub
 
         Sqlconnection1.ConnectionString = Application("SQLConnectionString")
 
@@ -4641,10 +4646,11 @@ Partial Class ReportSync
         '--------------------------------------------------------
         xmlReportMainInfo = CType(xmlReport.SelectSingleNode("ReportMainInfo"), XmlElement)
         xmlCleryData = CType(xmlReport.SelectSingleNode("Clerydata"), XmlElement)
+        ' A file without the section (PropertySingleOffline's) has nothing to sync here.
+        If xmlCleryData Is Nothing Then Exit Sub
 
         ' A Clerydata element with no children skips every step, including the report update
-        ' below. The element itself must be present, because the lookup above is case-sensitive
-        ' and a missing node gives Nothing.
+        ' below.
         If (xmlCleryData.HasChildNodes()) Then
 
             '-------------------------------------------------------------------

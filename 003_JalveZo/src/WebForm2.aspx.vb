@@ -252,12 +252,17 @@ Public Class CitationReportMainOffline
         Dim violation As System.Xml.XmlElement = CType(info.SelectSingleNode("Violation"), System.Xml.XmlElement)
         violation.SetAttribute("HasWarning", CStr(cbIsWarning.Checked))
         If attViolation.SelectedValue <> -1 Then
-            ' ReportSync adds each violation listed under Violation, with its fine.
-            Dim item As System.Xml.XmlElement = xDoc.CreateElement("Violation")
-            item.SetAttribute("Id", CStr(attViolation.SelectedValue))
-            item.SetAttribute("IsDeleted", "False")
-            item.AppendChild(xDoc.CreateElement("FineAmount")).InnerText = attViolation.tbFineAmount.Text
-            violation.AppendChild(item)
+            ' ReportSync adds each violation listed under Violation, with its fine; a violation
+            ' listed by an earlier Save keeps its one item.
+            Dim item As System.Xml.XmlElement = CType(violation.SelectSingleNode("Violation[@Id='" & CStr(attViolation.SelectedValue) & "']"), System.Xml.XmlElement)
+            If item Is Nothing Then
+                item = xDoc.CreateElement("Violation")
+                item.SetAttribute("Id", CStr(attViolation.SelectedValue))
+                item.SetAttribute("IsDeleted", "False")
+                item.AppendChild(xDoc.CreateElement("FineAmount"))
+                violation.AppendChild(item)
+            End If
+            item.SelectSingleNode("FineAmount").InnerText = attViolation.tbFineAmount.Text
         End If
         info.SelectSingleNode("FineAmount").InnerText = attViolation.tbFineAmount.Text
         info.SelectSingleNode("PermitNumber").InnerText = tbPermit.Text

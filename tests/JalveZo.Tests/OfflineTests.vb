@@ -157,6 +157,21 @@ Public Class OfflineTests
         Assert.Contains("value=""Oak " & reportId.Substring(0, 8) & """", b.Open("CaseReportMainOffline.aspx?reportid=" & reportId & "&reporttype=103&groupid=1"))
     End Sub
 
+    ''' <summary>Opened again, the offline case report shows its saved theft section, and the next Save keeps it.</summary>
+    <Fact>
+    Public Sub CaseReportReopensWithItsTheftSectionThatTheNextSaveKeeps()
+        Dim b As Browser = Browser.LoggedOn()
+        b.Open("CaseReportMainOffline.aspx?groupid=1")
+        Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
+        Dim stolen As String = "Laptop " & reportId.Substring(0, 8)
+        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save", C & "tbWhatwasStolen$Textbox1", stolen, C & "tbPoliceCaseNumber$Textbox1", "PD-41"))
+        b.Open("CaseReportMainOffline.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
+        Assert.Contains("value=""" & stolen & """", b.Page)
+        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save"))
+        Assert.Equal(stolen, Scalar("SELECT StolenItemDescription FROM TheftInfoReport WHERE fk_Report = @p0", reportId))
+        Assert.Equal("PD-41", Scalar("SELECT PoliceCaseNumber FROM TheftInfoReport WHERE fk_Report = @p0", reportId))
+    End Sub
+
     ''' <summary>
     ''' The Clery entry lists the Clery locations and crime types; a crime of a type and an offender
     ''' added to the entry are stored by its side Save with the incident, and CleryStats counts the crime.
@@ -236,13 +251,17 @@ Public Class OfflineTests
 
     ''' <summary>
     ''' The property screen lists the property dispositions; its side Save files the item in its
-    ''' report's file in NetworkPath, which ReportSync's Submit stores with the report.
+    ''' report's file in NetworkPath, which ReportSync's Submit stores with the report (an activity
+    ''' or a case report; the file then holds none of the report's own sections).
     ''' </summary>
-    <Fact>
-    Public Sub PropertySideSaveFilesTheItemThatReportSyncStores()
+    <Theory>
+    <InlineData("ActivityReportMainOffline.aspx", 104)>
+    <InlineData("CaseReportMainOffline.aspx", 103)>
+    Public Sub PropertySideSaveFilesTheItemThatReportSyncStores(ByVal reportPage As String, ByVal reportType As Integer)
         Dim b As Browser = Browser.LoggedOn()
-        Dim reportId As String = b.NewActivityReport()
-        b.Open("PropertySingleOffline.aspx?propertyid=0&itemtype=105&reporttype=104&reportid=" & reportId)
+        b.Open(reportPage & "?groupid=1")
+        Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
+        b.Open("PropertySingleOffline.aspx?propertyid=0&itemtype=105&reporttype=" & reportType & "&reportid=" & reportId)
         Assert.Contains(">Returned to owner<", b.Page)   ' dispositionlist 135
         Dim description As String = "Bicycle " & Guid.NewGuid().ToString("N")
         Directory.CreateDirectory(NetworkPath)
@@ -333,12 +352,35 @@ Public Class OfflineTests
 
         Dim number As String = "C" & Guid.NewGuid().ToString("N").Substring(0, 12)
         Directory.CreateDirectory(NetworkPath)
-        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save", C & "tbCitationNumber$Textbox1", number))
+        Dim violation As Integer = CInt(Scalar("INSERT INTO h_Violation (Violation) VALUES (@p0); SELECT LAST_INSERT_ID();", "Parking " & number))
+        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save", C & "tbCitationNumber$Textbox1", number, C & "attViolation$value", violation.ToString()))
         Assert.Contains(number, b.PageXml().OuterXml)
+        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save"))   ' saved again: still one violation
 
         AssertNoError(b.Submit("hdnFilesToDeleteList", reportId & ".xml"))
         Assert.Equal(number, Scalar("SELECT ReferenceNumber FROM Report WHERE pk_Report = @p0", reportId))
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM CitationReport WHERE fk_Report = @p0", reportId)))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM ReportViolation WHERE fk_Report = @p0 AND fk_Violation = @p1", reportId, violation)))
+    End Sub
+
+    ''' <summary>The offline lists that name the online pages' tables (or tables seeded for them) have items.</summary>
+    <Fact>
+    Public Sub OfflineListsHaveTheirTablesItems()
+        Dim b As Browser = Browser.LoggedOn()
+        Dim reportId As String = b.NewActivityReport()
+        Dim lists As New Dictionary(Of String, String()) From {
+            {"EntitySingleOffline.aspx?Id=0&Type=100&reportid=" & reportId, {"ddIsArrested", "ddArrestResist", "ddArrestHandcuffs", "ddHasRestrain",
+                "ddlInjuryWearingGlasses", "ddlInjuryWearingContacts", "ddlInjuryCarryingPackages", "ddlInjuryFamilyFriendNotified", "ddlInjuryMedicalOffered",
+                "ddlInjuryMedicalRefused", "ddlInjuryPhysicianReferred", "ddlInjuryTakenToHospital", "ddBPhoneType", "ddlBStreetDirection", "ddlBStreetType", "ddlBAddressType"}},
+            {"CaseReportMainOffline.aspx?groupid=1", {"ddStreetDirection"}},
+            {"PropertySingleOffline.aspx?propertyid=0&itemtype=105&reporttype=104&reportid=" & reportId, {"ddPropertyCategory", "ddPropertyType"}}}
+        For Each page As KeyValuePair(Of String, String()) In lists
+            AssertNoError(b.Open(page.Key))
+            For Each list As String In page.Value
+                Dim options As String = Regex.Match(b.Page, "<select name=""" & Regex.Escape(C & list & "$Item") & """[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value
+                Assert.True(Regex.IsMatch(options, "<option[^>]* value=""\d+"""), list & " has no items")
+            Next
+        Next
     End Sub
 
     ''' <summary>The page shown after an offline daily event is added: its group in the title, the message and Yes/No.</summary>
