@@ -69,7 +69,7 @@
   <div><asp:Label ID="lblMethodofAlarm" runat="server" Text="Methodof Alarm" /> <zen:ZENMERELDropDownOffline ID="ddMethodofAlarm" runat="server" TableName="AlarmMethod" /></div>
   <div><asp:Label ID="lblFireReportedBy" runat="server" Text="Fire Reported By" /> <zen:ZENMERELDropDownOffline ID="ddFireReportedBy" runat="server" /></div>
   <div><asp:Label ID="lblAlarmPoint" runat="server" Text="Alarm Point" /> <zen:ZENMERELTextBox ID="tbAlarmPoint" runat="server" /></div>
-  <div><asp:Label ID="lblAllClear" runat="server" Text="All Clear" /> <zen:ZENMERELNewTimePicker ID="tmAllC" runat="server" /></div>
+  <div><asp:Label ID="lblAllClear" runat="server" Text="All Clear" /> <zen:ZENMERELNewTimePicker ID="tmAllC" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtID" /></div>
   <div><asp:Label ID="Label3" runat="server" /></div>
   <div><zen:ZENMERELCheckbox ID="cbFireDepartmentNotified" runat="server" Text="Fire Department Notified" /></div>
   <div><zen:ZENMERELCheckbox ID="cbSecurityDepartmentNotified" runat="server" Text="Security Department Notified" /></div>
@@ -141,8 +141,8 @@
   <div><asp:Label ID="lblApprehendedBy" runat="server" Text="Apprehended By" /> <zen:ZENMERELDropDownOffline ID="ddApprehendedBy" runat="server" /></div>
   <div><asp:Label ID="lblAmountMoneyonPerson" runat="server" Text="Amount Moneyon Person" /> <zen:ZENMERELTextBox ID="tbAmountMoneyonPerson" runat="server" /></div>
   <div><asp:Label ID="personmoneylbl" runat="server" /></div>
-  <div><asp:Label ID="lblOffIn" runat="server" Text="Off In" /> <zen:ZENMERELNewTimePicker ID="tmOffIn" runat="server" /></div>
-  <div>Tm Off Out <zen:ZENMERELNewTimePicker ID="tmOffOut" runat="server" /></div>
+  <div><asp:Label ID="lblOffIn" runat="server" Text="Off In" /> <zen:ZENMERELNewTimePicker ID="tmOffIn" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtID" /></div>
+  <div>Tm Off Out <zen:ZENMERELNewTimePicker ID="tmOffOut" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtID" /></div>
   <div><asp:Label ID="lblWhatwasStolen" runat="server" Text="Whatwas Stolen" /> <zen:ZENMERELTextBox ID="tbWhatwasStolen" runat="server" /></div>
   <div><input type="hidden" id="hdnXML" runat="server" /></div>
   <div><asp:Label ID="lblRelatedInformation" runat="server" Text="Related Information" /></div>

@@ -156,6 +156,28 @@ Public Class CaseReportTests
         Assert.Contains("12/2/2026 8:40", pdf)
     End Sub
 
+    ''' <summary>The time boxes with no date box of their own (theft: subject in and out of the office, injury: officer
+    ''' dispatched and arrived, fire: all clear) are saved on the incident date and show their times again.</summary>
+    <Fact>
+    Public Sub TimesWithoutTheirOwnDateAreSavedOnTheIncidentDate()
+        Dim b As Browser = Browser.LoggedOn()
+        Dim reportId As String = SavedCaseReport(b, "Timed " & Guid.NewGuid().ToString("N").Substring(0, 8))
+        b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "dtID$DateTextBox", "12/3/2026", C & "cbTheft", "on", C & "cbInjury", "on",
+               C & "tmOffIn$TimeBox", "10:05 PM", C & "tmOffOut$TimeBox", "10:40 PM", C & "timeDispatched$TimeBox", "9:20 PM",
+               C & "timeArrived$TimeBox", "9:30 PM", C & "tmAllC$TimeBox", "11:00 PM")
+        AssertNoError(b)
+        Assert.Equal(New Date(2026, 12, 3, 22, 5, 0), CDate(Scalar("SELECT TimeSubjectEnteredOffice FROM TheftInfoReport WHERE fk_Report = @p0", reportId)))
+        Assert.Equal(New Date(2026, 12, 3, 21, 30, 0), CDate(Scalar("SELECT OfficerArrivedDate FROM InjuryInfoReport WHERE fk_Report = @p0", reportId)))
+        Assert.Equal(New Date(2026, 12, 3, 23, 0, 0), CDate(Scalar("SELECT TimeAllClear FROM FireInfoReport WHERE fk_Report = @p0", reportId)))
+
+        b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
+        AssertNoError(b)
+        For Each box As String In {"tmOffIn=10:05 PM", "tmOffOut=10:40 PM", "timeDispatched=9:20 PM", "timeArrived=9:30 PM", "tmAllC=11:00 PM"}
+            Assert.Contains("value=""" & box.Split("="c)(1) & """ name=""" & C & box.Split("="c)(0) & "$TimeBox""", b.Page)
+        Next
+        Assert.Contains("value=""12/3/2026"" name=""" & C & "dtID$DateTextBox""", b.Page)
+    End Sub
+
     ''' <summary>The second and third fire tabs show their own panel and hide the others.</summary>
     <Fact>
     Public Sub FireTabsShowTheirPanel()

@@ -158,6 +158,21 @@ Public Class OfflineTests
     End Sub
 
     ''' <summary>
+    ''' The offline case report's time boxes with no date box of their own (theft: subject in and out of the
+    ''' office, fire: all clear) are saved by the toolbar's Save on the incident date.
+    ''' </summary>
+    <Fact>
+    Public Sub CaseReportTimesWithoutTheirOwnDateAreSavedOnTheIncidentDate()
+        Dim b As Browser = Browser.LoggedOn()
+        b.Open("CaseReportMainOffline.aspx?groupid=1")
+        Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
+        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save", C & "dtID$DateTextBox", "12/3/2026",
+                             C & "tmOffIn$TimeBox", "10:05 PM", C & "tmOffOut$TimeBox", "10:40 PM", C & "tmAllC$TimeBox", "11:00 PM"))
+        Assert.Equal(New Date(2026, 12, 3, 22, 40, 0), CDate(Scalar("SELECT TimeSubjectLeftOffice FROM TheftInfoReport WHERE fk_Report = @p0", reportId)))
+        Assert.Equal(New Date(2026, 12, 3, 23, 0, 0), CDate(Scalar("SELECT TimeAllClear FROM FireInfoReport WHERE fk_Report = @p0", reportId)))
+    End Sub
+
+    ''' <summary>
     ''' The Clery entry lists the Clery locations and crime types; a crime of a type and an offender
     ''' added to the entry are stored by its side Save with the incident, and CleryStats counts the crime.
     ''' </summary>

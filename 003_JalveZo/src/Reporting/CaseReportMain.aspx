@@ -161,16 +161,16 @@
   <div>Surface Damage <zen:ZENMERELTextBox ID="tbSurfaceDamage" runat="server" /></div>
   <div>Temperature <zen:ZENMERELTextBox ID="tbTemperature" runat="server" /></div>
   <div>Whatwas Stolen <zen:ZENMERELTextBox ID="tbWhatwasStolen" runat="server" /></div>
-  <div>Time Arrived <zen:ZENMERELNewTimePicker ID="timeArrived" runat="server" /></div>
-  <div>Time Dispatched <zen:ZENMERELNewTimePicker ID="timeDispatched" runat="server" /></div>
+  <div>Time Arrived <zen:ZENMERELNewTimePicker ID="timeArrived" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtID" /></div>
+  <div>Time Dispatched <zen:ZENMERELNewTimePicker ID="timeDispatched" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtID" /></div>
   <div>Tm App <zen:ZENMERELNewTimePicker ID="tmApp" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtApp" /></div>
   <div>Tm Conc <zen:ZENMERELNewTimePicker ID="tmConc" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtConc" /></div>
   <div>Tm FO <zen:ZENMERELNewTimePicker ID="tmFO" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtFO" /></div>
   <div>Tm Key Ar <zen:ZENMERELNewTimePicker ID="tmKeyAr" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dpKeyHolderArrived" /></div>
   <div>Tm Key Dep <zen:ZENMERELNewTimePicker ID="tmKeyDep" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dpKeyHolderDepTime" /></div>
   <div>Tm Off Ar <zen:ZENMERELNewTimePicker ID="tmOffAr" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dpArrived" /></div>
-  <div>Tm Off In <zen:ZENMERELNewTimePicker ID="tmOffIn" runat="server" /></div>
-  <div>Tm Off Out <zen:ZENMERELNewTimePicker ID="tmOffOut" runat="server" /></div>
+  <div>Tm Off In <zen:ZENMERELNewTimePicker ID="tmOffIn" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtID" /></div>
+  <div>Tm Off Out <zen:ZENMERELNewTimePicker ID="tmOffOut" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtID" /></div>
   <div><zen:ZENMERELCheckbox ID="cbRetailTheft" runat="server" Text="Retail Theft" /></div>
   <div>Stolen Items Value <zen:ZENMERELTextBox ID="tbStolenItemsValue" runat="server" /></div>
   <div><asp:Panel ID="pnlDamage" runat="server" /></div>
@@ -209,7 +209,7 @@
   <div><asp:Label ID="lblMethodofAlarm" runat="server" Text="Methodof Alarm" /> <zen:ZENMERELDropDown ID="ddMethodofAlarm" runat="server" TableName="AlarmMethod" /></div>
   <div><asp:Label ID="lblFireReportedBy" runat="server" Text="Fire Reported By" /> <zen:ZENMERELDropDown ID="ddFireReportedBy" runat="server" TableName="PersonReported" /></div>
   <div><asp:Label ID="lblAlarmPoint" runat="server" Text="Alarm Point" /> <zen:ZENMERELTextBox ID="tbAlarmPoint" runat="server" /></div>
-  <div><asp:Label ID="lblAllClear" runat="server" Text="All Clear" /> <zen:ZENMERELNewTimePicker ID="tmAllC" runat="server" /></div>
+  <div><asp:Label ID="lblAllClear" runat="server" Text="All Clear" /> <zen:ZENMERELNewTimePicker ID="tmAllC" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dtID" /></div>
   <div><asp:Label ID="Label3" runat="server" /></div>
   <div><zen:ZENMERELCheckbox ID="cbFireDepartmentNotified" runat="server" Text="Fire Department Notified" /></div>
   <div><zen:ZENMERELCheckbox ID="cbSecurityDepartmentNotified" runat="server" Text="Security Department Notified" /></div>
