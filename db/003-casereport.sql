@@ -41,7 +41,8 @@ BEGIN
       FROM Report r
       LEFT JOIN ReportType rt ON rt.pk_ReportType = r.fk_ReportType
       LEFT JOIN `Group` g ON g.pk_Group = r.fk_Group
-      LEFT JOIN `User` u ON u.pk_User = r.fk_User
+      LEFT JOIN CaseReport c ON c.fk_Report = r.pk_Report
+      LEFT JOIN `User` u ON u.pk_User = IFNULL(c.Recorder, r.fk_User)
      WHERE r.pk_Report = pk_Report;
     CALL SubReportTypeList(pk_Report, fk_User);
     IF t = 104 THEN

@@ -178,6 +178,23 @@ Public Class CaseReportTests
         Assert.Contains("value=""12/3/2026"" name=""" & C & "dtID$DateTextBox""", b.Page)
     End Sub
 
+    ''' <summary>RunReport's print names the recorder chosen on the report, not the user who made it.</summary>
+    <Fact>
+    Public Sub RunReportNamesTheChosenRecorder()
+        Dim recorder As String = "rec" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Scalar("INSERT INTO `User` (`User`) VALUES (@p0)", recorder)
+        Dim userId As Object = Scalar("SELECT pk_User FROM `User` WHERE `User` = @p0", recorder)
+        Scalar("INSERT INTO GroupMember (fk_Group, fk_Member) VALUES (1, @p0)", userId)
+        Dim b As Browser = Browser.LoggedOn()
+        Dim reportId As String = SavedCaseReport(b, "Recorded " & Guid.NewGuid().ToString("N").Substring(0, 8))
+        b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "ddUserList$Item", userId.ToString())
+        AssertNoError(b)
+
+        b.Open("RunReport.aspx?reportid=" & reportId & "&format=pdf" & PrintOptions)
+        Dim data As String = Regex.Match(b.Page, "data:application/pdf;base64,([A-Za-z0-9+/=]+)").Groups(1).Value
+        Assert.Contains(recorder, Text.Encoding.GetEncoding(28591).GetString(Convert.FromBase64String(data)))
+    End Sub
+
     ''' <summary>The second and third fire tabs show their own panel and hide the others.</summary>
     <Fact>
     Public Sub FireTabsShowTheirPanel()
