@@ -232,6 +232,22 @@ Public Class ReportPrintTests
         Assert.DoesNotContain("Unticked", pdf)
     End Sub
 
+    ''' <summary>ReportContactPrint's All box, clicked in headless Chromium with every contact row unticked, ticks them all and stays ticked.</summary>
+    <Fact>
+    Public Sub ReportContactPrintAllBoxTicksEveryRow()
+        Dim report As String = NewReport(103, 12, _mark)
+        For Each name As String In New String() {"Ann", "Bob"}
+            SiteTests.Sql("INSERT INTO Entity (fk_Report, FirstName, LastName) VALUES (@r, @f, @l)", "@r", report, "@f", name, "@l", _mark)
+        Next
+        Dim b As New CleryInvestigationTests.Browser
+        b.Logon()
+        Dim dom As String = b.RunInChromium("Reporting/ReportContactPrint.aspx?reportid=" & report,
+            "addEventListener('load', function () { var rows = document.querySelectorAll('#gvSupplements input[type=checkbox]'), n = 0;" &
+            "for (var r of rows) r.checked = false; document.getElementById('chkAll').click();" &
+            "for (var r of rows) if (r.checked) n++; document.title = 'ticked|' + n + '|' + document.getElementById('chkAll').checked; });")
+        Assert.Contains("<title>ticked|2|true</title>", dom)
+    End Sub
+
     ''' <summary>PersonalProperty's Print: the personal property kept for the chosen contact (Jail_Personal_Property.rpt) as PDF.</summary>
     <Fact>
     Public Sub PersonalPropertyPrintsTheContactsProperty()

@@ -20,6 +20,15 @@
     </Columns>
   </asp:GridView>
   <div><asp:CheckBox ID="chkAll" runat="server" Text="All" /></div>
+  <script type="text/javascript">
+    // The All box's click (ReportContactPrint.aspx.vb): every contact row takes the All box's tick; the click stands.
+    function elmName() {
+      var all = document.getElementById('chkAll');
+      var boxes = document.querySelectorAll('#gvSupplements input[type=checkbox]');
+      for (var i = 0; i < boxes.length; i++) boxes[i].checked = all.checked;
+      return true;
+    }
+  </script>
   <div><asp:Button ID="btnPrint" runat="server" Text="Print" /></div>
   <div><asp:Image ID="Image4" runat="server" /></div>
   <div><asp:Image ID="Image6" runat="server" /></div>
