@@ -244,8 +244,8 @@ END$$
 
 CREATE PROCEDURE Dispatch_V3_Entity_Phone_List(IN fk_entity INT)
 BEGIN
-    SELECT p.pk_EntityPhone, p.fk_PhoneType, p.PhoneNumber, p.Extension
-        FROM EntityPhone p WHERE p.fk_Entity = fk_entity ORDER BY p.pk_EntityPhone;
+    SELECT p.pk_EntityPhone, p.fk_PhoneType, p.PhoneNumber, p.Extension, t.PhoneType
+        FROM EntityPhone p LEFT JOIN PhoneType t ON t.pk_PhoneType = p.fk_PhoneType WHERE p.fk_Entity = fk_entity ORDER BY p.pk_EntityPhone;
 END$$
 
 CREATE PROCEDURE Dispatch_V3_Entity_Phone_Insert(IN fk_User INT, IN fk_Entity INT, IN fk_PhoneType INT,

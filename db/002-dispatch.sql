@@ -619,11 +619,16 @@ BEGIN
         ON DUPLICATE KEY UPDATE RefreshGUID = VALUES(RefreshGUID);
 END$$
 
--- The items of an address dictionary (TableName Direction or StreetType).
+-- The items of a dictionary: an address one (TableName Direction or StreetType) or a person lookup
+-- of db/003-entities.sql (Gender, Race, Haircolor, EyeColor, PhoneType, OtherIDSType) with its Abbreviation.
 CREATE PROCEDURE Dispatch_V2_DictionaryList(IN TableName VARCHAR(50))
 BEGIN
     IF TableName = 'Direction' THEN
         SELECT d.pk_Direction AS ItemID, d.Direction AS Item FROM _Direction d ORDER BY d.pk_Direction;
+    ELSEIF TableName IN ('Gender', 'Race', 'Haircolor', 'EyeColor', 'PhoneType', 'OtherIDSType') THEN
+        SET @s = CONCAT('SELECT t.pk_', TableName, ' AS ItemID, t.', TableName, ' AS Item, t.Abbreviation FROM ', TableName,
+                        ' t WHERE t.IsInactive = 0 ORDER BY t.pk_', TableName);
+        PREPARE st FROM @s; EXECUTE st; DEALLOCATE PREPARE st;
     ELSE
         SELECT t.pk_StreetType AS ItemID, t.StreetType AS Item FROM _StreetType t ORDER BY t.StreetType;
     END IF;

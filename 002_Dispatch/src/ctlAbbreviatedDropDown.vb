@@ -67,6 +67,26 @@ Public Class ctlAbbreviatedDropDown
         cbData.DataSource = _DataTable
     End Sub
 
+    ''' <summary>
+    ''' Loads the list from its lookup table (Dispatch_V2_DictionaryList), no item chosen.
+    ''' </summary>
+    Public Sub Load_Data(ByVal tableName As String)
+        _DataTable = Dictionary_List(tableName)
+        _Value_Member = "ItemID"
+        _Display_Member = "Item"
+        Load_Data()
+        cbData.SelectedIndex = -1
+    End Sub
+
+    ''' <summary>
+    ''' The items (ItemID, Item) of a lookup or address table.
+    ''' </summary>
+    Public Shared Function Dictionary_List(ByVal tableName As String) As DataTable
+        Dim Parameters As New ArrayList
+        Parameters.Add(New Object() {"@TableName", SqlDbType.VarChar, 50, tableName})
+        Return Data_Fetcher.Get_Data("Dispatch_V2_DictionaryList", Parameters)
+    End Function
+
     Private Sub tbAbbreviation_TextChanged(sender As Object, e As EventArgs) Handles tbAbbreviation.TextChanged
         If _DataTable Is Nothing OrElse Not _DataTable.Columns.Contains("Abbreviation") Then Exit Sub
         For Each row As DataRow In _DataTable.Rows

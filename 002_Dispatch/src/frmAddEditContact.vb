@@ -254,6 +254,20 @@ Partial Public Class frmAddEditContact
         dgvPhoneNumbers.AutoGenerateColumns = False
         dgvBusinessPhoneNumbers.AutoGenerateColumns = False
         dgvOther.AutoGenerateColumns = False
+        ' The lists come from their lookup tables, the street lists as the call window's address lists.
+        ctlGender.Load_Data("Gender")
+        ctlRace.Load_Data("Race")
+        ctlHairColor.Load_Data("Haircolor")
+        ctlEyeColor.Load_Data("EyeColor")
+        ctlPhoneType.Load_Data("PhoneType")
+        ctlBPhoneType.Load_Data("PhoneType")
+        CtlAbbreviatedDropDown1.Load_Data("PhoneType")
+        ctlOtherType.Load_Data("OtherIDSType")
+        CtlAbbreviatedDropDown2.Load_Data("OtherIDSType")
+        Bind_Street_List(cbDirection, "Direction")
+        Bind_Street_List(cbBusinessStreetDirection, "Direction")
+        Bind_Street_List(cbStreetType, "StreetType")
+        Bind_Street_List(cbBusinessStreetType, "StreetType")
         Dim R As DataRow
         ' Only the five field labels named below are read. Rows for other labels are ignored, and
         ' a label with no row keeps its designer text. A site's CustomValue wins over
@@ -340,6 +354,13 @@ Partial Public Class frmAddEditContact
         ' This runs after _First_Load is cleared and after tabs are removed, so focus lands on a
         ' control in the tab that remains.
         InitialTabFocus()
+    End Sub
+
+    Private Sub Bind_Street_List(ByVal list As ComboBox, ByVal tableName As String)
+        list.DataSource = ctlAbbreviatedDropDown.Dictionary_List(tableName)
+        list.ValueMember = "ItemID"
+        list.DisplayMember = "Item"
+        list.SelectedIndex = -1
     End Sub
 #End Region
 
@@ -785,6 +806,12 @@ Partial Public Class frmAddEditContact
                 tbCity.Text = Entity.City
                 tbState.Text = Entity.State
                 tbZip.Text = Entity.Zip
+                ctlGender.Selected_Value = Entity.Gender
+                ctlRace.Selected_Value = Entity.Race
+                ctlHairColor.Selected_Value = Entity.Hair_Color
+                ctlEyeColor.Selected_Value = Entity.Eye_Color
+                cbDirection.SelectedValue = Entity.Street_Direction
+                cbStreetType.SelectedValue = Entity.Street_Type
                 Show_Numbers()
             Case "BUSINESS"
                 Business.Load_Entity(_Entity_ID)
@@ -795,6 +822,8 @@ Partial Public Class frmAddEditContact
                 tbBusinessCity.Text = Business.City
                 tbBusinessState.Text = Business.State
                 tbBusinessZip.Text = Business.Zip
+                cbBusinessStreetDirection.SelectedValue = Business.Street_Direction
+                cbBusinessStreetType.SelectedValue = Business.Street_Type
                 Show_Business_Phones()
             Case "AGENCY REPRESENTATIVE"
                 Agency.Load_Entity(_Entity_ID)

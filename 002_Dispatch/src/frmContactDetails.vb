@@ -187,6 +187,24 @@ Partial Public Class frmContactDetails
         tbCity.Text = Entity.City
         tbState.Text = Entity.State
         tbZip.Text = Entity.Zip
+        ctlGender.Load_Data("Gender")
+        ctlRace.Load_Data("Race")
+        ctlHairColor.Load_Data("Haircolor")
+        ctlEyeColor.Load_Data("EyeColor")
+        ctlPhoneType.Load_Data("PhoneType")
+        ctlOtherType.Load_Data("OtherIDSType")
+        ctlGender.Selected_Value = Entity.Gender
+        ctlRace.Selected_Value = Entity.Race
+        ctlHairColor.Selected_Value = Entity.Hair_Color
+        ctlEyeColor.Selected_Value = Entity.Eye_Color
+        ' The street lists as the call window's address lists.
+        For Each street As KeyValuePair(Of ComboBox, String) In New Dictionary(Of ComboBox, String) From {{cbDirection, "Direction"}, {cbStreetType, "StreetType"}}
+            street.Key.DataSource = ctlAbbreviatedDropDown.Dictionary_List(street.Value)
+            street.Key.ValueMember = "ItemID"
+            street.Key.DisplayMember = "Item"
+        Next
+        cbDirection.SelectedValue = Entity.Street_Direction
+        cbStreetType.SelectedValue = Entity.Street_Type
         dgvPhoneNumbers.DataSource = Entity.Entity_Phone_Information
         Dim Parameters As New ArrayList
         Parameters.Add(New Object() {"@pk_Entity", SqlDbType.Int, 4, Entity_ID})

@@ -141,4 +141,43 @@ Partial Public Class CallWindowTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub A_Person_Shows_Its_Gender_Race_Colours_And_Phone_Type_Again()
+        Dim main As frmMain = Start_Main()
+        Try
+            New_Call(main, "Lookup Hall")
+            Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.tbLastName.Text = "Lookup"
+                                                 f.ctlGender.Selected_Value = 2
+                                                 f.ctlRace.Selected_Value = 3
+                                                 f.ctlHairColor.Selected_Value = 4
+                                                 f.ctlEyeColor.Selected_Value = 3
+                                                 f.ctlPhoneType.Selected_Value = 3
+                                                 f.tbPhone.Text = "555-0142"
+                                                 f.btnPhoneAdd.PerformClick()
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            contacts.dgvContacts.Rows(0).Selected = True
+            Dim shown As Func(Of Object, String) = Function(f) String.Join("|", From c In {"ctlGender", "ctlRace", "ctlHairColor", "ctlEyeColor"} Select CType(CType(f, Form).Controls.Find(c, True)(0), ctlAbbreviatedDropDown).Selected_Text) &
+                                                               "|" & Rows_Of(CType(CType(f, Form).Controls.Find("dgvPhoneNumbers", True)(0), DataGridView))(0)("PhoneType").ToString
+            Dim edited As String = "", details As String = ""
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 edited = shown(f)
+                                                 f.btnCancel.PerformClick()
+                                             End Sub)
+            contacts.btnEdit.PerformClick()
+            When_Shown(Of frmContactDetails)(Sub(f)
+                                                 details = shown(f)
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnDetails.PerformClick()
+            Assert.Equal("Female|Asian|Red|Green|Cell", edited)
+            Assert.Equal(edited, details)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
 End Class
