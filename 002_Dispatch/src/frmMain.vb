@@ -413,15 +413,16 @@ Partial Public Class frmMain
 
     Private Sub Set_Call_Buttons()
         Dim open As Boolean = Call_Open()
-        ToolStripButton_Save.Enabled = open
-        ToolStripButton_Complete.Enabled = open
+        ' A read-only call (locked by another user, or opened for review) is not saved, completed or deleted.
+        ToolStripButton_Save.Enabled = open AndAlso Not GlobalSettings.Read_Only
+        ToolStripButton_Complete.Enabled = open AndAlso Not GlobalSettings.Read_Only
         ToolStripButton_Close.Enabled = open
-        ToolStripButton_Delete.Enabled = open
+        ToolStripButton_Delete.Enabled = open AndAlso Not GlobalSettings.Read_Only
         ToolStripButton_Print.Enabled = open AndAlso GlobalSettings.Active_Call_ID <> 0
         ToolStripButton_Reopen.Enabled = open AndAlso GlobalSettings.Active_Call_ID <> 0
-        SaveCallToolStripMenuItem.Enabled = open
+        SaveCallToolStripMenuItem.Enabled = ToolStripButton_Save.Enabled
         CloseCallToolStripMenuItem.Enabled = open
-        DeleteCallToolStripMenuItem.Enabled = open
+        DeleteCallToolStripMenuItem.Enabled = ToolStripButton_Delete.Enabled
         PrintCallToolStripMenuItem.Enabled = ToolStripButton_Print.Enabled
         If open Then
             tslCallStatus.Text = If(GlobalSettings.Active_Call_ID = 0, "New call", "Call " & childCall.ActiveCall.Dispatch_Number)
@@ -440,7 +441,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub Save_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Save.Click, SaveCallToolStripMenuItem.Click
-        If Not Call_Open() Then Exit Sub
+        If Not Call_Open() OrElse GlobalSettings.Read_Only Then Exit Sub
         lblSaving.Visible = True
         childCall.Save_Call()
         GlobalSettings.Active_Call_ID = childCall.ActiveCall.ID
@@ -450,7 +451,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub Complete_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Complete.Click
-        If Not Call_Open() Then Exit Sub
+        If Not Call_Open() OrElse GlobalSettings.Read_Only Then Exit Sub
         childCall.Save_Call()
         childCall.ActiveCall.Set_Completed(True)
         Close_Current_Call()
@@ -468,7 +469,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub Delete_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Delete.Click, DeleteCallToolStripMenuItem.Click
-        If Not Call_Open() Then Exit Sub
+        If Not Call_Open() OrElse GlobalSettings.Read_Only Then Exit Sub
         If GlobalSettings.Active_Call_ID <> 0 Then
             If MessageBox.Show("Delete this call?", "Delete Call", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Exit Sub
             childCall.ActiveCall.Delete_Call()
