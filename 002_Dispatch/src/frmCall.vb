@@ -359,6 +359,7 @@ Partial Public Class frmCall
             .Notes = rtbNotes.Text
             .Confidential_Notes = rtbConfidentialNotes.Text
             .Save_Call()
+            lblDispatchNumber.Text = .Dispatch_Number
         End With
         GlobalSettings.Active_Report_ID = Active_Call.Report_ID
         Load_Parts()

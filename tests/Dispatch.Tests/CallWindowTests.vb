@@ -366,6 +366,23 @@ Public Class CallWindowTests
             main.childCall.tbLocation2.Text = "Changed"
             main.ToolStripButton_Save.PerformClick()
             Assert.Equal(location, Sql("SELECT Location FROM DispatchCall WHERE pk_DispatchCall = " & callId).Rows(0)(0))
+            ' Neither Complete (also a quick key's action) nor Delete touches it or its editor's lock.
+            Assert.False(main.ToolStripButton_Complete.Enabled)
+            Assert.False(main.ToolStripButton_Delete.Enabled OrElse main.DeleteCallToolStripMenuItem.Enabled)
+            main.GetType().GetMethod("Complete_Call", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, {main, EventArgs.Empty})
+            Dim stored As DataRow = Sql("SELECT IsCompleted, IsDeleted, fk_CurrentEditor FROM DispatchCall WHERE pk_DispatchCall = " & callId).Rows(0)
+            Assert.Equal("False False 1", stored(0).ToString & " " & stored(1).ToString & " " & stored(2).ToString)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_New_Call_Shows_Its_Dispatch_Number_After_Its_First_Save()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim callId As Integer = New_Call(main, "Number Hall")
+            Assert.Equal(Sql("SELECT DispatchNumber FROM DispatchCall WHERE pk_DispatchCall = " & callId).Rows(0)(0), main.childCall.lblDispatchNumber.Text)
         Finally
             Close_Main(main)
         End Try
