@@ -32,6 +32,7 @@ Public Class ZENMERELDropDown
         End Get
         Set(ByVal Value As String)
             Me.ViewState("tablename") = Value
+            Me.ViewState("loaded") = Nothing
         End Set
     End Property
 
@@ -134,8 +135,8 @@ Public Class ZENMERELDropDown
     End Sub
 
     ''' <summary>
-    ''' A list that was given a TableName and never loaded is filled at Load, after the page's own
-    ''' Load has set TableName, or at PreRender where an event handler set it.
+    ''' A list that was given a TableName and not loaded since is filled at Load, after the page's own
+    ''' Load has set TableName, or at PreRender where an event handler or the page's PreRender set it.
     ''' </summary>
     Private Sub LoadIfNotLoaded()
         If Me.ViewState("loaded") Is Nothing AndAlso Not String.IsNullOrEmpty(TableName) Then

@@ -229,6 +229,9 @@ Public Class AdminPagesTests
         ' The tree's hidden top node (item 1) is no choice.
         Assert.DoesNotContain("value=""1""", list)
         b.Post("ddGroupType$Item", id, "ddPropertyLocations$Item", "2", "btnAddGo", "Add location")
+        ' The list is filled again after the add: the location just added is no longer offered, and it is listed once.
+        Assert.DoesNotContain("value=""2""", Regex.Match(b.Page, "name=""ddPropertyLocations\$Item""[\s\S]*?</select>").Value)
+        Assert.Equal(1, Regex.Matches(b.Page, ">Evidence Room</span>").Count)
         Dim remove As String = Regex.Match(b.Page, ">Evidence Room</span>\s*<input type=""submit"" name=""([^""]+)"" value=""Remove""").Groups(1).Value
         Assert.NotEqual("", remove)
         Assert.Contains("No locations on record", b.Post("ddGroupType$Item", id, remove, "Remove"))
