@@ -304,6 +304,7 @@ Partial Public Class ctlCallSearch
             Case "24", "48"
                 chkQuickSearch.Checked = True
                 cboQuickSearch.SelectedIndex = If(Report_Type = "24", 0, 1)
+                chkCompletedOnly.Checked = True
                 Search()
                 Print_Report(True)
             Case "Saved"

@@ -271,13 +271,17 @@ Public Class CallSearchTests
         Log_On()
         Dim recent As New Security_Call With {.Group_ID = 200, .Location = "Report Hall " & Guid.NewGuid.ToString("N"), .Priority = 2}
         recent.Save_Call()
-        ' The main window's Reports: the 24-hour report is the summary of the last day's calls.
+        recent.Set_Completed(True)
+        Dim open As New Security_Call With {.Group_ID = 200, .Location = "Open Hall " & Guid.NewGuid.ToString("N"), .Priority = 2}
+        open.Save_Call()
+        ' The main window's Reports: the 24-hour report is the summary of the last day's completed calls.
         Dim main As New frmMain
         GroupSettings.Master_Form = main
         Answer(Of frmReportSelect)(Sub(f) Find(Of Button)(f, "btnOK").PerformClick())
         Item(Of ToolStripItem)(main, "ToolStripButton_Reports").PerformClick()
         Dim summary As String = Window_Text(Of frmSummaryDataReportWindow)()
         Assert.Contains("Location: " & recent.Location, summary)
+        Assert.DoesNotContain(open.Location, summary)
         Assert.DoesNotContain("Old Hall", summary)
 
         ' The call average report of call 26-00001: officer 1 was dispatched 5 minutes after the call.
