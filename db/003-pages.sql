@@ -484,11 +484,11 @@ BEGIN
   SELECT c.pk_CheckOutPurpose, c.CheckOutPurpose FROM CheckOutPurpose c WHERE c.IsInactive = 0 ORDER BY c.CheckOutPurpose;
 END //
 
--- The property locations a checked-in item can be put in (every active one: no table here ties a property to its group).
+-- The property locations a checked-in item can be put in (every active one but the tree's hidden top node, item 1: no table here ties a property to its group).
 DROP PROCEDURE IF EXISTS PropertyLocationBYPropertyID //
 CREATE PROCEDURE PropertyLocationBYPropertyID(IN pk_PropertyId INT)
 BEGIN
-  SELECT l.pk_PropertyLocation, l.FullString FROM h_PropertyLocation l WHERE l.IsInactive = 0 ORDER BY l.FullString;
+  SELECT l.pk_PropertyLocation, l.FullString FROM h_PropertyLocation l WHERE l.IsInactive = 0 AND l.pk_PropertyLocation <> 1 ORDER BY l.FullString;
 END //
 
 -- The last check-in and check-out dates of a property as text ('' where there is none); no row when it never moved.

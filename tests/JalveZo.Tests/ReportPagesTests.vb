@@ -99,7 +99,8 @@ Public Class ReportPagesTests
                                                  "WHERE s.Emails = @e AND i.fk_IncidentType = @t", "@e", Mark & "@example.org", "@t", CInt(node.Groups(2).Value))))
     End Sub
 
-    ''' <summary>A property check-out's Save stores it and calls CloseDialogRefreshParent, which the page loads from Javascript/RadWindow.js.</summary>
+    ''' <summary>A property check-out's Save stores it and calls CloseDialogRefreshParent, which the page loads from Javascript/RadWindow.js;
+    ''' its locations are the property location tree's items.</summary>
     <Fact>
     Public Sub PropertyCheckOutSaveClosesTheDialog()
         Dim report As String = NewCaseReport("P-" & Mark)
@@ -111,6 +112,10 @@ Public Class ReportPagesTests
         Dim page As String = b.Get(url)
         Assert.Contains("<script type=""text/javascript"" src=""Javascript/RadWindow.js""></script>", page)
         Assert.Contains("function CloseDialogRefreshParent(", b.Get("Javascript/RadWindow.js"))
+        ' The location list leaves out the location tree's hidden top node (item 1), which showed as a blank choice.
+        Dim locations As String = Regex.Match(page, "name=""ddPropertyLocation\$Item""[\s\S]*?</select>").Value
+        Assert.Contains(">Evidence Room<", locations)
+        Assert.DoesNotContain("value=""1""", locations)
         page = b.Post(url, page, "dtChkOutDate$DateTextBox", "5/4/2026", "ddlChkOutOfficers$Item", "1", "txtWhereBeingBrought", "Lab " & Mark, "btnSave", "Save")
         Assert.Contains("CloseDialogRefreshParent(", page)
         Assert.Equal("Lab " & Mark, SiteTests.Sql("SELECT WhereBeingBrought FROM PropertyCheckInOut WHERE fk_PropertyId = @p", "@p", CInt(pid)))
