@@ -53,11 +53,12 @@ Public Class CleryInvestigationTests
             Return LastPage
         End Function
 
-        ''' <summary>Opens the page as this session serves it in headless Chromium (Debian's chromium), with its relative
-        ''' links pointing at the site and the given script run at its end, and gives the document Chromium ends with.</summary>
-        Public Function RunInChromium(ByVal page As String, ByVal script As String) As String
+        ''' <summary>Opens the page as this session serves it (or the page it served last, where served is True) in headless
+        ''' Chromium (Debian's chromium), with its relative links pointing at the site and the given script run at its end,
+        ''' and gives the document Chromium ends with.</summary>
+        Public Function RunInChromium(ByVal page As String, ByVal script As String, Optional ByVal served As Boolean = False) As String
             Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "chromium-" & Guid.NewGuid().ToString("N") & ".html")
-            Dim html As String = Regex.Replace([Get](page), "<head[^>]*>", "$0<base href=""" & New Uri(New Uri(SiteUrl), page).ToString() & """>", RegexOptions.IgnoreCase)
+            Dim html As String = Regex.Replace(If(served, LastPage, [Get](page)), "<head[^>]*>", "$0<base href=""" & New Uri(New Uri(SiteUrl), page).ToString() & """>", RegexOptions.IgnoreCase)
             IO.File.WriteAllText(file, html.Replace("</body>", "<script>" & script & "</script></body>"))
             Dim chromium As New Diagnostics.ProcessStartInfo("chromium", "--headless --no-sandbox --disable-gpu --user-data-dir=" & file & ".profile --dump-dom file://" & file) With {
                 .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}

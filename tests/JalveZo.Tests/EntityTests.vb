@@ -250,23 +250,55 @@ Public Class EntityTests
 
     Private Const P As String = "ctl00$ContentPlaceHolder1$"
 
+    ''' <summary>The browser name the site serves its client scripts (validators, submit checks) to.</summary>
+    Private Const Chromium As String = "Mozilla/5.0 (X11; Linux x86_64) AppleWebKit/537.36 (KHTML, like Gecko) Chrome/120.0 Safari/537.36"
+
+    ''' <summary>Runs the script at load in headless Chromium on the page the session served last (as Chromium gets it), sends
+    ''' the post its form makes (a submit its scripts let through, or __doPostBack) and returns the page that comes back.</summary>
+    Private Shared Function PostFromChromium(ByVal b As CleryInvestigationTests.Browser, ByVal url As String, ByVal script As String) As String
+        Dim dom As String = b.RunInChromium(url, "function field(n) { return document.getElementsByName('" & P & "' + n)[0]; }" &
+            "function sent(f, by) { var d = new FormData(f); if (by && by.name) d.append(by.name, by.value); var o = document.createElement('pre'); o.id = 'posted'; o.textContent = new URLSearchParams(d).toString(); document.body.appendChild(o); }" &
+            "HTMLFormElement.prototype.submit = function () { sent(this); };" &
+            "addEventListener('submit', function (e) { if (!e.defaultPrevented) sent(e.target, e.submitter); e.preventDefault(); });" &
+            "addEventListener('load', function () { " & script & " });", True)
+        Dim posted As Match = Regex.Match(dom, "<pre id=""posted"">([^<]*)</pre>")
+        Assert.True(posted.Success, "no post from " & script)
+        Dim fields As New List(Of String)
+        For Each pair As String In WebUtility.HtmlDecode(posted.Groups(1).Value).Split("&"c)
+            fields.AddRange(pair.Split("="c).Select(Function(x) Uri.UnescapeDataString(x.Replace("+", " "))))
+        Next
+        b.Headers(HttpRequestHeader.UserAgent) = Chromium
+        Return b.Post(url, fields.ToArray())
+    End Function
+
+    ''' <summary>Picks the contact in the page's drop-down as a user does (ContactChange posts it).</summary>
+    Private Shared Function PickContact(ByVal b As CleryInvestigationTests.Browser, ByVal url As String, ByVal contact As String) As String
+        b.Headers(HttpRequestHeader.UserAgent) = Chromium
+        b.Get(url)
+        Return PostFromChromium(b, url, "var s = field('ddContact$Item'); s.value = '" & contact & "'; s.dispatchEvent(new Event('change'));")
+    End Function
+
     <Fact>
-    Public Sub WarrantWithAViolationIsSavedForTheContact()
+    Public Sub WarrantWithTwoViolationsAddedInChromiumIsSavedForTheContact()
         Dim report As Tuple(Of Guid, String) = ReportWithContact("Wrt" & Date.Now.Ticks Mod 1000000)
-        Dim statute As String = NewStatute("PC" & Date.Now.Ticks Mod 1000000, "Burglary")
-        Dim b As New Browser
+        Dim statutes() As String = {NewStatute("PC" & Date.Now.Ticks Mod 1000000, "Burglary"), NewStatute("PD" & Date.Now.Ticks Mod 1000000, "Arson")}
+        Dim b As New CleryInvestigationTests.Browser
         b.Logon()
         Dim url As String = "Reporting/Warrant.aspx?groupid=1&reportid=" & report.Item1.ToString()
-        Dim page As String = b.Post(url, b.Get(url), P & "ddContact$Item", report.Item2)
-        page = b.Post(url, page, P & "ddContact$Item", report.Item2, P & "attViolation$value", statute, P & "btnAddViolation", "Add Violation")
-        Assert.Contains("Burglary", page)
-        ' Saved twice in the same visit: one warrant.
-        page = b.Post(url, page, P & "ddContact$Item", report.Item2, P & "txtWarrant$Textbox1", "W-554", P & "txtCounts$Textbox1", "2", P & "btnSave", "Save")
-        b.Post(url, page, P & "ddContact$Item", report.Item2, P & "txtWarrant$Textbox1", "W-555", P & "txtCounts$Textbox1", "2", P & "btnSave", "Save")
+        ' The contact first, then two violations by Add Violation (the violation count it fills stays hidden), then Save.
+        Assert.DoesNotContain("Text Box1", PickContact(b, url, report.Item2))
+        For Each statute As String In statutes
+            PostFromChromium(b, url, "field('attViolation$value').value = '" & statute & "'; field('btnAddViolation').click();")
+        Next
+        Assert.Contains("Arson", PostFromChromium(b, url, "field('txtWarrant$Textbox1').value = 'W-554'; field('txtCounts$Textbox1').value = '2'; field('btnSave').click();"))
+        ' Saved again in the same visit: one warrant.
+        b.Post(url, P & "ddContact$Item", report.Item2, P & "txtWarrant$Textbox1", "W-555", P & "txtCounts$Textbox1", "2", P & "btnSave", "Save")
 
-        page = b.Post(url, b.Get(url), P & "ddContact$Item", report.Item2)
+        b.Get(url)
+        Dim page As String = b.Post(url, P & "ddContact$Item", report.Item2)
         Assert.Contains("value=""W-555""", page)
         Assert.Contains("Burglary", page)
+        Assert.Contains("Arson", page)
 
         ' The warrant lists the report it was saved on.
         Dim warrantId As String
@@ -292,17 +324,17 @@ Public Class EntityTests
     End Sub
 
     <Fact>
-    Public Sub PersonalPropertyItemIsListedForTheContact()
+    Public Sub PersonalPropertyTypedAfterTheContactIsSavedByTheFirstSave()
         Dim report As Tuple(Of Guid, String) = ReportWithContact("Ppr" & Date.Now.Ticks Mod 1000000)
-        Dim b As New Browser
+        Dim b As New CleryInvestigationTests.Browser
         b.Logon()
         Dim url As String = "Reporting/PersonalProperty.aspx?groupid=1&reportid=" & report.Item1.ToString()
-        Dim page As String = b.Post(url, b.Get(url), P & "ddContact$Item", report.Item2)
-        b.Post(url, page, P & "ddContact$Item", report.Item2, P & "txtPropertyItem$Textbox1", "Wallet", P & "txtDescription$Textbox1", "Brown leather",
-               P & "txtQuantity$Textbox1", "1", P & "txtItemValue$Textbox1", "20", P & "ddEnteredBy$Item", "1", P & "btnSave", "Save")
+        PickContact(b, url, report.Item2)
+        PostFromChromium(b, url, "field('txtPropertyItem$Textbox1').value = 'Wallet'; field('txtDescription$Textbox1').value = 'Brown leather'; field('txtQuantity$Textbox1').value = '1';" &
+                         "field('txtItemValue$Textbox1').value = '20'; field('ddEnteredBy$Item').value = '1'; field('btnSave').click();")
 
-        page = b.Post(url, b.Get(url), P & "ddContact$Item", report.Item2)
-        Assert.Matches("<td>Wallet</td><td>[^<]*</td><td>Brown leather</td>", page)
+        b.Get(url)
+        Assert.Matches("<td>Wallet</td><td>[^<]*</td><td>Brown leather</td>", b.Post(url, P & "ddContact$Item", report.Item2))
     End Sub
 
 End Class

@@ -1,6 +1,7 @@
 <%@ Page Language="vb" AutoEventWireup="false" CodeBehind="PersonalProperty.aspx.vb" Inherits="JalveZo.PersonalProperty" MasterPageFile="~/MasterPageReport.Master" Title="Personal Property" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <asp:Content ContentPlaceHolderID="ContentPlaceHolder1" runat="server">
+  <script type="text/javascript">function ContactChange(sender, item) { __doPostBack(sender.name, ''); }</script>
   <div><asp:Label ID="lblHeader" runat="server" Text="Header" /></div>
   <div><input type="hidden" id="gridPKID" runat="server" /></div>
   <div><asp:Label ID="lblContact" runat="server" Text="Contact" /> <zen:ZENMERELDropDown ID="ddContact" runat="server" /></div>

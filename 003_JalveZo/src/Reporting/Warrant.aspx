@@ -3,6 +3,7 @@
 <%@ Register Assembly="Telerik.WebControls" Namespace="Telerik.WebControls" TagPrefix="rad" %>
 <%@ Register TagPrefix="uc" TagName="AutoTypeTextbox" Src="~/AutoTypeTextbox.ascx" %>
 <asp:Content ContentPlaceHolderID="ContentPlaceHolder1" runat="server">
+  <script type="text/javascript">function ContactChange(sender, item) { __doPostBack(sender.name, ''); }</script>
   <div><asp:Label ID="lblHeader" runat="server" Text="Header" /></div>
   <div><input type="hidden" id="gridPKID" runat="server" /></div>
   <div><input type="hidden" id="warrantID" runat="server" /></div>
@@ -16,9 +17,9 @@
   <div><rad:AjaxLoadingPanel ID="AjaxLoadingPanel2" runat="server" /></div>
   <div><asp:Image ID="Image2" runat="server" /></div>
   <div><uc:AutoTypeTextbox ID="attViolation" runat="server" /></div>
-  <div><asp:Button ID="btnAddViolation" runat="server" Text="Add Violation" /></div>
+  <div><asp:Button ID="btnAddViolation" runat="server" Text="Add Violation" CausesValidation="False" /></div>
   <div><asp:RequiredFieldValidator ID="RFV1" runat="server" ControlToValidate="TextBox1" ErrorMessage="Required" /></div>
-  <div>Text Box1 <asp:TextBox ID="TextBox1" runat="server" /></div>
+  <div><asp:TextBox ID="TextBox1" runat="server" style="display:none" /></div>
   <asp:Repeater ID="ViolationRepeator" runat="server">
     <ItemTemplate><div><asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_ArrestReportViolation") %>' /> <%# Eval("Statute") %> <%# Eval("Description") %> <%# Eval("FineAmount") %></div></ItemTemplate>
   </asp:Repeater>
