@@ -16,9 +16,9 @@
 </div>
 <rad:AjaxLoadingPanel ID="LoadingPanel1" runat="server" />
 <script type="text/javascript">
-function <%= ClientID %>_HideDropDown() { document.getElementById('<%= ClientID %>_Div1').style.visibility = 'hidden'; return false; }
+function <%= ClientID %>_HideDropDown() { document.getElementById('<%= Div1.ClientID %>').style.visibility = 'hidden'; return false; }
 function <%= ClientID %>_OnImageMouseClick() {
-  var d = document.getElementById('<%= ClientID %>_Div1');
+  var d = document.getElementById('<%= Div1.ClientID %>');
   d.style.visibility = (d.style.visibility.toLowerCase() == 'hidden') ? 'visible' : 'hidden';
 }
 function <%= ClientID %>_OnImageButtonKeyPress() {

@@ -312,4 +312,23 @@ Public Class EntitySingleTests
         Assert.Equal(agencyId, CInt(Scalar("SELECT fk_Agency FROM Entity WHERE LastName = @p0", "Eag" & stamp)))
         Assert.Contains("Sheriff " & stamp, b.Get(url))
     End Sub
+
+    ''' <summary>
+    ''' The trespass reason tree (001's ZENMERELTreeIncident) as a browser runs its script: a reason clicked in it in headless
+    ''' Chromium sends the tree's post, and the side Save stores that reason.
+    ''' </summary>
+    <Fact>
+    Public Sub TrespassReasonClickedInTheTreeIsSaved()
+        Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
+        Dim url As String = OpenContact(New EntityTests.Browser, Guid.NewGuid(), "CR-" & stamp, "Ere" & stamp) & "&tab=Trespass"
+        Dim b As New CleryInvestigationTests.Browser
+        b.Logon()
+        Dim dom As String = b.RunInChromium(url, "HTMLFormElement.prototype.submit = function () { document.title = 'posted|' + this.__EVENTTARGET.value + '|' + this.__EVENTARGUMENT.value; };" &
+            "addEventListener('load', function () { for (var a of document.querySelectorAll('#ctl00_ContentPlaceHolder1_ddtReason_Div1 a')) if (a.textContent.indexOf('Vandalism') == 0) a.click(); });")
+        Dim posted As Match = Regex.Match(dom, "<title>posted\|([^|]*)\|([^<]*)</title>")
+        Assert.True(posted.Success, "the click sent no post")
+        b.Post(url, "__EVENTTARGET", posted.Groups(1).Value, "__EVENTARGUMENT", posted.Groups(2).Value)
+        b.Post(url, "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "cbIncludeTrespass", "on", P & "tbBarredFrom$Textbox1", "Gym")
+        Assert.Equal(3, CInt(Scalar("SELECT t.Reason FROM EntityTrespass t JOIN Entity e ON e.pk_Entity = t.fk_Entity WHERE e.LastName = @p0", "Ere" & stamp)))
+    End Sub
 End Class
