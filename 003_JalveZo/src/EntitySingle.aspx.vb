@@ -1674,6 +1674,9 @@ Partial Public Class EntitySingle
                 DeterminePanelToShow(Request.Params("tab"))
             End If
         End If
+        ' The toolbar settles the screen's permission only in its PreRender; it is settled here first, so that the flag read
+        ' below (and by PhoneRepeater_PreRender) holds on the first request too.
+        MPR.ReportToolBar.GetScreenPermission()
         MPR.GetScreenPermission()
         SetLabels()
     End Sub

@@ -331,4 +331,27 @@ Public Class EntitySingleTests
         b.Post(url, "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "cbIncludeTrespass", "on", P & "tbBarredFrom$Textbox1", "Gym")
         Assert.Equal(3, CInt(Scalar("SELECT t.Reason FROM EntityTrespass t JOIN Entity e ON e.pk_Entity = t.fk_Entity WHERE e.LastName = @p0", "Ere" & stamp)))
     End Sub
+
+    ''' <summary>
+    ''' The phone list's Delete shows on first open and removes the phone; the features and associates lists, which have no
+    ''' Delete of their own, show none.
+    ''' </summary>
+    <Fact>
+    Public Sub PhoneDeleteWorksOnFirstOpenAndNoDeadDeleteShows()
+        Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
+        Dim b As New EntityTests.Browser
+        Dim url As String = OpenContact(b, Guid.NewGuid(), "CD-" & stamp, "Edl" & stamp)
+        Dim entityId As Integer = CInt(Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", "Edl" & stamp))
+        Scalar("INSERT INTO EntityPhone (fk_Entity, fk_PhoneType, PhoneNumber) VALUES (@p0, 1, '555-0177')", entityId)
+        Scalar("INSERT INTO EntityDistinguishingFeatures (fk_Entity, Description) VALUES (@p0, 'Tattoo')", entityId)
+        Scalar("INSERT INTO EntityKnownAssociate (fk_Entity, Associate) VALUES (@p0, 'Sam')", entityId)
+        Dim page As String = b.Get(url)
+        Assert.Contains("Tattoo", page)
+        Assert.Contains("Sam", page)
+        Dim deletes As MatchCollection = Regex.Matches(page, "name=""([^""]*)"" value=""Delete""")
+        Assert.Equal(1, deletes.Count)
+        Assert.Contains("PhoneRepeater", deletes(0).Groups(1).Value)
+        b.Post(url, page, deletes(0).Groups(1).Value, "Delete")
+        Assert.DoesNotContain("555-0177", b.Get(url))
+    End Sub
 End Class

@@ -175,7 +175,7 @@
   <div><asp:Label ID="lblAmbuCalled" runat="server" Text="Ambu Called" /> <zen:ZENMERELDatePicker ID="dateCalled" runat="server" /></div>
   <div>Time Called <zen:ZENMERELNewTimePicker ID="timeCalled" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateCalled" /></div>
   <div><asp:Label ID="lblAmbuArrived" runat="server" Text="Ambu Arrived" /> <zen:ZENMERELDatePicker ID="dateArrived" runat="server" /></div>
-  <div>Time Arrived <zen:ZENMERELNewTimePicker ID="timeArrived" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateArrived" /></div>
+  <div>Time Arrived <zen:ZENMERELNewTimePicker ID="timeArrived" runat="server"ZZZ</div>
   <div><asp:Label ID="lbltimeInjuryTransport" runat="server" Text="Lbltime Injury Transport" /> <zen:ZENMERELNewTimePicker ID="timeInjuryTransport" runat="server" /></div>
   <div><asp:Label ID="lblPhysialAssessment" runat="server" Text="Physial Assessment" /> <zen:ZENMERELTextBox ID="tbPhysialAssessment" runat="server" /></div>
   <div><asp:Panel ID="pnlInjuredMORecord" runat="server" Visible="false" /></div>
@@ -412,23 +412,23 @@
   <div>Caution <zen:ZENMERELTextBox ID="tbCaution" runat="server" /></div>
   <asp:Repeater ID="FeatureRepeater" runat="server">
     <ItemTemplate><div>
-      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityDistinguishingFeatures") %>' /> <%# Eval("DistinguishingFeature") %> <%# Eval("Description") %></div></ItemTemplate>
+      <%# Eval("DistinguishingFeature") %> <%# Eval("Description") %></div></ItemTemplate>
   </asp:Repeater>
   <asp:Repeater ID="AssociateRepeater" runat="server">
     <ItemTemplate><div>
-      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityKnownAssociate") %>' /> <%# Eval("KnownAssociateType") %> <%# Eval("Associate") %></div></ItemTemplate>
+      <%# Eval("KnownAssociateType") %> <%# Eval("Associate") %></div></ItemTemplate>
   </asp:Repeater>
   <asp:Repeater ID="CautionRepeater" runat="server">
     <ItemTemplate><div>
-      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityUseCaution") %>' /> <%# Eval("CautionType") %> <%# Eval("Note") %></div></ItemTemplate>
+      <%# Eval("CautionType") %> <%# Eval("Note") %></div></ItemTemplate>
   </asp:Repeater>
   <asp:Repeater ID="AliasRepeater" runat="server">
     <ItemTemplate><div>
-      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityOtherNames") %>' /> <%# Eval("OtherNameType") %> <%# Eval("Name") %></div></ItemTemplate>
+      <%# Eval("OtherNameType") %> <%# Eval("Name") %></div></ItemTemplate>
   </asp:Repeater>
   <asp:Repeater ID="OtherIDSRepeater" runat="server">
     <ItemTemplate><div>
-      <asp:Button runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_EntityOtherID") %>' /> <%# Eval("IDNumberType") %> <%# Eval("Number") %></div></ItemTemplate>
+      <%# Eval("IDNumberType") %> <%# Eval("Number") %></div></ItemTemplate>
   </asp:Repeater>
   <div>Date Of Arrest <zen:ZENMERELDatePicker ID="dateArrest" runat="server" /> <zen:ZENMERELNewTimePicker ID="timeArrest" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateArrest" /></div>
   <div>Subject Resist <zen:ZENMERELDropDown ID="ddArrestResist" runat="server" TableName="YesNo" /></div>
