@@ -182,7 +182,8 @@ BEGIN
 END //
 
 -- What EntitySingle shows again of a stored contact: the fields of its sections (EntitySectionSave), its arrest
--- (EntityArrestUpdate), its trespass details (EntityTrespassUpdate) and its restraining order (EntityRestrainUpdate).
+-- (EntityArrestUpdate), its trespass details (EntityTrespassUpdate), its restraining order (EntityRestrainUpdate) and
+-- its injury (EntityInjuryUpdate).
 DROP PROCEDURE IF EXISTS EntitySectionList //
 CREATE PROCEDURE EntitySectionList(IN fk_Entity INT)
 BEGIN
@@ -198,6 +199,7 @@ BEGIN
     FROM EntityTrespass t WHERE t.fk_Entity = fk_Entity;
   SELECT r.HasRestrainingOrder, r.IssuingCourt, r.OrderNumber, r.ExpirationDate, r.Conditions, r.fk_Victim
     FROM EntityRestrain r WHERE r.fk_Entity = fk_Entity;
+  SELECT i.* FROM EntityInjury i WHERE i.fk_Entity = fk_Entity;
 END //
 
 DELIMITER ;

@@ -1504,8 +1504,9 @@ Partial Public Class EntitySingle
     End Sub
 
     ''' <summary>
-    ''' Shows the stored arrest, trespass and restraining order details again (dbo.[EntityArrestTrespassGet]: the arrest,
-    ''' then the trespass, then the restraining order, which ticks Include Restrain).
+    ''' Shows the stored arrest, trespass, restraining order and injury details again (dbo.[EntityArrestTrespassGet]: the
+    ''' arrest, then the trespass, then the restraining order, which ticks Include Restrain, then the injury, which ticks
+    ''' Include Injury).
     ''' </summary>
     Private Sub LoadArrestAndTrespass()
         Dim cmd As New SqlCommand("dbo.[EntityArrestTrespassGet]", SqlConnection1)
@@ -1540,6 +1541,25 @@ Partial Public Class EntitySingle
                 If Not reader("ExpirationDate") Is DBNull.Value Then dtRestrainExp.xDate = CDate(reader("ExpirationDate"))
                 tbResCond.Text = reader("Conditions").ToString()
                 If Not reader("fk_Victim") Is DBNull.Value Then ddResVictim.SelectedValue = CInt(reader("fk_Victim"))
+            End If
+            If reader.NextResult() AndAlso reader.Read() Then
+                ' EntityInjury's columns after fk_Entity, in the order SaveInjuryInfo stores them.
+                cbIncludeInjury.Checked = True
+                Dim injury() As Control = {ddlInjuryWearingGlasses, ddlInjuryCarryingPackages, tbInjuryNumPackages, tbInjuryShoeType, tbInjuryHeelType,
+                    ddlInjuryType, ddlInjuryFamilyFriendNotified, cbInjurySlurred, cbInjuryGait, cbInjuryOdor, cbInjuryBloodshot, ddlInjuryPhysicalDevice,
+                    ddlInjuryMedicalOffered, ddlInjuryPhysicianReferred, tbInjuryNoRefReason, ddlInjuryWearingContacts, tbInjuryHeelHeight,
+                    ddlInjuryTakenToHospital, ddlInjuryHospital, timeInjuryTransport, ddlInjuryTransportingAgency, tbInjuryUnitNumber, tbInjurySpouseName,
+                    tbInjuryDescription, ddlInjuryMedicalRefused, ddlInjuryStatus}
+                For i As Integer = 0 To injury.Length - 1
+                    If reader(i + 1) Is DBNull.Value Then Continue For
+                    If TypeOf injury(i) Is ZENMERELNewTimePicker Then
+                        timeInjuryTransport.xDateTime = CDate(reader(i + 1))
+                    ElseIf TypeOf reader(i + 1) Is Boolean AndAlso TypeOf injury(i) Is ZENMERELDropDown Then
+                        CType(injury(i), ZENMERELDropDown).SelectedValue = If(CBool(reader(i + 1)), 1, 0)
+                    Else
+                        SetFieldText(injury(i), reader(i + 1).ToString())
+                    End If
+                Next
             End If
             reader.Close()
         Finally
@@ -2173,6 +2193,8 @@ Partial Public Class EntitySingle
             SqlConnection1.Open()
             Dim reader As SqlDataReader = cmd.ExecuteReader()
             While reader.Read()
+                ' A stored force section ticks Include Force, as its save needs it.
+                If reader("Section").ToString() = "Force" Then cbIncludeForce.Checked = True
                 SetFieldText(txtComments.NamingContainer.FindControl(reader("FieldName").ToString()), reader("FieldValue").ToString())
             End While
             reader.Close()

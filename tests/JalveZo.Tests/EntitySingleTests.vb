@@ -333,6 +333,42 @@ Public Class EntitySingleTests
     End Sub
 
     ''' <summary>
+    ''' The injury tab's fields and transport time (on its date box's date) and the force tab's comment show again after reload,
+    ''' Include Injury and Include Force ticked, and the reloaded tabs saved again as shown keep them.
+    ''' </summary>
+    <Fact>
+    Public Sub InjuryAndForceShowAgainAfterReloadAndTheNextSaveKeepsThem()
+        Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
+        Dim b As New EntityTests.Browser
+        Dim url As String = OpenContact(b, Guid.NewGuid(), "CJ-" & stamp, "Ein" & stamp)
+        Dim entityId As Integer = CInt(Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", "Ein" & stamp))
+        Dim save() As String = {"ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3"}
+        b.Post(url & "&tab=Injury", b.Get(url & "&tab=Injury"), save.Concat({P & "cbIncludeInjury", "on", P & "cbInjuryOdor", "on", P & "ddlInjuryWearingGlasses$Item", "1",
+               P & "tbInjuryShoeType$Textbox1", "Boots " & stamp, P & "dateArrived$DateTextBox", "12/01/2026", P & "timeInjuryTransport$TimeBox", "10:40"}).ToArray())
+        b.Post(url & "&tab=Force", b.Get(url & "&tab=Force"), save.Concat({P & "cbIncludeForce", "on", P & "tbForceComments$Textbox1", "Pushed"}).ToArray())
+
+        Dim page As String = b.Get(url & "&tab=Injury")
+        For Each box As String In {"cbIncludeInjury", "cbInjuryOdor", "cbIncludeForce"}
+            Assert.Matches("name=""" & Regex.Escape(P & box) & """ checked=", page)
+        Next
+        Dim glasses As String = Regex.Match(page, "<select[^>]* name=""" & Regex.Escape(P & "ddlInjuryWearingGlasses$Item") & """.*?</select>", RegexOptions.Singleline).Value
+        Assert.Contains("value=""1"" selected=""selected""", glasses)
+        Assert.Equal("Boots " & stamp, Shown(page, "tbInjuryShoeType$Textbox1"))
+        Assert.Contains("10:40", Shown(page, "timeInjuryTransport$TimeBox"))
+        Dim fields As New List(Of String)(save)
+        For Each name As String In {"tbInjuryShoeType$Textbox1", "dateArrived$DateTextBox", "timeInjuryTransport$TimeBox"}
+            fields.AddRange({P & name, Shown(page, name)})
+        Next
+        b.Post(url & "&tab=Injury", page, fields.Concat({P & "cbIncludeInjury", "on", P & "cbInjuryOdor", "on"}).ToArray())
+        Assert.Equal("Boots " & stamp & " 1 2026-12-01 10:40:00", Scalar("SELECT CONCAT_WS(' ', ShoeType, HasOdorOfAlcohol, TransportTime) FROM EntityInjury WHERE fk_Entity = @p0", entityId))
+
+        page = b.Get(url & "&tab=Force")
+        Assert.Equal("Pushed", Shown(page, "tbForceComments$Textbox1"))
+        b.Post(url & "&tab=Force", page, save.Concat({P & "cbIncludeForce", "on", P & "tbForceComments$Textbox1", "Shoved"}).ToArray())
+        Assert.Equal("Shoved", Scalar("SELECT FieldValue FROM EntitySectionField WHERE fk_Entity = @p0 AND FieldName = 'tbForceComments'", entityId))
+    End Sub
+
+    ''' <summary>
     ''' The phone list's Delete shows on first open and removes the phone; the features and associates lists, which have no
     ''' Delete of their own, show none.
     ''' </summary>

@@ -175,8 +175,8 @@
   <div><asp:Label ID="lblAmbuCalled" runat="server" Text="Ambu Called" /> <zen:ZENMERELDatePicker ID="dateCalled" runat="server" /></div>
   <div>Time Called <zen:ZENMERELNewTimePicker ID="timeCalled" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateCalled" /></div>
   <div><asp:Label ID="lblAmbuArrived" runat="server" Text="Ambu Arrived" /> <zen:ZENMERELDatePicker ID="dateArrived" runat="server" /></div>
-  <div>Time Arrived <zen:ZENMERELNewTimePicker ID="timeArrived" runat="server"ZZZ</div>
-  <div><asp:Label ID="lbltimeInjuryTransport" runat="server" Text="Lbltime Injury Transport" /> <zen:ZENMERELNewTimePicker ID="timeInjuryTransport" runat="server" /></div>
+  <div>Time Arrived <zen:ZENMERELNewTimePicker ID="timeArrived" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateArrived" /></div>
+  <div><asp:Label ID="lbltimeInjuryTransport" runat="server" Text="Lbltime Injury Transport" /> <zen:ZENMERELNewTimePicker ID="timeInjuryTransport" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateArrived" /></div>
   <div><asp:Label ID="lblPhysialAssessment" runat="server" Text="Physial Assessment" /> <zen:ZENMERELTextBox ID="tbPhysialAssessment" runat="server" /></div>
   <div><asp:Panel ID="pnlInjuredMORecord" runat="server" Visible="false" /></div>
   <div><asp:Label ID="lblMODoctorName" runat="server" Text="MODoctor Name" /> <zen:ZENMERELTextBox ID="txtDoctorName" runat="server" /></div>
