@@ -1462,7 +1462,8 @@ Partial Public Class EntitySingle
             .AddWithValue("@HeelHeight", tbInjuryHeelHeight.Text)
             .AddWithValue("@WasTakenToHospital", GetBooleanValue(ddlInjuryTakenToHospital))
             .AddWithValue("@fk_Hospital", DropDownValue(ddlInjuryHospital))
-            .AddWithValue("@TransportTime", If(timeInjuryTransport.xIsEmpty, DBNull.Value, CObj(timeInjuryTransport.xDateTime)))
+            ' The transport time is on its date box's date (Ambu Arrived); entered alone, on today's, as ReportSync stores it.
+            .AddWithValue("@TransportTime", If(timeInjuryTransport.xIsEmpty, DBNull.Value, CObj(If(dateArrived.xIsEmpty, Date.Today.Add(timeInjuryTransport.xDateTime.TimeOfDay), timeInjuryTransport.xDateTime))))
             .AddWithValue("@fk_TransportingAgency", DropDownValue(ddlInjuryTransportingAgency))
             .AddWithValue("@TransportingUnitNumber", tbInjuryUnitNumber.Text)
             .AddWithValue("@SpouseOrCompanionName", tbInjurySpouseName.Text)

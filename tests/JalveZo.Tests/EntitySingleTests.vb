@@ -390,4 +390,18 @@ Public Class EntitySingleTests
         b.Post(url, page, deletes(0).Groups(1).Value, "Delete")
         Assert.DoesNotContain("555-0177", b.Get(url))
     End Sub
+
+    ''' <summary>
+    ''' The injury tab's transport time saved alone (its date box, Ambu Arrived, left blank) is stored on today's date and shows
+    ''' again on reload.
+    ''' </summary>
+    <Fact>
+    Public Sub TransportTimeSavedAloneShowsAgainOnReload()
+        Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
+        Dim b As New EntityTests.Browser
+        Dim url As String = OpenContact(b, Guid.NewGuid(), "CK-" & stamp, "Etm" & stamp) & "&tab=Injury"
+        b.Post(url, b.Get(url), "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "cbIncludeInjury", "on", P & "timeInjuryTransport$TimeBox", "09:25")
+        Assert.Contains("9:25", Shown(b.Get(url), "timeInjuryTransport$TimeBox"))
+        Assert.Equal(Date.Today.AddHours(9).AddMinutes(25), CDate(Scalar("SELECT i.TransportTime FROM EntityInjury i JOIN Entity e ON e.pk_Entity = i.fk_Entity WHERE e.LastName = @p0", "Etm" & stamp)))
+    End Sub
 End Class
