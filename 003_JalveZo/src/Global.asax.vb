@@ -47,6 +47,8 @@ Public Class [Global]
         End If
 
         ZENMERELGlobals.LoadConnectionString()
+        ' The administration pages' error report (ZENMERELAppError) is mailed through this SMTP host.
+        Application("bugSMTPhost") = ConfigurationManager.AppSettings("bugSMTPhost")
 
         sqlcon = New System.Data.SqlClient.SqlConnection(CType(Application("SQLConnectionString"), String))
         ' At startup every user is logged out in the database, whatever login state was left from

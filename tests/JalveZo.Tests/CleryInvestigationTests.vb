@@ -250,7 +250,7 @@ Public Class CleryInvestigationTests
     End Function
 
     ''' <summary>A tiny SMTP server on 127.0.0.1 that takes one message and keeps what was sent.</summary>
-    Private Shared Function ReceiveOneMail(ByVal listener As Net.Sockets.TcpListener) As Threading.Tasks.Task(Of String)
+    Friend Shared Function ReceiveOneMail(ByVal listener As Net.Sockets.TcpListener) As Threading.Tasks.Task(Of String)
         Return Threading.Tasks.Task.Run(Function()
             Using client As Net.Sockets.TcpClient = listener.AcceptTcpClient(), stream As Net.Sockets.NetworkStream = client.GetStream(),
                   reader As New StreamReader(stream), writer As New StreamWriter(stream)

@@ -178,6 +178,30 @@ Public Class SiteTests
         Assert.Equal("%PDF", System.Text.Encoding.ASCII.GetString(pdf, 0, 4))
     End Sub
 
+    ''' <summary>
+    ''' An error of an administration page shows ZENMERELAppError; its "Send error report" mails the report through
+    ''' the host of appSettings bugSMTPhost (127.0.0.1, on SMTP's port 25, which System.Web.Mail uses).
+    ''' </summary>
+    <Fact>
+    Public Sub AdminPageErrorReportIsMailed()
+        Dim listener As New Sockets.TcpListener(IPAddress.Loopback, 25)
+        listener.Start()
+        Try
+            Dim mail As Threading.Tasks.Task(Of String) = CleryInvestigationTests.ReceiveOneMail(listener)
+            Dim b As New Browser
+            b.Logon("admin", "admin")
+            Dim page As String = b.Get("Admin/Group.aspx?groupid=abc")
+            Dim doing As String = "Opened group abc " & Guid.NewGuid().ToString("N")
+            Dim values As New Specialized.NameValueCollection From {{"TextBox1", doing}, {"Button1", "Send error report"}}
+            Assert.Contains("The error report has been sent.", b.Post("Admin/ZENMERELAppError.aspx", page, values))
+            Assert.True(mail.Wait(20000), "no mail arrived")
+            Assert.Contains(doing, mail.Result)
+            Assert.Contains("Input string was not in a correct format.", mail.Result)
+        Finally
+            listener.Stop()
+        End Try
+    End Sub
+
     ''' <summary>Runs SQL on the site's database (through the SQL Server stand-in); returns the first value.</summary>
     Friend Shared Function Sql(ByVal text As String, ByVal ParamArray nameValues() As Object) As Object
         Using conn As New SqlClient.SqlConnection("Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026")
