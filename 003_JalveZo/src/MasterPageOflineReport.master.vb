@@ -439,6 +439,12 @@ Public Partial Class MasterPageReportOffline
         RaiseEvent ReportSave()
     End Sub
 
+    ' A page that handles ReportMarkComplete completes the report itself; otherwise the toolbar does.
+    Private Sub ReportToolBar1_MenuMarkComplete(ByRef Handled As Boolean) Handles ReportToolBar1.MenuMarkComplete
+        Handled = ReportMarkCompleteEvent IsNot Nothing
+        RaiseEvent ReportMarkComplete()
+    End Sub
+
     Private Sub SideBtnSave_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles SideBtnSave.Click
         RaiseEvent SideButtonSaveClick()
     End Sub

@@ -243,6 +243,12 @@ Partial Class MasterPageReport
         RaiseEvent ReportSave()
     End Sub
 
+    ' A page that handles ReportMarkComplete completes the report itself; otherwise the toolbar does.
+    Private Sub ReportToolBar1_MenuMarkComplete(ByRef Handled As Boolean) Handles ReportToolBar1.MenuMarkComplete
+        Handled = ReportMarkCompleteEvent IsNot Nothing
+        RaiseEvent ReportMarkComplete()
+    End Sub
+
     Private Sub ReportMenu1_NavigateSave() Handles ReportMenu1.NavigateSave
         RaiseEvent NavigateSave()
     End Sub

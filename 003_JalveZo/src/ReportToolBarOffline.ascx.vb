@@ -14,6 +14,7 @@ Partial Public Class ReportToolBarOffline
     Implements IPostBackEventHandler
 
     Public Event MenuSave()
+    Public Event MenuMarkComplete(ByRef Handled As Boolean)
 
     ''' <summary>
     ''' Positions of the tabs in RadTabStrip1 as the Setup methods below show and hide them:
@@ -238,11 +239,16 @@ Partial Public Class ReportToolBarOffline
     End Sub
 
     Protected Sub Page_PreRender(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.PreRender
-        ' OnSelected (the tabs' OnClientTabSelecting) posts the chosen tab's text back to this toolbar.
-        Page.ClientScript.RegisterClientScriptBlock(GetType(ReportToolBarOffline), "ReportToolBar", _
-            "function OnSelected(tab){var t=(tab.innerText||tab.textContent).replace(/^\s+|\s+$/g,'');if(t=='Save'){" & _
-            Page.ClientScript.GetPostBackEventReference(Me, "Save") & ";return false;}if(t=='Finish'){" & _
-            Page.ClientScript.GetPostBackEventReference(Me, "Finish") & ";return false;}}", True)
+        ' OnSelected (the tabs' OnClientTabSelecting) posts the chosen tab's text back to this toolbar; Send to
+        ' creator first asks ReviewLevelSendToCreator for the reason, which its OK hands to SendToCreatorClose.
+        Dim script As String = "function OnSelected(tab){var t=(tab.innerText||tab.textContent).replace(/^\s+|\s+$/g,'');"
+        For Each text As String In New String() {"Save", "Delete", "Finish", "Send back", "Send forward", "Mark complete"}
+            script &= "if(t=='" & text & "'){" & Page.ClientScript.GetPostBackEventReference(Me, text) & ";return false;}"
+        Next
+        script &= "if(t=='Send to creator'){OpenDialog('" & ResolveUrl("~/ReviewLevelSendToCreator.aspx") & "',400,200,t,'SendToCreatorClose');return false;}}" & _
+            "function SendToCreatorClose(dialog,reason){__doPostBack('" & UniqueID & "','Send to creator:'+reason);}"
+        Page.ClientScript.RegisterClientScriptInclude(GetType(ReportToolBarOffline), "RadWindow", ResolveUrl("~/Javascript/RadWindow.js"))
+        Page.ClientScript.RegisterClientScriptBlock(GetType(ReportToolBarOffline), "ReportToolBar", script, True)
         SetupButtons()
         If ReportType = 156 Then 'treatitnow
             RadTabStrip1.Tabs(3).Visible = False
@@ -254,7 +260,6 @@ Partial Public Class ReportToolBarOffline
             RadTabStrip1.Tabs(2).Visible = False
             RadTabStrip1.Tabs(7).Visible = False
         End If
-        RadTabStrip1.Tabs(7).Visible = False
         RadTabStrip1.SelectedIndex = -1
     End Sub
 
@@ -273,6 +278,35 @@ Partial Public Class ReportToolBarOffline
         If eventArgument = "Finish" Then
             RaiseEvent MenuSave()
             FinishReport()
+        End If
+        ' Delete closes the report's window and refreshes the page that opened it.
+        If eventArgument = "Delete" Then
+            ReportDelete(ReportID)
+            ZENMERELGlobals.CloseStandardWindowRefreshParent(Page)
+        End If
+        ' The report goes one review level up (its reviewers are told) or down, unless another reviewer
+        ' moved it since it was opened; either way the user is shown ReviewLevelChanged.
+        If eventArgument = "Send forward" Or eventArgument = "Send back" Then
+            If Not HasReviewLevelChanged() Then
+                ViewState("reviewlevel") = ReviewLevel + If(eventArgument = "Send forward", 1, -1)
+                SaveReviewLevel()
+                If eventArgument = "Send forward" Then
+                    Me.ViewState("cansendmessage") = CanSendReviewMessages()
+                    SendMessageToReviewers(ReviewLevel)
+                End If
+            End If
+            Response.Redirect("~/Reporting/ReviewLevelChanged.aspx")
+        End If
+        If eventArgument.StartsWith("Send to creator:") Then SendToCreator(eventArgument.Substring(16))
+        ' Mark complete is the page's where it handles the master's ReportMarkComplete; otherwise the report is
+        ' taken out of review and completed here.
+        If eventArgument = "Mark complete" Then
+            Dim handled As Boolean
+            RaiseEvent MenuMarkComplete(handled)
+            If Not handled Then
+                RemoveReportFromReview()
+                ReportMarkCompleted(ReportID)
+            End If
         End If
     End Sub
 
@@ -418,11 +452,13 @@ Partial Public Class ReportToolBarOffline
         'you cannot print in a review state 
         If LoggedInUser.CanPrint = True Then
             RadTabStrip1.Tabs(2).Visible = True
-            If Me.ReportID.ToString <> "" Then
-
+            If Me.ReportID.ToString <> "" And Me.PrintUrl = "" Then
+                Me.PrintUrl = "~/RunReport.aspx?reportid=" & ReportID & "&format=pdf&IsShowPhoto=false&IsHideJuvenile=false&PrintAddress=true" & _
+                    "&IsPrintSupplement=false&IsContacts=false&IsProperty=false&IsVehicles=false&IsNarrative=false&IsJuvenile=true" & _
+                    "&IsFullNarrative=false&IsPrintReviewers=true&PrintSSN=false&SupplementIDs="
             End If
             If Me.PrintUrl <> "" Then
-
+                RadTabStrip1.Tabs(2).Attributes("onclick") = "window.open('" & ResolveUrl(Me.PrintUrl) & "');return false;"
             End If
         Else
             RadTabStrip1.Tabs(2).Visible = False

@@ -8,7 +8,7 @@ Public Class ReviewLevelSendToCreator
         ' Only on the first request; on postback the list keeps its items and selection from view
         ' state, and reloading would reset the choice.
         If Not Page.IsPostBack Then
-            btnOK.Attributes.Add("onclick", "CloseDialogRefreshParent()")
+            btnOK.Attributes.Add("onclick", "CloseDialogRefreshParent(this.form.ddReason.options[this.form.ddReason.selectedIndex].text)")
             LoadReasonDropDown()
         End If
     End Sub

@@ -236,6 +236,75 @@ Public Class CaseReportTests
         Assert.Equal("Oak", Scalar("SELECT Street FROM CaseReport WHERE fk_Report = @p0", reportId))
     End Sub
 
+    ''' <summary>The toolbar's tabs clicked in headless Chromium, in a group with two review levels: the level 1
+    ''' reviewer's Send forward takes a report in review to level 2 and the level 2 reviewer's Send back returns it;
+    ''' Send to creator with the reason its dialog hands back puts it in progress out of review; Mark complete on the
+    ''' last level completes another out of review, whose Print opens its PDF; the creator's Delete removes a third.</summary>
+    <Fact>
+    Public Sub ToolBarTabsSendCompleteDeleteAndPrintTheReport()
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim group As Integer = CInt(Scalar("INSERT INTO `Group` (`Group`) VALUES (@p0); SELECT LAST_INSERT_ID()", "Review " & tag))
+        Scalar("INSERT INTO GroupModule (fk_Group, fk_Module, IsReader, IsPrinter, IsWriter) SELECT @p0, fk_Module, 1, 1, 1 FROM GroupModule WHERE fk_Group = 1", group)
+        Scalar("INSERT INTO ReviewGroupLevel (fk_Group, ReviewLevel, LevelName) VALUES (@p0, 1, 'Sergeant'), (@p0, 2, 'Lieutenant')", group)
+        Dim reviewer(2) As CleryInvestigationTests.Browser
+        For level As Integer = 1 To 2
+            Dim user As Integer = CInt(Scalar("INSERT INTO `User` (`User`, Password) SELECT @p0, Password FROM `User` WHERE `User` = 'admin'; SELECT LAST_INSERT_ID()", "rev" & level & tag))
+            Scalar("INSERT INTO GroupMember (fk_Group, fk_Member, IsGroup) VALUES (@p0, @p1, 0); INSERT INTO GroupMemberRole (fk_GroupMember, fk_Role) VALUES (LAST_INSERT_ID(), 115)", group, user)
+            Scalar("INSERT INTO Reviewer (fk_Group, ReviewLevel, fk_User) VALUES (@p0, @p1, @p2)", group, level, user)
+            reviewer(level) = New CleryInvestigationTests.Browser
+            reviewer(level).Logon("rev" & level & tag)
+        Next
+        Dim reports(2) As String
+        For i As Integer = 0 To 2
+            reports(i) = Guid.NewGuid().ToString()
+            Scalar("CALL ReportNew(1, @p0, 103, @p1, @p2)", reports(i), group, "RV-" & reports(i).Substring(0, 8))
+            If i < 2 Then Scalar("CALL ReportPublish(1, @p0); CALL ReviewReportInsert(@p0, @p1)", reports(i), i + 1)
+        Next
+        Dim level0 As String = "SELECT ReviewLevel FROM ReviewReport WHERE fk_Report = @p0"
+        Dim status As String = "SELECT fk_ReportStatus FROM Report WHERE pk_Report = @p0"
+
+        ClickTab(reviewer(1), group, reports(0), "Send forward")
+        Assert.Equal("/Reporting/ReviewLevelChanged.aspx", reviewer(1).LastUrl.AbsolutePath)
+        Assert.Equal(2, CInt(Scalar(level0, reports(0))))
+        ClickTab(reviewer(2), group, reports(0), "Send back")
+        Assert.Equal(1, CInt(Scalar(level0, reports(0))))
+        ' The dialog's OK hands the chosen reason to the callback of the page that opened it.
+        Dim reason As String = Regex.Match(reviewer(1).RunInChromium("ReviewLevelSendToCreator.aspx",
+            "window.opener = {radDialog: {Callback: function (d, v) { document.title = 'reason|' + v; }}}; addEventListener('submit', function (e) { e.preventDefault(); }, true);" &
+            "addEventListener('load', function () { document.getElementById('ddReason').selectedIndex = 1; document.getElementById('btnOK').click(); });"), "<title>reason\|([^<]*)</title>").Groups(1).Value
+        Assert.Equal("Incomplete", reason)
+        ClickTab(reviewer(1), group, reports(0), "Send to creator", "window[radDialog.Callback](radDialog, '" & reason & "');")
+        Assert.Equal(102, CInt(Scalar(status, reports(0))))
+        Assert.Null(Scalar(level0, reports(0)))
+
+        ClickTab(reviewer(2), group, reports(1), "Mark complete")
+        Assert.Equal(110, CInt(Scalar(status, reports(1))))
+        Assert.Null(Scalar(level0, reports(1)))
+        Dim print As String = ClickTab(reviewer(2), group, reports(1), "Print")
+        Dim data As String = Regex.Match(reviewer(2).Get(print.TrimStart("/"c)), "data:application/pdf;base64,([A-Za-z0-9+/=]+)").Groups(1).Value
+        Assert.StartsWith("%PDF", Text.Encoding.GetEncoding(28591).GetString(Convert.FromBase64String(data)))
+
+        Dim creator As New CleryInvestigationTests.Browser
+        creator.Logon()
+        ClickTab(creator, group, reports(2), "Delete")
+        Assert.Equal(111, CInt(Scalar(status, reports(2))))
+    End Sub
+
+    ''' <summary>Clicks the case report's toolbar tab in headless Chromium (then runs after): the post the click sends
+    ''' is sent and the page it gives returned, or else the address of the window the click opens.</summary>
+    Private Shared Function ClickTab(ByVal b As CleryInvestigationTests.Browser, ByVal group As Integer, ByVal reportId As String, ByVal tab As String,
+                                     Optional ByVal after As String = "") As String
+        Dim page As String = "Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=" & group
+        Dim title() As String = WebUtility.HtmlDecode(Regex.Match(b.RunInChromium(page,
+            "HTMLFormElement.prototype.submit = function () { document.title = 'posted|' + this.__EVENTTARGET.value + '|' + this.__EVENTARGUMENT.value; };" &
+            "window.open = function (url) { document.title = 'opened|' + url; };" &
+            "addEventListener('load', function () { for (var a of document.querySelectorAll('a')) if (a.textContent == '" & tab & "') a.click();" & after & " });"),
+            "<title>([^<]*)</title>").Groups(1).Value).Split("|"c)
+        If title(0) = "posted" Then Return b.Post(page, "__EVENTTARGET", title(1), "__EVENTARGUMENT", title(2))
+        Assert.Equal("opened", title(0))
+        Return title(1)
+    End Function
+
     ''' <summary>A user of no group who opens a case report is sent to UnauthorizedReportAccess, which shows the report's summary.</summary>
     <Fact>
     Public Sub ReportOfAnotherGroupIsRefused()

@@ -69,9 +69,9 @@ Public Class CleryInvestigationTests
             End Using
         End Function
 
-        Public Sub Logon()
+        Public Sub Logon(Optional ByVal user As String = "admin")
             [Get]("logon.aspx")
-            Post("logon.aspx", "tbUserName", "admin", "tbPassword", "admin",
+            Post("logon.aspx", "tbUserName", user, "tbPassword", "admin",
                  "tbClientDateTime", Date.Now.ToString("M/d/yyyy H:mm:ss", Globalization.CultureInfo.InvariantCulture), "btnLogon", "Log on")
         End Sub
     End Class

@@ -1,10 +1,9 @@
 // Client functions of the pages shown as dialogs (in a RadWindow's frame or a window of their own).
 
-// Closes the dialog and reloads the page that opened it, so its list shows what the dialog saved.
+// Closes the dialog and reloads the page that opened it, so its list shows what the dialog saved; a page that opened
+// it through OpenDialog gets arg in its callback instead (CloseDialog).
 function CloseDialogRefreshParent(arg) {
-    var opener = window.frameElement ? window.parent : window.opener;
-    if (opener && opener != window) opener.location.href = opener.location.href;
-    if (window.frameElement) window.frameElement.style.display = 'none'; else window.close();
+    CloseDialog(arg);
 }
 
 // The dialog OpenDialog opened last: the element whose click opened it and the callback that gets its value.
