@@ -670,16 +670,21 @@ CREATE PROCEDURE Dispatch_V2_SecurityCall_Save(IN pk_DispatchCall INT, IN fk_Gro
     IN ReportingPhone VARCHAR(30), IN Notes LONGTEXT, IN ConfidentialNotes LONGTEXT)
 BEGIN
     DECLARE v_number INT;
+    DECLARE v_report CHAR(36) DEFAULT UUID();
+    DECLARE v_dispatch_number VARCHAR(50);
     IF COALESCE(pk_DispatchCall, 0) = 0 THEN
         INSERT IGNORE INTO DispatcherGroup (pk_DispatcherGroup) VALUES (fk_Group);
         UPDATE DispatcherGroup d SET d.LastDispatchNumber = d.LastDispatchNumber + 1 WHERE d.pk_DispatcherGroup = fk_Group;
         SELECT d.LastDispatchNumber INTO v_number FROM DispatcherGroup d WHERE d.pk_DispatcherGroup = fk_Group;
+        SET v_dispatch_number = CONCAT(DATE_FORMAT(CallDateTime, '%y'), '-', LPAD(v_number, 5, '0'));
         INSERT INTO DispatchCall (fk_Group, fk_Report, DispatchNumber, CallDateTime, fk_CallSource, Priority,
             fk_InitialCallType, fk_FinalCallType, Location, SpecificLocation, ReportingFirstName, ReportingMiddleName,
             ReportingLastName, ReportingPhone, Notes, ConfidentialNotes, fk_CurrentEditor, fk_Dispatcher)
-        VALUES (fk_Group, UUID(), CONCAT(DATE_FORMAT(CallDateTime, '%y'), '-', LPAD(v_number, 5, '0')), CallDateTime,
+        VALUES (fk_Group, v_report, v_dispatch_number, CallDateTime,
             fk_CallSource, Priority, fk_InitialCallType, fk_FinalCallType, Location, SpecificLocation, ReportingFirstName,
             ReportingMiddleName, ReportingLastName, ReportingPhone, Notes, ConfidentialNotes, fk_User, fk_User);
+        -- The call's report (a dispatch call report, 149), which the site opens as DispatchCallReportMain.
+        CALL ReportNew(fk_User, v_report, 149, fk_Group, v_dispatch_number);
         SELECT LAST_INSERT_ID() AS pk_DispatchCall;
     ELSE
         UPDATE DispatchCall c SET c.fk_Group = fk_Group, c.CallDateTime = CallDateTime, c.fk_CallSource = fk_CallSource,

@@ -454,7 +454,10 @@ CREATE PROCEDURE ReportNew(IN fk_User INT, IN pk_Report CHAR(36), IN fk_ReportTy
                            IN ReferenceNumber VARCHAR(50))
 BEGIN
     INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, RecordDate)
-    VALUES (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, NOW(3));
+    VALUES (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, NOW(3))
+    -- A dispatch call's own report (made by its save) becomes the report made from the call (frmCall).
+    ON DUPLICATE KEY UPDATE fk_User = VALUES(fk_User), fk_ReportType = VALUES(fk_ReportType),
+        fk_Group = VALUES(fk_Group), ReferenceNumber = VALUES(ReferenceNumber);
 END$$
 
 -- The report number the master page shows.

@@ -372,14 +372,15 @@ Partial Public Class frmCall
     ''' <summary>
     ''' Clicking the report reference makes the call's report (frmCreateReport): the chosen officer,
     ''' report type and new reference number become the call's report (ReportNew, keyed by the call's
-    ''' report key), whose number is shown; a call whose report exists shows its number.
+    ''' report key), whose number is shown; a call whose report was made shows its number (the call's
+    ''' own report, which its save made with the dispatch number, becomes the chosen one).
     ''' </summary>
     Private Sub lblReportReference_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblReportReference.Click
         If Active_Call.ID = 0 Then Exit Sub
         Dim params As New ArrayList
         params.Add(New Object() {"@fk_Report", SqlDbType.UniqueIdentifier, 16, Active_Call.Report_ID})
         Dim existing As DataTable = Data_Fetcher.Get_Data("ReportTrackingNumberGet", params)
-        If existing.Rows.Count > 0 Then
+        If existing.Rows.Count > 0 AndAlso existing.Rows(0)("ReferenceNumber").ToString <> Active_Call.Dispatch_Number Then
             lblReportReference.Text = existing.Rows(0)("ReferenceNumber").ToString
             Exit Sub
         End If

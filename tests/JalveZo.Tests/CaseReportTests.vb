@@ -201,12 +201,12 @@ Public Class CaseReportTests
         Next
     End Sub
 
-    ''' <summary>A dispatched call's report opens with its dispatch number; its contacts print lists the call's contacts.</summary>
+    ''' <summary>A call saved by the dispatch program (its save makes the call's report) opens with its dispatch number; its
+    ''' contacts print lists the call's contacts.</summary>
     <Fact>
     Public Sub DispatchCallReportAndItsContactsPrintOpen()
         Dim callId As Object = Scalar("CALL Dispatch_V2_SecurityCall_Save(0, 1, 1, NOW(), NULL, 1, NULL, NULL, 'Gym', NULL, 'Ann', NULL, 'Lee', NULL, 'noise', NULL)")
         Dim reportId As String = Scalar("SELECT fk_Report FROM DispatchCall WHERE pk_DispatchCall = @p0", callId).ToString()
-        Scalar("CALL ReportNew(1, @p0, 149, 1, NULL)", reportId)
         Dim lastName As String = "Zeller" & Guid.NewGuid().ToString("N").Substring(0, 6)
         Scalar("INSERT INTO Entity (fk_Report, FirstName, LastName) VALUES (@p0, 'Ann', @p1)", reportId, lastName)
         Dim b As Browser = Browser.LoggedOn()
