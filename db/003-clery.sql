@@ -154,13 +154,14 @@ CREATE PROCEDURE r_Clery_year(IN fk_User INT, IN OnCampus_fk_Location INT, IN Re
     IN OffCampus_fk_Location INT, IN AdjacentToCampus_fk_Location INT, IN endYear INT)
 BEGIN
   CALL CleryIncidentsForYears(fk_User, OnCampus_fk_Location, ResidenceHalls_fk_Location, OffCampus_fk_Location, AdjacentToCampus_fk_Location, endYear);
-  SELECT COALESCE(k.CrimeDesc, CAST(k.CrimeCode AS CHAR)) AS Offense,
+  SELECT ct.CleryCrimeType AS Offense,
          SUM(t.Grp = 1 AND t.Yr = endYear - 2) AS OnCampus1, SUM(t.Grp = 1 AND t.Yr = endYear - 1) AS OnCampus2, SUM(t.Grp = 1 AND t.Yr = endYear) AS OnCampus3,
          SUM(t.Grp = 2 AND t.Yr = endYear - 2) AS Residence1, SUM(t.Grp = 2 AND t.Yr = endYear - 1) AS Residence2, SUM(t.Grp = 2 AND t.Yr = endYear) AS Residence3,
          SUM(t.Grp = 3 AND t.Yr = endYear - 2) AS OffCampus1, SUM(t.Grp = 3 AND t.Yr = endYear - 1) AS OffCampus2, SUM(t.Grp = 3 AND t.Yr = endYear) AS OffCampus3,
          SUM(t.Grp = 4 AND t.Yr = endYear - 2) AS Adjacent1, SUM(t.Grp = 4 AND t.Yr = endYear - 1) AS Adjacent2, SUM(t.Grp = 4 AND t.Yr = endYear) AS Adjacent3
     FROM tmpCleryIncident t JOIN CleryIncidentCrime k ON k.fk_CleryIncident = t.pk_CleryIncident
-   GROUP BY COALESCE(k.CrimeDesc, CAST(k.CrimeCode AS CHAR))
+    JOIN CleryCrimeType ct ON ct.pk_CleryCrimeType = k.CrimeCode
+   GROUP BY ct.CleryCrimeType
    ORDER BY 1;
   DROP TEMPORARY TABLE tmpCleryIncident;
 END //
@@ -201,9 +202,10 @@ BEGIN
          SUM(h.Grp = 2 AND h.Yr = endYear - 2) AS Residence1, SUM(h.Grp = 2 AND h.Yr = endYear - 1) AS Residence2, SUM(h.Grp = 2 AND h.Yr = endYear) AS Residence3,
          SUM(h.Grp = 3 AND h.Yr = endYear - 2) AS OffCampus1, SUM(h.Grp = 3 AND h.Yr = endYear - 1) AS OffCampus2, SUM(h.Grp = 3 AND h.Yr = endYear) AS OffCampus3,
          SUM(h.Grp = 4 AND h.Yr = endYear - 2) AS Adjacent1, SUM(h.Grp = 4 AND h.Yr = endYear - 1) AS Adjacent2, SUM(h.Grp = 4 AND h.Yr = endYear) AS Adjacent3
-    FROM (SELECT b.Bias, COALESCE(k.CrimeDesc, CAST(k.CrimeCode AS CHAR)) AS Offense, t.Grp, t.Yr
+    FROM (SELECT b.Bias, ct.CleryCrimeType AS Offense, t.Grp, t.Yr
             FROM tmpCleryIncident t JOIN CleryIncident i ON i.pk_CleryIncident = t.pk_CleryIncident
             JOIN CleryIncidentCrime k ON k.fk_CleryIncident = t.pk_CleryIncident
+            JOIN CleryCrimeType ct ON ct.pk_CleryCrimeType = k.CrimeCode
             JOIN (SELECT 'Disability' AS Bias UNION ALL SELECT 'Ethnicity' UNION ALL SELECT 'Gender' UNION ALL SELECT 'Race'
                   UNION ALL SELECT 'Religion' UNION ALL SELECT 'Sexual Orientation') b
               ON CASE b.Bias WHEN 'Disability' THEN i.IsDisabilityRelated WHEN 'Ethnicity' THEN i.IsEthnicityRelated
@@ -222,10 +224,11 @@ CREATE PROCEDURE r_CleryValidation_year(IN fk_User INT, IN OnCampus_fk_Location 
 BEGIN
   CALL CleryIncidentsForYears(fk_User, OnCampus_fk_Location, ResidenceHalls_fk_Location, OffCampus_fk_Location, AdjacentToCampus_fk_Location, endYear);
   SELECT t.pk_Report, ELT(t.Grp, 'On Campus', 'Residence Halls', 'Off Campus', 'Adjacent To Campus') AS LocationGroup, t.Yr AS `Year`,
-         COALESCE(k.CrimeDesc, CAST(k.CrimeCode AS CHAR)) AS Offense, IFNULL(l.FullString, '') AS Location,
+         ct.CleryCrimeType AS Offense, IFNULL(l.FullString, '') AS Location,
          IF(i.IsStudentHousing = 1, 'Student Housing', '') AS StudentHousing, IFNULL(r.ReferenceNumber, '') AS ReferenceNumber,
          DATE_FORMAT(t.IncidentDate, '%c/%e/%Y') AS IncidentDate, u.`User` AS Officer
     FROM tmpCleryIncident t JOIN CleryIncidentCrime k ON k.fk_CleryIncident = t.pk_CleryIncident
+    JOIN CleryCrimeType ct ON ct.pk_CleryCrimeType = k.CrimeCode
     JOIN CleryIncident i ON i.pk_CleryIncident = t.pk_CleryIncident
     JOIN Report r ON r.pk_Report = t.pk_Report JOIN `User` u ON u.pk_User = r.fk_User
     LEFT JOIN h_Location l ON l.pk_Location = t.fk_Location
@@ -263,11 +266,12 @@ CREATE PROCEDURE r_CleryHateCrimeStatsValidation_Year(IN fk_User INT, IN OnCampu
     IN OffCampus_fk_Location INT, IN AdjacentToCampus_fk_Location INT, IN endYear INT)
 BEGIN
   CALL CleryIncidentsForYears(fk_User, OnCampus_fk_Location, ResidenceHalls_fk_Location, OffCampus_fk_Location, AdjacentToCampus_fk_Location, endYear);
-  SELECT t.pk_Report, t.pk_CleryIncident, t.Yr AS `Year`, COALESCE(k.CrimeDesc, CAST(k.CrimeCode AS CHAR)) AS Offense,
+  SELECT t.pk_Report, t.pk_CleryIncident, t.Yr AS `Year`, ct.CleryCrimeType AS Offense,
          IFNULL(l.FullString, '') AS Location, ELT(t.Grp, 'On Campus', 'Residence Halls', 'Off Campus', 'Adjacent To Campus') AS LocationGroup,
          IFNULL(r.ReferenceNumber, '') AS ReferenceNumber, b.Bias, DATE_FORMAT(t.IncidentDate, '%c/%e/%Y') AS IncidentDate, u.`User` AS Officer
     FROM tmpCleryIncident t JOIN CleryIncident i ON i.pk_CleryIncident = t.pk_CleryIncident
     JOIN CleryIncidentCrime k ON k.fk_CleryIncident = t.pk_CleryIncident
+    JOIN CleryCrimeType ct ON ct.pk_CleryCrimeType = k.CrimeCode
     JOIN (SELECT 'Disability' AS Bias UNION ALL SELECT 'Ethnicity' UNION ALL SELECT 'Gender' UNION ALL SELECT 'Race'
           UNION ALL SELECT 'Religion' UNION ALL SELECT 'Sexual Orientation') b
       ON CASE b.Bias WHEN 'Disability' THEN i.IsDisabilityRelated WHEN 'Ethnicity' THEN i.IsEthnicityRelated

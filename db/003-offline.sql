@@ -1243,8 +1243,9 @@ BEGIN
     SELECT incident AS fk_CleryIncident, IFNULL((SELECT c.IsCleryReviewed FROM ReportClery c WHERE c.fk_Report = fk_Report), 0) AS IsCleryReviewed;
     SELECT i.* FROM CleryIncident i WHERE i.pk_CleryIncident = incident;
     SELECT o.* FROM CleryIncidentOffender o WHERE o.fk_CleryIncident = incident ORDER BY o.pk_CleryIncidentOffender;
-    SELECT k.pk_CleryIncidentCrime, k.CrimeCode, k.CrimeDesc, k.CrimeDesc AS CrimeCodeDesc
-      FROM CleryIncidentCrime k WHERE k.fk_CleryIncident = incident ORDER BY k.pk_CleryIncidentCrime;
+    SELECT k.pk_CleryIncidentCrime, k.CrimeCode, k.CrimeDesc, ct.CleryCrimeType AS CrimeCodeDesc
+      FROM CleryIncidentCrime k LEFT JOIN CleryCrimeType ct ON ct.pk_CleryCrimeType = k.CrimeCode
+     WHERE k.fk_CleryIncident = incident ORDER BY k.pk_CleryIncidentCrime;
 END$$
 
 -- Returns the new incident's id, which becomes the report's Clery incident.

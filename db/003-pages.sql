@@ -18,9 +18,6 @@ CREATE TABLE IF NOT EXISTS h_IncidentType (
 );
 INSERT IGNORE INTO HierarchicalTable (TableName) VALUES ('IncidentType');
 
--- Whether a case report counts for the Clery statistics: NULL until a Clery reviewer decides.
-ALTER TABLE CaseReport ADD COLUMN IF NOT EXISTS IsCleryReportable BOOLEAN NULL;
-
 -- A citation (report type 111): Report.ReferenceNumber is the citation number; CitationReportUpdate's columns.
 CREATE TABLE IF NOT EXISTS CitationReport (
   fk_Report CHAR(36) PRIMARY KEY,
@@ -88,7 +85,7 @@ BEGIN
 END //
 
 -- CleryReportsReviewList: completed case reports of the user's Clery (role 110) groups that no one has
--- reviewed yet; then their incident types (pk_Report, FullString).
+-- marked reviewed yet (ReportClery.IsCleryReviewed); then their incident types (pk_Report, FullString).
 DROP PROCEDURE IF EXISTS ReportsForCleryReviewList //
 CREATE PROCEDURE ReportsForCleryReviewList(IN fk_User INT)
 BEGIN
@@ -96,7 +93,8 @@ BEGIN
   DELETE FROM tmpCleryReview;
   INSERT INTO tmpCleryReview (pk_Report)
     SELECT r.pk_Report FROM Report r JOIN CaseReport c ON c.fk_Report = r.pk_Report
-     WHERE r.fk_ReportType = 103 AND r.fk_ReportStatus = 110 AND c.IsCleryReportable IS NULL AND c.IsDeleted = 0
+     WHERE r.fk_ReportType = 103 AND r.fk_ReportStatus = 110 AND c.IsDeleted = 0
+       AND NOT EXISTS (SELECT 1 FROM ReportClery rc WHERE rc.fk_Report = r.pk_Report AND rc.IsCleryReviewed = 1)
        AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm JOIN GroupMemberRole gmr ON gmr.fk_GroupMember = gm.pk_GroupMember
                            WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0 AND gmr.fk_Role = 110);
   SELECT r.pk_Report, COALESCE(r.RecordDate, r.CreateDate) AS RecordDate, r.ReferenceNumber,
@@ -620,7 +618,7 @@ INSERT IGNORE INTO h_IncidentType (pk_IncidentType, IncidentType, Abbreviation, 
 DELIMITER //
 
 -- CleryReviewSearch: the case reports of the user's Clery groups (or of one of them) between two dates,
--- those marked Clery reportable and/or those marked not reportable. IncidentType lists the report's
+-- those whose Clery entry needs a Clery report (a Clery incident in ReportClery) and/or the others. IncidentType lists the report's
 -- incident types, CleryOffense those of them that count for Clery, CleryLocation the Clery incident's
 -- location type, the referrals and arrests its offenders' flags (db/003-offline.sql's Clery tables).
 -- This schema keeps no outside crimes or outside agencies: those columns come back empty.
@@ -650,7 +648,7 @@ BEGIN
     LEFT JOIN ReportClery rco ON rco.fk_Report = r.pk_Report
     LEFT JOIN CleryIncidentOffender o ON o.fk_CleryIncident = rco.fk_CleryIncident
    WHERE r.fk_ReportType = 103 AND r.fk_ReportStatus <> 111 AND c.IsDeleted = 0
-     AND ((IsCleryReportableCases = 1 AND c.IsCleryReportable = 1) OR (IsNonCleryReportableCases = 1 AND c.IsCleryReportable = 0))
+     AND ((IsCleryReportableCases = 1 AND rco.fk_CleryIncident > 0) OR (IsNonCleryReportableCases = 1 AND IFNULL(rco.fk_CleryIncident, -1) = -1))
      AND (StartDate IS NULL OR COALESCE(r.RecordDate, r.CreateDate) >= StartDate)
      AND (EndDate IS NULL OR COALESCE(r.RecordDate, r.CreateDate) < DATE_ADD(EndDate, INTERVAL 1 DAY))
      AND (IFNULL(fk_Group, 0) <= 0 OR r.fk_Group = fk_Group)

@@ -23,10 +23,10 @@
   <div><asp:Label ID="lblCrimeCode" runat="server" Text="Crime Code" /></div>
   <div><asp:Label ID="lblHateCrimeEntry" runat="server" Text="Hate Crime Entry" /> <zen:ZENMERELDropDownOffline ID="ddCleryCrimeType" runat="server" TableName="CleryCrimeType" /></div>
   <div>Clery Crime Desc <zen:ZENMERELTextBox ID="tbCleryCrimeDesc" runat="server" /></div>
-  <div><input type="button" id="btnAddCrime" runat="server" value="Add Crime" /></div>
+  <div><input type="button" id="btnAddCrime" runat="server" value="Add Crime" CausesValidation="false" /></div>
   <div id="lblNoCrimes" runat="server"></div>
   <div id="lblNoOffenders" runat="server"></div>
-  <div><input type="button" id="btnAddPerson" runat="server" value="Add Person" /></div>
+  <div><input type="button" id="btnAddPerson" runat="server" value="Add Person" CausesValidation="false" /></div>
   <div><input type="button" id="btnDeletePerson" runat="server" value="Delete Person" /></div>
   <div><asp:Label ID="lblTotalOffenses" runat="server" Text="Total Offenses" /></div>
   <div><asp:Label ID="lblArrested" runat="server" Text="Arrested" /></div>

@@ -42,7 +42,28 @@ Partial Public Class CleryEntryOffline
     End Sub
 
     Private Sub MPR_ReportSave() Handles MPR.ReportSave, MPR.SideButtonSaveClick
-        InsertCleryIncident()
+        If rdoCleryNeeded.SelectedValue = "1" Then InsertCleryIncident()
+        UpdateReportClery()
+    End Sub
+
+    ''' <summary>
+    ''' Stores the report's Clery answers where ReportSync does (ReportCleryUpdate): its incident
+    ''' when a Clery report is needed, none otherwise, and Mark Reviewed.
+    ''' </summary>
+    Private Sub UpdateReportClery()
+        Dim sqlConnection As New SqlConnection(CStr(Application("SQLConnectionString")))
+        Dim cmd As New SqlCommand("ReportCleryUpdate", sqlConnection)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add("@fk_User", SqlDbType.Int, 4).Value = Session("userguid")
+        cmd.Parameters.Add("@fk_Report", SqlDbType.UniqueIdentifier, 16).Value = _reportId
+        cmd.Parameters.Add("@fk_CleryIncident", SqlDbType.Int, 4).Value = If(rdoCleryNeeded.SelectedValue = "1", ViewState("cleryincidentid"), DBNull.Value)
+        cmd.Parameters.Add("@IsCleryReviewed", SqlDbType.Bit, 1).Value = cbMarkReviewed.Checked
+        Try
+            sqlConnection.Open()
+            cmd.ExecuteNonQuery()
+        Finally
+            sqlConnection.Close()
+        End Try
     End Sub
 
     ''' <summary>

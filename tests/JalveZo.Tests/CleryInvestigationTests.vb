@@ -88,39 +88,43 @@ Public Class CleryInvestigationTests
     End Function
 
     ''' <summary>A completed case report of Administration (admin holds its Clery role) in the Library with a Clery incident: one
-    ''' crime (race related, on campus) and one offender arrested for liquor and referred for drugs.</summary>
+    ''' burglary typed as crime (race related, on campus) and one offender arrested for liquor and referred for drugs.</summary>
     Private Shared Function MakeCleryReport(ByVal crime As String, ByVal reported As Date) As String
         Dim id As String = Guid.NewGuid().ToString()
         Dim reference As String = "CL-" & id.Substring(0, 8)
         Sql("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, fk_ReportStatus, RecordDate) VALUES (@p0, 1, 103, 1, @p1, 110, @p2)", id, reference, reported)
-        Sql("INSERT INTO CaseReport (fk_Report, DateReported, fk_Location, IsCleryReportable) VALUES (@p0, @p1, 201, 1)", id, reported)
+        Sql("INSERT INTO CaseReport (fk_Report, DateReported, fk_Location) VALUES (@p0, @p1, 201)", id, reported)
         Sql("INSERT INTO CleryIncident (fk_Report, IsRaceRelated, LocationCode) VALUES (@p0, 1, 1)", id)
         Dim incident As Object = Sql("SELECT pk_CleryIncident FROM CleryIncident WHERE fk_Report = @p0", id)
         Sql("INSERT INTO ReportClery (fk_Report, fk_CleryIncident) VALUES (@p0, @p1)", id, incident)
-        Sql("INSERT INTO CleryIncidentCrime (fk_CleryIncident, CrimeCode, CrimeDesc) VALUES (@p0, 1, @p1)", incident, crime)
+        Sql("INSERT INTO CleryIncidentCrime (fk_CleryIncident, CrimeCode, CrimeDesc) VALUES (@p0, 7, @p1)", incident, crime)
         Sql("INSERT INTO CleryIncidentOffender (fk_CleryIncident, IsAlchArrest, IsDrugRefer) VALUES (@p0, 1, 1)", incident)
         Return reference
     End Function
 
+    ''' <summary>Three burglaries typed three ways, in years no other test uses, are one Burglary row of 3.</summary>
     <Fact>
     Public Sub CleryStatsCountsTheYearsIncidentsAndValidationListsThem()
-        Dim crime As String = "Burglary " & Guid.NewGuid().ToString("N").Substring(0, 6)
-        Dim reference As String = MakeCleryReport(crime, New Date(2023, 5, 2))
+        Dim year As Integer = New Random().Next(3000, 9000)
+        Dim reference As String = MakeCleryReport("Dorm break-in", New Date(year - 1, 5, 2))
+        MakeCleryReport("Office burglary", New Date(year - 1, 6, 2))
+        MakeCleryReport("Garage entry", New Date(year - 1, 7, 2))
         Dim b As New Browser
         b.Logon()
         b.Get("CleryStats.aspx")
-        Dim page As String = b.Post("CleryStats.aspx", "ctl00$ContentMain$tb_EndYear$Textbox1", "2024",
+        Dim page As String = b.Post("CleryStats.aspx", "ctl00$ContentMain$tb_EndYear$Textbox1", year.ToString(),
                                     "ctl00$ContentMain$dd_OnCampus$Item", "200", "ctl00$ContentMain$btnPrint", "Print")
-        ' On campus: 2022, 2023, 2024 -> 0, 1, 0; the Library is not in the other (unchosen) groups' location type.
-        Assert.Matches(crime & "</span>\s*<span>0</span>\s*<span>1</span>\s*<span>0</span>", page)
+        ' On campus, the three years -> 0, 3, 0; the Library is not in the other (unchosen) groups' location type.
+        Assert.Matches(">Burglary</span>\s*<span>0</span>\s*<span>3</span>\s*<span>0</span>", page)
+        Assert.DoesNotContain("break-in", page)
         Assert.Matches("Arrests: Liquor Law Violations</span>\s*<span>\d+</span>\s*<span>[1-9]\d*</span>", page)
         Assert.Contains("Hate Crime : Race", page)
 
         b.Get("CleryStats.aspx")
-        page = b.Post("CleryStats.aspx", "ctl00$ContentMain$tb_EndYear$Textbox1", "2024",
+        page = b.Post("CleryStats.aspx", "ctl00$ContentMain$tb_EndYear$Textbox1", year.ToString(),
                       "ctl00$ContentMain$dd_OnCampus$Item", "200", "ctl00$ContentMain$btnValidate", "Validate")
-        Assert.Matches(reference & "</span>\s*<span>5/2/2023</span>\s*<span>admin</span>\s*<span>2023</span>\s*<span>" & crime, page)
-        Assert.Matches(reference & "</span>\s*<span>5/2/2023</span>\s*<span>admin</span>\s*<span>Arrest</span>", page)
+        Assert.Matches(reference & "</span>\s*<span>5/2/" & (year - 1) & "</span>\s*<span>admin</span>\s*<span>" & (year - 1) & "</span>\s*<span>Burglary<", page)
+        Assert.Matches(reference & "</span>\s*<span>5/2/" & (year - 1) & "</span>\s*<span>admin</span>\s*<span>Arrest</span>", page)
         Assert.Matches("Race</span>\s*<span>" & reference, page)
     End Sub
 
@@ -153,11 +157,21 @@ Public Class CleryInvestigationTests
         Assert.Contains(inside, pdf)
         Assert.DoesNotContain(outside, pdf)
 
-        ' A case report no Clery reviewer has decided on is listed for review, linked to the case report.
-        Sql("UPDATE CaseReport c JOIN Report r ON r.pk_Report = c.fk_Report SET c.IsCleryReportable = NULL WHERE r.ReferenceNumber = @p0", outside)
+        ' A case report no Clery reviewer has marked reviewed is listed for review, linked to the case report.
         page = b.Get("Modules/Clery/CleryReportsReviewList.aspx")
         link = WebUtility.HtmlDecode(Regex.Match(page, "<td>" & outside & "</td><td><a [^>]*href=""([^""]*CaseReportMain\.aspx\?reportid=[^""]*)""").Groups(1).Value)
         Assert.Contains("value=""" & outside & """", b.DownloadString(New Uri(New Uri(SiteUrl & "Modules/Clery/CleryReportsReviewList.aspx"), link)))
+    End Sub
+
+    ''' <summary>The Clery entry's Add Crime and Add Person, clicked in headless Chromium, post back as themselves.</summary>
+    <Fact>
+    Public Sub CleryEntryAddButtonsPostBackInABrowser()
+        Dim b As New Browser
+        b.Logon()
+        b.Get("ActivityReportMainOffline.aspx?groupid=1")
+        Dim dom As String = b.RunInChromium("CleryEntryOffline.aspx" & b.LastUrl.Query, "HTMLFormElement.prototype.submit = function () { document.title += '|' + this.__EVENTTARGET.value; };" &
+            "addEventListener('load', function () { document.title = 'posted'; document.getElementById('ctl00_ContentPlaceHolder1_btnAddCrime').click(); document.getElementById('ctl00_ContentPlaceHolder1_btnAddPerson').click(); });")
+        Assert.Contains("<title>posted|ctl00$ContentPlaceHolder1$btnAddCrime|ctl00$ContentPlaceHolder1$btnAddPerson</title>", dom)
     End Sub
 
     ''' <summary>The link of a grid row's LinkButton: the target its __doPostBack names.</summary>

@@ -171,14 +171,38 @@ Public Class OfflineTests
         Dim crime As String = "Dorm burglary " & Guid.NewGuid().ToString("N").Substring(0, 6)
         AssertNoError(b.Post("__EVENTTARGET", C & "btnAddCrime", C & "ddCleryCrimeType$Item", burglary, C & "tbCleryCrimeDesc$Textbox1", crime))
         AssertNoError(b.Post("__EVENTTARGET", C & "btnAddPerson"))
-        AssertNoError(b.Post("__EVENTTARGET", "", "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "ddLocationType$Item", "1", C & "cbRace", "on"))
+        AssertNoError(b.Post("__EVENTTARGET", "", "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "rdoCleryNeeded", "1", C & "ddLocationType$Item", "1", C & "cbRace", "on"))
         Assert.True(CBool(Scalar("SELECT IsRaceRelated FROM CleryIncident WHERE fk_Report = @p0", reportId)))
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM CleryIncidentOffender o JOIN CleryIncident i ON i.pk_CleryIncident = o.fk_CleryIncident WHERE i.fk_Report = @p0", reportId)))
 
         b.Open("CleryStats.aspx")
         Dim year As Integer = CDate(Scalar("SELECT RecordDate FROM Report WHERE pk_Report = @p0", reportId)).Year
         b.Post("ctl00$ContentMain$tb_EndYear$Textbox1", year.ToString(), "ctl00$ContentMain$btnPrint", "Print")
-        Assert.Matches(crime & "</span>\s*<span>0</span>\s*<span>0</span>\s*<span>1</span>", b.Page)
+        Assert.Matches(">Burglary</span>\s*<span>\d+</span>\s*<span>\d+</span>\s*<span>[1-9]\d*</span>", b.Page)
+    End Sub
+
+    ''' <summary>
+    ''' The Clery entry's save stores "Clery report needed" and Mark Reviewed where ReportSync does: a completed case
+    ''' report saved with Yes is found by CleryReviewSearch for its month and, marked reviewed, leaves CleryReportsReviewList.
+    ''' </summary>
+    <Fact>
+    Public Sub CleryEntryAnswersAreReadByTheReviewSearchAndTheReviewList()
+        Dim b As Browser = Browser.LoggedOn()
+        Dim reportId As String = Guid.NewGuid().ToString()
+        Dim reference As String = "CE-" & reportId.Substring(0, 8)
+        Dim day As Date = New Date(2030, 1, 15).AddMonths(New Random().Next(0, 800))   ' a month no other test uses, newest on the review list
+        Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, fk_ReportStatus, RecordDate) VALUES (@p0, 1, 103, 1, @p1, 110, @p2)", reportId, reference, day)
+        Scalar("INSERT INTO CaseReport (fk_Report, DateReported) VALUES (@p0, @p1)", reportId, day)
+        Assert.Contains(reference, b.Open("Modules/Clery/CleryReportsReviewList.aspx"))
+
+        b.Open("CleryEntryOffline.aspx?reportid=" & reportId)
+        AssertNoError(b.Post("__EVENTTARGET", "", "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "rdoCleryNeeded", "1",
+                             C & "ddLocationType$Item", "1", C & "cbMarkReviewed", "on"))
+        Assert.DoesNotContain(reference, b.Open("Modules/Clery/CleryReportsReviewList.aspx"))
+        b.Open("Modules/Clery/CleryReviewSearch.aspx")
+        Assert.Contains(reference, b.Post("ctl00$ContentMain$cbClery", "on", "ctl00$ContentMain$btnSearch", "Search",
+                                          "ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_start", day.Month & "/1/" & day.Year,
+                                          "ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_end", day.Month & "/28/" & day.Year))
     End Sub
 
     ''' <summary>
