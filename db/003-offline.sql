@@ -454,7 +454,10 @@ CREATE PROCEDURE ReportNew(IN fk_User INT, IN pk_Report CHAR(36), IN fk_ReportTy
                            IN ReferenceNumber VARCHAR(50))
 BEGIN
     INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, RecordDate)
-    VALUES (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, NOW(3));
+    VALUES (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, NOW(3))
+    -- A dispatch call's own report (made by its save) becomes the report made from the call (frmCall).
+    ON DUPLICATE KEY UPDATE fk_User = VALUES(fk_User), fk_ReportType = VALUES(fk_ReportType),
+        fk_Group = VALUES(fk_Group), ReferenceNumber = VALUES(ReferenceNumber);
 END$$
 
 -- The report number the master page shows.
@@ -1243,8 +1246,9 @@ BEGIN
     SELECT incident AS fk_CleryIncident, IFNULL((SELECT c.IsCleryReviewed FROM ReportClery c WHERE c.fk_Report = fk_Report), 0) AS IsCleryReviewed;
     SELECT i.* FROM CleryIncident i WHERE i.pk_CleryIncident = incident;
     SELECT o.* FROM CleryIncidentOffender o WHERE o.fk_CleryIncident = incident ORDER BY o.pk_CleryIncidentOffender;
-    SELECT k.pk_CleryIncidentCrime, k.CrimeCode, k.CrimeDesc, k.CrimeDesc AS CrimeCodeDesc
-      FROM CleryIncidentCrime k WHERE k.fk_CleryIncident = incident ORDER BY k.pk_CleryIncidentCrime;
+    SELECT k.pk_CleryIncidentCrime, k.CrimeCode, k.CrimeDesc, ct.CleryCrimeType AS CrimeCodeDesc
+      FROM CleryIncidentCrime k LEFT JOIN CleryCrimeType ct ON ct.pk_CleryCrimeType = k.CrimeCode
+     WHERE k.fk_CleryIncident = incident ORDER BY k.pk_CleryIncidentCrime;
 END$$
 
 -- Returns the new incident's id, which becomes the report's Clery incident.
