@@ -1462,7 +1462,8 @@ Partial Public Class EntitySingle
             .AddWithValue("@HeelHeight", tbInjuryHeelHeight.Text)
             .AddWithValue("@WasTakenToHospital", GetBooleanValue(ddlInjuryTakenToHospital))
             .AddWithValue("@fk_Hospital", DropDownValue(ddlInjuryHospital))
-            .AddWithValue("@TransportTime", If(timeInjuryTransport.xIsEmpty, DBNull.Value, CObj(timeInjuryTransport.xDateTime)))
+            ' The transport time is on its date box's date (Ambu Arrived); entered alone, on today's, as ReportSync stores it.
+            .AddWithValue("@TransportTime", If(timeInjuryTransport.xIsEmpty, DBNull.Value, CObj(If(dateArrived.xIsEmpty, Date.Today.Add(timeInjuryTransport.xDateTime.TimeOfDay), timeInjuryTransport.xDateTime))))
             .AddWithValue("@fk_TransportingAgency", DropDownValue(ddlInjuryTransportingAgency))
             .AddWithValue("@TransportingUnitNumber", tbInjuryUnitNumber.Text)
             .AddWithValue("@SpouseOrCompanionName", tbInjurySpouseName.Text)
@@ -1504,8 +1505,9 @@ Partial Public Class EntitySingle
     End Sub
 
     ''' <summary>
-    ''' Shows the stored arrest, trespass and restraining order details again (dbo.[EntityArrestTrespassGet]: the arrest,
-    ''' then the trespass, then the restraining order, which ticks Include Restrain).
+    ''' Shows the stored arrest, trespass, restraining order and injury details again (dbo.[EntityArrestTrespassGet]: the
+    ''' arrest, then the trespass, then the restraining order, which ticks Include Restrain, then the injury, which ticks
+    ''' Include Injury).
     ''' </summary>
     Private Sub LoadArrestAndTrespass()
         Dim cmd As New SqlCommand("dbo.[EntityArrestTrespassGet]", SqlConnection1)
@@ -1540,6 +1542,25 @@ Partial Public Class EntitySingle
                 If Not reader("ExpirationDate") Is DBNull.Value Then dtRestrainExp.xDate = CDate(reader("ExpirationDate"))
                 tbResCond.Text = reader("Conditions").ToString()
                 If Not reader("fk_Victim") Is DBNull.Value Then ddResVictim.SelectedValue = CInt(reader("fk_Victim"))
+            End If
+            If reader.NextResult() AndAlso reader.Read() Then
+                ' EntityInjury's columns after fk_Entity, in the order SaveInjuryInfo stores them.
+                cbIncludeInjury.Checked = True
+                Dim injury() As Control = {ddlInjuryWearingGlasses, ddlInjuryCarryingPackages, tbInjuryNumPackages, tbInjuryShoeType, tbInjuryHeelType,
+                    ddlInjuryType, ddlInjuryFamilyFriendNotified, cbInjurySlurred, cbInjuryGait, cbInjuryOdor, cbInjuryBloodshot, ddlInjuryPhysicalDevice,
+                    ddlInjuryMedicalOffered, ddlInjuryPhysicianReferred, tbInjuryNoRefReason, ddlInjuryWearingContacts, tbInjuryHeelHeight,
+                    ddlInjuryTakenToHospital, ddlInjuryHospital, timeInjuryTransport, ddlInjuryTransportingAgency, tbInjuryUnitNumber, tbInjurySpouseName,
+                    tbInjuryDescription, ddlInjuryMedicalRefused, ddlInjuryStatus}
+                For i As Integer = 0 To injury.Length - 1
+                    If reader(i + 1) Is DBNull.Value Then Continue For
+                    If TypeOf injury(i) Is ZENMERELNewTimePicker Then
+                        timeInjuryTransport.xDateTime = CDate(reader(i + 1))
+                    ElseIf TypeOf reader(i + 1) Is Boolean AndAlso TypeOf injury(i) Is ZENMERELDropDown Then
+                        CType(injury(i), ZENMERELDropDown).SelectedValue = If(CBool(reader(i + 1)), 1, 0)
+                    Else
+                        SetFieldText(injury(i), reader(i + 1).ToString())
+                    End If
+                Next
             End If
             reader.Close()
         Finally
@@ -1674,6 +1695,9 @@ Partial Public Class EntitySingle
                 DeterminePanelToShow(Request.Params("tab"))
             End If
         End If
+        ' The toolbar settles the screen's permission only in its PreRender; it is settled here first, so that the flag read
+        ' below (and by PhoneRepeater_PreRender) holds on the first request too.
+        MPR.ReportToolBar.GetScreenPermission()
         MPR.GetScreenPermission()
         SetLabels()
     End Sub
@@ -2170,6 +2194,8 @@ Partial Public Class EntitySingle
             SqlConnection1.Open()
             Dim reader As SqlDataReader = cmd.ExecuteReader()
             While reader.Read()
+                ' A stored force section ticks Include Force, as its save needs it.
+                If reader("Section").ToString() = "Force" Then cbIncludeForce.Checked = True
                 SetFieldText(txtComments.NamingContainer.FindControl(reader("FieldName").ToString()), reader("FieldValue").ToString())
             End While
             reader.Close()

@@ -312,4 +312,96 @@ Public Class EntitySingleTests
         Assert.Equal(agencyId, CInt(Scalar("SELECT fk_Agency FROM Entity WHERE LastName = @p0", "Eag" & stamp)))
         Assert.Contains("Sheriff " & stamp, b.Get(url))
     End Sub
+
+    ''' <summary>
+    ''' The trespass reason tree (001's ZENMERELTreeIncident) as a browser runs its script: a reason clicked in it in headless
+    ''' Chromium sends the tree's post, and the side Save stores that reason.
+    ''' </summary>
+    <Fact>
+    Public Sub TrespassReasonClickedInTheTreeIsSaved()
+        Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
+        Dim url As String = OpenContact(New EntityTests.Browser, Guid.NewGuid(), "CR-" & stamp, "Ere" & stamp) & "&tab=Trespass"
+        Dim b As New CleryInvestigationTests.Browser
+        b.Logon()
+        Dim dom As String = b.RunInChromium(url, "HTMLFormElement.prototype.submit = function () { document.title = 'posted|' + this.__EVENTTARGET.value + '|' + this.__EVENTARGUMENT.value; };" &
+            "addEventListener('load', function () { for (var a of document.querySelectorAll('#ctl00_ContentPlaceHolder1_ddtReason_Div1 a')) if (a.textContent.indexOf('Vandalism') == 0) a.click(); });")
+        Dim posted As Match = Regex.Match(dom, "<title>posted\|([^|]*)\|([^<]*)</title>")
+        Assert.True(posted.Success, "the click sent no post")
+        b.Post(url, "__EVENTTARGET", posted.Groups(1).Value, "__EVENTARGUMENT", posted.Groups(2).Value)
+        b.Post(url, "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "cbIncludeTrespass", "on", P & "tbBarredFrom$Textbox1", "Gym")
+        Assert.Equal(3, CInt(Scalar("SELECT t.Reason FROM EntityTrespass t JOIN Entity e ON e.pk_Entity = t.fk_Entity WHERE e.LastName = @p0", "Ere" & stamp)))
+    End Sub
+
+    ''' <summary>
+    ''' The injury tab's fields and transport time (on its date box's date) and the force tab's comment show again after reload,
+    ''' Include Injury and Include Force ticked, and the reloaded tabs saved again as shown keep them.
+    ''' </summary>
+    <Fact>
+    Public Sub InjuryAndForceShowAgainAfterReloadAndTheNextSaveKeepsThem()
+        Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
+        Dim b As New EntityTests.Browser
+        Dim url As String = OpenContact(b, Guid.NewGuid(), "CJ-" & stamp, "Ein" & stamp)
+        Dim entityId As Integer = CInt(Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", "Ein" & stamp))
+        Dim save() As String = {"ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3"}
+        b.Post(url & "&tab=Injury", b.Get(url & "&tab=Injury"), save.Concat({P & "cbIncludeInjury", "on", P & "cbInjuryOdor", "on", P & "ddlInjuryWearingGlasses$Item", "1",
+               P & "tbInjuryShoeType$Textbox1", "Boots " & stamp, P & "dateArrived$DateTextBox", "12/01/2026", P & "timeInjuryTransport$TimeBox", "10:40"}).ToArray())
+        b.Post(url & "&tab=Force", b.Get(url & "&tab=Force"), save.Concat({P & "cbIncludeForce", "on", P & "tbForceComments$Textbox1", "Pushed"}).ToArray())
+
+        Dim page As String = b.Get(url & "&tab=Injury")
+        For Each box As String In {"cbIncludeInjury", "cbInjuryOdor", "cbIncludeForce"}
+            Assert.Matches("name=""" & Regex.Escape(P & box) & """ checked=", page)
+        Next
+        Dim glasses As String = Regex.Match(page, "<select[^>]* name=""" & Regex.Escape(P & "ddlInjuryWearingGlasses$Item") & """.*?</select>", RegexOptions.Singleline).Value
+        Assert.Contains("value=""1"" selected=""selected""", glasses)
+        Assert.Equal("Boots " & stamp, Shown(page, "tbInjuryShoeType$Textbox1"))
+        Assert.Contains("10:40", Shown(page, "timeInjuryTransport$TimeBox"))
+        Dim fields As New List(Of String)(save)
+        For Each name As String In {"tbInjuryShoeType$Textbox1", "dateArrived$DateTextBox", "timeInjuryTransport$TimeBox"}
+            fields.AddRange({P & name, Shown(page, name)})
+        Next
+        b.Post(url & "&tab=Injury", page, fields.Concat({P & "cbIncludeInjury", "on", P & "cbInjuryOdor", "on"}).ToArray())
+        Assert.Equal("Boots " & stamp & " 1 2026-12-01 10:40:00", Scalar("SELECT CONCAT_WS(' ', ShoeType, HasOdorOfAlcohol, TransportTime) FROM EntityInjury WHERE fk_Entity = @p0", entityId))
+
+        page = b.Get(url & "&tab=Force")
+        Assert.Equal("Pushed", Shown(page, "tbForceComments$Textbox1"))
+        b.Post(url & "&tab=Force", page, save.Concat({P & "cbIncludeForce", "on", P & "tbForceComments$Textbox1", "Shoved"}).ToArray())
+        Assert.Equal("Shoved", Scalar("SELECT FieldValue FROM EntitySectionField WHERE fk_Entity = @p0 AND FieldName = 'tbForceComments'", entityId))
+    End Sub
+
+    ''' <summary>
+    ''' The phone list's Delete shows on first open and removes the phone; the features and associates lists, which have no
+    ''' Delete of their own, show none.
+    ''' </summary>
+    <Fact>
+    Public Sub PhoneDeleteWorksOnFirstOpenAndNoDeadDeleteShows()
+        Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
+        Dim b As New EntityTests.Browser
+        Dim url As String = OpenContact(b, Guid.NewGuid(), "CD-" & stamp, "Edl" & stamp)
+        Dim entityId As Integer = CInt(Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", "Edl" & stamp))
+        Scalar("INSERT INTO EntityPhone (fk_Entity, fk_PhoneType, PhoneNumber) VALUES (@p0, 1, '555-0177')", entityId)
+        Scalar("INSERT INTO EntityDistinguishingFeatures (fk_Entity, Description) VALUES (@p0, 'Tattoo')", entityId)
+        Scalar("INSERT INTO EntityKnownAssociate (fk_Entity, Associate) VALUES (@p0, 'Sam')", entityId)
+        Dim page As String = b.Get(url)
+        Assert.Contains("Tattoo", page)
+        Assert.Contains("Sam", page)
+        Dim deletes As MatchCollection = Regex.Matches(page, "name=""([^""]*)"" value=""Delete""")
+        Assert.Equal(1, deletes.Count)
+        Assert.Contains("PhoneRepeater", deletes(0).Groups(1).Value)
+        b.Post(url, page, deletes(0).Groups(1).Value, "Delete")
+        Assert.DoesNotContain("555-0177", b.Get(url))
+    End Sub
+
+    ''' <summary>
+    ''' The injury tab's transport time saved alone (its date box, Ambu Arrived, left blank) is stored on today's date and shows
+    ''' again on reload.
+    ''' </summary>
+    <Fact>
+    Public Sub TransportTimeSavedAloneShowsAgainOnReload()
+        Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
+        Dim b As New EntityTests.Browser
+        Dim url As String = OpenContact(b, Guid.NewGuid(), "CK-" & stamp, "Etm" & stamp) & "&tab=Injury"
+        b.Post(url, b.Get(url), "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "cbIncludeInjury", "on", P & "timeInjuryTransport$TimeBox", "09:25")
+        Assert.Contains("9:25", Shown(b.Get(url), "timeInjuryTransport$TimeBox"))
+        Assert.Equal(Date.Today.AddHours(9).AddMinutes(25), CDate(Scalar("SELECT i.TransportTime FROM EntityInjury i JOIN Entity e ON e.pk_Entity = i.fk_Entity WHERE e.LastName = @p0", "Etm" & stamp)))
+    End Sub
 End Class
