@@ -174,7 +174,7 @@ Public Class OfflineTests
 
     ''' <summary>
     ''' The offline case report's time boxes with no date box of their own (theft: subject in and out of the
-    ''' office, fire: all clear) are saved by the toolbar's Save on the incident date.
+    ''' office, fire: all clear) are saved by the toolbar's Save on the incident date and show again on reopening.
     ''' </summary>
     <Fact>
     Public Sub CaseReportTimesWithoutTheirOwnDateAreSavedOnTheIncidentDate()
@@ -185,6 +185,9 @@ Public Class OfflineTests
                              C & "tmOffIn$TimeBox", "10:05 PM", C & "tmOffOut$TimeBox", "10:40 PM", C & "tmAllC$TimeBox", "11:00 PM"))
         Assert.Equal(New Date(2026, 12, 3, 22, 40, 0), CDate(Scalar("SELECT TimeSubjectLeftOffice FROM TheftInfoReport WHERE fk_Report = @p0", reportId)))
         Assert.Equal(New Date(2026, 12, 3, 23, 0, 0), CDate(Scalar("SELECT TimeAllClear FROM FireInfoReport WHERE fk_Report = @p0", reportId)))
+        b.Open("CaseReportMainOffline.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
+        Assert.Contains("value=""10:05 PM"" name=""" & C & "tmOffIn$TimeBox""", b.Page)
+        Assert.Contains("value=""11:00 PM"" name=""" & C & "tmAllC$TimeBox""", b.Page)
     End Sub
 
     ''' <summary>
