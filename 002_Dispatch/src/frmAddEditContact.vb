@@ -356,7 +356,7 @@ Partial Public Class frmAddEditContact
         InitialTabFocus()
     End Sub
 
-    Private Sub Bind_Street_List(ByVal list As ComboBox, ByVal tableName As String)
+    Friend Shared Sub Bind_Street_List(ByVal list As ComboBox, ByVal tableName As String)
         list.DataSource = ctlAbbreviatedDropDown.Dictionary_List(tableName)
         list.ValueMember = "ItemID"
         list.DisplayMember = "Item"

@@ -198,11 +198,8 @@ Partial Public Class frmContactDetails
         ctlHairColor.Selected_Value = Entity.Hair_Color
         ctlEyeColor.Selected_Value = Entity.Eye_Color
         ' The street lists as the call window's address lists.
-        For Each street As KeyValuePair(Of ComboBox, String) In New Dictionary(Of ComboBox, String) From {{cbDirection, "Direction"}, {cbStreetType, "StreetType"}}
-            street.Key.DataSource = ctlAbbreviatedDropDown.Dictionary_List(street.Value)
-            street.Key.ValueMember = "ItemID"
-            street.Key.DisplayMember = "Item"
-        Next
+        frmAddEditContact.Bind_Street_List(cbDirection, "Direction")
+        frmAddEditContact.Bind_Street_List(cbStreetType, "StreetType")
         cbDirection.SelectedValue = Entity.Street_Direction
         cbStreetType.SelectedValue = Entity.Street_Type
         dgvPhoneNumbers.DataSource = Entity.Entity_Phone_Information
