@@ -8,9 +8,9 @@
 <asp:RequiredFieldValidator ID="RF1" runat="server" ControlToValidate="text" ErrorMessage="*" />
 <asp:Label ID="FineAmountLabel" runat="server" Text="Fine Amount" /> <cc1:ZENMERELTextBox ID="tbFineAmount" runat="server" />
 <script type="text/javascript">
-function <%= Me.ClientID %>_OnClientClose(id, text) {
-    if (id == null) return;
-    document.getElementById('<%= value.ClientID %>').value = id;
-    document.getElementById('<%= text.ClientID %>').value = text;
+function <%= Me.ClientID %>_OnClientClose(dialog, picked) {
+    if (picked == null) return;
+    document.getElementById('<%= value.ClientID %>').value = picked[0];
+    document.getElementById('<%= text.ClientID %>').value = picked[1];
 }
 </script>

@@ -1668,6 +1668,7 @@ Partial Public Class EntitySingle
         MPR.PageUrl = "/Reporting/EntitySingle.aspx"
         SqlConnection1 = New SqlConnection(CType(Application("SQLConnectionString"), String))
         attViolation.MPR = MPR
+        attViolation.TreeURL = "OpenDialog('../Controls/AutoTypeTextBoxViolation.aspx',750,400,'Statute - Violations','" & attViolation.ClientID & "_OnClientClose'); return false;"
         AddHandler btnAddBusinessAddress.Click, AddressOf btnAddBusinessAddress_Click
 
         If Not IsPostBack Then

@@ -23,34 +23,35 @@ Public Class EntitySingleTests
     End Function
 
     ''' <summary>
-    ''' A person on a case report opens in EntitySingle; a phone and a violation added there show again when it is opened anew;
-    ''' the violation's Delete removes it for good.
+    ''' A person on a case report opens in EntitySingle; a phone and two violations picked through "..." added there show again
+    ''' when it is opened anew; the violation's Delete removes it for good.
     ''' </summary>
     <Fact>
-    Public Sub PhoneAndViolationAddedToAContactShowAfterReload()
+    Public Sub PhoneAndViolationsAddedToAContactShowAfterReload()
         Dim reportId As Guid = Guid.NewGuid()
         Dim lastName As String = "Esg" & Date.Now.Ticks Mod 1000000
-        Dim statute As String = "ES" & Date.Now.Ticks Mod 1000000
+        Dim statutes() As String = {"ES" & Date.Now.Ticks Mod 1000000, "ET" & Date.Now.Ticks Mod 1000000}
         Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@p0, 1, 103, 1, 'C-7')", reportId)
         Scalar("INSERT INTO Entity (fk_Report, fk_EntityType, FirstName, LastName, RecordDate) VALUES (@p0, 100, 'Bo', @p1, NOW())", reportId.ToString(), lastName)
         Dim entityId As String = Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", lastName).ToString()
-        Scalar("INSERT INTO Statute (Statute, Description) VALUES (@p0, 'Vandalism')", statute)
-        Dim statuteId As String = Scalar("SELECT pk_Statute FROM Statute WHERE Statute = @p0", statute).ToString()
+        Scalar("INSERT INTO Statute (Statute, Description) VALUES (@p0, 'Vandalism'), (@p1, 'Trespass')", statutes(0), statutes(1))
 
-        Dim b As New EntityTests.Browser
+        Dim b As New CleryInvestigationTests.Browser
         b.Logon()
         Dim url As String = "Reporting/EntitySingle.aspx?Type=100&Id=" & entityId & "&reportid=" & reportId.ToString()
-        Dim page As String = b.Get(url)
-        Assert.Contains("value=""" & lastName & """", page)
-        page = b.Post(url, page, P & "tbPhoneNumber$Textbox1", "555-0199", P & "btnAddPhone", "Add Phone")
-        page = b.Post(url, page, P & "attViolation$value", statuteId, P & "btnAddViolation", "Add Violation")
+        Assert.Contains("value=""" & lastName & """", b.Get(url))
+        b.Post(url, P & "tbPhoneNumber$Textbox1", "555-0199", P & "btnAddPhone", "Add Phone")
+        For Each statute As String In statutes
+            EntityTests.PickViolation(b, url, statute)
+        Next
 
-        page = b.Get(url)
+        Dim page As String = b.Get(url)
         Assert.Contains("555-0199", page)
-        Assert.Contains("Vandalism", page)
+        Assert.Contains(statutes(0) & " Vandalism", page)
+        Assert.Contains(statutes(1) & " Trespass", page)
 
         Dim button As Match = Regex.Match(page, "name=""([^""]*ViolationRepeator[^""]+)"" value=""Delete""")
-        b.Post(url, page, button.Groups(1).Value, "Delete")
+        b.Post(url, button.Groups(1).Value, "Delete")
         Assert.DoesNotContain("Vandalism", b.Get(url))
     End Sub
 

@@ -278,17 +278,31 @@ Public Class EntityTests
         Return PostFromChromium(b, url, "var s = field('ddContact$Item'); s.value = '" & contact & "'; s.dispatchEvent(new Event('change'));")
     End Function
 
+    ''' <summary>Picks the statute in the violation picker that attViolation's "..." opens (the picker run in headless Chromium,
+    ''' its opener's callback taking what the click hands over), hands that to the page's own callback as CloseDialog does and
+    ''' presses Add Violation; returns the page that comes back.</summary>
+    Friend Shared Function PickViolation(ByVal b As CleryInvestigationTests.Browser, ByVal url As String, ByVal statute As String) As String
+        Dim page As String = b.LastPage
+        Dim picker As String = WebUtility.HtmlDecode(Regex.Match(page, "OpenDialog\(&#39;\.\./(Controls/.*?)&#39;").Groups(1).Value)
+        Dim picked As String = WebUtility.HtmlDecode(Regex.Match(b.RunInChromium(picker, "window.opener = {radDialog: {Callback: function (d, v) { document.title = JSON.stringify(v); }}};" &
+            "addEventListener('load', function () { for (var a of document.querySelectorAll('a')) if (a.textContent.indexOf('" & statute & " ') == 0) a.click(); });"), "<title>([^<]*)</title>").Groups(1).Value)
+        b.LastPage = page
+        Return PostFromChromium(b, url, "window.open = function () { }; field('attViolation$button').click(); window[radDialog.Callback](radDialog, " & picked & "); field('btnAddViolation').click();")
+    End Function
+
     <Fact>
     Public Sub WarrantWithTwoViolationsAddedInChromiumIsSavedForTheContact()
         Dim report As Tuple(Of Guid, String) = ReportWithContact("Wrt" & Date.Now.Ticks Mod 1000000)
-        Dim statutes() As String = {NewStatute("PC" & Date.Now.Ticks Mod 1000000, "Burglary"), NewStatute("PD" & Date.Now.Ticks Mod 1000000, "Arson")}
+        Dim statutes() As String = {"PC" & Date.Now.Ticks Mod 1000000, "PD" & Date.Now.Ticks Mod 1000000}
+        NewStatute(statutes(0), "Burglary")
+        NewStatute(statutes(1), "Arson")
         Dim b As New CleryInvestigationTests.Browser
         b.Logon()
         Dim url As String = "Reporting/Warrant.aspx?groupid=1&reportid=" & report.Item1.ToString()
-        ' The contact first, then two violations by Add Violation (the violation count it fills stays hidden), then Save.
+        ' The contact first, then two violations picked through "..." and Add Violation (the violation count it fills stays hidden), then Save.
         Assert.DoesNotContain("Text Box1", PickContact(b, url, report.Item2))
         For Each statute As String In statutes
-            PostFromChromium(b, url, "field('attViolation$value').value = '" & statute & "'; field('btnAddViolation').click();")
+            PickViolation(b, url, statute)
         Next
         Assert.Contains("Arson", PostFromChromium(b, url, "field('txtWarrant$Textbox1').value = 'W-554'; field('txtCounts$Textbox1').value = '2'; field('btnSave').click();"))
         ' Saved again in the same visit: one warrant.
