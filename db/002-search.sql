@@ -52,10 +52,6 @@ CREATE TABLE IF NOT EXISTS _VehicleStyle (pk_VehicleStyle INT AUTO_INCREMENT PRI
 CREATE TABLE IF NOT EXISTS _VehicleMake (pk_VehicleMake INT AUTO_INCREMENT PRIMARY KEY, VehicleMake VARCHAR(50) NOT NULL);
 CREATE TABLE IF NOT EXISTS _VehicleColor (pk_VehicleColor INT AUTO_INCREMENT PRIMARY KEY, VehicleColor VARCHAR(50) NOT NULL);
 CREATE TABLE IF NOT EXISTS _ContactType (pk_ContactType INT AUTO_INCREMENT PRIMARY KEY, ContactType VARCHAR(50) NOT NULL);
-CREATE TABLE IF NOT EXISTS _Gender (pk_Gender INT AUTO_INCREMENT PRIMARY KEY, Gender VARCHAR(50) NOT NULL);
-CREATE TABLE IF NOT EXISTS _HairColor (pk_HairColor INT AUTO_INCREMENT PRIMARY KEY, HairColor VARCHAR(50) NOT NULL);
-CREATE TABLE IF NOT EXISTS _Race (pk_Race INT AUTO_INCREMENT PRIMARY KEY, Race VARCHAR(50) NOT NULL);
-CREATE TABLE IF NOT EXISTS _EyeColor (pk_EyeColor INT AUTO_INCREMENT PRIMARY KEY, EyeColor VARCHAR(50) NOT NULL);
 
 -- Scheduled events (clsScheduledEvent): DispatchScheduledEvent is db/002-dispatch.sql's; the event's
 -- specific location, its active flag and the day it was made are kept here.

@@ -69,6 +69,11 @@ INSERT IGNORE INTO AssociateType (pk_AssociateType, AssociateType) VALUES (1, 'R
 INSERT IGNORE INTO CautionType (pk_CautionType, CautionType) VALUES (1, 'Armed'), (2, 'Violent'), (3, 'Medical');
 INSERT IGNORE INTO AliasType (pk_AliasType, AliasType) VALUES (1, 'Alias'), (2, 'Nickname'), (3, 'Maiden name');
 INSERT IGNORE INTO OtherIDSType (pk_OtherIDSType, OtherIDSType) VALUES (1, 'Student ID'), (2, 'Passport'), (3, 'Employee ID');
+-- The dispatch call export (ExportCSV) joins a person's gender, hair, race and eye colour under these names.
+CREATE OR REPLACE VIEW _Gender AS SELECT pk_Gender, Gender FROM Gender;
+CREATE OR REPLACE VIEW _HairColor AS SELECT pk_Haircolor AS pk_HairColor, Haircolor AS HairColor FROM Haircolor;
+CREATE OR REPLACE VIEW _Race AS SELECT pk_Race, Race FROM Race;
+CREATE OR REPLACE VIEW _EyeColor AS SELECT pk_EyeColor, EyeColor FROM EyeColor;
 
 -- The vehicle drop-downs (VehicleSearchMain2) and a contact's type (EntitySingle).
 CREATE TABLE IF NOT EXISTS PlateType (pk_PlateType INT AUTO_INCREMENT PRIMARY KEY, PlateType VARCHAR(50) NOT NULL, Abbreviation VARCHAR(10) NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);

@@ -413,13 +413,13 @@ Partial Public Class frmMain
 
     Private Sub Set_Call_Buttons()
         Dim open As Boolean = Call_Open()
-        ' A read-only call (locked by another user, or opened for review) is not saved, completed or deleted.
+        ' A read-only call (locked by another user, or opened for review) is not saved, completed, deleted or reopened.
         ToolStripButton_Save.Enabled = open AndAlso Not GlobalSettings.Read_Only
         ToolStripButton_Complete.Enabled = open AndAlso Not GlobalSettings.Read_Only
         ToolStripButton_Close.Enabled = open
         ToolStripButton_Delete.Enabled = open AndAlso Not GlobalSettings.Read_Only
         ToolStripButton_Print.Enabled = open AndAlso GlobalSettings.Active_Call_ID <> 0
-        ToolStripButton_Reopen.Enabled = open AndAlso GlobalSettings.Active_Call_ID <> 0
+        ToolStripButton_Reopen.Enabled = open AndAlso GlobalSettings.Active_Call_ID <> 0 AndAlso Not GlobalSettings.Read_Only
         SaveCallToolStripMenuItem.Enabled = ToolStripButton_Save.Enabled
         CloseCallToolStripMenuItem.Enabled = open
         DeleteCallToolStripMenuItem.Enabled = ToolStripButton_Delete.Enabled
@@ -459,7 +459,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub Reopen_Call(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton_Reopen.Click
-        If Not Call_Open() OrElse GlobalSettings.Active_Call_ID = 0 Then Exit Sub
+        If Not Call_Open() OrElse GlobalSettings.Active_Call_ID = 0 OrElse GlobalSettings.Read_Only Then Exit Sub
         childCall.ActiveCall.Set_Completed(False)
         Force_Master_Lists_Refresh()
     End Sub

@@ -116,7 +116,7 @@ Public Class CallSearchTests
     End Function
 
     ' Answers the next file dialog (Mono's "Save As" window) with this file name.
-    Private Shared Sub Save_As(ByVal path As String)
+    Public Shared Sub Save_As(ByVal path As String)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms

@@ -180,4 +180,42 @@ Partial Public Class CallWindowTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub The_Call_Search_Export_Names_A_Persons_Gender_Race_And_Colours()
+        Dim main As frmMain = Start_Main()
+        Try
+            New_Call(main, "Export Hall")
+            Dim number As String = main.childCall.ActiveCall.Dispatch_Number
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.tbLastName.Text = "Exported"
+                                                 f.ctlGender.Selected_Value = 2
+                                                 f.ctlRace.Selected_Value = 3
+                                                 f.ctlHairColor.Selected_Value = 4
+                                                 f.ctlEyeColor.Selected_Value = 3
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts).btnAdd.PerformClick()
+
+            Dim search As New ctlCallSearch With {.Dock = DockStyle.Fill}
+            Dim host As New Form
+            host.Controls.Add(search)
+            host.Show()
+            Pump()
+            CType(search.Controls.Find("cbDispatchNumber", True)(0), CheckBox).Checked = True
+            search.Controls.Find("tbDispatchNumber", True)(0).Text = number
+            CType(search.Controls.Find("btnSearch", True)(0), Button).PerformClick()
+            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "export" & Guid.NewGuid.ToString("N") & ".csv")
+            CallSearchTests.Answer(Of frmExportSelection)(Sub(f)
+                                                              CType(f.Controls.Find("cbCSV", True)(0), CheckBox).Checked = True
+                                                              CallSearchTests.Save_As(path)
+                                                              CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                                                          End Sub)
+            CType(search.Controls.Find("btnExport", True)(0), Button).PerformClick()
+            host.Close()
+            Assert.EndsWith(",Exported,,,,,,,,,,,,,,,Female,Red,Asian,Green", IO.File.ReadAllLines(path.Replace(".csv", "_Contacts_Person.csv"))(1))
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
 End Class

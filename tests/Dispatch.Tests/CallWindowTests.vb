@@ -378,6 +378,25 @@ Public Class CallWindowTests
     End Sub
 
     <Fact>
+    Public Sub A_Completed_Call_Held_By_Another_Dispatcher_Is_Not_Reopened()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim callId As Integer = New_Call(main, "Held Hall " & Guid.NewGuid.ToString("N"))
+            main.ToolStripButton_Complete.PerformClick()
+            Dim other As Integer = New_Officer(True)
+            Sql("UPDATE DispatchCall SET fk_CurrentEditor = " & other & " WHERE pk_DispatchCall = " & callId)
+            main.Open_Call(callId)
+            Assert.True(GlobalSettings.Read_Only)
+            Assert.False(main.ToolStripButton_Reopen.Enabled)
+            main.GetType().GetMethod("Reopen_Call", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, {main, EventArgs.Empty})
+            Dim stored As DataRow = Sql("SELECT IsCompleted, fk_CurrentEditor FROM DispatchCall WHERE pk_DispatchCall = " & callId).Rows(0)
+            Assert.Equal("True " & other, stored(0).ToString & " " & stored(1).ToString)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub A_New_Call_Shows_Its_Dispatch_Number_After_Its_First_Save()
         Dim main As frmMain = Start_Main()
         Try
