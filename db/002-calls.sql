@@ -268,8 +268,8 @@ END$$
 
 CREATE PROCEDURE Dispatch_V3_Entity_OtherID_List(IN fk_entity INT)
 BEGIN
-    SELECT o.pk_EntityOtherID, o.fk_IDNumberType, o.Number
-        FROM EntityOtherID o WHERE o.fk_Entity = fk_entity ORDER BY o.pk_EntityOtherID;
+    SELECT o.pk_EntityOtherID, o.fk_IDNumberType, o.Number, t.OtherIDSType AS IDNumberType
+        FROM EntityOtherID o LEFT JOIN OtherIDSType t ON t.pk_OtherIDSType = o.fk_IDNumberType WHERE o.fk_Entity = fk_entity ORDER BY o.pk_EntityOtherID;
 END$$
 
 CREATE PROCEDURE Dispatch_V3_Entity_OtherID_Insert(IN fk_User INT, IN fk_Entity INT, IN fk_IDNumberType INT,

@@ -306,7 +306,7 @@ Partial Class frmAddEditContact
         Layout_Helper.Place(Me.pnlLayout, Me.tbRepLastName, "tbRepLastName", New System.Drawing.Size(160, 21))
         Me.dgvBusinessPhoneNumbers.AllowUserToAddRows = False
         Layout_Helper.Place(Me.pnlLayout, Me.dgvBusinessPhoneNumbers, "dgvBusinessPhoneNumbers", New System.Drawing.Size(640, 220))
-        Me.dgvBusinessPhoneNumbers.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn16, Me.DataGridViewTextBoxColumn17, Me.DataGridViewTextBoxColumn18, Me.BusinessPhoneID})
+        Me.dgvBusinessPhoneNumbers.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn16, Me.DataGridViewTextBoxColumn17, Me.DataGridViewTextBoxColumn18, Me.DataGridViewTextBoxColumn19, Me.BusinessPhoneID})
         Me.DataGridViewTextBoxColumn16.Name = "DataGridViewTextBoxColumn16"
         Me.DataGridViewTextBoxColumn16.DataPropertyName = "PhoneNumber"
         Me.DataGridViewTextBoxColumn16.HeaderText = "Phone Number"
@@ -314,8 +314,11 @@ Partial Class frmAddEditContact
         Me.DataGridViewTextBoxColumn17.DataPropertyName = "Extension"
         Me.DataGridViewTextBoxColumn17.HeaderText = "Extension"
         Me.DataGridViewTextBoxColumn18.Name = "DataGridViewTextBoxColumn18"
-        Me.DataGridViewTextBoxColumn18.DataPropertyName = "fk_PhoneType"
-        Me.DataGridViewTextBoxColumn18.Visible = False
+        Me.DataGridViewTextBoxColumn18.DataPropertyName = "PhoneType"
+        Me.DataGridViewTextBoxColumn18.HeaderText = "Type"
+        Me.DataGridViewTextBoxColumn19.Name = "DataGridViewTextBoxColumn19"
+        Me.DataGridViewTextBoxColumn19.DataPropertyName = "fk_PhoneType"
+        Me.DataGridViewTextBoxColumn19.Visible = False
         Me.BusinessPhoneID.Name = "BusinessPhoneID"
         Me.BusinessPhoneID.DataPropertyName = "pk_EntityPhone"
         Me.BusinessPhoneID.Visible = False

@@ -166,7 +166,7 @@ Partial Public Class frmContactDetails
     Public Property Entity_ID As Integer
 
     ''' <summary>
-    ''' Shows the person's details, phone numbers and history (the calls the person was recorded on).
+    ''' Shows the person's details, phone numbers, other numbers and history (the calls the person was recorded on).
     ''' </summary>
     Private Sub frmContactDetails_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         _First_Load = True
@@ -203,6 +203,7 @@ Partial Public Class frmContactDetails
         cbDirection.SelectedValue = Entity.Street_Direction
         cbStreetType.SelectedValue = Entity.Street_Type
         dgvPhoneNumbers.DataSource = Entity.Entity_Phone_Information
+        dgvOther.DataSource = Entity.Entity_Other_Information
         Dim Parameters As New ArrayList
         Parameters.Add(New Object() {"@pk_Entity", SqlDbType.Int, 4, Entity_ID})
         dgvReports.DataSource = Data_Fetcher.Get_Data("Dispatch_V2_EntityCallHistory", Parameters)

@@ -180,4 +180,76 @@ Partial Public Class CallWindowTests
         End Try
     End Sub
 
+    ''' <summary>Each row of the grid as shown: the values of its visible columns bound to these fields.</summary>
+    Private Shared Function Shown_Rows(ByVal grid As DataGridView, ByVal ParamArray fields() As String) As String
+        Return String.Join("|", From r In grid.Rows.Cast(Of DataGridViewRow)() Select String.Join("/", From name In fields Select Convert.ToString((From c In r.Cells.Cast(Of DataGridViewCell)() Where c.OwningColumn.Visible AndAlso c.OwningColumn.DataPropertyName = name Select c.Value).FirstOrDefault())))
+    End Function
+
+    <Fact>
+    Public Sub A_Business_Shows_Its_Phone_Types_Again()
+        Dim main As frmMain = Start_Main()
+        Try
+            New_Call(main, "Phone Type Hall")
+            Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.TabControl_Entity.SelectedTab = f.TabPage_Business
+                                                 f.tbBusinessName.Text = "Typed Phones Inc"
+                                                 f.ctlBPhoneType.Selected_Value = 2
+                                                 f.tbBPhone.Text = "555-0161"
+                                                 f.btnBPhoneAdd.PerformClick()
+                                                 f.ctlBPhoneType.Selected_Value = 3
+                                                 f.tbBPhone.Text = "555-0162"
+                                                 f.btnBPhoneAdd.PerformClick()
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            contacts.dgvContacts.Rows(0).Selected = True
+            Dim phones As String = ""
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 phones = Shown_Rows(f.dgvBusinessPhoneNumbers, "PhoneNumber", "PhoneType")
+                                                 f.btnCancel.PerformClick()
+                                             End Sub)
+            contacts.btnEdit.PerformClick()
+            Assert.Equal("555-0161/Work|555-0162/Cell", phones)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_Person_Shows_Its_Other_Id_Types_Again_And_In_The_Details()
+        Dim main As frmMain = Start_Main()
+        Try
+            New_Call(main, "Other Id Hall")
+            Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.tbLastName.Text = "Numbered"
+                                                 f.ctlOtherType.Selected_Value = 1
+                                                 f.tbOtherNumber.Text = "S2024"
+                                                 f.btnOtherAdd.PerformClick()
+                                                 f.ctlOtherType.Selected_Value = 2
+                                                 f.tbOtherNumber.Text = "P7788"
+                                                 f.btnOtherAdd.PerformClick()
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            contacts.dgvContacts.Rows(0).Selected = True
+            Dim edited As String = "", details As String = ""
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 edited = Shown_Rows(f.dgvOther, "Number", "IDNumberType")
+                                                 f.btnCancel.PerformClick()
+                                             End Sub)
+            contacts.btnEdit.PerformClick()
+            When_Shown(Of frmContactDetails)(Sub(f)
+                                                 details = Shown_Rows(f.dgvOther, "Number", "IDNumberType")
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnDetails.PerformClick()
+            Assert.Equal("S2024/Student ID|P7788/Passport", edited)
+            Assert.Equal(edited, details)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
 End Class
