@@ -21,6 +21,41 @@ CREATE TABLE IF NOT EXISTS ReportInjuredPerson (
   PRIMARY KEY (fk_Report, fk_Entity)
 );
 
+-- The case report's drop-down lists (DropDownListGet), named after the key each one stores: the alarm
+-- section's fk_AlarmType and fk_KeyholderIdType, the fire section's fk_StructureType, fk_AlarmNature,
+-- fk_AlarmMethod and fk_FireExtType, the injury section's fk_SurfaceType, fk_Lighting and fk_Weather
+-- (EntitySingle's weather and lighting conditions too), the report's UCR codes, ReportHateCrime's
+-- fk_HateCrimeType and IncidentCost's fk_IncidentCostItem. The yes/no questions read YesNo
+-- (db/003-entity-single.sql).
+CREATE TABLE IF NOT EXISTS AlarmType (pk_AlarmType INT AUTO_INCREMENT PRIMARY KEY, AlarmType VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO AlarmType (pk_AlarmType, AlarmType) VALUES (1, 'Burglary'), (2, 'Fire'), (3, 'Panic'), (4, 'Medical');
+CREATE TABLE IF NOT EXISTS KeyholderIdType (pk_KeyholderIdType INT AUTO_INCREMENT PRIMARY KEY, KeyholderIdType VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO KeyholderIdType (pk_KeyholderIdType, KeyholderIdType) VALUES (1, 'Driver License'), (2, 'Employee ID'), (3, 'Student ID'), (4, 'Passport');
+CREATE TABLE IF NOT EXISTS StructureType (pk_StructureType INT AUTO_INCREMENT PRIMARY KEY, StructureType VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO StructureType (pk_StructureType, StructureType) VALUES (1, 'Residence Hall'), (2, 'Academic Building'), (3, 'Office'), (4, 'Vehicle'), (5, 'Outdoor');
+CREATE TABLE IF NOT EXISTS AlarmNature (pk_AlarmNature INT AUTO_INCREMENT PRIMARY KEY, AlarmNature VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO AlarmNature (pk_AlarmNature, AlarmNature) VALUES (1, 'Actual Fire'), (2, 'Smoke'), (3, 'False Alarm'), (4, 'Malfunction');
+CREATE TABLE IF NOT EXISTS AlarmMethod (pk_AlarmMethod INT AUTO_INCREMENT PRIMARY KEY, AlarmMethod VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO AlarmMethod (pk_AlarmMethod, AlarmMethod) VALUES (1, 'Pull Station'), (2, 'Smoke Detector'), (3, 'Sprinkler'), (4, 'Telephone');
+CREATE TABLE IF NOT EXISTS FireExtType (pk_FireExtType INT AUTO_INCREMENT PRIMARY KEY, FireExtType VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO FireExtType (pk_FireExtType, FireExtType) VALUES (1, 'Water'), (2, 'Dry Chemical'), (3, 'CO2'), (4, 'Foam');
+CREATE TABLE IF NOT EXISTS SurfaceType (pk_SurfaceType INT AUTO_INCREMENT PRIMARY KEY, SurfaceType VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO SurfaceType (pk_SurfaceType, SurfaceType) VALUES (1, 'Concrete'), (2, 'Asphalt'), (3, 'Tile'), (4, 'Carpet'), (5, 'Grass');
+CREATE TABLE IF NOT EXISTS Lighting (pk_Lighting INT AUTO_INCREMENT PRIMARY KEY, Lighting VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO Lighting (pk_Lighting, Lighting) VALUES (1, 'Daylight'), (2, 'Dusk'), (3, 'Dark - Lighted'), (4, 'Dark - Unlighted');
+CREATE TABLE IF NOT EXISTS Weather (pk_Weather INT AUTO_INCREMENT PRIMARY KEY, Weather VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO Weather (pk_Weather, Weather) VALUES (1, 'Clear'), (2, 'Cloudy'), (3, 'Rain'), (4, 'Snow'), (5, 'Fog');
+CREATE TABLE IF NOT EXISTS UcrIncidentCode (pk_UcrIncidentCode INT AUTO_INCREMENT PRIMARY KEY, UcrIncidentCode VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO UcrIncidentCode (pk_UcrIncidentCode, UcrIncidentCode) VALUES (1, 'Homicide'), (2, 'Robbery'), (3, 'Assault'), (4, 'Burglary'), (5, 'Larceny'), (6, 'Motor Vehicle Theft'), (7, 'Arson');
+CREATE TABLE IF NOT EXISTS UcrDispositionCode (pk_UcrDispositionCode INT AUTO_INCREMENT PRIMARY KEY, UcrDispositionCode VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO UcrDispositionCode (pk_UcrDispositionCode, UcrDispositionCode) VALUES (1, 'Open'), (2, 'Cleared by Arrest'), (3, 'Exceptionally Cleared'), (4, 'Unfounded');
+CREATE TABLE IF NOT EXISTS UcrExceptionalClearCode (pk_UcrExceptionalClearCode INT AUTO_INCREMENT PRIMARY KEY, UcrExceptionalClearCode VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO UcrExceptionalClearCode (pk_UcrExceptionalClearCode, UcrExceptionalClearCode) VALUES (1, 'Death of Offender'), (2, 'Prosecution Declined'), (3, 'Extradition Denied'), (4, 'Victim Refused to Cooperate');
+CREATE TABLE IF NOT EXISTS HateCrimeType (pk_HateCrimeType INT AUTO_INCREMENT PRIMARY KEY, HateCrimeType VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO HateCrimeType (pk_HateCrimeType, HateCrimeType) VALUES (1, 'Race'), (2, 'Religion'), (3, 'Sexual Orientation'), (4, 'Gender'), (5, 'Disability'), (6, 'Ethnicity');
+CREATE TABLE IF NOT EXISTS IncidentCostItem (pk_IncidentCostItem INT AUTO_INCREMENT PRIMARY KEY, IncidentCostItem VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO IncidentCostItem (pk_IncidentCostItem, IncidentCostItem) VALUES (1, 'Labor'), (2, 'Materials'), (3, 'Equipment'), (4, 'Other');
+
 DELIMITER $$
 
 -- The print of a report (ZenmerelReportData, for UberReport): its result sets in this order: the
@@ -162,14 +197,16 @@ END$$
 DROP PROCEDURE IF EXISTS ReportIncidentCostList$$
 CREATE PROCEDURE ReportIncidentCostList(IN fk_Report CHAR(36))
 BEGIN
-    SELECT c.pk_IncidentCost, c.fk_IncidentCostItem, CAST(c.fk_IncidentCostItem AS CHAR) AS IncidentCostItem, c.ItemCost AS Cost
-      FROM IncidentCost c WHERE c.fk_Report = fk_Report ORDER BY c.pk_IncidentCost;
+    SELECT c.pk_IncidentCost, c.fk_IncidentCostItem, t.IncidentCostItem, c.ItemCost AS Cost
+      FROM IncidentCost c LEFT JOIN IncidentCostItem t ON t.pk_IncidentCostItem = c.fk_IncidentCostItem
+     WHERE c.fk_Report = fk_Report ORDER BY c.pk_IncidentCost;
 END$$
 
 DROP PROCEDURE IF EXISTS ReportHateCrimeList$$
 CREATE PROCEDURE ReportHateCrimeList(IN fk_Report CHAR(36))
 BEGIN
-    SELECT h.fk_HateCrimeType FROM ReportHateCrime h WHERE h.fk_Report = fk_Report;
+    SELECT h.fk_HateCrimeType, t.HateCrimeType
+      FROM ReportHateCrime h LEFT JOIN HateCrimeType t ON t.pk_HateCrimeType = h.fk_HateCrimeType WHERE h.fk_Report = fk_Report;
 END$$
 
 DROP PROCEDURE IF EXISTS ReportTheftObserverList$$

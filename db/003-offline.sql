@@ -1875,3 +1875,11 @@ CREATE TABLE PropertyType (
   IsInactive BOOLEAN NOT NULL DEFAULT 0
 );
 INSERT INTO PropertyType (PropertyType) VALUES ('Found'), ('Lost'), ('Stolen'), ('Recovered'), ('Evidence'), ('Safekeeping');
+
+-- PropertySingleOffline's ddUCRCode (the UCR element ReportSync stores as Property.fk_UCRPropertyCode).
+CREATE TABLE UCRPropertyCode (
+  pk_UCRPropertyCode INT AUTO_INCREMENT PRIMARY KEY,
+  UCRPropertyCode VARCHAR(50) NOT NULL,
+  IsInactive BOOLEAN NOT NULL DEFAULT 0
+);
+INSERT INTO UCRPropertyCode (UCRPropertyCode) VALUES ('Currency'), ('Jewelry'), ('Clothing'), ('Vehicles'), ('Office Equipment'), ('Televisions, Radios'), ('Firearms'), ('Household Goods'), ('Livestock'), ('Miscellaneous');

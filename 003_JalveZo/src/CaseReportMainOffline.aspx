@@ -20,7 +20,7 @@
   <div>UCRDisposition <zen:ZENMERELDropDownOffline ID="ddUCRDisposition" runat="server" TableName="UcrDispositionCode" /></div>
   <div>Exceptionally Cleared Type <zen:ZENMERELDropDownOffline ID="ddExceptionallyClearedType" runat="server" TableName="UcrExceptionalClearCode" /></div>
   <div><zen:ZENMERELCheckbox ID="cbHateCrimeRelated" runat="server" Text="Hate Crime Related" /></div>
-  <div><asp:Label ID="lblHateCrimeIncidents" runat="server" Text="Hate Crime Incidents" /> <zen:ZENMERELDropDownOffline ID="ddHateCrimeIncidents" runat="server" TableName="HateCrimeIncidents" /></div>
+  <div><asp:Label ID="lblHateCrimeIncidents" runat="server" Text="Hate Crime Incidents" /> <zen:ZENMERELDropDownOffline ID="ddHateCrimeIncidents" runat="server" TableName="HateCrimeType" /></div>
   <div><asp:Button ID="btnHateCrimeIncidents" runat="server" Text="Hate Crime Incidents" /></div>
   <div><asp:Panel ID="pnlHateCrimeRepeater" runat="server" /></div>
   <div><asp:Panel ID="pnlAlarm" runat="server" /></div>
@@ -47,7 +47,7 @@
   <div><asp:Label ID="moneylbl" runat="server" /></div>
   <div><asp:Label ID="lblCauseofDamage" runat="server" Text="Causeof Damage" /> <zen:ZENMERELTextBox ID="tbCauseofDamage" runat="server" /></div>
   <div><asp:Label ID="lblPersonCausingDamage" runat="server" Text="Person Causing Damage" /> <zen:ZENMERELDropDownOffline ID="ddPersonCausingDamage" runat="server" /></div>
-  <div><asp:Label ID="lblDamageonPurpose" runat="server" Text="Damageon Purpose" /> <zen:ZENMERELDropDownOffline ID="ddDamageonPurpose" runat="server" TableName="DamageonPurpose" /></div>
+  <div><asp:Label ID="lblDamageonPurpose" runat="server" Text="Damageon Purpose" /> <zen:ZENMERELDropDownOffline ID="ddDamageonPurpose" runat="server" TableName="YesNo" /></div>
   <div><asp:Panel ID="pnlFire" runat="server" /></div>
   <div><ComponentArt:TabStrip ID="TabStrip2" runat="server"><Tabs><ComponentArt:TabStripTab ID="MainFireReport" Text="Main Fire Report" /><ComponentArt:TabStripTab ID="BuildingAutomationInformation" Text="Building Automation Information" /><ComponentArt:TabStripTab ID="ActionTaken" Text="Action Taken" /></Tabs></ComponentArt:TabStrip></div>
   <div><asp:Panel ID="pnlFireMain" runat="server" /></div>
@@ -62,7 +62,7 @@
   <div><asp:Label ID="firemoneylbl" runat="server" /></div>
   <div><asp:Label ID="lblWhatWasBurnedDamaged" runat="server" Text="What Was Burned Damaged" /> <zen:ZENMERELTextBox ID="tbWhatWasBurnedDamaged" runat="server" /></div>
   <div><asp:Label ID="lblPersonWhoStartedFire" runat="server" Text="Person Who Started Fire" /> <zen:ZENMERELDropDownOffline ID="ddPersonWhoStartedFire" runat="server" /></div>
-  <div><asp:Label ID="lblArsonSuspected" runat="server" Text="Arson Suspected" /> <zen:ZENMERELDropDownOffline ID="ddArsonSuspected" runat="server" TableName="ArsonSuspected" /></div>
+  <div><asp:Label ID="lblArsonSuspected" runat="server" Text="Arson Suspected" /> <zen:ZENMERELDropDownOffline ID="ddArsonSuspected" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="Label4" runat="server" /></div>
   <div><asp:Panel ID="pnlFireAutomation" runat="server" /></div>
   <div><asp:Label ID="lblNatureofAlarm" runat="server" Text="Natureof Alarm" /> <zen:ZENMERELDropDownOffline ID="ddNatureofAlarm" runat="server" TableName="AlarmNature" /></div>
@@ -75,7 +75,7 @@
   <div><zen:ZENMERELCheckbox ID="cbSecurityDepartmentNotified" runat="server" Text="Security Department Notified" /></div>
   <div><zen:ZENMERELCheckbox ID="cbMaintenanceNotified" runat="server" Text="Maintenance Notified" /></div>
   <div><asp:Panel ID="pnlFireAction" runat="server" /></div>
-  <div><asp:Label ID="lblWasanyoneInjured" runat="server" Text="Wasanyone Injured" /> <zen:ZENMERELDropDownOffline ID="ddWasAnyoneInjured" runat="server" TableName="WasAnyoneInjured" /></div>
+  <div><asp:Label ID="lblWasanyoneInjured" runat="server" Text="Wasanyone Injured" /> <zen:ZENMERELDropDownOffline ID="ddWasAnyoneInjured" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblItemsthatweredamaged" runat="server" Text="Itemsthatweredamaged" /> <zen:ZENMERELTextBox ID="tbItemsthatwereDamaged" runat="server" /></div>
   <div><asp:Label ID="Label2" runat="server" /></div>
   <div><zen:ZENMERELCheckbox ID="cbRepairRequestNeeded" runat="server" Text="Repair Request Needed" /></div>
@@ -90,9 +90,9 @@
   <div id="DivFireExtinguisher" runat="server"></div>
   <table id="Table10" runat="server"><tr><td></td></tr></table>
   <div><asp:Label ID="lblExtinguisherType" runat="server" Text="Extinguisher Type" /> <zen:ZENMERELDropDownOffline ID="ddExtinguisherType" runat="server" TableName="FireExtType" /></div>
-  <div><asp:Label ID="lblCorrectType" runat="server" Text="Correct Type" /> <zen:ZENMERELDropDownOffline ID="ddWasittheCorrectExtinguisherType" runat="server" TableName="WasittheCorrectExtinguisherType" /></div>
+  <div><asp:Label ID="lblCorrectType" runat="server" Text="Correct Type" /> <zen:ZENMERELDropDownOffline ID="ddWasittheCorrectExtinguisherType" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblExtTakenFrom" runat="server" Text="Ext Taken From" /> <zen:ZENMERELTextBox ID="tbWherewasExtinguisherTakenFrom" runat="server" /></div>
-  <div><asp:Label ID="lblWasitReplaced" runat="server" Text="Wasit Replaced" /> <zen:ZENMERELDropDownOffline ID="ddWasitReplaced" runat="server" TableName="WasitReplaced" /></div>
+  <div><asp:Label ID="lblWasitReplaced" runat="server" Text="Wasit Replaced" /> <zen:ZENMERELDropDownOffline ID="ddWasitReplaced" runat="server" TableName="YesNo" /></div>
   <div><zen:ZENMERELCheckbox ID="cbFireCouldhavebeenPrevented" runat="server" Text="Fire Couldhavebeen Prevented" /></div>
   <div id="DivFirePrevented" runat="server"></div>
   <div><asp:Label ID="lblHow" runat="server" Text="How" /> <zen:ZENMERELTextBox ID="tbHow" runat="server" /></div>
@@ -108,7 +108,7 @@
   <div><asp:Label ID="lblSceneofAccidentExaminedBy" runat="server" Text="Sceneof Accident Examined By" /> <zen:ZENMERELDropDownOffline ID="ddSceneofAccidentExaminedBy" runat="server" /></div>
   <div><asp:Label ID="lblAccidentSceneWasNotExamined" runat="server" Text="Accident Scene Was Not Examined" /> <zen:ZENMERELTextBox ID="tbAccidentSceneWasNotExamined" runat="server" /></div>
   <div><asp:Label ID="lblLocationofInjury" runat="server" Text="Locationof Injury" /> <zen:ZENMERELTextBox ID="tbLocationofInjury" runat="server" /></div>
-  <div><asp:Label ID="lblOffenderInvolved" runat="server" Text="Offender Involved" /> <zen:ZENMERELDropDownOffline ID="ddOffenderInvolved" runat="server" TableName="OffenderInvolved" /></div>
+  <div><asp:Label ID="lblOffenderInvolved" runat="server" Text="Offender Involved" /> <zen:ZENMERELDropDownOffline ID="ddOffenderInvolved" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblOffender" runat="server" Text="Offender" /> <zen:ZENMERELDropDownOffline ID="ddOffender" runat="server" /></div>
   <div><zen:ZENMERELCheckbox ID="cbAccidentAreaWasWellLit" runat="server" Text="Accident Area Was Well Lit" /></div>
   <div id="DivWellLit" runat="server"></div>
@@ -200,7 +200,7 @@
   <div>Apt Suite <zen:ZENMERELTextBox ID="tbAptSuite" runat="server" /></div>
   <div><asp:Label ID="lblManagerOnDuty" runat="server" Text="Manager On Duty" /></div>
   <div><asp:Label ID="lblManagerNotified" runat="server" Text="Manager Notified" /> <zen:ZENMERELDropDownOffline ID="ddManagerOnDuty" runat="server" /></div>
-  <div>Manager Notified <zen:ZENMERELDropDownOffline ID="ddManagerNotified" runat="server" TableName="ManagerNotified" /></div>
+  <div>Manager Notified <zen:ZENMERELDropDownOffline ID="ddManagerNotified" runat="server" TableName="YesNo" /></div>
   <div><asp:Panel ID="panel11" runat="server" /></div>
   <div><asp:Label ID="lblReportIncident" runat="server" Text="Report Incident" /></div>
   <div><asp:Label ID="lblStolenItemsValue" runat="server" Text="Stolen Items Value" /> <zen:ZENMERELTextBox ID="tbStolenItemsValue" runat="server" /></div>

@@ -15,7 +15,7 @@
   <div><asp:Label ID="lblUcrCode" runat="server" Text="Ucr Code" /></div>
   <div>Property Description <zen:ZENMERELTextBox ID="tbPropertyDescription" runat="server" /></div>
   <div>Property Category <zen:ZENMERELDropDownOffline ID="ddPropertyCategory" runat="server" TableName="PropertyCategory" /></div>
-  <div>UCRCode <zen:ZENMERELDropDownOffline ID="ddUCRCode" runat="server" TableName="UCRCode" /></div>
+  <div>UCRCode <zen:ZENMERELDropDownOffline ID="ddUCRCode" runat="server" TableName="UCRPropertyCode" /></div>
   <div><asp:Label ID="lblPropertyDisposition" runat="server" Text="Property Disposition" /></div>
   <div><asp:Label ID="lblPropertyType" runat="server" Text="Property Type" /></div>
   <div><asp:Label ID="lblSerialNumber" runat="server" Text="Serial Number" /></div>

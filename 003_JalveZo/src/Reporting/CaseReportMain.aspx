@@ -110,23 +110,23 @@
   <div>Alarm Type <zen:ZENMERELDropDown ID="ddAlarmType" runat="server" TableName="AlarmType" /></div>
   <div>Apprehended By <zen:ZENMERELDropDown ID="ddApprehendedBy" runat="server" TableName="ApprehendedBy" /></div>
   <div>Disposition <zen:ZENMERELDropDown ID="ddDisposition" runat="server" TableName="Disposition" /></div>
-  <div>Exceptionally Cleared Type <zen:ZENMERELDropDown ID="ddExceptionallyClearedType" runat="server" TableName="ExceptionallyClearedType" /></div>
-  <div>Hate Crime Incidents <zen:ZENMERELDropDown ID="ddHateCrimeIncidents" runat="server" TableName="HateCrimeIncidents" /></div>
+  <div>Exceptionally Cleared Type <zen:ZENMERELDropDown ID="ddExceptionallyClearedType" runat="server" TableName="UcrExceptionalClearCode" /></div>
+  <div>Hate Crime Incidents <zen:ZENMERELDropDown ID="ddHateCrimeIncidents" runat="server" TableName="HateCrimeType" /></div>
   <div>Incident Cost <zen:ZENMERELDropDown ID="ddIncidentCost" runat="server" TableName="IncidentCostItem" /></div>
-  <div>Key Holders IDType <zen:ZENMERELDropDown ID="ddKeyHoldersIDType" runat="server" TableName="KeyHoldersIDType" /></div>
+  <div>Key Holders IDType <zen:ZENMERELDropDown ID="ddKeyHoldersIDType" runat="server" TableName="KeyholderIdType" /></div>
   <div>Keyholder <zen:ZENMERELDropDown ID="ddKeyholder" runat="server" TableName="Keyholder" /></div>
   <div>Lighting <zen:ZENMERELDropDown ID="ddLighting" runat="server" TableName="Lighting" /></div>
-  <div>Manager Notified <zen:ZENMERELDropDown ID="ddManagerNotified" runat="server" TableName="ManagerNotified" /></div>
+  <div>Manager Notified <zen:ZENMERELDropDown ID="ddManagerNotified" runat="server" TableName="YesNo" /></div>
   <div>Manager On Duty <zen:ZENMERELDropDown ID="ddManagerOnDuty" runat="server" TableName="ManagerOnDuty" /></div>
   <div>Offender <zen:ZENMERELDropDown ID="ddOffender" runat="server" TableName="Offender" /></div>
-  <div>Offender Involved <zen:ZENMERELDropDown ID="ddOffenderInvolved" runat="server" TableName="OffenderInvolved" /></div>
+  <div>Offender Involved <zen:ZENMERELDropDown ID="ddOffenderInvolved" runat="server" TableName="YesNo" /></div>
   <div>Officer Giving First Aid <zen:ZENMERELDropDown ID="ddOfficerGivingFirstAid" runat="server" TableName="FirstAidOfficer" /></div>
   <div>Officer Witness <zen:ZENMERELDropDown ID="ddOfficerWitness" runat="server" TableName="OfficerWitness" /></div>
   <div>Sceneof Accident Examined By <zen:ZENMERELDropDown ID="ddSceneofAccidentExaminedBy" runat="server" TableName="SceneOfficer" /></div>
   <div>Subjects Name <zen:ZENMERELDropDown ID="ddSubjectsName" runat="server" TableName="Subject" /></div>
   <div>Surface Type <zen:ZENMERELDropDown ID="ddSurfaceType" runat="server" TableName="SurfaceType" /></div>
-  <div>UCRDisposition <zen:ZENMERELDropDown ID="ddUCRDisposition" runat="server" TableName="UCRDisposition" /></div>
-  <div>UCRRelated Code <zen:ZENMERELDropDown ID="ddUCRRelatedCode" runat="server" TableName="UCRRelatedCode" /></div>
+  <div>UCRDisposition <zen:ZENMERELDropDown ID="ddUCRDisposition" runat="server" TableName="UcrDispositionCode" /></div>
+  <div>UCRRelated Code <zen:ZENMERELDropDown ID="ddUCRRelatedCode" runat="server" TableName="UcrIncidentCode" /></div>
   <div>User List <zen:ZENMERELDropDown ID="ddUserList" runat="server" TableName="UserList" /></div>
   <div>Weather <zen:ZENMERELDropDown ID="ddWeather" runat="server" TableName="Weather" /></div>
   <div>Who Was Injured <zen:ZENMERELDropDown ID="ddWhoWasInjured" runat="server" TableName="WhoWasInjured" /></div>
@@ -182,7 +182,7 @@
   <div><asp:Label ID="moneylbl" runat="server" Text="Moneylbl" /></div>
   <div><asp:Label ID="lblCauseofDamage" runat="server" Text="Causeof Damage" /> <zen:ZENMERELTextBox ID="tbCauseofDamage" runat="server" /></div>
   <div><asp:Label ID="lblPersonCausingDamage" runat="server" Text="Person Causing Damage" /> <zen:ZENMERELDropDown ID="ddPersonCausingDamage" runat="server" TableName="PersonCausingDamage" /></div>
-  <div><asp:Label ID="lblDamageonPurpose" runat="server" Text="Damageon Purpose" /> <zen:ZENMERELDropDown ID="ddDamageonPurpose" runat="server" TableName="DamageonPurpose" /></div>
+  <div><asp:Label ID="lblDamageonPurpose" runat="server" Text="Damageon Purpose" /> <zen:ZENMERELDropDown ID="ddDamageonPurpose" runat="server" TableName="YesNo" /></div>
   <div><asp:Panel ID="pnlFire" runat="server" /></div>
   <div><ComponentArt:TabStrip ID="TabStrip2" runat="server" AutoPostBackOnSelect="true"><Tabs><ComponentArt:TabStripTab ID="MainFireReport" Text="Main Fire Report" /><ComponentArt:TabStripTab ID="BuildingAutomationInformation" Text="Building Automation Information" /><ComponentArt:TabStripTab ID="ActionTaken" Text="Action Taken" /></Tabs></ComponentArt:TabStrip></div>
   <asp:Panel ID="pnlFireMain" runat="server">
@@ -201,7 +201,7 @@
   <div><asp:Label ID="firemoneylbl" runat="server" /></div>
   <div><asp:Label ID="lblWhatWasBurnedDamaged" runat="server" Text="What Was Burned Damaged" /> <zen:ZENMERELTextBox ID="tbWhatWasBurnedDamaged" runat="server" /></div>
   <div><asp:Label ID="lblPersonWhoStartedFire" runat="server" Text="Person Who Started Fire" /> <zen:ZENMERELDropDown ID="ddPersonWhoStartedFire" runat="server" TableName="PersonStartedFire" /></div>
-  <div><asp:Label ID="lblArsonSuspected" runat="server" Text="Arson Suspected" /> <zen:ZENMERELDropDown ID="ddArsonSuspected" runat="server" TableName="ArsonSuspected" /></div>
+  <div><asp:Label ID="lblArsonSuspected" runat="server" Text="Arson Suspected" /> <zen:ZENMERELDropDown ID="ddArsonSuspected" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="Label4" runat="server" /></div>
   </asp:Panel><asp:Panel ID="pnlFireAutomation" runat="server">
   <div><asp:HyperLink ID="HyperLink4" runat="server" Text="Hyper Link4" /></div>
@@ -216,12 +216,12 @@
   <div><zen:ZENMERELCheckbox ID="cbMaintenanceNotified" runat="server" Text="Maintenance Notified" /></div>
   </asp:Panel><asp:Panel ID="pnlFireAction" runat="server">
   <div><asp:HyperLink ID="HyperLink5" runat="server" Text="Hyper Link5" /></div>
-  <div><asp:Label ID="lblWasanyoneInjured" runat="server" Text="Wasanyone Injured" /> <zen:ZENMERELDropDown ID="ddWasAnyoneInjured" runat="server" TableName="WasAnyoneInjured" /></div>
+  <div><asp:Label ID="lblWasanyoneInjured" runat="server" Text="Wasanyone Injured" /> <zen:ZENMERELDropDown ID="ddWasAnyoneInjured" runat="server" TableName="YesNo" /></div>
   <table><tr id="trRequiresTreatment" runat="server"><td></td></tr></table>
   <div><asp:Label ID="lblRequiresTreatment" runat="server" Text="Requires Treatment" /> <zen:ZENMERELTextBox ID="tbRequiresTreatment" runat="server" /></div>
   <div><asp:Label ID="lblItemsthatweredamaged" runat="server" Text="Itemsthatweredamaged" /></div>
   <div>Itemsthatwere Damaged <zen:ZENMERELTextBox ID="tbItemsthatwereDamaged" runat="server" /></div>
-  <div>Death Related To Fire <zen:ZENMERELDropDown ID="ddDeathRelatedToFire" runat="server" TableName="DeathRelatedToFire" /></div>
+  <div>Death Related To Fire <zen:ZENMERELDropDown ID="ddDeathRelatedToFire" runat="server" TableName="YesNo" /></div>
   <table><tr id="trNoOfDeaths" runat="server"><td></td></tr></table>
   <div>Tbno Of Deaths <zen:ZENMERELTextBox ID="tbnoOfDeaths" runat="server" /></div>
   <div><zen:ZENMERELCheckbox ID="cbRepairRequestNeeded" runat="server" Text="Repair Request Needed" /></div>
@@ -233,9 +233,9 @@
   <div><zen:ZENMERELCheckbox ID="cbFireExtinguisherUsed" runat="server" Text="Fire Extinguisher Used" /></div>
   <div id="DivFireExtinguisher" runat="server"></div>
   <div>Extinguisher Type <zen:ZENMERELDropDown ID="ddExtinguisherType" runat="server" TableName="FireExtType" /></div>
-  <div>Wasitthe Correct Extinguisher Type <zen:ZENMERELDropDown ID="ddWasittheCorrectExtinguisherType" runat="server" TableName="WasittheCorrectExtinguisherType" /></div>
+  <div>Wasitthe Correct Extinguisher Type <zen:ZENMERELDropDown ID="ddWasittheCorrectExtinguisherType" runat="server" TableName="YesNo" /></div>
   <div>Wherewas Extinguisher Taken From <zen:ZENMERELTextBox ID="tbWherewasExtinguisherTakenFrom" runat="server" /></div>
-  <div>Wasit Replaced <zen:ZENMERELDropDown ID="ddWasitReplaced" runat="server" TableName="WasitReplaced" /></div>
+  <div>Wasit Replaced <zen:ZENMERELDropDown ID="ddWasitReplaced" runat="server" TableName="YesNo" /></div>
   <div><zen:ZENMERELCheckbox ID="cbFireCouldhavebeenPrevented" runat="server" Text="Fire Couldhavebeen Prevented" /></div>
   <div>How <zen:ZENMERELTextBox ID="tbHow" runat="server" /></div>
   </asp:Panel>
