@@ -22,7 +22,8 @@ Public Class TimeOfDayTextBox
     End Property
 
     ' The date of the linked DateTextBox (when it has one) plus the time in Text (midnight when
-    ' Text is blank). Setting it writes the time of day to Text and the date to the linked DateTextBox.
+    ' Text is blank). Setting it writes the time of day to Text, and the date to the linked DateTextBox
+    ' only when that box holds no date, so a date the page set stays.
     Public Property xDateTime() As DateTime
         Get
             Dim time As DateTime
@@ -40,7 +41,7 @@ Public Class TimeOfDayTextBox
             Text = value.ToString(CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern, CultureInfo.CurrentCulture)
             If xDateTextBoxControlID <> String.Empty AndAlso Not Page Is Nothing Then
                 Dim tb As DateTextBox = GetDateTextBox()
-                If Not tb Is Nothing Then tb.xDate = value.Date
+                If Not tb Is Nothing AndAlso tb.xIsEmpty Then tb.xDate = value.Date
             End If
         End Set
     End Property
