@@ -327,6 +327,26 @@ Public Class EntityTests
         Assert.Contains("reportid=" & report.Item1.ToString() & """>Case Report C-5</a>", b.Get("Reporting/EntityWarrantReports.aspx?warrantid=" & warrantId))
     End Sub
 
+    ''' <summary>A warrant saved with a court date and time shows both when its contact is picked again, and an unchanged Save
+    ''' keeps them.</summary>
+    <Fact>
+    Public Sub WarrantCourtDateAndTimeReloadAndSaveAgain()
+        Dim report As Tuple(Of Guid, String) = ReportWithContact("Wcd" & Date.Now.Ticks Mod 1000000)
+        Exec("ArrestReportViolationInsert", "@fk_Report", report.Item1, "@fk_Violation", NewStatute("CD" & Date.Now.Ticks Mod 1000000, "Theft"), "@fk_MasterName", report.Item2)
+        Dim b As New CleryInvestigationTests.Browser
+        b.Logon()
+        Dim url As String = "Reporting/Warrant.aspx?groupid=1&reportid=" & report.Item1.ToString()
+        PickContact(b, url, report.Item2)
+        PostFromChromium(b, url, "field('txtWarrant$Textbox1').value = 'W-7'; field('dateCourt$DateTextBox').value = '12/21/2026'; field('timeCourt$TimeBox').value = '9:30 AM'; field('btnSave').click();")
+
+        Dim court As String = "value=""12/21/2026"" name=""" & Regex.Escape(P & "dateCourt$DateTextBox") & """"
+        Dim page As String = PickContact(b, url, report.Item2)
+        Assert.Matches(court, page)
+        Assert.Matches("value=""9:30 AM"" name=""" & Regex.Escape(P & "timeCourt$TimeBox") & """", page)
+        Assert.Matches(court, PostFromChromium(b, url, "field('txtWarrant$Textbox1').value = 'W-8'; field('btnSave').click();"))
+        Assert.Equal(New Date(2026, 12, 21, 9, 30, 0), CDate(CleryInvestigationTests.Sql("SELECT CourtDateTime FROM Warrant WHERE WarrantNumber = 'W-8' AND fk_MasterName = @p0", CInt(report.Item2))))
+    End Sub
+
     <Fact>
     Public Sub ProbableCauseIsSavedWithTheReport()
         Dim report As Tuple(Of Guid, String) = ReportWithContact("Pcs" & Date.Now.Ticks Mod 1000000)
