@@ -364,6 +364,41 @@ Public Class OfflineTests
         Assert.NotNull(Scalar("SELECT fk_Report FROM CaseReport WHERE Synopsis = @p0", "Born " & tag))
     End Sub
 
+    ''' <summary>A case report synced with an incident date and a theft time (which ReportSync stores on the sync day) opens on
+    ''' both case report pages with its incident date, and an unchanged side Save in headless Chromium keeps DateReported.</summary>
+    <Fact>
+    Public Sub SyncedCaseReportKeepsItsIncidentDateOnReopeningAndSave()
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim doc As New Xml.XmlDocument
+        doc.LoadXml(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OfflineCaseReport.xml")) _
+            .Replace("{SYNOPSIS}", "Kept " & tag).Replace("{LASTNAME}", "Kept" & tag).Replace("{PLATE}", "K" & tag))
+        doc.SelectSingleNode("//IncidentDiscoveredAt/Date").InnerText = "3/5/2026"
+        doc.SelectSingleNode("//IncidentDiscoveredAt/Time").InnerText = "10:30 AM"
+        CType(doc.SelectSingleNode("//TheftInfo"), Xml.XmlElement).SetAttribute("HasTheftInfo", "True")
+        doc.SelectSingleNode("//TimeSubjectEnteredOffice").InnerText = "11:15 PM"
+        AssertNoError(Browser.LoggedOn().Sync("hdnFilesToDeleteList", doc.OuterXml))
+        Dim reportId As String = Scalar("SELECT fk_Report FROM CaseReport WHERE Synopsis = @p0", "Kept " & tag).ToString()
+        Dim reported As String = "SELECT DateReported FROM CaseReport WHERE fk_Report = @p0"
+        Assert.Equal(New Date(2026, 3, 5, 10, 30, 0), CDate(Scalar(reported, reportId)))
+        Dim shown As String = "value=""3/5/2026"" name=""" & C & "dtID$DateTextBox"""
+        Assert.Contains(shown, Browser.LoggedOn().Open("CaseReportMainOffline.aspx?reportid=" & reportId & "&reporttype=103&groupid=1"))
+
+        Dim b As New CleryInvestigationTests.Browser
+        b.Logon()
+        Dim page As String = "Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=1"
+        Dim dom As String = b.RunInChromium(page, "addEventListener('submit', function (e) { e.preventDefault(); var d = new FormData(e.target);" &
+            "d.append(e.submitter.name + '.x', '3'); d.append(e.submitter.name + '.y', '3'); document.title = new URLSearchParams(d).toString(); });" &
+            "addEventListener('load', function () { document.getElementsByName('ctl00$SideBtnSave')[0].click(); });")
+        Dim posted As String = WebUtility.HtmlDecode(Regex.Match(dom, "<title>([^<]*)</title>").Groups(1).Value)
+        Dim fields As New List(Of String)
+        For Each pair As String In posted.Split("&"c)
+            fields.AddRange(pair.Split("="c).Select(Function(x) Uri.UnescapeDataString(x.Replace("+", " "))))
+        Next
+        Assert.Equal("3/5/2026", fields(fields.IndexOf(C & "dtID$DateTextBox") + 1))
+        AssertNoError(b.Post(page, fields.ToArray()))
+        Assert.Equal(New Date(2026, 3, 5, 10, 30, 0), CDate(Scalar(reported, reportId)))
+    End Sub
+
     ''' <summary>The group shift screen's toolbar Save files the shift in NetworkPath; ReportSync's module sync stores it.</summary>
     <Fact>
     Public Sub GroupShiftToolbarSaveFilesTheShiftThatReportSyncStores()
