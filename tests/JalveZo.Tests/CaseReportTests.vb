@@ -369,4 +369,38 @@ Public Class CaseReportTests
         Assert.Contains("window.close()", b.Page)
     End Sub
 
+    ''' <summary>The case report's lists, the offline case report's and the offline property's UCR code have items; the
+    ''' weather, alarm type and lighting saved on the case report are chosen again when it is opened.</summary>
+    <Fact>
+    Public Sub ListsHaveItemsAndTheChosenOnesShowAgain()
+        Dim lists As String() = {"ddAlarmType", "ddNatureofAlarm", "ddMethodofAlarm", "ddArsonSuspected", "ddDamageonPurpose", "ddExceptionallyClearedType",
+            "ddExtinguisherType", "ddHateCrimeIncidents", "ddIncidentCost", "ddKeyHoldersIDType", "ddLighting", "ddManagerNotified", "ddOffenderInvolved",
+            "ddStructureType", "ddSurfaceType", "ddUCRDisposition", "ddUCRRelatedCode", "ddWasAnyoneInjured", "ddWasitReplaced",
+            "ddWasittheCorrectExtinguisherType", "ddWeather", "ddDeathRelatedToFire"}
+        Dim b As Browser = Browser.LoggedOn()
+        b.Open("Reporting/CaseReportMain.aspx?refreshp=y&groupid=1")
+        Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
+        b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "cbAlarm", "on", C & "ddAlarmType$Item", "2",
+               C & "cbInjury", "on", C & "ddWeather$Item", "3", C & "ddLighting$Item", "4")
+        AssertNoError(b)
+        Scalar("UPDATE SystemData SET Data = @p0 WHERE DataType = 'UseUCRCodes'", "TRUE")
+        Try
+            For Each page As String In {"Reporting/CaseReportMain.aspx?", "CaseReportMainOffline.aspx?", "PropertySingleOffline.aspx?propertyid=0&itemtype=105&"}
+                b.Open(page & "reportid=" & reportId & "&reporttype=103&groupid=1")
+                AssertNoError(b)
+                For Each list As String In If(page.StartsWith("Property"), {"ddUCRCode"}, lists.Take(If(page.StartsWith("Reporting"), 22, 21)))
+                    Dim options As String = Regex.Match(b.Page, "<select name=""" & Regex.Escape(C & list & "$Item") & """[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value
+                    Assert.True(Regex.IsMatch(options, "<option[^>]* value=""\d+"""), page & " " & list & " has no items")
+                Next
+                If Not page.StartsWith("Property") Then
+                    For Each chosen As String() In {({"ddAlarmType", "2"}), ({"ddWeather", "3"}), ({"ddLighting", "4"})}
+                        Assert.Matches("\$" & chosen(0) & "\$Item""[^>]*>((?!</select>).)*<option value=""" & chosen(1) & """ selected=""selected"">", b.Page.Replace(vbLf, " "))
+                    Next
+                End If
+            Next
+        Finally
+            Scalar("UPDATE SystemData SET Data = @p0 WHERE DataType = 'UseUCRCodes'", "FALSE")
+        End Try
+    End Sub
+
 End Class
