@@ -197,16 +197,14 @@ END$$
 DROP PROCEDURE IF EXISTS ReportIncidentCostList$$
 CREATE PROCEDURE ReportIncidentCostList(IN fk_Report CHAR(36))
 BEGIN
-    SELECT c.pk_IncidentCost, c.fk_IncidentCostItem, t.IncidentCostItem, c.ItemCost AS Cost
-      FROM IncidentCost c LEFT JOIN IncidentCostItem t ON t.pk_IncidentCostItem = c.fk_IncidentCostItem
-     WHERE c.fk_Report = fk_Report ORDER BY c.pk_IncidentCost;
+    SELECT c.pk_IncidentCost, c.fk_IncidentCostItem, CAST(c.fk_IncidentCostItem AS CHAR) AS IncidentCostItem, c.ItemCost AS Cost
+      FROM IncidentCost c WHERE c.fk_Report = fk_Report ORDER BY c.pk_IncidentCost;
 END$$
 
 DROP PROCEDURE IF EXISTS ReportHateCrimeList$$
 CREATE PROCEDURE ReportHateCrimeList(IN fk_Report CHAR(36))
 BEGIN
-    SELECT h.fk_HateCrimeType, t.HateCrimeType
-      FROM ReportHateCrime h LEFT JOIN HateCrimeType t ON t.pk_HateCrimeType = h.fk_HateCrimeType WHERE h.fk_Report = fk_Report;
+    SELECT h.fk_HateCrimeType FROM ReportHateCrime h WHERE h.fk_Report = fk_Report;
 END$$
 
 DROP PROCEDURE IF EXISTS ReportTheftObserverList$$
