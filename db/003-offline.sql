@@ -5,7 +5,7 @@
 -- db/001-admin.sql's, ReportType db/005-controls.sql's.
 
 -- One row per report of any type (fk_ReportType: JalteNor's ReportType); fk_ReportStatus holds
--- JalteNor's ReportStatus (102 work in progress, 110 completed, 111 deleted, 112 in review).
+-- JalteNor's ReportStatus (102 work in progress, 110 completed, 111 deleted, 105 in review).
 CREATE TABLE Report (
   pk_Report CHAR(36) PRIMARY KEY,
   fk_User INT NOT NULL,
@@ -559,7 +559,7 @@ END$$
 -- A finished report handed on for review.
 CREATE PROCEDURE ReportPublish(IN fk_User INT, IN pk_Report CHAR(36))
 BEGIN
-    UPDATE Report r SET r.fk_ReportStatus = 112 WHERE r.pk_Report = pk_Report;
+    UPDATE Report r SET r.fk_ReportStatus = 105 WHERE r.pk_Report = pk_Report;
 END$$
 
 CREATE PROCEDURE ReviewReportInsert(IN fk_report CHAR(36), IN ReviewLevel INT)

@@ -240,13 +240,14 @@ Partial Public Class ReportToolBarOffline
 
     Protected Sub Page_PreRender(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.PreRender
         ' OnSelected (the tabs' OnClientTabSelecting) posts the chosen tab's text back to this toolbar; Send to
-        ' creator first asks ReviewLevelSendToCreator for the reason, which its OK hands to SendToCreatorClose.
+        ' creator first asks ReviewLevelSendToCreator for the reason, which its OK hands to SendToCreatorClose (its Cancel
+        ' hands 'close', which leaves the report where it is).
         Dim script As String = "function OnSelected(tab){var t=(tab.innerText||tab.textContent).replace(/^\s+|\s+$/g,'');"
         For Each text As String In New String() {"Save", "Delete", "Finish", "Send back", "Send forward", "Mark complete"}
             script &= "if(t=='" & text & "'){" & Page.ClientScript.GetPostBackEventReference(Me, text) & ";return false;}"
         Next
         script &= "if(t=='Send to creator'){OpenDialog('" & ResolveUrl("~/ReviewLevelSendToCreator.aspx") & "',400,200,t,'SendToCreatorClose');return false;}}" & _
-            "function SendToCreatorClose(dialog,reason){__doPostBack('" & UniqueID & "','Send to creator:'+reason);}"
+            "function SendToCreatorClose(dialog,reason){if(reason!='close')__doPostBack('" & UniqueID & "','Send to creator:'+reason);}"
         Page.ClientScript.RegisterClientScriptInclude(GetType(ReportToolBarOffline), "RadWindow", ResolveUrl("~/Javascript/RadWindow.js"))
         Page.ClientScript.RegisterClientScriptBlock(GetType(ReportToolBarOffline), "ReportToolBar", script, True)
         SetupButtons()
@@ -284,6 +285,8 @@ Partial Public Class ReportToolBarOffline
             ReportDelete(ReportID)
             ZENMERELGlobals.CloseStandardWindowRefreshParent(Page)
         End If
+        ' Send back from the first level returns the report to its creator, as Send to creator does.
+        If eventArgument = "Send back" And ReviewLevel = 1 Then eventArgument = "Send to creator:"
         ' The report goes one review level up (its reviewers are told) or down, unless another reviewer
         ' moved it since it was opened; either way the user is shown ReviewLevelChanged.
         If eventArgument = "Send forward" Or eventArgument = "Send back" Then
@@ -577,7 +580,7 @@ Partial Public Class ReportToolBarOffline
 
         If Me.isAuthorized = False Then
             Page.Response.Clear()
-            Page.Response.Redirect("UnauthorizedReportAccess.aspx?rid=" & ReportID)
+            Page.Response.Redirect("~/Reporting/UnauthorizedReportAccess.aspx?rid=" & ReportID)
         End If
     End Sub
 

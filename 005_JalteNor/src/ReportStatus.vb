@@ -6,5 +6,5 @@ Public Enum ReportStatus
     WorkInProgress = 102
     Completed = 110
     Deleted = 111
-    OrigwasShared = 112
+    OrigwasShared = 105
 End Enum

@@ -271,7 +271,7 @@ Public Class CaseReportTests
         b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Finish", C & "tbStreetName$Textbox1", "Oak")
         AssertNoError(b)
         Assert.Equal(1, CInt(Scalar("SELECT ReviewLevel FROM ReviewReport WHERE fk_Report = @p0", reportId)))
-        Assert.Equal(112, CInt(Scalar("SELECT fk_ReportStatus FROM Report WHERE pk_Report = @p0", reportId)))
+        Assert.Equal(105, CInt(Scalar("SELECT fk_ReportStatus FROM Report WHERE pk_Report = @p0", reportId)))
         Assert.Equal("Oak", Scalar("SELECT Street FROM CaseReport WHERE fk_Report = @p0", reportId))
     End Sub
 
@@ -329,6 +329,49 @@ Public Class CaseReportTests
         Assert.Equal(111, CInt(Scalar(status, reports(2))))
     End Sub
 
+    ''' <summary>Reviewers holding only the group's Supervisor and Reviewing Supervisor roles: the level 1 reviewer opens the
+    ''' report its creator finished and sends it forward; the level 2 reviewer sees no Send forward and sends it back; Cancel
+    ''' in Send to creator leaves it on level 1, whose Send back returns it in progress to its creator.</summary>
+    <Fact>
+    Public Sub ReviewersOfTheLevelSendAFinishedReportForwardAndBackToItsCreator()
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim group As Integer = CInt(Scalar("INSERT INTO `Group` (`Group`) VALUES (@p0); SELECT LAST_INSERT_ID()", "Levels " & tag))
+        Scalar("INSERT INTO GroupModule (fk_Group, fk_Module, IsReader, IsPrinter, IsWriter) SELECT @p0, fk_Module, 1, 1, 1 FROM GroupModule WHERE fk_Group = 1", group)
+        Scalar("INSERT INTO ReviewGroupLevel (fk_Group, ReviewLevel, LevelName) VALUES (@p0, 1, 'Sergeant'), (@p0, 2, 'Lieutenant')", group)
+        Scalar("INSERT INTO ReportTypeReview (fk_ReportType, IsReviewed) VALUES (103, 1) ON DUPLICATE KEY UPDATE IsReviewed = 1")
+        Dim users(2) As CleryInvestigationTests.Browser, creator As Integer
+        For level As Integer = 0 To 2
+            Dim user As Integer = CInt(Scalar("INSERT INTO `User` (`User`, Password) SELECT @p0, Password FROM `User` WHERE `User` = 'admin'; SELECT LAST_INSERT_ID()", "lv" & level & tag))
+            Scalar("INSERT INTO GroupMember (fk_Group, fk_Member, IsGroup) VALUES (@p0, @p1, 0)", group, user)
+            For Each role As Integer In If(level = 0, {101}, {104, 112})
+                Scalar("INSERT INTO GroupMemberRole (fk_GroupMember, fk_Role) SELECT pk_GroupMember, @p1 FROM GroupMember WHERE fk_Member = @p0", user, role)
+            Next
+            If level = 0 Then creator = user : Continue For
+            Scalar("INSERT INTO Reviewer (fk_Group, ReviewLevel, fk_User) VALUES (@p0, @p1, @p2)", group, level, user)
+            users(level) = New CleryInvestigationTests.Browser
+            users(level).Logon("lv" & level & tag)
+        Next
+        Dim report As String = Guid.NewGuid().ToString()
+        Scalar("CALL ReportNew(@p0, @p1, 103, @p2, @p3)", creator, report, group, "LV-" & tag)
+        Dim level0 As String = "SELECT ReviewLevel FROM ReviewReport WHERE fk_Report = @p0"
+        Dim page As String = "Reporting/CaseReportMain.aspx?reportid=" & report & "&reporttype=103&groupid=" & group
+
+        Dim writer As Browser = Browser.LoggedOn("lv0" & tag)
+        writer.Open(page)
+        writer.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Finish")
+        Assert.Equal(1, CInt(Scalar(level0, report)))
+        ClickTab(users(1), group, report, "Send forward")
+        Assert.Equal(2, CInt(Scalar(level0, report)))
+        Assert.DoesNotContain(">Send forward<", users(2).Get(page))
+        ClickTab(users(2), group, report, "Send back")
+        Assert.Equal(1, CInt(Scalar(level0, report)))
+        ClickTab(users(1), group, report, "Send to creator", "window[radDialog.Callback](radDialog, 'close');")
+        Assert.Equal(1, CInt(Scalar(level0, report)))
+        ClickTab(users(1), group, report, "Send back")
+        Assert.Null(Scalar(level0, report))
+        Assert.Equal(102, CInt(Scalar("SELECT fk_ReportStatus FROM Report WHERE pk_Report = @p0", report)))
+    End Sub
+
     ''' <summary>Clicks the case report's toolbar tab in headless Chromium (then runs after): the post the click sends
     ''' is sent and the page it gives returned, or else the address of the window the click opens.</summary>
     Private Shared Function ClickTab(ByVal b As CleryInvestigationTests.Browser, ByVal group As Integer, ByVal reportId As String, ByVal tab As String,
@@ -357,6 +400,25 @@ Public Class CaseReportTests
         b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
         Assert.Equal("/Reporting/UnauthorizedReportAccess.aspx", b.LastUrl.AbsolutePath)
         Assert.Contains(reference, b.Page)
+    End Sub
+
+    ''' <summary>A dispatcher of another group who opens a report on the root pages CaseReportMainOffline and
+    ''' DispatchCallReportMain is sent to UnauthorizedReportAccess.</summary>
+    <Fact>
+    Public Sub ReportOfAnotherGroupIsRefusedOnTheRootReportPages()
+        Dim user As String = "dsp" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Scalar("INSERT INTO `User` (`User`, Password) SELECT @p0, Password FROM `User` WHERE `User` = 'admin'; " &
+               "INSERT INTO GroupMember (fk_Group, fk_Member, IsGroup) VALUES (200, LAST_INSERT_ID(), 0); INSERT INTO GroupMemberRole (fk_GroupMember, fk_Role) VALUES (LAST_INSERT_ID(), 108)", user)
+        Dim reportId As String = Guid.NewGuid().ToString()
+        Scalar("CALL ReportNew(1, @p0, 103, 1, @p1)", reportId, "R-" & reportId.Substring(0, 8))
+        Dim callId As Object = Scalar("CALL Dispatch_V2_SecurityCall_Save(0, 1, 1, NOW(), NULL, 1, NULL, NULL, 'Gym', NULL, 'Ann', NULL, 'Lee', NULL, 'noise', NULL)")
+        Dim b As Browser = Browser.LoggedOn(user)
+
+        For Each page As String In {"CaseReportMainOffline.aspx?reportid=" & reportId,
+                                    "DispatchCallReportMain.aspx?reportid=" & Scalar("SELECT fk_Report FROM DispatchCall WHERE pk_DispatchCall = @p0", callId).ToString()}
+            b.Open(page & "&groupid=1")
+            Assert.Equal("/Reporting/UnauthorizedReportAccess.aspx", b.LastUrl.AbsolutePath)
+        Next
     End Sub
 
     ''' <summary>The review level popup returns to CloseMe, which closes the window.</summary>
