@@ -75,6 +75,53 @@ DELIMITER ;
 CREATE TABLE IF NOT EXISTS YesNo (pk_YesNo INT PRIMARY KEY, YesNo VARCHAR(10) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
 INSERT IGNORE INTO YesNo (pk_YesNo, YesNo) VALUES (1, 'Yes'), (0, 'No');
 
+-- EntitySingle's other drop-downs (DropDownListGet), named after their lists: the charges' arrested by and crime class,
+-- the injury's type, status, physical device, hospital and transporting agency (EntityInjury's fk_ keys), the medical
+-- officer's consciousness level and skin, the intake's handedness, the officers' force (attire, team, assignment,
+-- spray, firearm and the distances), the location's outdoor, indoor and public property places and the restraining
+-- order's new or returning victim. The court location reads CourtName, the weather and lighting Weather and Lighting
+-- (db/003-casereport.sql), a business's type ContactType, the offender's force OffenderForceUsed, yes/no questions YesNo.
+CREATE TABLE IF NOT EXISTS ArrestedBy (pk_ArrestedBy INT AUTO_INCREMENT PRIMARY KEY, ArrestedBy VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO ArrestedBy (pk_ArrestedBy, ArrestedBy) VALUES (1, 'Officer'), (2, 'Security'), (3, 'Other Agency'), (4, 'Citizen');
+CREATE TABLE IF NOT EXISTS CrimeClass (pk_CrimeClass INT AUTO_INCREMENT PRIMARY KEY, CrimeClass VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO CrimeClass (pk_CrimeClass, CrimeClass) VALUES (1, 'Felony'), (2, 'Misdemeanor'), (3, 'Infraction');
+CREATE TABLE IF NOT EXISTS InjuryType (pk_InjuryType INT AUTO_INCREMENT PRIMARY KEY, InjuryType VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO InjuryType (pk_InjuryType, InjuryType) VALUES (1, 'Cut'), (2, 'Bruise'), (3, 'Fracture'), (4, 'Burn'), (5, 'Sprain');
+CREATE TABLE IF NOT EXISTS InjuryStatus (pk_InjuryStatus INT AUTO_INCREMENT PRIMARY KEY, InjuryStatus VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO InjuryStatus (pk_InjuryStatus, InjuryStatus) VALUES (1, 'Minor'), (2, 'Serious'), (3, 'Critical'), (4, 'Fatal');
+CREATE TABLE IF NOT EXISTS PhysicalDevice (pk_PhysicalDevice INT AUTO_INCREMENT PRIMARY KEY, PhysicalDevice VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO PhysicalDevice (pk_PhysicalDevice, PhysicalDevice) VALUES (1, 'None'), (2, 'Cane'), (3, 'Crutches'), (4, 'Walker'), (5, 'Wheelchair');
+CREATE TABLE IF NOT EXISTS InjuryHospital (pk_InjuryHospital INT AUTO_INCREMENT PRIMARY KEY, InjuryHospital VARCHAR(100) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO InjuryHospital (pk_InjuryHospital, InjuryHospital) VALUES (1, 'General Hospital'), (2, 'Memorial Hospital'), (3, 'Campus Health Center');
+CREATE TABLE IF NOT EXISTS InjuryTransportingAgency (pk_InjuryTransportingAgency INT AUTO_INCREMENT PRIMARY KEY, InjuryTransportingAgency VARCHAR(100) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO InjuryTransportingAgency (pk_InjuryTransportingAgency, InjuryTransportingAgency) VALUES (1, 'City EMS'), (2, 'Fire Department'), (3, 'Private Ambulance'), (4, 'Police');
+CREATE TABLE IF NOT EXISTS ConciousnessLevel (pk_ConciousnessLevel INT AUTO_INCREMENT PRIMARY KEY, ConciousnessLevel VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO ConciousnessLevel (pk_ConciousnessLevel, ConciousnessLevel) VALUES (1, 'Alert'), (2, 'Responds to Voice'), (3, 'Responds to Pain'), (4, 'Unresponsive');
+CREATE TABLE IF NOT EXISTS Skin (pk_Skin INT AUTO_INCREMENT PRIMARY KEY, Skin VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO Skin (pk_Skin, Skin) VALUES (1, 'Normal'), (2, 'Pale'), (3, 'Flushed'), (4, 'Clammy');
+CREATE TABLE IF NOT EXISTS Handed (pk_Handed INT AUTO_INCREMENT PRIMARY KEY, Handed VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO Handed (pk_Handed, Handed) VALUES (1, 'Right'), (2, 'Left'), (3, 'Both');
+CREATE TABLE IF NOT EXISTS Attire (pk_Attire INT AUTO_INCREMENT PRIMARY KEY, Attire VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO Attire (pk_Attire, Attire) VALUES (1, 'Uniform'), (2, 'Plain Clothes');
+CREATE TABLE IF NOT EXISTS TypeOfTeam (pk_TypeOfTeam INT AUTO_INCREMENT PRIMARY KEY, TypeOfTeam VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO TypeOfTeam (pk_TypeOfTeam, TypeOfTeam) VALUES (1, 'Patrol'), (2, 'Tactical'), (3, 'K-9'), (4, 'Bicycle');
+CREATE TABLE IF NOT EXISTS TypeOfAssignment (pk_TypeOfAssignment INT AUTO_INCREMENT PRIMARY KEY, TypeOfAssignment VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO TypeOfAssignment (pk_TypeOfAssignment, TypeOfAssignment) VALUES (1, 'Patrol'), (2, 'Special Event'), (3, 'Investigation'), (4, 'Off Duty');
+CREATE TABLE IF NOT EXISTS SprayUsed (pk_SprayUsed INT AUTO_INCREMENT PRIMARY KEY, SprayUsed VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO SprayUsed (pk_SprayUsed, SprayUsed) VALUES (1, 'OC'), (2, 'CS'), (3, 'OC/CS');
+CREATE TABLE IF NOT EXISTS TypeOfFirearmUsed (pk_TypeOfFirearmUsed INT AUTO_INCREMENT PRIMARY KEY, TypeOfFirearmUsed VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO TypeOfFirearmUsed (pk_TypeOfFirearmUsed, TypeOfFirearmUsed) VALUES (1, 'Handgun'), (2, 'Shotgun'), (3, 'Rifle');
+CREATE TABLE IF NOT EXISTS Distance (pk_Distance INT AUTO_INCREMENT PRIMARY KEY, Distance VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO Distance (pk_Distance, Distance) VALUES (1, '0-5 feet'), (2, '5-10 feet'), (3, '10-15 feet'), (4, 'Over 15 feet');
+CREATE TABLE IF NOT EXISTS Outdoor (pk_Outdoor INT AUTO_INCREMENT PRIMARY KEY, Outdoor VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO Outdoor (pk_Outdoor, Outdoor) VALUES (1, 'Parking Lot'), (2, 'Street'), (3, 'Sidewalk'), (4, 'Field');
+CREATE TABLE IF NOT EXISTS Indoor (pk_Indoor INT AUTO_INCREMENT PRIMARY KEY, Indoor VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO Indoor (pk_Indoor, Indoor) VALUES (1, 'Residence'), (2, 'Office'), (3, 'Classroom'), (4, 'Store');
+CREATE TABLE IF NOT EXISTS PublicProperty (pk_PublicProperty INT AUTO_INCREMENT PRIMARY KEY, PublicProperty VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO PublicProperty (pk_PublicProperty, PublicProperty) VALUES (1, 'Park'), (2, 'Public Building'), (3, 'Public Transit');
+CREATE TABLE IF NOT EXISTS ResVictim (pk_ResVictim INT AUTO_INCREMENT PRIMARY KEY, ResVictim VARCHAR(50) NOT NULL, IsInactive BOOLEAN NOT NULL DEFAULT 0);
+INSERT IGNORE INTO ResVictim (pk_ResVictim, ResVictim) VALUES (1, 'New'), (2, 'Returning');
+
 -- EntitySingle's parent report search (reports of the user's groups whose number holds the text, recorded between the
 -- dates when given), its zip lookup (city and state of the addresses stored with that zip), the person's unpaid
 -- citations (those of a contact with the same name) and the arrest prints (ArrestCharges, MirandaWarning, IntakeForm,

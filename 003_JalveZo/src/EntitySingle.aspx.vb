@@ -1068,6 +1068,7 @@ Partial Public Class EntitySingle
             If reader.Read() Then
                 ViewState("EntityTypeId") = CInt(reader("fk_EntityType"))
                 If Not reader("fk_ContactType") Is DBNull.Value Then ddlContactType.SelectedValue = reader("fk_ContactType")
+                If Not reader("fk_ContactType") Is DBNull.Value Then ddBusinessType.SelectedValue = reader("fk_ContactType")
                 tbFirstName.Text = reader("FirstName").ToString()
                 tbMiddleName.Text = reader("MiddleName").ToString()
                 tbLastName.Text = reader("LastName").ToString()

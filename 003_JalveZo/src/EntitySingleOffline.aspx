@@ -31,7 +31,7 @@
   <div><asp:Label ID="lblHeelType" runat="server" Text="Heel Type" /> <zen:ZENMERELTextBox ID="tbInjuryHeelType" runat="server" /></div>
   <div><asp:Label ID="lblInjuryHeelHeight" runat="server" Text="Injury Heel Height" /> <zen:ZENMERELTextBox ID="tbInjuryHeelHeight" runat="server" /></div>
   <div><asp:Label ID="lblInjurySpouseName" runat="server" Text="Injury Spouse Name" /> <zen:ZENMERELTextBox ID="tbInjurySpouseName" runat="server" /></div>
-  <div><asp:Label ID="lblInjuryPhysicalDevice" runat="server" Text="Injury Physical Device" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryPhysicalDevice" runat="server" TableName="InjuryPhysicalDevice" /></div>
+  <div><asp:Label ID="lblInjuryPhysicalDevice" runat="server" Text="Injury Physical Device" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryPhysicalDevice" runat="server" TableName="PhysicalDevice" /></div>
   <div><asp:Label ID="lblInjuryFamilyFriendNotified" runat="server" Text="Injury Family Friend Notified" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryFamilyFriendNotified" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblInjuryMedicalOffered" runat="server" Text="Injury Medical Offered" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryMedicalOffered" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblInjuryMedicalRefused" runat="server" Text="Injury Medical Refused" /> <zen:ZENMERELDropDownOffline ID="ddlInjuryMedicalRefused" runat="server" TableName="YesNo" /></div>
@@ -53,7 +53,7 @@
   <div><asp:Label ID="lblHandcuffsUsed" runat="server" Text="Handcuffs Used" /> <zen:ZENMERELDropDownOffline ID="ddArrestHandcuffs" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblReasonForArrest" runat="server" Text="Reason For Arrest" /> <zen:ZENMERELTextBox ID="tbArrestReason" runat="server" /></div>
   <div><asp:Label ID="lblOffenderForceUsed" runat="server" Text="Offender Force Used" /></div>
-  <div><asp:Label ID="lblForceUsedByOffender" runat="server" Text="Force Used By Offender" /> <zen:ZENMERELDropDownOffline ID="ddlOffenderForce" runat="server" TableName="OffenderForce" /></div>
+  <div><asp:Label ID="lblForceUsedByOffender" runat="server" Text="Force Used By Offender" /> <zen:ZENMERELDropDownOffline ID="ddlOffenderForce" runat="server" TableName="OffenderForceUsed" /></div>
   <div><asp:Label ID="lblOfficerForce" runat="server" Text="Officer Force" /></div>
   <div><asp:Panel ID="OffenderForceInputPanel" runat="server" /></div>
   <div><asp:Label ID="lblForceUsedByOfficer" runat="server" Text="Force Used By Officer" /></div>
@@ -147,7 +147,7 @@
   <div><input type="button" id="btnAddOtherIDS" runat="server" value="Add Other IDS" /></div>
   <div><asp:Panel ID="BusinessNamePanel" runat="server" /></div>
   <div><asp:Label ID="lblBusinessName" runat="server" Text="Business Name" /> <zen:ZENMERELTextBox ID="tbBusinessName" runat="server" /></div>
-  <div><asp:Label ID="lblBusinessType" runat="server" Text="Business Type" /> <zen:ZENMERELDropDownOffline ID="ddBusinessType" runat="server" TableName="BusinessType" /></div>
+  <div><asp:Label ID="lblBusinessType" runat="server" Text="Business Type" /> <zen:ZENMERELDropDownOffline ID="ddBusinessType" runat="server" TableName="ContactType" /></div>
   <div><asp:Label ID="lblBAddress" runat="server" Text="BAddress" /></div>
   <div><asp:Label ID="lblBStreetNumber" runat="server" Text="BStreet Number" /></div>
   <div><asp:Label ID="lblBDirection" runat="server" Text="BDirection" /></div>

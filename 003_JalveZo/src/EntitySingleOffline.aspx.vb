@@ -153,6 +153,7 @@ Partial Public Class EntitySingleOffline
     SetItem(root, "/Contact/Entity/Person/Description/EyeColor", ddlEyeColor)
 
     root.SelectSingleNode("/Contact/Entity/Business/Name").InnerText = tbBusinessName.Text
+    SetItem(root, "/Contact/Entity/Business/Type", ddBusinessType)
     root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Name/First").InnerText = tbAFirstName.Text
     root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Name/Middle").InnerText = tbAMiddleName.Text
     root.SelectSingleNode("/Contact/Entity/AgencyRepresentatives/Name/Last").InnerText = tbALastName.Text

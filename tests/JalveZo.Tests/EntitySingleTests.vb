@@ -404,4 +404,48 @@ Public Class EntitySingleTests
         Assert.Contains("9:25", Shown(b.Get(url), "timeInjuryTransport$TimeBox"))
         Assert.Equal(Date.Today.AddHours(9).AddMinutes(25), CDate(Scalar("SELECT i.TransportTime FROM EntityInjury i JOIN Entity e ON e.pk_Entity = i.fk_Entity WHERE e.LastName = @p0", "Etm" & stamp)))
     End Sub
+
+    ''' <summary>
+    ''' The contact's lists on EntitySingle and EntitySingleOffline have items; an injury type, hospital and business type chosen
+    ''' show again after reload, and the offline page writes them into its XML.
+    ''' </summary>
+    <Fact>
+    Public Sub ListsHaveItemsAndTheChosenInjuryAndBusinessTypeShowAgain()
+        Dim stamp As String = (Date.Now.Ticks Mod 1000000).ToString()
+        Dim b As New EntityTests.Browser
+        Dim reportId As Guid = Guid.NewGuid()
+        Dim url As String = OpenContact(b, reportId, "CL-" & stamp, "Eli" & stamp) & "&tab=Injury"
+        Dim offline As String = "EntitySingleOffline.aspx?Id=0&reportid=" & reportId.ToString() & "&Type="
+        Dim options = Function(page As String, list As String) Regex.Match(page, "<select name=""" & Regex.Escape(P & list & "$Item") & """[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value
+        For Each page As String() In {New String() {url, "ddArrestedBy ddAttempted ddlAttire ddbeard ddBusinessType ddConciousnessLevel ddCourtLocation ddCrimeClass " &
+                "ddlDistance ddGlasses ddhanded ddlIndoor ddlInjuryHospital ddlInjuryStatus ddlInjuryTransportingAgency ddlInjuryType ddlLightingConditions ddMustache " &
+                "ddlOfficePresenceAtIncident ddlOutdoor ddlInjuryPhysicalDevice ddlPublicProperty ddSkin ddlSprayUsed ddlSprayUsedDistance ddlTaserusedDistance " &
+                "ddlTypeOfAssignment ddlTypeOfFirearmUsed ddlTypeOfTeam ddlWeatherConditions ddResVictim"}, New String() {offline & "100",
+                "ddBusinessType ddlInjuryHospital ddlInjuryStatus ddlInjuryTransportingAgency ddlInjuryType ddlInjuryPhysicalDevice ddlOffenderForce ddResVictim"}}
+            Dim html As String = b.Get(page(0))
+            For Each list As String In page(1).Split(" "c)
+                Assert.True(Regex.IsMatch(options(html, list), "<option value=""\d+"""), list & " has no items")
+            Next
+        Next
+
+        Dim save() As String = {"ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3"}
+        b.Post(url, b.Get(url), save.Concat({P & "cbIncludeInjury", "on", P & "ddlInjuryType$Item", "3", P & "ddlInjuryHospital$Item", "2"}).ToArray())
+        Dim shown As String = b.Get(url)
+        Assert.Contains("value=""3"" selected=", options(shown, "ddlInjuryType"))
+        Assert.Contains("value=""2"" selected=", options(shown, "ddlInjuryHospital"))
+        Scalar("INSERT INTO Entity (fk_Report, fk_EntityType, BusinessName, RecordDate) VALUES (@p0, 101, @p1, NOW())", reportId.ToString(), "Shop " & stamp)
+        Dim business As String = "Reporting/EntitySingle.aspx?Type=101&reportid=" & reportId.ToString() & "&Id=" & Scalar("SELECT pk_Entity FROM Entity WHERE BusinessName = @p0", "Shop " & stamp).ToString()
+        b.Post(business, b.Get(business), save.Concat({P & "tbBusinessName$Textbox1", "Shop " & stamp, P & "ddBusinessType$Item", "4"}).ToArray())
+        Assert.Contains("value=""4"" selected=", options(b.Get(business), "ddBusinessType"))
+
+        For Each chosen As String() In {New String() {"101", "ddBusinessType", "4", "Entity/Business/Type"}, New String() {"100", "ddlInjuryType", "3", "InjuryInfo/InjuryType"},
+                                        New String() {"100", "ddlInjuryHospital", "2", "InjuryInfo/WhatHospital"}}
+            Dim form As String = b.Get(offline & chosen(0))
+            Dim hdnXML As String = WebUtility.HtmlDecode(Regex.Match(form, "hdnXML"" type=""hidden"" value=""([^""]*)""").Groups(1).Value)
+            form = b.Post(offline & chosen(0), form, save.Concat({P & "hdnXML", hdnXML, P & chosen(1) & "$Item", chosen(2)}).ToArray())
+            Dim xml As New Xml.XmlDocument
+            xml.LoadXml(WebUtility.HtmlDecode(Regex.Match(form, "hdnXML"" type=""hidden"" value=""([^""]*)""").Groups(1).Value))
+            Assert.Equal(chosen(2), xml.SelectSingleNode("/Contact/" & chosen(3) & "/@Id").Value)
+        Next
+    End Sub
 End Class

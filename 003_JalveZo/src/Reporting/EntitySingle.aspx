@@ -15,7 +15,7 @@
   <div><rad:RadAjaxPanel ID="CourtLocationRadAjaxPanel" runat="server" /></div>
   <div><rad:AjaxLoadingPanel ID="AjaxLoadingPanelCourtLocation" runat="server" /></div>
   <div><asp:Image ID="Image13" runat="server" /></div>
-  <div>Court Location <zen:ZENMERELDropDown ID="ddCourtLocation" runat="server" TableName="CourtLocation" /></div>
+  <div>Court Location <zen:ZENMERELDropDown ID="ddCourtLocation" runat="server" TableName="CourtName" /></div>
   <div><asp:Button ID="btnCourtLocation" runat="server" Text="Court Location" /></div>
   <div><asp:Label ID="lblCourtDate" runat="server" Text="Court Date" /> <zen:ZENMERELDatePicker ID="dateCourt" runat="server" /></div>
   <div><asp:Label ID="lblCourtTime" runat="server" Text="Court Time" /> <zen:ZENMERELNewTimePicker ID="timeCourt" runat="server" xDateTextBoxControlID="ctl00$ContentPlaceHolder1$dateCourt" /></div>
@@ -46,7 +46,7 @@
   <asp:Repeater ID="ViolationRepeator" runat="server">
     <ItemTemplate><div><asp:Button ID="btnDelete" runat="server" Text="Delete" CommandName="Delete" CommandArgument='<%# Eval("pk_ArrestReportViolation") %>' /> <%# Eval("Statute") %> <%# Eval("Description") %> <%# Eval("FineAmount") %></div></ItemTemplate>
   </asp:Repeater>
-  <div><asp:Label ID="lblAttempted" runat="server" Text="Attempted" /> <zen:ZENMERELDropDown ID="ddAttempted" runat="server" TableName="Attempted" /></div>
+  <div><asp:Label ID="lblAttempted" runat="server" Text="Attempted" /> <zen:ZENMERELDropDown ID="ddAttempted" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblArrestedBy" runat="server" Text="Arrested By" /> <zen:ZENMERELDropDown ID="ddArrestedBy" runat="server" TableName="ArrestedBy" /></div>
   <div><asp:Label ID="lblComments" runat="server" Text="Comments" /> <zen:ZENMERELTextBox ID="txtComments" runat="server" /></div>
   <div><asp:Label ID="lblMotherName" runat="server" Text="Mother Name" /> <zen:ZENMERELTextBox ID="txtMotherFirst" runat="server" /></div>
@@ -68,7 +68,7 @@
   <div><asp:Label ID="lblEyeAppearance" runat="server" Text="Eye Appearance" /> <zen:ZENMERELTextBox ID="txtEyeAppearance" runat="server" /></div>
   <div><asp:Label ID="lblComplexion" runat="server" Text="Complexion" /> <zen:ZENMERELTextBox ID="txtComplexion" runat="server" /></div>
   <div><asp:Label ID="lblHairStyle" runat="server" Text="Hair Style" /> <zen:ZENMERELTextBox ID="txtHairStyle" runat="server" /></div>
-  <div><asp:Label ID="lblMustache" runat="server" Text="Mustache" /> <zen:ZENMERELDropDown ID="ddMustache" runat="server" TableName="Mustache" /></div>
+  <div><asp:Label ID="lblMustache" runat="server" Text="Mustache" /> <zen:ZENMERELDropDown ID="ddMustache" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblHanded" runat="server" Text="Handed" /> <zen:ZENMERELDropDown ID="ddhanded" runat="server" TableName="Handed" /></div>
   <div><asp:Label ID="lblScars" runat="server" Text="Scars" /> <zen:ZENMERELTextBox ID="txtScars" runat="server" /></div>
   <div><asp:Label ID="lblSuicide" runat="server" Text="Suicide" /> <zen:ZENMERELTextBox ID="txtSuicideRemarks" runat="server" /></div>
@@ -76,8 +76,8 @@
   <div><asp:Label ID="lblSubjectBehaviour" runat="server" Text="Subject Behaviour" /> <zen:ZENMERELTextBox ID="txtSubjectBehaviour" runat="server" /></div>
   <div><asp:Label ID="lblTeeth" runat="server" Text="Teeth" /> <zen:ZENMERELTextBox ID="txtTeeth" runat="server" /></div>
   <div><asp:Label ID="lblSpeech" runat="server" Text="Speech" /> <zen:ZENMERELTextBox ID="txtSpeech" runat="server" /></div>
-  <div><asp:Label ID="lblGlasses" runat="server" Text="Glasses" /> <zen:ZENMERELDropDown ID="ddGlasses" runat="server" TableName="Glasses" /></div>
-  <div><asp:Label ID="lblBeard" runat="server" Text="Beard" /> <zen:ZENMERELDropDown ID="ddbeard" runat="server" TableName="Beard" /></div>
+  <div><asp:Label ID="lblGlasses" runat="server" Text="Glasses" /> <zen:ZENMERELDropDown ID="ddGlasses" runat="server" TableName="YesNo" /></div>
+  <div><asp:Label ID="lblBeard" runat="server" Text="Beard" /> <zen:ZENMERELDropDown ID="ddbeard" runat="server" TableName="YesNo" /></div>
   <div><asp:Panel ID="Panel4" runat="server" /></div>
   <div><asp:Label ID="lblCallMadeto" runat="server" Text="Call Madeto" /> <zen:ZENMERELTextBox ID="txtCallTo" runat="server" /></div>
   <div><asp:Label ID="lblCallDate" runat="server" Text="Call Date" /> <zen:ZENMERELDatePicker ID="datePhoneCallDate" runat="server" /></div>
@@ -126,7 +126,7 @@
   </asp:Repeater>
   <div><asp:Label ID="lblForceComments" runat="server" Text="Force Comments" /> <zen:ZENMERELTextBox ID="tbForceComments" runat="server" /></div>
   <div><asp:Panel ID="pnlOfficerForceAdditionalInfo" runat="server" /></div>
-  <div><asp:Label ID="lblOfficePresenceAtIncident" runat="server" Text="Office Presence At Incident" /> <zen:ZENMERELDropDown ID="ddlOfficePresenceAtIncident" runat="server" TableName="OfficePresenceAtIncident" /></div>
+  <div><asp:Label ID="lblOfficePresenceAtIncident" runat="server" Text="Office Presence At Incident" /> <zen:ZENMERELDropDown ID="ddlOfficePresenceAtIncident" runat="server" TableName="YesNo" /></div>
   <div><asp:Label ID="lblOfficerInvolved" runat="server" Text="Officer Involved" /> <zen:ZENMERELTextBox ID="txtOfficerInvolved" runat="server" /></div>
   <div><asp:Label ID="lblPoliceAssisted" runat="server" Text="Police Assisted" /></div>
   <div><zen:ZENMERELCheckbox ID="chbPoliceAssisted" runat="server" Text="Chb Police Assisted" /></div>
@@ -143,7 +143,7 @@
   <div><asp:Panel ID="pnlSprayUsed" runat="server" /></div>
   <div><asp:Label ID="lblTimesSprayed" runat="server" Text="Times Sprayed" /> <zen:ZENMERELTextBox ID="tbTimesSprayed" runat="server" /></div>
   <div><asp:Label ID="lblTypeOfSprayUsed" runat="server" Text="Type Of Spray Used" /> <zen:ZENMERELDropDown ID="ddlSprayUsed" runat="server" TableName="SprayUsed" /></div>
-  <div><asp:Label ID="lblSprayUsedDistance" runat="server" Text="Spray Used Distance" /> <zen:ZENMERELDropDown ID="ddlSprayUsedDistance" runat="server" TableName="SprayUsedDistance" /></div>
+  <div><asp:Label ID="lblSprayUsedDistance" runat="server" Text="Spray Used Distance" /> <zen:ZENMERELDropDown ID="ddlSprayUsedDistance" runat="server" TableName="Distance" /></div>
   <div><asp:Label ID="lblSprayusedDuration" runat="server" Text="Sprayused Duration" /> <zen:ZENMERELTextBox ID="tbSprayusedDuration" runat="server" /></div>
   <div><asp:Label ID="lblSprayUsedDurationSeconds" runat="server" Text="Spray Used Duration Seconds" /></div>
   <div><asp:Label ID="lblSprayusedTakeEffect" runat="server" Text="Sprayused Take Effect" /> <zen:ZENMERELTextBox ID="tbSprayUsedTakeEffect" runat="server" /></div>
@@ -318,14 +318,14 @@
   <div>Middle Name <zen:ZENMERELTextBox ID="tbMiddleName" runat="server" /></div>
   <div>Last Name <zen:ZENMERELTextBox ID="tbLastName" runat="server" /></div>
   <div>Business Number <zen:ZENMERELTextBox ID="txtBusinessNumber" runat="server" /></div>
-  <div>Business Type <zen:ZENMERELDropDown ID="ddBusinessType" runat="server" TableName="BusinessType" /></div>
+  <div>Business Type <zen:ZENMERELDropDown ID="ddBusinessType" runat="server" TableName="ContactType" /></div>
   <div>AMiddle Name <zen:ZENMERELTextBox ID="tbAMiddleName" runat="server" /></div>
   <div>ALast Name <zen:ZENMERELTextBox ID="tbALastName" runat="server" /></div>
   <div>Agency Title <zen:ZENMERELTextBox ID="tbAgencyTitle" runat="server" /></div>
   <div>ABadge Number <zen:ZENMERELTextBox ID="tbABadgeNumber" runat="server" /></div>
   <div><uc:Agency ID="ddtAgency" runat="server" /></div>
   <div><asp:Label ID="lblTaserusedDistance" runat="server" Text="Taserused Distance" /></div>
-  <div><asp:Label ID="lblTaserusedDistanceBetween" runat="server" Text="Taserused Distance Between" /> <zen:ZENMERELDropDown ID="ddlTaserusedDistance" runat="server" TableName="TaserusedDistance" /></div>
+  <div><asp:Label ID="lblTaserusedDistanceBetween" runat="server" Text="Taserused Distance Between" /> <zen:ZENMERELDropDown ID="ddlTaserusedDistance" runat="server" TableName="Distance" /></div>
   <div><zen:ZENMERELCheckbox ID="cbTaserusedWarningGiven" runat="server" Text="Taserused Warning Given" /></div>
   <div><zen:ZENMERELCheckbox ID="cbTaserusedStunContact" runat="server" Text="Taserused Stun Contact" /></div>
   <div><zen:ZENMERELCheckbox ID="cbTaserusedDartContct" runat="server" Text="Taserused Dart Contct" /></div>
@@ -359,8 +359,8 @@
   <div><asp:Label ID="lblPublicProperty" runat="server" Text="Public Property" /></div>
   <div><zen:ZENMERELCheckbox ID="cbPublicProperty" runat="server" Text="Public Property" /></div>
   <div>Public Property <zen:ZENMERELDropDown ID="ddlPublicProperty" runat="server" TableName="PublicProperty" /></div>
-  <div><asp:Label ID="lblWeatherConditions" runat="server" Text="Weather Conditions" /> <zen:ZENMERELDropDown ID="ddlWeatherConditions" runat="server" TableName="WeatherConditions" /></div>
-  <div><asp:Label ID="lblLightingConditions" runat="server" Text="Lighting Conditions" /> <zen:ZENMERELDropDown ID="ddlLightingConditions" runat="server" TableName="LightingConditions" /></div>
+  <div><asp:Label ID="lblWeatherConditions" runat="server" Text="Weather Conditions" /> <zen:ZENMERELDropDown ID="ddlWeatherConditions" runat="server" TableName="Weather" /></div>
+  <div><asp:Label ID="lblLightingConditions" runat="server" Text="Lighting Conditions" /> <zen:ZENMERELDropDown ID="ddlLightingConditions" runat="server" TableName="Lighting" /></div>
   <div><asp:Button ID="btnPrintUsedForce" runat="server" Text="Print Used Force" /></div>
   <asp:Panel ID="pnlTrespassInfo" runat="server">
     <div><asp:Label ID="lblTrespasserInformation" runat="server" Text="Trespasser Information" /></div>
@@ -456,7 +456,7 @@
   <div>Restraining Order No <zen:ZENMERELTextBox ID="tbRestrainNum" runat="server" /></div>
   <div>Restraining Order Expires <zen:ZENMERELDatePicker ID="dtRestrainExp" runat="server" /></div>
   <div>Conditions Of Restraining Order <zen:ZENMERELTextBox ID="tbResCond" runat="server" /></div>
-  <div>Victim <zen:ZENMERELDropDown ID="ddResVictim" runat="server" /></div>
+  <div>Victim <zen:ZENMERELDropDown ID="ddResVictim" runat="server" TableName="ResVictim" /></div>
   <div><asp:Label ID="Body" runat="server" Text="Body" /></div>
 </asp:Content>
 
