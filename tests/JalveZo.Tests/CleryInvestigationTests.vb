@@ -131,8 +131,9 @@ Public Class CleryInvestigationTests
 
     <Fact>
     Public Sub CleryReviewSearchCountsArrestsAndReferralsInItsDates()
-        Dim inside As String = MakeCleryReport("Robbery", New Date(2021, 3, 10))
-        Dim outside As String = MakeCleryReport("Robbery", New Date(2021, 6, 10))
+        ' The range's last day is in it, the next day is not.
+        Dim inside As String = MakeCleryReport("Robbery", New Date(2021, 3, 31, 15, 0, 0))
+        Dim outside As String = MakeCleryReport("Robbery", New Date(2021, 4, 1, 10, 0, 0))
         Dim b As New Browser
         b.Logon()
         b.Get("Modules/Clery/CleryReviewSearch.aspx")
