@@ -957,12 +957,14 @@ Partial Public Class frmAddEditContact
             Entity.Entity_Phone_Information.Columns.Add("fk_PhoneType", GetType(Integer))
             Entity.Entity_Phone_Information.Columns.Add("PhoneNumber", GetType(String))
             Entity.Entity_Phone_Information.Columns.Add("Extension", GetType(String))
+            Entity.Entity_Phone_Information.Columns.Add("PhoneType", GetType(String))
         End If
         If Entity.Entity_Other_Information Is Nothing Then
             Entity.Entity_Other_Information = New DataTable
             Entity.Entity_Other_Information.Columns.Add("pk_EntityOtherID", GetType(Integer))
             Entity.Entity_Other_Information.Columns.Add("fk_IDNumberType", GetType(Integer))
             Entity.Entity_Other_Information.Columns.Add("Number", GetType(String))
+            Entity.Entity_Other_Information.Columns.Add("IDNumberType", GetType(String))
         End If
         dgvPhoneNumbers.DataSource = Entity.Entity_Phone_Information
         dgvOther.DataSource = Entity.Entity_Other_Information
@@ -975,7 +977,7 @@ Partial Public Class frmAddEditContact
             Entity.Save_Entity_Phone_Data(ctlPhoneType.Selected_Value, tbPhone.Text, tbPhoneExt.Text, _Master_ID)
             Entity.Entity_Phone_Information = Entity.Load_Entity_Phone_Information()
         Else
-            Entity.Entity_Phone_Information.Rows.Add(DBNull.Value, ctlPhoneType.Selected_Value, tbPhone.Text, tbPhoneExt.Text)
+            Entity.Entity_Phone_Information.Rows.Add(DBNull.Value, ctlPhoneType.Selected_Value, tbPhone.Text, tbPhoneExt.Text, ctlPhoneType.Selected_Text)
         End If
         tbPhone.Clear()
         tbPhoneExt.Clear()
@@ -1001,7 +1003,7 @@ Partial Public Class frmAddEditContact
             Entity.Save_Entity_Other_Data(ctlOtherType.Selected_Value, tbOtherNumber.Text)
             Entity.Entity_Other_Information = Entity.Load_Entity_OtherID()
         Else
-            Entity.Entity_Other_Information.Rows.Add(DBNull.Value, ctlOtherType.Selected_Value, tbOtherNumber.Text)
+            Entity.Entity_Other_Information.Rows.Add(DBNull.Value, ctlOtherType.Selected_Value, tbOtherNumber.Text, ctlOtherType.Selected_Text)
         End If
         tbOtherNumber.Clear()
         Show_Numbers()
@@ -1055,6 +1057,7 @@ Partial Public Class frmAddEditContact
             Entity.Entity_Phone_Information = Entity.Load_Entity_Phone_Information()
         Else
             row("fk_PhoneType") = ctlPhoneType.Selected_Value
+            row("PhoneType") = ctlPhoneType.Selected_Text
             row("PhoneNumber") = tbPhone.Text
             row("Extension") = tbPhoneExt.Text
         End If

@@ -290,4 +290,38 @@ Partial Public Class CallWindowTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub A_New_Person_Shows_Each_Phone_And_Other_Id_Type_As_Added_And_Saved()
+        Dim main As frmMain = Start_Main()
+        Try
+            New_Call(main, "Added Type Hall")
+            Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            Dim added As New List(Of String), saved As String = ""
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.tbLastName.Text = "Typed"
+                                                 For Each type As Integer In {2, 3}
+                                                     f.ctlPhoneType.Selected_Value = type
+                                                     f.tbPhone.Text = "555-017" & type
+                                                     f.btnPhoneAdd.PerformClick()
+                                                     f.ctlOtherType.Selected_Value = type - 1
+                                                     f.tbOtherNumber.Text = "N" & type
+                                                     f.btnOtherAdd.PerformClick()
+                                                     added.Add(Shown_Rows(f.dgvPhoneNumbers, "PhoneNumber", "PhoneType") & "|" & Shown_Rows(f.dgvOther, "Number", "IDNumberType"))
+                                                 Next
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            contacts.btnAdd.PerformClick()
+            contacts.dgvContacts.Rows(0).Selected = True
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 saved = Shown_Rows(f.dgvPhoneNumbers, "PhoneNumber", "PhoneType") & "|" & Shown_Rows(f.dgvOther, "Number", "IDNumberType")
+                                                 f.btnCancel.PerformClick()
+                                             End Sub)
+            contacts.btnEdit.PerformClick()
+            Assert.Equal({"555-0172/Work|N2/Student ID", "555-0172/Work|555-0173/Cell|N2/Student ID|N3/Passport"}, added)
+            Assert.Equal(added(1), saved)
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
 End Class
