@@ -204,6 +204,14 @@ Partial Public Class EntitySingleOffline
     root.SelectSingleNode("/Contact/TressPasserInfo/PrimaryPoliceOfficer").InnerText = tbPoliceOfficer.Text
     CType(root.SelectSingleNode("/Contact/TressPasserInfo/ReasonForBarring"), XmlElement).SetAttribute("Id", CStr(ddtReason.SelectedValue))
     root.SelectSingleNode("/Contact/TressPasserInfo/AdditionalComments").InnerText = tbTresCond.Text
+
+    SetInclude(root, "/Contact/RestrainingInfo", "HasRestrainingInfo", cbIncludeRestrain)
+    SetItem(root, "/Contact/RestrainingInfo/RestrainingOrderIssued", ddHasRestrain)
+    root.SelectSingleNode("/Contact/RestrainingInfo/IssuingCourt").InnerText = tbIssueCrt.Text
+    root.SelectSingleNode("/Contact/RestrainingInfo/RestrainingOrderNo").InnerText = tbRestrainNum.Text
+    If Not dtRestrainExp.xIsEmpty Then root.SelectSingleNode("/Contact/RestrainingInfo/DateRestrainingExpire").InnerText = dtRestrainExp.xDate.ToShortDateString()
+    root.SelectSingleNode("/Contact/RestrainingInfo/ConditionsOfRestainingOrder").InnerText = tbResCond.Text
+    SetItem(root, "/Contact/RestrainingInfo/Victim", ddResVictim)
     hdnXML.Value = root.OuterXml
   End Sub
 

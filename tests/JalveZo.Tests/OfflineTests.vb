@@ -292,6 +292,36 @@ Public Class OfflineTests
     End Sub
 
     ''' <summary>
+    ''' The contact screen's side Save writes the restraining order into the page's XML; synced by ReportSync, the contact's
+    ''' restraining order shows on the online contact page. A contact saved without Include Restrain gets none.
+    ''' </summary>
+    <Fact>
+    Public Sub RestrainingOrderIsSyncedWhenIncluded()
+        Dim b As Browser = Browser.LoggedOn()
+        b.NewActivityReport()
+        Dim report As Xml.XmlDocument = b.PageXml()
+        report.DocumentElement.SetAttribute("RecordDate", "12/14/2026 10:00:00")
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 8), contacts As String = ""
+        For Each include As String In {"cbIncludeRestrain", "unticked"}
+            b.Open("EntitySingleOffline.aspx?Id=0&Type=100&reportid=" & b.NewActivityReport())
+            AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "tbLastName$Textbox1", include & tag, C & include, "on",
+                                 C & "ddHasRestrain$Item", "1", C & "tbIssueCrt$Textbox1", "County Court", C & "tbRestrainNum$Textbox1", "RO-" & tag,
+                                 C & "dtRestrainExp$DateTextBox", "6/30/2028", C & "tbResCond$Textbox1", "Stay away", C & "ddResVictim$Item", "2"))
+            contacts &= b.PageXml().OuterXml
+        Next
+        AssertNoError(b.Sync("hdnFilesToDeleteList", "<Report>" & report.OuterXml & "<Contacts>" & contacts &
+                             "</Contacts><Animals/><Vehicles/><Properties/><ExternalAgencyInformations/></Report>"))
+        Assert.Null(Scalar("SELECT r.fk_Entity FROM EntityRestrain r JOIN Entity e ON e.pk_Entity = r.fk_Entity WHERE e.LastName = @p0", "unticked" & tag))
+        Dim entity As Object = Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", "cbIncludeRestrain" & tag)
+        Dim page As String = b.Open("Reporting/EntitySingle.aspx?Type=100&tab=Trespass&Id=" & entity.ToString() & "&reportid=" &
+                                    Scalar("SELECT fk_Report FROM Entity WHERE pk_Entity = @p0", entity).ToString())
+        For Each shown As String In {"value=""County Court""", "value=""RO-" & tag & """", "value=""6/30/2028""", "value=""Stay away""",
+                                     "value=""1"" selected=""selected"">Yes<", "value=""2"" selected=""selected"">Returning<"}
+            Assert.Contains(shown, page)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The property screen lists the property dispositions; its side Save files the item in its
     ''' report's file in NetworkPath, which ReportSync's Submit stores with the report (an activity
     ''' or a case report; the file then holds none of the report's own sections).
