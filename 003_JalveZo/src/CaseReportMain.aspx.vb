@@ -1148,6 +1148,20 @@ Partial Public Class CaseReportMain
                 Me._sqlConn.Close()
             End If
         End Try
+
+        ' The person chosen in ddWhoWasInjured is marked injured, as ReportSync marks an offline report's.
+        If ddWhoWasInjured.SelectedValue = -1 Then Exit Sub
+        cmd = New SqlCommand("dbo.[EntityAdditionalInfoUpdate]", Me._sqlConn)
+        cmd.CommandType = CommandType.StoredProcedure
+        cmd.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4)).Value = Session("userguid")
+        cmd.Parameters.Add(New SqlParameter("@pk_Entity", SqlDbType.Int, 4)).Value = ddWhoWasInjured.SelectedValue
+        cmd.Parameters.Add(New SqlParameter("@IsInjured", SqlDbType.Bit, 1)).Value = True
+        Try
+            Me._sqlConn.Open()
+            cmd.ExecuteNonQuery()
+        Finally
+            Me._sqlConn.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -1637,6 +1651,18 @@ Partial Public Class CaseReportMain
             ddUserList.DataBind()
             ddManagerOnDuty.TableName = "SQL:Exec GroupSupervisorList " & Session("userguid") & ", @fk_Group=" & ViewState("groupid")
             ddManagerOnDuty.DataBind()
+            ' The lists of the report's contacts, the group's users and the persons not yet injured, as
+            ' CaseReportMainOffline's BuildDropdownLists sets them, filled before the sections choose their values.
+            For Each dd As JalteNor.ZENMERELDropDown In New JalteNor.ZENMERELDropDown() {ddSubjectsName, ddAlarmStartedBy, ddKeyholder, ddOffender, ddPersonCausingDamage, ddPersonWhoStartedFire, ddFireReportedBy}
+                dd.TableName = "SQL:Exec ReportContact '" & ViewState("reportid").ToString() & "', @fk_ContactType=''"
+                dd.DataBind()
+            Next
+            For Each dd As JalteNor.ZENMERELDropDown In New JalteNor.ZENMERELDropDown() {ddApprehendedBy, ddOfficerGivingFirstAid, ddSceneofAccidentExaminedBy, ddOfficerWitness}
+                dd.TableName = ddUserList.TableName
+                dd.DataBind()
+            Next
+            ddWhoWasInjured.TableName = "SQL:Exec ReportUnInjuredPersonsList " & Session("userguid") & ", '" & ViewState("reportid").ToString() & "'"
+            ddWhoWasInjured.DataBind()
 
             LoadAlarmReport()
             LoadDamageReport()

@@ -431,6 +431,42 @@ Public Class CaseReportTests
         Assert.Contains("window.close()", b.Page)
     End Sub
 
+    ''' <summary>The lists of the report's contacts (two persons, two businesses), the group's users and who was injured offer
+    ''' them; the chosen ones are stored and chosen again, the officer witness and injured person added, and an unchanged
+    ''' Save keeps them.</summary>
+    <Fact>
+    Public Sub PeopleListsOfferTheContactsAndUsersAndKeepTheChosenOnes()
+        Dim b As Browser = Browser.LoggedOn()
+        b.Open("Reporting/CaseReportMain.aspx?refreshp=y&groupid=1")
+        Dim reportId As String = Regex.Match(b.LastUrl.Query, "reportid=([0-9a-fA-F-]+)").Groups(1).Value
+        Dim p(3) As String
+        For i As Integer = 0 To 3
+            p(i) = CStr(Scalar("INSERT INTO Entity (fk_Report, fk_EntityType, FirstName, LastName, BusinessName) VALUES (@p0, @p1, 'Al', @p2, @p3); SELECT LAST_INSERT_ID()",
+                               reportId, If(i < 2, 100, 101), "P" & i, If(i < 2, DBNull.Value, CObj("Shop" & i))))
+        Next
+        Dim chosen As String() = {"ddAlarmStartedBy", p(0), "ddKeyholder", p(2), "ddOffender", p(1), "ddPersonCausingDamage", p(3), "ddPersonWhoStartedFire", p(0),
+            "ddFireReportedBy", p(2), "ddSubjectsName", p(1), "ddApprehendedBy", "1", "ddOfficerGivingFirstAid", "1", "ddSceneofAccidentExaminedBy", "1", "ddOfficerWitness", "1", "ddWhoWasInjured", p(1)}
+        b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
+        Dim fields As New List(Of String) From {"ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3"}
+        For i As Integer = 0 To chosen.Length - 1 Step 2
+            Dim options As String = Regex.Match(b.Page, "<select name=""" & Regex.Escape(C & chosen(i) & "$Item") & """[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value
+            Assert.True(options.Contains("value=""" & chosen(i + 1) & """") AndAlso (i >= 14 OrElse options.Contains("value=""" & p(3) & """")), chosen(i))
+            fields.AddRange({C & chosen(i) & "$Item", chosen(i + 1)})
+        Next
+        b.Post(fields.ToArray())
+        AssertNoError(b)
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM ReportTheftObserver WHERE fk_Report = @p0 AND fk_Officer = 1", reportId)))
+        Assert.True(CBool(Scalar("SELECT IsInjured FROM Entity WHERE pk_Entity = @p0", p(1))))
+
+        b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
+        b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3")
+        b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
+        For i As Integer = 0 To 19 Step 2
+            Assert.Matches("\$" & chosen(i) & "\$Item""[^>]*>((?!</select>).)*<option value=""" & chosen(i + 1) & """ selected=""selected"">", b.Page.Replace(vbLf, " "))
+        Next
+        Assert.Equal(p(0) & p(2) & p(1) & "1", CStr(Scalar("SELECT CONCAT(a.fk_AlarmStarter, a.fk_Keyholder, i.fk_Offender, i.fk_FirstAidOfficer) FROM AlarmInfoReport a JOIN InjuryInfoReport i ON i.fk_Report = a.fk_Report WHERE a.fk_Report = @p0", reportId)))
+    End Sub
+
     ''' <summary>The case report's lists, the offline case report's and the offline property's UCR code have items; the
     ''' weather, alarm type and lighting saved on the case report are chosen again when it is opened.</summary>
     <Fact>
