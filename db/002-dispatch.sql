@@ -697,11 +697,11 @@ BEGIN
     END IF;
 END$$
 
--- Completing a call also ends its officers' active dispatch; reopening clears the completion.
+-- Completing a call also ends its officers' active dispatch and frees its lock; reopening clears the completion.
 CREATE PROCEDURE Dispatch_V2_SecurityCall_Complete(IN pk_DispatchCall INT, IN IsCompleted BOOLEAN)
 BEGIN
     UPDATE DispatchCall c SET c.IsCompleted = IsCompleted, c.CallCompletionTime = IF(IsCompleted, NOW(), NULL),
-        c.fk_CurrentEditor = NULL WHERE c.pk_DispatchCall = pk_DispatchCall;
+        c.fk_CurrentEditor = IF(IsCompleted, NULL, c.fk_CurrentEditor) WHERE c.pk_DispatchCall = pk_DispatchCall;
     IF IsCompleted THEN
         UPDATE DispatchedOfficer o SET o.IsActivelyDispatched = 0, o.CompletedTime = COALESCE(o.CompletedTime, NOW())
             WHERE o.fk_DispatchCall = pk_DispatchCall;

@@ -58,10 +58,10 @@ Public Class CallWindowTests
     End Sub
 
     ''' <summary>The main window, started as the program starts it: its logon is answered as a dispatcher would.</summary>
-    Private Shared Function Start_Main() As frmMain
+    Private Shared Function Start_Main(Optional ByVal user As String = "dispatcher", Optional ByVal password As String = "dispatch") As frmMain
         When_Shown(Of frmLogon)(Sub(logon)
-                                    logon.tbUserName.Text = "dispatcher"
-                                    logon.tbPassword.Text = "dispatch"
+                                    logon.tbUserName.Text = user
+                                    logon.tbPassword.Text = password
                                     logon.btnOK.PerformClick()
                                     logon.clbGroups.SetItemChecked(0, True)
                                     logon.btnOK.PerformClick()
@@ -393,6 +393,39 @@ Public Class CallWindowTests
             Assert.Equal("True " & other, stored(0).ToString & " " & stored(1).ToString)
         Finally
             Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_Call_Reopened_By_Its_Holder_Stays_Locked_Until_Closed()
+        Dim mainA As frmMain = Start_Main()
+        Dim mainB As frmMain = Nothing
+        Try
+            Dim location As String = "Reopened Hall " & Guid.NewGuid.ToString("N")
+            Dim callId As Integer = New_Call(mainA, location)
+            mainA.ToolStripButton_Complete.PerformClick()
+            mainA.Open_Call(callId)
+            mainA.ToolStripButton_Reopen.PerformClick()
+            ' B, at another desk, opens it read only; B's Save, Complete and Delete change nothing.
+            mainB = Start_Main("admin", "admin")
+            mainB.Open_Call(callId)
+            Assert.Equal("Read only: dispatcher", mainB.childCall.lblReadOnly.Text)
+            mainB.childCall.tbLocation2.Text = "Changed"
+            For Each handler As String In {"Save_Call", "Complete_Call", "Delete_Call"}
+                mainB.GetType().GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(mainB, {mainB, EventArgs.Empty})
+            Next
+            Dim stored As DataRow = Sql("SELECT Location, IsCompleted, IsDeleted, fk_CurrentEditor FROM DispatchCall WHERE pk_DispatchCall = " & callId).Rows(0)
+            Assert.Equal(location & " False False 200", String.Join(" ", stored.ItemArray))
+            ' A closes it (its own program's call state), then B opens it editable.
+            GlobalSettings.Call_Locked = False
+            GlobalSettings.Active_Call_ID = callId
+            mainA.ToolStripButton_Close.PerformClick()
+            mainB.Open_Call(callId)
+            Assert.False(GlobalSettings.Read_Only)
+            Assert.True(mainB.ToolStripButton_Save.Enabled)
+        Finally
+            If mainB IsNot Nothing Then Close_Main(mainB)
+            Close_Main(mainA)
         End Try
     End Sub
 
