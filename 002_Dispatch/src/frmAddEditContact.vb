@@ -1086,6 +1086,7 @@ Partial Public Class frmAddEditContact
             Business.Business_Phone_Information.Columns.Add("fk_PhoneType", GetType(Integer))
             Business.Business_Phone_Information.Columns.Add("PhoneNumber", GetType(String))
             Business.Business_Phone_Information.Columns.Add("Extension", GetType(String))
+            Business.Business_Phone_Information.Columns.Add("PhoneType", GetType(String))
         End If
         dgvBusinessPhoneNumbers.DataSource = Business.Business_Phone_Information
     End Sub
@@ -1097,7 +1098,7 @@ Partial Public Class frmAddEditContact
             Business.Save_Business_Phone_Data(GlobalSettings.Authentication.ActiveUser.Id, _Entity_ID, ctlBPhoneType.Selected_Value, tbBPhone.Text, tbBExt.Text, _Master_ID)
             Business.Business_Phone_Information = Business.Load_Business_Phone_Information()
         Else
-            Business.Business_Phone_Information.Rows.Add(DBNull.Value, ctlBPhoneType.Selected_Value, tbBPhone.Text, tbBExt.Text)
+            Business.Business_Phone_Information.Rows.Add(DBNull.Value, ctlBPhoneType.Selected_Value, tbBPhone.Text, tbBExt.Text, ctlBPhoneType.Selected_Text)
         End If
         tbBPhone.Clear()
         tbBExt.Clear()
@@ -1112,6 +1113,7 @@ Partial Public Class frmAddEditContact
             Business.Business_Phone_Information = Business.Load_Business_Phone_Information()
         Else
             row("fk_PhoneType") = ctlBPhoneType.Selected_Value
+            row("PhoneType") = ctlBPhoneType.Selected_Text
             row("PhoneNumber") = tbBPhone.Text
             row("Extension") = tbBExt.Text
         End If

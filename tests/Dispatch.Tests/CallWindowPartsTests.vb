@@ -224,11 +224,12 @@ Partial Public Class CallWindowTests
     End Function
 
     <Fact>
-    Public Sub A_Business_Shows_Its_Phone_Types_Again()
+    Public Sub A_Business_Shows_Its_Phone_Types_As_Added_And_Again()
         Dim main As frmMain = Start_Main()
         Try
             New_Call(main, "Phone Type Hall")
             Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            Dim added As String = ""
             When_Shown(Of frmAddEditContact)(Sub(f)
                                                  f.TabControl_Entity.SelectedTab = f.TabPage_Business
                                                  f.tbBusinessName.Text = "Typed Phones Inc"
@@ -238,6 +239,7 @@ Partial Public Class CallWindowTests
                                                  f.ctlBPhoneType.Selected_Value = 3
                                                  f.tbBPhone.Text = "555-0162"
                                                  f.btnBPhoneAdd.PerformClick()
+                                                 added = Shown_Rows(f.dgvBusinessPhoneNumbers, "PhoneNumber", "PhoneType")
                                                  f.btnOK.PerformClick()
                                              End Sub)
             contacts.btnAdd.PerformClick()
@@ -249,6 +251,7 @@ Partial Public Class CallWindowTests
                                              End Sub)
             contacts.btnEdit.PerformClick()
             Assert.Equal("555-0161/Work|555-0162/Cell", phones)
+            Assert.Equal(phones, added)
         Finally
             Close_Main(main)
         End Try
