@@ -14,13 +14,6 @@ CREATE TABLE IF NOT EXISTS ReportSupplement (
   PRIMARY KEY (fk_Report, fk_SupplementTo)
 );
 
--- The persons injured in a case report's injury section.
-CREATE TABLE IF NOT EXISTS ReportInjuredPerson (
-  fk_Report CHAR(36) NOT NULL,
-  fk_Entity INT NOT NULL,
-  PRIMARY KEY (fk_Report, fk_Entity)
-);
-
 -- The case report's drop-down lists (DropDownListGet), named after the key each one stores: the alarm
 -- section's fk_AlarmType and fk_KeyholderIdType, the fire section's fk_StructureType, fk_AlarmNature,
 -- fk_AlarmMethod and fk_FireExtType, the injury section's fk_SurfaceType, fk_Lighting and fk_Weather
@@ -154,7 +147,7 @@ BEGIN
     SELECT i.fk_IncidentType, i.IsAttempted FROM ReportIncident i WHERE i.fk_Report = pk_Report;
     SELECT c.fk_IncidentCostItem, c.ItemCost FROM IncidentCost c WHERE c.fk_Report = pk_Report ORDER BY c.pk_IncidentCost;
     SELECT h.fk_HateCrimeType FROM ReportHateCrime h WHERE h.fk_Report = pk_Report;
-    SELECT e.FirstName, e.LastName FROM ReportInjuredPerson i JOIN Entity e ON e.pk_Entity = i.fk_Entity WHERE i.fk_Report = pk_Report;
+    SELECT e.FirstName, e.LastName FROM Entity e WHERE e.fk_Report = pk_Report AND e.IsDeleted = 0 AND e.IsInjured = 1;
     SELECT u.`User` AS ReviewerName, v.RecordDate AS ReviewDate
       FROM ReviewReport v
       JOIN Report r ON r.pk_Report = v.fk_Report
@@ -217,7 +210,7 @@ DROP PROCEDURE IF EXISTS ReportInjuredPersonsList$$
 CREATE PROCEDURE ReportInjuredPersonsList(IN fk_User INT, IN fk_Report CHAR(36))
 BEGIN
     SELECT e.pk_Entity, e.FirstName, e.LastName
-      FROM ReportInjuredPerson i JOIN Entity e ON e.pk_Entity = i.fk_Entity WHERE i.fk_Report = fk_Report;
+      FROM Entity e WHERE e.fk_Report = fk_Report AND e.IsDeleted = 0 AND e.IsInjured = 1;
 END$$
 
 -- The reports this report is a supplement to; SupplementToReports reads the date at position 2 and the
