@@ -142,11 +142,12 @@ Partial Public Class CallWindowTests
     End Sub
 
     <Fact>
-    Public Sub A_Person_Shows_Its_Gender_Race_Colours_And_Phone_Type_Again()
+    Public Sub A_Person_Shows_Its_Gender_Race_Colours_And_Phone_Type_As_Added_And_Again()
         Dim main As frmMain = Start_Main()
         Try
             New_Call(main, "Lookup Hall")
             Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            Dim added As String = ""
             When_Shown(Of frmAddEditContact)(Sub(f)
                                                  f.tbLastName.Text = "Lookup"
                                                  f.ctlGender.Selected_Value = 2
@@ -156,6 +157,7 @@ Partial Public Class CallWindowTests
                                                  f.ctlPhoneType.Selected_Value = 3
                                                  f.tbPhone.Text = "555-0142"
                                                  f.btnPhoneAdd.PerformClick()
+                                                 added = Shown_Rows(f.dgvPhoneNumbers, "PhoneNumber", "PhoneType")
                                                  f.btnOK.PerformClick()
                                              End Sub)
             contacts.btnAdd.PerformClick()
@@ -174,6 +176,7 @@ Partial Public Class CallWindowTests
                                              End Sub)
             contacts.btnDetails.PerformClick()
             Assert.Equal("Female|Asian|Red|Green|Cell", edited)
+            Assert.Equal("555-0142/Cell", added)
             Assert.Equal(edited, details)
         Finally
             Close_Main(main)
@@ -258,11 +261,12 @@ Partial Public Class CallWindowTests
     End Sub
 
     <Fact>
-    Public Sub A_Person_Shows_Its_Other_Id_Types_Again_And_In_The_Details()
+    Public Sub A_Person_Shows_Its_Other_Id_Types_As_Added_Again_And_In_The_Details()
         Dim main As frmMain = Start_Main()
         Try
             New_Call(main, "Other Id Hall")
             Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            Dim added As String = ""
             When_Shown(Of frmAddEditContact)(Sub(f)
                                                  f.tbLastName.Text = "Numbered"
                                                  f.ctlOtherType.Selected_Value = 1
@@ -271,6 +275,7 @@ Partial Public Class CallWindowTests
                                                  f.ctlOtherType.Selected_Value = 2
                                                  f.tbOtherNumber.Text = "P7788"
                                                  f.btnOtherAdd.PerformClick()
+                                                 added = Shown_Rows(f.dgvOther, "Number", "IDNumberType")
                                                  f.btnOK.PerformClick()
                                              End Sub)
             contacts.btnAdd.PerformClick()
@@ -288,40 +293,7 @@ Partial Public Class CallWindowTests
             contacts.btnDetails.PerformClick()
             Assert.Equal("S2024/Student ID|P7788/Passport", edited)
             Assert.Equal(edited, details)
-        Finally
-            Close_Main(main)
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub A_New_Person_Shows_Each_Phone_And_Other_Id_Type_As_Added_And_Saved()
-        Dim main As frmMain = Start_Main()
-        Try
-            New_Call(main, "Added Type Hall")
-            Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
-            Dim added As New List(Of String), saved As String = ""
-            When_Shown(Of frmAddEditContact)(Sub(f)
-                                                 f.tbLastName.Text = "Typed"
-                                                 For Each type As Integer In {2, 3}
-                                                     f.ctlPhoneType.Selected_Value = type
-                                                     f.tbPhone.Text = "555-017" & type
-                                                     f.btnPhoneAdd.PerformClick()
-                                                     f.ctlOtherType.Selected_Value = type - 1
-                                                     f.tbOtherNumber.Text = "N" & type
-                                                     f.btnOtherAdd.PerformClick()
-                                                     added.Add(Shown_Rows(f.dgvPhoneNumbers, "PhoneNumber", "PhoneType") & "|" & Shown_Rows(f.dgvOther, "Number", "IDNumberType"))
-                                                 Next
-                                                 f.btnOK.PerformClick()
-                                             End Sub)
-            contacts.btnAdd.PerformClick()
-            contacts.dgvContacts.Rows(0).Selected = True
-            When_Shown(Of frmAddEditContact)(Sub(f)
-                                                 saved = Shown_Rows(f.dgvPhoneNumbers, "PhoneNumber", "PhoneType") & "|" & Shown_Rows(f.dgvOther, "Number", "IDNumberType")
-                                                 f.btnCancel.PerformClick()
-                                             End Sub)
-            contacts.btnEdit.PerformClick()
-            Assert.Equal({"555-0172/Work|N2/Student ID", "555-0172/Work|555-0173/Cell|N2/Student ID|N3/Passport"}, added)
-            Assert.Equal(added(1), saved)
+            Assert.Equal(edited, added)
         Finally
             Close_Main(main)
         End Try
