@@ -1138,6 +1138,7 @@ CREATE PROCEDURE ReportIncidentInsert(IN fk_User INT, IN fk_Report CHAR(36), IN 
 BEGIN
     INSERT INTO ReportIncident (fk_Report, fk_IncidentType, IsAttempted) VALUES (fk_Report, fk_IncidentType, IsAttempted)
         ON DUPLICATE KEY UPDATE IsAttempted = VALUES(IsAttempted);
+    SELECT fk_IncidentType;
 END$$
 
 CREATE PROCEDURE ReportIncidentDelete(IN fk_User INT, IN fk_Report CHAR(36), IN fk_IncidentType INT)
@@ -1148,6 +1149,7 @@ END$$
 CREATE PROCEDURE IncidentCostInsert(IN fk_User INT, IN fk_Report CHAR(36), IN fk_IncidentCostItem INT, IN ItemCost VARCHAR(20))
 BEGIN
     INSERT INTO IncidentCost (fk_Report, fk_IncidentCostItem, ItemCost) VALUES (fk_Report, fk_IncidentCostItem, ItemCost);
+    SELECT LAST_INSERT_ID();
 END$$
 
 CREATE PROCEDURE IncidentCostDelete(IN fk_User INT, IN pk_IncidentCost INT)

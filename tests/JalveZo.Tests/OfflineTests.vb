@@ -358,7 +358,7 @@ Public Class OfflineTests
 
     ''' <summary>
     ''' ReportSync's Submit reads the offline case report file named in hdnFilesToDeleteList from
-    ''' NetworkPath and writes the report, its contact and its vehicle, which the online case report page shows.
+    ''' NetworkPath and writes the report, its incident types, its cost items, its contact and its vehicle, which the online case report page shows.
     ''' </summary>
     <Fact>
     Public Sub ReportSyncSubmitBringsAnOfflineCaseReportIn()
@@ -375,6 +375,8 @@ Public Class OfflineTests
         Assert.Equal(103, CInt(Scalar("SELECT fk_ReportType FROM Report WHERE pk_Report = @p0", reportId)))
         Assert.Equal("Civic", Scalar("SELECT Model FROM Vehicle WHERE fk_Report = @p0 AND Plate = @p1", reportId, "P" & tag))
         Assert.Equal(reportId, Scalar("SELECT fk_Report FROM Entity WHERE LastName = @p0", lastName))
+        Assert.Equal("3:1 6:0", Scalar("SELECT GROUP_CONCAT(fk_IncidentType, ':', IsAttempted ORDER BY fk_IncidentType SEPARATOR ' ') FROM ReportIncident WHERE fk_Report = @p0", reportId))
+        Assert.Equal("1:120.50 2:35", Scalar("SELECT GROUP_CONCAT(fk_IncidentCostItem, ':', ItemCost ORDER BY fk_IncidentCostItem SEPARATOR ' ') FROM IncidentCost WHERE fk_Report = @p0", reportId))
 
         AssertNoError(b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId.ToString() & "&reporttype=103&groupid=1"))
         For Each shown As String In {"Bike taken " & tag, lastName, "P" & tag}
