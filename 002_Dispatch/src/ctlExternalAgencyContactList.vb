@@ -28,6 +28,8 @@ Public Class ctlExternalAgencyContactList
         Parameters.Add(New Object() {"@fk_Report", SqlDbType.UniqueIdentifier, 16, GlobalSettings.Active_Report_ID})
         dgvAgencies.DataSource = Data_Fetcher.Get_Data("Dispatch_V2_ReportAgencyList", Parameters)
         btnAdd.Enabled = GlobalSettings.Active_Report_ID <> Guid.Empty AndAlso Not GlobalSettings.Read_Only
+        btnEdit.Enabled = Not GlobalSettings.Read_Only
+        btnRemove.Enabled = btnEdit.Enabled
     End Sub
 
     Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAdd.Click
@@ -36,7 +38,7 @@ Public Class ctlExternalAgencyContactList
     End Sub
 
     Private Sub btnEdit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnEdit.Click, dgvAgencies.DoubleClick
-        If dgvAgencies.SelectedRows.Count = 0 Then Exit Sub
+        If dgvAgencies.SelectedRows.Count = 0 OrElse GlobalSettings.Read_Only Then Exit Sub
         Dim agency As New frmAddEditAgencyContact With {.Edit_Current_Agent = True}
         agency.Load_Agency(CInt(dgvAgencies.SelectedRows(0).Cells("pk_ReportAgency").Value))
         If agency.ShowDialog() = DialogResult.OK Then Load_Data()

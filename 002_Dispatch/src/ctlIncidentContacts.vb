@@ -33,6 +33,8 @@ Public Class ctlIncidentContacts
         Parameters.Add(New Object() {"@fk_Report", SqlDbType.UniqueIdentifier, 16, GlobalSettings.Active_Report_ID})
         dgvContacts.DataSource = Data_Fetcher.Get_Data("Dispatch_V2_ReportEntityList", Parameters)
         btnAdd.Enabled = GlobalSettings.Active_Report_ID <> Guid.Empty AndAlso Not GlobalSettings.Read_Only
+        btnEdit.Enabled = Not GlobalSettings.Read_Only
+        btnRemove.Enabled = btnEdit.Enabled
     End Sub
 
     Private Function Selected_Row() As DataRowView
@@ -47,7 +49,7 @@ Public Class ctlIncidentContacts
 
     Private Sub btnEdit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnEdit.Click, dgvContacts.DoubleClick
         Dim row As DataRowView = Selected_Row()
-        If row Is Nothing Then Exit Sub
+        If row Is Nothing OrElse GlobalSettings.Read_Only Then Exit Sub
         Dim contact As New frmAddEditContact With {.Editing_Current_Contact = True, .Entity_ID = CInt(row("pk_Entity")), .Entity_Type = row("EntityType").ToString}
         If contact.ShowDialog() = DialogResult.OK Then Load_Data()
     End Sub

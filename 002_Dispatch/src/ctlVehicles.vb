@@ -45,6 +45,8 @@ Public Class ctlVehicles
     Public Sub Load_Data()
         dgvVehicles.DataSource = New clsVehicleCollection().Load_Vehicles(GlobalSettings.Active_Report_ID)
         btnAdd.Enabled = GlobalSettings.Active_Report_ID <> Guid.Empty AndAlso Not GlobalSettings.Read_Only
+        btnSave.Enabled = Not GlobalSettings.Read_Only
+        btnRemove.Enabled = btnSave.Enabled
     End Sub
 
     Private Sub dgvVehicles_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dgvVehicles.SelectionChanged

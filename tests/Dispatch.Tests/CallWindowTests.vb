@@ -13,8 +13,8 @@ Public Class CallWindowTests
         Next
     End Sub
 
-    ''' <summary>Runs act on the first open form of type T as soon as it shows (a modal dialog).</summary>
-    Private Shared Sub When_Shown(Of T As Form)(ByVal act As Action(Of T))
+    ''' <summary>Runs act on the first open form of type T as soon as it shows (a modal dialog); returns the timer that waits for it.</summary>
+    Private Shared Function When_Shown(Of T As Form)(ByVal act As Action(Of T)) As Timer
         Dim timer As New Timer With {.Interval = 50}
         Dim started As Date = Now
         AddHandler timer.Tick, Sub()
@@ -27,7 +27,8 @@ Public Class CallWindowTests
                                    act(f)
                                End Sub
         timer.Start()
-    End Sub
+        Return timer
+    End Function
 
     ''' <summary>
     ''' Closes a dialog still open at two ticks in a row (a message box a failing step shows), so
@@ -356,6 +357,25 @@ Public Class CallWindowTests
         Try
             Dim location As String = "Locked Hall " & Guid.NewGuid.ToString("N")
             Dim callId As Integer = New_Call(main, location)
+            ' A person, a vehicle and an agency's contact, whose Edit, Save and Remove are on for the call's holder.
+            When_Shown(Of frmAddEditContact)(Sub(f)
+                                                 f.tbLastName.Text = "Held"
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+            Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts).btnAdd.PerformClick()
+            Part_Of(Of ctlVehicles)(main.childCall.Tab_Page_Vehicles).btnAdd.PerformClick()
+            When_Shown(Of frmAddEditAgencyContact)(Sub(f)
+                                                       f.CtlTreeExternalAgency.Load_Agency_Location(1)
+                                                       f.tbAgentName.Text = "Sgt. Held"
+                                                       f.btnOK.PerformClick()
+                                                   End Sub)
+            Part_Of(Of ctlExternalAgencyContactList)(main.childCall.Tab_Page_External_Agency_Contacts).btnAdd.PerformClick()
+            Dim changers As Func(Of Button()) = Function()
+                                                    Dim c = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts), v = Part_Of(Of ctlVehicles)(main.childCall.Tab_Page_Vehicles)
+                                                    Dim a = Part_Of(Of ctlExternalAgencyContactList)(main.childCall.Tab_Page_External_Agency_Contacts)
+                                                    Return {c.btnEdit, c.btnRemove, v.btnSave, v.btnRemove, a.btnEdit, a.btnRemove}
+                                                End Function
+            Assert.True(changers().All(Function(b) b.Enabled))
             main.ToolStripButton_Close.PerformClick()
             Sql("UPDATE DispatchCall SET fk_CurrentEditor = 1 WHERE pk_DispatchCall = " & callId)
             main.Open_Call(callId)
@@ -363,6 +383,26 @@ Public Class CallWindowTests
             Assert.Equal("Read only: admin", main.childCall.lblReadOnly.Text)
             Assert.False(main.childCall.tbLocation2.Enabled)
             Assert.False(Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts).btnAdd.Enabled)
+            ' Nor its records: Edit, Save and Remove are off, an Edit by double-click on a row changes nothing; Details stays.
+            Assert.False(changers().Any(Function(b) b.Enabled))
+            Dim contacts As ctlIncidentContacts = Part_Of(Of ctlIncidentContacts)(main.childCall.Tab_Page_Incident_Contacts)
+            Assert.True(contacts.btnDetails.Enabled)
+            contacts.dgvContacts.Rows(0).Selected = True
+            Dim edit As Timer = When_Shown(Of frmAddEditContact)(Sub(f)
+                                                                     f.tbLastName.Text = "Changed"
+                                                                     f.btnOK.PerformClick()
+                                                                 End Sub)
+            Raise(contacts.dgvContacts, "OnDoubleClick", EventArgs.Empty)
+            edit.Stop()
+            Dim agencies As DataGridView = Part_Of(Of ctlExternalAgencyContactList)(main.childCall.Tab_Page_External_Agency_Contacts).dgvAgencies
+            agencies.Rows(0).Selected = True
+            edit = When_Shown(Of frmAddEditAgencyContact)(Sub(f)
+                                                             f.tbAgentName.Text = "Changed"
+                                                             f.btnOK.PerformClick()
+                                                         End Sub)
+            Raise(agencies, "OnDoubleClick", EventArgs.Empty)
+            edit.Stop()
+            Assert.Equal("Held Sgt. Held", Sql("SELECT CONCAT(e.LastName, ' ', a.ContactName) FROM DispatchCall c JOIN Entity e ON e.fk_Report = c.fk_Report JOIN ReportAgency a ON a.fk_Report = c.fk_Report WHERE c.pk_DispatchCall = " & callId).Rows(0)(0))
             main.childCall.tbLocation2.Text = "Changed"
             main.ToolStripButton_Save.PerformClick()
             Assert.Equal(location, Sql("SELECT Location FROM DispatchCall WHERE pk_DispatchCall = " & callId).Rows(0)(0))
