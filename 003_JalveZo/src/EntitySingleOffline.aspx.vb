@@ -40,7 +40,11 @@ Partial Public Class EntitySingleOffline
     If Not IsPostBack Then
       ViewState.Add("reportid", CStr(Request.Params("reportid")))
       ViewState.Add("entityid", If(String.IsNullOrEmpty(Request.Params("Id")), 0, Integer.Parse(Request.Params("Id"))))
-      ViewState.Add("EntityTypeId", If(String.IsNullOrEmpty(Request.Params("Type")), 100, Integer.Parse(Request.Params("Type"))))
+      ' A trespasser (Type 103, the offline menu's Add Trespasser) is a person with the trespass tab.
+      Dim entityType As Integer = If(String.IsNullOrEmpty(Request.Params("Type")), 100, Integer.Parse(Request.Params("Type")))
+      ViewState.Add("EntityTypeId", If(entityType = 103, 100, entityType))
+      ViewState.Add("trespasser", entityType = 103 OrElse Request.Params("trespasser") = "1")
+      cbIncludeTrespass.Checked = CBool(ViewState("trespasser"))
       MakeInitialXML()
       dlTabs.DataSource = TabList()
       dlTabs.DataBind()
@@ -105,7 +109,7 @@ Partial Public Class EntitySingleOffline
         sections.Add("AgencyRepresentative")
       Case Else
         sections.AddRange(New String() {"NameAddress", "Description", "Injury", "Force"})
-        If CInt(ViewState("EntityTypeId")) = 103 Then sections.Add("Trespass")
+        If CBool(ViewState("trespasser")) Then sections.Add("Trespass")
     End Select
     Return sections
   End Function

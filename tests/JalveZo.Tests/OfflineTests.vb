@@ -292,8 +292,9 @@ Public Class OfflineTests
     End Sub
 
     ''' <summary>
-    ''' The contact screen's side Save writes the restraining order into the page's XML; synced by ReportSync, the contact's
-    ''' restraining order shows on the online contact page. A contact saved without Include Restrain gets none.
+    ''' The contact screen, opened as the offline menu's Add Trespasser, writes the restraining order, contact type and trespass
+    ''' into the page's XML; synced by ReportSync, the contact is a person whose restraining order, contact type and trespass show
+    ''' on the online contact page. A contact saved without Include Restrain gets no restraining order.
     ''' </summary>
     <Fact>
     Public Sub RestrainingOrderIsSyncedWhenIncluded()
@@ -303,8 +304,9 @@ Public Class OfflineTests
         report.DocumentElement.SetAttribute("RecordDate", "12/14/2026 10:00:00")
         Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 8), contacts As String = ""
         For Each include As String In {"cbIncludeRestrain", "unticked"}
-            b.Open("EntitySingleOffline.aspx?Id=0&Type=100&reportid=" & b.NewActivityReport())
+            b.Open("EntitySingleOffline.aspx?Id=0&Type=103&trespasser=1&reportid=" & b.NewActivityReport())
             AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "tbLastName$Textbox1", include & tag, C & include, "on",
+                                 C & "ddlContactType$Item", "5", C & "cbIncludeTrespass", "on", C & "tbBarredFrom$Textbox1", "Library " & tag,
                                  C & "ddHasRestrain$Item", "1", C & "tbIssueCrt$Textbox1", "County Court", C & "tbRestrainNum$Textbox1", "RO-" & tag,
                                  C & "dtRestrainExp$DateTextBox", "6/30/2028", C & "tbResCond$Textbox1", "Stay away", C & "ddResVictim$Item", "2"))
             contacts &= b.PageXml().OuterXml
@@ -313,10 +315,12 @@ Public Class OfflineTests
                              "</Contacts><Animals/><Vehicles/><Properties/><ExternalAgencyInformations/></Report>"))
         Assert.Null(Scalar("SELECT r.fk_Entity FROM EntityRestrain r JOIN Entity e ON e.pk_Entity = r.fk_Entity WHERE e.LastName = @p0", "unticked" & tag))
         Dim entity As Object = Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", "cbIncludeRestrain" & tag)
+        Assert.Equal(100, CInt(Scalar("SELECT fk_EntityType FROM Entity WHERE pk_Entity = @p0", entity)))
         Dim page As String = b.Open("Reporting/EntitySingle.aspx?Type=100&tab=Trespass&Id=" & entity.ToString() & "&reportid=" &
                                     Scalar("SELECT fk_Report FROM Entity WHERE pk_Entity = @p0", entity).ToString())
         For Each shown As String In {"value=""County Court""", "value=""RO-" & tag & """", "value=""6/30/2028""", "value=""Stay away""",
-                                     "value=""1"" selected=""selected"">Yes<", "value=""2"" selected=""selected"">Returning<"}
+                                     "value=""1"" selected=""selected"">Yes<", "value=""2"" selected=""selected"">Returning<",
+                                     "value=""5"" selected=""selected"">Trespasser<", "value=""Library " & tag & """"}
             Assert.Contains(shown, page)
         Next
     End Sub
