@@ -650,7 +650,7 @@ BEGIN
    WHERE r.fk_ReportType = 103 AND r.fk_ReportStatus <> 111 AND c.IsDeleted = 0
      AND ((IsCleryReportableCases = 1 AND rco.fk_CleryIncident > 0) OR (IsNonCleryReportableCases = 1 AND IFNULL(rco.fk_CleryIncident, -1) = -1))
      AND (StartDate IS NULL OR COALESCE(r.RecordDate, r.CreateDate) >= StartDate)
-     AND (EndDate IS NULL OR COALESCE(r.RecordDate, r.CreateDate) < DATE_ADD(DATE(EndDate), INTERVAL 1 DAY))
+     AND (EndDate IS NULL OR COALESCE(r.RecordDate, r.CreateDate) <= EndDate)
      AND (IFNULL(fk_Group, 0) <= 0 OR r.fk_Group = fk_Group)
      AND r.fk_Group IN (SELECT gm.fk_Group FROM GroupMember gm JOIN GroupMemberRole gmr ON gmr.fk_GroupMember = gm.pk_GroupMember
                          WHERE gm.fk_Member = fk_User AND gm.IsGroup = 0 AND gmr.fk_Role = 110)

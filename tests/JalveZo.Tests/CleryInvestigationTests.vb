@@ -131,8 +131,9 @@ Public Class CleryInvestigationTests
 
     <Fact>
     Public Sub CleryReviewSearchCountsArrestsAndReferralsInItsDates()
-        ' The range's last day is in it, the next day is not.
-        Dim inside As String = MakeCleryReport("Robbery", New Date(2021, 3, 31, 15, 0, 0))
+        ' The range's last day is in it, the next day is not; a typed end time ends it there.
+        Dim inside As String = MakeCleryReport("Robbery", New Date(2021, 3, 31, 23, 10, 0))
+        Dim late As String = MakeCleryReport("Robbery", New Date(2021, 3, 31, 23, 56, 0))
         Dim outside As String = MakeCleryReport("Robbery", New Date(2021, 4, 1, 10, 0, 0))
         Dim b As New Browser
         b.Logon()
@@ -142,12 +143,20 @@ Public Class CleryInvestigationTests
                                     "ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_end", "3/31/2021",
                                     "ctl00$ContentMain$btnSearch", "Search")
         Assert.Contains(inside, page)
+        Assert.Contains(late, page)
         Assert.DoesNotContain(outside, page)
         Assert.Matches(inside & "</a></td><td>[^<]*</td><td>[^<]*</td><td>[^<]*</td><td>[^<]*</td><td>On Campus</td><td>[^<]*</td><td>0</td><td>1</td><td>0</td><td>1</td><td>0</td><td>0</td>", page)
         Assert.Contains("CaseReportMain.aspx?reportid=", page)
         Dim link As String = WebUtility.HtmlDecode(Regex.Match(page, "href=""([^""]*CaseReportMain\.aspx\?reportid=[^""]*)"" target=""_blank"">" & inside & "<").Groups(1).Value)
         Assert.Contains("value=""" & inside & """", b.DownloadString(New Uri(New Uri(SiteUrl & "Modules/Clery/CleryReviewSearch.aspx"), link)))
         Assert.DoesNotMatch("lblTotalAlchArrest"">0<", page)
+        Dim timed As String = b.Post("Modules/Clery/CleryReviewSearch.aspx", "ctl00$ContentMain$cbClery", "on",
+                                     "ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_start", "3/1/2021",
+                                     "ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_end", "3/31/2021",
+                                     "ctl00$ContentMain$qdDateSelection$qdDateSelection_qt_end$TimeBox", "11:30 PM",
+                                     "ctl00$ContentMain$btnSearch", "Search")
+        Assert.Contains(inside, timed)
+        Assert.DoesNotContain(late, timed)
 
         page = b.Post("Modules/Clery/CleryReviewSearch.aspx", "ctl00$ContentMain$cbClery", "on",
                       "ctl00$ContentMain$qdDateSelection$qdDateSelection_QuickDateTimeRange_start", "3/1/2021",
