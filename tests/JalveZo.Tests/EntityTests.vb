@@ -119,7 +119,7 @@ Public Class EntityTests
     <Fact>
     Public Sub VehicleSearchesFindAVehicleByItsPlate()
         ' A towed vehicle report (type 108) with its vehicle.
-        Dim plate As String = "T" & Date.Now.Ticks Mod 100000
+        Dim plate As String = "T" & (Date.Now.Ticks Mod 100000).ToString("00000")
         Dim reportId As Guid = Guid.NewGuid()
         Using conn As New SqlClient.SqlConnection(ConnectionString)
             Dim cmd As New SqlClient.SqlCommand("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber) VALUES (@id, 1, 108, 1, 'TV-9')", conn)
