@@ -184,7 +184,8 @@ END$$
 DROP PROCEDURE IF EXISTS ReportIncidentList$$
 CREATE PROCEDURE ReportIncidentList(IN fk_Report CHAR(36))
 BEGIN
-    SELECT i.fk_IncidentType, i.IsAttempted FROM ReportIncident i WHERE i.fk_Report = fk_Report;
+    SELECT i.fk_IncidentType, i.IsAttempted, t.FullString AS fullstring
+      FROM ReportIncident i LEFT JOIN h_IncidentType t ON t.pk_IncidentType = i.fk_IncidentType WHERE i.fk_Report = fk_Report;
 END$$
 
 DROP PROCEDURE IF EXISTS ReportIncidentCostList$$
@@ -197,7 +198,8 @@ END$$
 DROP PROCEDURE IF EXISTS ReportHateCrimeList$$
 CREATE PROCEDURE ReportHateCrimeList(IN fk_Report CHAR(36))
 BEGIN
-    SELECT h.fk_HateCrimeType FROM ReportHateCrime h WHERE h.fk_Report = fk_Report;
+    SELECT h.fk_HateCrimeType, t.HateCrimeType
+      FROM ReportHateCrime h LEFT JOIN HateCrimeType t ON t.pk_HateCrimeType = h.fk_HateCrimeType WHERE h.fk_Report = fk_Report;
 END$$
 
 DROP PROCEDURE IF EXISTS ReportTheftObserverList$$

@@ -432,8 +432,8 @@ Public Class CaseReportTests
     End Sub
 
     ''' <summary>The lists of the report's contacts (two persons, two businesses), the group's users and who was injured offer
-    ''' them; the chosen ones are stored and chosen again, the officer witness and injured person added, and an unchanged
-    ''' Save keeps them.</summary>
+    ''' them; the chosen ones are stored and chosen again, the officer witness and injured person added, and a Save that
+    ''' adds a second of each keeps them; the rows name the injured persons, officers, incident types and hate crime type.</summary>
     <Fact>
     Public Sub PeopleListsOfferTheContactsAndUsersAndKeepTheChosenOnes()
         Dim b As Browser = Browser.LoggedOn()
@@ -444,6 +444,8 @@ Public Class CaseReportTests
             p(i) = CStr(Scalar("INSERT INTO Entity (fk_Report, fk_EntityType, FirstName, LastName, BusinessName) VALUES (@p0, @p1, 'Al', @p2, @p3); SELECT LAST_INSERT_ID()",
                                reportId, If(i < 2, 100, 101), "P" & i, If(i < 2, DBNull.Value, CObj("Shop" & i))))
         Next
+        Dim officer As String = "ow" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim officerId As String = CStr(Scalar("INSERT INTO `User` (`User`) VALUES (@p0); INSERT INTO GroupMember (fk_Group, fk_Member) SELECT 1, pk_User FROM `User` WHERE `User` = @p0; SELECT pk_User FROM `User` WHERE `User` = @p0", officer))
         Dim chosen As String() = {"ddAlarmStartedBy", p(0), "ddKeyholder", p(2), "ddOffender", p(1), "ddPersonCausingDamage", p(3), "ddPersonWhoStartedFire", p(0),
             "ddFireReportedBy", p(2), "ddSubjectsName", p(1), "ddApprehendedBy", "1", "ddOfficerGivingFirstAid", "1", "ddSceneofAccidentExaminedBy", "1", "ddOfficerWitness", "1", "ddWhoWasInjured", p(1)}
         b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
@@ -459,8 +461,12 @@ Public Class CaseReportTests
         Assert.True(CBool(Scalar("SELECT IsInjured FROM Entity WHERE pk_Entity = @p0", p(1))))
 
         b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
-        b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3")
+        b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "ddOfficerWitness$Item", officerId, C & "ddWhoWasInjured$Item", p(0))
+        Scalar("CALL ReportIncidentInsert(1, @p0, 2, 0); CALL ReportIncidentInsert(1, @p0, 3, 1); CALL ReportHateCrimeInsert(1, @p0, 2)", reportId)
         b.Open("Reporting/CaseReportMain.aspx?reportid=" & reportId & "&reporttype=103&groupid=1")
+        For Each name As String In {"Al P0", "Al P1", "admin", officer, "Assault", "Vandalism", "Religion"}
+            Assert.Contains("<div>" & name & "</div>", b.Page)
+        Next
         For i As Integer = 0 To 19 Step 2
             Assert.Matches("\$" & chosen(i) & "\$Item""[^>]*>((?!</select>).)*<option value=""" & chosen(i + 1) & """ selected=""selected"">", b.Page.Replace(vbLf, " "))
         Next

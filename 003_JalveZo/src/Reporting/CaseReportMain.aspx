@@ -78,20 +78,20 @@
   <table><tr><td id="Td9" runat="server"></td></tr></table>
   <div>Apt Suite Secondary <zen:ZENMERELTextBox ID="tbAptSuiteSecondary" runat="server" /></div>
   <asp:Repeater ID="HateCrimeRepeater" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><%# Eval("HateCrimeType") %></div></ItemTemplate>
   </asp:Repeater>
   <asp:Repeater ID="IncidentCostRepeater" runat="server">
     <ItemTemplate><div></div></ItemTemplate>
   </asp:Repeater>
   <asp:Repeater ID="IncidentRepeater" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><%# Eval("fullstring") %></div></ItemTemplate>
   </asp:Repeater>
   <div><uc:AutoTypeTextBoxIncidentTypes ID="IncidentTypes1" runat="server" /></div>
   <asp:Repeater ID="InjuredRepeater" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><%# Eval("FirstName") %> <%# Eval("LastName") %></div></ItemTemplate>
   </asp:Repeater>
   <asp:Repeater ID="OfficerWitnessRepeater" runat="server">
-    <ItemTemplate><div></div></ItemTemplate>
+    <ItemTemplate><div><%# Eval("User") %></div></ItemTemplate>
   </asp:Repeater>
   <div>Text Box1 <asp:TextBox ID="TextBox1" runat="server" /></div>
   <div><zen:ZENMERELCheckbox ID="cbAccidentAreaWasWellLit" runat="server" Text="Accident Area Was Well Lit" /></div>
