@@ -88,6 +88,14 @@ Public Class CaseReportTests
         Assert.DoesNotContain("An error occurred", b.Page)
     End Sub
 
+    ''' <summary>A new group with group 1's modules and two review levels; returns its key.</summary>
+    Private Shared Function NewReviewGroup(ByVal name As String) As Integer
+        Dim group As Integer = CInt(Scalar("INSERT INTO `Group` (`Group`) VALUES (@p0); SELECT LAST_INSERT_ID()", name))
+        Scalar("INSERT INTO GroupModule (fk_Group, fk_Module, IsReader, IsPrinter, IsWriter) SELECT @p0, fk_Module, 1, 1, 1 FROM GroupModule WHERE fk_Group = 1", group)
+        Scalar("INSERT INTO ReviewGroupLevel (fk_Group, ReviewLevel, LevelName) VALUES (@p0, 1, 'Sergeant'), (@p0, 2, 'Lieutenant')", group)
+        Return group
+    End Function
+
     ''' <summary>A new case report from the module link, its synopsis and fire section saved with the
     ''' side Save; returns the report id.</summary>
     Private Shared Function SavedCaseReport(ByVal b As Browser, ByVal synopsis As String) As String
@@ -282,9 +290,7 @@ Public Class CaseReportTests
     <Fact>
     Public Sub ToolBarTabsSendCompleteDeleteAndPrintTheReport()
         Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim group As Integer = CInt(Scalar("INSERT INTO `Group` (`Group`) VALUES (@p0); SELECT LAST_INSERT_ID()", "Review " & tag))
-        Scalar("INSERT INTO GroupModule (fk_Group, fk_Module, IsReader, IsPrinter, IsWriter) SELECT @p0, fk_Module, 1, 1, 1 FROM GroupModule WHERE fk_Group = 1", group)
-        Scalar("INSERT INTO ReviewGroupLevel (fk_Group, ReviewLevel, LevelName) VALUES (@p0, 1, 'Sergeant'), (@p0, 2, 'Lieutenant')", group)
+        Dim group As Integer = NewReviewGroup("Review " & tag)
         Dim reviewer(2) As CleryInvestigationTests.Browser
         For level As Integer = 1 To 2
             Dim user As Integer = CInt(Scalar("INSERT INTO `User` (`User`, Password) SELECT @p0, Password FROM `User` WHERE `User` = 'admin'; SELECT LAST_INSERT_ID()", "rev" & level & tag))
@@ -335,9 +341,7 @@ Public Class CaseReportTests
     <Fact>
     Public Sub ReviewersOfTheLevelSendAFinishedReportForwardAndBackToItsCreator()
         Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim group As Integer = CInt(Scalar("INSERT INTO `Group` (`Group`) VALUES (@p0); SELECT LAST_INSERT_ID()", "Levels " & tag))
-        Scalar("INSERT INTO GroupModule (fk_Group, fk_Module, IsReader, IsPrinter, IsWriter) SELECT @p0, fk_Module, 1, 1, 1 FROM GroupModule WHERE fk_Group = 1", group)
-        Scalar("INSERT INTO ReviewGroupLevel (fk_Group, ReviewLevel, LevelName) VALUES (@p0, 1, 'Sergeant'), (@p0, 2, 'Lieutenant')", group)
+        Dim group As Integer = NewReviewGroup("Levels " & tag)
         Scalar("INSERT INTO ReportTypeReview (fk_ReportType, IsReviewed) VALUES (103, 1) ON DUPLICATE KEY UPDATE IsReviewed = 1")
         Dim users(2) As CleryInvestigationTests.Browser, creator As Integer
         For level As Integer = 0 To 2
