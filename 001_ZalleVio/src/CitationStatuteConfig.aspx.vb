@@ -92,9 +92,12 @@ Public Class CitationStatuteConfig
         End With
 
 
-        cnn.Open()
-        cmd.ExecuteNonQuery()
-        cnn.Close()
+        Try
+            cnn.Open()
+            cmd.ExecuteNonQuery()
+        Finally
+            cnn.Close()
+        End Try
 
     End Sub
 
@@ -171,7 +174,7 @@ Public Class CitationStatuteConfig
         Try
             cnn.Open()
             cmd.ExecuteNonQuery()
-            cnn.Close()
+            clearfields()
 
         Catch ex As SqlException
 
@@ -183,9 +186,10 @@ Public Class CitationStatuteConfig
                 Throw ex
             End If
 
+        Finally
+            cnn.Close()
         End Try
 
-        clearfields()
         getStatuteList()
 
 
@@ -215,9 +219,12 @@ Public Class CitationStatuteConfig
                     .Item(1).Value = Integer.Parse(CType(e.CommandArgument, String))
                 End With
 
-                cnn.Open()
-                cmd.ExecuteNonQuery()
-                cnn.Close()
+                Try
+                    cnn.Open()
+                    cmd.ExecuteNonQuery()
+                Finally
+                    cnn.Close()
+                End Try
 
             Case "edit"
                 rptrStatutes.EditItemIndex = e.Item.ItemIndex
