@@ -123,8 +123,11 @@ Public Class CompanyListConfig
         End With
 
         SQLConnection.Open()
-        dbCommand.ExecuteNonQuery()
-        SQLConnection.Close()
+        Try
+            dbCommand.ExecuteNonQuery()
+        Finally
+            SQLConnection.Close()
+        End Try
         Call getCompanyList()
 
     End Sub
