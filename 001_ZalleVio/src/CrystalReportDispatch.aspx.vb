@@ -21,7 +21,9 @@ Public Class CrystalReportDispatch
         If Not Request.Params("ID") Is Nothing Then
             ID_GUID = Request.Params("ID")
             myArray = GetSQLQueryText(ID_GUID)
+            If myArray(1) Is Nothing Then Exit Sub
             cryRpt = New CrystalDecisions.CrystalReports.Engine.ReportDocument
+            Try
             Dim reportPath As String = "CrystalReports/" & myArray(1)
             cryFile = New System.IO.FileInfo(System.Web.HttpContext.Current.Server.MapPath(reportPath))
             cryRpt.Load(System.Web.HttpContext.Current.Server.MapPath(reportPath))
@@ -44,6 +46,10 @@ Public Class CrystalReportDispatch
             crExportOptions.ExportFormatType = ExportFormatType.PortableDocFormat
 
             cryRpt.ExportToHttpResponse(crExportOptions, System.Web.HttpContext.Current.Response, False, "")
+            Finally
+                cryRpt.Close()
+                cryRpt.Dispose()
+            End Try
 
         End If
     End Sub
