@@ -93,8 +93,11 @@ Public Class DataExport
         ' This executes the procedure again after the files are written, and its results are
         ' discarded.
         targetDB.Open()
-        gatherData.ExecuteNonQuery()
-        targetDB.Close()
+        Try
+            gatherData.ExecuteNonQuery()
+        Finally
+            targetDB.Close()
+        End Try
 
     End Sub
 
