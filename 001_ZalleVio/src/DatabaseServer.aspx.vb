@@ -144,7 +144,7 @@ Public Class DatabaseServerConfig
             If chkAuthentication.Checked Then
                 txtPassword.Style.Add("display", "none")
             End If
-            hdnPassword.Value = IIf(R("Password") Is DBNull.Value, String.Empty, R("Password"))
+            hdnPassword.Value = String.Empty
         End If
 
         If ((e.Row.RowType = DataControlRowType.Footer)) Then
@@ -225,7 +225,7 @@ Public Class DatabaseServerConfig
 
 
         If txtPassword.Text.Trim = "000000" Then
-            trueUsrPass = hdnPassword.Value
+            trueUsrPass = StoredPassword(id)
         Else
             trueUsrPass = txtPassword.Text
         End If
@@ -437,6 +437,22 @@ Public Class DatabaseServerConfig
         End Try
 
         Return isLinkServerVerified
+    End Function
+
+    Private Function StoredPassword(ByVal id As Integer) As String
+        Dim conn As New SqlConnection(Convert.ToString(Application("SQLConnectionString")))
+        Dim dbCmd As New SqlCommand("dbo.[DatabaseServer_GetList]", conn)
+        dbCmd.CommandType = CommandType.StoredProcedure
+        Dim tbl As New DataTable
+        Dim TA As New SqlDataAdapter(dbCmd)
+        TA.Fill(tbl)
+        Dim keyName As String = Me.grdDatabaseSetting.DataKeyNames(0)
+        For Each row As DataRow In tbl.Rows
+            If row(keyName) IsNot DBNull.Value AndAlso Convert.ToInt32(row(keyName)) = id Then
+                Return IIf(row("Password") Is DBNull.Value, String.Empty, Convert.ToString(row("Password")))
+            End If
+        Next
+        Return String.Empty
     End Function
 
     Private Shared Function JsStringContent(ByVal value As Object) As String
