@@ -48,17 +48,20 @@ Public Class GroupChoose
         myCommand.CommandType = CommandType.StoredProcedure
         myCommand.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4))
         myCommand.Parameters(0).Value = Session("userguid")
-        myConnection.Open()
-        ' CloseConnection makes closing the reader close the connection as well, so the connection
-        ' has no separate Close call.
-        myreader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            myConnection.Open()
+            ' CloseConnection makes closing the reader close the connection as well; the connection
+            ' Close call below covers the case where no reader was opened.
+            myreader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
 
             'bind to datalist
             dl_List.DataSource = myreader
             dl_List.DataBind()
-
+        Finally
             'close the reader
-            myreader.Close()
+            If Not myreader Is Nothing Then myreader.Close()
+            myConnection.Close()
+        End Try
     End Sub
     Private Sub dl_List_ItemDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.DataListItemEventArgs) Handles dl_List.ItemDataBound
         ' Header, footer and separator items have no data record, so only data rows are handled.
@@ -113,9 +116,12 @@ ByVal e As DataListCommandEventArgs) Handles dl_List.ItemCommand
             myCommand.Parameters.Add(New SqlParameter("@fk_Group", SqlDbType.Int, 4))
             myCommand.Parameters(0).Value = Session("userguid")
             myCommand.Parameters(1).Value = Integer.Parse(CType(e.CommandArgument, String))
-            myConnection.Open()
-            myCommand.ExecuteNonQuery()
-            myConnection.Close()
+            Try
+                myConnection.Open()
+                myCommand.ExecuteNonQuery()
+            Finally
+                myConnection.Close()
+            End Try
             ' The list is rebound so the reactivated group appears as an active link.
             listgroups()
         End If
