@@ -149,6 +149,7 @@ Public Class GroupMemberAssignment
         'if the array of items was passed to this function then
         'loop through and remove each group member.  If not, then
         'assign the individual value, and remove the specific group member
+        Try
         If Not ArrayOfItems Is Nothing Then
             ' The batch reuses one open connection and changes only the member parameter between
             ' calls. There is no transaction, so rows deleted before a failure stay deleted.
@@ -162,7 +163,9 @@ Public Class GroupMemberAssignment
             Me.SqlConnection1.Open()
             myCommand.ExecuteNonQuery()
         End If
-        Me.SqlConnection1.Close()
+        Finally
+            Me.SqlConnection1.Close()
+        End Try
         ' Each removed member moves to the available list, so both lists are queried again.
         GetAssignedUsers()
         GetUsers()
@@ -210,6 +213,7 @@ Public Class GroupMemberAssignment
         'if the array of items was passed to this function then
         'loop through and add each group member.  If not, then
         'assign the individual value, and add the specific group member
+        Try
         If Not ArrayOfItems Is Nothing Then
             Me.SqlConnection1.Open()
             For cnt = 0 To ArrayOfItems.Length - 1
@@ -223,7 +227,9 @@ Public Class GroupMemberAssignment
             Me.SqlConnection1.Open()
             myCommand.ExecuteNonQuery()
         End If
-        Me.SqlConnection1.Close()
+        Finally
+            Me.SqlConnection1.Close()
+        End Try
         GetAssignedUsers()
         GetUsers()
     End Sub
