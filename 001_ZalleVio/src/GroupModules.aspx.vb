@@ -68,6 +68,7 @@ Public Class GroupModules
 
         getRoleCommand.Parameters.Item(0).Value = Me.ViewState("group")
         SqlConnection1.Open()
+        Try
         strGroupName = getRoleCommand.ExecuteScalar()
 
         'get role name
@@ -79,7 +80,9 @@ Public Class GroupModules
         New SqlParameter("@fk_role", SqlDbType.Int, 4))
         getRoleCommand.Parameters.Item(0).Value = Me.ViewState("role")
         strRoleName = getRoleCommand.ExecuteScalar()
+        Finally
         SqlConnection1.Close()
+        End Try
         WelcomeLabel.Text = "Members with " & strRoleName & " role within " & strGroupName
     End Sub
 
@@ -107,6 +110,7 @@ Public Class GroupModules
         ' The session value is sent as the Int @fk_User to every procedure on this page.
         RemoveCommand.Parameters.Item(0).Value = Session("userguid")
 
+        Try
         If Not ArrayOfItems Is Nothing Then
             Dim i As Integer
 
@@ -122,7 +126,9 @@ Public Class GroupModules
             RemoveCommand.ExecuteNonQuery()
 
         End If
+        Finally
         SqlConnection1.Close()
+        End Try
         ' Both lists are rebound after a change so a row moves from one repeater to the other.
         GetExistingMembers()
         GetMembersinRole()
