@@ -59,6 +59,7 @@ Public Class GroupPropertyLocationConfig
         comm.Parameters(0).Value = Integer.Parse(ddGroupType.SelectedValue)
 
         Dim dr As SqlDataReader
+        Try
         connForDdl.Open()
         ' CloseConnection makes dr.Close also close connForDdl.
         dr = comm.ExecuteReader(CommandBehavior.CloseConnection)
@@ -78,6 +79,9 @@ Public Class GroupPropertyLocationConfig
         End If
 
         dr.Close()
+        Finally
+            connForDdl.Close()
+        End Try
 
     End Sub
 
@@ -99,9 +103,12 @@ Public Class GroupPropertyLocationConfig
             .Item(1).Value = Integer.Parse(e.CommandArgument)
         End With
 
-        connForDelete.Open()
-        comm.ExecuteNonQuery()
-        connForDelete.Close()
+        Try
+            connForDelete.Open()
+            comm.ExecuteNonQuery()
+        Finally
+            connForDelete.Close()
+        End Try
 
         getGroupLocations()
 
@@ -146,9 +153,12 @@ Public Class GroupPropertyLocationConfig
                 .Item(2).Value = ddPropertyLocations.SelectedValue
             End With
 
-            connForInsert.Open()
-            comm.ExecuteNonQuery()
-            connForInsert.Close()
+            Try
+                connForInsert.Open()
+                comm.ExecuteNonQuery()
+            Finally
+                connForInsert.Close()
+            End Try
             ' Clearing the selection stops the added location staying selected; PreRender rebuilds
             ' that list without it.
             ddPropertyLocations.ClearValue()
