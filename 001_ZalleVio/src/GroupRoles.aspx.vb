@@ -59,7 +59,7 @@ Public Class GroupRoles
         ' ExecuteScalar returns Nothing when the group is not found, and the label then reads just
         ' "Modules for ".
         group = cmd.ExecuteScalar
-        WelcomeLabel.Text = "Modules for " + group
+        WelcomeLabel.Text = "Modules for " + Server.HtmlEncode(group)
         SqlConnection1.Close()
 
     End Sub
