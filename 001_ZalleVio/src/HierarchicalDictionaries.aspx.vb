@@ -98,7 +98,11 @@ Public Class HierarchicalDictionaries
             dr.Close()
 
         Catch ex As SqlException
-
+            Throw
+        Finally
+            If SqlConnection1.State = ConnectionState.Open Then
+                SqlConnection1.Close()
+            End If
         End Try
 
 
@@ -151,6 +155,7 @@ Public Class HierarchicalDictionaries
             objCmd.ExecuteNonQuery()
             SqlConnection1.Close()
         Catch
+            Throw
         Finally
             If SqlConnection1.State = ConnectionState.Open Then
                 SqlConnection1.Close()
@@ -263,6 +268,7 @@ Public Class HierarchicalDictionaries
             objCmd.ExecuteNonQuery()
             SqlConnection1.Close()
         Catch ex As Exception
+            Throw
         Finally
             If SqlConnection1.State = ConnectionState.Open Then
                 SqlConnection1.Close()
@@ -295,6 +301,7 @@ Public Class HierarchicalDictionaries
             objCmd.ExecuteNonQuery()
             SqlConnection1.Close()
         Catch
+            Throw
         Finally
             If SqlConnection1.State = ConnectionState.Open Then
                 SqlConnection1.Close()
@@ -331,6 +338,7 @@ Public Class HierarchicalDictionaries
             SqlConnection1.Close()
         Catch
             result = 3
+            Throw
         Finally
             If SqlConnection1.State = ConnectionState.Open Then
                 SqlConnection1.Close()
