@@ -24,24 +24,34 @@ Public Class ImageDecoder
         Dim DE As New UnicodeEncoding
         Dim rm As New RijndaelManaged            ' used to encrypt download file
         Dim key() As Byte = DE.GetBytes(d40e3())      ' key used to encrypt/decrypt data
-        Dim WC As New System.Net.WebClient
-        Dim data() As Byte = WC.DownloadData(_servermappedpath + "\" + filename + ".jpg")
+        Dim data() As Byte
+        Using WC As New System.Net.WebClient
+            data = WC.DownloadData(_servermappedpath + "\" + filename + ".jpg")
+        End Using
 
         If data.Length < 1 Then
             Return data
         End If
 
-        Dim MS As New MemoryStream(data)
+        Using MS As New MemoryStream(data)
 
-        Dim DE2 As ICryptoTransform = rm.CreateDecryptor(key, key)
-        Dim CS As CryptoStream = New CryptoStream(MS, DE2, CryptoStreamMode.Read)
+            Dim DE2 As ICryptoTransform = rm.CreateDecryptor(key, key)
+            Using CS As CryptoStream = New CryptoStream(MS, DE2, CryptoStreamMode.Read)
 
-        Dim dataDecrypted(MS.Length()) As Byte
-        CS.Read(dataDecrypted, 0, MS.Length())
-        CS.Close()
-        MS.Close()
+                Dim dataDecrypted(CInt(MS.Length()) - 1) As Byte
+                Dim total As Integer = 0
+                Dim n As Integer = CS.Read(dataDecrypted, 0, dataDecrypted.Length)
+                Do While n > 0
+                    total += n
+                    n = CS.Read(dataDecrypted, total, dataDecrypted.Length - total)
+                Loop
+                ReDim Preserve dataDecrypted(total - 1)
+                CS.Close()
+                MS.Close()
 
-        Return dataDecrypted
+                Return dataDecrypted
+            End Using
+        End Using
 
     End Function
 
@@ -109,11 +119,16 @@ Public Class ImageDecoder
 
             'read crypto file into cleartext byte array
             Dim dataDecrypted(MS.Length()) As Byte
-            CS.Read(dataDecrypted, 0, MS.Length())
+            Dim total As Integer = 0
+            Dim n As Integer = CS.Read(dataDecrypted, 0, MS.Length())
+            Do While n > 0
+                total += n
+                n = CS.Read(dataDecrypted, total, dataDecrypted.Length - total)
+            Loop
             CS.Close()
             MS.Close()
 
-            decryptedkey = DE.GetString(dataDecrypted)
+            decryptedkey = DE.GetString(dataDecrypted, 0, total)
 
         Catch ex As Exception
             decryptedkey = Nothing
