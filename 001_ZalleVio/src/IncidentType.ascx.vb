@@ -129,6 +129,9 @@ Public Class IncidentType
             SqlConnection1.Close()
         Catch e As SqlException
 
+        Finally
+            If v_DataReader IsNot Nothing AndAlso Not v_DataReader.IsClosed Then v_DataReader.Close()
+            SqlConnection1.Close()
         End Try
         ' Returning false keeps the button from submitting the form. The button only opens the
         ' dialog.
