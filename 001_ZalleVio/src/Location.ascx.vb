@@ -170,6 +170,10 @@ Partial Class Location
                 sdr.Close()
                 SqlConnection1.Close()
             Catch ex As SqlException
+                Throw
+            Finally
+                If sdr IsNot Nothing Then sdr.Close()
+                SqlConnection1.Close()
             End Try
             ' With no usable ParentID, the tree root is taken from the group's location.
             If itemparentid < 1 Then
@@ -231,6 +235,10 @@ Partial Class Location
             sdr.Close()
             SqlConnection1.Close()
         Catch ex As SqlException
+            Throw
+        Finally
+            If sdr IsNot Nothing Then sdr.Close()
+            SqlConnection1.Close()
         End Try
 
 
@@ -267,6 +275,10 @@ Partial Class Location
             sdr.Close()
             SqlConnection1.Close()
         Catch ex As SqlException
+            Throw
+        Finally
+            If sdr IsNot Nothing Then sdr.Close()
+            SqlConnection1.Close()
         End Try
         ' Unlike LoadLocation, this passes the panel's client id unquoted as the dialog's last
         ' argument.
@@ -307,6 +319,9 @@ Partial Class Location
             sdr.Close()
             SqlConnection1.Close()
         Catch ex As SqlException
+        Finally
+            If sdr IsNot Nothing Then sdr.Close()
+            SqlConnection1.Close()
         End Try
 
 
