@@ -109,8 +109,11 @@ Public Class LocationAddressConfig
         cmd.Parameters(0).Value = Session("userguid")
         cmd.Parameters(1).Value = ddtLocation.SelectedValue
         con.Open()
-        cmd.ExecuteNonQuery()
-        con.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            con.Close()
+        End Try
     End Sub
 
     Private Sub clearfields()
@@ -127,6 +130,8 @@ Public Class LocationAddressConfig
         tbPhone.Text = ""
         tbFax.Text = ""
         tbEmail.Text = ""
+        chkEmailCaseReports.Checked = False
+        chkDispatchCalls.Checked = False
     End Sub
 
     Private Sub RetrieveLocationAddress()
@@ -140,8 +145,9 @@ Public Class LocationAddressConfig
         cmd.Parameters.Add(New SqlClient.SqlParameter("@fk_Location", SqlDbType.Int, 4))
         cmd.Parameters(0).Value = Session("userguid")
         cmd.Parameters(1).Value = ddtLocation.SelectedValue
-        Dim r As SqlDataReader
+        Dim r As SqlDataReader = Nothing
         con.Open()
+        Try
         ' Closing the reader also closes the connection.
         r = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         ' Only the first returned row is shown.
@@ -187,7 +193,12 @@ Public Class LocationAddressConfig
         Else
             Me.ViewState.Add("existing", False)
         End If
-        r.Close()
+        Finally
+            If Not r Is Nothing Then
+                r.Close()
+            End If
+            con.Close()
+        End Try
     End Sub
 
     Private Sub UpdateAddressLocation()
@@ -305,8 +316,11 @@ Public Class LocationAddressConfig
         End With
 
         con.Open()
-        cmd.ExecuteNonQuery()
-        con.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            con.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -423,8 +437,11 @@ Public Class LocationAddressConfig
         End With
 
         con.Open()
-        cmd.ExecuteNonQuery()
-        con.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            con.Close()
+        End Try
     End Sub
 #End Region
 
