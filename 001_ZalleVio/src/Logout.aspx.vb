@@ -50,6 +50,7 @@ Public Class Logout
     Private Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
         Me.ZENMERELBanner1.ReportID = System.Guid.Empty
 
+        Try
         Me.SqlConnection1.Open()
 
         ' The parameters are read by position, so this order has to match the Parameters.Add order
@@ -62,6 +63,7 @@ Public Class Logout
         ' must run before Session.Abandon.
         Me.SqlCommand1.ExecuteNonQuery()
 
+        Finally
         Me.SqlConnection1.Close()
 
         ' Ending the session and the forms ticket together means the next request starts over at
@@ -70,6 +72,7 @@ Public Class Logout
         'Added for Forms Authentication and Authorization -------
         System.Web.Security.FormsAuthentication.SignOut()
         'End of Authentication and Authorization Code ----------
+        End Try
         Me.Response.Write("<script>window.open('" & ResolveUrl("~/Logon.aspx") & "','_parent');</script>")
 
     End Sub
