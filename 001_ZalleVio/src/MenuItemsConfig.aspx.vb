@@ -75,21 +75,25 @@ Public Class MenuItemsConfig
         mlCmd.CommandText = "GetMenuItems"
 
         SqlConnection1.Open()
-        ' With CloseConnection, closing the reader also closes the connection, so no separate
-        ' Close is needed.
-        dataReader = mlCmd.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            ' With CloseConnection, closing the reader also closes the connection. The connection
+            ' is also closed directly in case the reader was never opened.
+            dataReader = mlCmd.ExecuteReader(CommandBehavior.CloseConnection)
 
-        While dataReader.Read
+            While dataReader.Read
 
-            dr = dt.NewRow
-            dr(0) = dataReader.Item("pk_MenuItemConfig")
-            dr(1) = dataReader.Item("IsVisible")
-            dr(2) = dataReader.Item("MenuItemDisplay")
-            dr(3) = dataReader.Item("fk_FieldDefModule")
-            dt.Rows.Add(dr)
+                dr = dt.NewRow
+                dr(0) = dataReader.Item("pk_MenuItemConfig")
+                dr(1) = dataReader.Item("IsVisible")
+                dr(2) = dataReader.Item("MenuItemDisplay")
+                dr(3) = dataReader.Item("fk_FieldDefModule")
+                dt.Rows.Add(dr)
 
-        End While
-        dataReader.Close()
+            End While
+        Finally
+            If Not dataReader Is Nothing Then dataReader.Close()
+            SqlConnection1.Close()
+        End Try
 
         dt.AcceptChanges()
         Return dt
@@ -289,18 +293,21 @@ Public Class MenuItemsConfig
         ' written, whether it changed or not.
         Items = RecreateDataSource(False)
         SqlConnection1.Open()
+        Try
 
-        For i = 0 To Items.Rows.Count - 1
+            For i = 0 To Items.Rows.Count - 1
 
-            cmd.Parameters(0).Value = Items.Rows(i).Item(0)
-            cmd.Parameters(2).Value = Items.Rows(i).Item(1)
-            cmd.Parameters(3).Value = Items.Rows(i).Item(2)
+                cmd.Parameters(0).Value = Items.Rows(i).Item(0)
+                cmd.Parameters(2).Value = Items.Rows(i).Item(1)
+                cmd.Parameters(3).Value = Items.Rows(i).Item(2)
 
-            cmd.ExecuteNonQuery()
+                cmd.ExecuteNonQuery()
 
-        Next
+            Next
 
-        SqlConnection1.Close()
+        Finally
+            SqlConnection1.Close()
+        End Try
     End Sub
     Private Sub DataTablesCompare()
 
