@@ -30,7 +30,7 @@ Public Class ModuleAuthentication
             .Parameters.Add(New SqlClient.SqlParameter("@dataType", SqlDbType.VarChar, 50))
             .Parameters(0).Value = Key
         End With
-        Dim iRows As String
+        Dim iRows As Object
         Try
             sqlConn.Open()
             iRows = sqlCmd.ExecuteScalar
