@@ -126,6 +126,7 @@ Public Class NewGroup
             lblNewGroupInsertSuccess.Visible = True
             lblGroupNameAlreadyExists.Visible = False
             lblNewGroupInsertSuccess.Text = "The " & Server.HtmlEncode(tbGroupName.Text) & " group has been sucessfully added."
+            tbGroupName.Text = String.Empty
 
         Catch ex As Exception
             lblNewGroupInsertSuccess.Visible = False
@@ -140,8 +141,6 @@ Public Class NewGroup
             End If
 
         End Try
-
-        tbGroupName.Text = String.Empty
 
         DropDownList1.ClearSelection()
 
