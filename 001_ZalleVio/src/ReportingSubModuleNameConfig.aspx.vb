@@ -207,14 +207,17 @@ Public Class ReportingSubModuleNameConfig
 
         ' One open connection is used for all rows, each written by its own call in list order.
         SqlConnection1.Open()
-        For i As Integer = 0 To values.Rows.Count - 1
-            With updatecommand
-                .Parameters(1).Value = values.Rows(i).Item(0)
-                .Parameters(2).Value = values.Rows(i).Item(1)
-                .ExecuteNonQuery()
-            End With
-        Next
-        SqlConnection1.Close()
+        Try
+            For i As Integer = 0 To values.Rows.Count - 1
+                With updatecommand
+                    .Parameters(1).Value = values.Rows(i).Item(0)
+                    .Parameters(2).Value = values.Rows(i).Item(1)
+                    .ExecuteNonQuery()
+                End With
+            Next
+        Finally
+            SqlConnection1.Close()
+        End Try
     End Sub
 
 
