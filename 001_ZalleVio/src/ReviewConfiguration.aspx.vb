@@ -586,6 +586,8 @@ Partial Class ReviewConfiguration
             End If
 
         Catch emySQLException As System.Data.SqlClient.SqlException
+            lblError.Text = "ERROR: The review levels for this group could not be saved. Please check the levels and reviewers and save again."
+            lblError.Visible = True
         Finally
             If sqlconnectionGetActions.State <> ConnectionState.Closed Then
                 sqlconnectionGetActions.Close()
