@@ -29,8 +29,29 @@ Public Class TimeSettings
             PopulateTimezoneList()
             GetTimeSettings()
         End If
-        lblCurrentTime.Text = "Current system time based on your settings: " & GetTime(System.DateTime.UtcNow, True, -6) & " - " & GetTime(System.DateTime.UtcNow, False, -6)
+        lblCurrentTime.Text = "Current system time based on your settings: " & GetTime(System.DateTime.UtcNow, True, GetOffset(ddlTimeZone.SelectedValue)) & " - " & GetTime(System.DateTime.UtcNow, False, GetOffset(ddlTimeZone.SelectedValue))
     End Sub
+
+    Private Function GetOffset(ByVal timeZone As String) As Integer
+        Select Case timeZone
+            Case "HAST"
+                Return -10
+            Case "AKST"
+                Return -9
+            Case "PST"
+                Return -8
+            Case "MST"
+                Return -7
+            Case "CST"
+                Return -6
+            Case "EST"
+                Return -5
+            Case "AST"
+                Return -4
+            Case Else
+                Return 0
+        End Select
+    End Function
 
     Private Function GetTime(ByVal utcDate As Date, ByVal isOnDaylight As Boolean, ByVal offSet As Integer) As DateTime
         Dim timeToAdd As TimeSpan
