@@ -105,9 +105,10 @@ Public Class User
             .Parameters(1).Value = Me.ViewState.Item("userid")
 
         End With
-        SQLConnection1.Open()
-        dr = cm.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
-        dr.Read()
+        Try
+            SQLConnection1.Open()
+            dr = cm.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
+            If Not dr.Read() Then Return
 
         Me.ViewState.Add("fk_person", dr.Item(0))
 
@@ -126,7 +127,10 @@ Public Class User
         If dr.Item(12) Is System.DBNull.Value = False Then tbEmergencyContactName.Text = CStr(dr.Item(12))
         If dr.Item(13) Is System.DBNull.Value = False Then tbEmergencyNumber.Text = CStr(dr.Item(13))
 
-        dr.Close()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            If SQLConnection1.State = ConnectionState.Open Then SQLConnection1.Close()
+        End Try
 
     End Sub
 
@@ -176,7 +180,7 @@ Public Class User
             SQLConnection1.Open()
             cm.ExecuteNonQuery()
         Catch ex As Exception
-
+            Throw
         Finally
             If SQLConnection1.State = ConnectionState.Open Then SQLConnection1.Close()
         End Try
@@ -217,7 +221,7 @@ Public Class User
             SQLConnection1.Open()
             cm.ExecuteNonQuery()
         Catch ex As Exception
-
+            Throw
         Finally
             If SQLConnection1.State = ConnectionState.Open Then SQLConnection1.Close()
         End Try
@@ -304,7 +308,7 @@ Public Class User
             SearchResultRepeater.DataBind()
 
         Catch ex As Exception
-
+            Throw
         Finally
             If dr IsNot Nothing Then dr.Close()
         End Try
@@ -321,6 +325,13 @@ Public Class User
         tbNote.Text = String.Empty
         tbPassword.Text = String.Empty
         tbUserName.Text = String.Empty
+        tbHomePhone.Text = String.Empty
+        tbCellPhoneNumber.Text = String.Empty
+        tbEmergencyContactName.Text = String.Empty
+        tbEmergencyNumber.Text = String.Empty
+        tbRank.Text = String.Empty
+        ddCompany.SelectedValue = -1
+        cbJuvenileRestricted.Checked = False
     End Sub
 
     Private Sub btnClearFields_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClearFields.Click
