@@ -138,7 +138,7 @@ Public Class WebTree
         arr = GetParentPageInstances()
 
         For i = 0 To arr.Count - 1
-            s.Append("document.getElementById('" & arr(i) & "_div1').style.visibility='Hidden';" & newLine)
+            s.Append("document.getElementById('" & arr(i) & "_Div1').style.visibility='Hidden';" & newLine)
         Next
 
 
@@ -146,7 +146,7 @@ Public Class WebTree
         s.Append("function HideDropDown" + Me.ClientID + "(node)" + newLine)
         s.Append("{" + newLine)
 
-        s.Append("document.getElementById('" + Me.ClientID + "_div1').style.visibility='Hidden';" + newLine)
+        s.Append("document.getElementById('" + Me.ClientID + "_Div1').style.visibility='Hidden';" + newLine)
         s.Append("document.getElementById('" + Me.ClientID + "_Textbox1').value = node.Text;" + newLine)
         s.Append(Me.ClientID + "_TreeView1.SelectedNode=node;")
         s.Append("document.getElementById('" + Me.ClientID + "_tbSelectedNodeID2').value = node.ID;" + newLine)
@@ -155,7 +155,7 @@ Public Class WebTree
         s.Append("{" + newLine)
         s.Append("e = window.event;" + newLine)
         s.Append("var unicode=e.keyCode? e.keyCode : e.charCode" + newLine)
-        s.Append("if (unicode == 40) { if  (document.getElementById('" & Me.ClientID & "_div1').style.visibility=='hidden') { ShowDropDown" & Me.ClientID & "();document.getElementById('" & Me.ClientID & "_TreeView1_div').focus();}}" & newLine)
+        s.Append("if (unicode == 40) { if  (document.getElementById('" & Me.ClientID & "_Div1').style.visibility=='hidden') { ShowDropDown" & Me.ClientID & "();document.getElementById('" & Me.ClientID & "_TreeView1_div').focus();}}" & newLine)
 
         s.Append("}" & newLine & newLine)
         s.Append("function ShowDropDown" + Me.ClientID + "()" + newLine)
@@ -163,23 +163,23 @@ Public Class WebTree
 
 
         For i = 0 To arr.Count - 1
-            s.Append("document.getElementById('" & arr(i) & "_div1').style.visibility='Hidden';" & newLine)
+            s.Append("document.getElementById('" & arr(i) & "_Div1').style.visibility='Hidden';" & newLine)
         Next
 
 
         s.Append("var ddImageWidth = document.getElementById('" + Me.ClientID + "_Image1').style.posWidth;" + newLine)
-        s.Append("document.getElementById('" & Me.ClientID & "_div1').style.posTop = findPosY" + Me.ClientID + "(document.getElementById('" + Me.ClientID + "_Textbox1')) + 24;" & newLine)
-        s.Append("document.getElementById('" & Me.ClientID & "_div1').style.posLeft = findPosX" + Me.ClientID + "(document.getElementById('" + Me.ClientID + "_Textbox1'));" & newLine)
+        s.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posTop = findPosY" + Me.ClientID + "(document.getElementById('" + Me.ClientID + "_Textbox1')) + 24;" & newLine)
+        s.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posLeft = findPosX" + Me.ClientID + "(document.getElementById('" + Me.ClientID + "_Textbox1'));" & newLine)
         s.Append("var OffsetXTB = findPosX" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Textbox1'));" & newLine)
         s.Append("var OffsetXDiv = findPosX" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Div1'));" & newLine)
         s.Append("var Dif = OffsetXDiv - OffsetXTB;" & newLine)
         s.Append("var OffsetYTB = findPosY" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Textbox1'));" & newLine)
         s.Append("var OffsetYDiv = findPosY" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Div1'));" & newLine)
         s.Append("var DifY = OffsetYDiv - OffsetYTB;" & newLine)
-        s.Append("document.getElementById('" & Me.ClientID & "_div1').style.posTop=document.getElementById('" & Me.ClientID & "_Textbox1').style.posTop+3;" & newLine)
-        s.Append("document.getElementById('" & Me.ClientID & "_div1').style.posLeft=document.getElementById('" & Me.ClientID & "_Textbox1').style.posLeft;" & newLine)
+        s.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posTop=document.getElementById('" & Me.ClientID & "_Textbox1').style.posTop+3;" & newLine)
+        s.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posLeft=document.getElementById('" & Me.ClientID & "_Textbox1').style.posLeft;" & newLine)
 
-        s.Append("document.getElementById('" + Me.ClientID + "_div1').style.visibility='Visible';" + newLine)
+        s.Append("document.getElementById('" + Me.ClientID + "_Div1').style.visibility='Visible';" + newLine)
         s.Append("}" + newLine)
         s.Append("function findPosX" & Me.ClientID & "(obj)" & newLine)
         s.Append("{" & newLine)
