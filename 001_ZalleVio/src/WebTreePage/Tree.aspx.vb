@@ -122,10 +122,11 @@ Public Class Tree
         Try
             SqlConnection1.Open()
             cmd.ExecuteNonQuery()
-            SqlConnection1.Close()
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            Throw
+        Finally
+            SqlConnection1.Close()
         End Try
     End Sub
 
@@ -146,10 +147,11 @@ Public Class Tree
         Try
             SqlConnection1.Open()
             cmd.ExecuteNonQuery()
-            SqlConnection1.Close()
 
         Catch ex As System.Data.SqlClient.SqlException
-
+            Throw
+        Finally
+            SqlConnection1.Close()
         End Try
     End Sub
 
@@ -172,6 +174,7 @@ Public Class Tree
                 .Parameters(1).Value = DBNull.Value
             End If
             .Parameters(2).Value = False
+            Try
             cnString.Open()
             da = New SqlClient.SqlDataAdapter(cmd)
             dt = New Data.DataTable("TreeTable")
@@ -184,7 +187,9 @@ Public Class Tree
             RadTreeView1.DataBind()
             dd1.DropDown.Items.Add(New RadComboBoxItem("", "-1"))
 
+            Finally
             cnString.Close()
+            End Try
         End With
     End Sub
 
