@@ -33,9 +33,15 @@ Public Class ImageDecoder
 
         Dim fromEncrypt(CInt(msDecrypt.Length)) As Byte
 
-        csdecrypt.Read(fromEncrypt, 0, CInt(msDecrypt.Length))
+        Dim readTotal As Integer = 0
+        Dim readCount As Integer
+        Do
+            readCount = csdecrypt.Read(fromEncrypt, readTotal, fromEncrypt.Length - readTotal)
+            readTotal += readCount
+        Loop While readCount > 0 AndAlso readTotal < fromEncrypt.Length
         csdecrypt.Close()
         msDecrypt.Close()
+        ReDim Preserve fromEncrypt(readTotal - 1)
 
         Return fromEncrypt
     End Function
@@ -45,8 +51,9 @@ Public Class ImageDecoder
 
         Dim key() As Byte = enc.GetBytes(d40e3)
         Dim RMCrypto As New RijndaelManaged
+        Dim fs As System.IO.FileStream = Nothing
         Try
-            Dim fs As New System.IO.FileStream(ServerMappedPAth & "\data\" & filename & ".jpg", FileMode.Open, FileAccess.Read)
+            fs = New System.IO.FileStream(ServerMappedPAth & "\data\" & filename & ".jpg", FileMode.Open, FileAccess.Read)
 
             Dim csdecrypt As New CryptoStream(fs, RMCrypto.CreateDecryptor(key, key), CryptoStreamMode.Read)
 
@@ -59,6 +66,8 @@ Public Class ImageDecoder
 
         Catch ex As Exception
 
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
         Return encryptedBytes
 
