@@ -93,17 +93,22 @@ Private Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handl
             Dim s As String = Application("bugSMTPhost")
             SmtpMail.SmtpServer = s
             SmtpMail.Send(mm)
+        Catch xe As Exception
+            _smessage = "The error report could not be sent: " & xe.Message
+        Finally
             Session.Abandon()
             FormsAuthentication.SignOut()
-        Catch xe As Exception
-            Dim mailerr As Boolean = True
         End Try
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         SendData()
-        Panel2.Visible = False
-        Panel3.Visible = True
-        Button1.Visible = False
+        If _smessage Is Nothing Then
+            Panel2.Visible = False
+            Panel3.Visible = True
+            Button1.Visible = False
+        Else
+            lblMessage.InnerText = _smessage
+        End If
     End Sub
 End Class
