@@ -104,7 +104,7 @@ Public Class ZENMERELTreeDropDown
             tb.Value = CStr(Value)
             If Value <> -1 Then
                 'first be sure to build the tree if it hasn't already. Otherwise, we can select only the first level entries 
-                If Me.Visible And Not TableName = "" Then LoadTable()
+                If Me.Visible And Not TableName = "" And TreeView1.Nodes.Count = 0 Then LoadTable()
                 Dim curNode As ComponentArt.Web.UI.TreeViewNode = TreeView1.FindNodeById(CStr(Value))
                 If Not curNode Is Nothing Then
                     TreeView1.SelectedNode = curNode
@@ -329,10 +329,10 @@ Public Class ZENMERELTreeDropDown
         Me.Attributes.Add("onfocus", "document.getElementById('" & Me.ClientID & "_Textbox1').focus();")
 
 
-        ' Loads only when nothing is selected. Setting SelectedValue to a real id has already
-        ' loaded the tree, and this check keeps it from loading twice. On a postback with a
-        ' selection, the nodes come from TreeView1's own view state.
-        If Not TableName = "" And Me.Visible = True And SelectedValue = -1 Then
+        ' Loads only when nothing is selected and the tree is still empty. Setting SelectedValue
+        ' to a real id has already loaded the tree, and on a postback the nodes come from
+        ' TreeView1's own view state, so they are not appended twice.
+        If Not TableName = "" And Me.Visible = True And SelectedValue = -1 And TreeView1.Nodes.Count = 0 Then
             LoadTable()
         End If
 
@@ -397,7 +397,7 @@ Public Class ZENMERELTreeDropDown
                 TextBox1.Text = TreeView1.SelectedNode.Text
             Else
                 TextBox1.Text = ""
-                nullNode.Value = CStr(-1)
+                tb.Value = CStr(-1)
             End If
         End If
     End Sub
