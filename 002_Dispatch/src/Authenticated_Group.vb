@@ -46,7 +46,7 @@ Public Class Authenticated_Group
             cmd.ExecuteNonQuery()
             Get_Group_Name()
         Catch ex As Exception
-
+            Throw
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
@@ -67,7 +67,7 @@ Public Class Authenticated_Group
             cn.Open()
             _name = cmd.ExecuteScalar
         Catch ex As Exception
-
+            Throw
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
         End Try
