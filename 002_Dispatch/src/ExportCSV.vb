@@ -21,6 +21,7 @@ Public Class ExportCSV
         ' "C:\out\export.csv" gives position 14, index 13, so the file is
         ' "C:\out\export_Calls.csv". CreateText replaces any existing file of that name.
         objWriter = File.CreateText(Call_Path)
+        Try
 
         'Write the initial headers
         objWriter.WriteLine("Dispatch Call," +
@@ -77,7 +78,7 @@ Public Class ExportCSV
                             If GroupSettings.Use_Advanced_Notes = True Then
                                 ' The call id from column 0 is passed rather than the note itself,
                                 ' so the notes are fetched separately for every call.
-                                Line_String = Line_String & "," & Get_Advanced_Notes(row.ItemArray(0))
+                                Line_String = Line_String & "," & Get_Advanced_Notes(row.ItemArray(0)).Replace(",", ";")
                             Else
                                 ' Commas become semicolons so a value cannot add a column to the
                                 ' line.
@@ -114,11 +115,11 @@ Public Class ExportCSV
             ' When no DispatchCall row matches, the five contact columns are simply missing from
             ' this line.
             If New_DT.Rows.Count > 0 Then
-                Line_String += "," & New_DT.Rows(0)("FirstName").ToString
-                Line_String += "," & New_DT.Rows(0)("MiddleName").ToString
-                Line_String += "," & New_DT.Rows(0)("LastName").ToString
-                Line_String += "," & New_DT.Rows(0)("PhoneNumber").ToString
-                Line_String += "," & New_DT.Rows(0)("CallerLocation").ToString
+                Line_String += "," & New_DT.Rows(0)("FirstName").ToString.Replace(",", ";")
+                Line_String += "," & New_DT.Rows(0)("MiddleName").ToString.Replace(",", ";")
+                Line_String += "," & New_DT.Rows(0)("LastName").ToString.Replace(",", ";")
+                Line_String += "," & New_DT.Rows(0)("PhoneNumber").ToString.Replace(",", ";")
+                Line_String += "," & New_DT.Rows(0)("CallerLocation").ToString.Replace(",", ";")
             End If
 
             'Write the line
@@ -128,8 +129,10 @@ Public Class ExportCSV
             Line_String = ""
         Next
 
-        'Close the file
-        objWriter.Close()
+        Finally
+            'Close the file
+            objWriter.Close()
+        End Try
 
         'Create the Officer Spreadsheet
         Create_Officer_CSV(path, DT)
@@ -158,7 +161,7 @@ Public Class ExportCSV
         Dim SQL_String = "SELECT * FROM DispatchCallNotes"
 
         ' A note counts as active when IsInactive is 0 or null.
-        SQL_String += " WHERE (IsInactive = 0 Or IsInactive = null) AND fk_DispatchCall = " & Call_Id & " ORDER BY [TimeStamp] DESC"
+        SQL_String += " WHERE (IsInactive = 0 Or IsInactive IS NULL) AND fk_DispatchCall = " & Call_Id & " ORDER BY [TimeStamp] DESC"
 
         Dim objParam1 As Object() = {"@strSQL", SqlDbType.Text, 2147483647, SQL_String}
         List.Add(objParam1)
@@ -188,6 +191,14 @@ Public Class ExportCSV
     End Function
 
     ''' <summary>
+    ''' Returns a value as text that stays inside one column and one line of the file.
+    ''' </summary>
+    Private Function Csv_Field(ByVal value As Object) As String
+        Dim text As String = "" & value
+        Return text.Replace(",", ";").Replace(vbCr, " ").Replace(vbLf, " ")
+    End Function
+
+    ''' <summary>
     ''' Writes one row per active officer assignment, keyed by the call id.
     ''' </summary>
     Private Sub Create_Officer_CSV(ByVal path As String, ByVal DT As DataTable)
@@ -197,6 +208,7 @@ Public Class ExportCSV
         'Create the CSV File
         Dim objWriter As StreamWriter
         objWriter = File.CreateText(officer_path)
+        Try
 
         'Write the initial headers
         objWriter.WriteLine("Dispatch Call," +
@@ -286,7 +298,9 @@ Public Class ExportCSV
                 Next
             End If
         Next
-        objWriter.Close()
+        Finally
+            objWriter.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -299,6 +313,7 @@ Public Class ExportCSV
         'Create the CSV File
         Dim objWriter As StreamWriter
         objWriter = File.CreateText(vehicle_path)
+        Try
 
         'Write the initial headers
         objWriter.WriteLine("Dispatch Number," +
@@ -369,29 +384,31 @@ Public Class ExportCSV
             If New_DT.Rows.Count > 0 Then
                 For Each vehicle As DataRow In New_DT.Rows
                     Line_String = Call_Id
-                    Line_String += "," & vehicle("Plate")
-                    Line_String += "," & vehicle("PlateState")
-                    Line_String += "," & vehicle("PlateExpiration")
-                    Line_String += "," & vehicle("VIN")
-                    Line_String += "," & vehicle("VehicleYear")
-                    Line_String += "," & vehicle("Model")
-                    Line_String += "," & vehicle("Note")
-                    Line_String += "," & vehicle("InsuranceCompany")
-                    Line_String += "," & vehicle("InsurancePolicyNumber")
-                    Line_String += "," & vehicle("ExpiryDate")
-                    Line_String += "," & vehicle("PlateType")
-                    Line_String += "," & vehicle("FirstName")
-                    Line_String += "," & vehicle("MiddleName")
-                    Line_String += "," & vehicle("LastName")
-                    Line_String += "," & vehicle("VehicleStyle")
-                    Line_String += "," & vehicle("VehicleMake")
-                    Line_String += "," & vehicle("VehicleColor")
+                    Line_String += "," & Csv_Field(vehicle("Plate"))
+                    Line_String += "," & Csv_Field(vehicle("PlateState"))
+                    Line_String += "," & Csv_Field(vehicle("PlateExpiration"))
+                    Line_String += "," & Csv_Field(vehicle("VIN"))
+                    Line_String += "," & Csv_Field(vehicle("VehicleYear"))
+                    Line_String += "," & Csv_Field(vehicle("Model"))
+                    Line_String += "," & Csv_Field(vehicle("Note"))
+                    Line_String += "," & Csv_Field(vehicle("InsuranceCompany"))
+                    Line_String += "," & Csv_Field(vehicle("InsurancePolicyNumber"))
+                    Line_String += "," & Csv_Field(vehicle("ExpiryDate"))
+                    Line_String += "," & Csv_Field(vehicle("PlateType"))
+                    Line_String += "," & Csv_Field(vehicle("FirstName"))
+                    Line_String += "," & Csv_Field(vehicle("MiddleName"))
+                    Line_String += "," & Csv_Field(vehicle("LastName"))
+                    Line_String += "," & Csv_Field(vehicle("VehicleStyle"))
+                    Line_String += "," & Csv_Field(vehicle("VehicleMake"))
+                    Line_String += "," & Csv_Field(vehicle("VehicleColor"))
                     objWriter.WriteLine(Line_String)
                     Line_String = ""
                 Next
             End If
         Next
-        objWriter.Close()
+        Finally
+            objWriter.Close()
+        End Try
     End Sub
 
 
@@ -404,6 +421,7 @@ Public Class ExportCSV
         'Create the CSV File
         Dim objWriter As StreamWriter
         objWriter = File.CreateText(agency_path)
+        Try
 
         'Write the initial headers
         objWriter.WriteLine("Dispatch Number," +
@@ -451,21 +469,23 @@ Public Class ExportCSV
             If New_DT.Rows.Count > 0 Then
                 For Each agency As DataRow In New_DT.Rows
                     Line_String = Call_Id
-                    Line_String += "," & agency("CaseNumber")
-                    Line_String += "," & agency("SpecificInfo")
-                    Line_String += "," & agency("Note")
-                    Line_String += "," & agency("ContactId")
-                    Line_String += "," & agency("ContactName")
-                    Line_String += "," & agency("ContactTime")
-                    Line_String += "," & agency("ArrivalTime")
-                    Line_String += "," & agency("ClearedTime")
-                    Line_String += "," & agency("FullString")
+                    Line_String += "," & Csv_Field(agency("CaseNumber"))
+                    Line_String += "," & Csv_Field(agency("SpecificInfo"))
+                    Line_String += "," & Csv_Field(agency("Note"))
+                    Line_String += "," & Csv_Field(agency("ContactId"))
+                    Line_String += "," & Csv_Field(agency("ContactName"))
+                    Line_String += "," & Csv_Field(agency("ContactTime"))
+                    Line_String += "," & Csv_Field(agency("ArrivalTime"))
+                    Line_String += "," & Csv_Field(agency("ClearedTime"))
+                    Line_String += "," & Csv_Field(agency("FullString"))
                     objWriter.WriteLine(Line_String)
                     Line_String = ""
                 Next
             End If
         Next
-        objWriter.Close()
+        Finally
+            objWriter.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -477,6 +497,7 @@ Public Class ExportCSV
         'Create the CSV File
         Dim objWriter As StreamWriter
         objWriter = File.CreateText(contact_path)
+        Try
 
         'Write the initial headers
         objWriter.WriteLine(
@@ -586,7 +607,9 @@ Public Class ExportCSV
                 Next
             End If
         Next
-        objWriter.Close()
+        Finally
+            objWriter.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -598,6 +621,7 @@ Public Class ExportCSV
         'Create the CSV File
         Dim objWriter As StreamWriter
         objWriter = File.CreateText(contact_path)
+        Try
 
         'Write the initial headers
         objWriter.WriteLine(
@@ -666,7 +690,9 @@ Public Class ExportCSV
                 Next
             End If
         Next
-        objWriter.Close()
+        Finally
+            objWriter.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -678,6 +704,7 @@ Public Class ExportCSV
         'Create the CSV File
         Dim objWriter As StreamWriter
         objWriter = File.CreateText(contact_path)
+        Try
 
         'Write the initial headers
         objWriter.WriteLine(
@@ -732,7 +759,9 @@ Public Class ExportCSV
                 Next
             End If
         Next
-        objWriter.Close()
+        Finally
+            objWriter.Close()
+        End Try
     End Sub
 #End Region
 
