@@ -197,11 +197,13 @@ Public Class GlobalSettings
                 End If
             Else
                 _Active_Editor = Authentication.ActiveUser.Id
+                _Active_Editor_Name = UserName
                 Call_Locked = False
                 Lock_Call(Authentication.ActiveUser.Id, ID)
             End If
         Else
             _Active_Editor = Authentication.ActiveUser.Id
+            _Active_Editor_Name = UserName
             Call_Locked = False
             Lock_Call(Authentication.ActiveUser.Id, ID)
         End If
@@ -252,6 +254,8 @@ Public Class GlobalSettings
                     Return Parts(0) & " " & ds.Tables(0).Rows(0).Item(0).ToString & " " & Parts(2) & " " & Parts(4)
                 ElseIf ds.Tables(0).Rows.Count < 1 And ds.Tables(1).Rows.Count > 0 Then
                     Return Parts(0) & " " & Parts(2) & " " & ds.Tables(1).Rows(0).Item(0).ToString & " " & Parts(4)
+                Else
+                    Return Parts(0) & " " & Parts(2) & " " & Parts(4)
                 End If
             Else
                 Return ""
