@@ -106,6 +106,7 @@ Public Class KeyboardShortcut
             ' for the next Save.
             MarkOld()
         Catch ex As Exception
+            Throw
         Finally
             If connection.State = ConnectionState.Open Then connection.Close()
         End Try
