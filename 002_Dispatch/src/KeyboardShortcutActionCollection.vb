@@ -42,6 +42,7 @@ Public Class KeyboardShortcutActionCollection
             End While
 
         Catch ex As Exception
+            Throw
         Finally
             dataHelper.CloseConnection()
         End Try
