@@ -64,8 +64,11 @@ Public Class Tree_Helper
         Dim SQLDataAdapter As New SqlDataAdapter
         SQLDataAdapter.SelectCommand = SQLSelectCommand
         SQLConnection.Open()
-        SQLDataAdapter.Fill(treeSet, "Tree Fill")
-        SQLConnection.Close()
+        Try
+            SQLDataAdapter.Fill(treeSet, "Tree Fill")
+        Finally
+            SQLConnection.Close()
+        End Try
 
         If SQLConnection.State = ConnectionState.Open Then SQLConnection.Close()
         Dim treeSetString As New StringBuilder
@@ -88,7 +91,7 @@ Public Class Tree_Helper
         treeSetString.Append("</root>")
 
         Dim xmlDoc As New XmlDocument
-        xmlDoc.LoadXml(Replace(treeSetString.ToString, "&", "&amp;")) ' ensures you don't have a problem with code calls (with &) in the XSLT load
+        xmlDoc.LoadXml(treeSetString.ToString) ' attribute values (including &) are escaped in BuildTreeXML for the XSLT load
         Dim xslTrans As New System.Xml.Xsl.XslTransform
         Dim sr As New StringReader(ReturnXSLT)
         Dim xr As XmlReader
@@ -129,21 +132,21 @@ Public Class Tree_Helper
         ' child nodes.
         If treeSet.Tables(0).Select("ParentID = " & row(3)).Length = 0 Then
             Return "<node Item=""" & _
-                   row(4) & _
+                   EscapeAttr(row(4)) & _
                    """ ID=""" & _
                    row(3) & """ Fullstring=""" & _
-                   row(7) & """ Abbreviation=""" & _
-                   row(8) & _
+                   EscapeAttr(row(7)) & """ Abbreviation=""" & _
+                   EscapeAttr(row(8)) & _
                    """ />"
 
         End If
 
         xmlTreeBuilder.Append("<node Item=""" & _
-                               row(4) & _
+                               EscapeAttr(row(4)) & _
                                """ ID=""" & _
                                row(3) & """ Fullstring=""" & _
-                               row(7) & """ Abbreviation=""" & _
-                               row(8) & _
+                               EscapeAttr(row(7)) & """ Abbreviation=""" & _
+                               EscapeAttr(row(8)) & _
                                """>")
 
         Dim childRow As DataRow
@@ -153,6 +156,10 @@ Public Class Tree_Helper
 
         xmlTreeBuilder.Append("</node>")
         Return xmlTreeBuilder.ToString
+    End Function
+
+    Private Function EscapeAttr(ByVal value As Object) As String
+        Return Convert.ToString(value).Replace("&", "&amp;").Replace("""", "&quot;").Replace("<", "&lt;")
     End Function
 
     ''' <summary>
