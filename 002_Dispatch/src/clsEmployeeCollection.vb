@@ -18,6 +18,7 @@ Public Class clsEmployeeCollection
             strSQL += "FirstName,"
             strSQL += "LastName,"
             strSQL += "MiddleName,"
+            strSQL += "[User].pk_User as ID,"
             strSQL += "[User].[User] AS Badge,"
             strSQL += "[User].[AKA] AS AKA,"
             strSQL += "[Group].[Group],"
