@@ -533,9 +533,9 @@ Public Class clsOfficer
             AllRecords.Add(OneRecord_DispoID)
             OneRecord_DispatchModeID = New Object() {"@DispatchMode", SqlDbType.Int, 4, 0}
             AllRecords.Add(OneRecord_DispatchModeID)
-            ' An unset _Dispatch_Time holds the default Date value. When its text matches that
-            ' default as formatted by the current culture, the current local time is sent instead.
-            If _Dispatch_Time.ToString = "" Or _Dispatch_Time.ToString = "1/1/0001 12:00:00 AM" Then
+            ' An unset _Dispatch_Time holds the default Date value. When it still equals that
+            ' default, the current local time is sent instead.
+            If _Dispatch_Time = Date.MinValue Then
                 OneRecord_DispatchTime = New Object() {"@DispatchTime", SqlDbType.DateTime, 100, Now}
             Else
                 OneRecord_DispatchTime = New Object() {"@DispatchTime", SqlDbType.DateTime, 100, _Dispatch_Time}
@@ -582,7 +582,7 @@ Public Class clsOfficer
         AllRecords.Add(OneRecord_User)
         OneRecord_Group = New Object() {"@fk_Group", SqlDbType.Int, 4, CInt(val(1))}
         AllRecords.Add(OneRecord_Group)
-        If val(2) IsNot DBNull.Value Then
+        If Not String.IsNullOrEmpty(val(2)) Then
             OneRecord_AreaStation = New Object() {"@fk_AreaBeatSector", SqlDbType.Int, 4, val(2)}
             AllRecords.Add(OneRecord_AreaStation)
         Else
@@ -599,7 +599,7 @@ Public Class clsOfficer
         AllRecords.Add(OneRecord_AKA)
         OneRecord_RolesStat = New Object() {"@fk_ResponderType", SqlDbType.Int, 4, val(6)}
         AllRecords.Add(OneRecord_RolesStat)
-        If val(7) IsNot DBNull.Value Then
+        If Not String.IsNullOrEmpty(val(7)) Then
             OneRecord_Dep = New Object() {"@fk_Department", SqlDbType.Int, 4, val(7)}
             AllRecords.Add(OneRecord_Dep)
         Else
