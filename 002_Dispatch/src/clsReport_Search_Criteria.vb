@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Holds one saved report search from DispatchReportCriteria. Many properties are Object so they
-''' can hold a value, Nothing or DBNull.Value, and Insert_Criteria treats each of these differently.
+''' can hold a value, Nothing or DBNull.Value; Insert_Criteria writes NULL for Nothing and DBNull.Value.
 ''' </summary>
 Public Class clsReport_Search_Criteria
     Public Sub New()
@@ -457,6 +457,17 @@ Public Class clsReport_Search_Criteria
     End Function
 
     ''' <summary>
+    ''' Same as Sql_Number, but writes NULL where Sql_Number gives an empty string.
+    ''' </summary>
+    Private Function Sql_Number_Or_Null(ByVal value As Object) As String
+        Dim Text As String = Sql_Number(value)
+        If Text = "" Then
+            Return "NULL"
+        End If
+        Return Text
+    End Function
+
+    ''' <summary>
     ''' Builds one INSERT statement as text and sends it as a single parameter. The new key is not
     ''' read back, so Criteria_ID keeps whatever it held before this call.
     ''' </summary>
@@ -498,15 +509,15 @@ Public Class clsReport_Search_Criteria
         ' written as '' rather than NULL.
         SQL &= "'" & Sql_Text(Start_Date) & "',"
         SQL &= "'" & Sql_Text(End_Date) & "',"
-        ' DBNull.Value and an empty string both give "" from ToString, so either is stored as
-        ' NULL.
-        If QuickDate.ToString = "" Then
+        ' Nothing, DBNull.Value and an empty string all give "" from Sql_Number, so any of them is
+        ' stored as NULL.
+        If Sql_Number(QuickDate) = "" Then
             SQL &= "NULL,"
         Else
             SQL &= Sql_Number(QuickDate) & ","
         End If
 
-        If Not Dispatcher_ID Is DBNull.Value Then
+        If Sql_Number(Dispatcher_ID) <> "" Then
             SQL &= Sql_Number(Dispatcher_ID) & ","
         Else
             SQL &= "NULL,"
@@ -518,7 +529,7 @@ Public Class clsReport_Search_Criteria
         SQL &= CInt(Show_SecurityCalls) & ","
         SQL &= CInt(Show_Only_CompletedCalls) & ","
 
-        If Not Officer_ID Is DBNull.Value Then
+        If Sql_Number(Officer_ID) <> "" Then
             SQL &= Sql_Number(Officer_ID) & ","
         Else
             SQL &= "NULL,"
@@ -540,13 +551,13 @@ Public Class clsReport_Search_Criteria
         ' columns as they are.
         SQL &= "'" & Sql_Text(Name) & "',"
         SQL &= "'" & Sql_Text(Note) & "',"
-        SQL &= Sql_Number(Group_ID) & ","
+        SQL &= Sql_Number_Or_Null(Group_ID) & ","
         SQL &= "'" & Sql_Text(Creator) & "',"
         SQL &= "'" & Sql_Text(Location_ID) & "',"
         SQL &= "'" & Sql_Text(Security_Call_Types) & "',"
         SQL &= "'" & Sql_Text(DispatchNumber) & "',"
 
-        If Not Call_Source Is DBNull.Value Then
+        If Sql_Number(Call_Source) <> "" Then
             SQL &= Sql_Number(Call_Source) & ","
         Else
             SQL &= "NULL,"
@@ -585,22 +596,22 @@ Public Class clsReport_Search_Criteria
         SQL &= "UPDATE DispatchReportCriteria"
         SQL &= " SET" & vbTab & "StartDate = '" & Sql_Text(Start_Date) & "',"
         SQL &= "EndDate = '" & Sql_Text(End_Date) & "',"
-        SQL &= "QuickDate = " & Sql_Number(QuickDate) & ","
-        SQL &= "DispatcherId = " & Sql_Number(Dispatcher_ID) & ","
-        SQL &= "ShowWorkOrders = " & Show_WorkOrders & ","
-        SQL &= "ShowSecurityCalls = " & Show_SecurityCalls & ","
-        SQL &= "OnlyCompletedCalls = " & Show_Only_CompletedCalls & ","
-        SQL &= "OfficerId = " & Sql_Number(Officer_ID) & ","
-        SQL &= "PriorityFrom = " & Sql_Number(Priority_From) & ","
-        SQL &= "PriorityTo = " & Sql_Number(Priority_To) & ","
+        SQL &= "QuickDate = " & Sql_Number_Or_Null(QuickDate) & ","
+        SQL &= "DispatcherId = " & Sql_Number_Or_Null(Dispatcher_ID) & ","
+        SQL &= "ShowWorkOrders = " & CInt(Show_WorkOrders) & ","
+        SQL &= "ShowSecurityCalls = " & CInt(Show_SecurityCalls) & ","
+        SQL &= "OnlyCompletedCalls = " & CInt(Show_Only_CompletedCalls) & ","
+        SQL &= "OfficerId = " & Sql_Number_Or_Null(Officer_ID) & ","
+        SQL &= "PriorityFrom = " & Sql_Number_Or_Null(Priority_From) & ","
+        SQL &= "PriorityTo = " & Sql_Number_Or_Null(Priority_To) & ","
         SQL &= "LocationIds = '" & Sql_Text(Location_ID) & "',"
         SQL &= "IncidentIds = '" & Sql_Text(Security_Call_Types) & "',"
         SQL &= "DispatchNumber = '" & Sql_Text(DispatchNumber) & "',"
-        SQL &= "fk_CallSource = " & Sql_Number(Call_Source) & ","
-        SQL &= "ShowIssuedInError = " & ShowIssuedInError & ","
-        SQL &= "SearchBothIncidents = " & SearchBothIncidents & ","
-        SQL &= "IncludeQuickCalls = " & _Include_Quick_Calls & ","
-        SQL &= "OnlyQuickCalls = " & _Only_Quick_Calls
+        SQL &= "fk_CallSource = " & Sql_Number_Or_Null(Call_Source) & ","
+        SQL &= "ShowIssuedInError = " & CInt(ShowIssuedInError) & ","
+        SQL &= "SearchBothIncidents = " & CInt(SearchBothIncidents) & ","
+        SQL &= "IncludeQuickCalls = " & CInt(_Include_Quick_Calls) & ","
+        SQL &= "OnlyQuickCalls = " & CInt(_Only_Quick_Calls)
 
         ' This key decides which row changes. Criteria_ID must hold the saved set's key before
         ' this call.
