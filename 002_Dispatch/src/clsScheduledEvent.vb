@@ -301,7 +301,9 @@ Public Class clsScheduledEvent
                         ' 14:00 checked at 13:50 with a 15 minute window gives 14:00 <= 14:05, so
                         ' it fires. The joined string is parsed back using the current culture's
                         ' date format.
-                        If CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Minute, 1, Date.Now) Then
+                        If _DONE.Date < Date.Now.Date OrElse CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Minute, 1, Date.Now) Then
+                            ' The event is loaded into this instance before its row changes.
+                            Open_Event(dr("pk_Schedule"))
                             ' The row is moved on or removed before the call is created, so the
                             ' next check does not raise it again.
                             If dr("Recurring") Then
@@ -324,15 +326,16 @@ Public Class clsScheduledEvent
                             Else
                                 Delete_Event(dr("pk_Schedule"))
                             End If
-                            ' Create_Call_From_Scheduled_Event reopens the row by ID into this
-                            ' same instance and replaces all of its fields.
+                            ' Create_Call_From_Scheduled_Event uses the fields loaded into this
+                            ' instance above.
                             Create_Call_From_Scheduled_Event(dr("pk_Schedule"))
                             i = True
                         End If
                     ' Same steps as the one minute case; only the window differs. The same holds
                     ' for each case below.
                     Case Recurence_Type.Five_Minutes
-                        If CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Minute, 5, Date.Now) Then
+                        If _DONE.Date < Date.Now.Date OrElse CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Minute, 5, Date.Now) Then
+                            Open_Event(dr("pk_Schedule"))
                             If dr("Recurring") Then
                                 Select Case dr("RecurType")
                                     Case 0
@@ -349,7 +352,8 @@ Public Class clsScheduledEvent
                             i = True
                         End If
                     Case Recurence_Type.Fifteen_Minutes
-                        If CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Minute, 15, Date.Now) Then
+                        If _DONE.Date < Date.Now.Date OrElse CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Minute, 15, Date.Now) Then
+                            Open_Event(dr("pk_Schedule"))
                             If dr("Recurring") Then
                                 Select Case dr("RecurType")
                                     Case 0
@@ -366,7 +370,8 @@ Public Class clsScheduledEvent
                             i = True
                         End If
                     Case Recurence_Type.Thirty_Minutes
-                        If CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Minute, 30, Date.Now) Then
+                        If _DONE.Date < Date.Now.Date OrElse CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Minute, 30, Date.Now) Then
+                            Open_Event(dr("pk_Schedule"))
                             If dr("Recurring") Then
                                 Select Case dr("RecurType")
                                     Case 0
@@ -383,7 +388,8 @@ Public Class clsScheduledEvent
                             i = True
                         End If
                     Case Recurence_Type.FourtyFive_Minutes
-                        If CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Minute, 45, Date.Now) Then
+                        If _DONE.Date < Date.Now.Date OrElse CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Minute, 45, Date.Now) Then
+                            Open_Event(dr("pk_Schedule"))
                             If dr("Recurring") Then
                                 Select Case dr("RecurType")
                                     Case 0
@@ -400,7 +406,8 @@ Public Class clsScheduledEvent
                             i = True
                         End If
                     Case Recurence_Type.One_Hour
-                        If CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Hour, 1, Date.Now) Then
+                        If _DONE.Date < Date.Now.Date OrElse CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Hour, 1, Date.Now) Then
+                            Open_Event(dr("pk_Schedule"))
                             If dr("Recurring") Then
                                 Select Case dr("RecurType")
                                     Case 0
@@ -417,7 +424,8 @@ Public Class clsScheduledEvent
                             i = True
                         End If
                     Case Recurence_Type.Two_Hours
-                        If CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Hour, 2, Date.Now) Then
+                        If _DONE.Date < Date.Now.Date OrElse CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Hour, 2, Date.Now) Then
+                            Open_Event(dr("pk_Schedule"))
                             If dr("Recurring") Then
                                 Select Case dr("RecurType")
                                     Case 0
@@ -434,7 +442,8 @@ Public Class clsScheduledEvent
                             i = True
                         End If
                     Case Recurence_Type.Three_Hours
-                        If CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Hour, 3, Date.Now) Then
+                        If _DONE.Date < Date.Now.Date OrElse CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Hour, 3, Date.Now) Then
+                            Open_Event(dr("pk_Schedule"))
                             If dr("Recurring") Then
                                 Select Case dr("RecurType")
                                     Case 0
@@ -451,7 +460,8 @@ Public Class clsScheduledEvent
                             i = True
                         End If
                     Case Recurence_Type.Four_Hours
-                        If CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Hour, 4, Date.Now) Then
+                        If _DONE.Date < Date.Now.Date OrElse CDate(Date.Now.ToShortDateString & " " & CDate(dr("CallDateTime")).ToShortTimeString) <= DateAdd(DateInterval.Hour, 4, Date.Now) Then
+                            Open_Event(dr("pk_Schedule"))
                             If dr("Recurring") Then
                                 Select Case dr("RecurType")
                                     Case 0
@@ -486,14 +496,12 @@ Public Class clsScheduledEvent
         Data_Fetcher.Execute("Dispatch_V2_Scheduling_ResetEvent", paramList)
     End Sub
     ''' <summary>
-    ''' Opens the event into this instance, inserts a pending call, then tells the dispatcher with a
-    ''' modal box. Open_Event overwrites every field of this object, so callers cannot rely on
-    ''' earlier values afterwards. Both lookups for the message read Rows(0), so a call type or
+    ''' Uses the event already loaded into this instance, inserts a pending call, then tells the
+    ''' dispatcher with a modal box. Callers load the event with Open_Event first, which overwrites
+    ''' every field of this object. Both lookups for the message read Rows(0), so a call type or
     ''' location ID with no row throws after the call has already been inserted.
     ''' </summary>
     Private Sub Create_Call_From_Scheduled_Event(ByVal Schedule_ID As Integer)
-        'Get the event object
-        Open_Event(Schedule_ID)
         'Add Parameters
         Dim paramList As New ArrayList
         ' The call is recorded under the user who is active when the check runs.
