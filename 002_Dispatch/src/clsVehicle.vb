@@ -262,7 +262,7 @@ Public Class clsVehicle
         Parameter_Model(0) = "@Model" : Parameter_Model(1) = SqlDbType.VarChar : Parameter_Model(2) = 50 : Parameter_Model(3) = _Model
         List.Add(Parameter_Model)
         Dim Parameter_Note(3) As Object
-        Parameter_Note(0) = "@Note" : Parameter_Note(1) = SqlDbType.VarChar : Parameter_Note(2) = 500 : Parameter_Note(3) = _Note
+        Parameter_Note(0) = "@Note" : Parameter_Note(1) = SqlDbType.VarChar : Parameter_Note(2) = 1500 : Parameter_Note(3) = _Note
         List.Add(Parameter_Note)
         Dim Parameter_User(3) as Object
         Parameter_User(0) = "@fk_User" : Parameter_User(1) = SqlDbType.Int : Parameter_User(2) = 4 : Parameter_User(3) = GlobalSettings.Authentication.ActiveUser.Id  
