@@ -264,7 +264,7 @@ Public Class ctlAreaBeatSector
                 ' from Editing_Row_ID mid-edit.
                 dgvAreaBeatSector.Enabled = False
             Else
-                If tbABS.Text = "" Then
+                If Trim(tbABS.Text) = "" Then
                     ' Closing is set only by the parent-close and re-parent handlers. With an
                     ' empty area field the edit is dropped without the error box. A non-empty
                     ' field falls through to the save branch below.
@@ -283,6 +283,7 @@ Public Class ctlAreaBeatSector
                         tbABS.Focus()
                     End If
                 Else
+                    Closing = False
                     Edit_ABS(Editing_Row_ID)
                     btnEdit.Text = "Edit"
                     btnAdd.Enabled = True
