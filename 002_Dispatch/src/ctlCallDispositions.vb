@@ -34,6 +34,7 @@ Public Class ctlCallDispositions
             ' btnEdit_Click, before the inputs are reset.
             If Currently_Editing = True Then
                 btnEdit_Click(Me, Nothing)
+                If Currently_Editing = True Then Exit Sub
             End If
 
             tbAbbr.Clear()
@@ -289,7 +290,7 @@ Public Class ctlCallDispositions
             ' The grid stays disabled until Save, so the row being edited cannot change underneath
             ' the text boxes.
             dgvCallDispositions.Enabled = False
-        ElseIf tbCallDisposition.Text = "" Then
+        ElseIf Trim(tbCallDisposition.Text) = "" Then
             MessageBox.Show("A valid Call Disposition is required!", "Call Disposition", MessageBoxButtons.OK, MessageBoxIcon.Error)
             tbCallDisposition.Focus()
         Else
