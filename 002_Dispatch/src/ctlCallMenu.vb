@@ -182,18 +182,18 @@ Public Class ctlCallMenu
 
 
         ' An unset time is DateTime.MinValue and is saved as SQL NULL instead of a date.
-        If _EnRoute_Time.ToString("MM/dd/yyyy HH:mm:ss") = "01/01/0001 12:00:00 AM" Or _EnRoute_Time.ToString("MM/dd/yyyy HH:mm:ss") = "01/01/0001 00:00:00" Then
+        If _EnRoute_Time = DateTime.MinValue Then
             EnRoute_Time = "NULL"
         Else
             ' "s" gives the culture-independent form yyyy-MM-ddTHH:mm:ss.
             EnRoute_Time = _EnRoute_Time.ToString("s")
         End If
-        If _Arrival_Time.ToString("MM/dd/yyyy HH:mm:ss") = "01/01/0001 12:00:00 AM" Or _Arrival_Time.ToString("MM/dd/yyyy HH:mm:ss") = "01/01/0001 00:00:00" Then
+        If _Arrival_Time = DateTime.MinValue Then
             Arrival_Time = "NULL"
         Else
             Arrival_Time = _Arrival_Time.ToString("s")
         End If
-        If _Cleared_Time.ToString("MM/dd/yyyy HH:mm:ss") = "01/01/0001 12:00:00 AM" Or _Cleared_Time.ToString("MM/dd/yyyy HH:mm:ss") = "01/01/0001 00:00:00" Then
+        If _Cleared_Time = DateTime.MinValue Then
             Cleared_Time = "NULL"
         Else
             Cleared_Time = _Cleared_Time.ToString("s")
@@ -201,7 +201,7 @@ Public Class ctlCallMenu
 
         strSQL &= "Update DispatchedOfficer"
         strSQL &= " SET "
-        strSQL &= "DispatchTime = '" & _Dispatched_Time.ToString("s") & "',"
+        strSQL &= "DispatchTime = " & If(_Dispatched_Time = DateTime.MinValue, "NULL", "'" & _Dispatched_Time.ToString("s") & "'") & ","
         If EnRoute_Time = "NULL" Then
             strSQL &= "EnRouteTime = NULL,"
         Else
