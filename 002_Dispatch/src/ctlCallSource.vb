@@ -31,6 +31,7 @@ Public Class ctlCallSource
             ' Leaving the parent while an edit is open saves it first, because btnEdit_Click in
             ' "Save" mode writes the text boxes back to Editing_Row_ID.
             If Currently_Editing = True Then btnEdit_Click(Me, Nothing)
+            If Currently_Editing = True Then Exit Sub
             tbAbbr.Clear()
             tbCallSource.Clear()
             dgvCallSource.ClearSelection()
@@ -259,7 +260,7 @@ Public Class ctlCallSource
             ' Editing_Row_ID.
             dgvCallSource.Enabled = False
         Else
-            If tbCallSource.Text = "" Then
+            If Trim(tbCallSource.Text) = "" Then
                 MessageBox.Show("A valid Call Source is required!", "Call Source", MessageBoxButtons.OK, MessageBoxIcon.Hand)
                 tbCallSource.Focus()
                 Exit Sub
