@@ -12,11 +12,11 @@ Public Class ctlNote
     Private _Time_Stamp As DateTime
 
     ''' <summary>
-    ''' Note must be set before the control loads, because the label text calls _Note.ToString.
+    ''' The label text is built from Note when the control loads; an unset Note shows as empty text.
     ''' </summary>
     Private Sub ctlNote_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Refresh_Theme()
-        lblNote.Text = UserSettings.Format_DateTime(_Time_Stamp.ToString) & " : " & _Owner & Environment.NewLine & Environment.NewLine & _Note.ToString & Environment.NewLine & " "
+        lblNote.Text = UserSettings.Format_DateTime(_Time_Stamp.ToString) & " : " & _Owner & Environment.NewLine & Environment.NewLine & _Note & Environment.NewLine & " "
         ' In read-only mode both buttons are hidden. Otherwise Delete needs a supervisor, and Edit
         ' needs the note's owner or a supervisor; both also need Allow_Advanced_Edit_Delete.
         If GlobalSettings.Read_Only = False Then
@@ -134,7 +134,7 @@ Public Class ctlNote
             If Dr("fk_DispatchCall") IsNot DBNull.Value Then Note.Call_Id = Integer.Parse(Dr("fk_DispatchCall"))
             ' The label is filled here as well as in Load, so the text is in place before the
             ' control is shown.
-            Note.lblNote.Text = UserSettings.Format_DateTime(Note.Time_Stamp.ToString) & " : " & Note.Owner & Environment.NewLine & Environment.NewLine & Note.Note.ToString & Environment.NewLine & " "
+            Note.lblNote.Text = UserSettings.Format_DateTime(Note.Time_Stamp.ToString) & " : " & Note.Owner & Environment.NewLine & Environment.NewLine & Note.Note & Environment.NewLine & " "
             _Collection.Add(Note)
         Next
         Return _Collection
@@ -242,7 +242,7 @@ Public Class ctlNote
             If Dr("fk_DispatchCall") IsNot DBNull.Value Then _Call_Id = Integer.Parse(Dr("fk_DispatchCall"))
         Next
 
-        lblNote.Text = UserSettings.Format_DateTime(_Time_Stamp.ToString) & " : " & _Owner & Environment.NewLine & Environment.NewLine & _Note.ToString & Environment.NewLine & " "
+        lblNote.Text = UserSettings.Format_DateTime(_Time_Stamp.ToString) & " : " & _Owner & Environment.NewLine & Environment.NewLine & _Note & Environment.NewLine & " "
 
         If GlobalSettings.ActiveGroup.IsSupervisor = True Then
             If GroupSettings.Allow_Advanced_Edit_Delete = True Then
