@@ -139,9 +139,11 @@ Public Class ctlODBCContact
 
 
         ' Only the first row is read.
-        tbDSN.Text = DT.Rows(0)("DSN").ToString
-        tbUserName.Text = DT.Rows(0)("UserName").ToString
-        tbPassword.Text = DT.Rows(0)("Password").ToString
+        If DT.Rows.Count > 0 Then
+            tbDSN.Text = DT.Rows(0)("DSN").ToString
+            tbUserName.Text = DT.Rows(0)("UserName").ToString
+            tbPassword.Text = DT.Rows(0)("Password").ToString
+        End If
 
     End Sub
 
@@ -197,6 +199,8 @@ Public Class ctlODBCContact
             Exit Sub
         End Try
 
+
+        con.Dispose()
 
         MessageBox.Show("Successful!", "ODBC Connection", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
