@@ -42,6 +42,8 @@ Public Class ctlOfficerActivity
                 ' This goes down the Save branch of btnEdit_Click. If the activity box is empty,
                 ' the save shows an error and returns, and the edit stays open.
                 btnEdit_Click(Me, Nothing)
+                ' A refused save leaves the edit open with its fields, so the form is not re-initialised.
+                If Currently_Editing = True Then Exit Sub
             End If
 
             'Re-Init the form.
@@ -251,7 +253,7 @@ Public Class ctlOfficerActivity
             dgvOfficerActivity.Enabled = False
         Else
             'on SAVE
-            If tbOfficerActivity.Text = "" Then
+            If Trim(tbOfficerActivity.Text) = "" Then
                 MessageBox.Show("A valid Officer Activity is required!", "Officer Activity", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 tbOfficerActivity.Focus()
                 Exit Sub
