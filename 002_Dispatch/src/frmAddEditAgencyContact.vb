@@ -52,9 +52,9 @@ Public Class frmAddEditAgencyContact
         Me.dtpCleared_Date.Format = DateTimePickerFormat.Custom
         Me.dtpContacted_Date.Format = DateTimePickerFormat.Custom
 
-        ''If we are editing a current call agency record then check off the dispatched controls
+        ''If we are editing a current call agency record then check off the contacted box only when the record has a contact time
         If _Edit = True Then
-            Me.chkContacted.Checked = True
+            Me.chkContacted.Checked = Me.Agent.Contact_Time IsNot System.DBNull.Value
         Else
             Me.chkContacted.Checked = False
         End If
