@@ -16,10 +16,10 @@ Public Class frmCalendar
         Dim sTime As String
         sDate = Me.dtpDate.Value.ToShortDateString
         sDate = sDate & " "
-        sTime = CDate(Me.dtpTime.Value).ToShortTimeString
+        sTime = CDate(Me.dtpTime.Value).ToLongTimeString
         sDate = sDate & sTime
-        ' Joining short-format strings and parsing them back uses the current culture and drops
-        ' seconds: 14:37:52 becomes 14:37.
+        ' Joining the date and long time strings and parsing them back uses the current culture
+        ' and keeps seconds: 14:37:52 stays 14:37:52.
         Me._Master_Time = DateTime.Parse(sDate)
 
     End Sub
