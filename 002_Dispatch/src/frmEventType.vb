@@ -81,6 +81,12 @@ Public Class frmEventType
     End Sub
 
     Private Sub Update_Event_Type()
+        If txtEventType.Text.Trim = "" Then
+            MessageBox.Show("Please enter a valid event type.", "Event Type", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            txtEventType.Focus()
+            Exit Sub
+        End If
+
         'Update event type
         Dim dt As New DataTable
         Dim parameters As ArrayList = New ArrayList
