@@ -65,6 +65,10 @@ Public Class frmHideShowActive
     ''' </summary>
     Private Sub btnDone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDone.Click
         Update_Column_Settings()
+        If clbColumns.CheckedItems.Count = 0 Then
+            Me.DialogResult = Windows.Forms.DialogResult.None
+            Exit Sub
+        End If
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
