@@ -152,6 +152,7 @@ Public Class frmHideShowOfficers
     ''' </summary>
     Private Sub btnDone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDone.Click
         Update_Column_Settings()
+        If clbColumns.CheckedItems.Count = 0 Then Me.DialogResult = Windows.Forms.DialogResult.None : Exit Sub
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
