@@ -145,6 +145,9 @@ Public Class frmHideShowPending
     ''' </summary>
     Private Sub btnDone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDone.Click
         Update_Column_Settings()
+        If clbColumns.CheckedItems.Count = 0 Then
+            Exit Sub
+        End If
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
