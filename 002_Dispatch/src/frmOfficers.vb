@@ -482,6 +482,7 @@ Public Class frmOfficers
 
     Private Sub dgvOfficers_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvOfficers.CellFormatting
 
+        If e.RowIndex < 0 Then Exit Sub
         If dgvOfficers.Rows(e.RowIndex).Cells("IsOnDuty").Value Then
             If dgvOfficers.Rows(e.RowIndex).Cells("IsActivelyDispatched").Value Then
                 e.CellStyle.ForeColor = UserSettings.Available_Officers_Dispatched_Font_Color
@@ -712,7 +713,12 @@ Public Class frmOfficers
                                             client.DeliveryMethod = Net.Mail.SmtpDeliveryMethod.Network
                                             client.UseDefaultCredentials = False
                                             client.Credentials = New System.Net.NetworkCredential(dt_Mail_Settings.Rows(0).Item("UserName").ToString(), dt_Mail_Settings.Rows(0).Item("Password").ToString())
-                                            client.Send(msg)
+                                            Try
+                                                client.Send(msg)
+                                            Finally
+                                                msg.Dispose()
+                                                client.Dispose()
+                                            End Try
                                             GroupSettings.Master_Call_Form.ActiveCall.Mobile_Notification = 1
                                             GroupSettings.Master_Call_Form.Start_Mobile_Notification_Timer()
                                         End If
@@ -800,7 +806,12 @@ Public Class frmOfficers
                                             client.DeliveryMethod = Net.Mail.SmtpDeliveryMethod.Network
                                             client.UseDefaultCredentials = False
                                             client.Credentials = New System.Net.NetworkCredential(dt_Mail_Settings.Rows(0).Item("UserName").ToString(), dt_Mail_Settings.Rows(0).Item("Password").ToString())
-                                            client.Send(msg)
+                                            Try
+                                                client.Send(msg)
+                                            Finally
+                                                msg.Dispose()
+                                                client.Dispose()
+                                            End Try
                                             GroupSettings.Master_Call_Form.ActiveCall.Mobile_Notification = 1
                                             GroupSettings.Master_Call_Form.Start_Mobile_Notification_Timer()
                                         End If
@@ -918,8 +929,10 @@ Public Class frmOfficers
                     MessageBox.Show("No call currently open.", "Dispatch Officer Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
             Else
-                MessageBox.Show("The officer you selected for dispatch is already dispatched to a call.", "Dispatch Officer Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("No call currently open.", "Dispatch Officer Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+        Else
+            MessageBox.Show("The officer you selected for dispatch is already dispatched to a call.", "Dispatch Officer Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
     End Sub
@@ -1049,7 +1062,7 @@ Public Class frmOfficers
                             strSQL = ""
                             strSQL += "UPDATE DispatchedOfficer"
                             strSQL += " SET "
-                            strSQL += "CompletedTime = '" & Date.Now.ToString("MM/dd/yyyy HH:mm:ss") & "',"
+                            strSQL += "CompletedTime = '" & Date.Now.ToString("s") & "',"
                             strSQL += "IsActivelyDispatched = 0"
                             strSQL += " WHERE fk_DispatchCall = " & dr.Item(1) & " AND fk_User = " & Officer
 
