@@ -127,9 +127,9 @@ Public Class frmReportSelect
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        ' This reads the combo even when it is disabled, replacing the active group ID set on
-        ' load.
-        _Group_ID = CType(cbGroups.SelectedValue, Integer)
+        ' The combo is read only when it is enabled, so the active group ID set on load is kept
+        ' otherwise.
+        If cbGroups.Enabled Then _Group_ID = CType(cbGroups.SelectedValue, Integer)
 
         If rb24.Checked Then
             ' Callers receive one of "24", "48", "Custom" or "Saved".
