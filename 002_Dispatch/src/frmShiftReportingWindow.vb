@@ -9,6 +9,7 @@ Public Class frmShiftReportingWindow
         ' Any result but Cancel goes on to the fill. Exit Sub stops the fill from running after
         ' Close.
         If frm.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
+            frm.Dispose()
             Me.Close()
             Exit Sub
         End If
@@ -30,6 +31,7 @@ Public Class frmShiftReportingWindow
 
         'Fill the report
         Dispatch_V2_ShiftReportTableAdapter.Fill(dsShiftInfo.Dispatch_V2_ShiftReport, frm.startdate, frm.enddate, frm.id, frm.ondutyonly, groupIDList)
+        frm.Dispose()
 
         'Refresh the report view
         Me.rViewer.RefreshReport()
