@@ -24,6 +24,7 @@ Public Class frmTexting
     Private Sub btnSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSend.Click
         ' If sending throws, the steps below are skipped and the typed message stays for another
         ' try.
+        If cbOfficerList.SelectedValue Is Nothing Then Exit Sub
         Send_Text()
         tmrSuccess.Enabled = True
         btnSend.Text = "Successfull"
@@ -98,11 +99,15 @@ Public Class frmTexting
         mMailServer = data.Rows(0)("RelayServer").ToString
         mMsg = tbMessage.Text
         msgMail = New MailMessage(mFrom, mTo, mSubject, mMsg)
-        client = New Net.Mail.SmtpClient(mMailServer)
-        client.DeliveryMethod = SmtpDeliveryMethod.Network
-        client.UseDefaultCredentials = False
-        client.Credentials = New System.Net.NetworkCredential(data.Rows(0)("UserName").ToString, data.Rows(0)("Password").ToString)
-        client.Send(msgMail)
+        Using msgMail
+            client = New Net.Mail.SmtpClient(mMailServer)
+            Using client
+                client.DeliveryMethod = SmtpDeliveryMethod.Network
+                client.UseDefaultCredentials = False
+                client.Credentials = New System.Net.NetworkCredential(data.Rows(0)("UserName").ToString, data.Rows(0)("Password").ToString)
+                client.Send(msgMail)
+            End Using
+        End Using
 
     End Sub
 
