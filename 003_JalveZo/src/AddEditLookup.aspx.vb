@@ -78,8 +78,11 @@ Public Class AddEditLookup
             End If
         End With
         SqlConnection1.Open()
-        updateCommand.ExecuteNonQuery()
-        SqlConnection1.Close()
+        Try
+            updateCommand.ExecuteNonQuery()
+        Finally
+            SqlConnection1.Close()
+        End Try
 
         DataList1.EditItemIndex = -1
         BindDataList()
@@ -119,8 +122,11 @@ Public Class AddEditLookup
             End If
         End With
         SqlConnection1.Open()
-        insertCommand.ExecuteNonQuery()
-        SqlConnection1.Close()
+        Try
+            insertCommand.ExecuteNonQuery()
+        Finally
+            SqlConnection1.Close()
+        End Try
 
         BindDataList()
         tbNewItemAbbreviation.Text = String.Empty
