@@ -74,8 +74,11 @@ Partial Public Class AddEditQuickNotes
 
 
         SqlConnection1.Open()
-        cmd.ExecuteNonQuery()
-        SqlConnection1.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            SqlConnection1.Close()
+        End Try
 
         ' Resetting the index to -1 before rebinding shows the saved row as a normal item again.
         DataList1.EditItemIndex = -1
@@ -111,8 +114,11 @@ Partial Public Class AddEditQuickNotes
         End With
 
         SqlConnection1.Open()
-        cmd.ExecuteNonQuery()
-        SqlConnection1.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            SqlConnection1.Close()
+        End Try
 
         BindDataList()
         tbNewItemName.Text = String.Empty
