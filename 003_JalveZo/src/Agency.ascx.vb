@@ -139,10 +139,11 @@ Partial Class Agency
                 fk_Agency.Text = "-1"
                 TextBox1.Text = ""
             End If
-            sdr.Close()
-            SqlConnection1.Close()
         Catch ex0 As SqlException
 
+        Finally
+            If sdr IsNot Nothing Then sdr.Close()
+            SqlConnection1.Close()
         End Try
 
         ' Returning false cancels the button's own postback; the choice is made in the dialog
