@@ -95,9 +95,8 @@ Partial Class AnimalOffline
         MPR.SideBtnDelete.Visible = Not MPR.IsScreenReadOnly
         MPR.SideBtnSave.Visible = Not MPR.IsScreenReadOnly
 
-        ' This runs on postbacks too, so hdnXML holds the blank template whenever later code reads
-        ' it.
-        MakeInitialXML()
+        ' This runs on first load only, so postbacks keep the XML already stored in hdnXML.
+        If Not IsPostBack Then MakeInitialXML()
 
     End Sub
     ''' <summary>
