@@ -188,10 +188,10 @@ Public Class AnimalReport
             Dim _my_height As Integer = CInt((img.Height * 150) / (img.Width))
 
             ' "/" is floating division here, so a ratio of 4.5 also counts. Tall images get a
-            ' height of four times the source width. For example, 100x500 would give 750 and is
-            ' reset to 400.
+            ' height of four times the 150 target width. For example, 100x500 would give 750 and is
+            ' reset to 600.
             If (img.Height / img.Width) > 4 Then
-                _my_height = img.Width * 4
+                _my_height = 150 * 4
             End If
 
             newimg = New System.Drawing.Bitmap(img, 150, _my_height)
