@@ -96,9 +96,12 @@ Public Class AssignCitationReport
         cmd.Parameters(1).Value = CitationId
         cmd.Parameters.Add(New SqlParameter("@TrafficStopId", SqlDbType.UniqueIdentifier))
         cmd.Parameters(2).Value = New Guid(Request.Params("ReportId").ToString())
-        SqlConnection1.Open()
-        cmd.ExecuteNonQuery()
-        SqlConnection1.Close()
+        Try
+            SqlConnection1.Open()
+            cmd.ExecuteNonQuery()
+        Finally
+            SqlConnection1.Close()
+        End Try
         ClientScript.RegisterStartupScript(GetType(String), "Close", "<script language='javascript'>CloseWindow();</script>")
 
     End Sub
