@@ -15,7 +15,7 @@ Partial Public Class BlankReport
         Try
             ' Compared case-insensitively; any other or missing value sends nothing before the
             ' response ends.
-            Dim thisQueryString As String = Request.QueryString("fromPage").ToUpper
+            Dim thisQueryString As String = If(Request.QueryString("fromPage"), String.Empty).ToUpper
             If thisQueryString = "SHIFTINFORMATION.ASPX" Then
 
                 Dim rpt As New DailyEventLog2
@@ -34,7 +34,10 @@ Partial Public Class BlankReport
             End If
 
         Catch ex As Exception
-
+            LogError.Error("BlankReport export failed", ex)
+            Response.ClearHeaders()
+            Response.ClearContent()
+            Response.StatusCode = 500
         Finally
             st.Dispose()
         End Try
