@@ -95,14 +95,14 @@ Partial Public Class CaseReportMain
                 .Item(5).Value = tmFDCont.xDateTime
             Else
                 If Not dpFireControlled.xIsEmpty Then
-                    If dpFireControlled.xDate = tmFDCont.xDateTime.Date Then .Item(5).Value = tmFDCont.xDateTime
+                    .Item(5).Value = dpFireControlled.xDate
                 End If
             End If
             If Not tmFDArr.xIsEmpty Then
                 .Item(6).Value = tmFDArr.xDateTime
             Else
                 If Not dpDeptArrived.xIsEmpty Then
-                    If dpDeptArrived.xDate = tmFDArr.xDateTime.Date Then .Item(6).Value = tmFDArr.xDateTime
+                    .Item(6).Value = dpDeptArrived.xDate
                 End If
             End If
             If Not tmAllC.xIsEmpty Then .Item(7).Value = tmAllC.xDateTime
@@ -147,7 +147,7 @@ Partial Public Class CaseReportMain
                 .Item(23).Value = tmRS.xDateTime
             Else
                 If Not dtRS.xIsEmpty Then
-                    If dtRS.xDate = tmRS.xDateTime.Date Then .Item(23).Value = tmRS.xDateTime
+                    .Item(23).Value = dtRS.xDate
                 End If
             End If
 
@@ -276,9 +276,10 @@ Partial Public Class CaseReportMain
                 If Not (fr("DamagedPropertyDesc") Is DBNull.Value Or fr("DamagedPropertyDesc") Is String.Empty) Then tbWhatWasBurnedDamaged.Text = CStr(fr("DamagedPropertyDesc"))
 
                 If Not fr("ItemRepairRequestNeeded") Is DBNull.Value Then cbRepairRequestNeeded.Checked = CBool(fr("ItemRepairRequestNeeded"))
-                ' Only the time picker is filled here; dtRS keeps whatever value it already has.
+                ' The time picker and the date picker are both filled from this one column.
                 If Not (fr("ItemRepairSubmitDate") Is DBNull.Value Or fr("ItemRepairSubmitDate") Is String.Empty) Then
                     tmRS.xDateTime = CDate(fr("ItemRepairSubmitDate"))
+                    dtRS.xDate = Convert.ToDateTime(fr("ItemRepairSubmitDate"))
                 End If
 
                 If Not (fr("SmokeSource") Is DBNull.Value Or fr("SmokeSource") Is String.Empty) Then tbSmokeSmellLocation.Text = CStr(fr("SmokeSource"))
