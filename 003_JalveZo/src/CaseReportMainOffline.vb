@@ -398,11 +398,14 @@ Partial Public Class CaseReportMainOffline
                     .Item(6).Value = ddWeather.SelectedValue
                 End If
 
-                ' The text reaches an Int parameter and is converted only when the command runs.
-                ' It must therefore parse as a whole number, or ExecuteNonQuery throws and nothing
-                ' is saved.
+                ' The text reaches the Int parameter only when it parses as a whole number.
+                ' Otherwise the parameter is left unset and the rest of the report is still
+                ' saved.
                 If tbTemperature.Text.Length > 0 Then
-                    .Item(7).Value = tbTemperature.Text
+                    Dim temperatureValue As Integer
+                    If Integer.TryParse(tbTemperature.Text, temperatureValue) Then
+                        .Item(7).Value = temperatureValue
+                    End If
                 End If
 
                 If tbContributingFactors.Text.Length > 0 Then
