@@ -77,6 +77,7 @@ Partial Class CleryStats
             cn.Open()
             dr = cmd.ExecuteReader
             ' Hiding an empty list only stops it from rendering; it is still bound below.
+            dl_MainClery.Visible = True
             If Not dr.HasRows Then dl_MainClery.Visible = False
 
             dl_MainClery.DataSource = dr
@@ -479,6 +480,7 @@ Partial Class CleryStats
 
             cn.Open()
             dr = cmd.ExecuteReader
+            dl_mainCleryValidate.Visible = True
             If Not dr.HasRows Then
                 dl_mainCleryValidate.Visible = False
             End If
