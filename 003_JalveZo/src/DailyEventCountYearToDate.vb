@@ -393,14 +393,14 @@ Public Class DailyEventCountYearToDate : Inherits DataDynamics.ActiveReports.Act
                 myDataPoint.DisplayInLegend = True
                 ' The legend shows the activity type for each point.
                 myDataPoint.LegendText = CType(myDataPoint.XValue, String)
-                ' The backdrop is built before the If below, so each branch picks the colour of
-                ' the next point, not the current one. Point 0 gets (255,128,128). Point 1 gets
-                ' black, because count 0 matches no branch. Point 2 gets (255,0,0) and point 31
-                ' gets (128,255,0). Every point from 32 on is black.
-                Dim backdrop2 As New DataDynamics.ActiveReports.Chart.Graphics.Backdrop(System.Drawing.Color.FromArgb(red, green, blue))
-
-                myDataPoint.Backdrop = backdrop2
-                If count = 1 Then
+                ' The backdrop is built after the If below, so each branch picks the colour of
+                ' the current point. Point 0 gets (255,128,128), point 1 gets (255,0,0) and point
+                ' 30 gets (128,255,0). Every point from 31 on is black.
+                If count = 0 Then
+                    red = 255
+                    green = 128
+                    blue = 128
+                ElseIf count = 1 Then
                     red = 255
                     green = 0
                     blue = 0
@@ -525,6 +525,9 @@ Public Class DailyEventCountYearToDate : Inherits DataDynamics.ActiveReports.Act
                     green = 0
                     blue = 0
                 End If
+                Dim backdrop2 As New DataDynamics.ActiveReports.Chart.Graphics.Backdrop(System.Drawing.Color.FromArgb(red, green, blue))
+
+                myDataPoint.Backdrop = backdrop2
                 count = count + 1
             Next
 
