@@ -433,14 +433,14 @@ Public Class DailyEventCounts
 				Me.lblReportName.Text = ReportName & " - " & ReportDescription
 			End If
 
-			Dim colorcount As Integer = 0
+			Dim colorcount As Integer = 1
 			Dim red As Integer = 255
 			Dim green As Integer = 128
 			Dim blue As Integer = 128
 
-			' The colour chosen at the end of each pass is used by the next point, so the
-			' branch for colorcount n colours point n + 1. From point 32 on, every point is
-			' black.
+			' The colour chosen at the end of each pass is used by the next point. colorcount
+			' starts at 1, so the branch for colorcount n colours point n, and from point 31
+			' on every point is black.
 			For Each p As DataDynamics.ActiveReports.Chart.DataPoint In ChartControl.Series(0).Points
 				p.DisplayInLegend = True
 				p.LegendText = p.XValue.ToString & String.Empty
@@ -594,7 +594,7 @@ Public Class DailyEventCounts
 			End If
 			r.Close()
 		Catch ex As SqlException
-
+			Throw
 
 		Finally
 			' r stays Nothing if Open or ExecuteReader throws, so it is checked before Close.
