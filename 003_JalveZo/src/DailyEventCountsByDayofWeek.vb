@@ -630,8 +630,10 @@ Public Class DailyEventCountsByDayofWeek
             DataMember = dt.TableName
         End If
 
-        DataSource = dt
-        DataMember = dt.TableName
+        If DataSource Is Nothing Then
+            DataSource = dt
+            DataMember = dt.TableName
+        End If
 
         ' ActiveReports margins are in inches, so these give half-inch margins on every side.
         PageSettings.Margins.Left = 0.5
