@@ -1002,7 +1002,7 @@ Public Class DailyEventCountsByTimeofDayCombined
             ' The sort strings below must begin with the fields of the visible group headers. A
             ' group header starts a new group every time its DataField value changes between
             ' consecutive rows, so unsorted rows would split one group into several.
-            If (_nogroupgrouping <> False OrElse _nousergrouping <> False) Then
+            If (_nogroupgrouping <> False OrElse _nousergrouping <> False OrElse Activities <> "" OrElse Locations <> "") Then
                 If (_nogroupgrouping) Then
                     Me.gh_Group.Visible = False
                     ' Clearing DataField stops the hidden header from still breaking rows on
@@ -1072,7 +1072,7 @@ Public Class DailyEventCountsByTimeofDayCombined
                     Me.DataSource = dv2
                 End If
             Else
-                ' With neither flag set, rows stay in the procedure's order. Correct grouping then
+                ' With neither flag nor a filter set, rows stay in the procedure's order. Correct grouping then
                 ' depends on the procedure already returning them ordered by the group fields.
                 Me.gh_Location.Visible = False
                 Me.gf_Location.Visible = False
@@ -1082,7 +1082,7 @@ Public Class DailyEventCountsByTimeofDayCombined
         Else
             ' This is the location-grouped layout, used for every GroupBy value other than
             ' "Activities".
-            If (_nogroupgrouping <> False OrElse _nousergrouping <> False) Then
+            If (_nogroupgrouping <> False OrElse _nousergrouping <> False OrElse Activities <> "" OrElse Locations <> "") Then
                 If (_nogroupgrouping) Then
                     Me.gh_Group.Visible = False
                     Me.gh_Group.DataField = String.Empty
