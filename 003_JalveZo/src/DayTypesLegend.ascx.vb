@@ -30,6 +30,7 @@ Public Class DayTypesLegend
             cell_text.Attributes.Add("class", "text-10")
             cell_text.Height = "8px"
             cell_text.InnerText = "Legend:"
+            row_legend.Cells.Add(cell_text)
 
             Dim t_cell As System.Web.UI.HtmlControls.HtmlTableCell
             Dim dr_day As DataRow
