@@ -3,6 +3,7 @@ Imports System.Drawing
 
 Public Class DefaultIcon
     Private Declare Auto Function ExtractIcon Lib "shell32" (ByVal hInst As IntPtr, ByVal lpszExeFileName As String, ByVal nIconIndex As Integer) As IntPtr
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
     Private _DefaultIcon As String
 
     ''' <summary>
@@ -32,10 +33,13 @@ Public Class DefaultIcon
             RegKey = Registry.ClassesRoot.OpenSubKey("." & type, False)
             'Next we should try a subkey of Progid under .doc that will actually
             'have the icon in it...
-            RegKey = Registry.ClassesRoot.OpenSubKey(RegKey.GetValue(""), False).OpenSubKey("DefaultIcon")
+            Using ExtKey As RegistryKey = RegKey, ProgKey As RegistryKey = Registry.ClassesRoot.OpenSubKey(RegKey.GetValue(""), False)
+                RegKey = ProgKey.OpenSubKey("DefaultIcon")
+            End Using
 
 
             If RegKey IsNot Nothing Then
+                Using RegKey
                 ' We Found An Icon Load It.
                 Dim IconLocation As String = RegKey.GetValue("").ToString
                 Dim IconResource As String = IconLocation
@@ -47,7 +51,10 @@ Public Class DefaultIcon
                     IconNumber = Mid(RegKey.GetValue("").ToString, InStr(RegKey.GetValue("").ToString, ",") + 1)
                 End If
                 Dim i As IntPtr = ExtractIcon(Diagnostics.Process.GetCurrentProcess.Handle, IconResource, IconNumber)
-                Return System.Drawing.Icon.FromHandle(i)
+                Dim ic As Icon = DirectCast(System.Drawing.Icon.FromHandle(i).Clone(), Icon)
+                DestroyIcon(i)
+                Return ic
+                End Using
             Else ' No Icon found....
                 ' Check for Default Icon Specified (user specified IF set)
                 If _DefaultIcon IsNot Nothing Then
