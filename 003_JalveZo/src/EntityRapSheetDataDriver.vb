@@ -629,7 +629,7 @@ Public Class EntityRapSheetDataDriver
 	End Sub
 	Private Sub PopulateVehiclesTable(ByVal dr As SqlDataReader)
 		Dim dro As DataRow
-		Dim myValues(8) As Object
+		Dim myValues(9) As Object
 		If dr.HasRows() Then
 			Do While dr.Read()
 				dro = _ds.Tables(12).NewRow
