@@ -87,6 +87,7 @@ Public Class EntityRapSheetPrint
                 End If
                 Dim i As Integer
                 i = Len(lblCompanyName.Text)
+                lblCompanyName.Font.Size = New FontUnit(FontSize.Medium)
                 If i < 20 Then
                     lblCompanyName.Font.Size = New FontUnit(FontSize.XLarge)
                 End If
@@ -96,7 +97,6 @@ Public Class EntityRapSheetPrint
                 If i > 60 Then
                     lblCompanyName.Font.Size = New FontUnit(FontSize.Medium)
                 End If
-                lblCompanyName.Font.Size = New FontUnit(FontSize.Medium)
             End If
             oConnection.Close()
         Finally
@@ -121,7 +121,7 @@ Public Class EntityRapSheetPrint
 
         ' With no selection, PDF output is used. An unrecognised value leaves the viewer type
         ' unchanged.
-        If _selectedformat Is Nothing Then
+        If String.IsNullOrEmpty(_selectedformat) Then
             WebViewer1.ViewerType = DataDynamics.ActiveReports.Web.ViewerType.AcrobatReader
         Else
             Select Case _selectedformat
