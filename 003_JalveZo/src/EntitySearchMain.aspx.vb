@@ -35,7 +35,7 @@ Public Class EntitySearchMain
         SearchResultRepeater.Visible = False
     End Sub
     Private Sub SearchEntities()
-        Dim drReader As SqlDataReader
+        Dim drReader As SqlDataReader = Nothing
         Dim sqlconnection As New SqlConnection(Application("SQLConnectionString"))
         Dim sqlCommand As New SqlCommand
         sqlCommand.CommandText = "dbo.[MasterNameSearch]"
@@ -63,6 +63,7 @@ Public Class EntitySearchMain
             End If
         End With
         sqlconnection.Open()
+        Try
         ' CloseConnection ties the connection to the reader, so closing the reader below also
         ' closes the connection.
         drReader = sqlCommand.ExecuteReader(CommandBehavior.CloseConnection)
@@ -80,6 +81,10 @@ Public Class EntitySearchMain
         SearchResultRepeater.DataSource = drReader
         SearchResultRepeater.DataBind()
         drReader.Close()
+        Finally
+            If drReader IsNot Nothing Then drReader.Close()
+            sqlconnection.Close()
+        End Try
     End Sub
     Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
 
