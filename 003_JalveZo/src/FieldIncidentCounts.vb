@@ -326,14 +326,13 @@ Public Class FieldIncidentCounts
             End If
 
             'Create the user defined colors'
-            Dim counter As Integer = 0
+            Dim counter As Integer = 1
             Dim red As Integer = 255
             Dim green As Integer = 128
             Dim blue As Integer = 128
             ' Each point takes the colour chosen on the previous pass. The first point gets the
-            ' starting 255,128,128. The second gets black from the Else branch, because counter
-            ' starts at 0. The third gets the counter 1 colour. From the 32nd point on, every
-            ' point is black.
+            ' starting 255,128,128 and the second gets the counter 1 colour. After the counter 30
+            ' colour, the Else branch returns to the starting colour, so the palette repeats.
             For Each points As DataDynamics.ActiveReports.Chart.DataPoint In ChartControl.Series(0).Points
                 points.DisplayInLegend = True
                 ' The legend shows the X value, which is the activity type or the location
@@ -462,9 +461,10 @@ Public Class FieldIncidentCounts
                     green = 255
                     blue = 0
                 Else
-                    red = 0
-                    green = 0
-                    blue = 0
+                    red = 255
+                    green = 128
+                    blue = 128
+                    counter = 0
                 End If
 
                 counter = counter + 1
@@ -490,7 +490,7 @@ Public Class FieldIncidentCounts
             dr.Close()
 
         Catch ex As SqlClient.SqlException
-
+            Throw
 
         Finally
             ' The reader and connection are closed here whether or not reading finished, so a
