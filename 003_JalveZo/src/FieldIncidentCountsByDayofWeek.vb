@@ -638,9 +638,6 @@ Public Class FieldIncidentCountsByDayofWeek
 
         End If
 
-        Me.DataSource = dtOutput
-        Me.DataMember = dtOutput.TableName
-
         ' All four page margins are set alike after binding and before rendering.
         Me.PageSettings.Margins.Left = 0.5
         Me.PageSettings.Margins.Right = 0.5
