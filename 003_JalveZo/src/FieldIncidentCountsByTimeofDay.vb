@@ -679,7 +679,7 @@ Public Class FieldIncidentCountsByTimeofDay
     End Sub
 
     Private Sub gh_Event_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles gh_Event.Format
-        If _ReturnData > 1 Then
+        If _ReturnData >= 1 Then
             ' The series is rebuilt on every event header, so each group's chart shows only its
             ' own activity. After the Clear, Series(0) is always the series added below.
             ChartControl.Series.Clear()
