@@ -115,7 +115,7 @@ Partial Public Class Force
     End Sub
 
     Public Sub LoadForce()
-        Dim SqlDataReader1 As SqlDataReader
+        Dim SqlDataReader1 As SqlDataReader = Nothing
 
         ' 1. Initialize the connection and command object
         Dim SqlCommand1 As New SqlCommand
@@ -163,11 +163,13 @@ Partial Public Class Force
                 fk_Force.Text = "-1"
             End If
 
-            ' 11. Close the connections
-            SqlDataReader1.Close()
-            SqlConnection1.Close()
-
         Catch SqlExceptionError As SqlException
+        Finally
+            ' 11. Close the connections
+            If SqlDataReader1 IsNot Nothing Then
+                SqlDataReader1.Close()
+            End If
+            SqlConnection1.Close()
         End Try
     End Sub
 
