@@ -56,36 +56,16 @@ Public Class [Global]
         sqlc = New System.Data.SqlClient.SqlCommand("LogoutAllUsers", sqlcon)
         sqlc.CommandType = CommandType.StoredProcedure
         sqlcon.Open()
-        sqlc.ExecuteNonQuery()
-        sqlcon.Close()
+        Try
+            sqlc.ExecuteNonQuery()
+        Finally
+            sqlcon.Close()
+        End Try
     End Sub
 
     Sub Session_Start(ByVal sender As Object, ByVal e As EventArgs)
         ' Fires when the session is started
 
-    End Sub
-
-    Public Sub Application_BeginRequest(ByVal sender As Object, ByVal e As EventArgs)
-
-        ''Whitespace filter
-        Dim app As HttpApplication = TryCast(sender, HttpApplication)
-        ' The path is upper-cased so the comparison with the upper-case literal ignores case. The
-        ' same applies to the page list below.
-        If app.Request.AppRelativeCurrentExecutionFilePath.ToString().ToUpper() = "~/DASHBOARD.ASPX" Then
-
-            ' Only Page handlers are filtered. Requests carrying the MicrosoftAjax header return
-            ' early, so their responses pass through unfiltered.
-            If (Not (TypeOf app.Context.CurrentHandler Is Page)) Then
-                Return
-            End If
-
-            If (app.Request("HTTP_X_MICROSOFTAJAX") IsNot Nothing) Then
-                Return
-            End If
-
-            Response.Filter = New WhitespaceFilter(Response.Filter)
-
-        End If
     End Sub
 
     Public Sub Application_AuthenticateRequest(ByVal sender As Object, ByVal e As EventArgs)
@@ -102,13 +82,15 @@ Public Class [Global]
         End If
         Dim errorInfo = New Hashtable()
 
-        ' The error is copied into the session before ClearError, so ShowError.aspx can still read
-        ' it after the redirect.
+        ' When session state is available, the error is copied into the session before ClearError,
+        ' so ShowError.aspx can still read it after the redirect.
         errorInfo.Add("expObj", Server.GetLastError())
         errorInfo.Add("PageUrl", Request.Url.ToString())
         errorInfo.Add("Machine", Server.MachineName)
 
-        Session.Item("exception") = errorInfo
+        If (Context.Session IsNot Nothing) Then
+            Session.Item("exception") = errorInfo
+        End If
         ' Clearing the error stops ASP.NET from rendering its own error page in place of the
         ' redirect.
         Server.ClearError()
@@ -140,13 +122,16 @@ Public Class [Global]
             sqlc.Parameters.Add(New SqlClient.SqlParameter("@auditMessage", SqlDbType.VarChar, 200))
 
             sqlcon.Open()
-            sqlc.Parameters(0).Value = Session.SessionID
-            sqlc.Parameters(1).Value = Session.Item("userguid")
-            sqlc.Parameters("@IsNoDispatch").Value = 1
-            sqlc.Parameters("@auditMessage").Value = message
+            Try
+                sqlc.Parameters(0).Value = Session.SessionID
+                sqlc.Parameters(1).Value = Session.Item("userguid")
+                sqlc.Parameters("@IsNoDispatch").Value = 1
+                sqlc.Parameters("@auditMessage").Value = message
 
-            sqlc.ExecuteNonQuery()
-            sqlcon.Close()
+                sqlc.ExecuteNonQuery()
+            Finally
+                sqlcon.Close()
+            End Try
 
             ' The session is cleared only after the logout row has been written.
             Session.Clear()
@@ -163,8 +148,7 @@ Public Class [Global]
         Dim pageName = app.Request.AppRelativeCurrentExecutionFilePath.ToString().ToUpper()
         Dim acceptEncoding As String = app.Request.Headers("Accept-Encoding")
         ' The current filter is captured before it is replaced, so the compressor wraps whatever
-        ' filter is already set. The whitespace filter from BeginRequest then runs before
-        ' compression.
+        ' filter is already set.
         Dim prevUncompressedStream As Stream = app.Response.Filter
 
         ' Only these pages are compressed. Each name must be written in upper case to match.
@@ -200,6 +184,15 @@ Public Class [Global]
                     app.Response.AppendHeader("Content-Encoding", "gzip")
                 End If
             End If
+        End If
+
+        ''Whitespace filter
+        ' Set here, once the handler is known, and over the compressing filter, so the page's
+        ' output loses its whitespace before it is compressed. The dashboard is in the list
+        ' above, so its requests that are no Page or carry the MicrosoftAjax header have
+        ' already returned and pass through unfiltered.
+        If pageName = "~/DASHBOARD.ASPX" Then
+            app.Response.Filter = New WhitespaceFilter(app.Response.Filter)
         End If
     End Sub
 
@@ -325,15 +318,20 @@ Public Class [Global]
             .CommandText = "DataGet"
             .Parameters.Add("@dataType", SqlDbType.VarChar, 50)
             connUpdateOrgOptions.Open()
-            .Parameters(0).Value = FieldText
-            ' ExecuteScalar returns the first column of the first row, or Nothing when the
-            ' procedure returns no rows.
-            strRtn = CType(.ExecuteScalar(), String)
-            If Not strRtn Is Nothing Then
-                ' Results are upper-cased so callers compare against upper-case text.
-                strRtn = strRtn.ToUpper()
-            End If
-            connUpdateOrgOptions.Close()
+            Try
+                .Parameters(0).Value = FieldText
+                ' ExecuteScalar returns the first column of the first row, or Nothing when the
+                ' procedure returns no rows.
+                Dim value As Object = .ExecuteScalar()
+                If TypeOf value Is DBNull Then value = Nothing
+                strRtn = CType(value, String)
+                If Not strRtn Is Nothing Then
+                    ' Results are upper-cased so callers compare against upper-case text.
+                    strRtn = strRtn.ToUpper()
+                End If
+            Finally
+                connUpdateOrgOptions.Close()
+            End Try
         End With
 
         Return strRtn

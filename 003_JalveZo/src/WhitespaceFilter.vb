@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Response filter that Global.Application_BeginRequest puts on the dashboard: it collects the
+''' Response filter that Global.Application_PreRequestHandlerExecute puts on the dashboard: it collects the
 ''' page's output and, when the response is closed, writes it on with the whitespace between
 ''' tags removed.
 ''' </summary>
