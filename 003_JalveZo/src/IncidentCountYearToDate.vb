@@ -362,7 +362,7 @@ Public Class IncidentCountYearToDate
             End If
 
             'CHANGE COLOR IN CHART
-            Dim X As Integer = 0
+            Dim X As Integer = 1
 
             Dim R As Integer = 255
             Dim G As Integer = 128
@@ -370,8 +370,8 @@ Public Class IncidentCountYearToDate
 
 
             ' The color picked in the body is applied to the next point, not the current one:
-            ' point 0 gets the starting 255,128,128, and the branch for X = n colors point n +
-            ' 1. From the 32nd point on, every point falls to the Else and is black.
+            ' point 0 gets the starting 255,128,128, and the branch for X = n colors point n.
+            ' From the 32nd point on, every point falls to the Else and is black.
             For Each dp As DataPoint In Me.ChartControl.Series(0).Points
 
                 dp.DisplayInLegend = True
