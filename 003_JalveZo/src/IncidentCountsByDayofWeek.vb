@@ -593,8 +593,6 @@ Partial Public Class IncidentCountsByDayofWeek
             Me.DataSource = dt
             Me.DataMember = dt.TableName
         End If
-        Me.DataSource = dt
-        Me.DataMember = dt.TableName
         ' Margins are in inches, the unit ActiveReports page settings use.
         Me.PageSettings.Margins.Left = 0.5
         Me.PageSettings.Margins.Right = 0.5
