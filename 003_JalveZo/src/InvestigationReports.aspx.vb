@@ -99,9 +99,9 @@ Public Class InvestigationReports
             'Report On Officers Caseload
             trOfficer.Attributes.Add("style", "display:")
             If chkGroupIndependent.Checked Then
-                OpenStandardWindow(Me, "../../ViewReport.aspx?rpt=InvestigationsOfficer&groupid=&officerid=" & ddOfficer.SelectedValue.ToString & "&officername=" & ddOfficer.SelectedText & "&includeCompleted=True&includeInProgress=True&ReportRunOn=" & GetClientDate().ToString())
+                OpenStandardWindow(Me, "../../ViewReport.aspx?rpt=InvestigationsOfficer&groupid=&officerid=" & ddOfficer.SelectedValue.ToString & "&officername=" & Uri.EscapeDataString(ddOfficer.SelectedText).Replace("'", "%27") & "&includeCompleted=True&includeInProgress=True&ReportRunOn=" & GetClientDate().ToString())
             Else
-                OpenStandardWindow(Me, "../../ViewReport.aspx?rpt=InvestigationsOfficer&groupid=" & Request.QueryString("groupid") & "&officerid=" & ddOfficer.SelectedValue.ToString & "&officername=" & ddOfficer.SelectedText & "&includeCompleted=True&includeInProgress=True&ReportRunOn=" & GetClientDate().ToString())
+                OpenStandardWindow(Me, "../../ViewReport.aspx?rpt=InvestigationsOfficer&groupid=" & Request.QueryString("groupid") & "&officerid=" & ddOfficer.SelectedValue.ToString & "&officername=" & Uri.EscapeDataString(ddOfficer.SelectedText).Replace("'", "%27") & "&includeCompleted=True&includeInProgress=True&ReportRunOn=" & GetClientDate().ToString())
             End If
 
         End If
