@@ -35,8 +35,8 @@ Public Class Main
         End If
         Application.Item("DateFormatOverride") = DatePattern
 
-        Application.Add("MeasurementSystem", ZENMERELGlobals.LoadSystemSetting("MeasurementSystem", True, Nothing))
-        Application.Add("EnableOdbcModule", ZENMERELGlobals.LoadSystemSetting("EnableOdbcModule", True, Nothing))
+        Application.Item("MeasurementSystem") = ZENMERELGlobals.LoadSystemSetting("MeasurementSystem", True, Nothing)
+        Application.Item("EnableOdbcModule") = ZENMERELGlobals.LoadSystemSetting("EnableOdbcModule", True, Nothing)
 
 
         Dim StopAutoScreenMax As String = String.Empty
@@ -105,6 +105,8 @@ Public Class Main
 
                 connection.Close()
             Catch ex As SqlException
+            Finally
+                connection.Close()
             End Try
         End With
 
@@ -213,19 +215,26 @@ Public Class Main
         Command.CommandType = CommandType.StoredProcedure
         Command.Parameters.Item("@UserID").Value = Session.Item("userguid")
         Command.CommandText = "[GetUserTheme]"
-        Connection.Open()
-        ' CloseConnection closes the connection when the reader is closed.
-        Dim Reader As SqlDataReader = Command.ExecuteReader(CommandBehavior.CloseConnection)
+        Dim Reader As SqlDataReader = Nothing
         Dim theme As String
-        If Reader.HasRows Then
-            ' When there are several rows, the last row's first column wins. With no rows,
-            ' Nothing is returned.
-            While Reader.Read()
+        Try
+            Connection.Open()
+            ' CloseConnection closes the connection when the reader is closed.
+            Reader = Command.ExecuteReader(CommandBehavior.CloseConnection)
+            If Reader.HasRows Then
+                ' When there are several rows, the last row's first column wins. With no rows,
+                ' Nothing is returned.
+                While Reader.Read()
 
-                theme = CType(Reader.Item(0), String)
-            End While
-        End If
-        Connection.Close()
+                    theme = CType(Reader.Item(0), String)
+                End While
+            End If
+        Finally
+            If Reader IsNot Nothing Then
+                Reader.Close()
+            End If
+            Connection.Close()
+        End Try
         Return theme
     End Function
 End Class
