@@ -405,7 +405,7 @@ Partial Public Class MasterPageModuleOffline
             Case 140 'Found Items
                 Return LoggedInUser.GetGroupsByPermissions(ModuleType.Found_Items_Report, ReadWritePrintType.ReadWrite, 0, 0)
             Case 142 'Property Manager
-                Return LoggedInUser.GetGroupsByPermissions(ModuleType.Towed_Vehicle_Report, ReadWritePrintType.CreateUpdateDelete, UserRoleType.Property_Manager_search, 0)
+                Return LoggedInUser.GetGroupsByPermissions(ModuleType.Property_Manager, ReadWritePrintType.CreateUpdateDelete, UserRoleType.Property_Manager_search, 0)
             Case 143 'Property Search
 
                 Return LoggedInUser.GetGroupsByPermissions(ModuleType.Property_Manager, ReadWritePrintType.ReadOnly, 0, 0)
@@ -914,7 +914,7 @@ Partial Public Class MasterPageModuleOffline
                 PortItem = New MenuItem
                 PortItem.Text = CStr(GroupTable.Rows(i)(1))
                 If (fk_ReportType = 100 Or fk_ReportType = 101) Then
-                    GroupItem.NavigateUrl = GenerateLink(fk_ReportType, CInt(GroupTable.Rows(i)(0)))
+                    PortItem.NavigateUrl = GenerateLink(fk_ReportType, CInt(GroupTable.Rows(i)(0)))
                 Else
                     PortItem.NavigateUrl = "~/" & GenerateLink(fk_ReportType, CInt(GroupTable.Rows(i)(0)))
                 End If
@@ -1472,7 +1472,7 @@ Partial Public Class MasterPageModuleOffline
                                 ' ControlType holds the enum code as text. In this Select it is
                                 ' compared with the enum values as numbers; in the Select over
                                 ' "36" to "47" it is compared as text.
-                                Select Case F.ControlType
+                                Select Case Val(F.ControlType)
                                     Case ControlType.ZENMERELCheckBox
                                         CType(ContentPlaceHolder1.FindControl(F.ControlId), JalteNor.ZENMERELCheckbox).Text = F.CustomLabel
                                     Case ControlType.CheckBox
@@ -1508,7 +1508,7 @@ Partial Public Class MasterPageModuleOffline
                         ' Each custom control type takes the IsRequired flag. ValidateClientSide
                         ' is switched on when the field is required but never switched off, except
                         ' for the dropdown, which sets it both ways.
-                        Select Case F.ControlType
+                        Select Case Val(F.ControlType)
                             Case ControlType.ZENMERELTextBox
                                 Dim txt As Control = ContentPlaceHolder1.FindControl(F.ControlId)
                                 If txt IsNot Nothing Then CType(txt, JalteNor.ZENMERELTextBox).IsRequired = F.IsRequired
@@ -1670,9 +1670,9 @@ Partial Public Class MasterPageModuleOffline
             If Request.Params("reportid") IsNot Nothing Then
                 ' reportid must be a GUID string, or New Guid throws.
                 Command.Parameters(0).Value = LoggedInUser.GetGroupID(New Guid(Request.Params("reportid").ToString()))
+            Else
+                Command.Parameters(0).Value = 194
             End If
-
-            Command.Parameters(0).Value = 194
         End If
 
         Command.Parameters.Add(New SqlParameter("@PageUrl", SqlDbType.VarChar, 500))
@@ -1707,13 +1707,13 @@ Partial Public Class MasterPageModuleOffline
                 If Reader.Item("IsVisible") IsNot DBNull.Value Then
                     F.IsVisible = CBool(Reader.Item("IsVisible"))
                 Else
-                    F.IsVisible = String.Empty
+                    F.IsVisible = True
                 End If
 
                 If Reader.Item("IsRequired") IsNot DBNull.Value Then
                     F.IsRequired = CBool(Reader.Item("IsRequired"))
                 Else
-                    F.IsRequired = String.Empty
+                    F.IsRequired = False
                 End If
 
                 If Reader.Item("FieldControlLabelId") IsNot DBNull.Value Then
@@ -1745,7 +1745,7 @@ Partial Public Class MasterPageModuleOffline
             If Connection.State = ConnectionState.Open Then
                 Connection.Close()
             End If
-            If Reader.IsClosed = False Then
+            If Reader IsNot Nothing AndAlso Reader.IsClosed = False Then
                 Reader.Close()
             End If
         End Try
