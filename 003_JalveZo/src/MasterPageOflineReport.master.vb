@@ -324,7 +324,7 @@ Public Partial Class MasterPageReportOffline
     Public Property IsScreenReadOnly As Boolean
         Get
             If (ViewState("isreadonly") Is Nothing) Then
-                ViewState("isreadonly") = True
+                ViewState("isreadonly") = False
                 Return False
             Else
                 Return CBool(ViewState("isreadonly"))
@@ -840,9 +840,9 @@ afterIsCalled:
                 scom.Parameters.Item(0).Value = secure.GetGroupID(New Guid(Request.Params("reportid").ToString()))
             End If
 
-            ' On this path the group sent is always the value stored through ReportGroupID,
-            ' replacing any value set just above.
-            scom.Parameters.Item(0).Value = ViewState("groupid")
+            ' On this path a value stored through ReportGroupID, when present, replaces any
+            ' value set just above.
+            If ViewState("groupid") IsNot Nothing Then scom.Parameters.Item(0).Value = ViewState("groupid")
 
         End If
 
@@ -875,7 +875,7 @@ afterIsCalled:
                 If sdr.Item("FieldControlType") IsNot DBNull.Value Then
                     ctrl.ControlType = CStr(sdr.Item("FieldControlType"))
                 Else
-                    ctrl.ControlType = String.Empty
+                    ctrl.ControlType = "0"
                 End If
 
                 ' A null IsVisible becomes False, which hides the field on screen. A null
@@ -917,7 +917,7 @@ afterIsCalled:
                 con.Close()
             End If
 
-            If Not sdr.IsClosed Then
+            If sdr IsNot Nothing AndAlso Not sdr.IsClosed Then
                 sdr.Close()
             End If
 
