@@ -180,9 +180,10 @@ Partial Public Class MasterPagePopup
         ' connection is opened.
         SqlCommand1.Parameters(0).Value = New Guid(ReportId)
 
+        Dim Reader As SqlDataReader = Nothing
         Try
             Sqlconnection1.Open()
-            Dim Reader As SqlDataReader = SqlCommand1.ExecuteReader()
+            Reader = SqlCommand1.ExecuteReader()
             Reader.Read()
             ReportStatus = CType(Reader.Item("fk_Status"), Integer)
             ' The toolbar receives the status before the labels are set, so it sees the same value
@@ -265,6 +266,9 @@ Partial Public Class MasterPagePopup
             Sqlconnection1.Close()
 
         Catch ex As SqlException
+        Finally
+            If Reader IsNot Nothing Then Reader.Close()
+            Sqlconnection1.Close()
         End Try
 
     End Sub
@@ -355,6 +359,7 @@ Partial Public Class MasterPagePopup
         Dim dom As XmlDocument = New XmlDocument()
         Dim vehiclesEle As XmlElement = dom.CreateElement("Vehicles")
 
+        Try
         Sqlconnection1.Open()
         Reader = sqlCmd.ExecuteReader()
 
@@ -565,6 +570,12 @@ Partial Public Class MasterPagePopup
 
         Reader.Close()
         Sqlconnection1.Close()
+        Finally
+            If ReaderEntity IsNot Nothing Then ReaderEntity.Close()
+            If Reader IsNot Nothing Then Reader.Close()
+            Sqlconnection2.Close()
+            Sqlconnection1.Close()
+        End Try
 
         Return vehiclesEle.OuterXml
 
@@ -661,6 +672,7 @@ Partial Public Class MasterPagePopup
         Dim dom As XmlDocument = New XmlDocument()
         Dim propertiesEle As XmlElement = dom.CreateElement("Properties")
 
+        Try
         Sqlconnection1.Open()
         Reader = sqlCmd.ExecuteReader()
 
@@ -849,6 +861,12 @@ Partial Public Class MasterPagePopup
 
         Reader.Close()
         Sqlconnection1.Close()
+        Finally
+            If ReaderEntity IsNot Nothing Then ReaderEntity.Close()
+            If Reader IsNot Nothing Then Reader.Close()
+            Sqlconnection2.Close()
+            Sqlconnection1.Close()
+        End Try
 
         Return propertiesEle.OuterXml
 
