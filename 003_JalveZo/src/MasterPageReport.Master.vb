@@ -375,6 +375,7 @@ Partial Class MasterPageReport
         xmlWeaponArrested = xmldoc.CreateElement("Arrested")
         xmlWeaponReferred = xmldoc.CreateElement("Referred")
         xmlMarkClery = xmldoc.CreateElement("MarkCleryInformation")
+        Try
         Sqlconnection1.Open()
         reader = sqlCmdr.ExecuteReader
 
@@ -492,6 +493,14 @@ Partial Class MasterPageReport
         End While
         reader.Close()
         Sqlconnection1.Close()
+        Finally
+            If Not reader Is Nothing AndAlso Not reader.IsClosed Then
+                reader.Close()
+            End If
+            If Sqlconnection1.State = ConnectionState.Open Then
+                Sqlconnection1.Close()
+            End If
+        End Try
         ' The append order below fixes the child order of Clerydata in the returned XML.
         xmlSection.AppendChild(xmlnoClery)
         xmlSection.AppendChild(xmlyesClery)
@@ -588,6 +597,7 @@ Partial Class MasterPageReport
         xmlAnimalMain = xmldoc.CreateElement("Animals")
 
 
+        Try
         Sqlconnection1.Open()
         ' This reader stays open on Sqlconnection1 for the whole loop. The per-animal detail,
         ' caution and media queries therefore each run on their own connection (2, 3 and 4),
@@ -769,6 +779,26 @@ Partial Class MasterPageReport
         End While
         reader.Close()
         Sqlconnection1.Close()
+        Finally
+            If Not reader2 Is Nothing AndAlso Not reader2.IsClosed Then
+                reader2.Close()
+            End If
+            If Not reader1 Is Nothing AndAlso Not reader1.IsClosed Then
+                reader1.Close()
+            End If
+            If Not reader Is Nothing AndAlso Not reader.IsClosed Then
+                reader.Close()
+            End If
+            If Sqlconnection3.State = ConnectionState.Open Then
+                Sqlconnection3.Close()
+            End If
+            If Sqlconnection2.State = ConnectionState.Open Then
+                Sqlconnection2.Close()
+            End If
+            If Sqlconnection1.State = ConnectionState.Open Then
+                Sqlconnection1.Close()
+            End If
+        End Try
         Return (xmlAnimalMain.OuterXml)
 
     End Function
@@ -908,6 +938,8 @@ Partial Class MasterPageReport
 
                     Case ("CHECKBOX")
                         strtype = "ZENMERELCheckbox"
+                    Case Else
+                        strtype = Nothing
                 End Select
                 xmlCustomField.SetAttribute("Type", strtype)
                 xmlCustomField.SetAttribute("ClientID", "")
