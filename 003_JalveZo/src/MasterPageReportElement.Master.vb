@@ -98,6 +98,7 @@ Partial Public Class MasterPageReport
 
         ' Sqlconnection1 stays open until after the loop, because SqlReader1 reads from it on
         ' every iteration.
+        Try
         Sqlconnection1.Open()
 
         SqlReader1 = Sqlcomm1.ExecuteReader()
@@ -280,6 +281,12 @@ Partial Public Class MasterPageReport
 
         SqlReader1.Close()
         Sqlconnection1.Close()
+        Finally
+            If SqlReader2 IsNot Nothing AndAlso Not SqlReader2.IsClosed Then SqlReader2.Close()
+            If Sqlconnection2.State = ConnectionState.Open Then Sqlconnection2.Close()
+            If SqlReader1 IsNot Nothing AndAlso Not SqlReader1.IsClosed Then SqlReader1.Close()
+            If Sqlconnection1.State = ConnectionState.Open Then Sqlconnection1.Close()
+        End Try
 
         ' The element never becomes the document root, but OuterXml still serialises it. A report
         ' with no vehicles returns "<Vehicles />".
@@ -431,6 +438,7 @@ Partial Public Class MasterPageReport
         Dim xmlUcr As XmlElement
         Dim xmlPropertyType As XmlElement
 
+        Try
         Sqlconnection1.Open()
 
         SqlReader1 = Sqlcomm1.ExecuteReader()
@@ -607,6 +615,12 @@ Partial Public Class MasterPageReport
         ' loader.
         SqlReader1.Close()
         Sqlconnection1.Close()
+        Finally
+            If SqlReader2 IsNot Nothing AndAlso Not SqlReader2.IsClosed Then SqlReader2.Close()
+            If Sqlconnection2.State = ConnectionState.Open Then Sqlconnection2.Close()
+            If SqlReader1 IsNot Nothing AndAlso Not SqlReader1.IsClosed Then SqlReader1.Close()
+            If Sqlconnection1.State = ConnectionState.Open Then Sqlconnection1.Close()
+        End Try
 
         Return xmlProperties.OuterXml
 
@@ -653,6 +667,7 @@ Partial Public Class MasterPageReport
         Dim xmlSpecificInformation As XmlElement
 
 
+        Try
         Sqlconnection1.Open()
         SqlReader1 = Sqlcomm1.ExecuteReader()
 
@@ -746,6 +761,10 @@ Partial Public Class MasterPageReport
         ' loader.
         SqlReader1.Close()
         Sqlconnection1.Close()
+        Finally
+            If SqlReader1 IsNot Nothing AndAlso Not SqlReader1.IsClosed Then SqlReader1.Close()
+            If Sqlconnection1.State = ConnectionState.Open Then Sqlconnection1.Close()
+        End Try
 
         Return xmlExternalAgencyInformations.OuterXml
 
