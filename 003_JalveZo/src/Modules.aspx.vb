@@ -16,7 +16,7 @@ Public Class Modules
             Dim strParam As String
             For Each strParam In Request.QueryString.AllKeys
                 If Not strParam = "url" Then
-                    url = url & strParam & "=" & Request.QueryString.Item(strParam) & "&"
+                    url = url & strParam & "=" & Server.UrlEncode(Request.QueryString.Item(strParam)) & "&"
                 End If
             Next
             url = url.Substring(0, url.Length - 1)
