@@ -218,11 +218,12 @@ Partial Public Class MonthlyView
         Dim dte As SqlClient.SqlDataAdapter
         Dim selectCMD As New SqlClient.SqlCommand
         Dim myConnection As New SqlClient.SqlConnection(CType(Page.Application("SQLConnectionString"), String))
+        Try
         selectCMD.CommandType = CommandType.StoredProcedure
         selectCMD.CommandText = "GetUsersByGroup"
         selectCMD.Connection = myConnection
         selectCMD.Parameters.Add(New SqlClient.SqlParameter("@groupid", SqlDbType.Int))
-        selectCMD.Parameters("@groupid").Value = Request.QueryString("groupid").ToString
+        selectCMD.Parameters("@groupid").Value = CStr(IIf(Request.QueryString("groupid") Is Nothing, 0, Request.QueryString("groupid")))
         myConnection.Open()
         selectCMD.ExecuteNonQuery()
         Dim dte_table As New DataTable("GetUsersByGroup")
@@ -232,7 +233,12 @@ Partial Public Class MonthlyView
         OfficerDropDown.DropDown.DataTextField = "firstname"
         OfficerDropDown.DropDown.DataValueField = "pk_User"
         OfficerDropDown.DropDown.DataBind()
-        myConnection.Close()
+        Finally
+            myConnection.Close()
+            If dte IsNot Nothing Then dte.Dispose()
+            selectCMD.Dispose()
+            myConnection.Dispose()
+        End Try
         If blNeedEmptyText Then
             Dim rcbOfficer As New RadComboBoxItem
             rcbOfficer.Text = ""
