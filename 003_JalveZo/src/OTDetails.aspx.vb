@@ -22,6 +22,7 @@ Public Class OTDetails : Inherits BasePage
             cmdSEdit.Parameters.Add(New SqlParameter("@pk_OTEventID", SqlDbType.Int))
             cmdSEdit.Parameters("@pk_OTEventID").Value = Convert.ToInt32(Request.QueryString.Item("OTEventID"))
 
+            Try
             conn.Open()
 
             cmdSEdit.ExecuteNonQuery()
@@ -62,7 +63,9 @@ Public Class OTDetails : Inherits BasePage
             If DS.Tables.Item(0).Rows(0)("Scheduledby") IsNot DBNull.Value Then
                 Me.lblScheduledByValue.Text = CStr(DS.Tables.Item(0).Rows(0)("Scheduledby"))
             End If
-            conn.Close()
+            Finally
+                conn.Close()
+            End Try
         End If
     End Sub
 
@@ -137,9 +140,12 @@ Public Class OTDetails : Inherits BasePage
         cmdSEdit.Parameters("@swp_of2_dt").Value = DBNull.Value
         cmdSEdit.Parameters("@fk_groupid").Value = Request.QueryString.Item("groupid").ToString
         cmdSEdit.Parameters("@fk_OTEventID").Value = Request.QueryString.Item("OTEventID")
-        conn.Open()
-        cmdSEdit.ExecuteNonQuery()
-        conn.Close()
+        Try
+            conn.Open()
+            cmdSEdit.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
         'Insert that OT as a shift to Officer table
         If boolapproveothers = True Or boolApprovehigh = True Then
@@ -163,9 +169,12 @@ Public Class OTDetails : Inherits BasePage
             cmdSEdit2.Parameters("@notes").Value = "OT Event for officer"
             cmdSEdit2.Parameters("@fk_groupid").Value = Request.QueryString.Item("groupid").ToString
             cmdSEdit2.Parameters("@fk_OTEventID").Value = Request.QueryString.Item("OTEventID")
-            conn2.Open()
-            cmdSEdit2.ExecuteNonQuery()
-            conn2.Close()
+            Try
+                conn2.Open()
+                cmdSEdit2.ExecuteNonQuery()
+            Finally
+                conn2.Close()
+            End Try
 
             'Send a message to the user notifying him of his OT application's status
             SendMessage(Me.lblStartTime.Text, Me.lblEndTime.Text, "approved")
@@ -186,6 +195,7 @@ Public Class OTDetails : Inherits BasePage
 
         cmd.Connection = conn
 
+        Try
         conn.Open()
         cmd.Parameters.Add(New SqlParameter("@fk_UserSender", SqlDbType.Int, 4))
         cmd.Parameters.Add(New SqlParameter("@fk_Report", SqlDbType.UniqueIdentifier, 4))
@@ -214,7 +224,6 @@ Public Class OTDetails : Inherits BasePage
 
         cmd.ExecuteNonQuery()
 
-        Try
             If conn.State = ConnectionState.Open Then conn.Close()
         Finally
             If conn.State = ConnectionState.Open Then conn.Close()
