@@ -155,7 +155,7 @@ Public Class OrioCountYearToDate
     End Property
 
     ''' <summary>
-    ''' A value of -1 makes the officer footer visible.
+    ''' A value of -1 makes the officer footer visible unless NoUserGrouping is set.
     ''' </summary>
     Public Property USERTOGET() As Integer
         Get
@@ -167,7 +167,7 @@ Public Class OrioCountYearToDate
     End Property
 
     ''' <summary>
-    ''' A value of -1 makes the group footer visible.
+    ''' A value of -1 makes the group footer visible unless NoGroupGrouping is set.
     ''' </summary>
     Public Property FK_Group() As Integer
         Get
@@ -317,13 +317,13 @@ Public Class OrioCountYearToDate
         'Call the populateFooter function so the footer has a text value
         populatefooter()
         'The officer group footer will only show if all officers are chosen
-        If Me.USERTOGET = -1 Then
+        If Me.USERTOGET = -1 AndAlso Not Me._nousergrouping Then
             gf_Officer.Visible = True
         Else
             gf_Officer.Visible = False
         End If
         'The group Footer will only show if all groups are chosen
-        If Me.FK_Group = -1 Then
+        If Me.FK_Group = -1 AndAlso Not Me._nogroupgrouping Then
             gf_Group.Visible = True
         Else
             gf_Group.Visible = False
