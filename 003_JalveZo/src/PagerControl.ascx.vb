@@ -220,8 +220,9 @@ Partial Class PagerControl
 #Region "BindPager"
     Public Sub BindPager()
 
-        ' The clamped value is written to ViewState and stays in force on later requests.
-        If PageButtonCount > PageCount OrElse PageButtonCount = 0 Then
+        ' A count of 0 takes the page count, which is written to ViewState and stays in force on
+        ' later requests.
+        If PageButtonCount = 0 Then
             PageButtonCount = PageCount
         End If
 
