@@ -44,12 +44,12 @@ Partial Class PasswordChangeContainer
                     ElseIf (LoadSystemSetting("DateFormatOverride", True, Nothing) = "D/M/YYYY") Then
                         strDateFormat = "d/M/yyyy"
                     ElseIf (LoadSystemSetting("DateFormatOverride", True, Nothing) = "YYYY/MM/DD") Then
-                        strDateFormat = "yyyy/M/d"
+                        strDateFormat = "yyyy/MM/dd"
                     End If
                     Application("DateFormatOverride") = strDateFormat
 
-                    Application.Add("MeasurementSystem", LoadSystemSetting("MeasurementSystem", True, Nothing))
-                    Application.Add("EnableOdbcModule", LoadSystemSetting("EnableOdbcModule", True, Nothing))
+                    Application("MeasurementSystem") = LoadSystemSetting("MeasurementSystem", True, Nothing)
+                    Application("EnableOdbcModule") = LoadSystemSetting("EnableOdbcModule", True, Nothing)
 
                     'load settings to not pop up peters date package web
                     PeterBlum.PetersDatePackage.Globals.Page.Licensing = "YOUR-LICENSE-KEY"
@@ -134,7 +134,7 @@ Partial Class PasswordChangeContainer
     Private Function GetUserTheme() As String
         'This function returns the user's theme
 
-        Dim dr As SqlDataReader
+        Dim dr As SqlDataReader = Nothing
         Dim sqlCmd1 As SqlCommand
 
         Dim sqlConnection As New SqlConnection(Application("SQLConnectionString"))
@@ -149,6 +149,7 @@ Partial Class PasswordChangeContainer
         sqlCmd1.CommandText = "[GetUserTheme]"
 
         'Open the connection
+        Try
         sqlConnection.Open()
 
         'Execute The reader
@@ -164,6 +165,14 @@ Partial Class PasswordChangeContainer
         End If
         sqlConnection.Close()
         Return sReturnValue
+        Finally
+            If Not (dr Is Nothing) AndAlso Not dr.IsClosed Then
+                dr.Close()
+            End If
+            If (sqlConnection.State <> ConnectionState.Closed) Then
+                sqlConnection.Close()
+            End If
+        End Try
     End Function
 
 #End Region
