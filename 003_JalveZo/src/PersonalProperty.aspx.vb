@@ -145,7 +145,10 @@ Public Class PersonalProperty
 
 
         Dim conn As New SqlClient.SqlConnection(HttpContext.Current.Application("SQLConnectionString"))
-        Logon(report, conn.DataSource, conn.Database, ZENMERELGlobals.GetConnectionUserId(), ZENMERELGlobals.GetConnectionPassword())
+        If Not Logon(report, conn.DataSource, conn.Database, ZENMERELGlobals.GetConnectionUserId(), ZENMERELGlobals.GetConnectionPassword()) Then
+            report.Close()
+            Throw New InvalidOperationException("Unable to log on to the report database tables.")
+        End If
 
         ZENMERELGlobals.ClearSessionReport()
         Session("MyReport") = report
@@ -545,8 +548,11 @@ Public Class PersonalProperty
         Finally
 
             conn.Open()
-            cmd.ExecuteNonQuery()
-            conn.Close()
+            Try
+                cmd.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
 
         End Try
 
