@@ -49,8 +49,13 @@ Public Class PrintCrystalReport
 
         SqlConn = New SqlConnection(ConectionString)
         ReportViewer = New ViewReport
-        ReportViewer.Logon(rptDoc, SqlConn.DataSource, SqlConn.Database, ZENMERELGlobals.GetConnectionUserId(), ZENMERELGlobals.GetConnectionPassword())
-        PrintToPdfWithFile(rptDoc, ReportPath)
+        Try
+            ReportViewer.Logon(rptDoc, SqlConn.DataSource, SqlConn.Database, ZENMERELGlobals.GetConnectionUserId(), ZENMERELGlobals.GetConnectionPassword())
+            PrintToPdfWithFile(rptDoc, ReportPath)
+        Finally
+            rptDoc.Close()
+            rptDoc.Dispose()
+        End Try
 
     End Sub
 
