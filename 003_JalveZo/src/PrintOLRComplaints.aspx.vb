@@ -16,7 +16,7 @@ Public Class PrintOLRComplaints
         complaintNumber = Request("m")
         moduleType = Request("cn")
 
-        ReportPath = Context.Request.PhysicalApplicationPath & "\Data\" & Path.GetFileName(moduleType) & ".pdf"
+        ReportPath = Context.Request.PhysicalApplicationPath & "\Data\" & Path.GetFileName(moduleType) & "_" & System.Guid.NewGuid().ToString("N") & ".pdf"
         ConnectionString = CStr(Application("SQLConnectionString"))
 
         GenerateOLRReportPDFFile(moduleType, CInt(complaintNumber), ReportPath, ConnectionString)
@@ -27,6 +27,7 @@ Public Class PrintOLRComplaints
         Dim GroupId As Integer = -1
         Dim OLR_ReportDoc As CrystalDecisions.CrystalReports.Engine.ReportDocument
         OLR_ReportDoc = New Online_Reporting_Main
+        Try
 
         If Request.QueryString("GroupId") <> "" Then
             GroupId = Convert.ToInt32(Request("GroupId"))
@@ -43,6 +44,10 @@ Public Class PrintOLRComplaints
         ReportViewer = New ViewReport
         ReportViewer.Logon(OLR_ReportDoc, SqlConn.DataSource, SqlConn.Database, ZENMERELGlobals.GetConnectionUserId(), ZENMERELGlobals.GetConnectionPassword())
         PrintToPdfWithFile(OLR_ReportDoc, fileName)
+        Finally
+            OLR_ReportDoc.Close()
+            OLR_ReportDoc.Dispose()
+        End Try
 
     End Sub
 
@@ -52,6 +57,7 @@ Public Class PrintOLRComplaints
         MyReport.ExportOptions.ExportFormatType = CrystalDecisions.Shared.ExportFormatType.PortableDocFormat
         MyReport.ExportOptions.ExportDestinationType = CrystalDecisions.Shared.ExportDestinationType.DiskFile
         MyReport.ExportOptions.DestinationOptions = CDODFO
+        Try
         MyReport.Export()
 
         Response.ClearContent()
@@ -60,6 +66,8 @@ Public Class PrintOLRComplaints
         Response.WriteFile(FileName)
         Response.Flush()
         Response.Close()
-        File.Delete(FileName)
+        Finally
+            File.Delete(FileName)
+        End Try
     End Sub
 End Class
