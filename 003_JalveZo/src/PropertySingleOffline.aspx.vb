@@ -239,13 +239,15 @@ Public Class PropertySingleOffline
             _command.Parameters(1).Value = New Guid(Me.ViewState("reportid").ToString)
             _command.Parameters(2).Value = Me.Session("userguid")
 
-            _connection.Open()
-            ' ExecuteScalar is converted to Integer here, so a DBNull result throws.
-            Dim ident As Integer = _command.ExecuteScalar
+            Try
+                _connection.Open()
+                ' ExecuteScalar is converted to Integer here, so a DBNull result throws.
+                Dim ident As Integer = _command.ExecuteScalar
 
-            _connection.Close()
-
-            Return ident
+                Return ident
+            Finally
+                _connection.Close()
+            End Try
         End If
         ' Nothing for an Integer is 0, so callers get 0 when no old entity is held in ViewState.
         Return Nothing
@@ -282,10 +284,8 @@ Public Class PropertySingleOffline
                 ' Closing the reader also closes the connection.
                 _reader = _command.ExecuteReader(CommandBehavior.CloseConnection)
 
-                _reader.Read()
-
                 'Property Name
-                If _reader.Item("OwnerName") IsNot System.DBNull.Value Then
+                If _reader.Read() AndAlso _reader.Item("FullName") IsNot System.DBNull.Value Then
                     _EntityName = _reader.Item("FullName")
 
                 End If
