@@ -18,7 +18,7 @@ Partial Public Class Report
             strIFrameUrl = strIFrameUrl & "?"
             For Each strKey As String In Request.QueryString.AllKeys
                 If Trim(strKey) <> "url" Then
-                    strIFrameUrl = strIFrameUrl & strKey & "=" & Request.QueryString(strKey) & "&"
+                    strIFrameUrl = strIFrameUrl & Server.UrlEncode(strKey) & "=" & Server.UrlEncode(Request.QueryString(strKey)) & "&"
                 End If
             Next
             ' Drops the trailing "&", or the lone "?" when no other keys exist.
