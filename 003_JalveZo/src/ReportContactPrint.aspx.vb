@@ -182,7 +182,7 @@ Partial Class ReportContactPrint
         RptDoc.SetParameterValue("@pk_report", "'" & Me.ViewState("reportid").ToString & "'")
 
 
-        RptDoc.SetParameterValue("@groupId", IIf(Session("groupid") Is Nothing, -1, Convert.ToInt32(Session("groupid").ToString())))
+        RptDoc.SetParameterValue("@groupId", If(Session("groupid") Is Nothing, -1, Convert.ToInt32(Session("groupid").ToString())))
 
 
         ' This connection is never opened; it only supplies the server and database names from the
@@ -222,7 +222,7 @@ Partial Class ReportContactPrint
         cmd.Parameters.Add(New SqlParameter("@groupId", SqlDbType.Int, 4))
         cmd.Parameters.Add(New SqlParameter("@entityType", SqlDbType.Int, 4))
         cmd.Parameters(0).Value = entityId
-        cmd.Parameters(1).Value = IIf(Session("groupid") Is Nothing, -1, Convert.ToInt32(Session("groupid").ToString()))
+        cmd.Parameters(1).Value = If(Session("groupid") Is Nothing, -1, Convert.ToInt32(Session("groupid").ToString()))
         cmd.Parameters(2).Value = 100
         Try
             sqlCon.Open()
