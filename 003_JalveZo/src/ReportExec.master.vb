@@ -78,7 +78,7 @@ Partial Public Class MasterPageReport
 
             End If
 
-            elReason.InnerText = dr("ArrestReason")
+            elReason.InnerText = dr("ArrestReason").ToString()
 
         End If
         'check for officer force used
@@ -117,7 +117,7 @@ Partial Public Class MasterPageReport
         Dim elComments As XmlElement = xmlDoc.CreateElement("AdditionalComments")
 
         If dr.Read() Then
-            elComments.InnerText = dr("TrespassConditions")
+            elComments.InnerText = dr("TrespassConditions").ToString()
 
             If Not dr("BarredFrom") Is DBNull.Value Then
                 elBaredFrom.InnerText = dr("BarredFrom")
@@ -415,7 +415,7 @@ Partial Public Class MasterPageReport
         Finally
             ' The reader is closed and then the connection, so the shared connection is closed
             ' again before the next loader sets its ConnectionString.
-            dr.Close()
+            If Not dr Is Nothing Then dr.Close()
             Sqlconnection3.Close()
         End Try
 
@@ -472,7 +472,7 @@ Partial Public Class MasterPageReport
                 End While
             End If
         Finally
-            dr.Close()
+            If Not dr Is Nothing Then dr.Close()
             Sqlconnection3.Close()
         End Try
 
@@ -525,7 +525,7 @@ Partial Public Class MasterPageReport
                 End While
             End If
         Finally
-            dr.Close()
+            If Not dr Is Nothing Then dr.Close()
             Sqlconnection3.Close()
         End Try
 
@@ -578,7 +578,7 @@ Partial Public Class MasterPageReport
                 End While
             End If
         Finally
-            dr.Close()
+            If Not dr Is Nothing Then dr.Close()
             Sqlconnection3.Close()
         End Try
 
@@ -630,7 +630,7 @@ Partial Public Class MasterPageReport
                 End While
             End If
         Finally
-            dr.Close()
+            If Not dr Is Nothing Then dr.Close()
             Sqlconnection3.Close()
         End Try
 
@@ -677,7 +677,7 @@ Partial Public Class MasterPageReport
                 End While
             End If
         Finally
-            dr.Close()
+            If Not dr Is Nothing Then dr.Close()
             Sqlconnection3.Close()
         End Try
 
