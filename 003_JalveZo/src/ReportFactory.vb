@@ -19,13 +19,15 @@ Public Class ReportFactory
     ''' stay open.
     ''' </summary>
     Public Shared Function GetReport(ByVal reportClass As Type) As ReportDocument
-        If reportQueue.Count > iMaxCount Then
-            Dim oldReport As ReportDocument = CType(reportQueue.Dequeue(), ReportDocument)
-            oldReport.Close()
-            oldReport.Dispose()
-            GC.Collect()
-        End If
-        Return CreateReport(reportClass)
+        SyncLock reportQueue
+            If reportQueue.Count > iMaxCount Then
+                Dim oldReport As ReportDocument = CType(reportQueue.Dequeue(), ReportDocument)
+                oldReport.Close()
+                oldReport.Dispose()
+                GC.Collect()
+            End If
+            Return CreateReport(reportClass)
+        End SyncLock
     End Function
 #End Region
 
