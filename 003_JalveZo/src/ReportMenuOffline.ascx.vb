@@ -198,6 +198,7 @@ Public Partial Class ReportMenuOffline
         If Not Request.Params("reportid") Is Nothing Then
             ReportID = New Guid(Request.Params("reportid").ToString)
         End If
+        _reportID = ReportID
 
         With tree
             ' This reads the field, not the SM property, so only a value set during this request
@@ -239,6 +240,7 @@ Public Partial Class ReportMenuOffline
 
         End With
 
+        Try
         test.Open()
         ' The first column of the first row is the in-progress flag, and with no row Item(0)
         ' throws. CommandBehavior.CloseConnection closes the connection when the reader closes, so
@@ -557,7 +559,7 @@ Public Partial Class ReportMenuOffline
                             ' The menu id and the sm value both use the row id, so the same item
                             ' is selected when the page comes back with that sm.
                             tree.AddChild("rm_entity_" & dataReader2.Item(0), _
-                                menuVal, "", "CanNavigate('" & aspPage & reportTypeString & "&itemid=106&Id=" & dataReader2.Item(0) & "&sm=rm_entity_" _
+                                menuVal, "", "CanNavigate('Reporting/" & aspPage & "','" & reportTypeString & "&itemid=106&Id=" & dataReader2.Item(0) & "&sm=rm_entity_" _
                                 & dataReader2.Item(0) & "');", scriptString)
 
                             ' This is raised once per listed person, after its menu item is added.
@@ -693,7 +695,7 @@ Public Partial Class ReportMenuOffline
                             ' smaller font.
                             menuVal = "<b>" & Server.HtmlEncode(Convert.ToString(dataReader2.Item(1))) & "</b><br><font class=""indent"">" & Server.HtmlEncode(Convert.ToString(dataReader2.Item(2))) & "</font><br><font class=""Tiny indent"">" & Server.HtmlEncode(Convert.ToString(dataReader2.Item(9))) & " " & Server.HtmlEncode(Convert.ToString(dataReader2.Item(8))) & "</font>"
 
-                            tree.AddChild("rm_vehicle_" & dataReader2.Item(0), menuVal, "", "CanNavigate('" & aspPage & reportTypeString & _
+                            tree.AddChild("rm_vehicle_" & dataReader2.Item(0), menuVal, "", "CanNavigate('" & aspPage & "','" & reportTypeString & _
                             "&itemtype=104&vehicleid=" & dataReader2.Item(0) & "&sm=rm_vehicle_" & dataReader2.Item(0) & "');")
 
                         Loop
@@ -821,7 +823,7 @@ Public Partial Class ReportMenuOffline
                         menuVal = "Add" & dataReader.Item(1)
                         ' This passes a plain URL rather than a CanNavigate script, unlike the
                         ' other sections.
-                        tree.AddChild("rm_lostprop_new", menuVal, aspPage & reportTypeString & "&itemtype=105&propertyid=0", scriptString)
+                        tree.AddChild("rm_lostprop_new", menuVal, aspPage & "?" & reportTypeString & "&itemtype=105&propertyid=0", scriptString)
 
                     End If
 
@@ -834,7 +836,7 @@ Public Partial Class ReportMenuOffline
 
                             aspPage = "Propertysingle.htm"
                             menuVal = Server.HtmlEncode(Convert.ToString(dataReader2.Item(1)))
-                            tree.AddChild("rm_lostprop_" & dataReader2.Item(0), menuVal, aspPage & reportTypeString & "&propertyid=" _
+                            tree.AddChild("rm_lostprop_" & dataReader2.Item(0), menuVal, aspPage & "?" & reportTypeString & "&propertyid=" _
                                 & dataReader2.Item(0) & "&itemtype=105", scriptString)
 
                         Loop
@@ -852,6 +854,10 @@ Public Partial Class ReportMenuOffline
             End Select
         Loop
         dataReader.Close()
+        Finally
+            test.Close()
+            sqlConn.Close()
+        End Try
 
         ' Numeric report codes map to the class that styles the menu. 110 and 140 share one class,
         ' and any other value becomes the class name itself.
