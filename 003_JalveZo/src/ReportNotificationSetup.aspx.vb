@@ -79,6 +79,7 @@ Partial Public Class ReportNotificationSetup
         myConnection.Open()
         Dim myDataTable As New DataTable("DataTable")
         Dim myDapter As New SqlDataAdapter(myCommand)
+        Try
         myDapter.Fill(myDataTable)
 
         lbUsers.DataSource = Nothing
@@ -90,8 +91,10 @@ Partial Public Class ReportNotificationSetup
         lbUsers.DataBind()
         lbUsers.SelectedIndex = 0
 
+        Finally
         ' Close Connection
         myConnection.Close()
+        End Try
 
     End Sub
 
@@ -203,12 +206,6 @@ Partial Public Class ReportNotificationSetup
                 Dim btnSave As Button = DirectCast(sender, Button)
                 Dim buttonText As String = btnSave.Text
                 Dim row As Integer
-                If (buttonText = "Update") Then
-                    DeleteRule(ToInt32(hfRulePkID.Value))
-                    hfRulePkID.Value = String.Empty
-                    btnSave.Text = "Save"
-                    btnCancel.Visible = False
-                End If
 
                 'Insert InctdentSetup
                 cmd.CommandText = "dbo.InsertIncidentSetup"
@@ -282,11 +279,15 @@ Partial Public Class ReportNotificationSetup
                     cmd.Parameters.Add(New SqlParameter("@fk_User", SqlDbType.Int, 4))
 
                     Dim lbCount As Integer
+                    Dim lastSelected As Integer = -1
+                    For lbCount = 0 To lbUsers.Items.Count - 1
+                        If lbUsers.Items(lbCount).Selected Then lastSelected = lbCount
+                    Next
                     For lbCount = 0 To lbUsers.Items.Count - 1
                         If lbUsers.Items(lbCount).Selected Then
                             If (Users Is String.Empty) Then
                                 Users = lbUsers.Items(lbCount).Text
-                            ElseIf (lbCount = lbUsers.Items.Count - 1) Then
+                            ElseIf (lbCount = lastSelected) Then
                                 Users = Users + " and " + lbUsers.Items(lbCount).Text
                             Else
                                 Users = Users + ", " + lbUsers.Items(lbCount).Text
@@ -321,6 +322,13 @@ Partial Public Class ReportNotificationSetup
                     .Item(2).Value = incidentsList
                 End With
                 cmd.ExecuteNonQuery()
+
+                If (buttonText = "Update") Then
+                    DeleteRule(ToInt32(hfRulePkID.Value))
+                    hfRulePkID.Value = String.Empty
+                    btnSave.Text = "Save"
+                    btnCancel.Visible = False
+                End If
 
                 conn.Close()
                 txtEmails.Text = ""
@@ -382,12 +390,15 @@ Partial Public Class ReportNotificationSetup
         myConnection.Open()
         Dim myDataTable As New DataTable("DataTable")
         Dim myDapter As New SqlDataAdapter(myCommand)
+        Try
         myDapter.Fill(myDataTable)
         gvMailNotification.DataSource = myDataTable
         gvMailNotification.DataBind()
 
+        Finally
         ' Close Connection
         myConnection.Close()
+        End Try
 
     End Sub
 
