@@ -432,8 +432,8 @@ Partial Public Class ReportSync
 
             xmlOffenderForce = CType(xmlArrestInfo.SelectSingleNode("OffenderForceUsed/ForceUsedByOffender"), XmlElement)
             ArrestedForceUsed = xmlOffenderForce.GetAttribute("Id")
-            ' Only "-1" is skipped here. An empty Id reaches CInt and throws.
-            If Not ArrestedForceUsed = "-1" Then
+            ' "-1" and an empty Id are skipped here.
+            If Not ArrestedForceUsed = "-1" AndAlso ArrestedForceUsed <> "" Then
                 .Item(40).Value = CInt(ArrestedForceUsed)
             End If
             ' IsForce holds the comment text here and is reused for the HasForcedInfo flag below.
