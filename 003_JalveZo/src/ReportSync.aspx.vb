@@ -113,9 +113,10 @@ Partial Class ReportSync
 
             For Each sFilePath As String In sFileNameList.Split(","c)
                 If sFilePath IsNot String.Empty Then
-                    Dim streamReader As New StreamReader(ResolveNetworkFile(networkPath, sFilePath))
-                    Dim xmlReportContent As String = streamReader.ReadToEnd()
-                    SyncReportXml(xmlReportContent)
+                    Using streamReader As New StreamReader(ResolveNetworkFile(networkPath, sFilePath))
+                        Dim xmlReportContent As String = streamReader.ReadToEnd()
+                        SyncReportXml(xmlReportContent)
+                    End Using
                 End If
             Next
         End If
@@ -125,9 +126,10 @@ Partial Class ReportSync
 
             For Each sFilePath As String In sFileNameList.Split(","c)
                 If sFilePath IsNot String.Empty Then
-                    Dim streamReader As New StreamReader(ResolveNetworkFile(networkPath, sFilePath))
-                    Dim xmlReportContent As String = streamReader.ReadToEnd()
-                    SyncModuleXml(xmlReportContent)
+                    Using streamReader As New StreamReader(ResolveNetworkFile(networkPath, sFilePath))
+                        Dim xmlReportContent As String = streamReader.ReadToEnd()
+                        SyncModuleXml(xmlReportContent)
+                    End Using
                 End If
             Next
         End If
