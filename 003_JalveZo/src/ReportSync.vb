@@ -212,7 +212,11 @@ Partial Public Class ReportSync
 
             Dim sWeight As String = xmlPerson.SelectSingleNode("Description/Weight").InnerText
             If sWeight IsNot String.Empty Then
-                .Item(29).Value = CType(sWeight, Integer)
+                Try
+                    .Item(29).Value = CType(sWeight, Integer)
+                Catch
+                    .Item(29).Value = DBNull.Value
+                End Try
             End If
 
             Dim sLicenseNumber As String = xmlPerson.SelectSingleNode("Description/DriverLicense/Number").InnerText
@@ -387,14 +391,14 @@ Partial Public Class ReportSync
 
         Dim xmlSubjectResist As XmlElement = xmlArrestinfo.SelectSingleNode("SubjectResist")
         Dim sSubjectResist As String = xmlSubjectResist.GetAttribute("Id")
-        If sSubjectResist <> "-1" Then
+        If sSubjectResist <> "-1" AndAlso sSubjectResist <> "" Then
             cmd.Parameters.Item(3).Value = CType(sSubjectResist, Integer)
         End If
 
         Dim xmlHandCuffsUsed As XmlElement = xmlArrestinfo.SelectSingleNode("HandcuffsUsed")
         Dim sHandCuffsUsed As String = xmlHandCuffsUsed.GetAttribute("Id")
 
-        If sHandCuffsUsed <> "-1" Then
+        If sHandCuffsUsed <> "-1" AndAlso sHandCuffsUsed <> "" Then
             cmd.Parameters.Item(4).Value = CType(sHandCuffsUsed, Integer)
         End If
 
@@ -417,7 +421,7 @@ Partial Public Class ReportSync
 
         Dim xmlWaSSubjArrested As XmlElement = xmlArrestinfo.SelectSingleNode("WasSubjectArrested")
         Dim sWaSsubjArrested As String = xmlWaSSubjArrested.GetAttribute("Id")
-        If sWaSsubjArrested <> "-1" Then
+        If sWaSsubjArrested <> "-1" AndAlso sWaSsubjArrested <> "" Then
             cmd.Parameters.Item(6).Value = CType(sWaSsubjArrested, Integer)
         End If
 
