@@ -614,6 +614,9 @@ Partial Public Class ReportToolBarOffline
                 Me.isCreator = True
             End If
         Catch ex
+            Throw
+        Finally
+            If cn.State = ConnectionState.Open Then cn.Close()
         End Try
 
     End Sub
@@ -927,7 +930,7 @@ Partial Public Class ReportToolBarOffline
             cmd.Parameters(0).Value = "EnableReviewMessages"
             cn.Open()
             aDataReturnValue = cmd.ExecuteScalar
-            If aDataReturnValue Is DBNull.Value Or aDataReturnValue = 0 Then
+            If aDataReturnValue Is DBNull.Value OrElse aDataReturnValue = 0 Then
                 aReturnValue = 0
             Else
                 aReturnValue = 1
@@ -996,6 +999,7 @@ Partial Public Class ReportToolBarOffline
         Dim CurrentUser As Boolean
         Dim aListOfReviewers As ArrayList = GetReviewLevelUsers(Level)
         For Counter As Integer = 0 To aListOfReviewers.Count - 1
+            CurrentUser = False
             Select Case Level
                 Case 1
                     If aListOfReviewers.Item(Counter) = Me.Page.Session("userguid") Then
@@ -1157,10 +1161,12 @@ Partial Public Class ReportToolBarOffline
         Dim dr As SqlDataReader
         With cmd
             .CommandText = "ReviewersGet"
+            .CommandType = CommandType.StoredProcedure
             .Connection = cn
             .Parameters.Add(New SqlParameter("@fk_Group", SqlDbType.Int))
             .Parameters("@fk_Group").Value = aGroupId
         End With
+        cn.Open()
         dr = cmd.ExecuteReader()
         ViewState.Add("canreview", False)
         While dr.Read
