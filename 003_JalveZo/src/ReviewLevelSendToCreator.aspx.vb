@@ -18,7 +18,7 @@ Public Class ReviewLevelSendToCreator
     End Sub
 
     Private Sub LoadReasonDropDown()
-        Dim connection As SqlClient.SqlConnection = New System.Data.SqlClient.SqlConnection(Page.Application.Item("SQLConnectionString"))
+        Using connection As SqlClient.SqlConnection = New System.Data.SqlClient.SqlConnection(Page.Application.Item("SQLConnectionString"))
         Dim cmd As New SqlClient.SqlCommand
         cmd.Connection = connection
         cmd.CommandType = CommandType.StoredProcedure
@@ -52,5 +52,6 @@ Public Class ReviewLevelSendToCreator
         ddReason.DataTextField = "Name"
         ddReason.DataSource = myTable
         ddReason.DataBind()
+        End Using
     End Sub
 End Class
