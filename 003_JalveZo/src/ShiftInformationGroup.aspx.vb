@@ -129,7 +129,7 @@ Public Class ShiftInformationGroup
         Try
             SqlConnection1.Open()
             dr = shiftCMD.ExecuteReader(CommandBehavior.CloseConnection)
-            dr.Read()
+            If dr.Read() Then
 
             If dr.Item(4) IsNot DBNull.Value Then
                 timeShiftStartTime.xDateTime = dr.Item(4)
@@ -145,6 +145,7 @@ Public Class ShiftInformationGroup
             End If
             If dr.Item("ShiftEnd") IsNot DBNull.Value Then
                 timeShiftEndTime.xDateTime = dr.Item("ShiftEnd")
+            End If
             End If
 
             dr.Close()
@@ -262,7 +263,7 @@ Public Class ShiftInformationGroup
             UpdateShiftInfo()
         End If
         If MPM.HasOfflineSupport Then SaveXML()
-        If Request.Params("windowed") = True Then
+        If Request.Params("windowed") IsNot Nothing AndAlso Request.Params("windowed") = True Then
             Page.ClientScript.RegisterStartupScript(GetType(String), "navigateEventSearch", "<script language=javascript>window.opener.OnWindowCloseRefreshList('');window.close();</script>")
         Else
             Response.Redirect("~/DashBoard.aspx")
@@ -273,8 +274,10 @@ Public Class ShiftInformationGroup
             Response.Redirect("~/DashBoard.aspx")
         Else
             DeleteShiftInfo()
-            If Request.Params("windowed") = True Then
+            If Request.Params("windowed") IsNot Nothing AndAlso Request.Params("windowed") = True Then
                 Page.ClientScript.RegisterStartupScript(GetType(String), "navigateEventSearch", "<script language=javascript>window.opener.OnWindowCloseRefreshList('');window.close();</script>")
+            Else
+                Response.Redirect("~/DashBoard.aspx")
             End If
         End If
     End Sub
