@@ -110,6 +110,7 @@ Partial Class ShiftInformationSingleOffline
         ' Response.Redirect with a single argument ends the response, so a -1 id never reaches the
         ' code below.
         If Request.Params("id") = "latest" Then
+            ViewState.Add("groupid", CInt(Session("groupid")))
             shiftid = GetLatestShiftId()
             If shiftid = -1 Then
                 ' Since there's no shift information to edit, redirect and allow the user to create a new shift.
