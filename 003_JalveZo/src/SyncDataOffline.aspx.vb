@@ -93,7 +93,7 @@ Partial Public Class SyncOfflineXml
                         End If
                     End If
                 End If
-                .Item(5).Value = CType(AlarmComment, Integer)
+                If Not AlarmComment = "" Then .Item(5).Value = CType(AlarmComment, Integer)
             End If
 
             Dim xmlKeyholdersName As XmlElement = xmlAlarmInfo.SelectSingleNode("KeyholdersName")
@@ -109,7 +109,7 @@ Partial Public Class SyncOfflineXml
                         End If
                     End If
                 End If
-                .Item(6).Value = CType(KeyholdersName, Integer)
+                If Not KeyholdersName = "" Then .Item(6).Value = CType(KeyholdersName, Integer)
             End If
 
             Dim xmlKeyholderArrivedTime As XmlElement = xmlAlarmInfo.SelectSingleNode("KeyholderArrivedTime")
@@ -243,7 +243,7 @@ Partial Public Class SyncOfflineXml
                         End If
                     End If
                 End If
-                .Item(6).Value = CType(PersonResponsibleId, Integer)
+                If Not PersonResponsibleId = "" Then .Item(6).Value = CType(PersonResponsibleId, Integer)
             End If
 
 
