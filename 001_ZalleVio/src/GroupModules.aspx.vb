@@ -83,7 +83,7 @@ Public Class GroupModules
         Finally
         SqlConnection1.Close()
         End Try
-        WelcomeLabel.Text = "Members with " & strRoleName & " role within " & strGroupName
+        WelcomeLabel.Text = "Members with " & Server.HtmlEncode(strRoleName) & " role within " & Server.HtmlEncode(strGroupName)
     End Sub
 
     Protected Sub MembersInThisRoleRepeater_ItemCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.RepeaterCommandEventArgs)
