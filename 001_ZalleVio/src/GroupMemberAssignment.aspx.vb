@@ -62,7 +62,7 @@ Public Class GroupMemberAssignment
         myCommand.Parameters.Add(New SqlParameter("@fk_Group", SqlDbType.Int, 4))
         myCommand.Parameters(0).Value = ViewState("group")
         Me.SqlConnection1.Open()
-        Me.WelcomeLabel.Text = myCommand.ExecuteScalar
+        Me.WelcomeLabel.Text = Server.HtmlEncode(myCommand.ExecuteScalar)
         Me.SqlConnection1.Close()
     End Sub
     Private Sub GetAssignedUsers()
