@@ -95,8 +95,11 @@ Public Class CompanyListConfig
             If tbNote.Text.Trim <> String.Empty Then .Item(6).Value = tbNote.Text.Trim
         End With
         SQLConnection.Open()
-        dbCommand.ExecuteNonQuery()
-        SQLConnection.Close()
+        Try
+            dbCommand.ExecuteNonQuery()
+        Finally
+            SQLConnection.Close()
+        End Try
         Call clearfields()
         pnlCompanies.Visible = True
         PnlAddCompany.Visible = False
