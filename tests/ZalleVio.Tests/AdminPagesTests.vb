@@ -152,6 +152,17 @@ Public Class AdminPagesTests
     End Sub
 
     <Fact>
+    Public Sub StatuteThatExistsIsRefusedAndTheEntryStays()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/CitationStatuteConfig.aspx")
+        Dim statute As String = "s" & Tag()
+        b.Post("tbStatuteTitle$Textbox1", statute, "btnAddStatute", "Add statute")
+        Assert.Contains("This statute already exists.", b.Post("tbStatuteTitle$Textbox1", statute, "tbFineAmount$Textbox1", "20", "btnAddStatute", "Add statute"))
+        Assert.Contains("value=""20"" name=""tbFineAmount$Textbox1""", b.Page)
+    End Sub
+
+    <Fact>
     Public Sub TimeSettingsAreSavedAndShownAgain()
         Dim b As New Browser
         b.Logon()
