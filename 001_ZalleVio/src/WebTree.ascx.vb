@@ -147,7 +147,7 @@ Public Class WebTree
         s.Append("{" + newLine)
 
         s.Append("document.getElementById('" + Me.ClientID + "_Div1').style.visibility='Hidden';" + newLine)
-        s.Append("document.getElementById('" + Me.ClientID + "_Textbox1').value = node.Text;" + newLine)
+        s.Append("document.getElementById('" + Me.ClientID + "_TextBox1').value = node.Text;" + newLine)
         s.Append(Me.ClientID + "_TreeView1.SelectedNode=node;")
         s.Append("document.getElementById('" + Me.ClientID + "_tbSelectedNodeID2').value = node.ID;" + newLine)
         s.Append("}")
@@ -168,16 +168,16 @@ Public Class WebTree
 
 
         s.Append("var ddImageWidth = document.getElementById('" + Me.ClientID + "_Image1').style.posWidth;" + newLine)
-        s.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posTop = findPosY" + Me.ClientID + "(document.getElementById('" + Me.ClientID + "_Textbox1')) + 24;" & newLine)
-        s.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posLeft = findPosX" + Me.ClientID + "(document.getElementById('" + Me.ClientID + "_Textbox1'));" & newLine)
-        s.Append("var OffsetXTB = findPosX" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Textbox1'));" & newLine)
+        s.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posTop = findPosY" + Me.ClientID + "(document.getElementById('" + Me.ClientID + "_TextBox1')) + 24;" & newLine)
+        s.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posLeft = findPosX" + Me.ClientID + "(document.getElementById('" + Me.ClientID + "_TextBox1'));" & newLine)
+        s.Append("var OffsetXTB = findPosX" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_TextBox1'));" & newLine)
         s.Append("var OffsetXDiv = findPosX" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Div1'));" & newLine)
         s.Append("var Dif = OffsetXDiv - OffsetXTB;" & newLine)
-        s.Append("var OffsetYTB = findPosY" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Textbox1'));" & newLine)
+        s.Append("var OffsetYTB = findPosY" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_TextBox1'));" & newLine)
         s.Append("var OffsetYDiv = findPosY" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Div1'));" & newLine)
         s.Append("var DifY = OffsetYDiv - OffsetYTB;" & newLine)
-        s.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posTop=document.getElementById('" & Me.ClientID & "_Textbox1').style.posTop+3;" & newLine)
-        s.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posLeft=document.getElementById('" & Me.ClientID & "_Textbox1').style.posLeft;" & newLine)
+        s.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posTop=document.getElementById('" & Me.ClientID & "_TextBox1').style.posTop+3;" & newLine)
+        s.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posLeft=document.getElementById('" & Me.ClientID & "_TextBox1').style.posLeft;" & newLine)
 
         s.Append("document.getElementById('" + Me.ClientID + "_Div1').style.visibility='Visible';" + newLine)
         s.Append("}" + newLine)
@@ -253,7 +253,7 @@ Public Class WebTree
             Me.RequiredFieldValidator2.Visible = False
         End If
 
-        Me.Attributes.Add("onfocus", "document.getElementById('" + Me.ClientID + "_Textbox1').focus();")
+        Me.Attributes.Add("onfocus", "document.getElementById('" + Me.ClientID + "_TextBox1').focus();")
 
         Me.GenerateScript()
     End Sub
