@@ -176,14 +176,14 @@ Public Class ZENMERELTreeDropDown
         sb.Append("{" & nl)
         pageInstances = GetParentPageInstances()
         For i = 0 To pageInstances.Count - 1
-            sb.Append("document.getElementById('" & pageInstances(i) & "_div1').style.visibility='Hidden';" & nl)
+            sb.Append("document.getElementById('" & pageInstances(i) & "_Div1').style.visibility='Hidden';" & nl)
         Next
         sb.Append("}" & nl)
 
         sb.Append("function HideDropDown" & Me.ClientID & "(node)" & nl)
         sb.Append("{" & nl)
-        sb.Append("document.getElementById('" & Me.ClientID & "_div1').style.visibility='Hidden';" & nl)
-        sb.Append("document.getElementById('" & Me.ClientID & "_Textbox1').value = node.Text;" & nl)
+        sb.Append("document.getElementById('" & Me.ClientID & "_Div1').style.visibility='Hidden';" & nl)
+        sb.Append("document.getElementById('" & Me.ClientID & "_TextBox1').value = node.Text;" & nl)
         sb.Append(Me.ClientID & "_TreeView1.SelectedNode=node;")
         sb.Append("document.getElementById('" & Me.ClientID & "_tbSelectedNodeID2').value = node.ID;" & nl)
         sb.Append("}")
@@ -195,8 +195,8 @@ Public Class ZENMERELTreeDropDown
         sb.Append("var unicode=e.keyCode? e.keyCode : e.charCode" & nl)
         ' Key code 40 (down arrow) opens the popup when it is hidden and moves focus to the tree;
         ' key code 9 (Tab) closes it.
-        sb.Append("if (unicode == 40) { if  (document.getElementById('" & Me.ClientID & "_div1').style.visibility=='hidden') { ShowDropDown" & Me.ClientID & "();document.getElementById('" & Me.ClientID & "_TreeView1_div').focus();}}" & nl)
-        sb.Append("if (unicode == 9) {document.getElementById('" & Me.ClientID & "_div1').style.visibility='Hidden';}" & nl)
+        sb.Append("if (unicode == 40) { if  (document.getElementById('" & Me.ClientID & "_Div1').style.visibility=='hidden') { ShowDropDown" & Me.ClientID & "();document.getElementById('" & Me.ClientID & "_TreeView1_div').focus();}}" & nl)
+        sb.Append("if (unicode == 9) {document.getElementById('" & Me.ClientID & "_Div1').style.visibility='Hidden';}" & nl)
         sb.Append("document.getElementById('" & Me.ClientID & "_TreeView1_div').onkeydown = KeypressHandler" & Me.ClientID & ";" & nl)
         sb.Append("document.getElementById('" & Me.ClientID & "_TreeView1_div').onMouseMove = KeypressHandler" & Me.ClientID & ";" & nl)
 
@@ -205,28 +205,28 @@ Public Class ZENMERELTreeDropDown
         sb.Append("function ShowDropDown" & Me.ClientID & "()" & nl)
         sb.Append("{" & nl)
         For i = 0 To pageInstances.Count - 1
-            sb.Append("document.getElementById('" & pageInstances(i) & "_div1').style.visibility='Hidden';" & nl)
+            sb.Append("document.getElementById('" & pageInstances(i) & "_Div1').style.visibility='Hidden';" & nl)
         Next
         sb.Append(Me.ClientID & "_TreeView1.SelectNodeById(document.getElementById('" & Me.ClientID & "_tbSelectedNodeID2').value);")
         sb.Append("var ddImageWidth = document.getElementById('" & Me.ClientID & "_Image1').style.posWidth;" & nl)
-        sb.Append("document.getElementById('" & Me.ClientID & "_div1').style.posTop = findPosY" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Textbox1')) + 24;" & nl)
-        sb.Append("document.getElementById('" & Me.ClientID & "_div1').style.posLeft = findPosX" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Textbox1'));" & nl)
+        sb.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posTop = findPosY" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_TextBox1')) + 24;" & nl)
+        sb.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posLeft = findPosX" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_TextBox1'));" & nl)
 
-        sb.Append("var OffsetXTB = findPosX" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Textbox1'));" & nl)
+        sb.Append("var OffsetXTB = findPosX" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_TextBox1'));" & nl)
         sb.Append("var OffsetXDiv = findPosX" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Div1'));" & nl)
         sb.Append("var Dif = OffsetXDiv - OffsetXTB;" & nl)
 
-        sb.Append("var OffsetYTB = findPosY" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Textbox1'));" & nl)
+        sb.Append("var OffsetYTB = findPosY" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_TextBox1'));" & nl)
         sb.Append("var OffsetYDiv = findPosY" & Me.ClientID & "(document.getElementById('" & Me.ClientID & "_Div1'));" & nl)
         sb.Append("var DifY = OffsetYDiv - OffsetYTB;" & nl)
 
         ' Final position is 27 pixels (24 + 3) below the text box, corrected by the gap between
         ' the div's and the text box's ancestor offsets. This overrides the position set just
         ' above.
-        sb.Append("document.getElementById('" & Me.ClientID & "_div1').style.posTop=document.getElementById('" & Me.ClientID & "_Textbox1').style.posTop-DifY+24+3;" & nl)
-        sb.Append("document.getElementById('" & Me.ClientID & "_div1').style.posLeft=document.getElementById('" & Me.ClientID & "_Textbox1').style.posLeft-Dif;" & nl)
+        sb.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posTop=document.getElementById('" & Me.ClientID & "_TextBox1').style.posTop-DifY+24+3;" & nl)
+        sb.Append("document.getElementById('" & Me.ClientID & "_Div1').style.posLeft=document.getElementById('" & Me.ClientID & "_TextBox1').style.posLeft-Dif;" & nl)
 
-        sb.Append("document.getElementById('" & Me.ClientID & "_div1').style.visibility='Visible';" & nl)
+        sb.Append("document.getElementById('" & Me.ClientID & "_Div1').style.visibility='Visible';" & nl)
         sb.Append("ComponentArt_SetKeyboardFocusedTree(document.getElementById('" & Me.ClientID & "_TreeView1')," & Me.ClientID & "_TreeView1);" & nl)
         sb.Append("}" & nl)
 
@@ -326,7 +326,7 @@ Public Class ZENMERELTreeDropDown
             RequiredFieldValidator2.Visible = False
         End If
 
-        Me.Attributes.Add("onfocus", "document.getElementById('" & Me.ClientID & "_Textbox1').focus();")
+        Me.Attributes.Add("onfocus", "document.getElementById('" & Me.ClientID & "_TextBox1').focus();")
 
 
         ' Loads only when nothing is selected and the tree is still empty. Setting SelectedValue
