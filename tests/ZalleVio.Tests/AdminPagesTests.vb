@@ -102,6 +102,22 @@ Public Class AdminPagesTests
     End Sub
 
     <Fact>
+    Public Sub UserPickedAfterAnotherDoesNotShowTheOthersPhone()
+        Dim b As New Browser
+        b.Logon()
+        Dim first As String = "u" & Tag(), second As String = "u" & Tag(), phone As String = "p" & Tag()
+        NewUser(b, first)
+        NewUser(b, second)
+        b.Open("Admin/User.aspx?userid=-1")
+        b.Post("tbSearchUsername$Textbox1", first, "btnSearch", "Search")
+        b.Click(first)
+        b.Post("tbHomePhone$Textbox1", phone, "CESIvistazo1$btnSave", "Save")
+        b.Post("tbSearchUsername$Textbox1", second, "btnSearch", "Search")
+        Assert.Contains("value=""" & second & """", b.Click(second))
+        Assert.DoesNotContain(phone, b.Page)
+    End Sub
+
+    <Fact>
     Public Sub UserJoinsGroupWithRoleAndGroupGetsModule()
         Dim b As New Browser
         b.Logon()
@@ -172,6 +188,18 @@ Public Class AdminPagesTests
         Assert.Contains("<option selected=""selected"" value=""MST"">", b.Page)
         Assert.Matches("value=""rdoMilitary"" checked=""checked""", b.Page)
         b.Post("ddlTimeZone", "CST", "TimeMode", "rdoAMPM", "btnSave", "Save")
+    End Sub
+
+    <Fact>
+    Public Sub TimeSettingsShowTheTimeOfTheSavedZone()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/TimeSettings.aspx")
+        b.Post("ddlTimeZone", "EST", "TimeMode", "rdoAMPM", "btnSave", "Save")
+        Dim shown As String = Regex.Match(b.Open("Admin/TimeSettings.aspx"), "settings: [^<]+ - ([^<]+)<").Groups(1).Value
+        b.Post("ddlTimeZone", "CST", "TimeMode", "rdoAMPM", "btnSave", "Save")
+        ' Without daylight saving, Eastern time is UTC-5.
+        Assert.InRange((Date.Parse(shown, Globalization.CultureInfo.InvariantCulture) - Date.UtcNow.AddHours(-5)).TotalMinutes, -5, 5)
     End Sub
 
     <Fact>
@@ -280,6 +308,20 @@ Public Class AdminPagesTests
         b.Post("tbCity$Textbox1", city, "ddDirection$Item", Regex.Match(b.Page, "<option value=""(\d+)"">N<").Groups(1).Value, "btnUpdate", "Save")
         Assert.Contains("value=""" & city & """", b.Post("btnGo", "Go"))
         Assert.Matches("<option value=""\d+"" selected=""selected"">N<", b.Page)
+    End Sub
+
+    <Fact>
+    Public Sub AddressCheckBoxesDoNotCarryOverToAnotherLocation()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/LocationAddressConfig.aspx")
+        b.Post("__EVENTTARGET", "ddtLocation$Radajaxpanel3", "__EVENTARGUMENT", "<*|QC|*>PLB")
+        b.Post("btnGo", "Go")
+        b.Post("chkDispatchCalls", "on", "chkEmailCaseReports", "on", "btnCancel", "Cancel")
+        ' The Library has no address row: its form opens with both boxes unchecked.
+        b.Post("__EVENTTARGET", "ddtLocation$Radajaxpanel3", "__EVENTARGUMENT", "201")
+        Assert.Contains("Address Information For Campus - Library", b.Post("btnGo", "Go"))
+        Assert.DoesNotContain("checked=""checked""", b.Page)
     End Sub
 
     <Fact>
@@ -409,7 +451,9 @@ Public Class AdminPagesTests
         Assert.Contains("URL: /Admin/GroupRoles.aspx", b.Open("Admin/GroupRoles.aspx"))
         Assert.Contains("action=""ZENMERELAppError.aspx""", b.Page)
         b.Url = SiteUrl & "Admin/ZENMERELAppError.aspx"
-        Assert.Contains("Thank you. The error report has been sent.", b.Post("TextBox1", "Opened the group modules", "Button1", "Send error report"))
+        ' No mail server listens here, so the page says the report was not sent (SiteTests' AdminPageErrorReportIsMailed receives one).
+        Assert.Contains("The error report could not be sent: ", b.Post("TextBox1", "Opened the group modules", "Button1", "Send error report"))
+        Assert.DoesNotContain("The error report has been sent.", b.Page)
     End Sub
 
     <Fact>
