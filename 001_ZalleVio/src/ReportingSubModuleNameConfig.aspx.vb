@@ -61,21 +61,25 @@ Public Class ReportingSubModuleNameConfig
         End With
 
         SqlConnection1.Open()
-        ' CloseConnection makes closing the reader close SqlConnection1 too, so UpdateChanges can
-        ' open the same connection again later in the request.
-        datareader = getsubtypes.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            ' CloseConnection makes closing the reader close SqlConnection1 too, so UpdateChanges can
+            ' open the same connection again later in the request.
+            datareader = getsubtypes.ExecuteReader(CommandBehavior.CloseConnection)
 
-        Do While datareader.Read
-            workrow = subtypetable.NewRow
-            ' The procedure returns the custom label in column 2 and the original name in column
-            ' 1, so they are swapped here to match the table's column order.
-            workrow(0) = datareader(0)
-            workrow(1) = datareader(2)
-            workrow(2) = datareader(1)
-            subtypetable.Rows.Add(workrow)
-        Loop
+            Do While datareader.Read
+                workrow = subtypetable.NewRow
+                ' The procedure returns the custom label in column 2 and the original name in column
+                ' 1, so they are swapped here to match the table's column order.
+                workrow(0) = datareader(0)
+                workrow(1) = datareader(2)
+                workrow(2) = datareader(1)
+                subtypetable.Rows.Add(workrow)
+            Loop
 
-        datareader.Close()
+            datareader.Close()
+        Finally
+            SqlConnection1.Close()
+        End Try
         subtypetable.AcceptChanges()
 
         Return subtypetable
