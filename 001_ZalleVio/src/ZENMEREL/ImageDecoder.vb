@@ -58,9 +58,15 @@ Public Class ImageDecoder
             Dim csdecrypt As New CryptoStream(fs, RMCrypto.CreateDecryptor(key, key), CryptoStreamMode.Read)
 
             Dim fromEncrypt(CInt(fs.Length)) As Byte
-            csdecrypt.Read(fromEncrypt, 0, CInt(fs.Length))
+            Dim readTotal As Integer = 0
+            Dim readCount As Integer
+            Do
+                readCount = csdecrypt.Read(fromEncrypt, readTotal, fromEncrypt.Length - readTotal)
+                readTotal += readCount
+            Loop While readCount > 0 AndAlso readTotal < fromEncrypt.Length
             csdecrypt.Close()
             fs.Close()
+            ReDim Preserve fromEncrypt(readTotal - 1)
             encryptedBytes = fromEncrypt
 
 
@@ -119,11 +125,16 @@ Public Class ImageDecoder
 
             Dim fromEncrypt(CInt(msDecrypt.Length)) As Byte
 
-            csdecrypt.Read(fromEncrypt, 0, CInt(msDecrypt.Length))
+            Dim readTotal As Integer = 0
+            Dim readCount As Integer
+            Do
+                readCount = csdecrypt.Read(fromEncrypt, readTotal, fromEncrypt.Length - readTotal)
+                readTotal += readCount
+            Loop While readCount > 0 AndAlso readTotal < fromEncrypt.Length
             csdecrypt.Close()
 
             msDecrypt.Close()
-            Return enc.GetString(fromEncrypt)
+            Return enc.GetString(fromEncrypt, 0, readTotal)
         Catch ex As Exception
         End Try
     End Function
