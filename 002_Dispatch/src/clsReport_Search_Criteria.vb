@@ -337,8 +337,8 @@ Public Class clsReport_Search_Criteria
             _QuickDate = Nothing
         End If
 
-        ' The priorities fall back to DBNull.Value, not Nothing, so Insert_Criteria's DBNull check
-        ' writes NULL for a missing priority.
+        ' The priorities fall back to DBNull.Value, not Nothing; Insert_Criteria writes NULL for
+        ' either.
         If Not Data_Table.Rows(0)("PriorityFrom") Is DBNull.Value Then
             _PriorityFrom = Data_Table.Rows(0)("PriorityFrom")
         Else
@@ -535,13 +535,13 @@ Public Class clsReport_Search_Criteria
             SQL &= "NULL,"
         End If
 
-        If Not Priority_From Is DBNull.Value Then
+        If Sql_Number(Priority_From) <> "" Then
             SQL &= Sql_Number(Priority_From) & ","
         Else
             SQL &= "NULL,"
         End If
 
-        If Not Priority_To Is DBNull.Value Then
+        If Sql_Number(Priority_To) <> "" Then
             SQL &= Sql_Number(Priority_To) & ","
         Else
             SQL &= "NULL,"
