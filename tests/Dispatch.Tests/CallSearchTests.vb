@@ -383,6 +383,30 @@ Public Class CallSearchTests
     End Sub
 
     <Fact>
+    Public Sub A_Daily_Event_Missed_Yesterday_Raises_Its_Call_At_Its_Own_Time()
+        Log_On()
+        Dim main As New frmMain
+        GroupSettings.Master_Form = main
+        ' Saved for yesterday, an hour later in the day than now, while the program was closed.
+        Dim due As Date = Now.AddHours(-23)
+        due = New Date(due.Year, due.Month, due.Day, due.Hour, due.Minute, 0)
+        Dim note As String = "Check the doors " & Guid.NewGuid.ToString("N")
+        Dim scheduled As New clsScheduledEvent With {.Date_Time = due, .Call_Type = 1, .Location = 201, .Specific_Location = "", .Notes = note,
+            .Active_Group = GlobalSettings.ActiveGroup.ID, .Pre_Alert = Recurence_Type.Five_Minutes, .Recurring = True, .Recur_Type = 0, .Date_Created = Now.ToString}
+        scheduled.Save_Event()
+        Dim alerts As Timer = Answer_All("Event Alert")
+        GetType(frmMain).GetMethod("tmrAlert_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {Nothing, EventArgs.Empty})
+        alerts.Stop()
+        Dim listed As DataRow = Data_Fetcher.Get_Data("Dispatch_V2_Scheduling_GetList", New ArrayList).Rows.Cast(Of DataRow).Single(Function(r) r("Note").ToString = note)
+        scheduled.Delete_Event(CInt(listed("pk_Schedule")))
+        Dim raised As DataTable = Data_Fetcher.Get_Data("Dispatch_V2_Master_SQL_Engine_Select", New ArrayList From {New Object() {"@strSQL", SqlDbType.Text, Integer.MaxValue, "SELECT CallDateTime FROM DispatchCall WHERE Notes = '" & note & "'"}})
+        Assert.Equal(1, raised.Rows.Count)
+        Assert.Equal(due, CDate(raised.Rows(0)("CallDateTime")))
+        Assert.Equal(due.AddDays(1), CDate(listed("CallDateTime")))
+        main.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub The_Misc_Call_Log_Shows_The_Quick_Calls()
         Log_On()
         Dim main As New frmMain
