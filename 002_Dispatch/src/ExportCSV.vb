@@ -283,16 +283,16 @@ Public Class ExportCSV
                     ' The integer call id becomes the first field, matching the first column of
                     ' the calls file.
                     Line_String = Call_Id
-                    Line_String += "," & officer("BadgeNumber")
-                    Line_String += "," & officer("AKA")
-                    Line_String += "," & officer("FirstName")
-                    Line_String += "," & officer("LastName")
-                    Line_String += "," & officer("DispatchTime")
-                    Line_String += "," & officer("EnRouteTime")
-                    Line_String += "," & officer("ArrivalTime")
-                    Line_String += "," & officer("CompletedTime")
-                    Line_String += "," & officer("DispatchDisposition")
-                    Line_String += "," & officer("DispatchOfficerActivity")
+                    Line_String += "," & Csv_Field(officer("BadgeNumber"))
+                    Line_String += "," & Csv_Field(officer("AKA"))
+                    Line_String += "," & Csv_Field(officer("FirstName"))
+                    Line_String += "," & Csv_Field(officer("LastName"))
+                    Line_String += "," & Csv_Field(officer("DispatchTime"))
+                    Line_String += "," & Csv_Field(officer("EnRouteTime"))
+                    Line_String += "," & Csv_Field(officer("ArrivalTime"))
+                    Line_String += "," & Csv_Field(officer("CompletedTime"))
+                    Line_String += "," & Csv_Field(officer("DispatchDisposition"))
+                    Line_String += "," & Csv_Field(officer("DispatchOfficerActivity"))
                     objWriter.WriteLine(Line_String)
                     Line_String = ""
                 Next
@@ -581,27 +581,27 @@ Public Class ExportCSV
                     ' The columns must follow the header order, which puts Direction between
                     ' Street Number and Street even though the query selects it later.
                     Line_String = Call_Id
-                    Line_String += "," & contact("FirstName")
-                    Line_String += "," & contact("MiddleName")
-                    Line_String += "," & contact("LastName")
-                    Line_String += "," & contact("DateOfBirth")
-                    Line_String += "," & contact("DriversLicenseNumber")
-                    Line_String += "," & contact("DriversLicenseState")
-                    Line_String += "," & contact("Height")
-                    Line_String += "," & contact("Weight")
-                    Line_String += "," & contact("StreetNumber")
-                    Line_String += "," & contact("Direction")
-                    Line_String += "," & contact("Street")
-                    Line_String += "," & contact("StreetType")
-                    Line_String += "," & contact("Apartment")
-                    Line_String += "," & contact("City")
-                    Line_String += "," & contact("State")
-                    Line_String += "," & contact("Zip")
-                    Line_String += "," & contact("ContactType")
-                    Line_String += "," & contact("Gender")
-                    Line_String += "," & contact("HairColor")
-                    Line_String += "," & contact("Race")
-                    Line_String += "," & contact("EyeColor")
+                    Line_String += "," & Csv_Field(contact("FirstName"))
+                    Line_String += "," & Csv_Field(contact("MiddleName"))
+                    Line_String += "," & Csv_Field(contact("LastName"))
+                    Line_String += "," & Csv_Field(contact("DateOfBirth"))
+                    Line_String += "," & Csv_Field(contact("DriversLicenseNumber"))
+                    Line_String += "," & Csv_Field(contact("DriversLicenseState"))
+                    Line_String += "," & Csv_Field(contact("Height"))
+                    Line_String += "," & Csv_Field(contact("Weight"))
+                    Line_String += "," & Csv_Field(contact("StreetNumber"))
+                    Line_String += "," & Csv_Field(contact("Direction"))
+                    Line_String += "," & Csv_Field(contact("Street"))
+                    Line_String += "," & Csv_Field(contact("StreetType"))
+                    Line_String += "," & Csv_Field(contact("Apartment"))
+                    Line_String += "," & Csv_Field(contact("City"))
+                    Line_String += "," & Csv_Field(contact("State"))
+                    Line_String += "," & Csv_Field(contact("Zip"))
+                    Line_String += "," & Csv_Field(contact("ContactType"))
+                    Line_String += "," & Csv_Field(contact("Gender"))
+                    Line_String += "," & Csv_Field(contact("HairColor"))
+                    Line_String += "," & Csv_Field(contact("Race"))
+                    Line_String += "," & Csv_Field(contact("EyeColor"))
                     objWriter.WriteLine(Line_String)
                     Line_String = ""
                 Next
@@ -675,16 +675,16 @@ Public Class ExportCSV
             If New_DT.Rows.Count > 0 Then
                 For Each contact As DataRow In New_DT.Rows
                     Line_String = Call_Id
-                    Line_String += "," & contact("Business")
-                    Line_String += "," & contact("StreetNumber")
-                    Line_String += "," & contact("Direction")
-                    Line_String += "," & contact("Street")
-                    Line_String += "," & contact("StreetType")
-                    Line_String += "," & contact("Apartment")
-                    Line_String += "," & contact("City")
-                    Line_String += "," & contact("State")
-                    Line_String += "," & contact("Zip")
-                    Line_String += "," & contact("ContactType")
+                    Line_String += "," & Csv_Field(contact("Business"))
+                    Line_String += "," & Csv_Field(contact("StreetNumber"))
+                    Line_String += "," & Csv_Field(contact("Direction"))
+                    Line_String += "," & Csv_Field(contact("Street"))
+                    Line_String += "," & Csv_Field(contact("StreetType"))
+                    Line_String += "," & Csv_Field(contact("Apartment"))
+                    Line_String += "," & Csv_Field(contact("City"))
+                    Line_String += "," & Csv_Field(contact("State"))
+                    Line_String += "," & Csv_Field(contact("Zip"))
+                    Line_String += "," & Csv_Field(contact("ContactType"))
                     objWriter.WriteLine(Line_String)
                     Line_String = ""
                 Next
@@ -748,12 +748,12 @@ Public Class ExportCSV
             If New_DT.Rows.Count > 0 Then
                 For Each contact As DataRow In New_DT.Rows
                     Line_String = Call_Id
-                    Line_String += "," & contact("FirstName")
-                    Line_String += "," & contact("MiddleName")
-                    Line_String += "," & contact("LastName")
-                    Line_String += "," & contact("Title")
-                    Line_String += "," & contact("BadgeNumber")
-                    Line_String += "," & contact("FullString")
+                    Line_String += "," & Csv_Field(contact("FirstName"))
+                    Line_String += "," & Csv_Field(contact("MiddleName"))
+                    Line_String += "," & Csv_Field(contact("LastName"))
+                    Line_String += "," & Csv_Field(contact("Title"))
+                    Line_String += "," & Csv_Field(contact("BadgeNumber"))
+                    Line_String += "," & Csv_Field(contact("FullString"))
                     objWriter.WriteLine(Line_String)
                     Line_String = ""
                 Next
