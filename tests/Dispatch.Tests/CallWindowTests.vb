@@ -300,6 +300,27 @@ Public Class CallWindowTests
 
     ''' <summary>A note's heading shows its time stamp with the date in the stored date format.</summary>
     <Fact>
+    Public Sub An_Agency_Edited_Without_A_Contact_Time_Keeps_None()
+        Dim main As frmMain = Start_Main()
+        Try
+            Dim callId As Integer = New_Call(main, "Agency Hall " & Guid.NewGuid.ToString("N"))
+            Dim agencies As ctlExternalAgencyContactList = Part_Of(Of ctlExternalAgencyContactList)(main.childCall.Tab_Page_External_Agency_Contacts)
+            When_Shown(Of frmAddEditAgencyContact)(Sub(f)
+                                                       f.CtlTreeExternalAgency.Load_Agency_Location(1)
+                                                       f.tbAgentName.Text = "Sgt. Later"
+                                                       f.btnOK.PerformClick()
+                                                   End Sub)
+            agencies.btnAdd.PerformClick()
+            agencies.dgvAgencies.Rows(0).Selected = True
+            When_Shown(Of frmAddEditAgencyContact)(Sub(f) f.btnOK.PerformClick())
+            agencies.btnEdit.PerformClick()
+            Assert.True(IsDBNull(Sql("SELECT a.ContactTime FROM DispatchCall c JOIN ReportAgency a ON a.fk_Report = c.fk_Report WHERE c.pk_DispatchCall = " & callId).Rows(0)(0)))
+        Finally
+            Close_Main(main)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub A_Notes_Time_Stamp_Shows_Its_Date()
         Dim main As frmMain = Start_Main()
         Try
