@@ -217,6 +217,30 @@ Public Class CallSearchTests
     End Sub
 
     <Fact>
+    Public Sub Export_Keeps_A_Vehicle_Note_With_A_Comma_In_Its_Column()
+        Log_On()
+        Dim held As New Security_Call With {.Group_ID = 200, .Location = "Vehicle Hall", .Priority = 2}
+        held.Save_Call()
+        Data_Fetcher.Execute("Dispatch_V2_Master_SQL_Engine_Select", New ArrayList From {New Object() {"@strSQL", SqlDbType.Text, Integer.MaxValue, "INSERT INTO Vehicle (fk_Report, Plate, Note) SELECT fk_Report, 'XYZ789', 'Dent, left door' FROM DispatchCall WHERE pk_DispatchCall = " & held.ID}})
+        Dim search As ctlCallSearch = Open_Search()
+        Find(Of CheckBox)(search, "cbDispatchNumber").Checked = True
+        Find(Of TextBox)(search, "tbDispatchNumber").Text = held.Dispatch_Number
+        Find(Of Button)(search, "btnSearch").PerformClick()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "export" & Guid.NewGuid.ToString("N") & ".csv")
+        Answer(Of frmExportSelection)(Sub(f)
+                                          Find(Of CheckBox)(f, "cbCSV").Checked = True
+                                          Save_As(path)
+                                          Find(Of Button)(f, "btnOK").PerformClick()
+                                      End Sub)
+        Find(Of Button)(search, "btnExport").PerformClick()
+        Dim vehicle() As String = IO.File.ReadAllLines(path.Replace(".csv", "_Vehicles.csv"))(1).Split(","c)
+        Assert.Equal(18, vehicle.Length)
+        Assert.Equal("XYZ789", vehicle(1))
+        Assert.Equal("Dent; left door", vehicle(7))
+        search.FindForm.Close()
+    End Sub
+
+    <Fact>
     Public Sub A_Saved_Search_Opens_Again_And_Is_Deleted()
         Log_On()
         Dim search As ctlCallSearch = Open_Search()
