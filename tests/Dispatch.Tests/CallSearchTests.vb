@@ -241,6 +241,20 @@ Public Class CallSearchTests
     End Sub
 
     <Fact>
+    Public Sub Send_Without_An_Officer_Keeps_The_Typed_Text()
+        Log_On()
+        Dim main As New frmMain
+        Item(Of ToolStripItem)(main, "SendTextMessageToolStripMenuItem").PerformClick()
+        Pump()
+        Dim texting As frmTexting = Application.OpenForms.OfType(Of frmTexting).Last
+        Find(Of TextBox)(texting, "tbMessage").Text = "Call the desk"
+        Find(Of Button)(texting, "btnSend").PerformClick()
+        Assert.Equal("Call the desk", Find(Of TextBox)(texting, "tbMessage").Text)
+        texting.Close()
+        main.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub A_Saved_Search_Opens_Again_And_Is_Deleted()
         Log_On()
         Dim search As ctlCallSearch = Open_Search()
