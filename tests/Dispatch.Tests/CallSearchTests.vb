@@ -445,6 +445,31 @@ Public Class CallSearchTests
     End Sub
 
     <Fact>
+    Public Sub An_Event_Type_Saved_Empty_Keeps_Its_Name()
+        Log_On()
+        Dim kind As String = "Escort " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim types As New frmEventType
+        types.Show()
+        Pump()
+        Find(Of TextBox)(types, "txtEventType").Text = kind
+        Find(Of Button)(types, "btnAdd").PerformClick()
+        ' A double click on the type opens it for editing; its text cleared, Save is refused.
+        Dim grid As DataGridView = Find(Of DataGridView)(types, "dgvEventTypes")
+        Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("EventType").Value.ToString = kind)
+        Dim id As String = row.Cells("Event_Id").Value.ToString
+        grid.ClearSelection()
+        row.Selected = True
+        GetType(DataGridView).GetMethod("OnCellContentDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(grid.Columns("EventType").Index, row.Index)})
+        Find(Of TextBox)(types, "txtEventType").Text = ""
+        Dim refused As Timer = Answer_All("Event Type")
+        Find(Of Button)(types, "btnAdd").PerformClick()
+        refused.Stop()
+        types.Close()
+        Dim stored As DataTable = Data_Fetcher.Get_Data("Dispatch_V2_Master_SQL_Engine_Select", New ArrayList From {New Object() {"@strSQL", SqlDbType.Text, Integer.MaxValue, "SELECT Event_Type FROM DispatchMiscEventType WHERE Event_Id = " & id}})
+        Assert.Equal(kind, stored.Rows(0)(0).ToString)
+    End Sub
+
+    <Fact>
     Public Sub The_Misc_Call_Log_Shows_The_Quick_Calls()
         Log_On()
         Dim main As New frmMain
