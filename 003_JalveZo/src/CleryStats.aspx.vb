@@ -89,6 +89,7 @@ Partial Class CleryStats
             ' these six parameter names.
             cmd.CommandText = "dbo.[r_CleryArrestStats_Year]"
             dr = cmd.ExecuteReader
+            dl_ArrestStats.Visible = True
             If Not dr.HasRows Then dl_ArrestStats.Visible = False
 
             dl_ArrestStats.DataSource = dr
@@ -491,6 +492,7 @@ Partial Class CleryStats
             dr.Close()
             cmd.CommandText = "dbo.[r_CleryArrestStatsValidation_Year]"
             dr = cmd.ExecuteReader
+            dl_CleryArrestValidate.Visible = True
             If Not dr.HasRows Then
                 dl_CleryArrestValidate.Visible = False
             End If
@@ -507,6 +509,7 @@ Partial Class CleryStats
             cmd.CommandText = "dbo.[r_CleryHateCrimeStatsValidation_Year]"
             ' As in the report, closing this reader also closes the connection.
             dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+            dl_HateCrimeValidate.Visible = True
             If Not dr.HasRows Then
                 dl_HateCrimeValidate.Visible = False
             End If
