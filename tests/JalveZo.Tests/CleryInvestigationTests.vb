@@ -127,6 +127,13 @@ Public Class CleryInvestigationTests
         Assert.Matches(reference & "</span>\s*<span>5/2/" & (year - 1) & "</span>\s*<span>admin</span>\s*<span>" & (year - 1) & "</span>\s*<span>Burglary<", page)
         Assert.Matches(reference & "</span>\s*<span>5/2/" & (year - 1) & "</span>\s*<span>admin</span>\s*<span>Arrest</span>", page)
         Assert.Matches("Race</span>\s*<span>" & reference, page)
+
+        ' A year with nothing to validate, then this year again on the same page: its lists show again.
+        b.Post("CleryStats.aspx", "ctl00$ContentMain$tb_EndYear$Textbox1", "1901", "ctl00$ContentMain$dd_OnCampus$Item", "200", "ctl00$ContentMain$btnValidate", "Validate")
+        page = b.Post("CleryStats.aspx", "ctl00$ContentMain$tb_EndYear$Textbox1", year.ToString(),
+                      "ctl00$ContentMain$dd_OnCampus$Item", "200", "ctl00$ContentMain$btnValidate", "Validate")
+        Assert.Matches(reference & "</span>\s*<span>5/2/" & (year - 1) & "</span>\s*<span>admin</span>\s*<span>" & (year - 1) & "</span>\s*<span>Burglary<", page)
+        Assert.Matches(reference & "</span>\s*<span>5/2/" & (year - 1) & "</span>\s*<span>admin</span>\s*<span>Arrest</span>", page)
     End Sub
 
     <Fact>
