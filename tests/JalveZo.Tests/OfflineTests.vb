@@ -155,6 +155,12 @@ Public Class OfflineTests
         Assert.Equal("Oak " & reportId.Substring(0, 8), Scalar("SELECT Street FROM CaseReport WHERE fk_Report = @p0", reportId))
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM AlarmInfoReport WHERE fk_Report = @p0", reportId)))
         Assert.Contains("value=""Oak " & reportId.Substring(0, 8) & """", b.Open("CaseReportMainOffline.aspx?reportid=" & reportId & "&reporttype=103&groupid=1"))
+
+        ' A temperature with a fraction is left out; the rest of the injury section and the theft section are saved.
+        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save", C & "tbTemperature$Textbox1", "71.5",
+                             C & "tbSurfaceCondition$Textbox1", "Icy steps", C & "tbWhatwasStolen$Textbox1", "Bike"))
+        Assert.Equal("Icy steps", Scalar("SELECT SurfaceCondition FROM InjuryInfoReport WHERE fk_Report = @p0", reportId))
+        Assert.Equal("Bike", Scalar("SELECT StolenItemDescription FROM TheftInfoReport WHERE fk_Report = @p0", reportId))
     End Sub
 
     ''' <summary>Opened again, the offline case report shows its saved theft section, and the next Save keeps it.</summary>
@@ -255,6 +261,11 @@ Public Class OfflineTests
                              C & "ddlBreed$Item", beagle))
         Dim animal As Xml.XmlDocument = b.PageXml()
         Assert.Equal(name, animal.SelectSingleNode("/Animal/Name").InnerText)
+        ' A caution that the screen's script adds to the XML stays through the next Save.
+        Dim cautioned As Xml.XmlDocument = CType(animal.Clone(), Xml.XmlDocument)
+        cautioned.SelectSingleNode("/Animal/Cautions").InnerXml = "<Caution Id=""1"" IsUpdatedDB=""True"" IsDeleted=""False"">Bites</Caution>"
+        AssertNoError(b.Post("ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", C & "hdnXML", cautioned.OuterXml))
+        Assert.Equal("Bites", b.PageXml().SelectSingleNode("/Animal/Cautions/Caution").InnerText)
 
         ' What the offline client adds when it files the report: the record date and the new-item flag.
         report.DocumentElement.SetAttribute("RecordDate", "12/14/2026 10:00:00")
