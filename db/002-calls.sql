@@ -409,7 +409,7 @@ END$$
 
 CREATE PROCEDURE Dispatch_V3_Vehicle_Update(IN pk_Vehicle INT, IN fk_PlateType INT, IN Plate VARCHAR(50),
     IN PlateState VARCHAR(50), IN VIN VARCHAR(50), IN PlateExpiration VARCHAR(20), IN VehicleYear INT,
-    IN fk_VehicleStyle INT, IN fk_VehicleMake INT, IN fk_VehicleColor INT, IN Model VARCHAR(50), IN Note VARCHAR(500),
+    IN fk_VehicleStyle INT, IN fk_VehicleMake INT, IN fk_VehicleColor INT, IN Model VARCHAR(50), IN Note VARCHAR(1500),
     IN fk_User INT, IN fk_Entity INT)
 BEGIN
     UPDATE Vehicle v SET v.fk_PlateType = NULLIF(fk_PlateType, 0), v.Plate = Plate, v.PlateState = PlateState, v.VIN = VIN,
