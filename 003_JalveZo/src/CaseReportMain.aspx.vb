@@ -803,6 +803,7 @@ Partial Public Class CaseReportMain
 
             If Not ((dtFire.Rows(0)("ItemRepairSubmitDate") Is DBNull.Value) Or (dtFire.Rows(0)("ItemRepairSubmitDate") Is String.Empty)) Then
                 tmRS.xDateTime = dtFire.Rows(0)("ItemRepairSubmitDate")
+                dtRS.xDate = Convert.ToDateTime(dtFire.Rows(0)("ItemRepairSubmitDate"))
             End If
 
             If Not ((dtFire.Rows(0)("SmokeSource") Is DBNull.Value) Or (dtFire.Rows(0)("SmokeSource") Is String.Empty)) Then tbSmokeSmellLocation.Text = dtFire.Rows(0)("SmokeSource")
