@@ -531,9 +531,12 @@ Partial Public Class ReportNotificationSetup
         myConnection.Open()
         Dim myDataTable As New DataTable("DataTable")
         Dim myDapter As New SqlDataAdapter(myCommand)
+        Try
         myDapter.Fill(myDataTable)
+        Finally
         ' Close Connection
         myConnection.Close()
+        End Try
 
         Return myDataTable
     End Function
@@ -554,9 +557,12 @@ Partial Public Class ReportNotificationSetup
         myCommand.Parameters(0).Value = pk_IncidentSetup
 
         myConnection.Open()
+        Try
         myCommand.ExecuteNonQuery()
+        Finally
         ' Close Connection
         myConnection.Close()
+        End Try
     End Sub
 
     Protected Sub gvMailNotification_PageIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles gvMailNotification.PageIndexChanged
