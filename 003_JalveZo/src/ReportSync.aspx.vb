@@ -7728,6 +7728,7 @@ Partial Class ReportSync
         Dim alreadysendmessagetomyself As Boolean
         Dim i As Integer = 0
         For i = 0 To aUserList.Count - 1
+            alreadysendmessagetomyself = False
             Select Case Level
                 Case 1
                     If aUserList(i) = userguid Then
