@@ -374,14 +374,22 @@ Partial Public Class ReportSync
             If Height IsNot String.Empty Then
                 ' Height is the only description value cleared explicitly with DBNull. The others
                 ' are simply left unset when blank.
-                .Item(31).Value = CInt(Height)
+                Try
+                    .Item(31).Value = CInt(Height)
+                Catch
+                    .Item(31).Value = DBNull.Value
+                End Try
             Else
                 .Item(31).Value = DBNull.Value
             End If
 
             Weight = xmlPerson.SelectSingleNode("Description/Weight").InnerText
             If Weight IsNot String.Empty Then
-                .Item(32).Value = CInt(Weight)
+                Try
+                    .Item(32).Value = CInt(Weight)
+                Catch
+                    .Item(32).Value = DBNull.Value
+                End Try
             End If
             'DL Number
             DLNumber = xmlPerson.SelectSingleNode("Description/DriverLicense/Number").InnerText
