@@ -579,7 +579,7 @@ Public Partial Class ReportMenuOffline
                             menuVal = "<b> Animal </b><br><font class=""indent"">" & Server.HtmlEncode(Convert.ToString(dataReader2.Item(1))) & "</font><br><font class=""indent"">" & Server.HtmlEncode(Convert.ToString(dataReader2.Item(2))) & "</font>"
 
                             tree.AddChild("rm_entity_" & dataReader2.Item(0), _
-                                menuVal, "", "CanNavigate('" & aspPage & reportTypeString & "&itemid=121&em=true&Id=" & dataReader2.Item(0) & "&sm=" _
+                                menuVal, "", "CanNavigate('" & aspPage & "','" & reportTypeString & "&itemid=121&em=true&Id=" & dataReader2.Item(0) & "&sm=" _
                                 & "rm_entity_" & dataReader2.Item(0) & "');", scriptString)
 
                             ' Animals raise the same event, so handlers get both person and animal
