@@ -41,6 +41,20 @@ Public Class ShiftTests
         Assert.Contains("value=""3:45 PM""", again)
     End Sub
 
+    ''' <summary>Delete on a group shift opened from the menu (not windowed) removes it and leaves for the Dashboard.</summary>
+    <Fact>
+    Public Sub GroupShiftDeleteLeavesForTheDashboard()
+        Dim narrative As String = "Deleted shift " & Date.Now.Ticks
+        SiteTests.Sql("INSERT INTO GroupShiftInformation (fk_Group, fk_User, ShiftStart, Narrative) VALUES (1, 1, NOW(), @n)", "@n", narrative)
+        Dim id As Object = SiteTests.Sql("SELECT pk_GroupShiftInformation FROM GroupShiftInformation WHERE Narrative = @n", "@n", narrative)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "Modules/EventShift/ShiftInformationGroup.aspx?windowed=false&groupid=1&id=" & id.ToString
+        Dim done As String = b.Post(page, b.Get(page), Values("__EVENTTARGET", "ctl00$ContentMain$ModuleToolBar1", "__EVENTARGUMENT", "Delete"))
+        Assert.True(String.Equals(b.LastUrl.AbsolutePath, "/Dashboard.aspx", StringComparison.OrdinalIgnoreCase), done)
+        Assert.Null(SiteTests.Sql("SELECT pk_GroupShiftInformation FROM GroupShiftInformation WHERE Narrative = @n", "@n", narrative))
+    End Sub
+
     ''' <summary>
     ''' UserDailyEventBrowse lists the user's daily events of its date range (the next 90 days at first) and no others:
     ''' the quick date range's StartDate/EndDate follow the logon's DateFormatOverride.
