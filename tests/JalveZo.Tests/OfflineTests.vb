@@ -369,6 +369,8 @@ Public Class OfflineTests
                              C & "dtShftSt$DateTextBox", "12/14/2026", C & "tmShftSt$TimeBox", "08:00",
                              C & "dtShftEnd$DateTextBox", "12/14/2026", C & "tmShftEnd$TimeBox", "16:00"))
         Assert.Equal(New Date(2026, 12, 14, 16, 0, 0), CDate(Scalar("SELECT ShiftEnd FROM UserShiftInformation WHERE Narrative = @p0", narrative)))
+        ' The menu's latest shift link opens this newest shift of the user's group.
+        Assert.Contains(narrative, b.Open("ShiftInformationSingleOffline.aspx?windowed=0&id=latest&"))
     End Sub
 
     ''' <summary>
@@ -409,6 +411,17 @@ Public Class OfflineTests
         AssertNoError(Browser.LoggedOn().Sync("hdnFilesToDeleteList", xml))
         Assert.Equal(New Date(1985, 3, 4), CDate(Scalar("SELECT DateOfBirth FROM Entity WHERE LastName = @p0", "Dob" & tag)))
         Assert.NotNull(Scalar("SELECT fk_Report FROM CaseReport WHERE Synopsis = @p0", "Born " & tag))
+    End Sub
+
+    ''' <summary>A person whose weight is typed with its unit syncs with the report all the same.</summary>
+    <Fact>
+    Public Sub ReportSyncStoresAPersonWhoseWeightHasItsUnit()
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim xml As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OfflineCaseReport.xml")) _
+            .Replace("{SYNOPSIS}", "Weighed " & tag).Replace("{LASTNAME}", "Lbs" & tag).Replace("{PLATE}", "W" & tag) _
+            .Replace("<Weight/>", "<Weight>180 lbs</Weight>")
+        AssertNoError(Browser.LoggedOn().Sync("hdnFilesToDeleteList", xml))
+        Assert.NotNull(Scalar("SELECT pk_Entity FROM Entity WHERE LastName = @p0", "Lbs" & tag))
     End Sub
 
     ''' <summary>A case report synced with an incident date and a theft time (which ReportSync stores on the sync day) opens on
