@@ -371,7 +371,7 @@ Public Class IncidentCountYearToDate
 
             ' The color picked in the body is applied to the next point, not the current one:
             ' point 0 gets the starting 255,128,128, and the branch for X = n colors point n.
-            ' From the 32nd point on, every point falls to the Else and is black.
+            ' After the X = 30 colour, the Else returns to the starting colour, so the palette repeats.
             For Each dp As DataPoint In Me.ChartControl.Series(0).Points
 
                 dp.DisplayInLegend = True
@@ -503,9 +503,10 @@ Public Class IncidentCountYearToDate
                     G = 255
                     B = 0
                 Else
-                    R = 0
-                    G = 0
-                    B = 0
+                    R = 255
+                    G = 128
+                    B = 128
+                    X = 0
                 End If
 
                 X += 1
