@@ -31,7 +31,7 @@ Public Class Main
         ElseIf (ZENMERELGlobals.LoadSystemSetting("DateFormatOverride", True, Nothing) = "D/M/YYYY") Then
             DatePattern = "d/M/yyyy"
         ElseIf (ZENMERELGlobals.LoadSystemSetting("DateFormatOverride", True, Nothing) = "YYYY/MM/DD") Then
-            DatePattern = "yyyy/M/d"
+            DatePattern = "yyyy/MM/dd"
         End If
         Application.Item("DateFormatOverride") = DatePattern
 
