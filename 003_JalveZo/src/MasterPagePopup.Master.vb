@@ -1541,12 +1541,12 @@ Partial Public Class MasterPagePopup
                 xmlField.SetAttribute("Id", Reader.Item("pk_CustomField").ToString)
                 xmlField.SetAttribute("Value", Reader.Item("value").ToString)
 
-                ' strType is not reset per row, so a FieldType other than these three keeps the
-                ' previous row's type, or Nothing on the first row.
+                ' A FieldType other than these three gets no type.
                 Select Case Reader.Item("FieldType").ToString
                     Case "TEXTBOX" : strType = "ZENMERELTextBox"
                     Case "DROPDOWN" : strType = "ZENMERELDropDown"
                     Case "CHECKBOX" : strType = "ZENMERELCheckbox"
+                    Case Else : strType = Nothing
                 End Select
 
                 xmlField.SetAttribute("Type", strType)
