@@ -68,6 +68,22 @@ Public Class ReportPrintTests
         Assert.Contains("Escort " & _mark & " = 3", pdf)
     End Sub
 
+    ''' <summary>Field incident counts by time of day: each activity's header charts its reports by hour.</summary>
+    <Fact>
+    Public Sub FieldIncidentCountsByTimeOfDayChartsTheActivityByHour()
+        Dim activity As Integer = NewKey("ActivityType", "ActivityType", "Patrol " & _mark)
+        For Each hour As Integer In New Integer() {13, 13, 20}
+            SiteTests.Sql("INSERT INTO ActivityReport (fk_Report, ActivityTime, fk_ActivityType) VALUES (@r, @t, @a)",
+                          "@r", NewReport(104, hour, _mark & "-" & hour & "-" & Guid.NewGuid().ToString("N").Substring(0, 4)), "@t", _day.AddHours(hour), "@a", activity)
+        Next
+        Dim rpt As New JalveZo.FieldIncidentCountsByTimeofDay With {.CONNECTIONSTRING = ConnectionString, .FK_USER = 1, .USERTOGET = -1, .FK_Group = 1,
+            .SESSIONID = "t", .STARTDATE = _day, .ENDDATE = _day, .SortBy = "Date", .Activities = activity.ToString, .Locations = "",
+            .NoUserGrouping = True, .ReportName = "Field Incident Counts By Time of Day", .IncludeDetails = True, .ChartType = JalveZo.ReportChartType.bar}
+        Dim pdf As String = ReportPrintTests.Pdf(rpt)
+        Assert.Contains("1300 = 2", pdf)
+        Assert.Contains("2000 = 1", pdf)
+    End Sub
+
     ''' <summary>Incident counts by day of week: the incidents of the day's case reports, on the day's weekday; the Crystal
     ''' damage report lists them with their damage.</summary>
     <Fact>
