@@ -116,6 +116,24 @@ Public Class ReportPrintTests
         Assert.Contains("Lobby window", pdf)
     End Sub
 
+    ''' <summary>Incident counts by day of week without officer grouping: the incidents print in week-day order.</summary>
+    <Fact>
+    Public Sub IncidentCountsByDayOfWeekWithoutOfficersPrintsInWeekDayOrder()
+        Dim incident As Integer = NewKey("h_IncidentType", "IncidentType", "Trespass " & _mark)
+        Dim saturday As Date = _day.AddDays((6 - CInt(_day.DayOfWeek) + 7) Mod 7)
+        For Each day As Date In New Date() {saturday, saturday.AddDays(1)}
+            Dim report As String = NewReport(103, 0, _mark & "-" & day.DayOfWeek.ToString())
+            SiteTests.Sql("UPDATE Report SET RecordDate = @d WHERE pk_Report = @r", "@r", report, "@d", day.AddHours(9))
+            SiteTests.Sql("INSERT INTO CaseReport (fk_Report, OccurredAfter, DateReported) VALUES (@r, @d, @d)", "@r", report, "@d", day.AddHours(9))
+            SiteTests.Sql("INSERT INTO ReportIncident (fk_Report, fk_IncidentType, IsAttempted) VALUES (@r, @i, 0)", "@r", report, "@i", incident)
+        Next
+        Dim rpt As New JalveZo.IncidentCountsByDayofWeek With {.CONNECTIONSTRING = ConnectionString, .FK_USER = 1, .USERTOGET = -1, .FK_Group = 1,
+            .SESSIONID = "t", .STARTDATE = saturday, .ENDDATE = saturday.AddDays(1), .Incidents = "", .Locations = "",
+            .NoUserGrouping = True, .ReportName = "Incident Counts", .IncludeDetails = True}
+        Dim pdf As String = ReportPrintTests.Pdf(rpt)
+        Assert.InRange(pdf.IndexOf(_mark & "-Sunday"), 0, pdf.IndexOf(_mark & "-Saturday"))
+    End Sub
+
     ''' <summary>ORIO counts: the day's reports by type, under their group and officer.</summary>
     <Fact>
     Public Sub OrioCountsListTheDaysReportsByType()
