@@ -188,6 +188,8 @@ Public Class ShiftTests
         Dim month As String = b.Post(page, b.Get(page), Values("ctl00$ContentMain$ddlOfficer$Item", "1"))
         Assert.Contains(mark & "day 07:00-15:00", month)
         Assert.Contains(mark & " game</a>", month)
+        ' Opened without a group, as Page_Load allows (group 0), the page still lists the officers.
+        Assert.Contains("ddlOfficer", b.Get("MonthlyView.aspx"))
     End Sub
 
     ''' <summary>OTDetails shows an overtime event; Request writes the officer's request and (an approver's) day.</summary>
