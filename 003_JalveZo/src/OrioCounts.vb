@@ -226,17 +226,16 @@ Public Class OrioCounts
 
         populatefooter()
 
-        ' This runs after the grouping block, so it overrides the officer footer visibility set
-        ' there; the footer shows only when USERTOGET is -1.
-        If USERTOGET = -1 Then
+        ' The officer footer shows only when USERTOGET is -1 and NoUserGrouping is not set.
+        If USERTOGET = -1 AndAlso Not _nousergrouping Then
             gf_Officer.Visible = True
         Else
             gf_Officer.Visible = False
         End If
 
-        ' Same rule for the group footer: shown only when FK_Group is -1, whatever NoGroupGrouping
-        ' set earlier.
-        If FK_Group = -1 Then
+        ' Same rule for the group footer: shown only when FK_Group is -1 and NoGroupGrouping is not
+        ' set.
+        If FK_Group = -1 AndAlso Not _nogroupgrouping Then
             gf_Group.Visible = True
         Else
             gf_Group.Visible = False
