@@ -349,7 +349,7 @@ Public Class FieldIncidentCountYearToDate
             ' red counts the points. green, blue and kount are passed to Color.FromArgb(r, g, b)
             ' in that order, so green is really the red channel, blue the green channel and kount
             ' the blue channel.
-            Dim red As Integer = 0
+            Dim red As Integer = 1
             Dim green As Integer = 255
             Dim blue As Integer = 128
             Dim kount As Integer = 128
@@ -365,9 +365,8 @@ Public Class FieldIncidentCountYearToDate
                 Dim bd As New DataDynamics.ActiveReports.Chart.Graphics.Backdrop(Color.FromArgb(green, blue, kount))
                 point.Backdrop = bd
 
-                ' The branch for counter n colours point n + 1. The Else branch covers a counter
-                ' of 0 and anything above 30 and sets black, so from the 33rd point on every point
-                ' is black.
+                ' The counter starts at 1, so the branch for counter n colours point n + 1. After the
+                ' counter 30 colour, the Else returns to the starting colour, so the palette repeats.
                 If red = 1 Then
                     green = 255
                     blue = 0
@@ -489,9 +488,10 @@ Public Class FieldIncidentCountYearToDate
                     blue = 255
                     kount = 0
                 Else
-                    green = 0
-                    blue = 0
-                    kount = 0
+                    green = 255
+                    blue = 128
+                    kount = 128
+                    red = 0
                 End If
 
                 red = red + 1
