@@ -439,8 +439,8 @@ Public Class DailyEventCounts
 			Dim blue As Integer = 128
 
 			' The colour chosen at the end of each pass is used by the next point. colorcount
-			' starts at 1, so the branch for colorcount n colours point n, and from point 31
-			' on every point is black.
+			' starts at 1, so the branch for colorcount n colours point n. After the colorcount 30
+			' colour, the Else returns to the starting colour, so the palette repeats.
 			For Each p As DataDynamics.ActiveReports.Chart.DataPoint In ChartControl.Series(0).Points
 				p.DisplayInLegend = True
 				p.LegendText = p.XValue.ToString & String.Empty
@@ -567,9 +567,10 @@ Public Class DailyEventCounts
 					green = 255
 					blue = 0
 				Else
-					red = 0
-					green = 0
-					blue = 0
+					red = 255
+					green = 128
+					blue = 128
+					colorcount = 0
 				End If
 				colorcount = colorcount + 1
 			Next
