@@ -395,7 +395,7 @@ Public Class DailyEventCountYearToDate : Inherits DataDynamics.ActiveReports.Act
                 myDataPoint.LegendText = CType(myDataPoint.XValue, String)
                 ' The backdrop is built after the If below, so each branch picks the colour of
                 ' the current point. Point 0 gets (255,128,128), point 1 gets (255,0,0) and point
-                ' 30 gets (128,255,0). Every point from 31 on is black.
+                ' 30 gets (128,255,0). Point 31 gets the starting colour again, so the palette repeats.
                 If count = 0 Then
                     red = 255
                     green = 128
@@ -521,9 +521,10 @@ Public Class DailyEventCountYearToDate : Inherits DataDynamics.ActiveReports.Act
                     green = 255
                     blue = 0
                 Else
-                    red = 0
-                    green = 0
-                    blue = 0
+                    red = 255
+                    green = 128
+                    blue = 128
+                    count = 0
                 End If
                 Dim backdrop2 As New DataDynamics.ActiveReports.Chart.Graphics.Backdrop(System.Drawing.Color.FromArgb(red, green, blue))
 
