@@ -1785,7 +1785,7 @@ Partial Public Class MasterPagePopup
                 xmlTime.InnerText = Date.Parse(dr.Item("ArrestTime")).TimeOfDay.ToString
             End If
 
-            xmlReasonForArrest.InnerText = dr.Item("ArrestReason")
+            xmlReasonForArrest.InnerText = dr.Item("ArrestReason").ToString()
 
         End If
         ' This runs a second query on Sqlconnection3 while the caller's reader is still in use.
@@ -1821,7 +1821,7 @@ Partial Public Class MasterPagePopup
         Dim xmlTrespassConditions As XmlElement = xmlDoc.CreateElement("AdditionalComments")
 
         If dr.Read Then
-            xmlTrespassConditions.InnerText = dr.Item("TrespassConditions")
+            xmlTrespassConditions.InnerText = dr.Item("TrespassConditions").ToString()
             If dr.Item("BarredFrom") IsNot DBNull.Value Then xmlBarredFrom.InnerText = dr.Item("BarredFrom")
             If dr.Item("PoliceRefNum") IsNot DBNull.Value Then xmlPoliceRefNo.InnerText = dr.Item("PoliceRefNum")
             If dr.Item("PoliceOfficer") IsNot DBNull.Value Then xmlPrimaryPoliceOfficer.InnerText = dr.Item("PoliceOfficer")
