@@ -203,9 +203,9 @@ Partial Public Class SyncOfflineXml
 
             Dim xmlItemRepairSubmitDate As XmlElement = xmlFireInfoReport.SelectSingleNode("SubmitDate")
 
-            Dim xmlItemRepairSubmitDateDate As String = xmlTimeFireDeptArrived.SelectSingleNode("Date").InnerText
+            Dim xmlItemRepairSubmitDateDate As String = xmlItemRepairSubmitDate.SelectSingleNode("Date").InnerText
 
-            Dim xmlItemRepairSubmitDateTime As String = xmlTimeFireDeptArrived.SelectSingleNode("Time").InnerText
+            Dim xmlItemRepairSubmitDateTime As String = xmlItemRepairSubmitDate.SelectSingleNode("Time").InnerText
             xmlItemRepairSubmitDateTime = CheckTimeFormat(xmlItemRepairSubmitDateTime)
             If xmlItemRepairSubmitDateDate IsNot String.Empty And xmlItemRepairSubmitDateTime IsNot String.Empty Then
                 Dim xmlItemRepairSubmitDateDateTime As Object = xmlItemRepairSubmitDateDate + " " + xmlItemRepairSubmitDateTime
@@ -232,7 +232,7 @@ Partial Public Class SyncOfflineXml
             If Not xmlWasFireExtCorrectTypeId = "-1" Then .Item(28).Value = CInt(xmlWasFireExtCorrectTypeId)
 
             Dim xmlWasFireExtReplaced As XmlElement = xmlFireInfoReport.SelectSingleNode("WasFireExtReplaced")
-            Dim xmlWasFireExtReplacedId As Object = xmlIsArsonSuspected.GetAttribute("Id")
+            Dim xmlWasFireExtReplacedId As Object = xmlWasFireExtReplaced.GetAttribute("Id")
             If Not xmlWasFireExtReplacedId = "-1" Then .Item(29).Value = CInt(xmlWasFireExtReplacedId)
 
             Dim xmlFireExtLocation As String = xmlFireInfoReport.SelectSingleNode("FireExtLocation").InnerText
@@ -323,7 +323,7 @@ Partial Public Class SyncOfflineXml
             If xmlFirstAidOfficerId <> "-1" Then .Item(9).Value = CInt(xmlFirstAidOfficerId)
 
             Dim xmlSceneOfficer As XmlElement = xmlInjuryInfoReport.SelectSingleNode("SceneOfficer")
-            Dim xmlSceneOfficerId As String = xmlFirstAidOfficer.GetAttribute("Id")
+            Dim xmlSceneOfficerId As String = xmlSceneOfficer.GetAttribute("Id")
             If xmlSceneOfficerId <> "-1" Then .Item(10).Value = CInt(xmlSceneOfficerId)
 
             Dim xmlWasWellLit As String = (xmlInjuryInfoReport.SelectSingleNode("WasWellLit").InnerText)
@@ -334,7 +334,7 @@ Partial Public Class SyncOfflineXml
             If xmlWasOffenderInvolvedId <> "-1" Then .Item(12).Value = CInt(xmlWasOffenderInvolvedId)
 
             Dim xmlOffender As XmlElement = xmlInjuryInfoReport.SelectSingleNode("Offender")
-            Dim xmlOffenderId As String = xmlWasOffenderInvolved.GetAttribute("Id")
+            Dim xmlOffenderId As String = xmlOffender.GetAttribute("Id")
 
             If xmlOffenderId <> "-1" Then
                 Dim xmlContactOffender As XmlElement = xmlReport.SelectSingleNode("Contacts/Contact[@entityId ='" + xmlOffenderId + "']")
