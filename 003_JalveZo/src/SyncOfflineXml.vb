@@ -368,7 +368,7 @@ Partial Public Class SyncOfflineXml
 
 	Private Sub SyncCitationMainXml(ByVal xmlReport As XmlElement)
 		Dim xmlReportMainInfo As XmlElement = xmlReport.SelectSingleNode("ReportMainInfo")
-		UpdateCaseReportXml(xmlReportMainInfo)
+		UpdateCitationReportXml(xmlReportMainInfo)
 	End Sub
 
 	Private Sub UpdateCitationReportXml(ByVal xmlReportMainInfo As XmlElement)
