@@ -64,7 +64,7 @@ Public Class TaskNotes
             cCmd.ExecuteNonQuery()
             cConn.Close()
         Catch ex As Exception
-
+            Throw
         Finally
             If cConn.State = ConnectionState.Open Then
                 cConn.Close()
