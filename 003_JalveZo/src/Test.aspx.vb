@@ -40,12 +40,15 @@ Public Class WebForm1
         ReportCommand.Parameters.Item(0).Value = TextBox1.Text
 
         ReportConnection.Open()
-        ' Closing the reader also closes the connection.
-        ReportReader = ReportCommand.ExecuteReader(CommandBehavior.CloseConnection)
-        DataList1.DataSource = ReportReader
-        DataList1.DataBind()
-        ReportReader.Close()
-        ReportConnection.Close()
+        Try
+            ' Closing the reader also closes the connection.
+            ReportReader = ReportCommand.ExecuteReader(CommandBehavior.CloseConnection)
+            DataList1.DataSource = ReportReader
+            DataList1.DataBind()
+        Finally
+            If Not ReportReader Is Nothing Then ReportReader.Close()
+            ReportConnection.Close()
+        End Try
 
     End Sub
     Private Sub DataList1_ItemDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.DataListItemEventArgs) Handles DataList1.ItemDataBound
