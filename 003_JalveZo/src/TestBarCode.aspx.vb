@@ -16,11 +16,12 @@ Public Class TestBarCode
         ' each side.
         bm.barcode = "*" & TextBox1.Text & "*"
         bm.Type = SoftekBarcodeMakerLib2.BarcodeType.CODE_39_Normal
-        Dim BarImage As System.Drawing.Bitmap = bm.MakeBarcode()
+        Using BarImage As System.Drawing.Bitmap = bm.MakeBarcode()
 
-        ' The file name is fixed, so each click replaces the previous image, and Page_Load shows
-        ' this saved file on first load.
-        BarImage.Save(Server.MapPath("Data\test30f9.bmp"))
+            ' The file name is fixed, so each click replaces the previous image, and Page_Load shows
+            ' this saved file on first load.
+            BarImage.Save(Server.MapPath("Data\test30f9.bmp"))
+        End Using
         Image1.ImageUrl = "~/Data/test30f9.bmp"
     End Sub
 
@@ -30,9 +31,10 @@ Public Class TestBarCode
         bm.Width = 200
         bm.barcode = "12348998947"
         bm.Type = SoftekBarcodeMakerLib2.BarcodeType.Interleaved_2_of_5
-        Dim BarImage As System.Drawing.Bitmap = bm.MakeBarcode()
+        Using BarImage As System.Drawing.Bitmap = bm.MakeBarcode()
 
-        BarImage.Save(Server.MapPath("Data\test2of5.bmp"))
+            BarImage.Save(Server.MapPath("Data\test2of5.bmp"))
+        End Using
         Image2.ImageUrl = "~/Data/test2of5.bmp"
     End Sub
 End Class
