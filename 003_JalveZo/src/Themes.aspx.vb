@@ -47,16 +47,22 @@ Public Class Themes
 
             .CommandText = "[GetThemeNameFromId]"
         End With
-        tSQLConnection.Open()
-        reader = tSQLCommand.ExecuteReader(CommandBehavior.CloseConnection)
-        ' Only the first column is read, and if several rows come back, the last row's value is
-        ' kept.
-        If reader.HasRows Then
-            While (reader.Read())
-                themeName = reader(0)
-            End While
-        End If
-        tSQLConnection.Close()
+        Try
+            tSQLConnection.Open()
+            reader = tSQLCommand.ExecuteReader(CommandBehavior.CloseConnection)
+            ' Only the first column is read, and if several rows come back, the last row's value is
+            ' kept.
+            If reader.HasRows Then
+                While (reader.Read())
+                    themeName = reader(0)
+                End While
+            End If
+        Finally
+            If reader IsNot Nothing Then
+                reader.Close()
+            End If
+            tSQLConnection.Close()
+        End Try
 
         Return themeName
 
