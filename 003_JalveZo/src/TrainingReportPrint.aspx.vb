@@ -36,7 +36,7 @@ Public Class TrainingReportPrint
         Dim report As New PersonTrainingReport()
         Global.JalveZo.Header.LocalDateTime = CStr(ZENMERELGlobals.GetClientDate())
         If (Page.Application("DateFormatOverride") IsNot Nothing) Then
-            Dim dtstr As String
+            Dim dtstr As String = System.Threading.Thread.CurrentThread.CurrentCulture.Name
             If Page.Application("DateFormatOverride").ToString = "d/M/yyyy" Then
                 dtstr = "en-AU"
             ElseIf (Page.Application("DateFormatOverride").ToString = "M/d/yyyy" Or Page.Application("DateFormatOverride").ToString = "yyyy/MM/dd" Or Page.Application("DateFormatOverride").ToString = "yyyy/M/d") Then
