@@ -196,7 +196,11 @@ Public Class TrainingReporting
         objReportDoc.Load(Server.MapPath(whatreport))
         Dim connect As New SqlClient.SqlConnection(CStr(HttpContext.Current.Application("SQLConnectionString")))
 
-        Me.Logon(objReportDoc, connect.DataSource, connect.Database, GetConnectionUserId(), GetConnectionPassword())
+        If Me.Logon(objReportDoc, connect.DataSource, connect.Database, GetConnectionUserId(), GetConnectionPassword()) = False Then
+            lblError.Text = "Unable to connect to the report database."
+            lblError.Visible = True
+            Return
+        End If
         ' The report's procedure takes the range (the custom one when chosen, else the quick date), the
         ' group (-1: all the user's groups) and the description entered on the form.
         Dim range As JalteNor.ZENMERELQuickDateRange = If(rdoCustomRange.Checked, qdrDateRange, qdQuickDate)
