@@ -97,6 +97,7 @@ Partial Class VehicleSearchMain2
                 lblsearchresults.Visible = False
             Else
                 lblsearchresults.Visible = True
+                lblsearchresults.Text = "No matching vehicles were found."
             End If
 
             ' The reader is forward-only and is read out by DataBind, so the count check must come
