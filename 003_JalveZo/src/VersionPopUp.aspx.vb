@@ -28,6 +28,9 @@ Public Class VersionPopUp
             Dim strCurrentReleaseVersion As String = CType(Session.Item("RunningReleaseVersion"), String)
 
             lblVersionMsg.Text = "Your version is " & strCurrentReleaseVersion & "."
+            If strNewReleaseVersion <> strCurrentReleaseVersion Then
+                lblVersionMsg.Text &= " Version " & strNewReleaseVersion & " is available."
+            End If
 
         End If
 
