@@ -230,7 +230,7 @@ Partial Public Class EntitySingle
                 If Me.ViewState("EntityTypeId") = 100 Then
                     ResetAddress(False)
                 Else
-                    ResetAddress(False)
+                    ResetAddress(True)
                 End If
             End Try
         End If
