@@ -53,7 +53,7 @@ Public Class Warrant
         End If
 
         attViolation.NextFocusControl = btnAddViolation.ClientID
-        attViolation.TreeURL = "OpenDialog('../Controls/AutoTypeTextBoxViolation.aspx?groupid=" & ViewState("groupId") & "&focusid=" & attViolation.NextFocusControl & "',750,400,'Statute - Violations','" & attViolation.ClientID & "_OnClientClose" & "'); return false;"
+        attViolation.TreeURL = "OpenDialog('../Controls/AutoTypeTextBoxViolation.aspx?groupid=" & Server.UrlEncode(CStr(ViewState("groupId"))) & "&focusid=" & attViolation.NextFocusControl & "',750,400,'Statute - Violations','" & attViolation.ClientID & "_OnClientClose" & "'); return false;"
         Dim reportId As String = Nothing
         reportId = Request.Params("reportid")
         If Not String.IsNullOrEmpty(reportId) Then
@@ -401,7 +401,7 @@ Public Class Warrant
         Dim reportId As String
         Dim violationExistsId As Integer
 
-        reportId = Me.ViewState("reportid").ToString
+        reportId = Convert.ToString(Me.ViewState("reportid"))
         violationExistsId = -1
 
         If reportId <> "" Then
@@ -516,7 +516,7 @@ Public Class Warrant
                 com.ExecuteNonQuery()
                 conn.Close()
             Catch ex As SqlException
-                Response.Write("ex")
+                Throw
             Finally
                 If conn.State = ConnectionState.Open Then
                     conn.Close()
