@@ -35,11 +35,14 @@ Public Class CitationReportMainOffline
 
                 CreateCitationReport()
 
-                Response.Redirect("CitationReportMainOffline.aspx?reportid=" + ViewState("reportid").ToString() + "&groupid=" + Request.Params("groupid"))
+                Response.Redirect("CitationReportMainOffline.aspx?reportid=" + ViewState("reportid").ToString() + "&groupid=" + Request.Params("groupid") + "&newreport=1")
 
             Else
                 Me.ViewState.Add("reportid", New Guid(Request.Params("reportid")))
                 Me.ViewState.Add("groupid", Request.Params("groupid"))
+                If Request.Params("newreport") = "1" Then
+                    Me.ViewState("officerid") = Session("userguid")
+                End If
                 lblStatus.Visible = True
             End If
             ddUserList.TableName = "SQL:Exec GroupUserListAll " & Session("userguid") & ", " & CInt(Me.ViewState("groupid"))
