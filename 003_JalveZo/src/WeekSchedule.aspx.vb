@@ -65,11 +65,10 @@ Public Class WeekSchedule
             Dim DTRequests As New DataTable("Sch_OfficerRequst")
             Dim da As SqlDataAdapter = New SqlDataAdapter(cmd1)
             da.Fill(DTRequests)
-            If DTRequests.Rows.Count = 0 Then Exit Sub
             Me.radgWeekScheduleList.DataSource = DTRequests
             Me.radgWeekScheduleList.DataBind()
         Catch ex As SqlException
-
+            Throw
         End Try
 
     End Sub
@@ -145,7 +144,7 @@ Public Class WeekSchedule
 
 
         If (e.Item.ItemType = Telerik.WebControls.GridItemType.Header) OrElse (e.Item.ItemType = Telerik.WebControls.GridItemType.Footer) Then
-            If itemDB("IsEditable") = 0 Then
+            If itemDB IsNot Nothing AndAlso itemDB("IsEditable") = 0 Then
                 e.Item.Visible = False
 
             End If
