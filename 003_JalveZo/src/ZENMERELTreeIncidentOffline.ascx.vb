@@ -295,7 +295,7 @@ Public Class ZENMERELTreeIncidentOffline
     Public Sub GetLocationPathByValue(ByVal Value As Integer)
         Dim cn As SqlConnection = New SqlConnection(Page.Application("SQLConnectionString"))
         Dim cmd As New SqlClient.SqlCommand
-        Dim dr As SqlClient.SqlDataReader
+        Dim dr As SqlClient.SqlDataReader = Nothing
 
         cn = New SqlConnection(Application("SQLConnectionString"))
 
@@ -327,10 +327,11 @@ Public Class ZENMERELTreeIncidentOffline
                     tbLocation.Text = ""
                 End If
             End With
-            dr.Close()
-            cn.Close()
         Catch myerror As SqlException
 
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cn.Close()
         End Try
 
     End Sub
