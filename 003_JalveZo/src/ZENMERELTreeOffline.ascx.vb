@@ -238,9 +238,9 @@ Partial Public Class ZENMERELTreeOffline
 
             ' A SqlException is swallowed, so ParentItem and SelectedValue keep whatever they held
             ' when it was raised, and the tree still loads below.
+            Dim objReportReader As SqlClient.SqlDataReader = Nothing
             Try
                 objReportCon.Open()
-                Dim objReportReader As SqlClient.SqlDataReader
                 objReportReader = objReportCmd.ExecuteReader()
                 ' The violation procedure returns two result sets. The first row carries
                 ' fk_Statute for the selection, and the first column of the second set is the
@@ -298,6 +298,9 @@ Partial Public Class ZENMERELTreeOffline
                 If ParentItem = 0 Then ParentItem = 1
 
             Catch excp As SqlClient.SqlException
+            Finally
+                If Not objReportReader Is Nothing Then objReportReader.Close()
+                objReportCon.Close()
             End Try
             Return PostbackCheck()
         Else
