@@ -35,13 +35,17 @@ Public Class NewTimeOfDayTextBox
                     Loop
                 End If
                 ' The full ID is looked up inside the range control.
-                tb = CType(qdc.FindControl(xDateTextBoxControlID), DateTextBox)
+                If qdc IsNot Nothing Then
+                    tb = CType(qdc.FindControl(xDateTextBoxControlID), DateTextBox)
+                End If
             Else
                 dp = CType(Me.Page.FindControl(xDateTextBoxControlID), ZENMERELDatePicker)
                 If dp Is Nothing Then
                     dp = CType(Me.Page.Controls(0).FindControl("ContentPlaceHolder1").FindControl(xDateTextBoxControlID), ZENMERELDatePicker)
                 End If
-                tb = CType(dp.FindControl(dp.DateTextBoxId), DateTextBox)
+                If dp IsNot Nothing Then
+                    tb = CType(dp.FindControl(dp.DateTextBoxId), DateTextBox)
+                End If
             End If
 
         End If
