@@ -102,7 +102,7 @@ Public Class ZENMERELQuickDateTimeRange
     ''' DefaultValue only informs the designer. The field starts as None (0), and no dates are
     ''' set until this property is assigned.
     ''' </summary>
-    <DefaultValue(GetType(QuickDateType), "ThisMonth")> _
+    <DefaultValue(GetType(QuickDateType), "None")> _
     Public Property SelectedQuickDate() As QuickDateType
         Get
             Return _selectedQuickDate
@@ -148,25 +148,16 @@ Public Class ZENMERELQuickDateTimeRange
 
                 Case QuickDateType.ThisWeek
                     'need to rebuild the date range because things have changed a little bit
-                    'If it is Sunday then make Monday
+                    'Go back to the first day of this week
                     Dim day_of_week As DayOfWeek = clientDateTime.DayOfWeek
 
                     Dim monday_of_this_week As DateTime
-                    If day_of_week = DayOfWeek.Sunday Then
-                        ' Sunday moves one day forward to the following Monday.
-                        monday_of_this_week = clientDateTime.AddDays(1)
-                    ElseIf day_of_week < DayOfWeek.Thursday Then
-                        ' DayOfWeek numbers run Sunday=0 to Saturday=6. For Monday to
-                        ' Wednesday this moves forward to the next Monday. For example,
-                        ' Tuesday gives 1-2+7 = 6 days ahead and Monday gives 7.
-                        monday_of_this_week = clientDateTime.AddDays(1 - clientDateTime.DayOfWeek + 7)
-                    Else
-                        ' Thursday to Saturday move back to this week's Monday. For example,
-                        ' Friday gives 1-5 = -4 days.
-                        monday_of_this_week = clientDateTime.AddDays(1 - clientDateTime.DayOfWeek)
-                    End If
+                    ' DayOfWeek numbers run Sunday=0 to Saturday=6. This steps back to the most
+                    ' recent FirstDayWeek, counting today. For example, with Monday first,
+                    ' Wednesday gives (7+3-1) Mod 7 = 2 days back.
+                    monday_of_this_week = clientDateTime.AddDays(-((7 + CInt(day_of_week) - CInt(firstDayOfWeek)) Mod 7))
 
-                    ' The range covers seven days, Monday to Sunday, and both ends keep the
+                    ' The range covers seven days from FirstDayWeek, and both ends keep the
                     ' client's current time of day.
                     Dim return_value() As DateTime = {monday_of_this_week, monday_of_this_week.AddDays(6)}
 
@@ -259,7 +250,7 @@ Public Class ZENMERELQuickDateTimeRange
                 ' All puts client time into both boxes, then clears their bindable values.
                 Case QuickDateType.All
 
-                    Dim serversOffset As Integer = Page.Application("TimeZoneOffset")
+                    Dim serversOffset As Integer = HttpContext.Current.Application("TimeZoneOffset")
 
                     CType(Me._startDate, BaseDateTextBox).xDate = clientDateTime
                     CType(Me._endDate, BaseDateTextBox).xDate = clientDateTime
@@ -333,7 +324,7 @@ Public Class ZENMERELQuickDateTimeRange
     ''' <summary>
     ''' The time picker wins when it has a value. Otherwise the date box is used, and an empty
     ''' box gives the 1965 sentinel. If the date box has a value but no DateFormatOverride is
-    ''' set, the getter runs off the end and returns the default Date, 1/1/0001 00:00.
+    ''' set, the box's date is returned at 00:00.
     ''' </summary>
     Public Property StartDate() As System.DateTime
         Get
@@ -360,18 +351,18 @@ Public Class ZENMERELQuickDateTimeRange
 
 
                     ' The date is formatted with the override pattern and then converted back
-                    ' to a Date on the next line. That conversion reads the text under the
-                    ' thread culture set just above, so the culture must agree with the
-                    ' pattern. For example, "3/4/2024" becomes 3 April under en-AU and March 4
-                    ' under en-US.
+                    ' to a Date on the next line. That conversion reads the text with the same
+                    ' pattern and culture, so day and month keep their places.
                     Dim dateSubString As String = Convert.ToDateTime(CType(Me._startDate, BaseDateTextBox).xDate).ToString(Page.Application("DateFormatOverride"))
-                    Dim fixedDate As Date = dateSubString
+                    Dim fixedDate As Date = Date.ParseExact(dateSubString, dateFormat, newCulture)
                     ' The time is dropped so the range starts at 00:00:00. For example,
                     ' 15/3/2024 gives 2024-03-15 00:00:00.
                     fixedDate = New Date(fixedDate.Year, fixedDate.Month, fixedDate.Day, 0, 0, 0)
 
                     Return fixedDate
                 End If
+                Dim boxDate As Date = CType(Me._startDate, BaseDateTextBox).xDate
+                Return New Date(boxDate.Year, boxDate.Month, boxDate.Day, 0, 0, 0)
             Else
                 'default of 1965 returned so that when time arg is empty then ranges use 1965 as their start date 'start of all time
                 Return New Date(1965, 1, 1, 0, 0, 0)
@@ -400,22 +391,20 @@ Public Class ZENMERELQuickDateTimeRange
                 ' The StartDate and EndDate setters both write the same "xdate" key, so it
                 ' holds whichever date was set last.
                 ViewState.Add("xdate", Value.Date.ToString(Page.Application("DateFormatOverride")))
-                ' The date goes in as text and is converted back under the current culture.
-                ' That is why the culture switch above has to happen first. Reordering these
-                ' steps can swap day and month.
-                CType(Me._startDate, BaseDateTextBox).xDate = Value.Date.ToString(Page.Application("DateFormatOverride"))
+                ' The box is given the date itself, so no culture can swap day and month.
+                CType(Me._startDate, BaseDateTextBox).xDate = Value.Date
             Else
-                ' Without an override the text is always M/d/yyyy, and it is converted back
-                ' under whatever culture the thread has at this point.
+                ' Without an override the ViewState text is always M/d/yyyy, and the box is
+                ' given the date itself.
                 ViewState.Add("xdate", Value.Date.ToString("M/d/yyyy"))
-                CType(Me._startDate, BaseDateTextBox).xDate = Value.Date.ToString("M/d/yyyy")
+                CType(Me._startDate, BaseDateTextBox).xDate = Value.Date
             End If
         End Set
     End Property
     ''' <summary>
     ''' This follows the same precedence as StartDate: time picker first, then date box, then
-    ''' the 2078-12-30 23:59 sentinel. A date with no override likewise returns the default
-    ''' Date.
+    ''' the 2078-12-30 23:59 sentinel. A date with no override likewise returns the box's
+    ''' date, here at 23:59:00.
     ''' </summary>
     Public Property EndDate() As System.DateTime
         Get
@@ -441,13 +430,15 @@ Public Class ZENMERELQuickDateTimeRange
 
                     Dim dateSubString As String = Convert.ToDateTime(CType(Me._endDate, BaseDateTextBox).xDate).ToString(Page.Application("DateFormatOverride"))
 
-                    Dim fixedDate As Date = dateSubString
+                    Dim fixedDate As Date = Date.ParseExact(dateSubString, dateFormat, newCulture)
                     ' The end is pinned to 23:59:00, not 23:59:59. For example, 31/1/2024
                     ' gives 2024-01-31 23:59:00, so seconds after 23:59:00 fall outside.
                     fixedDate = New Date(fixedDate.Year, fixedDate.Month, fixedDate.Day, 23, 59, 0)
 
                     Return fixedDate
                 End If
+                Dim boxDate As Date = CType(Me._endDate, BaseDateTextBox).xDate
+                Return New Date(boxDate.Year, boxDate.Month, boxDate.Day, 23, 59, 0)
             Else
                 'default of 2078 returned so that when time arg is empty then ranges use an end of all time
                 Return New Date(2078, 12, 30, 23, 59, 0)
@@ -476,10 +467,10 @@ Public Class ZENMERELQuickDateTimeRange
                 End If
 
                 ViewState.Add("xdate", Value.Date.ToString(Page.Application("DateFormatOverride")))
-                CType(Me._endDate, BaseDateTextBox).xDate = Value.Date.ToString(Page.Application("DateFormatOverride"))
+                CType(Me._endDate, BaseDateTextBox).xDate = Value.Date
             Else
                 ViewState.Add("xdate", Value.Date.ToString("M/d/yyyy"))
-                CType(Me._endDate, BaseDateTextBox).xDate = Value.Date.ToString("M/d/yyyy")
+                CType(Me._endDate, BaseDateTextBox).xDate = Value.Date
             End If
         End Set
     End Property
