@@ -87,7 +87,7 @@ Public Class ZENMERELTimePicker
     ''' <summary>
     ''' Each setter writes both the field and view state, and the getter prefers view state. After a
     ''' postback the property keeps its value, but the field holds only what was set during the
-    ''' current request.
+    ''' current request. OnPreRender copies IsReadOnly and TimeSource into their fields.
     ''' </summary>
     <DefaultValue(False)> _
     Public Property IsMilitaryTime() As Boolean
@@ -193,7 +193,7 @@ Public Property IsReadOnly() As Boolean
             Me.myMinAMPMSeperator = New System.Web.UI.WebControls.Label
             Me.myMinAMPMSeperator.ID = "MinAMPMSeperator"
 
-            Me.Controls.Add(Me.myHourMinSeperator)
+            Me.Controls.Add(Me.myMinAMPMSeperator)
 
 
             Me.TimeBoxAMPM = New TextBox
@@ -241,7 +241,9 @@ Public Property IsReadOnly() As Boolean
     ''' </summary>
     Private Sub timebox_textchanged(ByVal sender As Object, ByVal e As EventArgs) Handles TimeBoxAMPM.TextChanged, TimeBoxHour.TextChanged, TimeBoxMin.TextChanged
         If Not IsMilitaryTime Then
+            Dim parsed As Date
             Me.Text = TimeBoxHour.Text + ":" + TimeBoxMin.Text + ":00 " + TimeBoxAMPM.Text
+            If Not Date.TryParse(DateTime.Now.ToShortDateString + " " + Me.Text, parsed) Then Me.Text = String.Empty
         Else
             Me.Text = TimeBoxHour.Text
         End If
@@ -290,6 +292,8 @@ Public Property IsReadOnly() As Boolean
 
     Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
         Dim setvaluescript As String
+        _isreadonly = IsReadOnly
+        _timeSource = TimeSource
         If Not IsMilitaryTime Then
 
             ' Attributes are rebuilt on every request, so the handlers match the current read-only
