@@ -46,6 +46,7 @@ Public Class frmMain
         If Not myprincipal.IsInRole(WindowsBuiltInRole.Administrator) Then
             Dim dr As DialogResult = MessageBox.Show("You must be logged in as Administrator to run this application", "Admin privledges required", MessageBoxButtons.OK, MessageBoxIcon.Stop)
             Me.Close()
+            Exit Sub
         End If
 
         tbWebConfigLoc.Text = _targetDir & "web.config"
@@ -82,8 +83,9 @@ Public Class frmMain
             Exit Sub
         End If
 
+        Dim xmltr As System.Xml.XmlTextReader = Nothing
         Try
-            Dim xmltr As New System.Xml.XmlTextReader(configFile)
+            xmltr = New System.Xml.XmlTextReader(configFile)
             xmltr.WhitespaceHandling = WhitespaceHandling.None
             xmltr.XmlResolver = Nothing
             Dim myxmldoc As Xml.XmlDocument
@@ -157,6 +159,10 @@ Public Class frmMain
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
+        Finally
+            If Not xmltr Is Nothing Then
+                xmltr.Close()
+            End If
         End Try
 
         EnableDisable()
@@ -277,6 +283,8 @@ Public Class frmMain
             myxmldoc.Save(destConfigFile)
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
+        Finally
+            xmltr.Close()
         End Try
 
     End Sub
@@ -318,11 +326,16 @@ Public Class frmMain
         Dim cs As New CryptoStream(ms, decryptor, CryptoStreamMode.Read)
         Dim temp(CType(ms.Length, Integer)) As Byte
 
-        cs.Read(temp, 0, CType(ms.Length, Integer))
+        Dim total As Integer = 0
+        Dim n As Integer = cs.Read(temp, 0, temp.Length)
+        Do While n > 0
+            total += n
+            n = cs.Read(temp, total, temp.Length - total)
+        Loop
         cs.Close()
         ms.Close()
 
-        Return transform.GetString(temp)
+        Return transform.GetString(temp, 0, total)
 
     End Function
 
@@ -344,7 +357,7 @@ Public Class frmMain
         Dim newKey As RegistryKey
 
         Try
-            newKey = ParentKey.OpenSubKey(SubKey, True)
+            newKey = ParentKey.OpenSubKey(SubKey, False)
             If newKey Is Nothing Then
                 Throw New Exception("the subkey doens't exist")
             End If
@@ -352,6 +365,10 @@ Public Class frmMain
             Return True
         Catch ex As Exception
             Return False
+        Finally
+            If Not newKey Is Nothing Then
+                newKey.Close()
+            End If
         End Try
 
     End Function
