@@ -341,7 +341,7 @@ Public Class ZENMERELTree
         Else
             Dim myConnection As New SqlConnection(CType(Me.Page.Application("SQLConnectionString"), String))
             Dim myCommand As New SqlCommand
-            Dim myReader As SqlDataReader
+            Dim myReader As SqlDataReader = Nothing
             myConnection = New SqlConnection(CType(Application("SQLConnectionString"), String))
             myCommand.CommandText = "dbo.[ReportLocationGet]"
             myCommand.CommandType = CommandType.StoredProcedure
@@ -377,6 +377,9 @@ Public Class ZENMERELTree
                 ' The report's location decides which parent the tree is rooted at.
                 Me.ParentItem = pi.GetLocationByReport(New Guid(Me.ReportID), Me.Parent.Page)
             Catch SQLexc As SqlException
+            Finally
+                If Not myReader Is Nothing Then myReader.Close()
+                myConnection.Close()
             End Try
             ' This runs even when the SQL above failed.
             PostbackCheck()
@@ -543,7 +546,7 @@ Public Class ZENMERELTree
 
         Dim myConnection As New System.Data.SqlClient.SqlConnection(CType(Me.Page.Application("SQLConnectionString"), String))
         Dim myCommand As New SqlClient.SqlCommand
-        Dim myReader As SqlClient.SqlDataReader
+        Dim myReader As SqlClient.SqlDataReader = Nothing
         myConnection = New SqlConnection(CType(Application("SQLConnectionString"), String))
 
         myCommand.CommandText = "dbo.[LocationGet]"
@@ -580,6 +583,9 @@ Public Class ZENMERELTree
             myReader.Close()
             myConnection.Close()
         Catch SQLexc As SqlException
+        Finally
+            If Not myReader Is Nothing Then myReader.Close()
+            myConnection.Close()
         End Try
 
     End Sub
