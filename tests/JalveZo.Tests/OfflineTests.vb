@@ -500,6 +500,19 @@ Public Class OfflineTests
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM ReportViolation WHERE fk_Report = @p0 AND fk_Violation = @p1", reportId, violation)))
     End Sub
 
+    ''' <summary>
+    ''' A new citation opens (after the page's redirect to its new report) with the creating officer chosen
+    ''' in its officer list, so its Save files that officer.
+    ''' </summary>
+    <Fact>
+    Public Sub NewCitationSavesTheCreatingOfficer()
+        Dim b As Browser = Browser.LoggedOn()
+        AssertNoError(b.Open("CitationReportMainOffline.aspx?groupid=1"))
+        AssertNoError(b.Post("__EVENTTARGET", "ctl00$ReportToolBar1", "__EVENTARGUMENT", "Save"))
+        Dim officer As Xml.XmlElement = CType(b.PageXml().SelectSingleNode("//CitationMainInfo/Officer"), Xml.XmlElement)
+        Assert.Equal(CStr(Scalar("SELECT pk_User FROM [User] WHERE [User] = @p0", "admin")), officer.GetAttribute("Id"))
+    End Sub
+
     ''' <summary>The offline lists that name the online pages' tables (or tables seeded for them) have items.</summary>
     <Fact>
     Public Sub OfflineListsHaveTheirTablesItems()
