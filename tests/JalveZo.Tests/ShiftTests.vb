@@ -154,6 +154,20 @@ Public Class ShiftTests
         Assert.Contains("Relieve at gate " & shift, b.Post(page, b.Get(page), Values("__EVENTTARGET", "RadAjaxPanel1", "__EVENTARGUMENT", "week$$3/12/2025")))
     End Sub
 
+    ''' <summary>WeekSchedule: choosing a week with no shifts after a week with shifts shows none of the earlier week's rows.</summary>
+    <Fact>
+    Public Sub WeekScheduleEmptiesForAWeekWithNoShifts()
+        Dim shift As String = "Se" & Date.Now.Ticks Mod 100000000
+        Dim shiftId As Object = SiteTests.Sql("INSERT INTO Sch_Shift (shift_name, start_tm, end_tm, fk_groupid) VALUES (@n, '07:00', '15:00', 1); SELECT LAST_INSERT_ID();", "@n", shift)
+        SiteTests.Sql("INSERT INTO Sch_OfficerDailyInfo (fk_officer_id, `date`, fk_groupid, fk_shift_id) VALUES (1, '2025-05-14', 1, @s)", "@s", shiftId)
+        Dim b As New Browser
+        b.Logon("admin", "admin")
+        Dim page As String = "WeekSchedule.aspx?groupid=1"
+        Dim week As String = b.Post(page, b.Get(page), Values("__EVENTTARGET", "RadAjaxPanel1", "__EVENTARGUMENT", "week$$5/14/2025"))
+        Assert.Contains(shift & " 07:00-15:00", week)
+        Assert.DoesNotContain(shift, b.Post(page, week, Values("__EVENTTARGET", "RadAjaxPanel1", "__EVENTARGUMENT", "week$$1/8/1975")))
+    End Sub
+
     ''' <summary>
     ''' MonthlyView's overtime calendar: the menu's AjaxRequest adds an overtime event (Sch_OTEvent) that the month
     ''' shows with its OTDetails link; choosing an officer shows that officer's shifts.
