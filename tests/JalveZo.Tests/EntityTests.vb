@@ -140,6 +140,17 @@ Public Class EntityTests
         Assert.Contains("href=""TowedVehicleReportMain.aspx?reportid=" & reportId.ToString() & """>" & plate & " NY</a> 2015 Corolla", page)
     End Sub
 
+    <Fact>
+    Public Sub VehicleSearchWithNoMatchesAfterAFailedSearchSaysSo()
+        Dim b As New Browser
+        b.Logon()
+        Dim page As String = b.Post("Reporting/VehicleSearchMain2.aspx", b.Get("Reporting/VehicleSearchMain2.aspx"), "ctl00$ContentMain$tbVehicleYear$Textbox1", "abc", "ctl00$ContentMain$btnSearch", "Search")
+        Assert.Contains("Failed to convert", page)
+        page = b.Post("Reporting/VehicleSearchMain2.aspx", page, "ctl00$ContentMain$tbVehicleYear$Textbox1", "", "ctl00$ContentMain$tbPlate$Textbox1", "NONE" & Date.Now.Ticks, "ctl00$ContentMain$btnSearch", "Search")
+        Assert.DoesNotContain("Failed to convert", page)
+        Assert.Contains("No matching vehicles were found.", page)
+    End Sub
+
     Private Const ConnectionString As String = "Data Source=127.0.0.1;Initial Catalog=zenmerel;User ID=sa;Password=Zen_Sa_2026"
 
     ''' <summary>A new statute (code and description); returns its key.</summary>
