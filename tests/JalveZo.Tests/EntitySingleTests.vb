@@ -449,4 +449,20 @@ Public Class EntitySingleTests
             Assert.Equal(chosen(2), xml.SelectSingleNode("/Contact/" & chosen(3) & "/@Id").Value)
         Next
     End Sub
+
+    ''' <summary>A business contact's side save stores the business address and clears its boxes, as a person's does.</summary>
+    <Fact>
+    Public Sub SideSaveOfABusinessAddressClearsItsBoxes()
+        Dim reportId As Guid = Guid.NewGuid()
+        Dim name As String = "Shop " & Date.Now.Ticks Mod 1000000
+        Scalar("INSERT INTO Report (pk_Report, fk_User, fk_ReportType, fk_Group, ReferenceNumber, RecordDate) VALUES (@p0, 1, 103, 1, 'BA-1', NOW())", reportId)
+        Scalar("INSERT INTO Entity (fk_Report, fk_EntityType, BusinessName, RecordDate) VALUES (@p0, 101, @p1, NOW())", reportId.ToString(), name)
+        Dim entityId As Integer = CInt(Scalar("SELECT pk_Entity FROM Entity WHERE BusinessName = @p0", name))
+        Dim b As New EntityTests.Browser
+        b.Logon()
+        Dim url As String = "Reporting/EntitySingle.aspx?Type=101&reportid=" & reportId.ToString() & "&Id=" & entityId
+        Dim page As String = b.Post(url, b.Get(url), "ctl00$SideBtnSave.x", "3", "ctl00$SideBtnSave.y", "3", P & "tbBusinessName$Textbox1", name, P & "tbBStreetName$Textbox1", "Elm Road", P & "tbBCity$Textbox1", "Townville")
+        Assert.Equal("Townville", Scalar("SELECT City FROM EntityAddress WHERE fk_Entity = @p0 AND StreetName = 'Elm Road'", entityId))
+        Assert.Matches("<input type=""text"" name=""" & Regex.Escape(P & "tbBStreetName$Textbox1") & """", page)
+    End Sub
 End Class
