@@ -118,4 +118,76 @@ Public Class JalteNorTests
         Assert.Equal(data, readBack.Take(data.Length).ToArray())
     End Sub
 
+    ''' <summary>
+    ''' A page that holds one date range and runs to its Load, where the test acts as a page's code does. Mono's
+    ''' FrameworkInitialize reads a site's web.config, which a test has not got; the range is hidden after Load, as
+    ''' its validators' PreRender needs a browser that this request has not got.
+    ''' </summary>
+    Private Class RangePage
+        Inherits Page
+
+        Private ReadOnly _load As Action(Of ZENMERELQuickDateRange)
+        Private _range As ZENMERELQuickDateRange
+
+        Public Sub New(ByVal load As Action(Of ZENMERELQuickDateRange))
+            _load = load
+        End Sub
+
+        Protected Overrides Sub FrameworkInitialize()
+        End Sub
+
+        Protected Overrides Sub OnInit(ByVal e As EventArgs)
+            _range = New ZENMERELQuickDateRange
+            _range.ID = "qdDateRange"
+            Controls.Add(_range)
+            MyBase.OnInit(e)
+        End Sub
+
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            MyBase.OnLoad(e)
+            _load(_range)
+            _range.Visible = False
+        End Sub
+    End Class
+
+    ''' <summary>Runs a RangePage with no date format override, under the site's culture (en-US).</summary>
+    Private Shared Sub RunRangePage(ByVal load As Action(Of ZENMERELQuickDateRange))
+        Dim culture As System.Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
+        HttpContext.Current = Nothing
+        Try
+            Dim request As New HttpContext(New HttpRequest("", "http://127.0.0.1/Range.aspx", ""), New HttpResponse(New IO.StringWriter))
+            request.Application("DateFormatOverride") = Nothing
+            Call New RangePage(load).ProcessRequest(request)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub QuickDateRange_GivesTheTypedDatesWithNoDateFormatOverride()
+        Dim startDate, endDate As Date
+        RunRangePage(Sub(range)
+                         CType(range.FindControl("qdDateRange_QuickDateTimeRange_start"), WebControls.TextBox).Text = "3/15/2024"
+                         CType(range.FindControl("qdDateRange_QuickDateTimeRange_end"), WebControls.TextBox).Text = "3/15/2024"
+                         startDate = range.StartDate
+                         endDate = range.EndDate
+                     End Sub)
+
+        Assert.Equal(New Date(2024, 3, 15, 0, 0, 0), startDate)
+        Assert.Equal(New Date(2024, 3, 15, 23, 59, 0), endDate)
+    End Sub
+
+    <Fact>
+    Public Sub QuickDateRange_KeepsTheSetDateOnADayFirstServer()
+        Dim shown As Date
+        RunRangePage(Sub(range)
+                         Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-AU")
+                         range.StartDate = New Date(2024, 3, 4)
+                         shown = range.xStartDate
+                     End Sub)
+
+        Assert.Equal(New Date(2024, 3, 4), shown)
+    End Sub
+
 End Class
