@@ -190,4 +190,23 @@ Public Class JalteNorTests
         Assert.Equal(New Date(2024, 3, 4), shown)
     End Sub
 
+    <Fact>
+    Public Sub TimePicker_ClearedBoxesLeaveNoTime()
+        Dim picker As New ZENMERELTimePicker
+        picker.ID = "tmArrived"
+        Dim posted As New Specialized.NameValueCollection
+        Dim shown() As String = {"TimeBoxHour", "2", "TimeBoxMin", "05", "TimeBoxAMPM", "PM"}
+
+        For i As Integer = 0 To 4 Step 2
+            Dim textBox As WebControls.TextBox = CType(picker.FindControl(shown(i)), WebControls.TextBox)
+            textBox.Text = shown(i + 1)
+            posted.Add(textBox.UniqueID, "")
+            If CType(textBox, IPostBackDataHandler).LoadPostData(textBox.UniqueID, posted) Then
+                CType(textBox, IPostBackDataHandler).RaisePostDataChangedEvent()
+            End If
+        Next
+
+        Assert.Equal(String.Empty, picker.Text)
+    End Sub
+
 End Class
