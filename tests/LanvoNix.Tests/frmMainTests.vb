@@ -95,4 +95,26 @@ Public Class frmMainTests
             Assert.False(File.Exists(folder & "web.config"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Load_ByNonAdministrator_WithAutoRun_WritesNoWebConfig()
+        Dim folder As String = NewFolder()
+        File.WriteAllText(folder & "install-web.config", "<configuration><appSettings/><system.web><httpRuntime/><sessionState mode=""InProc""/></system.web></configuration>")
+        Dim user As Security.Principal.IPrincipal = Threading.Thread.CurrentPrincipal
+        ' Under Mono the Administrator role is root; uid 65534 is the plain user nobody.
+        Threading.Thread.CurrentPrincipal = New Security.Principal.WindowsPrincipal(New Security.Principal.WindowsIdentity(New IntPtr(65534)))
+        Try
+            Using form As New frmMain
+                GetType(frmMain).GetProperty("ConfigPath", Flags).SetValue(form, folder, Nothing)
+                GetType(frmMain).GetProperty("AutoRun", Flags).SetValue(form, True, Nothing)
+
+                Dim texts As List(Of String) = Answering(Sub() form.ShowDialog())
+
+                Assert.False(File.Exists(folder & "web.config"))
+                Assert.Equal(New String() {"You must be logged in as Administrator to run this application"}, texts)
+            End Using
+        Finally
+            Threading.Thread.CurrentPrincipal = user
+        End Try
+    End Sub
 End Class
