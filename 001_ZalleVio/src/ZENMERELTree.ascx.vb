@@ -580,8 +580,6 @@ Public Class ZENMERELTree
                 Me.SelectedValue = -1
                 Me.tbLocation.Text = ""
             End If
-            myReader.Close()
-            myConnection.Close()
         Catch SQLexc As SqlException
         Finally
             If Not myReader Is Nothing Then myReader.Close()
