@@ -89,7 +89,7 @@ Public Class ctlCallDispositions
         Dim SP_DispositionType As Object()
         ' The type 100 is passed identically to the list, insert and copy calls, so all of them
         ' address the same set of codes.
-        SP_DispositionType = New Object() {"@fk_DispatchDispositionType", SqlDbType.Int, 4, 100} '100 = Call Dispositions
+        SP_DispositionType = New Object() {"@fk_DispatchDispositionType", SqlDbType.Int, 4, GlobalSettings.Enums.DispatchDispositionType.CallDispositon} '100 = Call Dispositions
         myargs.Add(SP_DispositionType)
 
         myRis = Data_Fetcher.Get_Data("Dispatch_V2_DispositionList", myargs)
@@ -120,7 +120,7 @@ Public Class ctlCallDispositions
         SP_GroupID = New Object() {"@fk_DispatcherGroup", SqlDbType.Int, 4, GlobalSettings.ActiveGroup.ID}
         myargs.Add(SP_GroupID)
         Dim SP_DispositionType As Object()
-        SP_DispositionType = New Object() {"@fk_DispatchDispositionType", SqlDbType.Int, 10, 100} '100 = Call Dispositions
+        SP_DispositionType = New Object() {"@fk_DispatchDispositionType", SqlDbType.Int, 10, GlobalSettings.Enums.DispatchDispositionType.CallDispositon} '100 = Call Dispositions
         myargs.Add(SP_DispositionType)
 
         Data_Fetcher.Execute("Dispatch_V2_DispositionInsert", myargs)
@@ -217,7 +217,7 @@ Public Class ctlCallDispositions
         SP_GroupID = New Object() {"@fk_DispatcherGroup", SqlDbType.Int, 4, cbGroup.SelectedValue}
         myargs.Add(SP_GroupID)
         Dim SP_DispositionType As Object()
-        SP_DispositionType = New Object() {"@fk_DispatchDispositionType", SqlDbType.Int, 4, 100}  '100 = Call Dispositions
+        SP_DispositionType = New Object() {"@fk_DispatchDispositionType", SqlDbType.Int, 4, GlobalSettings.Enums.DispatchDispositionType.CallDispositon}  '100 = Call Dispositions
 
         myargs.Add(SP_DispositionType)
         Dim myRis As DataTable = Data_Fetcher.Get_Data("Dispatch_V2_DispositionList", myargs)
@@ -241,7 +241,7 @@ Public Class ctlCallDispositions
             SP_GroupID2 = New Object() {"@fk_DispatcherGroup", SqlDbType.Int, 4, GlobalSettings.ActiveGroup.ID}
             myargs.Add(SP_GroupID2)
             Dim SP_DispositionType2 As Object()
-            SP_DispositionType2 = New Object() {"@fk_DispatchDispositionType", SqlDbType.Int, 10, 100} '100 = Call Dispositions
+            SP_DispositionType2 = New Object() {"@fk_DispatchDispositionType", SqlDbType.Int, 10, GlobalSettings.Enums.DispatchDispositionType.CallDispositon} '100 = Call Dispositions
             myargs.Add(SP_DispositionType2)
 
             Data_Fetcher.Execute("Dispatch_V2_DispositionInsert", myargs)
