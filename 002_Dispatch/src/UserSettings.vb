@@ -1191,7 +1191,6 @@ Public Class UserSettings
     ''' Each call queries the database.
     ''' </summary>
     Public Shared Function Format_DateTime_Override() As String
-        Dim ret As String = ""
         Dim format As System.Object = Nothing
         ' Time_Format must be one of the two values tested here. Otherwise format stays Nothing,
         ' and format.ToString() throws a NullReferenceException.
@@ -1201,32 +1200,27 @@ Public Class UserSettings
             ' "HHmm" has no separator, so 14:05 is shown as "1405".
             format = LoadSystemDateSetting() + " HHmm"
         End If
-        ret = format.ToString()
-        Return ret
+        Return format.ToString()
     End Function
     ''' <summary>
     ''' Returns the time-only pattern, "hh:mm tt" or "HHmm". There is no database call here.
     ''' </summary>
     Public Shared Function Format_Time_Override() As String
-        Dim ret As String = ""
         Dim format As System.Object = Nothing
         If GroupSettings.Time_Format = Global_TimeFormat.Twelve_Hour Then
             format = "hh:mm tt"
         ElseIf GroupSettings.Time_Format = Global_TimeFormat.TwentyFour_Hour Then
             format = "HHmm"
         End If
-        ret = format.ToString()
-        Return ret
+        Return format.ToString()
     End Function
     ''' <summary>
     ''' Returns the stored date pattern unchanged, regardless of the time format.
     ''' </summary>
     Public Shared Function Format_Date_Override() As String
-        Dim ret As String = ""
         Dim format As System.Object = Nothing
         format = LoadSystemDateSetting()
-        ret = format.ToString()
-        Return ret
+        Return format.ToString()
     End Function
     ''' <summary>
     ''' Formats date-and-time text with the stored date format and the group's time format. Nothing
@@ -1235,7 +1229,6 @@ Public Class UserSettings
     ''' </summary>
     Public Shared Function Format_DateTime(ByVal DT As String) As String
         If DT Is Nothing = False And DT <> "" Then
-            Dim ret As String = ""
             Dim format As System.Object = Nothing
             If GroupSettings.Time_Format = Global_TimeFormat.Twelve_Hour Then
                 format = LoadSystemDateSetting() + " hh:mm tt"
@@ -1244,8 +1237,7 @@ Public Class UserSettings
             End If
             ' Date.Parse uses the current culture. Text it cannot read throws a FormatException,
             ' which is not caught here.
-            ret = Date.Parse(DT).ToString(format)
-            Return ret
+            Return Date.Parse(DT).ToString(format)
         Else
             Return ""
         End If
@@ -1256,15 +1248,13 @@ Public Class UserSettings
     ''' </summary>
     Public Shared Function Format_Date(ByVal DT As String) As String
         If DT Is Nothing = False And DT <> "" Then
-            Dim ret As String = ""
             Dim format As System.Object = Nothing
             If GroupSettings.Time_Format = Global_TimeFormat.Twelve_Hour Then
                 format = LoadSystemDateSetting()
             ElseIf GroupSettings.Time_Format = Global_TimeFormat.TwentyFour_Hour Then
                 format = LoadSystemDateSetting()
             End If
-            ret = Date.Parse(DT).ToString(format)
-            Return ret
+            Return Date.Parse(DT).ToString(format)
         Else
             Return ""
         End If

@@ -11,7 +11,6 @@ Public Class clsEmployeeCollection
         Dim param As New ArrayList
         Dim p() As Object
         Dim strSQL As String = ""
-        Dim dt As New DataTable
 
         If Search = "" Then
             strSQL += "Select DISTINCT pk_Person,"
@@ -53,7 +52,6 @@ Public Class clsEmployeeCollection
 
         p = {"@strSQL", SqlDbType.Text, Integer.MaxValue, strSQL}
         param.Add(p)
-        dt = Data_Fetcher.Get_Data("Dispatch_V2_Master_SQL_Engine_Select", param)
-        Return dt
+        Return Data_Fetcher.Get_Data("Dispatch_V2_Master_SQL_Engine_Select", param)
     End Function
 End Class

@@ -493,8 +493,7 @@ Public Class clsMasterContact
         parameter = New Object() {"@fk_entity", SqlDbType.Int, 4, Id}
         paramters.Add(parameter)
 
-        Dim DT As DataTable = Data_Fetcher.Get_Data("Dispatch_V3_Entity_OtherID_List", paramters)
-        Return DT
+        Return Data_Fetcher.Get_Data("Dispatch_V3_Entity_OtherID_List", paramters)
     End Function
 
     Public Function Load_Master_Phone(ByVal Id As Integer) As DataTable
@@ -503,8 +502,7 @@ Public Class clsMasterContact
         parameter = New Object() {"@fk_entity", SqlDbType.Int, 4, Id}
         paramters.Add(parameter)
 
-        Dim DT As DataTable = Data_Fetcher.Get_Data("Dispatch_V3_Entity_Phone_List", paramters)
-        Return DT
+        Return Data_Fetcher.Get_Data("Dispatch_V3_Entity_Phone_List", paramters)
     End Function
 
     ''' <summary>

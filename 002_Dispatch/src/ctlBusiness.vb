@@ -417,10 +417,8 @@ Public Class ctlBusiness
     ''' result is returned without replacing Business_Phone_Information.
     ''' </summary>
     Public Function Load_Business_Phone_Information() As DataTable
-        Dim DT As DataTable
         Dim Parameters As New ArrayList
         Parameters.Add(New Object() {"@fk_entity", SqlDbType.Int, 4, _Entity_ID})
-        DT = Get_Data("Dispatch_V3_Entity_Phone_List", Parameters)
-        Return DT
+        Return Get_Data("Dispatch_V3_Entity_Phone_List", Parameters)
     End Function
 End Class
