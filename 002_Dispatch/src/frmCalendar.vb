@@ -16,7 +16,7 @@ Public Class frmCalendar
         Dim sTime As String
         sDate = Me.dtpDate.Value.ToShortDateString
         sDate = sDate & " "
-        sTime = CDate(Me.dtpTime.Value).ToLongTimeString
+        sTime = Me.dtpTime.Value.ToLongTimeString
         sDate = sDate & sTime
         ' Joining the date and long time strings and parsing them back uses the current culture
         ' and keeps seconds: 14:37:52 stays 14:37:52.
