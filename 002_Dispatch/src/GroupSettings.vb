@@ -50,8 +50,8 @@ Public Class GroupSettings
         If dt.Rows.Count = 0 Then Exit Sub
 
         Dim row As DataRow = dt.Rows(0)
-        Time_Format = CType(Value_Or(row("TimeFormat"), 0), Global_TimeFormat)
-        Dispatch_Mode = CType(Value_Or(row("DispatchMode"), 0), Global_OfficerDispatchMode)
+        Time_Format = CType(Value_Or(row("TimeFormat"), Global_TimeFormat.Twelve_Hour), Global_TimeFormat)
+        Dispatch_Mode = CType(Value_Or(row("DispatchMode"), Global_OfficerDispatchMode.Multiple_Calls), Global_OfficerDispatchMode)
         Officer_Status_Title = Value_Or(row("OfficerStatusTitle"), "Officer Status")
         Silent_Dispatch = Value_Or(row("SilentDispatch"), False)
         Assign_Report_Primary = Value_Or(row("AssignReportPrimary"), False)
