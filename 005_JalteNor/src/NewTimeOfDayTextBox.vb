@@ -15,7 +15,7 @@ Public Class NewTimeOfDayTextBox
         Dim dp As ZENMERELDatePicker
         If xDateTextBoxControlID <> String.Empty Then
             'Test xDateTextBoxControlID to see if QuickDateTimeRange or not - should just be text after '_'
-            tempArray = xDateTextBoxControlID.Split(New Char() {CType("_", Char)})
+            tempArray = xDateTextBoxControlID.Split(New Char() {"_"c})
             ' An ID such as "Start_QuickDateTimeRange" splits into "Start" and
             ' "QuickDateTimeRange", and "Start" names the range control.
             If tempArray.Length > 1 AndAlso tempArray(1) = "QuickDateTimeRange" Then

@@ -102,7 +102,7 @@ Public Class UserPermissions
             match = False
 
             'Test for module type
-            If CInt(module_row("fk_MemberRoleModule")) <> CInt(moduleId) Then
+            If CInt(module_row("fk_MemberRoleModule")) <> moduleId Then
             Else
                 'Test the permission
                 If permission = ModulePermission.Read AndAlso CBool(module_row("IsReader")) Then

@@ -129,22 +129,22 @@ Public Class ZENMERELQuickDateTimeRange
                 Case QuickDateType.Today
                     'only need to rebuild the date range
                     'rebuild the date range
-                    CType(Me._startDate, BaseDateTextBox).xDate = clientDateTime
+                    Me._startDate.xDate = clientDateTime
                     ' The end is set to 23:59:59 so the whole day is inside the range.
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, clientDateTime.Month, clientDateTime.Day, 23, 59, 59)
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, clientDateTime.Month, clientDateTime.Day, 23, 59, 59)
                     'see if we have a date on the screen then we'll use that to recalculate our range. Day might have rolled
                     'over from midnight or sumtin. People may want to zoom back to this date, not today.
                     If Not Me.Page Is Nothing Then
                         ' The chosen date becomes the calendar's "today", so navigation starts
                         ' from it. This only happens once the control is on a page.
-                        CType(Me._startDate, DateTextBox).xTodaysDate = CType(Me._startDate, DateTextBox).xDate
-                        CType(Me._endDate, DateTextBox).xTodaysDate = CType(Me._endDate, DateTextBox).xDate
+                        Me._startDate.xTodaysDate = Me._startDate.xDate
+                        Me._endDate.xTodaysDate = Me._endDate.xDate
                     End If
                 Case QuickDateType.Yesterday
                     'only need to rebuild the date range
                     'rebuild the date range
-                    CType(Me._startDate, BaseDateTextBox).xDate = clientDateTime.AddDays(-1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.AddDays(-1).Year, clientDateTime.AddDays(-1).Month, clientDateTime.AddDays(-1).Day, 23, 59, 59)
+                    Me._startDate.xDate = clientDateTime.AddDays(-1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.AddDays(-1).Year, clientDateTime.AddDays(-1).Month, clientDateTime.AddDays(-1).Day, 23, 59, 59)
 
                 Case QuickDateType.ThisWeek
                     'need to rebuild the date range because things have changed a little bit
@@ -161,104 +161,104 @@ Public Class ZENMERELQuickDateTimeRange
                     ' client's current time of day.
                     Dim return_value() As DateTime = {monday_of_this_week, monday_of_this_week.AddDays(6)}
 
-                    CType(Me._startDate, BaseDateTextBox).xDate = return_value(0)
-                    CType(Me._endDate, BaseDateTextBox).xDate = return_value(1)
+                    Me._startDate.xDate = return_value(0)
+                    Me._endDate.xDate = return_value(1)
 
                 Case QuickDateType.LastWeek
                     ' Monday to Sunday of the week before the client's current week.
                     Dim monday_of_last_week As DateTime = clientDateTime.Date.AddDays(-((clientDateTime.DayOfWeek + 6) Mod 7) - 7)
-                    CType(Me._startDate, BaseDateTextBox).xDate = monday_of_last_week
-                    CType(Me._endDate, BaseDateTextBox).xDate = monday_of_last_week.AddDays(6)
+                    Me._startDate.xDate = monday_of_last_week
+                    Me._endDate.xDate = monday_of_last_week.AddDays(6)
 
                 Case QuickDateType.Next90Days
                     ' From today to 90 days ahead.
-                    CType(Me._startDate, BaseDateTextBox).xDate = clientDateTime.Date
-                    CType(Me._endDate, BaseDateTextBox).xDate = clientDateTime.Date.AddDays(90)
+                    Me._startDate.xDate = clientDateTime.Date
+                    Me._endDate.xDate = clientDateTime.Date.AddDays(90)
 
                 Case QuickDateType.ThisYear
                     'rebuild the date range
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 1, 1)
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, 1, 1)
                     ' The month and year cases build the end date at 00:00 of the last day,
                     ' unlike Today and Yesterday, which end at 23:59:59.
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 12, DateTime.DaysInMonth(clientDateTime.Year, 12))
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, 12, DateTime.DaysInMonth(clientDateTime.Year, 12))
 
                 Case QuickDateType.LastYear
                     'rebuild the date range
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.AddYears(-1).Year, 1, 1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.AddYears(-1).Year, 12, DateTime.DaysInMonth(clientDateTime.AddYears(-1).Year, 12))
+                    Me._startDate.xDate = New DateTime(clientDateTime.AddYears(-1).Year, 1, 1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.AddYears(-1).Year, 12, DateTime.DaysInMonth(clientDateTime.AddYears(-1).Year, 12))
 
                 Case QuickDateType.ThisMonth
                     'rebuild the date range
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, clientDateTime.Month, 1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, clientDateTime.Month, DateTime.DaysInMonth(clientDateTime.Year, clientDateTime.Month))
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, clientDateTime.Month, 1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, clientDateTime.Month, DateTime.DaysInMonth(clientDateTime.Year, clientDateTime.Month))
 
                 Case QuickDateType.LastMonth
                     'rebuild the date range
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.AddMonths(-1).Year, clientDateTime.AddMonths(-1).Month, 1)
+                    Me._startDate.xDate = New DateTime(clientDateTime.AddMonths(-1).Year, clientDateTime.AddMonths(-1).Month, 1)
                     ' AddMonths(-1) carries January back to December of the previous year. For
                     ' example, January 2024 gives 1/12/2023 to 31/12/2023.
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.AddMonths(-1).Year, clientDateTime.AddMonths(-1).Month, DateTime.DaysInMonth(clientDateTime.AddMonths(-1).Year, clientDateTime.AddMonths(-1).Month))
+                    Me._endDate.xDate = New DateTime(clientDateTime.AddMonths(-1).Year, clientDateTime.AddMonths(-1).Month, DateTime.DaysInMonth(clientDateTime.AddMonths(-1).Year, clientDateTime.AddMonths(-1).Month))
 
                 ' The month cases use the client's year, while the menu items built in
                 ' CreateChildControls use the server's Today.Year. Around New Year the two can
                 ' differ.
                 Case QuickDateType.January
                     'rebuild the date range
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 1, 1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 1, DateTime.DaysInMonth(clientDateTime.Year, 1))
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, 1, 1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, 1, DateTime.DaysInMonth(clientDateTime.Year, 1))
 
                 Case QuickDateType.February
                     'rebuild the date range
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 2, 1)
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, 2, 1)
                     ' DaysInMonth returns 29 in leap years, so the February range ends on the
                     ' 29th then.
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 2, DateTime.DaysInMonth(clientDateTime.Year, 2))
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, 2, DateTime.DaysInMonth(clientDateTime.Year, 2))
 
                 Case QuickDateType.March
                     'rebuild the date range
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 3, 1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 3, DateTime.DaysInMonth(clientDateTime.Year, 3))
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, 3, 1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, 3, DateTime.DaysInMonth(clientDateTime.Year, 3))
 
                 Case QuickDateType.April
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 4, 1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 4, DateTime.DaysInMonth(clientDateTime.Year, 4))
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, 4, 1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, 4, DateTime.DaysInMonth(clientDateTime.Year, 4))
                 Case QuickDateType.May
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 5, 1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 5, DateTime.DaysInMonth(clientDateTime.Year, 5))
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, 5, 1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, 5, DateTime.DaysInMonth(clientDateTime.Year, 5))
                 Case QuickDateType.June
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 6, 1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 6, DateTime.DaysInMonth(clientDateTime.Year, 6))
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, 6, 1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, 6, DateTime.DaysInMonth(clientDateTime.Year, 6))
                 Case QuickDateType.July
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 7, 1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 7, DateTime.DaysInMonth(clientDateTime.Year, 7))
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, 7, 1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, 7, DateTime.DaysInMonth(clientDateTime.Year, 7))
                 Case QuickDateType.August
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 8, 1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 8, DateTime.DaysInMonth(clientDateTime.Year, 8))
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, 8, 1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, 8, DateTime.DaysInMonth(clientDateTime.Year, 8))
                 Case QuickDateType.September
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 9, 1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 9, DateTime.DaysInMonth(clientDateTime.Year, 9))
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, 9, 1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, 9, DateTime.DaysInMonth(clientDateTime.Year, 9))
                 Case QuickDateType.October
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 10, 1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 10, DateTime.DaysInMonth(clientDateTime.Year, 10))
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, 10, 1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, 10, DateTime.DaysInMonth(clientDateTime.Year, 10))
                 Case QuickDateType.November
                     'rebuild the date range
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 11, 1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 11, DateTime.DaysInMonth(clientDateTime.Year, 11))
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, 11, 1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, 11, DateTime.DaysInMonth(clientDateTime.Year, 11))
                 Case QuickDateType.December
-                    CType(Me._startDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 12, 1)
-                    CType(Me._endDate, BaseDateTextBox).xDate = New DateTime(clientDateTime.Year, 12, DateTime.DaysInMonth(clientDateTime.Year, 12))
+                    Me._startDate.xDate = New DateTime(clientDateTime.Year, 12, 1)
+                    Me._endDate.xDate = New DateTime(clientDateTime.Year, 12, DateTime.DaysInMonth(clientDateTime.Year, 12))
                 ' All puts client time into both boxes, then clears their bindable values.
                 Case QuickDateType.All
 
                     Dim serversOffset As Integer = HttpContext.Current.Application("TimeZoneOffset")
 
-                    CType(Me._startDate, BaseDateTextBox).xDate = clientDateTime
-                    CType(Me._endDate, BaseDateTextBox).xDate = clientDateTime
+                    Me._startDate.xDate = clientDateTime
+                    Me._endDate.xDate = clientDateTime
                     'if user clicks arrows then make sure to use that date
-                    CType(Me._startDate, DateTextBox).xTodaysDate = CType(Me._startDate, DateTextBox).xDate
-                    CType(Me._endDate, DateTextBox).xTodaysDate = CType(Me._endDate, DateTextBox).xDate
-                    CType(Me._startDate, BaseDateTextBox).xDateBindable = Nothing
-                    CType(Me._endDate, BaseDateTextBox).xDateBindable = Nothing
+                    Me._startDate.xTodaysDate = Me._startDate.xDate
+                    Me._endDate.xTodaysDate = Me._endDate.xDate
+                    Me._startDate.xDateBindable = Nothing
+                    Me._endDate.xDateBindable = Nothing
 
             End Select
             ' None, Custom and any unlisted value leave both dates untouched. The selection is
@@ -272,8 +272,8 @@ Public Class ZENMERELQuickDateTimeRange
     Public WriteOnly Property DateEmpty() As String
 
         Set(ByVal str As String)
-            CType(Me._startDate, BaseDateTextBox).Text = str
-            CType(Me._endDate, BaseDateTextBox).Text = str
+            Me._startDate.Text = str
+            Me._endDate.Text = str
         End Set
 
     End Property
@@ -283,22 +283,22 @@ Public Class ZENMERELQuickDateTimeRange
     ''' </summary>
     Public ReadOnly Property xStartDate() As DateTime
         Get
-            Return CType(Me._startDate, BaseDateTextBox).xDate
+            Return Me._startDate.xDate
         End Get
     End Property
     Public ReadOnly Property xEndDate() As DateTime
         Get
-            Return CType(Me._endDate, BaseDateTextBox).xDate
+            Return Me._endDate.xDate
         End Get
     End Property
     Public ReadOnly Property StartDateText() As String
         Get
-            Return CType(Me._startDate, BaseDateTextBox).Text
+            Return Me._startDate.Text
         End Get
     End Property
     Public ReadOnly Property EndDateText() As String
         Get
-            Return CType(Me._endDate, BaseDateTextBox).Text
+            Return Me._endDate.Text
         End Get
     End Property
     Public ReadOnly Property xStartTime() As DateTime
@@ -330,7 +330,7 @@ Public Class ZENMERELQuickDateTimeRange
         Get
             If Me._startTime.xIsEmpty = False Then
                 Return Me._startTime.xDateTime
-            ElseIf CType(Me._startDate, BaseDateTextBox).xIsEmpty = False Then
+            ElseIf Me._startDate.xIsEmpty = False Then
                 'check for DateFormatOverride
                 If Not Page.Application("DateFormatOverride") Is Nothing Then
                     Dim dateFormat As String = Page.Application("DateFormatOverride").ToString
@@ -353,7 +353,7 @@ Public Class ZENMERELQuickDateTimeRange
                     ' The date is formatted with the override pattern and then converted back
                     ' to a Date on the next line. That conversion reads the text with the same
                     ' pattern and culture, so day and month keep their places.
-                    Dim dateSubString As String = Convert.ToDateTime(CType(Me._startDate, BaseDateTextBox).xDate).ToString(Page.Application("DateFormatOverride"))
+                    Dim dateSubString As String = Convert.ToDateTime(Me._startDate.xDate).ToString(Page.Application("DateFormatOverride"))
                     Dim fixedDate As Date = Date.ParseExact(dateSubString, dateFormat, newCulture)
                     ' The time is dropped so the range starts at 00:00:00. For example,
                     ' 15/3/2024 gives 2024-03-15 00:00:00.
@@ -361,7 +361,7 @@ Public Class ZENMERELQuickDateTimeRange
 
                     Return fixedDate
                 End If
-                Dim boxDate As Date = CType(Me._startDate, BaseDateTextBox).xDate
+                Dim boxDate As Date = Me._startDate.xDate
                 Return New Date(boxDate.Year, boxDate.Month, boxDate.Day, 0, 0, 0)
             Else
                 'default of 1965 returned so that when time arg is empty then ranges use 1965 as their start date 'start of all time
@@ -392,12 +392,12 @@ Public Class ZENMERELQuickDateTimeRange
                 ' holds whichever date was set last.
                 ViewState.Add("xdate", Value.Date.ToString(Page.Application("DateFormatOverride")))
                 ' The box is given the date itself, so no culture can swap day and month.
-                CType(Me._startDate, BaseDateTextBox).xDate = Value.Date
+                Me._startDate.xDate = Value.Date
             Else
                 ' Without an override the ViewState text is always M/d/yyyy, and the box is
                 ' given the date itself.
                 ViewState.Add("xdate", Value.Date.ToString("M/d/yyyy"))
-                CType(Me._startDate, BaseDateTextBox).xDate = Value.Date
+                Me._startDate.xDate = Value.Date
             End If
         End Set
     End Property
@@ -410,7 +410,7 @@ Public Class ZENMERELQuickDateTimeRange
         Get
             If Me._endTime.xIsEmpty = False Then
                 Return Me._endTime.xDateTime
-            ElseIf CType(Me._endDate, BaseDateTextBox).xIsEmpty = False Then
+            ElseIf Me._endDate.xIsEmpty = False Then
                 'check for DateFormatOverride
                 If Not Page.Application("DateFormatOverride") Is Nothing Then
 
@@ -428,7 +428,7 @@ Public Class ZENMERELQuickDateTimeRange
                     Threading.Thread.CurrentThread().CurrentCulture = newCulture
                     Threading.Thread.CurrentThread().CurrentUICulture = newCulture
 
-                    Dim dateSubString As String = Convert.ToDateTime(CType(Me._endDate, BaseDateTextBox).xDate).ToString(Page.Application("DateFormatOverride"))
+                    Dim dateSubString As String = Convert.ToDateTime(Me._endDate.xDate).ToString(Page.Application("DateFormatOverride"))
 
                     Dim fixedDate As Date = Date.ParseExact(dateSubString, dateFormat, newCulture)
                     ' The end is pinned to 23:59:00, not 23:59:59. For example, 31/1/2024
@@ -437,7 +437,7 @@ Public Class ZENMERELQuickDateTimeRange
 
                     Return fixedDate
                 End If
-                Dim boxDate As Date = CType(Me._endDate, BaseDateTextBox).xDate
+                Dim boxDate As Date = Me._endDate.xDate
                 Return New Date(boxDate.Year, boxDate.Month, boxDate.Day, 23, 59, 0)
             Else
                 'default of 2078 returned so that when time arg is empty then ranges use an end of all time
@@ -467,10 +467,10 @@ Public Class ZENMERELQuickDateTimeRange
                 End If
 
                 ViewState.Add("xdate", Value.Date.ToString(Page.Application("DateFormatOverride")))
-                CType(Me._endDate, BaseDateTextBox).xDate = Value.Date
+                Me._endDate.xDate = Value.Date
             Else
                 ViewState.Add("xdate", Value.Date.ToString("M/d/yyyy"))
-                CType(Me._endDate, BaseDateTextBox).xDate = Value.Date
+                Me._endDate.xDate = Value.Date
             End If
         End Set
     End Property
@@ -548,9 +548,9 @@ Public Class ZENMERELQuickDateTimeRange
         _startDate = New DateTextBox
         ' Child IDs are built from this control's ID. The time pickers, the quick date menu,
         ' the range link and the validators all refer to the date boxes by these IDs.
-        CType(_startDate, BaseDateTextBox).ID = Me.ID & "_QuickDateTimeRange_start"
-        CType(_startDate, BaseDateTextBox).CssClass = "ReadOnlyFlat"
-        CType(_startDate, DateTextBox).xEnableContextMenuB = False
+        _startDate.ID = Me.ID & "_QuickDateTimeRange_start"
+        _startDate.CssClass = "ReadOnlyFlat"
+        _startDate.xEnableContextMenuB = False
         _startDate.xPopupCalendar.xAutoSharedCalendarB = True
         _startDate.xPopupCalendar.xPressedCssClass = _startDate.xPopupCalendar.xCalendar.xSelectedCSSClass
         _startDate.xTrueBrowser.xSupportsMonthYearPickerB = False
@@ -560,9 +560,9 @@ Public Class ZENMERELQuickDateTimeRange
 
 
         _endDate = New DateTextBox
-        CType(_endDate, BaseDateTextBox).ID = Me.ID & "_QuickDateTimeRange_end"
-        CType(_endDate, BaseDateTextBox).CssClass = "ReadOnlyFlat"
-        CType(_endDate, DateTextBox).xEnableContextMenuB = False
+        _endDate.ID = Me.ID & "_QuickDateTimeRange_end"
+        _endDate.CssClass = "ReadOnlyFlat"
+        _endDate.xEnableContextMenuB = False
         _endDate.xPopupCalendar.xAutoSharedCalendarB = True
         _endDate.xPopupCalendar.xPressedCssClass = _endDate.xPopupCalendar.xCalendar.xSelectedCSSClass
         _endDate.xTrueBrowser.xSupportsMonthYearPickerB = False
@@ -574,17 +574,17 @@ Public Class ZENMERELQuickDateTimeRange
 
         _startTime = New ZENMERELNewTimePicker
         _startTime.ID = Me.ID & "_qt_start"
-        _startTime.xDateTextBoxControlID = CType(Me._startDate, BaseDateTextBox).ID
+        _startTime.xDateTextBoxControlID = Me._startDate.ID
 
         _endTime = New ZENMERELNewTimePicker
         _endTime.ID = Me.ID & "_qt_end"
-        _endTime.xDateTextBoxControlID = CType(Me._endDate, BaseDateTextBox).ID
+        _endTime.xDateTextBoxControlID = Me._endDate.ID
 
         'setup the quickDateMenu
         _quickDateMenu.ID = Me.ID & "_qd"
         ' The start box is linked to the end box before the menu is pointed at the start box.
-        CType(_startDate, BaseDateTextBox).xRangeEndControlID = CType(_endDate, BaseDateTextBox).ID
-        _quickDateMenu.xDateTextBoxControlID = CType(_startDate, BaseDateTextBox).ID
+        _startDate.xRangeEndControlID = _endDate.ID
+        _quickDateMenu.xDateTextBoxControlID = _startDate.ID
 
         'setup the quickDateMenu
         Dim quickDateMenuItem As New QuickDateItem
@@ -745,7 +745,7 @@ Public Class ZENMERELQuickDateTimeRange
         'set up validatort
         _startValidator = New RequiredFieldValidator()
         _startValidator.ID = Me.ID + "_reqStart"
-        _startValidator.ControlToValidate = CType(Me._startDate, BaseDateTextBox).ID
+        _startValidator.ControlToValidate = Me._startDate.ID
         _startValidator.EnableClientScript = True
         _startValidator.Display = ValidatorDisplay.Dynamic
         _startValidator.CssClass = "error1"
@@ -753,7 +753,7 @@ Public Class ZENMERELQuickDateTimeRange
 
         _endValidator = New RequiredFieldValidator()
         _endValidator.ID = Me.ID + "_reqEnd"
-        _endValidator.ControlToValidate = CType(Me._endDate, BaseDateTextBox).ID
+        _endValidator.ControlToValidate = Me._endDate.ID
         _endValidator.EnableClientScript = True
         _endValidator.Display = ValidatorDisplay.Dynamic
         _endValidator.CssClass = "error1"
@@ -762,7 +762,7 @@ Public Class ZENMERELQuickDateTimeRange
 
         _StartRangeValidator = New RangeValidator()
         _StartRangeValidator.ID = "_rangestart"
-        _StartRangeValidator.ControlToValidate = CType(Me._startDate, BaseDateTextBox).ID
+        _StartRangeValidator.ControlToValidate = Me._startDate.ID
         _StartRangeValidator.EnableClientScript = True
         _StartRangeValidator.Display = ValidatorDisplay.Dynamic
         _StartRangeValidator.CssClass = "error1"
@@ -771,7 +771,7 @@ Public Class ZENMERELQuickDateTimeRange
 
         _EndRangeValidator = New RangeValidator
         _EndRangeValidator.ID = Me.ID + "_rangeend"
-        _EndRangeValidator.ControlToValidate = CType(Me._endDate, BaseDateTextBox).ID
+        _EndRangeValidator.ControlToValidate = Me._endDate.ID
         _EndRangeValidator.EnableClientScript = True
         _EndRangeValidator.Display = ValidatorDisplay.Dynamic
         _EndRangeValidator.CssClass = "error1"
@@ -907,8 +907,8 @@ Public Class ZENMERELQuickDateTimeRange
             ' read-only, and setting ShortDatePattern on it would fail.
             Dim formatInfo As DateTimeFormatInfo = CType(CultureInfo.CurrentCulture.DateTimeFormat.Clone, DateTimeFormatInfo)
             formatInfo.ShortDatePattern = Me.Parent.Page.Application("DateFormatOverride")
-            CType(Me._startDate, BaseDateTextBox).xDateTimeFormatInfo = formatInfo
-            CType(Me._endDate, BaseDateTextBox).xDateTimeFormatInfo = formatInfo
+            Me._startDate.xDateTimeFormatInfo = formatInfo
+            Me._endDate.xDateTimeFormatInfo = formatInfo
 
             Dim dateFormat As String = Page.Application("DateFormatOverride").ToString
             Dim culture As String = String.Empty
