@@ -535,9 +535,7 @@ Public Class ZENMERELQuickDateTimeRange
     ''' SelectedQuickDate uses. A missing value gives an offset of 0.
     ''' </summary>
     Public Function GetClientDate() As Date
-        Dim clientDateTime As DateTime
-        clientDateTime = DateTime.Now().AddSeconds(HttpContext.Current.Session("clientoffsetseconds"))
-        Return clientDateTime
+        Return DateTime.Now().AddSeconds(HttpContext.Current.Session("clientoffsetseconds"))
 
     End Function
 

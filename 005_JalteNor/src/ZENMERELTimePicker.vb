@@ -416,8 +416,7 @@ Public Property IsReadOnly() As Boolean
 
             ' CustomLabel, when set, replaces the default validator tooltip.
             If Not (Me.ViewState("customerror") Is Nothing) Then
-                Dim customerror As String = CStr(Me.ViewState("customerror"))
-                mytimecustomvalidator.ToolTip = customerror
+                mytimecustomvalidator.ToolTip = CStr(Me.ViewState("customerror"))
             Else
 
                 mytimecustomvalidator.ToolTip = "A valid time is required"
