@@ -130,7 +130,7 @@ Public Class frmMain
             'PARSE CONSTRING INTO SQL VALUE
             If Not appSettingelem Is Nothing Then
                 Dim constring As String = ds(appSettingelem.Attributes("value").Value)
-                Dim constringsearch() As String = constring.Split(CType(";", Char))
+                Dim constringsearch() As String = constring.Split(";"c)
                 Dim ascii() As String
 
                 Dim sourceValue As String
@@ -138,14 +138,14 @@ Public Class frmMain
                 Dim dbName As String
 
                 For Each Line As String In constringsearch
-                    ascii = Line.Split(CType("=", Char))
+                    ascii = Line.Split("="c)
                     If ascii.Length = 2 Then
                         If ascii(0).ToLower = "initial catalog" Then
                             dbName = ascii(1)
                         ElseIf ascii(0).ToLower = "data source" Then
                             sourceValue = ascii(1)
 
-                        ElseIf New String(ascii(0).ToCharArray) = "password" Then
+                        ElseIf ascii(0) = "password" Then
                             DBPassword = ascii(1)
                         End If
                     End If
