@@ -44,7 +44,7 @@ Public Class frmMain
         Dim myprincipal As WindowsPrincipal = CType(Threading.Thread.CurrentPrincipal, WindowsPrincipal)
 
         If Not myprincipal.IsInRole(WindowsBuiltInRole.Administrator) Then
-            Dim dr As DialogResult = MessageBox.Show("You must be logged in as Administrator to run this application", "Admin privledges required", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            MessageBox.Show("You must be logged in as Administrator to run this application", "Admin privledges required", MessageBoxButtons.OK, MessageBoxIcon.Stop)
             Me.Close()
             Exit Sub
         End If
@@ -341,14 +341,10 @@ Public Class frmMain
 
     'build sql connection string
     Private Function GetSQLValue() As String
-        Dim strSqlVal As String
-
         Dim server As String = tbSqlServer.Text
         Dim db As String = tbSqlDatabase.Text
 
-        strSqlVal = "packet size=4096;user id=zenmerel_user;data source=" & server & ";persist security info=True;initial catalog=" & db & ";password=" & tbDBPassword.Text & ""
-
-        Return strSqlVal
+        Return "packet size=4096;user id=zenmerel_user;data source=" & server & ";persist security info=True;initial catalog=" & db & ";password=" & tbDBPassword.Text & ""
 
     End Function
 
@@ -407,8 +403,7 @@ Public Class frmMain
         If tbDBPassword.Text = "" Then
             tbDBPassword.Text = "<default-db-password>"
         End If
-        Dim result2 As Boolean = TestSQLConnection()
-        If result2 = False Then
+        If TestSQLConnection() = False Then
             Dim result1 As DialogResult = MessageBox.Show(Me, _
                             "There was an error verifying the database information entered.  Do you wish to continue with the install?  The program may not function properly with incorrect database settings.", _
                             "Invalid Database", MessageBoxButtons.YesNoCancel)
