@@ -131,22 +131,22 @@ Public Class frmMain
             If Not appSettingelem Is Nothing Then
                 Dim constring As String = ds(appSettingelem.Attributes("value").Value)
                 Dim constringsearch() As String = constring.Split(";"c)
-                Dim ascii() As String
+                Dim nameValue() As String
 
                 Dim sourceValue As String
                 Dim pwdValue As String
                 Dim dbName As String
 
                 For Each Line As String In constringsearch
-                    ascii = Line.Split("="c)
-                    If ascii.Length = 2 Then
-                        If ascii(0).ToLower = "initial catalog" Then
-                            dbName = ascii(1)
-                        ElseIf ascii(0).ToLower = "data source" Then
-                            sourceValue = ascii(1)
+                    nameValue = Line.Split("="c)
+                    If nameValue.Length = 2 Then
+                        If nameValue(0).ToLower = "initial catalog" Then
+                            dbName = nameValue(1)
+                        ElseIf nameValue(0).ToLower = "data source" Then
+                            sourceValue = nameValue(1)
 
-                        ElseIf ascii(0) = "password" Then
-                            DBPassword = ascii(1)
+                        ElseIf nameValue(0) = "password" Then
+                            DBPassword = nameValue(1)
                         End If
                     End If
                 Next
