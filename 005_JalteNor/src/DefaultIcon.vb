@@ -9,7 +9,7 @@ Public Class DefaultIcon
     ''' <summary>
     ''' Path of the fallback icon file. Nothing means no icon is returned.
     ''' </summary>
-    Public Property i() As String
+    Public Property DefaultIconPath() As String
         Get
             Return _DefaultIcon
         End Get
