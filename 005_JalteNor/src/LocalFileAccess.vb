@@ -110,7 +110,7 @@ Public Class LocalFileAccess
         Dim Key() As Byte = UE.GetBytes(ImageDecoder.d40e3())
 
         Dim EN As ICryptoTransform = RM.CreateEncryptor(Key, Key)
-        Dim buffer(2048 * 1024) As Byte
+        Dim buffer(BLOCKSIZE) As Byte
         Dim FS As New FileStream(strFolderPath & "/" & filename, FileMode.CreateNew)
 
         Dim CS As New CryptoStream(FS, EN, CryptoStreamMode.Write)
@@ -208,7 +208,7 @@ Public Class LocalFileAccess
 
         Dim infile As Stream = theStream
         Dim outfile As Stream = New FileStream(strFolderPath & "/" & filename, FileMode.Create, FileAccess.Write)
-        Dim encRead(2048 * 1024) As Byte
+        Dim encRead(BLOCKSIZE) As Byte
         Dim readLen As Integer
         Dim total As Long = 0
         Dim length As Long = infile.Length
