@@ -10,7 +10,7 @@ Partial Public Class ShowError
 
     Private Sub RadAjaxPanel1_AjaxRequest(ByVal source As Object, ByVal e As AjaxRequestEventArgs) Handles RadAjaxPanel1.AjaxRequest
         If e.Argument.ToUpper.Equals("TRUE") Then
-            ZENMERELGlobals.CloseStandardWindow(CType(Me, Page))
+            ZENMERELGlobals.CloseStandardWindow(Me)
         End If
     End Sub
 End Class

@@ -175,9 +175,9 @@ Public Class WeekSchedule
 
     Protected Sub btnPrintReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintReport.Click
         If Page.IsValid = False Then Exit Sub
-        Dim fromDate As Date = Convert.ToDateTime(System.DateTime.MinValue)
+        Dim fromDate As Date = System.DateTime.MinValue
         Dim nDate As Date = dpCurrentDate.SelectedDate
-        If Not nDate.Equals(Convert.ToDateTime(System.DateTime.MinValue)) Then
+        If Not nDate.Equals(System.DateTime.MinValue) Then
             fromDate = dpCurrentDate.SelectedDate
         End If
         Page.ClientScript.RegisterStartupScript(GetType(String), "OpenReportWindow", "<script language='javascript'>OpenReport('" & fromDate & "'," & Me.ViewState("groupid").ToString & ");</script>")
