@@ -93,8 +93,7 @@ Public Partial Class ReportMenuOffline
             ' ViewState holds the Guid, which is read back through its string form and parsed.
             ' When unset, the field returns Guid.Empty.
             If Not (ViewState("reportid") Is Nothing) Then
-                Dim newguid As Guid = New Guid(ViewState("reportid").ToString)
-                Return newguid
+                Return New Guid(ViewState("reportid").ToString)
             Else
                 Return _reportID
             End If
