@@ -500,7 +500,7 @@ Public Partial Class ReportMenuOffline
 
                         ' Report type 109 adds a separate trespasser link, which uses Type=103
                         ' with trespasser=1.
-                        If ReportType = 109 Then
+                        If ReportType = JalteNor.ReportType.TresspassReport Then
 
 
                             tree.AddChild("rm_entity_newtrespasser", "Add Trespasser", "", _
@@ -612,7 +612,7 @@ Public Partial Class ReportMenuOffline
 
                         If Not IsReadOnly Then
                             tree.AddChild("rm_entity_newperson", "Add Person", "", "CanNavigate('Reporting/Entitysingle.htm','" & reportTypeString & "&Id=0&Type=100&sm=rm_Entity');")
-                            If ReportType = 109 Then
+                            If ReportType = JalteNor.ReportType.TresspassReport Then
                                 tree.AddChild("rm_entity_newtrespasser", "Add Trespasser", "", "CanNavigate('Reporting/Entitysingle.htm','" & reportTypeString & "&Id=0&Type=100&trespasser=1');")
                             End If
                             If ShowBusinessLink Then

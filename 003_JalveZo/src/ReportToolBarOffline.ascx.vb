@@ -251,13 +251,13 @@ Partial Public Class ReportToolBarOffline
         Page.ClientScript.RegisterClientScriptInclude(GetType(ReportToolBarOffline), "RadWindow", ResolveUrl("~/Javascript/RadWindow.js"))
         Page.ClientScript.RegisterClientScriptBlock(GetType(ReportToolBarOffline), "ReportToolBar", script, True)
         SetupButtons()
-        If ReportType = 156 Then 'treatitnow
+        If ReportType = JalteNor.ReportType.ParkingPermit Then 'treatitnow
             RadTabStrip1.Tabs(3).Visible = False
             RadTabStrip1.Tabs(2).Visible = False
 
         End If
         'if aoul  then kill delete
-        If (ReportType = 149) Then
+        If (ReportType = JalteNor.ReportType.DispatchCallReport) Then
             RadTabStrip1.Tabs(2).Visible = False
             RadTabStrip1.Tabs(7).Visible = False
         End If
@@ -372,7 +372,7 @@ Partial Public Class ReportToolBarOffline
         DoReviewProcessCheck()
 
         If LoggedInUser.CanWrite = True Then
-            If ReportStatus < 105 Then
+            If ReportStatus < JalteNor.ReportStatus.OrigwasShared Then
                 If isCreator Or isSupervisor Or isAdmin Then
                     RadTabStrip1.Tabs(0).Visible = True
                     IsScreenReadOnly = False
@@ -381,7 +381,7 @@ Partial Public Class ReportToolBarOffline
                     IsScreenReadOnly = True
                 End If
             End If
-            If ReportStatus = 105 Then
+            If ReportStatus = JalteNor.ReportStatus.OrigwasShared Then
                 'this is the custon ROLECODES
                 'need two code blocks
                 'resolved codes to solve later 3/25/08
@@ -398,7 +398,7 @@ Partial Public Class ReportToolBarOffline
                     IsScreenReadOnly = True
                 End If
             End If
-            If ReportStatus = 110 Then
+            If ReportStatus = JalteNor.ReportStatus.Completed Then
                 If isAdmin = False Then
                     RadTabStrip1.Tabs(0).Visible = False
                     IsScreenReadOnly = True
@@ -438,7 +438,7 @@ Partial Public Class ReportToolBarOffline
     Private Sub SetupDeleteButton()
         'this has an awkward thing to it's
         'it should be able to delete if the person can only save it and is authorized?
-        If (isCreator And ReportStatus < 105) Then
+        If (isCreator And ReportStatus < JalteNor.ReportStatus.OrigwasShared) Then
             RadTabStrip1.Tabs(1).Visible = True
         Else
             RadTabStrip1.Tabs(1).Visible = False
@@ -470,7 +470,7 @@ Partial Public Class ReportToolBarOffline
     End Sub
 
     Private Sub SetupFinishButton()
-        If ReportStatus < 105 Then
+        If ReportStatus < JalteNor.ReportStatus.OrigwasShared Then
             If isCreator Or isSupervisor Or isAdmin Then
                 RadTabStrip1.Tabs(3).Visible = True
             Else
@@ -527,7 +527,7 @@ Partial Public Class ReportToolBarOffline
     Private Sub SetupMarkCompleteButton()
         If Me.UserCanReview Then
             Dim bOnLastReviewLevel As Boolean = Me.IsReportOnLastReviewlevel
-            If (isAdmin And ReportStatus = 105) Then
+            If (isAdmin And ReportStatus = JalteNor.ReportStatus.OrigwasShared) Then
                 RadTabStrip1.Tabs(8).Visible = True
 
             Else
@@ -1197,7 +1197,7 @@ Partial Public Class ReportToolBarOffline
         'this is the fact that if you create a research work product you can finish it
         'whether you approved it or not
         'it has now being elevated to a feature
-        If Me.ReportStatus = 105 Then
+        If Me.ReportStatus = JalteNor.ReportStatus.OrigwasShared Then
             Me.ViewState("numreviewlevels") = ReportGetReviewLevelCount(GroupID)
             If Me.ViewState("numreviewlevels") > 0 Then
                 Me.ViewState("canreview") = Me.IsUserOnReviewLevel(Session("userguid"), Me.ReviewLevel, Me.GroupID)

@@ -200,7 +200,7 @@ Public Class CitationReportMainOffline
         If Request.Params("reporttype") IsNot Nothing Then
             ReportType = Convert.ToInt32(Request.Params("reporttype"))
         Else
-            ReportType = 111
+            ReportType = JalteNor.ReportType.CitationReport
         End If
 
         hdnXML.Value = "<ReportMainInfo " &
