@@ -235,7 +235,7 @@ Partial Public Class ReportToolBarOffline
 
     Protected Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadSkin()
-        RadTabStrip1.Tabs(9).Visible = False
+        RadTabStrip1.Tabs(ToolBarButton.ReverseSubmit).Visible = False
     End Sub
 
     Protected Sub Page_PreRender(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.PreRender
@@ -252,7 +252,7 @@ Partial Public Class ReportToolBarOffline
         Page.ClientScript.RegisterClientScriptBlock(GetType(ReportToolBarOffline), "ReportToolBar", script, True)
         SetupButtons()
         If ReportType = JalteNor.ReportType.ParkingPermit Then 'treatitnow
-            RadTabStrip1.Tabs(3).Visible = False
+            RadTabStrip1.Tabs(ToolBarButton.Finish).Visible = False
             RadTabStrip1.Tabs(2).Visible = False
 
         End If
@@ -374,10 +374,10 @@ Partial Public Class ReportToolBarOffline
         If LoggedInUser.CanWrite = True Then
             If ReportStatus < JalteNor.ReportStatus.OrigwasShared Then
                 If isCreator Or isSupervisor Or isAdmin Then
-                    RadTabStrip1.Tabs(0).Visible = True
+                    RadTabStrip1.Tabs(ToolBarButton.Save).Visible = True
                     IsScreenReadOnly = False
                 Else
-                    RadTabStrip1.Tabs(0).Visible = False
+                    RadTabStrip1.Tabs(ToolBarButton.Save).Visible = False
                     IsScreenReadOnly = True
                 End If
             End If
@@ -391,29 +391,29 @@ Partial Public Class ReportToolBarOffline
                 'third need to have role modulepermission in study module that does not give you save or read not until such time as you
                 'click the 'shared study create report button'
                 If IsUserOnReviewLevel(Session("userguid"), Me.ReviewLevel, Me.GroupID) Or isAdmin Then
-                    RadTabStrip1.Tabs(0).Visible = True
+                    RadTabStrip1.Tabs(ToolBarButton.Save).Visible = True
                     IsScreenReadOnly = False
                 Else
-                    RadTabStrip1.Tabs(0).Visible = False
+                    RadTabStrip1.Tabs(ToolBarButton.Save).Visible = False
                     IsScreenReadOnly = True
                 End If
             End If
             If ReportStatus = JalteNor.ReportStatus.Completed Then
                 If isAdmin = False Then
-                    RadTabStrip1.Tabs(0).Visible = False
+                    RadTabStrip1.Tabs(ToolBarButton.Save).Visible = False
                     IsScreenReadOnly = True
                 End If
             End If
             If isAdmin Then
-                RadTabStrip1.Tabs(0).Visible = True
+                RadTabStrip1.Tabs(ToolBarButton.Save).Visible = True
                 IsScreenReadOnly = False
             End If
         Else
             If isAdmin Then
-                RadTabStrip1.Tabs(0).Visible = True
+                RadTabStrip1.Tabs(ToolBarButton.Save).Visible = True
                 IsScreenReadOnly = False
             Else
-                RadTabStrip1.Tabs(0).Visible = False
+                RadTabStrip1.Tabs(ToolBarButton.Save).Visible = False
 
             End If
 
@@ -439,12 +439,12 @@ Partial Public Class ReportToolBarOffline
         'this has an awkward thing to it's
         'it should be able to delete if the person can only save it and is authorized?
         If (isCreator And ReportStatus < JalteNor.ReportStatus.OrigwasShared) Then
-            RadTabStrip1.Tabs(1).Visible = True
+            RadTabStrip1.Tabs(ToolBarButton.Delete).Visible = True
         Else
-            RadTabStrip1.Tabs(1).Visible = False
+            RadTabStrip1.Tabs(ToolBarButton.Delete).Visible = False
         End If
         If isAdmin Then
-            RadTabStrip1.Tabs(1).Visible = True
+            RadTabStrip1.Tabs(ToolBarButton.Delete).Visible = True
         End If
 
     End Sub
@@ -472,12 +472,12 @@ Partial Public Class ReportToolBarOffline
     Private Sub SetupFinishButton()
         If ReportStatus < JalteNor.ReportStatus.OrigwasShared Then
             If isCreator Or isSupervisor Or isAdmin Then
-                RadTabStrip1.Tabs(3).Visible = True
+                RadTabStrip1.Tabs(ToolBarButton.Finish).Visible = True
             Else
-                RadTabStrip1.Tabs(3).Visible = False
+                RadTabStrip1.Tabs(ToolBarButton.Finish).Visible = False
             End If
         Else
-            RadTabStrip1.Tabs(3).Visible = False
+            RadTabStrip1.Tabs(ToolBarButton.Finish).Visible = False
 
         End If
     End Sub
