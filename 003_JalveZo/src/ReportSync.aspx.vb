@@ -7738,11 +7738,11 @@ Partial Class ReportSync
                         Continue For
                     End If
                     If Me.ViewState("cansendmessage") = 1 Then
-                        SendMessage(".", 3, aUserList(i), userguid, reportID)
+                        SendMessage(".", ReportToolBarOffline.ReviewMessageReason.SendToReview, aUserList(i), userguid, reportID)
                     End If
                 Case Is > 1
                     If Me.ViewState("cansendmessage") = 1 Then
-                        SendMessage(".", 3, aUserList(i), userguid, reportID)
+                        SendMessage(".", ReportToolBarOffline.ReviewMessageReason.SendToReview, aUserList(i), userguid, reportID)
                     End If
             End Select
         Next
