@@ -230,7 +230,7 @@ Partial Class ReportSync
         ts.CommandType = CommandType.StoredProcedure
         ts.Connection = Sqlconnection1
         ts.Parameters.Clear()
-        ts.Parameters.Add(New SqlParameter(("@RETURN_VALUE"), SqlDbType.Int, 4, ParameterDirection.ReturnValue, False, CType(0, Byte), CType(0, Byte), "", DataRowVersion.Current, Nothing))
+        ts.Parameters.Add(New SqlParameter(("@RETURN_VALUE"), SqlDbType.Int, 4, ParameterDirection.ReturnValue, False, 0, 0, "", DataRowVersion.Current, Nothing))
         ts.Parameters.Add(New SqlParameter("@fk_User", System.Data.SqlDbType.Int, 4))
         ts.Parameters.Add(New SqlParameter("@pk_Report", System.Data.SqlDbType.UniqueIdentifier, 16))
         ts.Parameters.Add(New SqlParameter("@fk_ReportType", System.Data.SqlDbType.Int, 4))
@@ -3398,7 +3398,7 @@ Partial Class ReportSync
         cmd.Parameters.Add(New System.Data.SqlClient.SqlParameter("@TowTruckPlate", System.Data.SqlDbType.VarChar, 50))
         cmd.Parameters.Add(New System.Data.SqlClient.SqlParameter("@TowTruckDriver", System.Data.SqlDbType.VarChar, 50))
         cmd.Parameters.Add(New System.Data.SqlClient.SqlParameter("@towNote", System.Data.SqlDbType.VarChar, 500))
-        cmd.Parameters.Add(New System.Data.SqlClient.SqlParameter("@pk_Vehicle", System.Data.SqlDbType.Int, 4, System.Data.ParameterDirection.Output, False, CType(0, Byte), CType(0, Byte), "", System.Data.DataRowVersion.Current, Nothing))
+        cmd.Parameters.Add(New System.Data.SqlClient.SqlParameter("@pk_Vehicle", System.Data.SqlDbType.Int, 4, System.Data.ParameterDirection.Output, False, 0, 0, "", System.Data.DataRowVersion.Current, Nothing))
         cmd.Parameters.Add(New System.Data.SqlClient.SqlParameter("@fk_Entity", System.Data.SqlDbType.Int, 4))
         cmd.Parameters.Add(New System.Data.SqlClient.SqlParameter("@RecordDate", System.Data.SqlDbType.SmallDateTime, 8))
         cmd.Parameters.Add(New System.Data.SqlClient.SqlParameter("@Ins_Comp", System.Data.SqlDbType.VarChar, 255))

@@ -1528,7 +1528,7 @@ Partial Public Class SyncOfflineXml
         sqlcmd.Parameters.Add(New SqlParameter("@towNote", SqlDbType.VarChar, 500))
 
 
-        sqlcmd.Parameters.Add(New SqlParameter("@pk_Vehicle", SqlDbType.Int, 4, ParameterDirection.Output, False, CType(0, Byte), CType(0, Byte), "", DataRowVersion.Current, Nothing))
+        sqlcmd.Parameters.Add(New SqlParameter("@pk_Vehicle", SqlDbType.Int, 4, ParameterDirection.Output, False, 0, 0, "", DataRowVersion.Current, Nothing))
         sqlcmd.Parameters.Add(New SqlParameter("@fk_Entity", SqlDbType.Int, 4))
         sqlcmd.Parameters.Add(New SqlParameter("@RecordDate", SqlDbType.SmallDateTime, 8))
 
