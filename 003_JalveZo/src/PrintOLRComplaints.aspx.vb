@@ -9,17 +9,17 @@ Public Class PrintOLRComplaints
     End Sub
     Protected Sub Page_Load(sender As Object, e As EventArgs) Handles Me.Load
 
-        Dim complaintNumber As String
         Dim moduleType As String
+        Dim complaintNumber As String
         Dim ReportPath As String
         Dim ConnectionString As String
-        complaintNumber = Request("m")
-        moduleType = Request("cn")
+        moduleType = Request("m")
+        complaintNumber = Request("cn")
 
-        ReportPath = Context.Request.PhysicalApplicationPath & "\Data\" & Path.GetFileName(moduleType) & "_" & System.Guid.NewGuid().ToString("N") & ".pdf"
+        ReportPath = Context.Request.PhysicalApplicationPath & "\Data\" & Path.GetFileName(complaintNumber) & "_" & System.Guid.NewGuid().ToString("N") & ".pdf"
         ConnectionString = CStr(Application("SQLConnectionString"))
 
-        GenerateOLRReportPDFFile(moduleType, CInt(complaintNumber), ReportPath, ConnectionString)
+        GenerateOLRReportPDFFile(complaintNumber, CInt(moduleType), ReportPath, ConnectionString)
     End Sub
 
     Public Sub GenerateOLRReportPDFFile(ByVal complaintNumber As String, ByVal moduleType As Integer, ByVal fileName As String, ByVal ConnectionString As String)
