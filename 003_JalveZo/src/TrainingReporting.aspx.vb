@@ -161,7 +161,7 @@ Public Class TrainingReporting
     ''' <summary>
     ''' Handles rdoCustomRange only.
     ''' </summary>
-    Private Sub rdoQuickDate_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rdoCustomRange.CheckedChanged
+    Private Sub rdoCustomRange_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rdoCustomRange.CheckedChanged
         EnableDisable()
         If rdoCustomRange.Checked Then
 

@@ -142,7 +142,7 @@ Public Class ZENMERELTreeIncidentOffline
     End Sub
 
 
-    Private Sub RadTreeView1_NodeBound(ByVal o As Object, ByVal e As Telerik.WebControls.RadTreeNodeEventArgs) Handles RadTreeView2.NodeBound
+    Private Sub RadTreeView2_NodeBound(ByVal o As Object, ByVal e As Telerik.WebControls.RadTreeNodeEventArgs) Handles RadTreeView2.NodeBound
         Dim l As Label = CType(e.NodeBound.FindControl("Label2"), Label)
         Dim l2 As Label = CType(e.NodeBound.FindControl("Label3"), Label)
         l.Text = e.NodeBound.DataItem("Item")
