@@ -3523,7 +3523,7 @@ Partial Class ReportSync
                 End If
             Next
             If xmlNewpk_Contact IsNot Nothing AndAlso xmlNewpk_Contact.GetAttribute("IsNewContact") = "True" Then
-                NewentityId = CType(xmlNewpk_Contact.GetAttribute("NewentityId"), String)
+                NewentityId = xmlNewpk_Contact.GetAttribute("NewentityId")
                 If NewentityId IsNot Nothing Then
                     VehicleOwner = NewentityId
                 End If
@@ -4930,8 +4930,8 @@ Partial Class ReportSync
             .Parameters(1).Value = New Guid(xmlReportMainInfo.GetAttribute("ReportId"))
 
             ' Check for CleryId Properly Extant in Detail.  If not, no need to add it to the record.
-            If (Not xmlClerydata.GetAttribute("Id").ToString = "-1") And _
-               (Not xmlClerydata.GetAttribute("Id").ToString = "") Then
+            If (Not xmlClerydata.GetAttribute("Id") = "-1") And _
+               (Not xmlClerydata.GetAttribute("Id") = "") Then
                 ' When the Id is "-1" or empty, @fk_CleryIncident is sent without a value and the
                 ' procedure's own default applies. This is the case when YesClery is not "True"
                 ' and no insert ran.

@@ -2213,32 +2213,32 @@ Partial Public Class SyncOfflineXml
 
             description = xmlProperty.SelectSingleNode("PropertyDescription").InnerText
             If (description IsNot String.Empty) Then
-                .Item(3).Value = CType(description, String)
+                .Item(3).Value = description
             End If
 
             brand = xmlProperty.SelectSingleNode("Brand").InnerText
             If (brand IsNot String.Empty) Then
-                .Item(4).Value = CType(brand, String)
+                .Item(4).Value = brand
             End If
 
             model = xmlProperty.SelectSingleNode("Model").InnerText
             If (model IsNot String.Empty) Then
-                .Item(5).Value = CType(model, String)
+                .Item(5).Value = model
             End If
 
             barCode = xmlProperty.SelectSingleNode("BarcodeNumber").InnerText
             If (barCode IsNot String.Empty) Then
-                .Item(6).Value = CType(barCode, String)
+                .Item(6).Value = barCode
             End If
 
             serialNumber = xmlProperty.SelectSingleNode("SerialNumber").InnerText
             If (serialNumber IsNot String.Empty) Then
-                .Item(7).Value = CType(serialNumber, String)
+                .Item(7).Value = serialNumber
             End If
 
             size = xmlProperty.SelectSingleNode("ApproximateSize").InnerText
             If (size IsNot String.Empty) Then
-                .Item(8).Value = CType(size, String)
+                .Item(8).Value = size
             End If
 
             value = xmlProperty.SelectSingleNode("ApproximateValue").InnerText
@@ -2254,7 +2254,7 @@ Partial Public Class SyncOfflineXml
 
             note = xmlProperty.SelectSingleNode("Note").InnerText
             If (note IsNot String.Empty) Then
-                .Item(11).Value = CType(note, String)
+                .Item(11).Value = note
             End If
 
 
