@@ -2181,7 +2181,7 @@ Partial Public Class SyncOfflineXml
         Dim PropertyOnHand As String
         Dim location As Object
         Dim ucr As Object
-        Dim isDeleted As String
+        Dim isNewProperty As String
         Dim propertyDamaged As String
         Dim propertySpecificDamage As String
 
@@ -2195,9 +2195,9 @@ Partial Public Class SyncOfflineXml
         With cmd.Parameters
 
             .Item(0).Value = CInt(reportMainInfo.GetAttribute("RecorderId"))
-            isDeleted = xmlProperty.GetAttribute("IsNewProperty")
+            isNewProperty = xmlProperty.GetAttribute("IsNewProperty")
 
-            If isDeleted = "True" Then
+            If isNewProperty = "True" Then
                 .Item(1).Value = Integer.Parse(xmlProperty.GetAttribute("NewId"))
             Else
                 .Item(1).Value = Integer.Parse(xmlProperty.GetAttribute("Id"))
@@ -2402,14 +2402,14 @@ Partial Public Class SyncOfflineXml
         cmd.Parameters.Add(New SqlParameter("@pk_Property", SqlDbType.Int, 4))
 
 
-        Dim isDeleted As String
+        Dim isNewProperty As String
 
         With cmd.Parameters
 
             .Item(0).Value = CInt(xmlReportMainInfo.GetAttribute("RecorderId"))
-            isDeleted = xmlProperty.GetAttribute("IsNewProperty")
+            isNewProperty = xmlProperty.GetAttribute("IsNewProperty")
 
-            If isDeleted = "True" Then
+            If isNewProperty = "True" Then
                 .Item(1).Value = Integer.Parse(xmlProperty.GetAttribute("NewId"))
             Else
                 .Item(1).Value = Integer.Parse(xmlProperty.GetAttribute("Id"))
