@@ -363,7 +363,7 @@ Partial Class ReportSync
         Dim appartmentNumber As String
         Dim streetNumber As String
         Dim streetName As String
-        Dim recorderType As String
+        Dim reportRecorderId As String
         Dim isConfidential As String
         Dim isJuvenileRelated As String
         Dim isDomainesticViolenceRelated As String
@@ -374,15 +374,15 @@ Partial Class ReportSync
         Dim isSuperVisorNotified As String
         Dim isHateCrimeRelated As String
         Dim supervisorOnDuty As String
-        Dim xmlReportRecorderTime As XmlElement
-        Dim xmlDispositionTimeType As XmlElement
-        Dim xmlRelatedCodeTime As XmlElement
+        Dim xmlReportRecorder As XmlElement
+        Dim xmlUcrDisposition As XmlElement
+        Dim xmlUcrRelatedCode As XmlElement
         Dim XmlIsConfidential As XmlElement
         Dim xmlIsJuvenileRelated As XmlElement
         Dim xmlIsDomainesticViolence As XmlElement
         Dim xmlSupervisorOnDuty As XmlElement
-        Dim xmlExceptionneallyClearedTime As XmlElement
-        Dim xmlIncidentDiscoveredTime As XmlElement
+        Dim xmlExceptionallyClearedType As XmlElement
+        Dim xmlIncidentOccuredBetween As XmlElement
         Dim xmlSpecificLocation As XmlElement
         Dim XmlIsHateCrimeRelated As XmlElement
         Dim xmlIsSupervisiorNotified As XmlElement
@@ -392,7 +392,7 @@ Partial Class ReportSync
         Dim xmlisInjuryRelated As XmlElement
         Dim xmlIsTheftRelated As XmlElement
         Dim xmlSynopsis As XmlElement
-        Dim xmlCaseNumberTime As XmlElement
+        Dim xmlCaseNumber As XmlElement
         Dim xmlIncidentDiscoveredAt As XmlElement
         Dim xmlDisposition As XmlElement
         Dim xmlLocation As XmlElement
@@ -402,18 +402,18 @@ Partial Class ReportSync
         Dim incidentDiscoveredTime As String
         Dim occurredBetweenStartDate As String
         Dim occurredBetweenEndDate As String
-        Dim dispositionTime As String
-        Dim locationTime As String
+        Dim dispositionId As String
+        Dim locationId As String
         Dim applyCulture As String
         Dim cultEn As Globalization.CultureInfo
 
         With sqlcmdUpdate.Parameters
 
-            xmlReportRecorderTime = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/ReportRecorder")
-            recorderType = xmlReportRecorderTime.GetAttribute("Id")
+            xmlReportRecorder = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/ReportRecorder")
+            reportRecorderId = xmlReportRecorder.GetAttribute("Id")
 
-            If Not recorderType = "-1" And Not recorderType = "" Then
-                .Item("@Recorder").Value = CInt(recorderType)
+            If Not reportRecorderId = "-1" And Not reportRecorderId = "" Then
+                .Item("@Recorder").Value = CInt(reportRecorderId)
             End If
 
 
@@ -462,9 +462,9 @@ Partial Class ReportSync
                 .Item(2).Value = dtmrecordtimebis
 
             End If
-            xmlIncidentDiscoveredTime = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/IncidentOccuredBetween")
-            occurredBetweenStartDate = xmlIncidentDiscoveredTime.SelectSingleNode("StartDate").InnerText
-            occurredBetweenStartTime = xmlIncidentDiscoveredTime.SelectSingleNode("StartTime").InnerText
+            xmlIncidentOccuredBetween = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/IncidentOccuredBetween")
+            occurredBetweenStartDate = xmlIncidentOccuredBetween.SelectSingleNode("StartDate").InnerText
+            occurredBetweenStartTime = xmlIncidentOccuredBetween.SelectSingleNode("StartTime").InnerText
             occurredBetweenStartTime = CheckTimeFormat(occurredBetweenStartTime)
             If (Not occurredBetweenStartDate Is String.Empty) And (Not occurredBetweenStartTime Is String.Empty) Then
                 Dim startOccurredBetween = occurredBetweenStartDate + " " + occurredBetweenStartTime
@@ -474,8 +474,8 @@ Partial Class ReportSync
                 .Item(3).Value = dtmBaseTimebis
 
             End If
-            occurredBetweenEndDate = xmlIncidentDiscoveredTime.SelectSingleNode("EndDate").InnerText
-            occurredBetweenEndTime = xmlIncidentDiscoveredTime.SelectSingleNode("EndTime").InnerText
+            occurredBetweenEndDate = xmlIncidentOccuredBetween.SelectSingleNode("EndDate").InnerText
+            occurredBetweenEndTime = xmlIncidentOccuredBetween.SelectSingleNode("EndTime").InnerText
             occurredBetweenEndTime = CheckTimeFormat(occurredBetweenEndTime)
             If Not (occurredBetweenEndDate Is String.Empty) And Not (occurredBetweenEndTime Is String.Empty) Then
                 Dim endOccurredBetween = occurredBetweenEndDate + " " + occurredBetweenEndTime
@@ -486,17 +486,17 @@ Partial Class ReportSync
 
             End If
             xmlDisposition = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/Disposition")
-            dispositionTime = xmlDisposition.GetAttribute("Id")
-            If Not dispositionTime = "-1" And Not dispositionTime = "" Then
-                .Item(5).Value = CInt(dispositionTime)
+            dispositionId = xmlDisposition.GetAttribute("Id")
+            If Not dispositionId = "-1" And Not dispositionId = "" Then
+                .Item(5).Value = CInt(dispositionId)
             End If
             .Item(6).Value = CInt(xmlReportMainInfo.GetAttribute("ReportStatus"))
             xmlLocation = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/Location")
-            locationTime = xmlLocation.GetAttribute("Id")
-            If locationTime = "-1" Or locationTime = "" Then
+            locationId = xmlLocation.GetAttribute("Id")
+            If locationId = "-1" Or locationId = "" Then
                 .Item("@fk_location").Value = DBNull.Value
             Else
-                .Item("@fk_Location").Value = CInt(locationTime)
+                .Item("@fk_Location").Value = CInt(locationId)
             End If
             .Item(8).Value = DBNull.Value
             .Item(9).Value = DBNull.Value
@@ -526,11 +526,11 @@ Partial Class ReportSync
             XmlIsConfidential = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/IsConfidential")
             xmlIsJuvenileRelated = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/IsJuvenileRelated")
             xmlIsDomainesticViolence = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/IsDomesticViolenceRelated")
-            xmlCaseNumberTime = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/CaseNumber")
+            xmlCaseNumber = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/CaseNumber")
             isConfidential = XmlIsConfidential.InnerText
             isJuvenileRelated = xmlIsJuvenileRelated.InnerText
             isDomainesticViolenceRelated = xmlIsDomainesticViolence.InnerText
-            casenumber = xmlCaseNumberTime.InnerText
+            casenumber = xmlCaseNumber.InnerText
             If isConfidential = "True" Then : .Item(14).Value = True
             Else : .Item(14).Value = False
             End If
@@ -547,12 +547,12 @@ Partial Class ReportSync
                 .Item(16).Value = casenumber
             End If
 
-            xmlRelatedCodeTime = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/UCRInformation/UCRRelatedCode")
-            ucrrelatedCode = xmlRelatedCodeTime.GetAttribute("Id")
-            xmlDispositionTimeType = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/UCRInformation/UCRDisposition")
-            ucrDisposition = xmlDispositionTimeType.GetAttribute("Id")
-            xmlExceptionneallyClearedTime = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/UCRInformation/ExceptionallyClearedType")
-            exceptionalyClearedType = xmlExceptionneallyClearedTime.GetAttribute("Id")
+            xmlUcrRelatedCode = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/UCRInformation/UCRRelatedCode")
+            ucrrelatedCode = xmlUcrRelatedCode.GetAttribute("Id")
+            xmlUcrDisposition = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/UCRInformation/UCRDisposition")
+            ucrDisposition = xmlUcrDisposition.GetAttribute("Id")
+            xmlExceptionallyClearedType = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/UCRInformation/ExceptionallyClearedType")
+            exceptionalyClearedType = xmlExceptionallyClearedType.GetAttribute("Id")
 
             If Not ucrDisposition = "-1" And Not ucrDisposition = "" Then
                 .Item(17).Value = CInt(ucrDisposition)
@@ -573,34 +573,34 @@ Partial Class ReportSync
             xmlIsTheftRelated = xmlReportMainInfo.SelectSingleNode("TheftInfo")
 
             Dim synopsisCase As String
-            Dim isAlarmRelatedDate As String
-            Dim isDamageRelatedDate As String
-            Dim isFireReatedDate As String
-            Dim isInjuryRelatedDate As String
-            Dim isTheftRelatedDate As String
+            Dim hasAlarmInfo As String
+            Dim hasDamageInfo As String
+            Dim hasFireInfo As String
+            Dim hasInjuryInfo As String
+            Dim hasTheftInfo As String
 
-            isAlarmRelatedDate = xmlIsAlarmRelated.GetAttribute("HasAlarmInfo")
-            isDamageRelatedDate = xmlIsDamageRelated.GetAttribute("HasDamageInfo")
-            isFireReatedDate = xmlIsFireRelated.GetAttribute("HasFireInfo")
-            isInjuryRelatedDate = xmlisInjuryRelated.GetAttribute("HasInjuryInfo")
-            isTheftRelatedDate = xmlIsTheftRelated.GetAttribute("HasTheftInfo")
+            hasAlarmInfo = xmlIsAlarmRelated.GetAttribute("HasAlarmInfo")
+            hasDamageInfo = xmlIsDamageRelated.GetAttribute("HasDamageInfo")
+            hasFireInfo = xmlIsFireRelated.GetAttribute("HasFireInfo")
+            hasInjuryInfo = xmlisInjuryRelated.GetAttribute("HasInjuryInfo")
+            hasTheftInfo = xmlIsTheftRelated.GetAttribute("HasTheftInfo")
             synopsisCase = xmlSynopsis.InnerText
             If Not synopsisCase Is String.Empty Then
                 .Item(20).Value = synopsisCase
             End If
-            If isAlarmRelatedDate = "True" Then : .Item(21).Value = True
+            If hasAlarmInfo = "True" Then : .Item(21).Value = True
             Else : .Item(21).Value = False
             End If
-            If isDamageRelatedDate = "True" Then : .Item(22).Value = True
+            If hasDamageInfo = "True" Then : .Item(22).Value = True
             Else : .Item(22).Value = False
             End If
-            If isFireReatedDate = "True" Then : .Item(23).Value = True
+            If hasFireInfo = "True" Then : .Item(23).Value = True
             Else : .Item(23).Value = False
             End If
-            If isInjuryRelatedDate = "True" Then : .Item(24).Value = True
+            If hasInjuryInfo = "True" Then : .Item(24).Value = True
             Else : .Item(24).Value = False
             End If
-            If isTheftRelatedDate = "True" Then : .Item(25).Value = True
+            If hasTheftInfo = "True" Then : .Item(25).Value = True
             Else : .Item(25).Value = False
             End If
             xmlIsSupervisiorNotified = xmlReportMainInfo.SelectSingleNode("CaseMainInfo/IsSupervisiorNotified")
