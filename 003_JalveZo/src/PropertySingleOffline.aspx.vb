@@ -242,9 +242,7 @@ Public Class PropertySingleOffline
             Try
                 _connection.Open()
                 ' ExecuteScalar is converted to Integer here, so a DBNull result throws.
-                Dim ident As Integer = _command.ExecuteScalar
-
-                Return ident
+                Return _command.ExecuteScalar
             Finally
                 _connection.Close()
             End Try
