@@ -461,7 +461,7 @@ Public Partial Class ReportMenuOffline
                     End If
                     '<End> CustomFields 1039
 
-                Case 1000
+                Case ZenmerelReportData.ContactsSection
                     '<Begin> Entity 1000
                     sqlCmd2.CommandText = "[ReportEntityCount]"
                     sqlConn.Open()
@@ -592,7 +592,7 @@ Public Partial Class ReportMenuOffline
 
 
 
-                Case 1000
+                Case ZenmerelReportData.ContactsSection
                     '<Begin> SimpleEntity
                     sqlCmd2.CommandText = "[ReportEntityCount]"
                     sqlConn.Open()
@@ -655,7 +655,7 @@ Public Partial Class ReportMenuOffline
                     '<End> SimpleEntity
 
 
-                Case 1002
+                Case ZenmerelReportData.VehiclesSection
                     '<Begin> Vehicle 1002
                     sqlCmd2.CommandText = "[ReportVehicleCount]"
                     sqlConn.Open()
@@ -705,7 +705,7 @@ Public Partial Class ReportMenuOffline
                     '<End> Vehicle 1002
 
 
-                Case 1001
+                Case ZenmerelReportData.PropertySection
                     '<Begin> Property 1001
                     sqlCmd2.CommandText = "[ReportPropertyCount]"
                     sqlConn.Open()
@@ -746,7 +746,7 @@ Public Partial Class ReportMenuOffline
                     End If
                     '<End> Property 1001
 
-                Case 1008
+                Case ZenmerelReportData.NarrativeSection
                     '<Begin> Narrative 1008
                     sqlCmd2.CommandText = "[ReportNarrativeCount]"
                     sqlConn.Open()
@@ -767,7 +767,7 @@ Public Partial Class ReportMenuOffline
                     tree.AddParent("rm_narrative", menuVal, "", "CanNavigate('Reporting/Narrative.htm','" & reportTypeString & "');")
                     '<End> Narrative 1008
 
-                Case 1006
+                Case ZenmerelReportData.DigitalMediaSection
                     '<Begin> DigitalMedia 1006
                     sqlCmd2.CommandText = "[ReportDigitalMediaCount]"
                     sqlConn.Open()
@@ -783,7 +783,7 @@ Public Partial Class ReportMenuOffline
                     tree.AddParent("rm_media", menuVal, "", "CanNavigate('Reporting/DigitalMediaSingle.htm','" & reportTypeString & "&itemid=&itemtype=107');")
                     '<End> DigitalMedia 1006
 
-                Case 1033
+                Case ZenmerelReportData.ExternalAgenciesSection
                     '<Begin> ExternalAgency 1033
                     sqlCmd2.CommandText = "[ReportAgencyCount]"
                     sqlConn.Open()
