@@ -3571,7 +3571,7 @@ Partial Class ReportSync
         cmd.Connection = Sqlconnection1
 
         'var declaration
-        Dim IsDamaged As String, VehicleNewID As String, IsVehicleTowed As String, Note As String, PlateExpiration As String, PlateNumber As String, PlateState As String
+        Dim IsDamaged As String, IsNewVehicle As String, IsVehicleTowed As String, Note As String, PlateExpiration As String, PlateNumber As String, PlateState As String
         Dim PlateType As Object
         Dim Damage As String, TowtruckCompanyName As String, TowCompanyAddress As String, TowtruckDriverName As String, TowNote As String, TowtruckLicensePlate As String
         Dim VehicleColor As Object, VehicleMake As Object 'used for xml attribute search
@@ -3616,9 +3616,9 @@ Partial Class ReportSync
             'Here is where we will assign the local server values to the parameters
             With .Parameters
                 'a new vehicle is updated through its newly generated id
-                VehicleNewID = xmlVehicle.GetAttribute("IsNewVehicle")
+                IsNewVehicle = xmlVehicle.GetAttribute("IsNewVehicle")
 
-                If VehicleNewID = "True" Then
+                If IsNewVehicle = "True" Then
                     .Item(0).Value = Integer.Parse(xmlVehicle.GetAttribute("NewId"))
                 Else
                     .Item(0).Value = Integer.Parse(xmlVehicle.GetAttribute("Id"))
@@ -3799,9 +3799,9 @@ Partial Class ReportSync
             'KEY
             .Item(0).Value = CInt(xmlReportMainInfo.GetAttribute("RecorderId"))
 
-            Dim VehicleNewID As String
-            VehicleNewID = xmlVehicle.GetAttribute("IsNewVehicle")
-            If VehicleNewID = "True" Then
+            Dim IsNewVehicle As String
+            IsNewVehicle = xmlVehicle.GetAttribute("IsNewVehicle")
+            If IsNewVehicle = "True" Then
                 .Item(1).Value = Integer.Parse(xmlVehicle.GetAttribute("NewId"))
             Else
                 .Item(1).Value = Integer.Parse(xmlVehicle.GetAttribute("Id"))
