@@ -55,7 +55,7 @@ Public Class GroupUser
         End If
 
         ' adding groupmenu here so we can pass it the group id.
-        Dim groupmenuc As Control = CType(FindControl("GroupMenu1"), Control)
+        Dim groupmenuc As Control = FindControl("GroupMenu1")
         Dim tempgroupmenu As GroupMenu
         tempgroupmenu = CType(groupmenuc, GroupMenu)
         ' This is outside the IsPostBack check so the menu gets the group id on postbacks as well.
@@ -150,7 +150,7 @@ Public Class GroupUser
         SqlConnection1.Open()
 
         ' As in GetRoles, closing dr2 also closes the connection.
-        dr2 = CType(cmd2.ExecuteReader(CommandBehavior.CloseConnection), SqlClient.SqlDataReader)
+        dr2 = cmd2.ExecuteReader(CommandBehavior.CloseConnection)
         AssignedRolesRepeater.DataSource = dr2
 
         If dr2.HasRows Then
