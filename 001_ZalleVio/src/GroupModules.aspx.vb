@@ -121,7 +121,7 @@ Public Class GroupModules
             Next
 
         Else
-            RemoveCommand.Parameters.Item(1).Value = CInt(index)
+            RemoveCommand.Parameters.Item(1).Value = index
             SqlConnection1.Open()
             RemoveCommand.ExecuteNonQuery()
 
@@ -167,7 +167,7 @@ Public Class GroupModules
                 Next
 
             Else
-                RemoveCommand.Parameters.Item(1).Value = CInt(index)
+                RemoveCommand.Parameters.Item(1).Value = index
                 SqlConnection1.Open()
                 RemoveCommand.ExecuteNonQuery()
             End If
