@@ -147,7 +147,7 @@ Public Class ZENMERELTree
     Public Property [TBWidth]() As Unit
         Get
             ' Width applies to the location label, not to a text box.
-            Return CType(lblLocation.Width, Unit)
+            Return lblLocation.Width
         End Get
         Set(ByVal Value As Unit)
             lblLocation.Width = Value
@@ -441,7 +441,7 @@ Public Class ZENMERELTree
             ' selection, so choosing it clears the selection.
             Dim dummyNode As New RadTreeNode
             dummyNode.Text = "NO SELECTION"
-            dummyNode.Value = CType(-1, String)
+            dummyNode.Value = "-1"
             dummyNode.Category = "Root"
             RadTreeView1.Nodes.Add(dummyNode)
 
