@@ -57,10 +57,10 @@ Public Class ZENMERELTreeDropDown
     ''' </summary>
     Public Property Width() As Double
         Get
-            Return (CDbl(TextBox1.Width.Value) + CDbl(Image1.Width.Value))
+            Return (TextBox1.Width.Value + Image1.Width.Value)
         End Get
         Set(ByVal Value As Double)
-            TextBox1.Width = New Web.UI.WebControls.Unit(CDbl(Value) - CDbl(Image1.Width.Value))
+            TextBox1.Width = New Web.UI.WebControls.Unit(Value - Image1.Width.Value)
         End Set
     End Property
 
@@ -113,11 +113,11 @@ Public Class ZENMERELTreeDropDown
                     ' An id that is not in the tree is reset to -1, so the hidden field never
                     ' names a node the tree lacks.
                     TextBox1.Text = ""
-                    tb.Value = CStr(-1)
+                    tb.Value = "-1"
                 End If
             Else
                 TextBox1.Text = ""
-                tb.Value = CStr(-1)
+                tb.Value = "-1"
             End If
         End Set
     End Property
@@ -268,7 +268,7 @@ Public Class ZENMERELTreeDropDown
         DropTable = CType(Me.FindControl("Div1"), Web.UI.HtmlControls.HtmlControl)
         DropTable.Style.Item("visibility") = "Hidden"
 
-        TextBox1.TabIndex = CShort(0)
+        TextBox1.TabIndex = 0
         TextBox1.Attributes.Add("onkeypress", "ZENMERELTextBoxToUpper(event); return VerifyTextBoxKeypress(event,'" & Me.ClientID & "');")
 
         TreeView1.ExpandNodeOnSelect = False
@@ -391,13 +391,13 @@ Public Class ZENMERELTreeDropDown
         tb = CType(Me.FindControl("tbSelectedNodeID2"), HtmlControls.HtmlInputText)
         ' The hidden value must be numeric here; an empty string makes CDbl throw.
         If CDbl(tb.Value) <> -1 Then
-            Dim curNode As ComponentArt.Web.UI.TreeViewNode = TreeView1.FindNodeById(CStr(tb.Value))
+            Dim curNode As ComponentArt.Web.UI.TreeViewNode = TreeView1.FindNodeById(tb.Value)
             If Not curNode Is Nothing Then
                 TreeView1.SelectedNode = curNode
                 TextBox1.Text = TreeView1.SelectedNode.Text
             Else
                 TextBox1.Text = ""
-                tb.Value = CStr(-1)
+                tb.Value = "-1"
             End If
         End If
     End Sub
