@@ -240,7 +240,7 @@ Public Class Tree
         Else
             IncidentUpdate(-1)
         End If
-        Me.RegisterStartupScript("", "<script>CloseDialog(" + "'" + CStr(-1) + "'" + ");</script>")
+        Me.RegisterStartupScript("", "<script>CloseDialog(" + "'" + "-1" + "'" + ");</script>")
     End Sub
 End Class
 End Namespace
