@@ -100,7 +100,7 @@ Public Class AddEditNode
             Dim test As String = Request.Params("newAbbreviationsAdded").ToString()
             ' The split keeps spaces, so "AB, CD" gives "AB" and " CD", and " CD" will not match
             ' "CD".
-            NewAbbreviationsArray = test.Split(CChar(","))
+            NewAbbreviationsArray = test.Split(","c)
         End If
 
     End Sub
