@@ -18,7 +18,7 @@ Public Class DatabaseServerConfig
         ' set a SELECT command
         Dim dbCmd As New SqlCommand
         dbCmd.CommandText = "dbo.[DatabaseServer_GetList]"
-        dbCmd.CommandType = 4  ' command type stored proceudre
+        dbCmd.CommandType = CommandType.StoredProcedure
         dbCmd.Connection = Me.SqlConnection1
 
         ' fill the data table from the SELECT
@@ -178,7 +178,7 @@ Public Class DatabaseServerConfig
         ' set a STORED PROCEDURE command
         Dim dbCmd As New SqlCommand
         dbCmd.CommandText = "dbo.[DatabaseServer_Delete]"
-        dbCmd.CommandType = 4  ' command type stored proceudre
+        dbCmd.CommandType = CommandType.StoredProcedure
         dbCmd.Connection = Me.SqlConnection1
 
         ' add the parameters so the stored procedure can be run
@@ -237,7 +237,7 @@ Public Class DatabaseServerConfig
         ' set a STORED PROCEDURE command
         Dim dbCmd As New SqlCommand
         dbCmd.CommandText = "dbo.[DatabaseServer_Update]"
-        dbCmd.CommandType = 4  ' command type stored proceudre
+        dbCmd.CommandType = CommandType.StoredProcedure
         dbCmd.Connection = Me.SqlConnection1
 
         ' add the parameters so the stored procedure can be run
@@ -313,7 +313,7 @@ Public Class DatabaseServerConfig
             ' set a STORED PROCEDURE command
             Dim dbCmd As New SqlCommand
             dbCmd.CommandText = "dbo.[DatabaseServer_Insert]"
-            dbCmd.CommandType = 4  ' command type stored proceudre
+            dbCmd.CommandType = CommandType.StoredProcedure
             dbCmd.Connection = Me.SqlConnection1
 
             ' add the parameters so the stored procedure can be run
@@ -371,7 +371,7 @@ Public Class DatabaseServerConfig
         Me.SqlConnection1.ConnectionString = Application("SQLConnectionString")
         Dim dbCmd As New SqlCommand
         dbCmd.CommandText = "dbo.[DatabaseServer_Test]"
-        dbCmd.CommandType = 4  ' command type stored proceudre
+        dbCmd.CommandType = CommandType.StoredProcedure
         dbCmd.Connection = Me.SqlConnection1
 
         ' add the parameters so the stored procedure can be run
