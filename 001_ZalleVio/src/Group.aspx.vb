@@ -33,8 +33,6 @@ Public Class Group
             ' there. Int32.Parse throws if groupid is missing or not numeric.
             ViewState.Add("group", Int32.Parse(Request.Params("groupid").ToString))
 
-            Dim str As String = Int32.Parse(Request.Params("groupid").ToString)
-
             GetGroupInfo()
             GetAssignedUsers()
             GetModulesInGroup()
