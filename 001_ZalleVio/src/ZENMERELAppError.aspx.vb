@@ -90,8 +90,7 @@ Private Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handl
         mm.Subject = "ZENMEREL REPORT EXEC ENTERPRISE APPLICATION ERROR"
         mm.Body = GetError(True)
         Try
-            Dim s As String = Application("bugSMTPhost")
-            SmtpMail.SmtpServer = s
+            SmtpMail.SmtpServer = Application("bugSMTPhost")
             SmtpMail.Send(mm)
         Catch xe As Exception
             _smessage = "The error report could not be sent: " & xe.Message
