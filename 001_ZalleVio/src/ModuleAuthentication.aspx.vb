@@ -30,18 +30,18 @@ Public Class ModuleAuthentication
             .Parameters.Add(New SqlClient.SqlParameter("@dataType", SqlDbType.VarChar, 50))
             .Parameters(0).Value = Key
         End With
-        Dim iRows As Object
+        Dim result As Object
         Try
             sqlConn.Open()
-            iRows = sqlCmd.ExecuteScalar
+            result = sqlCmd.ExecuteScalar
         Finally
             If sqlConn.State <> ConnectionState.Closed Then
                 sqlConn.Close()
             End If
         End Try
         ' A key with no stored row reads as "False", so that module's login starts unchecked.
-        If iRows Is DBNull.Value Or iRows Is Nothing Then iRows = "False"
-        Return iRows
+        If result Is DBNull.Value Or result Is Nothing Then result = "False"
+        Return result
     End Function
 
 
