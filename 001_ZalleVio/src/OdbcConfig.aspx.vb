@@ -86,9 +86,9 @@ Public Class OdbcConfig
     End Sub
     Private Sub UpdateQueryData()
         Dim SqlConnection As New SqlClient.SqlConnection(CType(Application("SQLConnectionString"), String))
-        Dim InsertCommand As New SqlClient.SqlCommand
+        Dim UpdateCommand As New SqlClient.SqlCommand
 
-        With InsertCommand
+        With UpdateCommand
             .CommandText = "dbo.[OdbcQueryUpdate]"
             .CommandType = CommandType.StoredProcedure
             .Connection = SqlConnection
@@ -139,16 +139,16 @@ Public Class OdbcConfig
         Dim UserName As String = tbUserName.Text
         Dim Password As String = tbPassword.Text
 
-        Dim ConnectionString As Odbc.OdbcConnection
+        Dim Connection As Odbc.OdbcConnection
 
         Try
             Dim Builder As New Odbc.OdbcConnectionStringBuilder()
             Builder.Dsn = DSN
             Builder("UID") = UserName
             Builder("PWD") = Password
-            ConnectionString = New Odbc.OdbcConnection(Builder.ConnectionString)
-            ConnectionString.Open()
-            ConnectionString.Close()
+            Connection = New Odbc.OdbcConnection(Builder.ConnectionString)
+            Connection.Open()
+            Connection.Close()
             lblResults.Text = "Successfully made connection."
         Catch ex As Exception
             lblResults.Text = "Failed. " & Server.HtmlEncode(ex.Message)
