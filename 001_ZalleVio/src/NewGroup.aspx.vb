@@ -97,17 +97,17 @@ Public Class NewGroup
         If tbGroupName.Text = String.Empty Then
             Exit Sub
         End If
-        Dim SelectCommand As New SqlClient.SqlCommand
+        Dim InsertCommand As New SqlClient.SqlCommand
         Dim GroupName As String
-        SelectCommand.CommandText = "dbo.[GroupInsert]"
-        SelectCommand.CommandType = CommandType.StoredProcedure
-        SelectCommand.Connection = SqlConnection1
-        SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_User", SqlDbType.Int, 4))
-        SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@Group", SqlDbType.VarChar, 50))
-        SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_Image", SqlDbType.UniqueIdentifier, 16))
-        SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_parentLocation", SqlDbType.Int, 4))
+        InsertCommand.CommandText = "dbo.[GroupInsert]"
+        InsertCommand.CommandType = CommandType.StoredProcedure
+        InsertCommand.Connection = SqlConnection1
+        InsertCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_User", SqlDbType.Int, 4))
+        InsertCommand.Parameters.Add(New SqlClient.SqlParameter("@Group", SqlDbType.VarChar, 50))
+        InsertCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_Image", SqlDbType.UniqueIdentifier, 16))
+        InsertCommand.Parameters.Add(New SqlClient.SqlParameter("@fk_parentLocation", SqlDbType.Int, 4))
         GroupName = tbGroupName.Text.Trim()
-        With SelectCommand.Parameters
+        With InsertCommand.Parameters
             .Item(0).Value = Session("userguid")
             .Item(1).Value = GroupName
             If DropDownList1.SelectedValue <> [Guid].Empty.ToString Then
@@ -121,7 +121,7 @@ Public Class NewGroup
 
         Try
             SqlConnection1.Open()
-            SelectCommand.ExecuteNonQuery()
+            InsertCommand.ExecuteNonQuery()
             SqlConnection1.Close()
             lblNewGroupInsertSuccess.Visible = True
             lblGroupNameAlreadyExists.Visible = False
