@@ -139,22 +139,22 @@ Public Class GroupModules
     End Sub
 
     Private Sub InsertMemberIntoRole(ByVal index As Integer, Optional ByVal ArrayOfItems() As Integer = Nothing)
-        Dim RemoveCommand As New SqlCommand
-        RemoveCommand.CommandText = "dbo." & "[GroupMemberRoleInsert]"
-        RemoveCommand.CommandType = CommandType.StoredProcedure
-        RemoveCommand.Connection = SqlConnection1
-        RemoveCommand.Parameters.Add( _
+        Dim InsertCommand As New SqlCommand
+        InsertCommand.CommandText = "dbo." & "[GroupMemberRoleInsert]"
+        InsertCommand.CommandType = CommandType.StoredProcedure
+        InsertCommand.Connection = SqlConnection1
+        InsertCommand.Parameters.Add( _
         New SqlParameter("@fk_User", SqlDbType.Int, 4))
-        RemoveCommand.Parameters.Add( _
+        InsertCommand.Parameters.Add( _
         New SqlParameter("@fk_GroupMember", SqlDbType.Int, 4))
-        RemoveCommand.Parameters.Add( _
+        InsertCommand.Parameters.Add( _
         New SqlParameter("@fk_Role", SqlDbType.Int, 4))
 
 
-        RemoveCommand.Parameters.Item(0).Value = Session("userguid")
+        InsertCommand.Parameters.Item(0).Value = Session("userguid")
 
         ' The role stays the same for every row, so it is set once outside the loop.
-        RemoveCommand.Parameters.Item(2).Value = Me.ViewState("role")
+        InsertCommand.Parameters.Item(2).Value = Me.ViewState("role")
         ' Any failure ends the remaining inserts, and earlier inserts stay in place. Finally
         ' closes the connection, and both lists are still rebound.
         Try
@@ -162,14 +162,14 @@ Public Class GroupModules
                 Dim i As Integer
                 SqlConnection1.Open()
                 For i = 0 To ArrayOfItems.Length - 1
-                    RemoveCommand.Parameters.Item(1).Value = CInt(ArrayOfItems.GetValue(i))
-                    RemoveCommand.ExecuteNonQuery()
+                    InsertCommand.Parameters.Item(1).Value = CInt(ArrayOfItems.GetValue(i))
+                    InsertCommand.ExecuteNonQuery()
                 Next
 
             Else
-                RemoveCommand.Parameters.Item(1).Value = index
+                InsertCommand.Parameters.Item(1).Value = index
                 SqlConnection1.Open()
-                RemoveCommand.ExecuteNonQuery()
+                InsertCommand.ExecuteNonQuery()
             End If
         Catch ex As Exception
         Finally
