@@ -77,15 +77,15 @@ Public Class TimeSettings
 
     Private Sub GetTimeSettings()
         Dim cmd As New SqlCommand
-        Dim cnString As New SqlConnection(CType(Application.Item("SQLConnectionString"), String))
+        Dim connection As New SqlConnection(CType(Application.Item("SQLConnectionString"), String))
         Dim result As Object
         With cmd
-            .Connection = cnString
+            .Connection = connection
             .CommandType = System.Data.CommandType.StoredProcedure
             .CommandText = "DataGet"
             Try
                 .Parameters.Add("@dataType", SqlDbType.VarChar, 50)
-                cnString.Open()
+                connection.Open()
 
                 .Parameters(0).Value = "TimeMode"
                 result = cmd.ExecuteScalar
@@ -121,24 +121,24 @@ Public Class TimeSettings
                     cbDaylightSavings.Checked = False
                 End If
             Finally
-                cnString.Close()
+                connection.Close()
             End Try
         End With
     End Sub
 
     Private Sub SaveTimeSettings()
         Dim cmd As New SqlCommand
-        Dim cnString As New SqlConnection(CType(Application.Item("SQLConnectionString"), String))
+        Dim connection As New SqlConnection(CType(Application.Item("SQLConnectionString"), String))
         Dim offSet As Integer
         With cmd
-            .Connection = cnString
+            .Connection = connection
             .CommandType = System.Data.CommandType.StoredProcedure
             .CommandText = "DataUpdate"
 
             Try
                 .Parameters.Add("@dataType", SqlDbType.VarChar, 50)
                 .Parameters.Add("@data", SqlDbType.VarChar, 7000)
-                cnString.Open()
+                connection.Open()
 
                 '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
                 '   TimeMode
@@ -191,7 +191,7 @@ Public Class TimeSettings
                 .Parameters(1).Value = IIf(cbDaylightSavings.Checked, "True", "False")
                 .ExecuteNonQuery()
             Finally
-                cnString.Close()
+                connection.Close()
             End Try
         End With
     End Sub
