@@ -156,12 +156,12 @@ Public Class Tree
     End Sub
 
     Private Sub LoadTree()
-        Dim cnString As New SqlClient.SqlConnection(CStr(Page.Application("SQLConnectionString")))
+        Dim connection As New SqlClient.SqlConnection(CStr(Page.Application("SQLConnectionString")))
         Dim cmd As New SqlClient.SqlCommand
         Dim da As SqlClient.SqlDataAdapter
         Dim dt As Data.DataTable
         With cmd
-            .Connection = cnString
+            .Connection = connection
             .CommandText = "dbo.[HierarchicalTABLEListLoad]"
             .CommandType = CommandType.StoredProcedure
             .Parameters.Add("@TableName", SqlDbType.VarChar, 50)
@@ -175,7 +175,7 @@ Public Class Tree
             End If
             .Parameters(2).Value = False
             Try
-            cnString.Open()
+            connection.Open()
             da = New SqlClient.SqlDataAdapter(cmd)
             dt = New Data.DataTable("TreeTable")
             da.Fill(dt)
@@ -188,7 +188,7 @@ Public Class Tree
             dd1.DropDown.Items.Add(New RadComboBoxItem("", "-1"))
 
             Finally
-            cnString.Close()
+            connection.Close()
             End Try
         End With
     End Sub
