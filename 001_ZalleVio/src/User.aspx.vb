@@ -351,7 +351,7 @@ Public Class User
         Me.ddCompany.TableName = "SQL:Exec Companylist " & Me.Session.Item("userguid").ToString
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnAddUser.Click
+    Private Sub BtnAddUser_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnAddUser.Click
         Response.Redirect("User.aspx?userid=0")
     End Sub
 End Class
