@@ -97,10 +97,10 @@ Public Class AddEditNode
         ' Get any new abbreviations submitted to Treesetup.aspx with this request to see if any more 
         ' new abbreviations should be allowed to be passed to treesetup.aspx.
         If Request.Params("newAbbreviationsAdded") IsNot Nothing Then
-            Dim test As String = Request.Params("newAbbreviationsAdded").ToString()
+            Dim newAbbreviationsAdded As String = Request.Params("newAbbreviationsAdded").ToString()
             ' The split keeps spaces, so "AB, CD" gives "AB" and " CD", and " CD" will not match
             ' "CD".
-            NewAbbreviationsArray = test.Split(","c)
+            NewAbbreviationsArray = newAbbreviationsAdded.Split(","c)
         End If
 
     End Sub
