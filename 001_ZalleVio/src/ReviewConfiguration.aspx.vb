@@ -321,17 +321,17 @@ Partial Class ReviewConfiguration
         Dim LevelNameDefinded As Boolean
         Dim Level As Integer
         Dim Error1 As Boolean = False
-        Dim tblLevel As JalteNor.ZENMERELTextBox
+        Dim tbLevel As JalteNor.ZENMERELTextBox
         'Validate that all fields of the group levels textbooks contain text
         '***********************************************************
         For Each DLitm In dlLevels.Items
             If DLitm.ItemType = ListItemType.AlternatingItem Or DLitm.ItemType = ListItemType.Item Then
                 If DLitm.ItemType = ListItemType.AlternatingItem Then
-                    tblLevel = DLitm.FindControl("tbLevel2")
+                    tbLevel = DLitm.FindControl("tbLevel2")
                 Else
-                    tblLevel = DLitm.FindControl("tbLevel1")
+                    tbLevel = DLitm.FindControl("tbLevel1")
                 End If
-                If tblLevel.Text = "" Then
+                If tbLevel.Text = "" Then
                     Error1 = True
                     ' If a level also lacks a reviewer, the message set further down replaces this
                     ' one, and that tab is the one shown.
@@ -388,18 +388,18 @@ Partial Class ReviewConfiguration
         Dim LevelTable As DataTable = Me.ViewState("TableAssignedLevels")
         Dim LiProcessQueue As New ArrayList
         Dim LiItem As ListItem
-        Dim ProcessColumn As DataRow
+        Dim ProcessRow As DataRow
         ' Selected items are queued and removed after the loop, because removing them from the
         ' collection while iterating over it would break the enumeration.
         For Each LiItem In lbGroupUsers.Items
             If LiItem.Selected Then
-                ProcessColumn = LevelTable.NewRow
-                ProcessColumn("UserID") = LiItem.Value
-                ProcessColumn("Name") = LiItem.Text
+                ProcessRow = LevelTable.NewRow
+                ProcessRow("UserID") = LiItem.Value
+                ProcessRow("Name") = LiItem.Text
                 ' Users go to the level currently shown in ddLevelSelect. An empty selection fails
                 ' in CInt.
-                ProcessColumn("Level") = CInt(ddLevelSelect.DropDown.SelectedValue)
-                LevelTable.Rows.Add(ProcessColumn)
+                ProcessRow("Level") = CInt(ddLevelSelect.DropDown.SelectedValue)
+                LevelTable.Rows.Add(ProcessRow)
                 LiProcessQueue.Add(LiItem)
             End If
         Next
@@ -539,18 +539,18 @@ Partial Class ReviewConfiguration
             If ddLevelCount.DropDown.Text <> "0" And ddLevelCount.DropDown.Text <> "" Then
                 Dim DLitm As DataListItem
                 For Each DLitm In dlLevels.Items
-                    Dim tblLevel As JalteNor.ZENMERELTextBox
+                    Dim tbLevel As JalteNor.ZENMERELTextBox
                     If DLitm.ItemType = ListItemType.AlternatingItem Or DLitm.ItemType = ListItemType.Item Then
                         If DLitm.ItemType = ListItemType.Item Then
-                            tblLevel = DLitm.FindControl("tbLevel1")
+                            tbLevel = DLitm.FindControl("tbLevel1")
                         Else
-                            tblLevel = DLitm.FindControl("tblevel2")
+                            tbLevel = DLitm.FindControl("tblevel2")
                         End If
                         ' The level number is the item's position in dlLevels, starting at 1, and
                         ' not a stored value.
                         cmdGetActions.Parameters(0).Value = i
                         cmdGetActions.Parameters(1).Value = CInt(ddGroup.DropDown.SelectedValue)
-                        cmdGetActions.Parameters(2).Value = tblLevel.Text
+                        cmdGetActions.Parameters(2).Value = tbLevel.Text
                         cmdGetActions.ExecuteNonQuery()
                         i += 1
                     End If
@@ -627,7 +627,7 @@ Partial Class ReviewConfiguration
             GetLevelNames.Fill(TableLevelNamesNumbers)
             Dim TableLevelNames As DataTable = TableLevelNamesNumbers.Tables(0)
             Dim i As Integer
-            Dim tblLevel As JalteNor.ZENMERELTextBox
+            Dim tbLevel As JalteNor.ZENMERELTextBox
             Dim LevelNameArrayList As New ArrayList
             If TableLevelNames.Rows.Count > 0 Then
 
@@ -637,15 +637,15 @@ Partial Class ReviewConfiguration
                 For Each DLitm In dlLevels.Items
                     If DLitm.ItemType = ListItemType.AlternatingItem Or DLitm.ItemType = ListItemType.Item Then
                         If DLitm.ItemType = ListItemType.AlternatingItem Then
-                            tblLevel = DLitm.FindControl("tbLevel2")
+                            tbLevel = DLitm.FindControl("tbLevel2")
                         Else
-                            tblLevel = DLitm.FindControl("tbLevel1")
+                            tbLevel = DLitm.FindControl("tbLevel1")
                         End If
                         ' Name rows are read by position. ReviewGroupLevelsGet must return them in
                         ' level order and at least one per level item, or Rows(i) goes out of
                         ' range.
                         LevelNameArrayList.Add(TableLevelNames.Rows(i)("LevelName"))
-                        tblLevel.Text = Trim(TableLevelNames.Rows(i)("LevelName"))
+                        tbLevel.Text = Trim(TableLevelNames.Rows(i)("LevelName"))
                         i += 1
                     End If
                 Next DLitm
@@ -732,16 +732,16 @@ Partial Class ReviewConfiguration
         End If
         LevelNames.Clear()
         Dim DLitm As DataListItem
-        Dim tblLevel As JalteNor.ZENMERELTextBox
+        Dim tbLevel As JalteNor.ZENMERELTextBox
         Dim i As Integer
         For Each DLitm In dlLevels.Items
             If DLitm.ItemType = ListItemType.AlternatingItem Or DLitm.ItemType = ListItemType.Item Then
                 If DLitm.ItemType = ListItemType.AlternatingItem Then
-                    tblLevel = DLitm.FindControl("tbLevel2")
+                    tbLevel = DLitm.FindControl("tbLevel2")
                 Else
-                    tblLevel = DLitm.FindControl("tbLevel1")
+                    tbLevel = DLitm.FindControl("tbLevel1")
                 End If
-                LevelNames.Add(tblLevel.Text)
+                LevelNames.Add(tbLevel.Text)
                 ' A count of 0 empties the name list, which leaves the level selector with no
                 ' items.
                 If ddLevelCount.DropDown.SelectedValue = "0" Then
