@@ -191,8 +191,6 @@ Public Class ZENMERELTree
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim isCallBack As Boolean = Me.IsTreeCallBack
-
 
     End Sub
 
