@@ -82,7 +82,6 @@ Public Class Tree
     End Sub
 
     Private Sub RadTreeView1_NodeClick(ByVal o As Object, ByVal e As Telerik.WebControls.RadTreeNodeEventArgs) Handles RadTreeView1.NodeClick
-        Dim selNode As RadComboBoxItem = dd1.DropDown.FindItemByValue(RadTreeView1.SelectedNode.Value)
         If Request.Params("tablename") = "location" Then
             LocationUpdate(CInt(RadTreeView1.SelectedNode.Value))
         Else
