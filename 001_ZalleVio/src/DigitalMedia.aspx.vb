@@ -80,9 +80,6 @@ Public Class DigitalMedia
     End Function
 
     Private Function uploaddata(ByVal newmediaguidname As String) As Boolean
-        Dim xmlDocument As New System.Xml.XmlDocument
-
-        Dim TemplateAndUpdateFileName As String = ""
         Dim PathToXMLDataFolder As String = FindDataFolderPath() + "\Data"
         Dim PathToUpdateFolder As String = PathToXMLDataFolder + "\"
         Try
