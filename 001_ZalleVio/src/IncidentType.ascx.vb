@@ -76,7 +76,7 @@ Public Class IncidentType
 
             tbIncidentType.Width = Value
             ' The Ajax panel gets the same width, so the panel and the label stay equal.
-            CType(RadAjaxPanel2, WebControl).Width = Value
+            RadAjaxPanel2.Width = Value
 
         End Set
     End Property
