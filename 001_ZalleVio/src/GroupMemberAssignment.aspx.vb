@@ -48,8 +48,8 @@ Public Class GroupMemberAssignment
         ' This runs on every request, including postbacks, so the GroupMenu1 control always
         ' receives the group id. The page cannot work without that control.
         Dim ctrl As Control = FindControl("GroupMenu1")
-        Dim repuserobject As GroupMenu = CType(ctrl, GroupMenu)
-        repuserobject.GroupID = CInt(ViewState.Item("group"))
+        Dim menu As GroupMenu = CType(ctrl, GroupMenu)
+        menu.GroupID = CInt(ViewState.Item("group"))
     End Sub
     Private Sub GetGroupName()
         'create the command object and set its properties
