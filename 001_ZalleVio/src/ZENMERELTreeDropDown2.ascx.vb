@@ -520,13 +520,13 @@ Public Class ZENMERELTreeDropDown
     ''' </summary>
     Private Sub AddChild(ByVal dr As SqlDataReader, ByVal parent As TreeItem)
         'declaring a newmember of class TreeItem so as to append nodes to the parent passed to this proc
-        Dim memberX As New TreeItem
-        memberX.Parent = parent
-        memberX.Id = dr.GetInt32(0)
-        memberX.Name = dr.GetString(1)
-        memberX.Abbrev = dr.GetString(2)
-        memberX.isDeleted = CBool(dr(4))
-        parent.Children.Add(memberX)
+        Dim item As New TreeItem
+        item.Parent = parent
+        item.Id = dr.GetInt32(0)
+        item.Name = dr.GetString(1)
+        item.Abbrev = dr.GetString(2)
+        item.isDeleted = CBool(dr(4))
+        parent.Children.Add(item)
 
     End Sub
 
