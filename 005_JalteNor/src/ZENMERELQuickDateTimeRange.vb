@@ -151,15 +151,15 @@ Public Class ZENMERELQuickDateTimeRange
                     'Go back to the first day of this week
                     Dim day_of_week As DayOfWeek = clientDateTime.DayOfWeek
 
-                    Dim monday_of_this_week As DateTime
+                    Dim first_day_of_this_week As DateTime
                     ' DayOfWeek numbers run Sunday=0 to Saturday=6. This steps back to the most
                     ' recent FirstDayWeek, counting today. For example, with Monday first,
                     ' Wednesday gives (7+3-1) Mod 7 = 2 days back.
-                    monday_of_this_week = clientDateTime.AddDays(-((7 + CInt(day_of_week) - CInt(firstDayOfWeek)) Mod 7))
+                    first_day_of_this_week = clientDateTime.AddDays(-((7 + CInt(day_of_week) - CInt(firstDayOfWeek)) Mod 7))
 
                     ' The range covers seven days from FirstDayWeek, and both ends keep the
                     ' client's current time of day.
-                    Dim return_value() As DateTime = {monday_of_this_week, monday_of_this_week.AddDays(6)}
+                    Dim return_value() As DateTime = {first_day_of_this_week, first_day_of_this_week.AddDays(6)}
 
                     Me._startDate.xDate = return_value(0)
                     Me._endDate.xDate = return_value(1)
