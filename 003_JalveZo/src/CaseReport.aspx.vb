@@ -214,9 +214,9 @@ Partial Public Class CaseReportMain
 
         el.SelectSingleNode("/ReportMainInfo/CaseMainInfo/CaseNumber").InnerText = tbCaseNumber.Text
         el.SelectSingleNode("/ReportMainInfo/CaseMainInfo/Reference").InnerText = tbCaseNumber.Text
-        el.SelectSingleNode("/ReportMainInfo/CaseMainInfo/IsConfidential").InnerText = CType(cbIsConfidential, CheckBox).Checked.ToString
-        el.SelectSingleNode("/ReportMainInfo/CaseMainInfo/IsJuvenileRelated").InnerText = CType(cbIsJuvenileRelated, CheckBox).Checked.ToString
-        el.SelectSingleNode("/ReportMainInfo/CaseMainInfo/IsDomesticViolenceRelated").InnerText = CType(cbDomesticViolence, CheckBox).Checked.ToString
+        el.SelectSingleNode("/ReportMainInfo/CaseMainInfo/IsConfidential").InnerText = cbIsConfidential.Checked.ToString
+        el.SelectSingleNode("/ReportMainInfo/CaseMainInfo/IsJuvenileRelated").InnerText = cbIsJuvenileRelated.Checked.ToString
+        el.SelectSingleNode("/ReportMainInfo/CaseMainInfo/IsDomesticViolenceRelated").InnerText = cbDomesticViolence.Checked.ToString
 
         el.SelectSingleNode("/ReportMainInfo/CaseMainInfo/ReportRecorder").InnerText = ddUserList.SelectedText()
         ReportRecorderAttr = doc.CreateAttribute("Id")

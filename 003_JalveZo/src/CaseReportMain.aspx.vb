@@ -178,7 +178,7 @@ Partial Public Class CaseReportMain
         _Attempted = _xmlDoc.CreateElement("IsAttempted")
 
         _Name.InnerText = IncidentTypes1.Text
-        _Attempted.InnerText = CType(cbAttempted, CheckBox).Checked.ToString()
+        _Attempted.InnerText = cbAttempted.Checked.ToString()
 
         _incident.AppendChild(_Name)
         _incident.AppendChild(_Attempted)
@@ -265,7 +265,7 @@ Partial Public Class CaseReportMain
         _xmlEL = _xmlDoc.DocumentElement
 
         _Node = _xmlEL.SelectSingleNode("/ReportMainInfo/CaseMainInfo/HateCrimeIncidents")
-        _Node.SetAttribute("IsHateCrimeRelated", CType(cbHateCrimeRelated, CheckBox).Checked.ToString())
+        _Node.SetAttribute("IsHateCrimeRelated", cbHateCrimeRelated.Checked.ToString())
         _costItem = _xmlDoc.CreateElement("HateCrimeIncident")
         _costItem.SetAttribute("Id", Id)
         _costItem.SetAttribute("IsDeleted", "False")
@@ -429,9 +429,9 @@ Partial Public Class CaseReportMain
         _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/AlarmPoint").InnerText = tbAlarmPoint.Text
         _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/AllClear").InnerText = tmAllC.Text
 
-        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/WasFireDeptNotified").InnerText = CType(cbFireDepartmentNotified, CheckBox).Checked.ToString()
-        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/WasSecurityDeptNotified").InnerText = CType(cbSecurityDepartmentNotified, CheckBox).Checked.ToString()
-        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/WasMaintenanceNotified").InnerText = CType(cbMaintenanceNotified, CheckBox).Checked.ToString()
+        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/WasFireDeptNotified").InnerText = cbFireDepartmentNotified.Checked.ToString()
+        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/WasSecurityDeptNotified").InnerText = cbSecurityDepartmentNotified.Checked.ToString()
+        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/WasMaintenanceNotified").InnerText = cbMaintenanceNotified.Checked.ToString()
 
 
         hdnXML.Value = _xmlEL.OuterXml
@@ -451,14 +451,14 @@ Partial Public Class CaseReportMain
 
         _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/DamagedItems").InnerText = tbItemsthatwereDamaged.Text
 
-        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/ItemRepairRequestNeeded").InnerText = CType(cbRepairRequestNeeded, CheckBox).Checked.ToString()
+        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/ItemRepairRequestNeeded").InnerText = cbRepairRequestNeeded.Checked.ToString()
         _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/SubmitDate/Date").InnerText = dtRS.Text
         _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/SubmitDate/Time").InnerText = tmRS.Text
 
         _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/SmokeSource").InnerText = tbSmokeSmellLocation.Text
-        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/WasFireOutOnArrival").InnerText = CType(cbFirewasOutUponArrival, CheckBox).Checked.ToString()
+        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/WasFireOutOnArrival").InnerText = cbFirewasOutUponArrival.Checked.ToString()
         _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/FireExtinguishedBy").InnerText = tbWhoExtinguishedFire.Text
-        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/WasFireExtUsed").InnerText = CType(cbFireExtinguisherUsed, CheckBox).Checked.ToString()
+        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/WasFireExtUsed").InnerText = cbFireExtinguisherUsed.Checked.ToString()
 
         _DamageType = _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/FireExtType")
         _DamageType.InnerText = ddExtinguisherType.SelectedText
@@ -475,7 +475,7 @@ Partial Public Class CaseReportMain
         _DamageType.InnerText = ddWasitReplaced.SelectedText
         _DamageType.SetAttribute("Id", ddWasitReplaced.SelectedValue.ToString())
 
-        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/WasFirePreventable").InnerText = CType(cbFireCouldhavebeenPrevented, CheckBox).Checked.ToString()
+        _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/WasFirePreventable").InnerText = cbFireCouldhavebeenPrevented.Checked.ToString()
         _xmlEL.SelectSingleNode("/ReportMainInfo/FireInfo/HowWasFirePreventable").InnerText = tbHow.Text
 
         hdnXML.Value = _xmlEL.OuterXml
@@ -554,7 +554,7 @@ Partial Public Class CaseReportMain
         _offender.InnerText = ddOffender.SelectedText
         _offender.SetAttribute("Id", ddOffender.SelectedValue.ToString())
 
-        _xmlEL.SelectSingleNode("/ReportMainInfo/InjuryInfo/WasWellLit").InnerText = CType(cbAccidentAreaWasWellLit, CheckBox).Checked.ToString()
+        _xmlEL.SelectSingleNode("/ReportMainInfo/InjuryInfo/WasWellLit").InnerText = cbAccidentAreaWasWellLit.Checked.ToString()
         _xmlEL.SelectSingleNode("/ReportMainInfo/InjuryInfo/WellLitExplanation").InnerText = tbExplainWhyNotWellLit.Text
 
         _xmlEL.SelectSingleNode("/ReportMainInfo/InjuryInfo/FirstAidGiven").InnerText = tbFirstAidRendered.Text
@@ -601,7 +601,7 @@ Partial Public Class CaseReportMain
         _TheftInfo.SetAttribute("HasTheftInfo", cbTheft.Checked.ToString())
 
 
-        _xmlEL.SelectSingleNode("/ReportMainInfo/TheftInfo/IsRetailTheft").InnerText = CType(cbRetailTheft, CheckBox).Checked.ToString()
+        _xmlEL.SelectSingleNode("/ReportMainInfo/TheftInfo/IsRetailTheft").InnerText = cbRetailTheft.Checked.ToString()
         _xmlEL.SelectSingleNode("/ReportMainInfo/TheftInfo/LocationFirstObserved").InnerText = tbFirstObservedTime.Text
 
         _xmlEL.SelectSingleNode("/ReportMainInfo/TheftInfo/TimeFirstObserved/Date").InnerText = dtFO.Text
@@ -1121,7 +1121,7 @@ Partial Public Class CaseReportMain
             If Me.ddSceneofAccidentExaminedBy.SelectedValue <> -1 Then .Item(10).Value = Me.ddSceneofAccidentExaminedBy.SelectedValue
             ' Always sent, so an unchecked box saves False rather than being omitted; on load a
             ' null column leaves the box as it was.
-            .Item(11).Value = CType(Me.cbAccidentAreaWasWellLit, CheckBox).Checked
+            .Item(11).Value = Me.cbAccidentAreaWasWellLit.Checked
             ' The list values 1 and 0 feed a Bit parameter, and LoadInjuryReport maps the bit back
             ' to 1 or 0 and null to -1, so all three values have to stay in the list.
             If Me.ddOffenderInvolved.SelectedValue <> -1 Then .Item(12).Value = Me.ddOffenderInvolved.SelectedValue
@@ -1204,7 +1204,7 @@ Partial Public Class CaseReportMain
                 Me.tbContributingFactors.Text = rdr("ContributingFactors")
                 Me.ddOfficerGivingFirstAid.SelectedValue = rdr("fk_FirstAidOfficer")
                 Me.ddSceneofAccidentExaminedBy.SelectedValue = rdr("fk_SceneOfficer")
-                If rdr("WasWellLit") IsNot DBNull.Value Then CType(Me.cbAccidentAreaWasWellLit, CheckBox).Checked = rdr("WasWellLit")
+                If rdr("WasWellLit") IsNot DBNull.Value Then Me.cbAccidentAreaWasWellLit.Checked = rdr("WasWellLit")
                 If rdr("WasOffenderInvolved") Is DBNull.Value Then
                     Me.ddOffenderInvolved.SelectedValue = -1
                 Else
@@ -1329,7 +1329,7 @@ Partial Public Class CaseReportMain
             End If
 
             ' Always sent, so an unchecked box stores False.
-            .Item(16).Value = CType(Me.cbRetailTheft, CheckBox).Checked
+            .Item(16).Value = Me.cbRetailTheft.Checked
         End With
 
         ' An exception here passes through the Finally, so OfficerWitnessInsert after this block
@@ -1411,7 +1411,7 @@ Partial Public Class CaseReportMain
                 Me.tbApprehension.Text = rdr("LocationOfApprehension")
                 Me.tbFirstObservedTime.Text = rdr("LocationFirstObserved")
                 If rdr("IsRetailTheft") IsNot DBNull.Value Then
-                    CType(Me.cbRetailTheft, CheckBox).Checked = CType(rdr("IsRetailTheft"), Boolean)
+                    Me.cbRetailTheft.Checked = CType(rdr("IsRetailTheft"), Boolean)
                 End If
 
             End If
@@ -1423,7 +1423,7 @@ Partial Public Class CaseReportMain
 
         ' Runs after the reader is closed and even when no row came back, so the panel always
         ' matches the checkbox as it stands.
-        If CType(Me.cbRetailTheft, CheckBox).Checked Then
+        If Me.cbRetailTheft.Checked Then
             Me.pnlTheftcb.Style.Add("display", "block")
         Else
             Me.pnlTheftcb.Style.Add("display", "none")

@@ -1523,7 +1523,7 @@ Partial Public Class CaseReportMainOffline
                 .Item(15).Value = tmFO.xDateTime
             End If
             ' This is always sent, so an unchecked box stores False.
-            .Item(16).Value = CType(cbRetailTheft, CheckBox).Checked
+            .Item(16).Value = cbRetailTheft.Checked
         End With
         Try
             Sqlconnection1.Open()
@@ -1622,9 +1622,9 @@ Partial Public Class CaseReportMainOffline
                 tbFirstObservedTime.Text = SqlRecordset("LocationFirstObserved")
                 If SqlRecordset("IsRetailTheft") Is System.DBNull.Value Then
                 Else
-                    CType(cbRetailTheft, CheckBox).Checked = SqlRecordset("IsRetailTheft")
+                    cbRetailTheft.Checked = SqlRecordset("IsRetailTheft")
                 End If
-                If CType(cbRetailTheft, CheckBox).Checked = True Then
+                If cbRetailTheft.Checked = True Then
                 End If
             End If
             SqlRecordset.Close()
@@ -1993,7 +1993,7 @@ Partial Public Class CaseReportMainOffline
                 SqlCmd.Parameters()(0).Value = Session("userguid")
                 SqlCmd.Parameters()(1).Value = New Guid(Request.Params("reportid"))
                 SqlCmd.Parameters()(2).Value = SelectedValue
-                SqlCmd.Parameters()(3).Value = CType(cbAttempted, CheckBox).Checked
+                SqlCmd.Parameters()(3).Value = cbAttempted.Checked
                 Try
                     Sqlconnection1.Open()
 

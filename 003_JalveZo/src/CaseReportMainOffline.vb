@@ -110,7 +110,7 @@ Partial Public Class CaseReportMainOffline
 
                 ' Checkboxes are always sent, so an unchecked box saves False and never leaves the
                 ' column unset.
-                .Item(9).Value = CType(cbFirewasOutUponArrival, CheckBox).Checked
+                .Item(9).Value = cbFirewasOutUponArrival.Checked
 
                 If tbItemsthatwereDamaged.Text.Length > 0 Then
                     ' Item(21) is @DamagedItems and Item(10) is @DamagedPropertyDesc. The controls
@@ -139,9 +139,9 @@ Partial Public Class CaseReportMainOffline
                 If tbAlarmPoint.Text.Length > 0 Then
                     .Item(16).Value = tbAlarmPoint.Text
                 End If
-                .Item(17).Value = CType(cbFireDepartmentNotified, CheckBox).Checked
-                .Item(18).Value = CType(cbSecurityDepartmentNotified, CheckBox).Checked
-                .Item(19).Value = CType(cbMaintenanceNotified, CheckBox).Checked
+                .Item(17).Value = cbFireDepartmentNotified.Checked
+                .Item(18).Value = cbSecurityDepartmentNotified.Checked
+                .Item(19).Value = cbMaintenanceNotified.Checked
                 If ddWasAnyoneInjured.SelectedValue <> -1 Then
                     .Item(20).Value = ddWasAnyoneInjured.SelectedValue
                 End If
@@ -150,7 +150,7 @@ Partial Public Class CaseReportMainOffline
                 End If
 
                 'name changed: not DateTaken now but Repair Submit Date
-                .Item(22).Value = CType(cbRepairRequestNeeded, CheckBox).Checked
+                .Item(22).Value = cbRepairRequestNeeded.Checked
                 If Not tmRS.xIsEmpty Then
                     .Item(23).Value = tmRS.xDateTime
                 End If
@@ -160,7 +160,7 @@ Partial Public Class CaseReportMainOffline
                 If tbWhoExtinguishedFire.Text.Length > 0 Then
                     .Item(25).Value = tbWhoExtinguishedFire.Text
                 End If
-                .Item(26).Value = CType(cbFireExtinguisherUsed, CheckBox).Checked
+                .Item(26).Value = cbFireExtinguisherUsed.Checked
                 If ddExtinguisherType.SelectedValue <> -1 Then
                     .Item(27).Value = ddExtinguisherType.SelectedValue
                 End If
@@ -173,7 +173,7 @@ Partial Public Class CaseReportMainOffline
                 If tbWherewasExtinguisherTakenFrom.Text.Length > 0 Then
                     .Item(30).Value = tbWherewasExtinguisherTakenFrom.Text
                 End If
-                .Item(31).Value = CType(cbFireCouldhavebeenPrevented, CheckBox).Checked
+                .Item(31).Value = cbFireCouldhavebeenPrevented.Checked
                 ' This is the only text field sent even when it is empty, so a blank box passes an
                 ' empty string rather than leaving the parameter unset.
                 .Item(32).Value = tbHow.Text
@@ -249,7 +249,7 @@ Partial Public Class CaseReportMainOffline
                     ' A null bit column leaves the checkbox in whatever state it already had
                     ' rather than clearing it.
                     If Not oReader.Item("WasFireOutOnArrival") Is DBNull.Value Then
-                        CType(cbFirewasOutUponArrival, CheckBox).Checked = oReader.Item("WasFireOutOnArrival")
+                        cbFirewasOutUponArrival.Checked = oReader.Item("WasFireOutOnArrival")
                     End If
                     tbItemsthatwereDamaged.Text = oReader.Item("DamagedItems")
                     ddPersonWhoStartedFire.SelectedValue = oReader.Item("fk_PersonStartedFire")
@@ -265,15 +265,15 @@ Partial Public Class CaseReportMainOffline
                     ddFireReportedBy.SelectedValue = oReader.Item("fk_PersonReported")
                     tbAlarmPoint.Text = oReader.Item("AlarmPoint")
                     If Not oReader.Item("WasFireDeptNotified") Is DBNull.Value Then
-                        CType(cbFireDepartmentNotified, CheckBox).Checked = _
+                        cbFireDepartmentNotified.Checked = _
                         oReader.Item("WasFireDeptNotified")
                     End If
                     If Not oReader.Item("WasSecurityDeptNotified") Is DBNull.Value Then
-                        CType(cbSecurityDepartmentNotified, CheckBox).Checked = _
+                        cbSecurityDepartmentNotified.Checked = _
                         oReader.Item("WasSecurityDeptNotified")
                     End If
                     If Not oReader.Item("WasMaintenanceNotified") Is DBNull.Value Then
-                        CType(cbMaintenanceNotified, CheckBox).Checked = _
+                        cbMaintenanceNotified.Checked = _
                         oReader.Item("WasMaintenanceNotified")
                     End If
 
@@ -285,7 +285,7 @@ Partial Public Class CaseReportMainOffline
 
                     tbWhatWasBurnedDamaged.Text = oReader.Item("DamagedPropertyDesc")
                     If Not oReader.Item("ItemRepairRequestNeeded") Is DBNull.Value Then
-                        CType(cbRepairRequestNeeded, CheckBox).Checked = _
+                        cbRepairRequestNeeded.Checked = _
                         oReader.Item("ItemRepairRequestNeeded")
                     End If
                     If Not oReader.Item("ItemRepairSubmitDate") Is DBNull.Value Then
@@ -297,7 +297,7 @@ Partial Public Class CaseReportMainOffline
                     htmlc = FindControl("DivFireExtinguisher")
 
                     If Not oReader.Item("WasFireExtUsed") Is DBNull.Value Then
-                        CType(cbFireExtinguisherUsed, CheckBox).Checked = _
+                        cbFireExtinguisherUsed.Checked = _
                         oReader.Item("WasFireExtUsed")
                     End If
                     ddExtinguisherType.SelectedValue = oReader.Item("fk_FireExtType")
@@ -316,7 +316,7 @@ Partial Public Class CaseReportMainOffline
 
                     tbWherewasExtinguisherTakenFrom.Text = oReader.Item("FireExtLocation")
                     If Not oReader.Item("WasFirePreventable") Is DBNull.Value Then
-                        CType(cbFireCouldhavebeenPrevented, CheckBox).Checked = _
+                        cbFireCouldhavebeenPrevented.Checked = _
                         oReader.Item("WasFirePreventable")
                     End If
                     tbHow.Text = oReader.Item("HowWasFirePreventable")
@@ -423,7 +423,7 @@ Partial Public Class CaseReportMainOffline
 
 
                 ' The well-lit checkbox is always sent, so unchecked saves False.
-                .Item(11).Value = CType(cbAccidentAreaWasWellLit, CheckBox).Checked
+                .Item(11).Value = cbAccidentAreaWasWellLit.Checked
 
                 ' 1 and 0 from this dropdown go to the @WasOffenderInvolved Bit parameter, and -1
                 ' leaves it unset.
@@ -517,7 +517,7 @@ Partial Public Class CaseReportMainOffline
 
 
                     If Not oReader.Item("WasWellLit") Is DBNull.Value Then
-                        CType(cbAccidentAreaWasWellLit, CheckBox).Checked = oReader.Item("WasWellLit")
+                        cbAccidentAreaWasWellLit.Checked = oReader.Item("WasWellLit")
                     End If
 
                     ' A null column maps to -1, the dropdown's "nothing chosen" entry, and a

@@ -1234,8 +1234,8 @@ Public Class DailyEventCountsByTimeofDayCombined
             Case ReportChartType.none
                 ' Hiding the chart alone would leave its space blank. Shrinking the header to 1.25
                 ' inches closes that gap.
-                CType(Me.ChartControl, DataDynamics.ActiveReports.ARControl).Visible = False
-                CType(Me.ReportHeader, DataDynamics.ActiveReports.Section).Height = 1.25
+                Me.ChartControl.Visible = False
+                Me.ReportHeader.Height = 1.25
 
         End Select
     End Sub
