@@ -371,7 +371,7 @@ Public Class ActivityReportMainOffline
             ' A report still in status 100 moves to 102 on its first save. MakeInitialXML also
             ' gives 102 as the status.
             If CType(Master, MasterPageReportOffline).ReportStatus = 100 Then
-                CType(Master, MasterPageReportOffline).ReportStatus = 102
+                CType(Master, MasterPageReportOffline).ReportStatus = JalteNor.ReportStatus.WorkInProgress
             End If
             If tbCaseNumber.Text.Length > 0 Then
                 CType(Master, MasterPageReportOffline).ReportNumber = tbCaseNumber.Text

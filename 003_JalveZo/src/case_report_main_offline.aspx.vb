@@ -81,7 +81,7 @@ Partial Public Class CaseReportMainOffline
 
             ' Status 100 is sent as 102. The change is made on MPR itself, so the master page sees
             ' 102 for the rest of the request.
-            If MPR.ReportStatus = 100 Then MPR.ReportStatus = 102
+            If MPR.ReportStatus = 100 Then MPR.ReportStatus = JalteNor.ReportStatus.WorkInProgress
             ' For ReportStatus
             .Item(6).Value = MPR.ReportStatus
 
