@@ -353,15 +353,15 @@ Public Class DailyEventCountsByDayofWeek
 
 
             With .Parameters
-                .Item(0).Value = CInt(USERTOGET)
-                .Item(1).Value = CDate(STARTDATE)
-                .Item(2).Value = CDate(ENDDATE)
-                .Item(3).Value = CInt(FK_USER)
-                .Item(4).Value = CStr(SESSIONID)
-                .Item(5).Value = CInt(FK_Group)
-                .Item(6).Value = CBool(_IncludeDetails)
-                .Item(7).Value = CStr(Activities)
-                .Item(8).Value = CStr(Locations)
+                .Item(0).Value = USERTOGET
+                .Item(1).Value = STARTDATE
+                .Item(2).Value = ENDDATE
+                .Item(3).Value = FK_USER
+                .Item(4).Value = SESSIONID
+                .Item(5).Value = FK_Group
+                .Item(6).Value = _IncludeDetails
+                .Item(7).Value = Activities
+                .Item(8).Value = Locations
             End With
         End With
 
