@@ -1739,7 +1739,7 @@ Partial Public Class CaseReportMain
 
             .Parameters(1).Value = Session("userguid")
 
-            .Parameters(2).Value = CType(Guid.NewGuid(), Guid)
+            .Parameters(2).Value = Guid.NewGuid()
             ' The new key goes into ViewState before the insert runs; the redirect reads it.
             Me.ViewState.Add("reportid", .Parameters(2).Value)
 
@@ -3821,7 +3821,7 @@ Partial Public Class CaseReportMain
             .Parameters.Add(New SqlParameter("@fk_Report", SqlDbType.UniqueIdentifier, 16))
 
             .Parameters(0).Value = CInt(Session("userguid"))
-            .Parameters(1).Value = CInt(ddOfficerWitness.SelectedValue)
+            .Parameters(1).Value = ddOfficerWitness.SelectedValue
             .Parameters(2).Value = New Guid(Me.ViewState("reportid").ToString)
 
             Try

@@ -950,7 +950,7 @@ Partial Public Class CaseReportMainOffline
             .Parameters.Add(objParameter)
 
             intUserID = CInt(Session("userguid"))
-            intOfficerID = CInt(ddOfficerWitness.SelectedValue)
+            intOfficerID = ddOfficerWitness.SelectedValue
             ' ViewState("reportid") must hold a GUID string or Guid. New Guid throws
             ' FormatException otherwise.
             gidReportID = New Guid(Me.ViewState("reportid").ToString)
@@ -1171,7 +1171,7 @@ Partial Public Class CaseReportMainOffline
 
             .Parameters(1).Value = Session("userguid")
 
-            .Parameters(2).Value = CType(Guid.NewGuid(), Guid)
+            .Parameters(2).Value = Guid.NewGuid()
             ' The new key goes into ViewState before the insert runs. UpdateReportDateTime and the
             ' witness callbacks rebuild a Guid from ViewState("reportid"), and they would fail if
             ' it were absent.
