@@ -364,7 +364,7 @@ Public Class ActivityReportMainOffline
             ' With no time entered, the client's current date is stored as the activity time.
             If Not timeReport.xIsEmpty Then
                 Dim us As New System.Globalization.CultureInfo("EN-US")
-                .Item(2).Value = CDate(timeReport.xDateTime)
+                .Item(2).Value = timeReport.xDateTime
             Else
                 .Item(2).Value = ZENMERELGlobals.GetClientDate
             End If
