@@ -41,7 +41,7 @@ Public Class EmergencyResponse_Activity
         Dim _uberReport As UberReport = DirectCast(Me.ParentReport, UberReport)
         Dim dset As DataSet = _uberReport.ReportData.DataSource
         Me.DataSource = dset
-        Me.DataMember = dset.Tables(2).TableName
+        Me.DataMember = dset.Tables(ZenmerelReportData.MainTable).TableName
         Me.UberDataset = dset
         _uberReport.ReportData.SubReportStarted(Me, Detail.Height)
     End Sub
