@@ -7,7 +7,7 @@ Public Class groupActivityAverageByDayUberReport
 
     Private _startdate As Date
     Private _enddate As Date
-    Private _usertoget As Integer
+    Private _grouptoget As Integer
     Private _fkuser As Integer
     Private _sessionid As String
     Private _connectionstring As String
@@ -59,10 +59,10 @@ Public Class groupActivityAverageByDayUberReport
 
     Public Property GROUPTOGET() As Integer
         Get
-            Return _usertoget
+            Return _grouptoget
         End Get
         Set(ByVal value As Integer)
-            _usertoget = value
+            _grouptoget = value
         End Set
     End Property
 

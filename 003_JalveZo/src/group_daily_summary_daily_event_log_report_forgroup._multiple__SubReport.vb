@@ -10,7 +10,7 @@ Public Class groupsummarydailyeventreport
 
     Private _startdate As Date
     Private _enddate As Date
-    Private _usertoget As Integer
+    Private _grouptoget As Integer
     Private _fkuser As Integer
     Private _sessionid As String
     Private _connectionstring As String
@@ -36,10 +36,10 @@ Public Class groupsummarydailyeventreport
 
     Public Property GROUPTOGET() As Integer
         Get
-            Return _usertoget
+            Return _grouptoget
         End Get
         Set(ByVal Value As Integer)
-            _usertoget = Value
+            _grouptoget = Value
         End Set
     End Property
     Public Property FK_USER() As Integer

@@ -11,7 +11,7 @@ Public Class groupactivityUberReport
 
     Private _startdate As DateTime
     Private _enddate As DateTime
-    Private _usertoget As Integer
+    Private _grouptoget As Integer
     Private _fkuser As Integer
     Private _sessionid As String
     Private _connectionstring As String
@@ -46,10 +46,10 @@ Public Class groupactivityUberReport
 
     Public Property GROUPTOGET() As Integer
         Get
-            Return _usertoget
+            Return _grouptoget
         End Get
         Set(ByVal Value As Integer)
-            _usertoget = Value
+            _grouptoget = Value
         End Set
     End Property
 
