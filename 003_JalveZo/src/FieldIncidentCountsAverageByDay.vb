@@ -450,7 +450,7 @@ Public Class FieldIncidentCountsAverageByDay
             ' shows all seven days in order. In a pie chart a zero day is skipped, so it gets no
             ' slice and no legend entry. Example: Sunday 0, Monday 5 in a pie puts Monday at point
             ' 0.
-            If _totalSunday <> CType(0, Double) Then
+            If _totalSunday <> 0 Then
                 ChartControl.Series(0).Points(iSeries).LegendText = "Sunday"
                 If ChartType <> ReportChartType.pie Then
                     ChartControl.Series(0).Points(iSeries).XValue = "Sunday"
@@ -465,7 +465,7 @@ Public Class FieldIncidentCountsAverageByDay
                 End If
             End If
 
-            If _totalMonday <> CType(0, Double) Then
+            If _totalMonday <> 0 Then
                 ChartControl.Series(0).Points(iSeries).LegendText = "Monday"
                 If ChartType <> ReportChartType.pie Then
                     ChartControl.Series(0).Points(iSeries).XValue = "Monday"
@@ -480,7 +480,7 @@ Public Class FieldIncidentCountsAverageByDay
                 End If
             End If
 
-            If _totalTuesday <> CType(0, Double) Then
+            If _totalTuesday <> 0 Then
                 ChartControl.Series(0).Points(iSeries).LegendText = "Tuesday"
                 If ChartType <> ReportChartType.pie Then
                     ChartControl.Series(0).Points(iSeries).XValue = "Tuesday"
@@ -495,7 +495,7 @@ Public Class FieldIncidentCountsAverageByDay
                 End If
             End If
 
-            If _totalWednesday <> CType(0, Double) Then
+            If _totalWednesday <> 0 Then
                 ChartControl.Series(0).Points(iSeries).LegendText = "Wednesday"
                 If ChartType <> ReportChartType.pie Then
                     ChartControl.Series(0).Points(iSeries).XValue = "Wednesday"
@@ -510,7 +510,7 @@ Public Class FieldIncidentCountsAverageByDay
                 End If
             End If
 
-            If _totalThursday <> CType(0, Double) Then
+            If _totalThursday <> 0 Then
                 ChartControl.Series(0).Points(iSeries).LegendText = "Thursday"
                 If ChartType <> ReportChartType.pie Then
                     ChartControl.Series(0).Points(iSeries).XValue = "Thursday"
@@ -525,7 +525,7 @@ Public Class FieldIncidentCountsAverageByDay
                 End If
             End If
 
-            If _totalFriday <> CType(0, Double) Then
+            If _totalFriday <> 0 Then
                 ChartControl.Series(0).Points(iSeries).LegendText = "Friday"
                 If ChartType <> ReportChartType.pie Then
                     ChartControl.Series(0).Points(iSeries).XValue = "Friday"
@@ -541,7 +541,7 @@ Public Class FieldIncidentCountsAverageByDay
             End If
 
             ' Saturday is the last point, so the index is not advanced after it.
-            If _totalSaturday <> CType(0, Double) Then
+            If _totalSaturday <> 0 Then
                 ChartControl.Series(0).Points(iSeries).LegendText = "Saturday"
                 If ChartType <> ReportChartType.pie Then
                     ChartControl.Series(0).Points(iSeries).XValue = "Saturday"

@@ -190,7 +190,7 @@ Partial Public Class Force
             ' SqlException, which LoadForce ignores.
             If SelectedValue = -1 Then
                 tbForce.Text = ""
-                fk_Force.Text = CStr(-1)
+                fk_Force.Text = "-1"
             End If
 
             ' Charge le titre de la force

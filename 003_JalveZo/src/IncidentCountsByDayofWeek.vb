@@ -415,11 +415,11 @@ Partial Public Class IncidentCountsByDayofWeek
                     ChartControl.Series(0).Points(curvalue).XValue = "Sunday"
                 End If
                 ChartControl.Series(0).Points(curvalue).YValues(0) = _totalSunday
-                curvalue = CDbl(curvalue) + CDbl(1)
+                curvalue = CDbl(curvalue) + 1
             Else
                 If Not ChartType = ReportChartType.pie Then
                     ChartControl.Series(0).Points(curvalue).XValue = "Sunday"
-                    curvalue = CDbl(curvalue) + CDbl(1)
+                    curvalue = CDbl(curvalue) + 1
                 End If
             End If
             If _totalMonday <> 0 Then
@@ -428,11 +428,11 @@ Partial Public Class IncidentCountsByDayofWeek
                     ChartControl.Series(0).Points(curvalue).XValue = "Monday"
                 End If
                 ChartControl.Series(0).Points(curvalue).YValues(0) = _totalMonday
-                curvalue = CDbl(curvalue) + CDbl(1)
+                curvalue = CDbl(curvalue) + 1
             Else
                 If Not ChartType = ReportChartType.pie Then
                     ChartControl.Series(0).Points(curvalue).XValue = "Monday"
-                    curvalue = CDbl(curvalue) + CDbl(1)
+                    curvalue = CDbl(curvalue) + 1
                 End If
             End If
             If _totalTuesday <> 0 Then
@@ -441,11 +441,11 @@ Partial Public Class IncidentCountsByDayofWeek
                     ChartControl.Series(0).Points(curvalue).XValue = "Tuesday"
                 End If
                 ChartControl.Series(0).Points(curvalue).YValues(0) = _totalTuesday
-                curvalue = CDbl(curvalue) + CDbl(1)
+                curvalue = CDbl(curvalue) + 1
             Else
                 If Not ChartType = ReportChartType.pie Then
                     ChartControl.Series(0).Points(curvalue).XValue = "Tuesday"
-                    curvalue = CDbl(curvalue) + CDbl(1)
+                    curvalue = CDbl(curvalue) + 1
                 End If
             End If
             If _totalWednesday <> 0 Then
@@ -454,11 +454,11 @@ Partial Public Class IncidentCountsByDayofWeek
                     ChartControl.Series(0).Points(curvalue).XValue = "Wednesday"
                 End If
                 ChartControl.Series(0).Points(curvalue).YValues(0) = _totalWednesday
-                curvalue = CDbl(curvalue) + CDbl(1)
+                curvalue = CDbl(curvalue) + 1
             Else
                 If Not ChartType = ReportChartType.pie Then
                     ChartControl.Series(0).Points(curvalue).XValue = "Wednesday"
-                    curvalue = CDbl(curvalue) + CDbl(1)
+                    curvalue = CDbl(curvalue) + 1
                 End If
             End If
             If _totalThursday <> 0 Then
@@ -467,11 +467,11 @@ Partial Public Class IncidentCountsByDayofWeek
                     ChartControl.Series(0).Points(curvalue).XValue = "Thursday"
                 End If
                 ChartControl.Series(0).Points(curvalue).YValues(0) = _totalThursday
-                curvalue = CDbl(curvalue) + CDbl(1)
+                curvalue = CDbl(curvalue) + 1
             Else
                 If Not ChartType = ReportChartType.pie Then
                     ChartControl.Series(0).Points(curvalue).XValue = "Thursday"
-                    curvalue = CDbl(curvalue) + CDbl(1)
+                    curvalue = CDbl(curvalue) + 1
                 End If
             End If
             If _totalFriday <> 0 Then
@@ -480,11 +480,11 @@ Partial Public Class IncidentCountsByDayofWeek
                     ChartControl.Series(0).Points(curvalue).XValue = "Friday"
                 End If
                 ChartControl.Series(0).Points(curvalue).YValues(0) = _totalFriday
-                curvalue = CDbl(curvalue) + CDbl(1)
+                curvalue = CDbl(curvalue) + 1
             Else
                 If Not ChartType = ReportChartType.pie Then
                     ChartControl.Series(0).Points(curvalue).XValue = "Friday"
-                    curvalue = CDbl(curvalue) + CDbl(1)
+                    curvalue = CDbl(curvalue) + 1
                 End If
             End If
             ' Saturday is the last day, so curvalue is not moved on after it.
