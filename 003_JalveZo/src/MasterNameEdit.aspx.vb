@@ -338,9 +338,8 @@ Partial Public Class MasterNameEdit
     End Property
 
     ''' <summary>
-    ''' There is no Handles clause here, so this handler runs only if AutoEventWireup is enabled for
-    ''' the page. Init runs on every request, including postbacks, so each request gets its own
-    ''' connection object.
+    ''' Init runs on every request, including postbacks, so each request gets its own connection
+    ''' object.
     ''' </summary>
     Private Sub Page_Init(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Init
         ' Building the connection does not open it. Code that uses sqlConnection must open it
