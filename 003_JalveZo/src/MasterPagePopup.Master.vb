@@ -564,7 +564,7 @@ Partial Public Class MasterPagePopup
 
             ' LoadDigitalMedia is called after the vehicle is added, with media code 104 for
             ' vehicles. LoadPropertyXml uses 105.
-            LoadDigitalMedia(Reader.Item("pk_Vehicle").ToString.ToString, 104, xmlDigitalMedia)
+            LoadDigitalMedia(Reader.Item("pk_Vehicle").ToString, 104, xmlDigitalMedia)
 
         End While
 
@@ -855,7 +855,7 @@ Partial Public Class MasterPagePopup
 
             ' LoadDigitalMedia is called with media code 105 for property items, after the
             ' Property element is added.
-            LoadDigitalMedia(Reader.Item("pk_property").ToString.ToString, 105, xmlDigitalMedia)
+            LoadDigitalMedia(Reader.Item("pk_property").ToString, 105, xmlDigitalMedia)
 
         End While
 
@@ -1416,7 +1416,7 @@ Partial Public Class MasterPagePopup
             ' This runs while the list reader still holds Sqlconnection1, which is why
             ' LoadDigitalMedia uses Sqlconnection4. Each animal adds its own Files element to
             ' xmlDigitalMedia, even when it has no media.
-            LoadDigitalMedia(Reader.Item("pk_Animal").ToString.ToString(), 121, xmlDigitalMedia)
+            LoadDigitalMedia(Reader.Item("pk_Animal").ToString, 121, xmlDigitalMedia)
         Loop
         Reader.Close()
         Sqlconnection1.Close()

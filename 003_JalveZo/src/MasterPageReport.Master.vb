@@ -775,7 +775,7 @@ Partial Class MasterPageReport
             xmlAnimalMain.AppendChild(xmlAnimal)
             ' Media are loaded after the animal is appended, while the list reader and
             ' Sqlconnection1 are still open, so LoadDigitalMedia works on Sqlconnection4.
-            LoadDigitalMedia(reader.Item("pk_Animal").ToString().ToString(), 121, xmlDigitalMedia)
+            LoadDigitalMedia(reader.Item("pk_Animal").ToString(), 121, xmlDigitalMedia)
         End While
         reader.Close()
         Sqlconnection1.Close()

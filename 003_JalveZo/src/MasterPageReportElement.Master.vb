@@ -275,7 +275,7 @@ Partial Public Class MasterPageReport
             ' This runs while SqlReader1 is still open on Sqlconnection1. Sqlconnection2 is
             ' already closed at this point, and xmlDigitalMedia collects media for all vehicles of
             ' this report.
-            LoadDigitalMedia(SqlReader1("pk_Vehicle").ToString.ToString(), 104, xmlDigitalMedia)
+            LoadDigitalMedia(SqlReader1("pk_Vehicle").ToString, 104, xmlDigitalMedia)
 
         End While
 
@@ -607,7 +607,7 @@ Partial Public Class MasterPageReport
 
             ' SqlReader1 is still open on Sqlconnection1 here. xmlDigitalMedia collects media for
             ' every property item of the report.
-            LoadDigitalMedia(SqlReader1("pk_property").ToString.ToString(), 105, xmlDigitalMedia)
+            LoadDigitalMedia(SqlReader1("pk_property").ToString, 105, xmlDigitalMedia)
 
         End While
 
