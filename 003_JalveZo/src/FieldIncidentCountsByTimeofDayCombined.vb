@@ -427,20 +427,19 @@ Public Class FieldIncidentCountsByTimeofDayCombined
         mycommand.Parameters.Add(New SqlClient.SqlParameter("@Activities", SqlDbType.VarChar, 8000))
         mycommand.Parameters.Add(New SqlClient.SqlParameter("@Locations", SqlDbType.VarChar, 255))
         With mycommand.Parameters
-            .Item(0).Value = CInt(USERTOGET)
+            .Item(0).Value = USERTOGET
             ' An unset Date is 1 January 0001, below the earliest value a SQL Server datetime
             ' accepts, so execution fails if STARTDATE or ENDDATE was never set.
-            .Item(1).Value = CDate(STARTDATE)
-            .Item(2).Value = CDate(ENDDATE)
-            .Item(3).Value = CInt(FK_USER)
-            ' CStr(Nothing) stays Nothing. ADO.NET treats a parameter with a null Value as not
-            ' supplied, so an unset SessionID, Activities or Locations makes the procedure use its
-            ' default or fail.
-            .Item(4).Value = CStr(SESSIONID)
-            .Item(5).Value = CInt(FK_Group)
-            .Item(6).Value = CBool(_IncludeDetails)
-            .Item(7).Value = CStr(Activities)
-            .Item(8).Value = CStr(Locations)
+            .Item(1).Value = STARTDATE
+            .Item(2).Value = ENDDATE
+            .Item(3).Value = FK_USER
+            ' An unset SessionID, Activities or Locations is Nothing. ADO.NET treats a parameter
+            ' with a null Value as not supplied, so the procedure then uses its default or fails.
+            .Item(4).Value = SESSIONID
+            .Item(5).Value = FK_Group
+            .Item(6).Value = _IncludeDetails
+            .Item(7).Value = Activities
+            .Item(8).Value = Locations
         End With
         SQLReader = Nothing
         ' The connection opens only inside Try, and Finally closes it on every path. There is no
