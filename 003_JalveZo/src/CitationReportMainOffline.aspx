@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="WebForm2.aspx.vb" Inherits="JalveZo.CitationReportMainOffline" MasterPageFile="~/MasterPageOflineReport.master" Title="Citation Report Main Offline" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="CitationReportMainOffline.aspx.vb" Inherits="JalveZo.CitationReportMainOffline" MasterPageFile="~/MasterPageOflineReport.master" Title="Citation Report Main Offline" %>
 <%@ Register Assembly="JalteNor" Namespace="JalteNor" TagPrefix="zen" %>
 <%@ Register TagPrefix="uc" TagName="AutoTypeTextboxOffline" Src="~/AutoTypeTextboxOffline.ascx" %>
 <asp:Content ContentPlaceHolderID="ContentPlaceHolder1" runat="server">

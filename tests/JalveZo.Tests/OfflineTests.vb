@@ -475,7 +475,7 @@ Public Class OfflineTests
     End Sub
 
     ''' <summary>
-    ''' The citation screen (WebForm2, served as CitationReportMainOffline.aspx) creates its report and
+    ''' The citation screen (CitationReportMainOffline.aspx) creates its report and
     ''' lists its dispositions; its toolbar Save files the citation as the report's file in NetworkPath,
     ''' which ReportSync's Submit stores in that report.
     ''' </summary>
