@@ -175,8 +175,10 @@ Public Class DigitalMedia
 
         If bstatus Then
             Dim fileName As String = filetoinput.Value
-            Dim imageExtension As String = fileName.Substring(fileName.LastIndexOf(".") + 1)
-            Dim fileNameForDisplay As String = fileName.Substring(fileName.LastIndexOf("\") + 1, fileName.LastIndexOf(".") - fileName.LastIndexOf("\") - 1)
+            ' A name with no dot after its last backslash (or no name) has no extension and is shown whole.
+            Dim extensionDot As Integer = If(fileName.LastIndexOf(".") > fileName.LastIndexOf("\"), fileName.LastIndexOf("."), fileName.Length)
+            Dim imageExtension As String = If(extensionDot < fileName.Length, fileName.Substring(extensionDot + 1), String.Empty)
+            Dim fileNameForDisplay As String = fileName.Substring(fileName.LastIndexOf("\") + 1, extensionDot - fileName.LastIndexOf("\") - 1)
             If fileName Is String.Empty Then
             Else
                 Dim sqlConn As New SqlClient.SqlConnection

@@ -202,13 +202,9 @@ Public Class AdminPagesTests
         Assert.InRange((Date.Parse(shown, Globalization.CultureInfo.InvariantCulture) - Date.UtcNow.AddHours(-5)).TotalMinutes, -5, 5)
     End Sub
 
-    <Fact>
-    Public Sub MediaFileIsUploadedAndOpenedAgain()
-        Dim b As New Browser
-        b.Logon()
-        Dim item As String = "i" & Tag()
+    ''' <summary>Opens a new item's media page and adds the file of that name and content, titled "Title item"; returns the page.</summary>
+    Private Shared Function AddMediaFile(ByVal b As Browser, ByVal item As String, ByVal fileName As String, ByVal content() As Byte) As String
         b.Open("Admin/DigitalMedia.aspx?itemtype=1&itemid=" & item & "&em=1")
-        Dim content() As Byte = Encoding.ASCII.GetBytes("media " & item)
         Dim boundary As String = "----" & Tag()
         Dim body As New Text.StringBuilder
         For Each m As Match In Regex.Matches(b.Page, "<input type=""hidden"" name=""([^""]+)"" id=""[^""]*"" value=""([^""]*)""")
@@ -216,15 +212,33 @@ Public Class AdminPagesTests
         Next
         body.Append("--" & boundary & vbCrLf & "Content-Disposition: form-data; name=""btnAddFile""" & vbCrLf & vbCrLf & "Add file" & vbCrLf)
         body.Append("--" & boundary & vbCrLf & "Content-Disposition: form-data; name=""tbTitle$Textbox1""" & vbCrLf & vbCrLf & "Title " & item & vbCrLf)
-        body.Append("--" & boundary & vbCrLf & "Content-Disposition: form-data; name=""filetoinput""; filename=""note.txt""" & vbCrLf & "Content-Type: text/plain" & vbCrLf & vbCrLf & Encoding.ASCII.GetString(content) & vbCrLf & "--" & boundary & "--" & vbCrLf)
+        body.Append("--" & boundary & vbCrLf & "Content-Disposition: form-data; name=""filetoinput""; filename=""" & fileName & """" & vbCrLf & "Content-Type: text/plain" & vbCrLf & vbCrLf & Encoding.ASCII.GetString(content) & vbCrLf & "--" & boundary & "--" & vbCrLf)
         b.Headers(HttpRequestHeader.ContentType) = "multipart/form-data; boundary=" & boundary
-        Dim page As String = Encoding.UTF8.GetString(b.UploadData(b.Url, Encoding.UTF8.GetBytes(body.ToString())))
+        Return Encoding.UTF8.GetString(b.UploadData(b.Url, Encoding.UTF8.GetBytes(body.ToString())))
+    End Function
+
+    <Fact>
+    Public Sub MediaFileIsUploadedAndOpenedAgain()
+        Dim b As New Browser
+        b.Logon()
+        Dim item As String = "i" & Tag()
+        Dim content() As Byte = Encoding.ASCII.GetBytes("media " & item)
+        Dim page As String = AddMediaFile(b, item, "note.txt", content)
         Assert.Contains("Title " & item, page)
         Dim link As String = WebUtility.HtmlDecode(Regex.Match(page, "href=""(DigitalImageFiler\.aspx[^""]+)""").Groups(1).Value)
         ' The store encrypts with the key it decrypts with, so the bytes come back as they went in, no more.
         Dim stored() As Byte = b.DownloadData(SiteUrl & "Admin/" & link)
         Assert.Equal("text/plain", b.ResponseHeaders(HttpResponseHeader.ContentType).Split(";"c)(0))
         Assert.Equal(content, stored)
+    End Sub
+
+    <Fact>
+    Public Sub MediaFileWithoutExtensionIsListed()
+        Dim b As New Browser
+        b.Logon()
+        Dim item As String = "i" & Tag()
+        ' A name with no dot is shown whole, with no extension, and its record is written.
+        Assert.Contains("Title " & item, AddMediaFile(b, item, "notes", Encoding.ASCII.GetBytes("media " & item)))
     End Sub
 
     <Fact>
