@@ -310,7 +310,7 @@ Public Class Group
             ' shown again.
             Response.Redirect("group.aspx?groupid=" + ViewState("group").ToString)
         Catch ex As Exception
-
+            Throw
         Finally
             ' This runs whether or not the update throws, so the connection is not left open.
             If SqlConnection1.State = ConnectionState.Open Then
