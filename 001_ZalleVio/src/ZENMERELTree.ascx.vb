@@ -287,13 +287,16 @@ Public Class ZENMERELTree
         Dim strXML As String
         strXML = CStr(Session(Me.ClientID & "_treeViewState"))
         newTree.LoadXmlString(strXML)
-        ' The clicked node's value must exist in the session snapshot for this lookup to find it.
+        ' The clicked node's value must exist in the session snapshot for this lookup to find it;
+        ' without it (the session expired) only the tree itself gets the children.
         newNode = newTree.FindNodeByValue(e.NodeClicked.Value)
-        LoadChildNodes(newNode)
-        ' The node is switched to client-side expansion in the snapshot, so expanding it again
-        ' needs no callback.
-        newNode.ExpandMode = Telerik.WebControls.ExpandMode.ClientSide
-        newNode.Expanded = True
+        If Not newNode Is Nothing Then
+            LoadChildNodes(newNode)
+            ' The node is switched to client-side expansion in the snapshot, so expanding it again
+            ' needs no callback.
+            newNode.ExpandMode = Telerik.WebControls.ExpandMode.ClientSide
+            newNode.Expanded = True
+        End If
         Session(Me.ClientID & "_treeViewState") = newTree.GetXml
     End Sub
 

@@ -325,6 +325,16 @@ Public Class AdminPagesTests
     End Sub
 
     <Fact>
+    Public Sub LocationTreeBranchOpensAfterTheSessionExpired()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/LocationAddressConfig.aspx")
+        ' The same page posted without its session cookie, as after the session timed out: the tree's snapshot is gone.
+        Dim expired As New Browser With {.Page = b.Page, .Url = b.Url}
+        Assert.Contains("Value:&#39;201&#39;", expired.Post("__EVENTTARGET", "ddtLocation$RadTreeView1", "__EVENTARGUMENT", "expand:1"))
+    End Sub
+
+    <Fact>
     Public Sub AddressCheckBoxesDoNotCarryOverToAnotherLocation()
         Dim b As New Browser
         b.Logon()
