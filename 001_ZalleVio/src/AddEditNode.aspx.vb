@@ -148,9 +148,9 @@ Public Class AddEditNode
             Page.ClientScript.RegisterStartupScript(GetType(String), "", "<Script>CloseDialogWindow(1);</script>")
         Else
             lblMsg.Text = "This Abbreviation already exists. Please use another abbreviation."
-            ' When the dialog was opened with an abbreviation, a match is accepted and the dialog
-            ' still closes.
-            If Request("abr") = "" Then
+            ' When the dialog was opened with an abbreviation, an unchanged one matches its own entry
+            ' and is accepted, as in btnFinish; a changed one is a duplicate.
+            If Request("abr") <> tbAbr.Text Then
                 lblMsg.Text = "This Abbreviation already exists. Please use another abbreviation."
 
             Else

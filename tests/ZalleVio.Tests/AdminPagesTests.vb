@@ -517,4 +517,19 @@ Public Class AdminPagesTests
         Assert.Contains(name & "B " & name.Substring(0, 6), pickAgency())
     End Sub
 
+    <Fact>
+    Public Sub AddAnotherRefusesAnAbbreviationChangedToOneThatExists()
+        Dim b As New Browser
+        b.Logon()
+        b.Open("Admin/HierarchicalDictionaries.aspx")
+        b.Post("ddTableSelect$Item", Regex.Match(b.Page, "<option value=""(\d+)"">Agency<").Groups(1).Value, "__EVENTTARGET", "ddTableSelect$Item")
+        Dim name As String = "A" & Tag().ToUpper()
+        b.Open("Admin/AddEditNode.aspx?addroot=1&value=")
+        Assert.Contains("CloseDialogWindow(0)", b.Post("tbNode$Textbox1", name, "tbAbr$Textbox1", name.Substring(0, 6), "btnFinish", "Finish"))
+        ' Opened with an original abbreviation, which the user changes to the one just saved.
+        b.Open("Admin/AddEditNode.aspx?addroot=1&value=&text=" & name & "B&abr=" & name.Substring(0, 5))
+        Assert.Contains("This Abbreviation already exists.", b.Post("tbNode$Textbox1", name & "B", "tbAbr$Textbox1", name.Substring(0, 6), "btnFinishAdd", "Finish and add another"))
+        Assert.DoesNotContain("CloseDialogWindow(1)", b.Page)
+    End Sub
+
 End Class
