@@ -30,7 +30,9 @@ Public Class frmBusinessQuickSearch
     '________________________________________________________________________________________
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' The key comes from the hidden pk_MasterName cell of the one selected row, and CInt needs
-        ' a numeric value. Setting DialogResult closes the dialog and returns to the caller.
+        ' a numeric value. Setting DialogResult closes the dialog and returns to the caller; with no
+        ' row selected the dialog stays open.
+        If Me.dgvSearchResults.SelectedRows.Count = 0 Then Exit Sub
         Me._Selected_Business = CInt(Me.dgvSearchResults.SelectedRows(0).Cells("pk_MasterName").Value)
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
@@ -47,13 +49,14 @@ Public Class frmBusinessQuickSearch
     End Sub
 
     Private Sub dgvSearchResults_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgvSearchResults.DoubleClick
+        If Me.dgvSearchResults.SelectedRows.Count = 0 Then Exit Sub
         Me._Selected_Business = CInt(Me.dgvSearchResults.SelectedRows(0).Cells("pk_MasterName").Value)
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub dgvSearchResults_KeyDown(sender As Object, e As KeyEventArgs) Handles dgvSearchResults.KeyDown
         ' Enter is Keys.Return.
-        If e.KeyCode = Keys.Return Then
+        If e.KeyCode = Keys.Return AndAlso Me.dgvSearchResults.SelectedRows.Count > 0 Then
             Me._Selected_Business = CInt(Me.dgvSearchResults.SelectedRows(0).Cells("pk_MasterName").Value)
             Me.DialogResult = Windows.Forms.DialogResult.OK
         End If

@@ -591,6 +591,23 @@ Public Class CallWindowTests
     End Sub
 
     <Fact>
+    Public Sub The_Quick_Search_Stays_Open_When_OK_Finds_No_Row_Selected()
+        Dim found As New DataTable
+        found.Columns.Add("Business")
+        found.Columns.Add("pk_MasterName", GetType(Integer))
+        found.Rows.Add("Bakery", 7)
+        Dim search As New frmBusinessQuickSearch With {.MasterData = found}
+        search.Show()
+        Pump()
+        search.dgvSearchResults.ClearSelection()   ' the user unselected the first result
+        search.btnOK.PerformClick()
+        Raise(search.dgvSearchResults, "OnDoubleClick", EventArgs.Empty)
+        Assert.Equal(DialogResult.None, search.DialogResult)
+        Assert.Equal(0, search.Selected_Business)
+        search.Close()
+    End Sub
+
+    <Fact>
     Public Sub The_Notes_Are_Checked_As_Typed_And_Take_A_Timestamp()
         Dim main As frmMain = Start_Main()
         Try
