@@ -226,12 +226,11 @@ Public Class frmCallReportWindow
         Dim CompanyName As ReportParameter = New ReportParameter("CompanyName", objDecrypt.GetCompanyName(), False)
         ReportViewer1.LocalReport.SetParameters(New ReportParameter() {CompanyName})
 
+        ' Sub-reports receive data only from this handler, so it is attached before RefreshReport,
+        ' which processes them.
+        AddHandler Me.ReportViewer1.LocalReport.SubreportProcessing, AddressOf SubreportProcessingEvent
         Me.ReportViewer1.RefreshReport()
 
-        ' The handler is attached only after RefreshReport has been called. Sub-reports receive
-        ' data only from this handler, so it has to be registered by the time the viewer processes
-        ' them.
-        AddHandler Me.ReportViewer1.LocalReport.SubreportProcessing, AddressOf SubreportProcessingEvent
         ' Closes the connection the adapter was given in Load. It runs after RefreshReport, while
         ' sub-report fetches go through Data_Fetcher rather than this adapter.
         Me.Dispatch_V2_CallReportTableAdapter.Connection.Close()
