@@ -130,6 +130,7 @@ Public Class ShiftInformationGroup
             SqlConnection1.Open()
             dr = shiftCMD.ExecuteReader(CommandBehavior.CloseConnection)
             If dr.Read() Then
+            Me.ViewState.Add("groupid", dr.Item("fk_Group"))
 
             If dr.Item(4) IsNot DBNull.Value Then
                 timeShiftStartTime.xDateTime = dr.Item(4)
