@@ -32,6 +32,15 @@ Partial Class ShiftInformationGroupOffline
                 ViewState.Add("groupid", Integer.Parse(Request.Params("groupid").ToString()))
             Else
                 ViewState.Add("fkShift", Integer.Parse(Request.Params("id").ToString()))
+                ' An existing shift's group is the one its row names.
+                Dim shiftCMD As New SqlCommand("dbo.[GroupShiftInformationGet]", SqlConnection1)
+                shiftCMD.CommandType = CommandType.StoredProcedure
+                shiftCMD.Parameters.AddWithValue("@fk_User", Session("userguid"))
+                shiftCMD.Parameters.AddWithValue("@fk_GroupShiftInformation", ViewState("fkShift"))
+                Dim shift As New DataTable
+                Dim adapter As New SqlDataAdapter(shiftCMD)
+                adapter.Fill(shift)
+                ViewState.Add("groupid", shift.Rows(0)("fk_Group"))
             End If
         End If
         tbNarrative.MaxLength = 500000

@@ -474,6 +474,15 @@ Public Class OfflineTests
         Assert.Equal(New Date(2026, 12, 14, 8, 0, 0), CDate(Scalar("SELECT ShiftStart FROM GroupShiftInformation WHERE Narrative = @p0", narrative)))
     End Sub
 
+    ''' <summary>The group shift screen opened with an existing shift's id shows, its XML naming the shift's group.</summary>
+    <Fact>
+    Public Sub GroupShiftOpensAnExistingShift()
+        Dim id As Object = Scalar("INSERT INTO GroupShiftInformation (fk_Group, fk_User, ShiftStart, Narrative) VALUES (1, 1, NOW(), 'Existing shift'); SELECT LAST_INSERT_ID();")
+        Dim b As Browser = Browser.LoggedOn()
+        AssertNoError(b.Open("ShiftInformationGroupOffline.aspx?groupid=1&id=" & id.ToString()))
+        Assert.Equal("1", b.PageXml().DocumentElement.GetAttribute("GroupId"))
+    End Sub
+
     ''' <summary>
     ''' The citation screen (CitationReportMainOffline.aspx) creates its report and
     ''' lists its dispositions; its toolbar Save files the citation as the report's file in NetworkPath,
