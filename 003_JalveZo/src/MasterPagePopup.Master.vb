@@ -166,8 +166,8 @@ Partial Public Class MasterPagePopup
 #Region "Load Report Info"
 
     ''' <summary>
-    ''' Fills the header labels, toolbar and menu from one ReportInfoGet row for ReportId. Only
-    ''' SqlException is caught, so any other error thrown while reading the row reaches the caller.
+    ''' Fills the header labels, toolbar and menu from one ReportInfoGet row for ReportId. Any error
+    ''' thrown while reading the row reaches the caller.
     ''' </summary>
     Public Sub LoadReportInfo()
         Dim Sqlconnection1 As New SqlConnection(CType(Page.Application.Item("SQLConnectionString"), String))
@@ -266,6 +266,7 @@ Partial Public Class MasterPagePopup
             Sqlconnection1.Close()
 
         Catch ex As SqlException
+            Throw
         Finally
             If Reader IsNot Nothing Then Reader.Close()
             Sqlconnection1.Close()
@@ -2849,7 +2850,7 @@ Partial Public Class MasterPagePopup
         objCommand.Connection = objConnection
         objCommand.Parameters.Add(New SqlParameter("@pk_Report", SqlDbType.UniqueIdentifier, 16))
         ' This Guid conversion sits outside the Try, so a malformed reportId throws to the caller
-        ' instead of returning the defaults.
+        ' before the connection opens.
         objCommand.Parameters(0).Value = New Guid(reportId)
         ' This has an upper bound of 3, so it holds four slots: 0 is the report type id, 1 is the
         ' groupname column, 2 is fk_Status and 3 is fk_group.
@@ -2872,6 +2873,7 @@ Partial Public Class MasterPagePopup
             objDataReader.Close()
             objConnection.Close()
         Catch ex
+            Throw
         End Try
         ReportInfoArr(0) = ReportTypeid
         ReportInfoArr(1) = reportName
