@@ -226,6 +226,7 @@ Public Class FieldIncidentCounts
         detailTable.Columns.Add(New DataColumn("Location", GetType(String)))
         detailTable.Columns.Add(New DataColumn("EventStart", GetType(DateTime)))
         detailTable.Columns.Add(New DataColumn("EventEnd", GetType(DateTime)))
+        detailTable.Columns.Add(New DataColumn("CaseNumber", GetType(String)))
 
         Dim showdetails As Boolean
         Dim connection As New SqlClient.SqlConnection(CONNECTIONSTRING)
@@ -472,7 +473,7 @@ Public Class FieldIncidentCounts
             Next
             ' The second result set is copied by ordinal. The procedure's columns must therefore
             ' come in detailTable's order: ActivityType, GroupName, OfficerName, Location,
-            ' EventStart, EventEnd.
+            ' EventStart, EventEnd, CaseNumber.
             If dr.NextResult Then
                 Do While dr.Read()
                     Dim NewRow As DataRow
@@ -484,6 +485,7 @@ Public Class FieldIncidentCounts
                     NewRow(3) = dr(3)
                     NewRow(4) = dr(4)
                     NewRow(5) = dr(5)
+                    NewRow(6) = dr(6)
                     detailTable.Rows.Add(NewRow)
                 Loop
             End If

@@ -68,6 +68,22 @@ Public Class ReportPrintTests
         Assert.Contains("Escort " & _mark & " = 3", pdf)
     End Sub
 
+    ''' <summary>Field incident counts sorted by case number, without group sections: the rows print in reference order.</summary>
+    <Fact>
+    Public Sub FieldIncidentCountsSortedByCaseNumberPrintInReferenceOrder()
+        For Each row As String() In New String()() {New String() {"8", "c", "Late"}, New String() {"10", "a", "First"}, New String() {"23", "b", "Middle"}}
+            SiteTests.Sql("INSERT INTO ActivityReport (fk_Report, ActivityTime, fk_ActivityType) VALUES (@r, @t, @a)",
+                          "@r", NewReport(104, CInt(row(0)), _mark & "-" & row(1)), "@t", _day.AddHours(CInt(row(0))),
+                          "@a", NewKey("ActivityType", "ActivityType", row(2) & " " & _mark))
+        Next
+        Dim rpt As New JalveZo.FieldIncidentCounts With {.CONNECTIONSTRING = ConnectionString, .FK_USER = 1, .USERTOGET = -1, .FK_Group = 1,
+            .SESSIONID = "t", .STARTDATE = _day, .ENDDATE = _day, .GroupBy = "Locations", .SortBy = "CaseNumber", .Activities = "", .Locations = "",
+            .NoGroupGrouping = True, .ReportName = "Field Incident Counts", .IncludeDetails = True}
+        Dim pdf As String = ReportPrintTests.Pdf(rpt)
+        Assert.InRange(pdf.IndexOf("First " & _mark), 0, pdf.IndexOf("Middle " & _mark))
+        Assert.InRange(pdf.IndexOf("Middle " & _mark), 0, pdf.IndexOf("Late " & _mark))
+    End Sub
+
     ''' <summary>Field incident counts by time of day: each activity's header charts its reports by hour.</summary>
     <Fact>
     Public Sub FieldIncidentCountsByTimeOfDayChartsTheActivityByHour()
