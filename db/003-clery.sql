@@ -236,18 +236,20 @@ BEGIN
   DROP TEMPORARY TABLE tmpCleryIncident;
 END //
 
--- Validation of r_CleryArrestStats_Year: pk_Report, pk_CleryIncidentOffender, year, violation,
--- location, location group, reference number, date, officer, arrest or referral.
+-- Validation of r_CleryArrestStats_Year: pk_Report, location group, year, violation,
+-- location, residence hall, reference number, date, officer, arrest or referral.
 DROP PROCEDURE IF EXISTS r_CleryArrestStatsValidation_Year //
 CREATE PROCEDURE r_CleryArrestStatsValidation_Year(IN fk_User INT, IN OnCampus_fk_Location INT, IN ResidenceHalls_fk_Location INT,
     IN OffCampus_fk_Location INT, IN AdjacentToCampus_fk_Location INT, IN endYear INT)
 BEGIN
   CALL CleryIncidentsForYears(fk_User, OnCampus_fk_Location, ResidenceHalls_fk_Location, OffCampus_fk_Location, AdjacentToCampus_fk_Location, endYear);
-  SELECT t.pk_Report, o.pk_CleryIncidentOffender, t.Yr AS `Year`, n.Violation, IFNULL(l.FullString, '') AS Location,
-         ELT(t.Grp, 'On Campus', 'Residence Halls', 'Off Campus', 'Adjacent To Campus') AS LocationGroup,
+  SELECT t.pk_Report, ELT(t.Grp, 'On Campus', 'Residence Halls', 'Off Campus', 'Adjacent To Campus') AS LocationGroup,
+         t.Yr AS `Year`, n.Violation, IFNULL(l.FullString, '') AS Location,
+         IF(i.IsStudentHousing = 1, 'Student Housing', '') AS StudentHousing,
          IFNULL(r.ReferenceNumber, '') AS ReferenceNumber, DATE_FORMAT(t.IncidentDate, '%c/%e/%Y') AS IncidentDate,
          u.`User` AS Officer, n.Action
     FROM tmpCleryIncident t JOIN CleryIncidentOffender o ON o.fk_CleryIncident = t.pk_CleryIncident
+    JOIN CleryIncident i ON i.pk_CleryIncident = t.pk_CleryIncident
     JOIN (SELECT 1 AS Sort, 'Liquor Law Violations' AS Violation, 'Arrest' AS Action UNION ALL SELECT 2, 'Drug Abuse Violations', 'Arrest'
           UNION ALL SELECT 3, 'Illegal Weapons Possession', 'Arrest' UNION ALL SELECT 4, 'Liquor Law Violations', 'Referral'
           UNION ALL SELECT 5, 'Drug Abuse Violations', 'Referral' UNION ALL SELECT 6, 'Illegal Weapons Possession', 'Referral') n

@@ -91,7 +91,7 @@
     </ItemTemplate>
   </asp:DataList>
   <asp:DataList ID="dl_CleryArrestValidate" runat="server">
-    <HeaderTemplate>Reference, Date, Officer, Arrest/Referral, Year, Violation, Location, Year, Location Group</HeaderTemplate>
+    <HeaderTemplate>Reference, Date, Officer, Arrest/Referral, Year, Violation, Location, Location Group, Housing</HeaderTemplate>
     <ItemTemplate>
       <span runat="server"></span>
       <span runat="server"></span>

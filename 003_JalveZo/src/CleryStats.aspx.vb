@@ -556,8 +556,8 @@ Partial Class CleryStats
     End Sub
 
     ''' <summary>
-    ''' Positions follow the column order of r_CleryArrestStatsValidation_Year. Controls 9 and 15
-    ''' both show column 2.
+    ''' Positions follow the column order of r_CleryArrestStatsValidation_Year: as in the main
+    ''' list, columns 2, 3, 4, 1 and 5 follow the leading columns.
     ''' </summary>
     Private Sub dl_CleryArrestValidate_ItemDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.DataListItemEventArgs) Handles dl_CleryArrestValidate.ItemDataBound
         If e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem Then
@@ -580,7 +580,7 @@ Partial Class CleryStats
             L = CType(e.Item.Controls(13), HtmlControls.HtmlGenericControl)
             L.InnerText = dr(4)
             L = CType(e.Item.Controls(15), HtmlControls.HtmlGenericControl)
-            L.InnerText = dr(2)
+            L.InnerText = dr(1)
             L = CType(e.Item.Controls(17), HtmlControls.HtmlGenericControl)
             L.InnerText = dr(5)
         End If

@@ -136,6 +136,19 @@ Public Class CleryInvestigationTests
         Assert.Matches(reference & "</span>\s*<span>5/2/" & (year - 1) & "</span>\s*<span>admin</span>\s*<span>Arrest</span>", page)
     End Sub
 
+    ''' <summary>The arrest validation list shows each row's location group after its location.</summary>
+    <Fact>
+    Public Sub CleryStatsValidationShowsTheArrestLocationGroup()
+        Dim year As Integer = New Random().Next(9100, 9900)
+        Dim reference As String = MakeCleryReport("Dorm break-in", New Date(year - 1, 5, 2))
+        Dim b As New Browser
+        b.Logon()
+        b.Get("CleryStats.aspx")
+        Dim page As String = b.Post("CleryStats.aspx", "ctl00$ContentMain$tb_EndYear$Textbox1", year.ToString(),
+                                    "ctl00$ContentMain$dd_OnCampus$Item", "200", "ctl00$ContentMain$btnValidate", "Validate")
+        Assert.Matches(reference & "</span>(\s*<span>[^<]*</span>){3}\s*<span>" & (year - 1) & "</span>\s*<span>Liquor Law Violations</span>\s*<span>[^<]*</span>\s*<span>On Campus</span>", page)
+    End Sub
+
     <Fact>
     Public Sub CleryReviewSearchCountsArrestsAndReferralsInItsDates()
         ' The range's last day is in it, the next day is not; a typed end time ends it there.
