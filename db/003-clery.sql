@@ -261,15 +261,16 @@ BEGIN
   DROP TEMPORARY TABLE tmpCleryIncident;
 END //
 
--- Validation of r_CleryHateCrimeStats_year: pk_Report, pk_CleryIncident, year, offense, location,
--- location group, reference number, bias, date, officer.
+-- Validation of r_CleryHateCrimeStats_year: pk_Report, location group, year, offense, location,
+-- residence hall, reference number, bias, date, officer.
 DROP PROCEDURE IF EXISTS r_CleryHateCrimeStatsValidation_Year //
 CREATE PROCEDURE r_CleryHateCrimeStatsValidation_Year(IN fk_User INT, IN OnCampus_fk_Location INT, IN ResidenceHalls_fk_Location INT,
     IN OffCampus_fk_Location INT, IN AdjacentToCampus_fk_Location INT, IN endYear INT)
 BEGIN
   CALL CleryIncidentsForYears(fk_User, OnCampus_fk_Location, ResidenceHalls_fk_Location, OffCampus_fk_Location, AdjacentToCampus_fk_Location, endYear);
-  SELECT t.pk_Report, t.pk_CleryIncident, t.Yr AS `Year`, ct.CleryCrimeType AS Offense,
-         IFNULL(l.FullString, '') AS Location, ELT(t.Grp, 'On Campus', 'Residence Halls', 'Off Campus', 'Adjacent To Campus') AS LocationGroup,
+  SELECT t.pk_Report, ELT(t.Grp, 'On Campus', 'Residence Halls', 'Off Campus', 'Adjacent To Campus') AS LocationGroup,
+         t.Yr AS `Year`, ct.CleryCrimeType AS Offense,
+         IFNULL(l.FullString, '') AS Location, IF(i.IsStudentHousing = 1, 'Student Housing', '') AS StudentHousing,
          IFNULL(r.ReferenceNumber, '') AS ReferenceNumber, b.Bias, DATE_FORMAT(t.IncidentDate, '%c/%e/%Y') AS IncidentDate, u.`User` AS Officer
     FROM tmpCleryIncident t JOIN CleryIncident i ON i.pk_CleryIncident = t.pk_CleryIncident
     JOIN CleryIncidentCrime k ON k.fk_CleryIncident = t.pk_CleryIncident

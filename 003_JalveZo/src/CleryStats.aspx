@@ -105,7 +105,7 @@
     </ItemTemplate>
   </asp:DataList>
   <asp:DataList ID="dl_HateCrimeValidate" runat="server">
-    <HeaderTemplate>Bias, Reference, Date, Officer, Year, Offense, Location, Year, Location Group</HeaderTemplate>
+    <HeaderTemplate>Bias, Reference, Date, Officer, Year, Offense, Location, Location Group, Housing</HeaderTemplate>
     <ItemTemplate>
       <span runat="server"></span>
       <span runat="server"></span>

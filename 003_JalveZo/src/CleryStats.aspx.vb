@@ -612,7 +612,7 @@ Partial Class CleryStats
             L = CType(e.Item.Controls(13), HtmlControls.HtmlGenericControl)
             L.InnerText = dr(4)
             L = CType(e.Item.Controls(15), HtmlControls.HtmlGenericControl)
-            L.InnerText = dr(2)
+            L.InnerText = dr(1)
             L = CType(e.Item.Controls(17), HtmlControls.HtmlGenericControl)
             L.InnerText = dr(5)
         End If

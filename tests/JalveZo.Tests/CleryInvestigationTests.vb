@@ -136,9 +136,9 @@ Public Class CleryInvestigationTests
         Assert.Matches(reference & "</span>\s*<span>5/2/" & (year - 1) & "</span>\s*<span>admin</span>\s*<span>Arrest</span>", page)
     End Sub
 
-    ''' <summary>The arrest validation list shows each row's location group after its location.</summary>
+    ''' <summary>The arrest and hate crime validation lists show each row's location group after its location.</summary>
     <Fact>
-    Public Sub CleryStatsValidationShowsTheArrestLocationGroup()
+    Public Sub CleryStatsValidationShowsTheArrestAndHateCrimeLocationGroup()
         Dim year As Integer = New Random().Next(9100, 9900)
         Dim reference As String = MakeCleryReport("Dorm break-in", New Date(year - 1, 5, 2))
         Dim b As New Browser
@@ -147,6 +147,7 @@ Public Class CleryInvestigationTests
         Dim page As String = b.Post("CleryStats.aspx", "ctl00$ContentMain$tb_EndYear$Textbox1", year.ToString(),
                                     "ctl00$ContentMain$dd_OnCampus$Item", "200", "ctl00$ContentMain$btnValidate", "Validate")
         Assert.Matches(reference & "</span>(\s*<span>[^<]*</span>){3}\s*<span>" & (year - 1) & "</span>\s*<span>Liquor Law Violations</span>\s*<span>[^<]*</span>\s*<span>On Campus</span>", page)
+        Assert.Matches("Race</span>\s*<span>" & reference & "</span>(\s*<span>[^<]*</span>){2}\s*<span>" & (year - 1) & "</span>\s*<span>Burglary</span>\s*<span>[^<]*</span>\s*<span>On Campus</span>", page)
     End Sub
 
     <Fact>
